@@ -1,0 +1,6 @@
+namespace AlneBex.Core.Client.Transport
+{
+    public class TransportClientConnectFailedEventArgs
+    {
+    }
+}

@@ -1,0 +1,8 @@
+using System;
+
+namespace AlneBex.Core.Client.Transport
+{
+    public class TransportClientConnectedEventArgs : EventArgs
+    {
+    }
+}

@@ -1,0 +1,31 @@
+using System;
+using System.ComponentModel.Design;
+
+namespace BRIRENEX.WebPlanner.Design {
+	/// <summary>
+	/// <para>Provides an editor for collections of <see cref="DateItem" /> objects.</para>
+	/// </summary>
+
+	public class DateItemCollectionEditor : BaseCollectionEditor {
+
+		/// <summary>
+		/// <para>Initializes a new instance of the <see cref="DateItemCollectionEditor"/> class.</para>
+		/// </summary>
+
+		///<param name="type" type="System.Reflection.Type">
+		///<para>The type of collection the collection editor will edit.</para>
+		///</param>
+
+		public DateItemCollectionEditor(Type type) : base(type){}
+
+		/// <summary>
+		/// <para>Gets the data type of objects that the collection contains.</para>
+		/// </summary>
+
+		protected override Type CreateCollectionItemType() {
+			// New items in this editor are DateItem instances, named through the base
+			// CreateInstance.
+			return typeof(DateItem);
+		}
+	}
+}

@@ -1,0 +1,4 @@
+Partial Public Class RequestCustom
+    Inherits System.Web.UI.Page
+
+End Class

@@ -1,0 +1,52 @@
+Partial Class DORLEDEX_Remittance
+  Inherits System.Windows.Forms.Form
+
+  Public WithEvents txtIDDonor As System.Windows.Forms.TextBox
+  Public WithEvents cmdContactFindDonor As System.Windows.Forms.Button
+  Public WithEvents lblOnlyContact As System.Windows.Forms.Label
+  Public WithEvents txtIDReceipt As System.Windows.Forms.TextBox
+  Public WithEvents Label1 As System.Windows.Forms.Label
+  Friend WithEvents cboPayMethod As Infragistics.Win.UltraWinGrid.UltraCombo
+  Public WithEvents lblStarting As System.Windows.Forms.Label
+  Public WithEvents txtCheckNo As System.Windows.Forms.TextBox
+  Public WithEvents Label2 As System.Windows.Forms.Label
+  Public WithEvents txtTotAmt As System.Windows.Forms.TextBox
+  Public WithEvents Label3 As System.Windows.Forms.Label
+  Public WithEvents cmdClear As System.Windows.Forms.Button
+  Public WithEvents cmdSave As System.Windows.Forms.Button
+  Public WithEvents cmdExit As System.Windows.Forms.Button
+  Public WithEvents txtAddressDonor As System.Windows.Forms.TextBox
+  Public WithEvents txtAddressReceipt As System.Windows.Forms.TextBox
+  Public WithEvents txtRemaining As System.Windows.Forms.TextBox
+  Public WithEvents Label6 As System.Windows.Forms.Label
+  Friend WithEvents udropClass As Infragistics.Win.UltraWinGrid.UltraDropDown
+  Friend WithEvents spltA As System.Windows.Forms.SplitContainer
+  Public WithEvents Label7 As System.Windows.Forms.Label
+  Friend WithEvents ugInv As Infragistics.Win.UltraWinGrid.UltraGrid
+  Friend WithEvents uteContrSrch As Infragistics.Win.UltraWinEditors.UltraTextEditor
+  Friend WithEvents uteInvSrch As Infragistics.Win.UltraWinEditors.UltraTextEditor
+  Friend WithEvents udropType As Infragistics.Win.UltraWinGrid.UltraDropDown
+  Public WithEvents cmdContactAddDonor As System.Windows.Forms.Button
+  Public WithEvents cmdContactOpenDonor As System.Windows.Forms.Button
+  Friend WithEvents ttSearch As System.Windows.Forms.ToolTip
+  Public WithEvents txtDisplayNameDonor As System.Windows.Forms.TextBox
+  Public WithEvents txtDisplayNameReceipt As System.Windows.Forms.TextBox
+  Public WithEvents cmdContactOpenReceipt As System.Windows.Forms.Button
+  Public WithEvents cmdContactAddReceipt As System.Windows.Forms.Button
+  Public WithEvents cmdContactFindReceipt As System.Windows.Forms.Button
+  Public WithEvents txtAmtSoFar As System.Windows.Forms.TextBox
+  Public WithEvents cmdSaveAndExit As System.Windows.Forms.Button
+  Friend WithEvents udropSubType As Infragistics.Win.UltraWinGrid.UltraDropDown
+  Friend WithEvents udropProduct As Infragistics.Win.UltraWinGrid.UltraDropDown
+  Friend WithEvents udropSplitID As Infragistics.Win.UltraWinGrid.UltraDropDown
+  Public WithEvents cmdEditor As System.Windows.Forms.Button
+  Friend WithEvents udropJob As Infragistics.Win.UltraWinGrid.UltraDropDown
+  Friend WithEvents uteContrViewSplits As Infragistics.Win.UltraWinEditors.UltraTextEditor
+  Friend WithEvents udropInv As Infragistics.Win.UltraWinGrid.UltraDropDown
+  Friend WithEvents udropInvDonor As Infragistics.Win.UltraWinGrid.UltraDropDown
+  Friend WithEvents udropInvJob As Infragistics.Win.UltraWinGrid.UltraDropDown
+  Friend WithEvents uteInvClear As Infragistics.Win.UltraWinEditors.UltraTextEditor
+  Public WithEvents Label4 As System.Windows.Forms.Label
+  Public WithEvents dtmDate As VBP_Controls.ctlDateBox
+  Public WithEvents Label5 As System.Windows.Forms.Label
+End Class

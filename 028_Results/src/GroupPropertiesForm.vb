@@ -1,0 +1,36 @@
+Option Strict Off
+Option Explicit On
+Friend Class GroupPropertiesForm
+	
+    Private _viewOnly As Boolean
+
+    Public Property ViewOnly As Boolean
+        Get
+            Return _viewOnly
+        End Get
+        Set(value As Boolean)
+
+            ' Changing the check state raises CheckStateChanged, which also writes _viewOnly. The
+            ' assignment below keeps both in step.
+            chkViewOnly.CheckState = IIf(value, CheckState.Checked, CheckState.Unchecked)
+
+            _viewOnly = value
+        End Set
+
+    End Property
+    
+    Private Sub chkViewOnly_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkViewOnly.CheckStateChanged
+
+        _viewOnly = (chkViewOnly.CheckState = CheckState.Checked)
+
+    End Sub
+    
+    Private Sub cmdOK_ClickEvent(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
+        Me.Close()
+    End Sub
+    
+    Private Sub GroupPropertiesForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+        ' Load resets only the stored flag and leaves the check box as it is.
+        _viewOnly = False
+    End Sub
+End Class

@@ -1,0 +1,52 @@
+Partial Class QBIConfigOptionsForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents grdAssocType As System.Windows.Forms.ListView
+    Friend WithEvents ATInvis As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ATExpToQB As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ATCode As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ATDescr As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents frmContactTypeMatch As System.Windows.Forms.GroupBox
+    Friend WithEvents chkUseContTypeMatch As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdUnmatchContType As System.Windows.Forms.Button
+    Friend WithEvents cmdMatchContType As System.Windows.Forms.Button
+    Friend WithEvents lstQBContTypes As System.Windows.Forms.ListBox
+    Friend WithEvents lstResContTypes As System.Windows.Forms.ListBox
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents chkContTypeModifies As System.Windows.Forms.CheckBox
+    Friend WithEvents frmProjectStatusMatch As System.Windows.Forms.GroupBox
+    Friend WithEvents chkProjStatusModifies As System.Windows.Forms.CheckBox
+    Friend WithEvents chkUseProjStatusMatch As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdUnmatchProjStatus As System.Windows.Forms.Button
+    Friend WithEvents cmdMatchProjStatus As System.Windows.Forms.Button
+    Friend WithEvents lstQBJobStatus As System.Windows.Forms.ListBox
+    Friend WithEvents lstResProjStatus As System.Windows.Forms.ListBox
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents frmProjectTypeMatch As System.Windows.Forms.GroupBox
+    Friend WithEvents chkProjTypeModifies As System.Windows.Forms.CheckBox
+    Friend WithEvents chkUseProjTypeMatch As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdUnmatchProjType As System.Windows.Forms.Button
+    Friend WithEvents cmdMatchProjType As System.Windows.Forms.Button
+    Friend WithEvents lstQBJobTypes As System.Windows.Forms.ListBox
+    Friend WithEvents lstResProjTypes As System.Windows.Forms.ListBox
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents chkJobsDescrSynch As System.Windows.Forms.CheckBox
+    Friend WithEvents chkExpContIDtoAcctNo As System.Windows.Forms.CheckBox
+    Friend WithEvents grpSlsOpJob As System.Windows.Forms.GroupBox
+    Friend WithEvents rbSOImpNoInvAsSO As System.Windows.Forms.RadioButton
+    Friend WithEvents rbSOImpAllAsProj As System.Windows.Forms.RadioButton
+    Friend WithEvents chkExpSlsOpAsJob As System.Windows.Forms.CheckBox
+    Friend WithEvents rbSOImpInvAsProj As System.Windows.Forms.RadioButton
+    Friend WithEvents frmContTypeCheck As System.Windows.Forms.GroupBox
+    Friend WithEvents chkValidateTypePO As System.Windows.Forms.CheckBox
+    Friend WithEvents chkValidateTypeProjSlsOrdInv As System.Windows.Forms.CheckBox
+    Friend WithEvents chkValidateTypeOppQuote As System.Windows.Forms.CheckBox
+    Friend WithEvents chkEstimateImportInactive As System.Windows.Forms.CheckBox
+    Friend WithEvents dtmLastInvImp As VBP_Controls.ctlDateBox
+    Friend WithEvents txtMaxGridRows As System.Windows.Forms.TextBox
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,57 @@
+Partial Class QBIConfigOptionsForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkModAddDel As System.Windows.Forms.CheckBox
+    Friend WithEvents chkClassToClass As System.Windows.Forms.CheckBox
+    Friend WithEvents dtmLastImpEst As VBP_Controls.ctlDateBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents chkImportContactNotes As System.Windows.Forms.CheckBox
+    Friend WithEvents chkExportContactNotes As System.Windows.Forms.CheckBox
+    Friend WithEvents tb1 As System.Windows.Forms.TextBox
+    Friend WithEvents chkPriceLevels As System.Windows.Forms.CheckBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents dtmLastExpQuote As VBP_Controls.ctlDateBox
+    Friend WithEvents chkNoCustomerModifyOnExport As System.Windows.Forms.CheckBox
+    Friend WithEvents chkNoCustomerModifyOnImport As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkLimitFieldLengths As System.Windows.Forms.CheckBox
+    Friend WithEvents cbTimeUsedForPayroll As System.Windows.Forms.CheckBox
+    Friend WithEvents _Label12_19 As System.Windows.Forms.Label
+    Friend WithEvents _Label12_18 As System.Windows.Forms.Label
+    Friend WithEvents _Label12_20 As System.Windows.Forms.Label
+    Friend WithEvents cboServiceItem2 As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents cboQBWageType3 As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents grdConType As System.Windows.Forms.ListView
+    Friend WithEvents lcCEVN As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lcType As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lcDescription As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lcInvisible As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents _SSTab_Options_TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents dtmLastImpProjCost As VBP_Controls.ctlDateBox
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents dtmLastExpPO As VBP_Controls.ctlDateBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents _cboQBAcct_9 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents chkProjCostSubLaborFromMaterial As System.Windows.Forms.CheckBox
+    Friend WithEvents _cboQBAcct_15 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents chkProjCostSubLaborFromOther As System.Windows.Forms.CheckBox
+    Friend WithEvents _cboQBAcct_16 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Public WithEvents cmdProjCostViewSample As System.Windows.Forms.Button
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents chkProjCostFieldsReadOnly As System.Windows.Forms.CheckBox
+    Friend WithEvents chkProjCostFillBilledToDate As System.Windows.Forms.CheckBox
+    Friend WithEvents chkProjCostFillPaidToDate As System.Windows.Forms.CheckBox
+    Friend WithEvents chkProjCostFillContAmtWTotalInc As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents chkLongProjNames As System.Windows.Forms.CheckBox
+    Friend WithEvents chkJobsAsProj As System.Windows.Forms.CheckBox
+    Friend WithEvents chkJobsAsAssoc As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,528 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class QBIExportDORLEDEXRemitForm
+	Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+	Public Sub New()
+		MyBase.New()
+		'This call is required by the Windows Form Designer.
+		InitializeComponent()
+	End Sub
+	'Form overrides dispose to clean up the component list.
+	<System.Diagnostics.DebuggerNonUserCode()> Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
+		Try
+			If Disposing Then
+				If Not components Is Nothing Then
+					components.Dispose()
+				End If
+			End If
+		Finally
+			MyBase.Dispose(Disposing)
+		End Try
+	End Sub
+	'Required by the Windows Form Designer
+	Private components As System.ComponentModel.IContainer
+	Public WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+	'NOTE: The following procedure is required by the Windows Form Designer
+	'It can be modified using the Windows Form Designer.
+	'Do not modify it using the code editor.
+	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+		Me.components = New System.ComponentModel.Container
+        Dim ListViewItem1 As System.Windows.Forms.ListViewItem = New System.Windows.Forms.ListViewItem("1100")
+        Me.fraProcessing = New System.Windows.Forms.GroupBox
+        Me.cmdViewLogDet = New System.Windows.Forms.Button
+        Me.cmdViewLog = New System.Windows.Forms.Button
+        Me.cmdRedispGrid = New System.Windows.Forms.Button
+        Me.txtProgGen = New System.Windows.Forms.TextBox
+        Me.txtProgress = New System.Windows.Forms.TextBox
+        Me.lblProgressLbl = New System.Windows.Forms.Label
+        Me.fraGUI = New System.Windows.Forms.GroupBox
+        Me.lvwPick = New System.Windows.Forms.ListView
+        Me.lcID = New System.Windows.Forms.ColumnHeader
+        Me.lcDispName = New System.Windows.Forms.ColumnHeader
+        Me.lcZip = New System.Windows.Forms.ColumnHeader
+        Me.lcCity = New System.Windows.Forms.ColumnHeader
+        Me.lcPhone = New System.Windows.Forms.ColumnHeader
+        Me.lcCompany = New System.Windows.Forms.ColumnHeader
+        Me.fraButtons = New System.Windows.Forms.GroupBox
+        Me.cmdProcess = New System.Windows.Forms.Button
+        Me.cmdExit = New System.Windows.Forms.Button
+        Me.cmdHelp = New System.Windows.Forms.Button
+        Me.FraImportInfo = New System.Windows.Forms.GroupBox
+        Me.chkExclude = New System.Windows.Forms.CheckBox
+        Me.cmdLoadPayments = New System.Windows.Forms.Button
+        Me.cmdAllSelect = New System.Windows.Forms.Button
+        Me.cmdAllUnselect = New System.Windows.Forms.Button
+        Me.dtmCVModDate = New VBP_Controls.ctlDateBox
+        Me.lblLoaded = New System.Windows.Forms.Label
+        Me.lblStarting = New System.Windows.Forms.Label
+        Me.lblGrdPick = New System.Windows.Forms.Label
+        Me.lblWhatCanBeDone = New System.Windows.Forms.Label
+        Me.lblTitle = New System.Windows.Forms.Label
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.tmrAllStart = New System.Windows.Forms.Timer(Me.components)
+        Me.fraProcessing.SuspendLayout()
+        Me.fraGUI.SuspendLayout()
+        Me.fraButtons.SuspendLayout()
+        Me.FraImportInfo.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'fraProcessing
+        '
+        Me.fraProcessing.BackColor = System.Drawing.SystemColors.Control
+        Me.fraProcessing.Controls.Add(Me.cmdViewLogDet)
+        Me.fraProcessing.Controls.Add(Me.cmdViewLog)
+        Me.fraProcessing.Controls.Add(Me.cmdRedispGrid)
+        Me.fraProcessing.Controls.Add(Me.txtProgGen)
+        Me.fraProcessing.Controls.Add(Me.txtProgress)
+        Me.fraProcessing.Controls.Add(Me.lblProgressLbl)
+        Me.fraProcessing.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.fraProcessing.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.fraProcessing.Location = New System.Drawing.Point(75, 247)
+        Me.fraProcessing.Name = "fraProcessing"
+        Me.fraProcessing.Padding = New System.Windows.Forms.Padding(0)
+        Me.fraProcessing.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.fraProcessing.Size = New System.Drawing.Size(533, 138)
+        Me.fraProcessing.TabIndex = 21
+        Me.fraProcessing.TabStop = False
+        Me.fraProcessing.Text = "Processing"
+        '
+        'cmdViewLogDet
+        '
+        Me.cmdViewLogDet.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdViewLogDet.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdViewLogDet.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdViewLogDet.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdViewLogDet.Location = New System.Drawing.Point(303, 106)
+        Me.cmdViewLogDet.Name = "cmdViewLogDet"
+        Me.cmdViewLogDet.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdViewLogDet.Size = New System.Drawing.Size(102, 25)
+        Me.cmdViewLogDet.TabIndex = 20
+        Me.cmdViewLogDet.Text = "&View Details Log"
+        Me.cmdViewLogDet.UseVisualStyleBackColor = True
+        Me.cmdViewLogDet.Visible = False
+        '
+        'cmdViewLog
+        '
+        Me.cmdViewLog.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdViewLog.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdViewLog.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdViewLog.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdViewLog.Location = New System.Drawing.Point(216, 106)
+        Me.cmdViewLog.Name = "cmdViewLog"
+        Me.cmdViewLog.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdViewLog.Size = New System.Drawing.Size(67, 25)
+        Me.cmdViewLog.TabIndex = 7
+        Me.cmdViewLog.Text = "&View log"
+        Me.cmdViewLog.UseVisualStyleBackColor = True
+        Me.cmdViewLog.Visible = False
+        '
+        'cmdRedispGrid
+        '
+        Me.cmdRedispGrid.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdRedispGrid.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdRedispGrid.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdRedispGrid.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdRedispGrid.Location = New System.Drawing.Point(136, 106)
+        Me.cmdRedispGrid.Name = "cmdRedispGrid"
+        Me.cmdRedispGrid.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdRedispGrid.Size = New System.Drawing.Size(60, 24)
+        Me.cmdRedispGrid.TabIndex = 6
+        Me.cmdRedispGrid.Text = "&O.K."
+        Me.cmdRedispGrid.UseVisualStyleBackColor = True
+        Me.cmdRedispGrid.Visible = False
+        '
+        'txtProgGen
+        '
+        Me.txtProgGen.AcceptsReturn = True
+        Me.txtProgGen.BackColor = System.Drawing.SystemColors.Window
+        Me.txtProgGen.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.txtProgGen.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtProgGen.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.txtProgGen.Location = New System.Drawing.Point(107, 49)
+        Me.txtProgGen.MaxLength = 0
+        Me.txtProgGen.Name = "txtProgGen"
+        Me.txtProgGen.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.txtProgGen.Size = New System.Drawing.Size(309, 20)
+        Me.txtProgGen.TabIndex = 4
+        Me.txtProgGen.Text = "txtProgGeneral"
+        '
+        'txtProgress
+        '
+        Me.txtProgress.AcceptsReturn = True
+        Me.txtProgress.BackColor = System.Drawing.SystemColors.Window
+        Me.txtProgress.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.txtProgress.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtProgress.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.txtProgress.Location = New System.Drawing.Point(108, 75)
+        Me.txtProgress.MaxLength = 0
+        Me.txtProgress.Name = "txtProgress"
+        Me.txtProgress.ReadOnly = True
+        Me.txtProgress.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.txtProgress.Size = New System.Drawing.Size(307, 20)
+        Me.txtProgress.TabIndex = 3
+        Me.txtProgress.TabStop = False
+        Me.txtProgress.Text = "txtProgress"
+        '
+        'lblProgressLbl
+        '
+        Me.lblProgressLbl.BackColor = System.Drawing.SystemColors.Control
+        Me.lblProgressLbl.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lblProgressLbl.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblProgressLbl.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblProgressLbl.Location = New System.Drawing.Point(125, 27)
+        Me.lblProgressLbl.Name = "lblProgressLbl"
+        Me.lblProgressLbl.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lblProgressLbl.Size = New System.Drawing.Size(261, 17)
+        Me.lblProgressLbl.TabIndex = 5
+        Me.lblProgressLbl.Text = "Currently Working On"
+        Me.lblProgressLbl.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'fraGUI
+        '
+        Me.fraGUI.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.fraGUI.BackColor = System.Drawing.SystemColors.Control
+        Me.fraGUI.Controls.Add(Me.lvwPick)
+        Me.fraGUI.Controls.Add(Me.fraButtons)
+        Me.fraGUI.Controls.Add(Me.FraImportInfo)
+        Me.fraGUI.Controls.Add(Me.lblGrdPick)
+        Me.fraGUI.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.fraGUI.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.fraGUI.Location = New System.Drawing.Point(16, 50)
+        Me.fraGUI.Name = "fraGUI"
+        Me.fraGUI.Padding = New System.Windows.Forms.Padding(0)
+        Me.fraGUI.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.fraGUI.Size = New System.Drawing.Size(664, 392)
+        Me.fraGUI.TabIndex = 22
+        Me.fraGUI.TabStop = False
+        '
+        'lvwPick
+        '
+        Me.lvwPick.AllowColumnReorder = True
+        Me.lvwPick.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lvwPick.CheckBoxes = True
+        Me.lvwPick.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.lcID, Me.lcDispName, Me.lcZip, Me.lcCity, Me.lcPhone, Me.lcCompany})
+        Me.lvwPick.FullRowSelect = True
+        Me.lvwPick.GridLines = True
+        ListViewItem1.StateImageIndex = 0
+        Me.lvwPick.Items.AddRange(New System.Windows.Forms.ListViewItem() {ListViewItem1})
+        Me.lvwPick.Location = New System.Drawing.Point(22, 115)
+        Me.lvwPick.MultiSelect = False
+        Me.lvwPick.Name = "lvwPick"
+        Me.lvwPick.Size = New System.Drawing.Size(620, 209)
+        Me.lvwPick.TabIndex = 28
+        Me.lvwPick.UseCompatibleStateImageBehavior = False
+        Me.lvwPick.View = System.Windows.Forms.View.Details
+        '
+        'lcID
+        '
+        Me.lcID.Text = "ID"
+        '
+        'lcDispName
+        '
+        Me.lcDispName.Text = "Display Name"
+        '
+        'lcZip
+        '
+        Me.lcZip.Text = "Zip"
+        '
+        'lcCity
+        '
+        Me.lcCity.Text = "City"
+        '
+        'lcPhone
+        '
+        Me.lcPhone.Text = "Phone"
+        '
+        'lcCompany
+        '
+        Me.lcCompany.Text = "Company Name"
+        '
+        'fraButtons
+        '
+        Me.fraButtons.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.fraButtons.BackColor = System.Drawing.SystemColors.Control
+        Me.fraButtons.Controls.Add(Me.cmdProcess)
+        Me.fraButtons.Controls.Add(Me.cmdExit)
+        Me.fraButtons.Controls.Add(Me.cmdHelp)
+        Me.fraButtons.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.fraButtons.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.fraButtons.Location = New System.Drawing.Point(24, 348)
+        Me.fraButtons.Name = "fraButtons"
+        Me.fraButtons.Padding = New System.Windows.Forms.Padding(0)
+        Me.fraButtons.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.fraButtons.Size = New System.Drawing.Size(541, 41)
+        Me.fraButtons.TabIndex = 21
+        Me.fraButtons.TabStop = False
+        '
+        'cmdProcess
+        '
+        Me.cmdProcess.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdProcess.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdProcess.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdProcess.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdProcess.Location = New System.Drawing.Point(60, 12)
+        Me.cmdProcess.Name = "cmdProcess"
+        Me.cmdProcess.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdProcess.Size = New System.Drawing.Size(258, 25)
+        Me.cmdProcess.TabIndex = 24
+        Me.cmdProcess.Text = "E&xport Selected Remittances into QuickBooks"
+        Me.cmdProcess.UseVisualStyleBackColor = True
+        '
+        'cmdExit
+        '
+        Me.cmdExit.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdExit.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdExit.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdExit.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdExit.Location = New System.Drawing.Point(396, 13)
+        Me.cmdExit.Name = "cmdExit"
+        Me.cmdExit.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdExit.Size = New System.Drawing.Size(67, 25)
+        Me.cmdExit.TabIndex = 23
+        Me.cmdExit.Text = "&Exit"
+        Me.cmdExit.UseVisualStyleBackColor = True
+        '
+        'cmdHelp
+        '
+        Me.cmdHelp.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdHelp.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdHelp.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdHelp.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdHelp.Location = New System.Drawing.Point(314, 13)
+        Me.cmdHelp.Name = "cmdHelp"
+        Me.cmdHelp.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdHelp.Size = New System.Drawing.Size(67, 25)
+        Me.cmdHelp.TabIndex = 22
+        Me.cmdHelp.Text = "&Help"
+        Me.cmdHelp.UseVisualStyleBackColor = True
+        '
+        'FraImportInfo
+        '
+        Me.FraImportInfo.BackColor = System.Drawing.SystemColors.Control
+        Me.FraImportInfo.Controls.Add(Me.chkExclude)
+        Me.FraImportInfo.Controls.Add(Me.cmdLoadPayments)
+        Me.FraImportInfo.Controls.Add(Me.cmdAllSelect)
+        Me.FraImportInfo.Controls.Add(Me.cmdAllUnselect)
+        Me.FraImportInfo.Controls.Add(Me.dtmCVModDate)
+        Me.FraImportInfo.Controls.Add(Me.lblLoaded)
+        Me.FraImportInfo.Controls.Add(Me.lblStarting)
+        Me.FraImportInfo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.FraImportInfo.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.FraImportInfo.Location = New System.Drawing.Point(22, 7)
+        Me.FraImportInfo.Name = "FraImportInfo"
+        Me.FraImportInfo.Padding = New System.Windows.Forms.Padding(0)
+        Me.FraImportInfo.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.FraImportInfo.Size = New System.Drawing.Size(620, 85)
+        Me.FraImportInfo.TabIndex = 9
+        Me.FraImportInfo.TabStop = False
+        Me.FraImportInfo.Text = "Record selection"
+        '
+        'chkExclude
+        '
+        Me.chkExclude.BackColor = System.Drawing.SystemColors.Control
+        Me.chkExclude.Checked = True
+        Me.chkExclude.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkExclude.Cursor = System.Windows.Forms.Cursors.Default
+        Me.chkExclude.Enabled = False
+        Me.chkExclude.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.chkExclude.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.chkExclude.Location = New System.Drawing.Point(288, 15)
+        Me.chkExclude.Name = "chkExclude"
+        Me.chkExclude.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.chkExclude.Size = New System.Drawing.Size(228, 20)
+        Me.chkExclude.TabIndex = 13
+        Me.chkExclude.Text = "Exclude records already in QuickBooks"
+        Me.chkExclude.UseVisualStyleBackColor = True
+        '
+        'cmdLoadPayments
+        '
+        Me.cmdLoadPayments.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdLoadPayments.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdLoadPayments.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdLoadPayments.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdLoadPayments.Location = New System.Drawing.Point(288, 39)
+        Me.cmdLoadPayments.Name = "cmdLoadPayments"
+        Me.cmdLoadPayments.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdLoadPayments.Size = New System.Drawing.Size(209, 24)
+        Me.cmdLoadPayments.TabIndex = 12
+        Me.cmdLoadPayments.Text = "&Load Remittances into the Grid Below"
+        Me.cmdLoadPayments.UseVisualStyleBackColor = True
+        '
+        'cmdAllSelect
+        '
+        Me.cmdAllSelect.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdAllSelect.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdAllSelect.Enabled = False
+        Me.cmdAllSelect.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdAllSelect.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdAllSelect.Location = New System.Drawing.Point(529, 18)
+        Me.cmdAllSelect.Name = "cmdAllSelect"
+        Me.cmdAllSelect.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdAllSelect.Size = New System.Drawing.Size(76, 21)
+        Me.cmdAllSelect.TabIndex = 11
+        Me.cmdAllSelect.Text = "&Select All"
+        Me.cmdAllSelect.UseVisualStyleBackColor = True
+        '
+        'cmdAllUnselect
+        '
+        Me.cmdAllUnselect.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdAllUnselect.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdAllUnselect.Enabled = False
+        Me.cmdAllUnselect.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdAllUnselect.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdAllUnselect.Location = New System.Drawing.Point(530, 42)
+        Me.cmdAllUnselect.Name = "cmdAllUnselect"
+        Me.cmdAllUnselect.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdAllUnselect.Size = New System.Drawing.Size(76, 21)
+        Me.cmdAllUnselect.TabIndex = 10
+        Me.cmdAllUnselect.Text = "&Unselect All"
+        Me.cmdAllUnselect.UseVisualStyleBackColor = True
+        '
+        'dtmCVModDate
+        '
+        Me.dtmCVModDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hh
+        Me.dtmCVModDate.Location = New System.Drawing.Point(164, 15)
+        Me.dtmCVModDate.MinuteChange = 0
+        Me.dtmCVModDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
+        Me.dtmCVModDate.Name = "dtmCVModDate"
+        Me.dtmCVModDate.SelLength = 0
+        Me.dtmCVModDate.SelStart = 0
+        Me.dtmCVModDate.SelText = ""
+        Me.dtmCVModDate.ShowCentury = True
+        Me.dtmCVModDate.ShowDateDrop = True
+        Me.dtmCVModDate.ShowSpinner = True
+        Me.dtmCVModDate.ShowTime = False
+        Me.dtmCVModDate.Size = New System.Drawing.Size(97, 20)
+        Me.dtmCVModDate.TabIndex = 14
+        Me.dtmCVModDate.ToolTip = ""
+        Me.dtmCVModDate.UseAMPM = False
+        Me.dtmCVModDate.Value = New Date(0, CType(0, System.DateTimeKind))
+        '
+        'lblLoaded
+        '
+        Me.lblLoaded.BackColor = System.Drawing.SystemColors.Control
+        Me.lblLoaded.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lblLoaded.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblLoaded.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblLoaded.Location = New System.Drawing.Point(156, 66)
+        Me.lblLoaded.Name = "lblLoaded"
+        Me.lblLoaded.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lblLoaded.Size = New System.Drawing.Size(272, 17)
+        Me.lblLoaded.TabIndex = 18
+        Me.lblLoaded.Text = "(Loaded 1000 of 2400 records)"
+        Me.lblLoaded.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.lblLoaded.Visible = False
+        '
+        'lblStarting
+        '
+        Me.lblStarting.BackColor = System.Drawing.SystemColors.Control
+        Me.lblStarting.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lblStarting.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblStarting.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblStarting.Location = New System.Drawing.Point(7, 18)
+        Me.lblStarting.Name = "lblStarting"
+        Me.lblStarting.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lblStarting.Size = New System.Drawing.Size(148, 17)
+        Me.lblStarting.TabIndex = 15
+        Me.lblStarting.Text = "Remittance modified on or after"
+        Me.lblStarting.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'lblGrdPick
+        '
+        Me.lblGrdPick.BackColor = System.Drawing.SystemColors.Control
+        Me.lblGrdPick.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lblGrdPick.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblGrdPick.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblGrdPick.Location = New System.Drawing.Point(21, 99)
+        Me.lblGrdPick.Name = "lblGrdPick"
+        Me.lblGrdPick.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lblGrdPick.Size = New System.Drawing.Size(505, 17)
+        Me.lblGrdPick.TabIndex = 17
+        Me.lblGrdPick.Text = "Place a 'y' next to each payment that you wish to export.  Use the keyboard or cl" & _
+            "ick to change y/n."
+        '
+        'lblWhatCanBeDone
+        '
+        Me.lblWhatCanBeDone.BackColor = System.Drawing.SystemColors.Control
+        Me.lblWhatCanBeDone.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lblWhatCanBeDone.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblWhatCanBeDone.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblWhatCanBeDone.Location = New System.Drawing.Point(501, 16)
+        Me.lblWhatCanBeDone.Name = "lblWhatCanBeDone"
+        Me.lblWhatCanBeDone.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lblWhatCanBeDone.Size = New System.Drawing.Size(152, 30)
+        Me.lblWhatCanBeDone.TabIndex = 23
+        Me.lblWhatCanBeDone.Text = "(Payments imported from QB are not exported)"
+        Me.lblWhatCanBeDone.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.lblWhatCanBeDone.Visible = False
+        '
+        'lblTitle
+        '
+        Me.lblTitle.BackColor = System.Drawing.SystemColors.Control
+        Me.lblTitle.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lblTitle.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblTitle.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblTitle.Location = New System.Drawing.Point(198, 16)
+        Me.lblTitle.Name = "lblTitle"
+        Me.lblTitle.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lblTitle.Size = New System.Drawing.Size(277, 21)
+        Me.lblTitle.TabIndex = 20
+        Me.lblTitle.Text = "QBI Export: DORLEDEX Remittance"
+        Me.lblTitle.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'QBIExportDORLEDEXRemitForm
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(697, 458)
+        Me.Controls.Add(Me.fraProcessing)
+        Me.Controls.Add(Me.fraGUI)
+        Me.Controls.Add(Me.lblWhatCanBeDone)
+        Me.Controls.Add(Me.lblTitle)
+        Me.Name = "QBIExportDORLEDEXRemitForm"
+        Me.Text = "QBIExportDORLEDEXRemitForm"
+        Me.fraProcessing.ResumeLayout(False)
+        Me.fraProcessing.PerformLayout()
+        Me.fraGUI.ResumeLayout(False)
+        Me.fraButtons.ResumeLayout(False)
+        Me.FraImportInfo.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Public WithEvents fraProcessing As System.Windows.Forms.GroupBox
+    Public WithEvents cmdViewLogDet As System.Windows.Forms.Button
+    Public WithEvents cmdViewLog As System.Windows.Forms.Button
+    Public WithEvents cmdRedispGrid As System.Windows.Forms.Button
+    Public WithEvents txtProgGen As System.Windows.Forms.TextBox
+    Public WithEvents txtProgress As System.Windows.Forms.TextBox
+	Public WithEvents lblProgressLbl As System.Windows.Forms.Label
+	Public WithEvents fraGUI As System.Windows.Forms.GroupBox
+	Friend WithEvents lvwPick As System.Windows.Forms.ListView
+	Friend WithEvents lcID As System.Windows.Forms.ColumnHeader
+	Friend WithEvents lcDispName As System.Windows.Forms.ColumnHeader
+	Friend WithEvents lcZip As System.Windows.Forms.ColumnHeader
+	Friend WithEvents lcCity As System.Windows.Forms.ColumnHeader
+	Friend WithEvents lcPhone As System.Windows.Forms.ColumnHeader
+	Friend WithEvents lcCompany As System.Windows.Forms.ColumnHeader
+    Public WithEvents fraButtons As System.Windows.Forms.GroupBox
+    Public WithEvents cmdProcess As System.Windows.Forms.Button
+    Public WithEvents cmdExit As System.Windows.Forms.Button
+    Public WithEvents cmdHelp As System.Windows.Forms.Button
+    Public WithEvents FraImportInfo As System.Windows.Forms.GroupBox
+    Public WithEvents chkExclude As System.Windows.Forms.CheckBox
+    Public WithEvents cmdLoadPayments As System.Windows.Forms.Button
+    Public WithEvents cmdAllSelect As System.Windows.Forms.Button
+    Public WithEvents cmdAllUnselect As System.Windows.Forms.Button
+    Public WithEvents dtmCVModDate As VBP_Controls.ctlDateBox
+    Public WithEvents lblLoaded As System.Windows.Forms.Label
+    Public WithEvents lblStarting As System.Windows.Forms.Label
+    Public WithEvents lblGrdPick As System.Windows.Forms.Label
+	Public WithEvents lblWhatCanBeDone As System.Windows.Forms.Label
+	Public WithEvents lblTitle As System.Windows.Forms.Label
+    Public WithEvents tmrAllStart As System.Windows.Forms.Timer
+#End Region
+End Class

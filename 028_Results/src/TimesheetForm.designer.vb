@@ -1,0 +1,53 @@
+Partial Class TimesheetForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents cmdCancel As System.Windows.Forms.Button
+    Public WithEvents cmdSave As System.Windows.Forms.Button
+    Public WithEvents cmdResetGrid As System.Windows.Forms.Button
+    Public WithEvents cmdAddLine As System.Windows.Forms.Button
+    Public WithEvents cmdEditLine As System.Windows.Forms.Button
+    Public WithEvents cmdApprove As System.Windows.Forms.Button
+    Public WithEvents cmdQuickEdit As System.Windows.Forms.Button
+    Public WithEvents cmdEditOne As System.Windows.Forms.Button
+    Public WithEvents cmdEditAll As System.Windows.Forms.Button
+    Public WithEvents cmdNotes As System.Windows.Forms.Button
+    Public WithEvents cmdUnExported As System.Windows.Forms.Button
+    Public WithEvents lblKeyLocked As System.Windows.Forms.Label
+    Public WithEvents lblKeyReadOnly As System.Windows.Forms.Label
+    Public WithEvents lblKeyModifiedData As System.Windows.Forms.Label
+    Public WithEvents lblKeySavedData As System.Windows.Forms.Label
+    Public WithEvents lblKeyNewEntries As System.Windows.Forms.Label
+    Public WithEvents Label7 As System.Windows.Forms.Label
+    Public WithEvents frmBottom As System.Windows.Forms.GroupBox
+    Public WithEvents cboDuration As System.Windows.Forms.ComboBox
+    Public WithEvents chkOnlyNon0 As System.Windows.Forms.CheckBox
+    Public WithEvents txtOnlyProject As System.Windows.Forms.TextBox
+    Public WithEvents txtOnlyContact As System.Windows.Forms.TextBox
+    Public WithEvents chkOnlyPublic As System.Windows.Forms.CheckBox
+    Public WithEvents chkOnlyCompleted As System.Windows.Forms.CheckBox
+    Public WithEvents cmdInitialize As System.Windows.Forms.Button
+    Public WithEvents cboSort As System.Windows.Forms.ComboBox
+    Public WithEvents cmdViewIncomplete As System.Windows.Forms.Button
+    Public WithEvents cmdViewPrivate As System.Windows.Forms.Button
+    Public WithEvents cmdDefaults As System.Windows.Forms.Button
+    Public WithEvents cmdOnlyContactFind As System.Windows.Forms.Button
+    Public WithEvents cmdOnlyProjectFind As System.Windows.Forms.Button
+    Public WithEvents cmdView0Hours As System.Windows.Forms.Button
+    Public WithEvents dtmStartDate As VBP_Controls.ctlDateBox
+    Public WithEvents dtmEndDate As VBP_Controls.ctlDateBox
+    Public WithEvents CmdAdvanced As System.Windows.Forms.Button
+    Public WithEvents lblOnlyProject As System.Windows.Forms.Label
+    Public WithEvents lblOnlyContact As System.Windows.Forms.Label
+    Public WithEvents lblStartDay As System.Windows.Forms.Label
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents lblSort As System.Windows.Forms.Label
+    Public WithEvents lblStarting As System.Windows.Forms.Label
+    Public WithEvents frmInfo As System.Windows.Forms.GroupBox
+    Public WithEvents lblTitle As System.Windows.Forms.Label
+    Public WithEvents lblAllDayLeft As System.Windows.Forms.Label
+    Public WithEvents lblAllDayRight As System.Windows.Forms.Label
+    Public WithEvents Label4 As System.Windows.Forms.Label
+    Public WithEvents lblInstructions1 As System.Windows.Forms.Label
+    Public WithEvents fraGUI As System.Windows.Forms.GroupBox
+    Public WithEvents Images As System.Windows.Forms.ImageList
+End Class

@@ -1,0 +1,3 @@
+Public Class UpdateNotification
+
+End Class

@@ -1,0 +1,24 @@
+''' <summary>
+''' When deleting a record if it is the last record
+''' ask if this screen should stay open
+''' </summary>
+Public Class frmDeleteQuestion
+    ''' <summary>
+    ''' Read by the caller after the dialog closes. It stays False unless Add Record was clicked.
+    ''' </summary>
+    Public AddRecord As Boolean
+    Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
+        AddRecord = True
+        Me.Close()
+    End Sub
+
+    Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
+        AddRecord = False
+        Me.Close()
+
+    End Sub
+
+    Private Sub frmDeleteQuestion_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Beep()
+    End Sub
+End Class

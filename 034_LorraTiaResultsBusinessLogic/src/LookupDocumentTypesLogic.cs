@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Web;
+using LorraTia.Results.Framework;
+
+namespace LorraTia.Results.BusinessLogic
+{
+    [Logic]
+    [Table("Lookup_DocumentTypes")]
+    [Endpoint("documenttypes")]
+    [Revision("1.0.0.0")]
+    public class LookupDocumentTypesLogic : ResultsBaseBusinessLogic
+    {
+        /// <summary>
+        /// Gated by the lookup maintenance module. Each pair names a dependent table and the column
+        /// holding this table's values.
+        /// </summary>
+        public LookupDocumentTypesLogic()
+        {
+            securityModule = "&Lookup Table Maintenance";
+            childrenStructure = new List<Tuple<String, String>>
+            {
+                new Tuple<String, String>("results_documents", "documenttype")
+            };
+        }
+    }
+}

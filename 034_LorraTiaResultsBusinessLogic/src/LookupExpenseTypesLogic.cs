@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Web;
+using LorraTia.Results.Framework;
+
+namespace LorraTia.Results.BusinessLogic
+{
+    [Logic]
+    [Table("Lookup_ExpenseTypes")]
+    [Endpoint("expensetypes")]
+    [Revision("1.0.0.0")]
+    public class LookupExpenseTypesLogic : ResultsBaseBusinessLogic
+    {
+        /// <summary>
+        /// Gated by the lookup maintenance module. Each pair names a dependent table and the column
+        /// holding these values.
+        /// </summary>
+        public LookupExpenseTypesLogic()
+        {
+            securityModule = "&Lookup Table Maintenance";
+            childrenStructure = new List<Tuple<String, String>>
+            {
+                new Tuple<String, String>("results_expenses", "expensetype")
+            };
+        }
+    }
+}

@@ -1,0 +1,16 @@
+using System.Web;
+using LorraTia.Results.Framework;
+
+namespace LorraTia.Results.BusinessLogic
+{
+    /// <summary>
+    /// Exposed as-is; declares no security module or dependent columns.
+    /// </summary>
+    [Logic]
+    [Table("Lookup_ReportModules")]
+    [Endpoint("reportmodules")]
+    [Revision("1.0.0.0")]
+    public class LookupReportModulesLogic : ResultsBaseBusinessLogic
+    {
+    }
+}

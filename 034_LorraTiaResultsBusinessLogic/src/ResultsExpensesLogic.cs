@@ -1,0 +1,112 @@
+using System;
+using System.Collections.Generic;
+
+
+using LorraTia.Results.Framework;
+
+namespace LorraTia.Results.BusinessLogic
+{
+    [Logic]
+    [Table("Results_Expenses")]
+    [Endpoint("expenses")]
+    [Revision("1.0.0.0")]
+    public class ResultsExpensesLogic : ResultsBaseBusinessLogic
+    {
+        public ResultsExpensesLogic()
+        {
+            isPrimaryRecord = true;
+        }
+
+        public override CreateResponse Create(QueryParams request)
+        {
+            bool readOnly = false;
+            ResultsUser user = (ResultsUser)request.user;
+            if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref readOnly))
+            {
+                return new CreateResponse { success = false, errorCode = ApiError.NO_ACCESS };
+            }
+            else if (readOnly)
+            {
+                return new CreateResponse { success = false, errorCode = ApiError.NO_ACCESS, usrMessage = "Expenses are read only for this user." };
+            }
+            int key = (int)ProcessMeta.get("results_expenses").ProcessAdd(request);
+
+            return new CreateResponse { rowsAdded = 1, success = true, primaryKey = key.ToString() };
+        }
+
+        public override ReadResponse Read(QueryParams request)
+        {
+            bool readOnly = false;
+            ResultsUser user = ((ResultsUser)request.user);
+
+            if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref readOnly))
+            {
+                return new ReadResponse { success = false, errorCode = ApiError.NO_ACCESS };
+            }
+
+            this.applySecurity(request);
+
+            List<Dictionary<string, object>> records = DatabaseHelper.Read(request, false);
+
+            return new ReadResponse { records = records, recordCount = records.Count, readOnly = readOnly };
+        }
+
+        public override UpdateResponse Update(QueryParams request)
+        {
+            bool readOnly = false;
+            ResultsUser user = ((ResultsUser)request.user);
+
+            if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref readOnly))
+            {
+                return new UpdateResponse { success = false, errorCode = ApiError.NO_ACCESS };
+            }
+            else if (readOnly)
+            {
+                return new UpdateResponse { success = false, errorCode = ApiError.NO_ACCESS, usrMessage = "Expenses are read only for this user." };
+            }
+
+            var records = ProcessMeta.get("results_expenses").ProcessEdit(request);
+            int rowsModified = (int)records;
+
+            return new UpdateResponse { rowsModified = rowsModified, success = (rowsModified > 0) };
+        }
+
+        public override DeleteResponse Delete(QueryParams request)
+        {
+            if (!ResultsDesktopAuthProvider.CanModify("&Quotes Management", request))
+            {
+                throw new ApiException("This user cannot delete expenses.", null, ApiError.NO_ACCESS);
+            }
+
+            applySecurity(request);
+            int rows = DatabaseHelper.Command(request);
+            return new DeleteResponse { success = (rows > 0) };
+        }
+
+        public override CountResponse Count(QueryParams request)
+        {
+            bool readOnly = false;
+            ResultsUser user = (ResultsUser)request.user;
+
+            if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref readOnly))
+            {
+                return new CountResponse { success = false, errorCode = ApiError.NO_ACCESS };
+            }
+
+            this.applySecurity(request);
+            var records = DatabaseHelper.Read(request, false);
+
+            return new CountResponse { count = (int)records[0]["Count"] };
+        }
+
+        public override string limitToAssigned(string t)
+        {
+            return $"(({ t }.ContactID IS Null OR { t }.ContactID = 0 OR EXISTS (SELECT Results_Contacts.ContactID FROM Results_Contacts WHERE Results_Contacts.ContactID = { t }.ContactID AND (Results_Contacts.AssignedTo = @P0 OR Results_Contacts.Private = 'E'))))";
+        }
+
+        public override string defaultSecurity(string t)
+        {
+            return $"(({ t }.ContactID IS Null OR { t }.ContactID = 0 OR EXISTS (SELECT Results_Contacts.ContactID FROM Results_Contacts WHERE Results_Contacts.ContactID = { t }.ContactID AND (Results_Contacts.AssignedTo = @P0 OR Results_Contacts.Private <> 'Y'))))";
+        }
+    }
+}

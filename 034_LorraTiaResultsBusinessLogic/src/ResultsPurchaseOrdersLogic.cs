@@ -1,0 +1,93 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using LorraTia.Results.Framework;
+
+namespace LorraTia.Results.BusinessLogic
+{
+	[Logic]
+	[Table("Results_PurchaseOrders")]
+	[Endpoint("purchaseorders")]
+	[Revision("1.0.0.0")]
+
+    //EXTEND THE BASE BUSINESS LOGIC FOR RESULTS DESKTOP
+	public class ResultsPurchaseOrdersLogic : ResultsBaseBusinessLogic
+	{
+
+        public ResultsPurchaseOrdersLogic()
+        {
+            childrenStructure = new List<Tuple<string, string>>()
+            {
+                Tuple.Create("results_purchaseordersdetail", "purchaseorderid"), //table, fk_masterid
+            };
+        }
+
+        public override CreateResponse Create(QueryParams request)
+		{
+			ResultsUser user = (ResultsUser)request.user;
+			bool read_only = false;
+            if (!ResultsDesktopAuthProvider.ValidUser(user, "&Invoices Management", ref read_only))
+            {
+                return new CreateResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+            }
+			if(!read_only) {
+				return new CreateResponse() {rowsAdded=1, success = true, primaryKey = ProcessMeta.get("results_purchaseorders").ProcessAdd(request).ToString()};
+			}
+			return new CreateResponse() { success = false, errorCode = ApiError.UserNotAuthorized, usrMessage = "Purchase Orders are ready only for this user." };
+		}
+
+		public override ReadResponse Read(QueryParams request)
+		{
+            ResultsUser user = (ResultsUser)request.user;
+            bool read_only = false;
+            if (ResultsDesktopAuthProvider.ValidUser(user, "&Invoices Management", ref read_only))
+            {
+                applySecurity(request);
+                List<Dictionary<string, object>> dataSet = DatabaseHelper.Read(request);
+                return new ReadResponse() { records = dataSet, recordCount = dataSet.Count, readOnly = read_only };
+            }
+            return new ReadResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+			
+		}
+
+		public override UpdateResponse Update(QueryParams request)
+		{
+            ResultsUser user = (ResultsUser)request.user;
+            bool read_only = false;
+            if (!ResultsDesktopAuthProvider.ValidUser(user, "&Invoices Management", ref read_only))
+            {
+                return new UpdateResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+            } 
+			if(!read_only) {
+				int modified = (int)ProcessMeta.get("results_purchaseorders").ProcessEdit(request);
+				return new UpdateResponse() {rowsModified=modified, success=(modified > 0)};
+			}
+			return new UpdateResponse() { success = false, errorCode = ApiError.UserNotAuthorized, usrMessage = "Purchase Orders are read only for this user." };
+		}
+		
+        public override DeleteResponse Delete(QueryParams request)
+        {
+            if (!ResultsDesktopAuthProvider.CanModify("&Invoices Management", request))
+            {
+                throw new ApiException("There user cannot delete purchase orders.", null, ApiError.UserNotAuthorized);
+            }
+            applySecurity(request);
+            int results = DatabaseHelper.Command(request);
+            return new DeleteResponse() { success = results > 0 };
+        }
+        public override CountResponse Count(QueryParams request)
+        {
+            ResultsUser user = (ResultsUser)request.user;
+            bool read_only = false;
+            if (!ResultsDesktopAuthProvider.ValidUser(user, "&Invoices Management", ref read_only))
+            {
+                return new CountResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+            }
+            applySecurity(request);
+            List<Dictionary<string, object>> dataSet = DatabaseHelper.Read(request);
+            return new CountResponse() { count= (int)dataSet[0]["Count"] };
+        }
+
+    }
+
+   }

@@ -1,0 +1,19 @@
+using LorraTia.Results.Framework;
+
+namespace LorraTia.Results.BusinessLogic
+{
+	[Logic]
+	[Table("Results_SystemConfiguration")]
+	[Endpoint("systemconfiguration")]
+	[Revision("1.0.0.0")]
+
+    //EXTEND THE BASE BUSINESS LOGIC FOR RESULTS DESKTOP
+	public class ResultsSystemConfigurationLogic : ResultsBaseBusinessLogic
+	{
+
+		public ResultsSystemConfigurationLogic()
+		{
+		}
+	}
+
+   }

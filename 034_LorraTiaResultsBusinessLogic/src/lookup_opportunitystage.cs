@@ -1,0 +1,82 @@
+using LorraTia.Results.Framework;
+using System;
+
+namespace LorraTia.Results.BusinessLogic
+{
+	/// <summary>
+	/// Maps the lookup_opportunitystage table, keyed by a code of up to 20 characters.
+	/// </summary>
+	[MappingClass("lookup_opportunitystage")]
+	[Revision("1.0.0.0")]
+	public class lookup_opportunitystage : RelationalMapping
+	{
+		[Field("code")]
+		[SqlType("varchar", 20)]
+		[NotNull]
+		[PrimaryKey]
+		public string code;
+
+		[Field("description")]
+		[SqlType("varchar", 100)]
+		public string description;
+
+		/// <summary>
+		/// A float column read as a nullable double. The code does not limit its range.
+		/// </summary>
+		[Field("percentcomplete")]
+		[SqlType("float", -1)]
+		public double? percentcomplete;
+
+		/// <summary>
+		/// Sized at 36 characters, the same as qbi_qbtypelistid in the invoice terms lookup.
+		/// </summary>
+		[Field("qbi_listid")]
+		[SqlType("varchar", 36)]
+		public string qbi_listid;
+
+		[Field("syncaction")]
+		[SqlType("varchar", 20)]
+		public string syncaction;
+
+		[Field("addedby")]
+		[SqlType("varchar", 20)]
+		public string addedby;
+
+		[Field("addedon")]
+		[SqlType("datetime", -1)]
+		public DateTime? addedon;
+
+		[Field("updatedby")]
+		[SqlType("varchar", 20)]
+		public string updatedby;
+
+		[Field("updatedon")]
+		[SqlType("datetime", -1)]
+		public DateTime? updatedon;
+
+		/// <summary>
+		/// The column is smallint even though the field is an int.
+		/// </summary>
+		[Field("displaysequence")]
+		[SqlType("smallint", -1)]
+		public int? displaysequence;
+
+		public override void computeAdd()
+		{
+
+		}
+
+		public override void computeEdit()
+		{
+
+		}
+
+		public override void validate()
+		{
+
+		}
+
+		public lookup_opportunitystage(QueryParams q) : base(q) { }
+
+	}
+}

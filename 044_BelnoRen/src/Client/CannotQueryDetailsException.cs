@@ -1,0 +1,61 @@
+namespace BelnoRen.Client
+{
+	using System;
+	using System.Diagnostics;
+	using System.Diagnostics.CodeAnalysis;
+	using System.Resources;
+	using System.CodeDom.Compiler;
+	using System.Security.Permissions;
+	using System.Runtime.Serialization;
+
+	[Serializable]
+	[DebuggerStepThrough]
+	[DebuggerNonUserCode]
+	[GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358")]
+	public sealed class CannotQueryDetailsException : BelnoRenException
+	{
+		internal CannotQueryDetailsException(SerializationInfo info, StreamingContext context) : base(info, context) { }
+		
+		internal static Exception Create(int hResult, string message)
+		{
+			return new CannotQueryDetailsException(null, hResult, message);
+		}
+
+		private CannotQueryDetailsException(Exception innerException, int hResult, string message)
+			: base(message, innerException)
+		{
+			HResult = hResult;
+			HelpLink = Client.ExceptionStrings.HelpLinkFormat(HResult, this.GetType().FullName);
+		}
+
+		/// <summary>
+		/// Creates the exception and writes it to the EventLog as an error.
+		/// </summary>
+		public CannotQueryDetailsException()
+			: this(null, unchecked((int)3775070233), Client.ExceptionStrings.CannotQueryDetailsException)
+		{
+			WriteEvent();
+		}
+
+		/// <summary>
+		/// Creates the exception and writes it to the EventLog as an error.
+		/// </summary>
+		public CannotQueryDetailsException(System.Exception innerException)
+			: this(innerException, unchecked((int)3775070233), Client.ExceptionStrings.CannotQueryDetailsException)
+		{
+			WriteEvent();
+		}
+
+		private void WriteEvent()
+		{
+			string[] values = new string[]{
+			};
+			Client.WriteEvent(Client.EventLogName, Client.EventSourceName, Client.EventCategoryId, EventLogEntryType.Error, 3238199321, values, this);
+		}
+
+		/// <summary>
+		/// If !condition, throws new CannotQueryDetailsException
+		/// </summary>
+		public static void Assert(bool condition) { if (!condition) throw new CannotQueryDetailsException(); }
+	}
+}

@@ -1,0 +1,54 @@
+namespace BelnoRen.Client
+{
+	using System;
+	using System.Diagnostics;
+	using System.Diagnostics.CodeAnalysis;
+	using System.Resources;
+	using System.CodeDom.Compiler;
+	using System.Security.Permissions;
+	using System.Runtime.Serialization;
+
+	[Serializable]
+	[DebuggerStepThrough]
+	[DebuggerNonUserCode]
+	[GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358")]
+	public sealed class InvalidVersionStringException : BelnoRenException
+	{
+		internal InvalidVersionStringException(SerializationInfo info, StreamingContext context) : base(info, context) { }
+		
+		internal static Exception Create(int hResult, string message)
+		{
+			return new InvalidVersionStringException(null, hResult, message);
+		}
+
+		private InvalidVersionStringException(Exception innerException, int hResult, string message)
+			: base(message, innerException)
+		{
+			HResult = hResult;
+			HelpLink = Client.ExceptionStrings.HelpLinkFormat(HResult, this.GetType().FullName);
+		}
+
+		/// <summary>
+		/// Creates the exception and writes it to the EventLog as an error.
+		/// </summary>
+		public InvalidVersionStringException(object _0, System.Exception innerException = null)
+			: this(innerException, unchecked((int)3775070232), Client.ExceptionStrings.SafeFormat(Client.ExceptionStrings.InvalidVersionStringException,
+				_0))
+		{
+			WriteEvent(_0);
+		}
+
+		private void WriteEvent(object _0)
+		{
+			string[] values = new[]{
+				Client.ExceptionStrings.SafeFormat("{0}", _0), 
+			};
+			Client.WriteEvent(Client.EventLogName, Client.EventSourceName, Client.EventCategoryId, EventLogEntryType.Error, 3238199320, values, this);
+		}
+
+		/// <summary>
+		/// If !condition, throws new InvalidVersionStringException
+		/// </summary>
+		public static void Assert(bool condition, object _0) { if (!condition) throw new InvalidVersionStringException(_0); }
+	}
+}

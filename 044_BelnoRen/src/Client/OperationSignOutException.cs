@@ -1,0 +1,65 @@
+using System;
+using System.CodeDom.Compiler;
+using System.Diagnostics;
+using System.Runtime.Serialization;
+using System.Security.Permissions;
+
+namespace BelnoRen.Client
+{
+	/// <summary>
+	/// The exception that is thrown when an error occurs.
+	/// </summary>
+	[Serializable]
+	[GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358")]
+	[DebuggerNonUserCode, DebuggerStepThrough]
+	public sealed class OperationSignOutException : BelnoRenException
+	{
+		///<summary>Constructor used for deserialization.</summary>
+		internal OperationSignOutException(
+			SerializationInfo info, StreamingContext context) : base(info, context) { }
+
+		internal static Exception Create(int hResult, string message)
+		{
+			return new OperationSignOutException(null, hResult, message);
+		}
+		#region Constructors
+		private OperationSignOutException(Exception innerException, int hResult, string message)
+			: base(message, innerException)
+		{
+			HResult = hResult;
+			HelpLink = Client.ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
+		}
+
+		/// <summary>
+		/// Constructs a new exception using the general resource string OperationSignOutException.
+		/// </summary>
+		public OperationSignOutException()
+			: this(null, unchecked((int)3775070260), Client.ExceptionStrings.OperationSignOutException)
+		{
+			WriteEvent();
+		}
+
+		/// <summary>
+		/// Constructs a new exception using the general resource string OperationSignOutException.
+		/// </summary>
+		public OperationSignOutException(Exception innerException)
+			: this(innerException, unchecked((int)3775070260), Client.ExceptionStrings.OperationSignOutException)
+		{
+			WriteEvent();
+		}
+		void WriteEvent()
+		{
+			string[] strings = new string[0];
+			Client.WriteEvent(Client.EventLogName, Client.EventSourceName, Client.EventCategoryId, EventLogEntryType.Error, unchecked((long)3238199348), strings, this);
+		}
+
+		#endregion
+
+		/// <summary>Raises an instance of OperationSignOutException when condition is false.</summary>
+		public static void Assert(
+			bool condition)
+		{
+			if (!condition) throw new OperationSignOutException();
+		}
+	}
+}

@@ -1,0 +1,56 @@
+using System;
+using System.CodeDom.Compiler;
+using System.Diagnostics;
+using System.Runtime.Serialization;
+using System.Security.Permissions;
+
+namespace BelnoRen.Client
+{
+	/// <summary>
+	/// The exception that is thrown when an error occurs.
+	/// </summary>
+	[Serializable]
+	[GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358")]
+	[DebuggerStepThrough, DebuggerNonUserCode]
+	public sealed partial class SomeFilesFailedException : BelnoRenException
+	{
+		///<summary>Constructor used for deserialization.</summary>
+		internal SomeFilesFailedException(
+			SerializationInfo info, StreamingContext context) : base(info, context) { }
+
+		internal static Exception Create(int hResult, string message)
+		{
+			return new SomeFilesFailedException(null, hResult, message);
+		}
+		#region Constructors
+		private SomeFilesFailedException(Exception innerException, int hResult, string message)
+			: base(message, innerException)
+		{
+			HResult = hResult;
+			HelpLink = Client.ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
+		}
+
+		/// <summary>
+		/// Constructs a new exception using the general resource string SomeFilesFailedException.
+		/// </summary>
+		public SomeFilesFailedException(object argumentZero, Exception innerException)
+			: this(innerException, unchecked((int)3775070263), Client.ExceptionStrings.SafeFormat(Client.ExceptionStrings.SomeFilesFailedException, argumentZero))
+		{
+			WriteEvent(argumentZero);
+		}
+		void WriteEvent(object argumentZero)
+		{
+			string[] strings = new string[] { Client.ExceptionStrings.SafeFormat("{0}", argumentZero) };
+			Client.WriteEvent(Client.EventLogName, Client.EventSourceName, Client.EventCategoryId, EventLogEntryType.Error, unchecked((long)3238199351), strings, this);
+		}
+
+		#endregion
+
+		/// <summary>Raises an instance of SomeFilesFailedException when condition is false.</summary>
+		public static void Assert(
+			bool condition, object argumentZero)
+		{
+			if (!condition) throw new SomeFilesFailedException(argumentZero);
+		}
+	}
+}

@@ -1,0 +1,61 @@
+namespace BelnoRen.Client
+{
+	using System;
+	using System.Diagnostics;
+	using System.Diagnostics.CodeAnalysis;
+	using System.Resources;
+	using System.CodeDom.Compiler;
+	using System.Security.Permissions;
+	using System.Runtime.Serialization;
+
+	[Serializable]
+	[DebuggerStepThrough]
+	[DebuggerNonUserCode]
+	[GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358")]
+	public sealed class UnknownTransactionException : BelnoRenException
+	{
+		internal UnknownTransactionException(SerializationInfo info, StreamingContext context) : base(info, context) { }
+		
+		internal static Exception Create(int hResult, string message)
+		{
+			return new UnknownTransactionException(null, hResult, message);
+		}
+
+		private UnknownTransactionException(Exception innerException, int hResult, string message)
+			: base(message, innerException)
+		{
+			HResult = hResult;
+			HelpLink = Client.ExceptionStrings.HelpLinkFormat(HResult, this.GetType().FullName);
+		}
+
+		/// <summary>
+		/// Creates the exception and writes it to the EventLog as an error.
+		/// </summary>
+		public UnknownTransactionException()
+			: this(null, unchecked((int)3775070241), Client.ExceptionStrings.UnknownTransactionException)
+		{
+			WriteEvent();
+		}
+
+		/// <summary>
+		/// Creates the exception and writes it to the EventLog as an error.
+		/// </summary>
+		public UnknownTransactionException(System.Exception innerException)
+			: this(innerException, unchecked((int)3775070241), Client.ExceptionStrings.UnknownTransactionException)
+		{
+			WriteEvent();
+		}
+
+		private void WriteEvent()
+		{
+			string[] values = new string[]{
+			};
+			Client.WriteEvent(Client.EventLogName, Client.EventSourceName, Client.EventCategoryId, EventLogEntryType.Error, 3238199329, values, this);
+		}
+
+		/// <summary>
+		/// If !condition, throws new UnknownTransactionException
+		/// </summary>
+		public static void Assert(bool condition) { if (!condition) throw new UnknownTransactionException(); }
+	}
+}

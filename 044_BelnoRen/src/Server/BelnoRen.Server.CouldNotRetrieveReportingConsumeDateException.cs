@@ -1,0 +1,19 @@
+namespace BelnoRen.Server {
+	using Draritia.Security.Util;
+	using BelnoRen.Messages;
+	using System;
+	using System.Diagnostics;
+
+	[DebuggerNonUserCode()]
+	[DebuggerStepThrough()]
+	public partial class CouldNotRetrieveReportingConsumeDateException {
+		/// <summary>
+		/// Create a new CouldNotRetrieveReportingConsumeDateException based on HResult
+		/// </summary>
+		public static new Exception Create(int hResult, string message) {
+			// Passes the caller's hResult and message through unchanged so the original code is
+			// kept.
+			return new CouldNotRetrieveReportingConsumeDateException(hResult, message);
+		}
+	}
+}

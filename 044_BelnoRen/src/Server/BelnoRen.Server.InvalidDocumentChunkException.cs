@@ -1,0 +1,18 @@
+namespace BelnoRen.Server {
+	using Draritia.Security.Util;
+	using BelnoRen.Messages;
+	using System;
+	using System.Diagnostics;
+
+	[DebuggerNonUserCode()]
+	[DebuggerStepThrough()]
+	public partial class InvalidDocumentChunkException {
+		/// <summary>
+		/// Create a new InvalidDocumentChunkException based on HResult
+		/// </summary>
+		public static new Exception Create(int hResult, string message) {
+			// Passes the caller's hResult and message through unchanged so the code survives.
+			return new InvalidDocumentChunkException(hResult, message);
+		}
+	}
+}

@@ -1,0 +1,35 @@
+namespace BelnoRen.Server {
+	using Draritia.Security.Util;
+	using BelnoRen.Messages;
+	using System;
+	using System.Diagnostics;
+
+	[DebuggerNonUserCode()]
+	[DebuggerStepThrough()]
+	public partial class InvalidPassword {
+		/// <summary>
+		/// Create a new InvalidPassword based on HResult
+		/// </summary>
+		public static new Exception Create(int hResult, string message) {
+			// Keeps the caller's hResult and message instead of the resource text.
+			return new InvalidPassword(hResult, message);
+		}
+	
+		/// <summary>
+		/// <see cref="Exception.Message"/> property
+		/// </summary>
+		protected internal InvalidPassword() : 
+				base(Server.ExceptionStrings.InvalidPassword) {
+		}
+	
+		/// <summary>
+		/// <see cref="Exception.HelpLink"/> property
+		/// </summary>
+		public override string HelpLink {
+			get {
+				// The link is HResult formatted as eight hex digits.
+				return Server.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().Name);
+			}
+		}
+	}
+}

@@ -1,0 +1,35 @@
+namespace BelnoRen.Server {
+	using Draritia.Security.Util;
+	using BelnoRen.Messages;
+	using System;
+	using System.Diagnostics;
+
+	[DebuggerNonUserCode()]
+	[DebuggerStepThrough()]
+	public partial class UserNotActive {
+		/// <summary>
+		/// Create a new UserNotActive based on HResult
+		/// </summary>
+		public static new Exception Create(int hResult, string message) {
+			// Keeps the caller's hResult and message instead of the resource text.
+			return new UserNotActive(hResult, message);
+		}
+	
+		/// <summary>
+		/// <see cref="Exception.Message"/> property
+		/// </summary>
+		protected internal UserNotActive() : 
+				base(Server.ExceptionStrings.UserNotActive) {
+		}
+	
+		/// <summary>
+		/// <see cref="Exception.HelpLink"/> property
+		/// </summary>
+		public override string HelpLink {
+			get {
+				// The link is HResult formatted as eight hex digits.
+				return Server.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().Name);
+			}
+		}
+	}
+}

@@ -1,0 +1,18 @@
+namespace BelnoRen.Server {
+	using Draritia.Security.Util;
+	using BelnoRen.Messages;
+	using System;
+	using System.Diagnostics;
+
+	[DebuggerNonUserCode()]
+	[DebuggerStepThrough()]
+	public partial class WebExecuteException {
+		/// <summary>
+		/// Create a new WebExecuteException based on HResult
+		/// </summary>
+		public static new Exception Create(int hResult, string message) {
+			// Passes the caller's hResult and message through unchanged so the code survives.
+			return new WebExecuteException(hResult, message);
+		}
+	}
+}

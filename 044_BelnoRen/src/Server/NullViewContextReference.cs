@@ -1,0 +1,63 @@
+#pragma warning disable 1591
+using System;
+using System.CodeDom.Compiler;
+using System.Runtime.Serialization;
+using System.Diagnostics;
+using System.Diagnostics.CodeAnalysis;
+using System.Diagnostics.Contracts;
+
+namespace BelnoRen.Server
+{
+	///  <summary> 
+	/// 	A null context reference was not expected or permitted for the instance.
+	///  </summary> 
+	[GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358")]
+	[Serializable, DebuggerStepThrough, DebuggerNonUserCode]
+	public sealed class NullViewContextReference : BelnoRenException
+	{		internal NullViewContextReference(SerializationInfo info, StreamingContext context) : base(info, context) { }
+		internal static new Exception Create(int hResult, string message)
+		{ return new NullViewContextReference(null, hResult, message); }
+		private NullViewContextReference(Exception innerException, int hResult, string message) : base(message, innerException)
+		{
+			HResult = hResult;
+			HelpLink = ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
+		}		///  <summary> 
+		/// 	A null context reference was not expected or permitted for the instance.
+		///  </summary> 
+		public NullViewContextReference()
+			: this(null, -0x1EFDFFFB, ExceptionStrings.NullViewContextReference)
+		{ WriteEvent(); }
+		///  <summary> 
+		/// 	A null context reference was not expected or permitted for the instance.
+		///  </summary> 
+		///  <param name="innerException"> 
+		/// 		The underlying exception, or null if there is none.
+		///  </param> 
+		public NullViewContextReference(System.Exception innerException)
+			: this(innerException, -0x1EFDFFFB, ExceptionStrings.NullViewContextReference)
+		{ WriteEvent(); }
+		private void WriteEvent()
+		{
+			string[] _params = new string[0];
+			Server.WriteEvent(
+				Server.EventLogName,
+				Server.EventSourceName,
+				Server.EventCategoryId,
+				EventLogEntryType.Error,
+				0xC1020005L,
+				_params,
+				this);
+		}
+		///  <summary> 
+		/// 	Asserts that the condition is true.
+		/// 	See <see cref="NullViewContextReference()"/> for more information.
+		///  </summary> 
+		[DebuggerNonUserCode, DebuggerStepThrough]
+		public static void Assert(bool condition)
+		{		// Some developers might call Assert(false)
+			if (!condition)
+			
+				throw new NullViewContextReference();
+			
+		}	}
+}

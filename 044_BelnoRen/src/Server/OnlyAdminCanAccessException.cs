@@ -1,0 +1,89 @@
+namespace BelnoRen.Server {
+    using BelnoRen;
+    using BelnoRen.Server;
+    using System;
+    using System.CodeDom.Compiler;
+    using System.Diagnostics;
+    using System.Runtime.Serialization;
+
+    /// <summary>
+    /// This exception is thrown when someone who is not an admin attempts to perform an admin operation.
+    /// </summary>
+    [Serializable]
+    [GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358")]
+    [DebuggerNonUserCode]
+    [DebuggerStepThrough]
+    public sealed class OnlyAdminCanAccessException : BelnoRenException
+    {
+        #region Parameterless Constructors
+
+        /// <summary>
+        /// Initializes a new instance of the OnlyAdminCanAccessException class.
+        /// </summary>
+        public OnlyAdminCanAccessException()
+            : this((global::System.Exception)null, -519962546, global::BelnoRen.Server.ExceptionStrings.OnlyAdminCanAccessException)
+        {
+            this.WriteEvent();
+        }
+
+        /// <summary>
+        /// Initializes a new instance of the OnlyAdminCanAccessException class.
+        /// </summary>
+        /// <param name="innerException">Inner exception to store within this exception.</param>
+        public OnlyAdminCanAccessException(global::System.Exception innerException)
+            : this(innerException, -519962546, global::BelnoRen.Server.ExceptionStrings.OnlyAdminCanAccessException)
+        {
+            this.WriteEvent();
+        }
+
+        private void WriteEvent()
+        {
+            string[] ReplacementStrings = new string[0];
+            Server.WriteEvent(Server.EventLogName, Server.EventSourceName, Server.EventCategoryId, global::System.Diagnostics.EventLogEntryType.Error, 3238133838, ReplacementStrings, this);
+        }
+
+        #endregion
+
+
+        #region Deserialization Constructors
+
+        internal OnlyAdminCanAccessException(global::System.Runtime.Serialization.SerializationInfo info, global::System.Runtime.Serialization.StreamingContext context) : base (info, context) 
+        {
+
+        }
+
+        #endregion
+
+        #region Code Generated Constructors
+
+        internal static global::System.Exception Create(int hResult, string message)
+        {
+            return new OnlyAdminCanAccessException((global::System.Exception)null, hResult, message);
+        }
+
+        /// <summary>
+        /// Initializes a new instance of the OnlyAdminCanAccessException class.
+        /// </summary>
+        /// <param name="innerException">Inner exception to store within this exception.</param>
+        /// <param name="hResult">COM HResult number to use for this exception</param>
+        /// <param name="message">Exception message</param>
+        private OnlyAdminCanAccessException(global::System.Exception innerException, int hResult, string message)
+            : base(message, innerException)
+        {
+            this.HResult = hResult;
+            this.HelpLink = ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
+        }
+        #endregion
+
+        /// <summary>
+        /// Assertion which throws a BelnoRenException if a condition is false.
+        /// </summary>
+        /// <param name="condition">Condition to assert</param>
+        public static void Assert(bool condition)
+        {
+            if (false == condition)
+                throw new OnlyAdminCanAccessException();
+        }
+
+    }
+}

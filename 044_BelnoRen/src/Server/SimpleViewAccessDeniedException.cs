@@ -1,0 +1,63 @@
+#pragma warning disable 1591
+using System;
+using System.CodeDom.Compiler;
+using System.Runtime.Serialization;
+using System.Diagnostics;
+using System.Diagnostics.CodeAnalysis;
+using System.Diagnostics.Contracts;
+
+namespace BelnoRen.Server
+{
+	///  <summary> 
+	/// 	Simple view does not meet the access requirements.
+	///  </summary> 
+	[GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358")]
+	[Serializable, DebuggerStepThrough, DebuggerNonUserCode]
+	public sealed class SimpleViewAccessDeniedException : BelnoRenException
+	{		internal SimpleViewAccessDeniedException(SerializationInfo info, StreamingContext context) : base(info, context) { }
+		internal static new Exception Create(int hResult, string message)
+		{ return new SimpleViewAccessDeniedException(null, hResult, message); }
+		private SimpleViewAccessDeniedException(Exception innerException, int hResult, string message) : base(message, innerException)
+		{
+			HResult = hResult;
+			HelpLink = ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
+		}		///  <summary> 
+		/// 	Simple view does not meet the access requirements.
+		///  </summary> 
+		public SimpleViewAccessDeniedException()
+			: this(null, -0x1EFDFFF8, ExceptionStrings.SimpleViewAccessDeniedException)
+		{ WriteEvent(); }
+		///  <summary> 
+		/// 	Simple view does not meet the access requirements.
+		///  </summary> 
+		///  <param name="innerException"> 
+		/// 		The underlying exception, or null if there is none.
+		///  </param> 
+		public SimpleViewAccessDeniedException(System.Exception innerException)
+			: this(innerException, -0x1EFDFFF8, ExceptionStrings.SimpleViewAccessDeniedException)
+		{ WriteEvent(); }
+		private void WriteEvent()
+		{
+			string[] _params = new string[0];
+			Server.WriteEvent(
+				Server.EventLogName,
+				Server.EventSourceName,
+				Server.EventCategoryId,
+				EventLogEntryType.Error,
+				0xC1020008L,
+				_params,
+				this);
+		}
+		///  <summary> 
+		/// 	Asserts that the condition is true.
+		/// 	See <see cref="SimpleViewAccessDeniedException()"/> for more information.
+		///  </summary> 
+		[DebuggerNonUserCode, DebuggerStepThrough]
+		public static void Assert(bool condition)
+		{		// Some developers might call Assert(false)
+			if (!condition)
+			
+				throw new SimpleViewAccessDeniedException();
+			
+		}	}
+}

@@ -1,0 +1,81 @@
+namespace BelnoRen.Server {
+    using BelnoRen;
+    using BelnoRen.Server;
+    using System;
+    using System.CodeDom.Compiler;
+    using System.Diagnostics;
+    using System.Runtime.Serialization;
+    using System.ComponentModel;
+
+    /// <summary>
+    /// This exception is thrown when the user limit for the account is exceeded.
+    /// </summary>
+    [Serializable]
+    [GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358")]
+    [DebuggerNonUserCode]
+    [DebuggerStepThrough]
+    public sealed partial class UserLimitExceededException : BelnoRenException
+    {
+        #region Parameter Constructors
+
+        /// <summary>
+        /// Initializes a new instance of the UserLimitExceededException class with the usernames parameter.
+        /// </summary>
+        /// <param name="usernames">Localizable parameter, deviceName.</param>
+        /// <param name="innerException">Inner exception to store within this exception.</param>
+        public UserLimitExceededException(object usernames, global::System.Exception innerException)
+            : this(innerException, -519962545, global::BelnoRen.Server.ExceptionStrings.SafeFormat(global::BelnoRen.Server.ExceptionStrings.UserLimitExceededException, usernames))
+        {
+            this.WriteEvent(usernames);
+        }
+
+        private void WriteEvent(object usernames)
+        {
+            string[] ReplacementStrings = new string[]{BelnoRen.Server.ExceptionStrings.SafeFormat("{0}", usernames)};
+            Server.WriteEvent(Server.EventLogName, Server.EventSourceName, Server.EventCategoryId, global::System.Diagnostics.EventLogEntryType.Error, 3238133839, ReplacementStrings, this);
+        }
+
+        #endregion
+
+        #region Deserialization Constructors
+
+        internal UserLimitExceededException(global::System.Runtime.Serialization.SerializationInfo info, global::System.Runtime.Serialization.StreamingContext context) : base (info, context) 
+        {
+
+        }
+
+        #endregion
+
+        #region Code Generated Constructors
+
+        internal static global::System.Exception Create(int hResult, string message)
+        {
+            return new UserLimitExceededException((global::System.Exception)null, hResult, message);
+        }
+
+        /// <summary>
+        /// Initializes a new instance of the UserLimitExceededException class.
+        /// </summary>
+        /// <param name="innerException">Inner exception to store within this exception.</param>
+        /// <param name="hResult">COM HResult number to use for this exception</param>
+        /// <param name="message">Exception message</param>
+        private UserLimitExceededException(global::System.Exception innerException, int hResult, string message)
+            : base(message, innerException)
+        {
+            this.HResult = hResult;
+            this.HelpLink = ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
+        }
+        #endregion
+
+        /// <summary>
+        /// Assertion which throws a BelnoRenException if a condition is false.
+        /// </summary>
+        /// <param name="condition">Condition to assert</param>
+        public static void Assert(bool condition, object usernames)
+        {
+            if (false == condition)
+                throw new UserLimitExceededException(usernames);
+        }
+
+    }
+}

@@ -1,0 +1,46 @@
+using System;
+using System.Runtime.Serialization;
+using System.CodeDom.Compiler;
+using System.Diagnostics;
+
+namespace BelnoRen.Server
+{
+	[Serializable]
+	[GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358")]
+	[DebuggerNonUserCode, DebuggerStepThrough]
+	public sealed partial class VolumeDoesNotExistException : BelnoRenException
+	{
+		internal VolumeDoesNotExistException(SerializationInfo info, StreamingContext context) : base(info, context) { }
+		internal static Exception Create(int hResult, string message) { return new VolumeDoesNotExistException(null, hResult, message); }
+		private VolumeDoesNotExistException(Exception innerException, int hResult, string message)
+			: base(message, innerException)
+		{
+			this.HResult = hResult;
+			this.HelpLink = Server.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
+		}
+
+		/// <summary>
+		/// Creates a new VolumeDoesNotExistException 
+		/// </summary>
+		public VolumeDoesNotExistException(object _0, Exception innerException)
+			: this(
+				innerException
+				, -519962586
+				, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.VolumeDoesNotExistException, _0)
+			)
+		{
+			WriteEvent(_0);
+		}
+
+		private void WriteEvent(object _0)
+		{
+			Server.WriteEvent(Server.EventLogName, Server.EventSourceName, Server.EventCategoryId, EventLogEntryType.Error, 3238133798L, new string[] { Server.ExceptionStrings.SafeFormat("{0}", _0) }, this);
+		}
+
+		/// <summary>
+		/// Asserts the condition specified and throws VolumeDoesNotExistException if false
+		/// </summary>
+		public static void Assert(bool condition, object _0) { if (!condition) throw new VolumeDoesNotExistException(_0); }
+
+	}
+}

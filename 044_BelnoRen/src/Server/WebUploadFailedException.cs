@@ -1,0 +1,50 @@
+namespace BelnoRen.Server
+{
+	using System;
+
+	using System.CodeDom.Compiler;
+	using System.Diagnostics;
+	using System.Runtime.Serialization;
+
+	[GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358"), Serializable, DebuggerStepThrough, DebuggerNonUserCode]
+	public sealed partial class WebUploadFailedException : BelnoRenException
+	{
+		internal WebUploadFailedException(SerializationInfo info, StreamingContext context)
+			: base(info, context)
+		{
+		}
+
+		internal static Exception Create(int hResult, string message)
+		{
+			return new WebUploadFailedException((Exception)null, hResult, message);
+		}
+
+		private WebUploadFailedException(Exception innerException, int hResult, string message)
+			: base(message, innerException)
+		{
+			this.HResult = hResult;
+			base.HelpLink = Server.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
+		}
+
+		public WebUploadFailedException(object _0, Exception innerException)
+			: this(innerException, -519962597, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.WebUploadFailedException, _0))
+		{
+			this.WriteEvent(_0);
+		}
+
+		private void WriteEvent(object _0)
+		{
+			string[] data = new string[1] { Server.ExceptionStrings.SafeFormat("{0}", _0) };
+			Server.WriteEvent(Server.EventLogName, Server.EventSourceName, Server.EventCategoryId, EventLogEntryType.Error, 3238133787L, data, this);
+		}
+
+		/// <summary>
+		/// 'Assert that throws WebUploadFailedException'
+		/// </summary>
+		public static void Assert(bool condition, object _0)
+		{
+			if (!condition)
+				throw new WebUploadFailedException(_0);
+		}
+	}
+}

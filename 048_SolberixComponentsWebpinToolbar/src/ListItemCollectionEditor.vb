@@ -1,0 +1,40 @@
+Imports System.Windows.Forms
+Imports System.ComponentModel.Design
+
+Public Class ListItemCollectionEditor
+	Inherits System.ComponentModel.Design.CollectionEditor
+
+	Public Sub New(ByVal t As Type)
+		MyBase.New(t)
+	End Sub
+#Region " Protected Methods "
+	Protected Overrides Function CreateNewItemTypes() As Type()
+		Dim types(0) As Type
+		' Only ListItem is offered, so the editor's Add button creates ListItem entries only.
+		types(0) = GetType(ListItem)
+		Return types
+	End Function
+	Protected Overrides Function CreateCollectionForm() As CollectionEditor.CollectionForm
+		Dim frm As CollectionEditor.CollectionForm = MyBase.CreateCollectionForm
+		InitializeForm(frm)
+		Return frm
+	End Function
+	Protected Sub InitializeForm(ByVal form As CollectionEditor.CollectionForm)
+		Dim c As Control
+		' Only the form's top-level controls are searched. If no PropertyGrid is found there,
+		' the grid keeps its default settings.
+		For Each c In form.Controls
+			If c.GetType Is GetType(PropertyGrid) Then
+				InitializePropertyGrid(CType(c, PropertyGrid))
+				' Only the first grid found is adjusted.
+				Exit For
+			End If
+		Next
+	End Sub
+	Protected Sub InitializePropertyGrid(ByVal propGrid As PropertyGrid)
+		propGrid.BackColor = System.Drawing.SystemColors.Control
+		propGrid.HelpVisible = True
+		propGrid.ToolbarVisible = True
+	End Sub
+#End Region
+End Class

@@ -1,0 +1,58 @@
+Partial Class Attachments
+    Inherits XForm
+    Implements System.Web.SessionState.IRequiresSessionState
+    Dim Sys As CommonSystem.clsSystem
+    Protected WithEvents ltlHeader As System.Web.UI.WebControls.Literal
+    Protected WithEvents MainMenu As System.Web.UI.WebControls.Literal
+
+#Region " Web Form Designer Generated Code "
+
+    'This call is required by the Web Form Designer.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+
+    End Sub
+
+    'NOTE: The following placeholder declaration is required by the Web Form Designer.
+    'Do not delete or move it.
+    Private designerPlaceholderDeclaration As System.Object
+
+    Private Sub Page_Init(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Init
+        'CODEGEN: This method call is required by the Web Form Designer
+        'Do not modify it using the code editor.
+        InitializeComponent()
+    End Sub
+
+#End Region
+    Private m_ServerPath As String
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        'Put user code to initialize the page here
+
+        If Not ResultsCommon.SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        End If
+        m_ServerPath = Sys.Value("DIR_ATTACHMENTS")
+        Dim s As String = Dir(m_ServerPath, vbDirectory)
+    End Sub
+
+    Private Sub cmdUpload_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdUpload.ServerClick
+        FileName.InnerText = MyFile.PostedFile.FileName
+        FileContent.InnerText = MyFile.PostedFile.ContentType
+        FileSize.InnerHtml = MyFile.PostedFile.ContentLength
+        UploadDetails.Visible = True
+        Dim Filepath As String = MyFile.PostedFile.FileName
+        Dim strName As String = IO.Path.GetFileName(Filepath)
+        FinalFile.Value = strName
+        Dim strServerFile As String = m_ServerPath & strName
+        Try
+            MyFile.PostedFile.SaveAs(strServerFile)
+            Span1.InnerHtml = "Your File Uploaded Sucessfully"
+            Span2.Visible = False
+            cmdUpload.Visible = False
+
+        Catch ex As Exception
+            Span1.InnerHtml = "An error occured. Please try again."
+            Span2.Visible = True
+            cmdUpload.Visible = True
+
+        End Try
+    End Sub
+End Class
