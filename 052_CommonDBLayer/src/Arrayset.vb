@@ -108,7 +108,7 @@ Public Class Arrayset
         GlobalFields(ArrPosition, intCol, Field.FieldType.adChapter) = DefNullNumeric
       Case Field.FieldType.adBoolean
         GlobalFields(ArrPosition, intCol, Field.FieldType.adChapter) = DefNullBoolean
-      Case Field.FieldType.adDate, adDBDate, adDBTime, adDBTimeStamp
+      Case Field.FieldType.adDate, Field.FieldType.adDBDate, Field.FieldType.adDBTime, Field.FieldType.adDBTimeStamp
         GlobalFields(ArrPosition, intCol, Field.FieldType.adChapter) = DefNullDate
       Case Else
         GlobalFields(ArrPosition, intCol, Field.FieldType.adChapter) = Nothing
@@ -124,7 +124,7 @@ Public Class Arrayset
           GlobalFields.OriginalDataValue(ArrPosition, intCol, Field.FieldType.adChapter) = DefNullNumeric
         Case Field.FieldType.adBoolean
           GlobalFields.OriginalDataValue(ArrPosition, intCol, Field.FieldType.adChapter) = DefNullBoolean
-        Case Field.FieldType.adDate, adDBDate, adDBTime, adDBTimeStamp
+        Case Field.FieldType.adDate, Field.FieldType.adDBDate, Field.FieldType.adDBTime, Field.FieldType.adDBTimeStamp
           GlobalFields.OriginalDataValue(ArrPosition, intCol, Field.FieldType.adChapter) = DefNullDate
         Case Else
           GlobalFields.OriginalDataValue(ArrPosition, intCol, Field.FieldType.adChapter) = Nothing
@@ -151,7 +151,7 @@ Public Class Arrayset
           Select Case objCol.FType
           Case Field.FieldType.adBinary, Field.FieldType.adBSTR
             strValues = strValues & "'" & ApConv(CC(Fields(intCol).Value)) & "', "
-          Case Field.FieldType.adDate, adDBDate, adDBTime, adDBTimeStamp
+          Case Field.FieldType.adDate, Field.FieldType.adDBDate, Field.FieldType.adDBTime, Field.FieldType.adDBTimeStamp
             If Not IsNothing(Fields(intCol).Value) And Not IsEmptyDate(Fields(intCol).Value) Then
               strValues = strValues & "'" & Format(Fields(intCol).Value, "yyyy-MM-dd HH:mm:ss") & "', "
             Else
@@ -354,7 +354,7 @@ Public Class Arrayset
             Select Case The_Field.FType
             Case Field.FieldType.adBinary, Field.FieldType.adBSTR
               The_String = The_String & m_arrPrimaryFields(intCurrKey) & " = '" & ApConv(Fields(intCol).Value) & "' AND "
-            Case Field.FieldType.adDate, adDBDate, adDBTime, adDBTimeStamp
+            Case Field.FieldType.adDate, Field.FieldType.adDBDate, Field.FieldType.adDBTime, Field.FieldType.adDBTimeStamp
               The_String = The_String & m_arrPrimaryFields(intCurrKey) & " = '" & Format(Fields(intCol).Value, "yyyy-MM-dd HH:mm:ss") & "' AND "
             Case Else
               The_String = The_String & m_arrPrimaryFields(intCurrKey) & " = " & Fields(intCol).Value & " AND "

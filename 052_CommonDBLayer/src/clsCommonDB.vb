@@ -95,7 +95,7 @@ Public Class clsCommonDB
 
         ' The timestamp uses the machine's short date format, so the stored text depends on
         ' regional settings.
-        l_strSQLBuffer = "INSERT INTO SQLDebugTime (LogDateTime, SQLTimeInSeconds, SQLStatement) Values ('" & Format(Now, "Short Date") & " " & Format(Now, "HH:mm:ss") & "', " & v_intSQLTimeInSeconds & ", '" & ApConv(v_strSQL) & "')"
+        l_strSQLBuffer = "INSERT INTO SQLDebugTime (LogDateTime, SQLTimeInSeconds, SQLStatement) Values ('" & Strings.Format(Now, "Short Date") & " " & Strings.Format(Now, "HH:mm:ss") & "', " & v_intSQLTimeInSeconds & ", '" & ApConv(v_strSQL) & "')"
 
         If M_intDBType = DB_ADO Then
             If Len(Trim(ODBCDSName)) = 0 Then
@@ -151,7 +151,7 @@ Public Class clsCommonDB
         ' The statement is stored in three 255-character slices: characters 1-255, 256-510 and
         ' 511-765. Anything after 765 is dropped, so a 600-character statement fills SQL1 and SQL2
         ' and puts 90 characters in SQL3.
-        l_strSQLBuffer = "INSERT INTO SQLErrLog (ErrNumber, ErrDescription, LogDate, SQL1, SQL2, SQL3) Values ('" & v_lngErrNumber & "', '" & ApConv(Left(v_strErrDescript, 255)) & "', '" & Format(Now, "Short Date") & " " & Format(Now, "HH:mm:ss") & "', '" & ApConv(Mid(v_strSQL, 1, 255)) & "', '" & ApConv(Mid(v_strSQL, 256, 255)) & "', '" & ApConv(Mid(v_strSQL, 511, 255)) & "')"
+        l_strSQLBuffer = "INSERT INTO SQLErrLog (ErrNumber, ErrDescription, LogDate, SQL1, SQL2, SQL3) Values ('" & v_lngErrNumber & "', '" & ApConv(Left(v_strErrDescript, 255)) & "', '" & Strings.Format(Now, "Short Date") & " " & Strings.Format(Now, "HH:mm:ss") & "', '" & ApConv(Mid(v_strSQL, 1, 255)) & "', '" & ApConv(Mid(v_strSQL, 256, 255)) & "', '" & ApConv(Mid(v_strSQL, 511, 255)) & "')"
 
         If M_intDBType = DB_ADO Then
             If Len(Trim(ODBCDSName)) = 0 Then

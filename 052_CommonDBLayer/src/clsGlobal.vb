@@ -73,7 +73,7 @@ Public Class clsGlobal
     ''' <summary>
     ''' The type argument is used only when reading. Writes store Value as given, including Nothing.
     ''' </summary>
-    Public Property DataValue(ByVal v_lngRow As Long, ByVal v_lngCol As Long, ByVal v_intFType As Field.FieldType) As Object
+    Default Public Property DataValue(ByVal v_lngRow As Long, ByVal v_lngCol As Long, ByVal v_intFType As Field.FieldType) As Object
         Get
             ' Create a variable of Variant type for the precondition field.
             Dim varPrecondition As Object
