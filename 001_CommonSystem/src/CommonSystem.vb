@@ -28,21 +28,26 @@ Module CommonSystem
 
             With l_objCommon
                 ' This is an MS Access database
-                .ConnectionType = CommonDBLayer.clsCommonDBLayer.ConnectionTypeType.OLEDB
+                .ConnectionType = CommonDBLayer.clsCommonDBLayer.ConnectionTypeType.DBNetwork
 
                 ' Determine which property database to connect to
-                If Len(Trim(v_strPropertyMDB)) > 0 Then
+                If Len(Trim(Sys.Value("ODBCDSName"))) > 0 Then
+                    ' A configured ODBC data source holds the Properties table in place of the files.
+                    .ODBCDSName = Sys.Value("ODBCDSName")
+                    .ODBCUserID = Sys.Value("ODBCUserID")
+                    .ODBCPassword = Sys.Value("ODBCPassword")
+                ElseIf Len(Trim(v_strPropertyMDB)) > 0 Then
                     ' An explicitly named file takes precedence over both the MSM and the DataPath
                     ' choices.
                     .MSAccessDBName = v_strPropertyMDB
                     .MSAccessPassword = v_strPropertyMDBPassword
                 Else
                     If Not Sys.IsMSM Then
-                        If Len(Trim(Sys.Item("DataPath"))) > 0 Then
+                        If Len(Trim(Sys.Value("DataPath"))) > 0 Then
                             ' The trailing backslash lets the file name join as a path, so
                             ' "C:\Data" gives "C:\Data\Property.mdb".
-                            If Right(Sys.Item("DataPath"), 1) <> "\" Then Sys.Item("Datapath") &= "\"
-                            .MSAccessDBName = Sys.Item("DataPath") & "Property.mdb"
+                            If Right(Sys.Value("DataPath"), 1) <> "\" Then Sys.Value("Datapath") &= "\"
+                            .MSAccessDBName = Sys.Value("DataPath") & "Property.mdb"
                             .MSDBPassword = "<PropertyDBPassword>"
                         Else
                             ' With no DataPath set, the list is read from SQL Server at
@@ -50,11 +55,11 @@ Module CommonSystem
                             .Provider = "SQLOLEDB"
                             .OLEDBUserID = "fenretra"
                             .OLEDBPassword = "<PropertyDBPassword>"
-                            .OLEDBConnect = "DATABASE=SkyProperty;SERVER=" & Sys.Item("DataPathSQL") & ";TRUSTED_CONNECTION=No;Connect Timeout=600;"
+                            .OLEDBConnect = "DATABASE=SkyProperty;SERVER=" & Sys.Value("DataPathSQL") & ";TRUSTED_CONNECTION=No;Connect Timeout=600;"
                         End If
                     Else
-                        If Right(Sys.Item("DataPath"), 1) <> "\" Then Sys.Item("Datapath") &= "\"
-                        .MSAccessDBName = Sys.Item("DataPath") & "MSMConfig.mdb"
+                        If Right(Sys.Value("DataPath"), 1) <> "\" Then Sys.Value("Datapath") &= "\"
+                        .MSAccessDBName = Sys.Value("DataPath") & "MSMConfig.mdb"
                         .MSDBPassword = "<MSMConfigDBPassword>"
                     End If
                 End If

@@ -30,7 +30,7 @@ Public Class clsSystem
     Public WebForm As String
     Public AppPath As String
     Public RemoteAddr As String
-    Public objSecurity As clsSecurity
+    Public Property objSecurity As clsSecurity
     Public CreditCardInterface As Boolean
     Public GeneralInterface As Boolean
     Public Demo As Boolean

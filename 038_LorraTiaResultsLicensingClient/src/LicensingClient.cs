@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Configuration;
 using System.Diagnostics;
 using System.IO;
 using System.Linq;
@@ -286,7 +287,7 @@ namespace LorraTia.Results.Licensing.Client
             try
             {
                 using (WebClient client = new WebClient())
-                using (client.OpenRead("http://www.google.com"))
+                using (client.OpenRead(ConfigurationManager.AppSettings["InternetCheckUrl"] ?? "http://www.google.com"))
                 {
                     return true;
                 }
