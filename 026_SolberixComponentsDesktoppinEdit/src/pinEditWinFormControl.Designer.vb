@@ -27,8 +27,8 @@ Partial Class pinEditWinFormControl
         Me.Timer = New System.Windows.Forms.Timer(Me.components)
         Me.TimerPreviewDelay = New System.Windows.Forms.Timer(Me.components)
         Me.lblMessage = New System.Windows.Forms.Label()
-        Me.Browser = New System.Windows.Forms.WebBrowser()
-        Me.BrowserPreview = New System.Windows.Forms.WebBrowser()
+        Me.Browser = New mshtml.WebBrowser()
+        Me.BrowserPreview = New mshtml.WebBrowser()
         Me.TimerInit = New System.Windows.Forms.Timer(Me.components)
         Me.SuspendLayout()
         '
@@ -86,8 +86,8 @@ Partial Class pinEditWinFormControl
 
     Friend WithEvents TimerPreviewDelay As System.Windows.Forms.Timer
     Friend WithEvents lblMessage As System.Windows.Forms.Label
-    Friend WithEvents Browser As System.Windows.Forms.WebBrowser
-    Friend WithEvents BrowserPreview As System.Windows.Forms.WebBrowser
+    Friend WithEvents Browser As mshtml.WebBrowser
+    Friend WithEvents BrowserPreview As mshtml.WebBrowser
     Friend WithEvents TimerInit As System.Windows.Forms.Timer
     Friend WithEvents Timer As System.Windows.Forms.Timer
 

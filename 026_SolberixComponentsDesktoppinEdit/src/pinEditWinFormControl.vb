@@ -2165,7 +2165,7 @@ Partial Public Class pinEditWinFormControl
                     ' entry assembly. GetEntryAssembly is Nothing when the host is unmanaged;
                     ' the resulting exception is swallowed here.
                     url = System.Reflection.Assembly.GetEntryAssembly.Location()
-                    url = url.Substring(0, url.LastIndexOf("\"))
+                    url = System.IO.Path.GetDirectoryName(url)
                     Dim FileInfo As New System.IO.FileInfo(url & "\editor\pinEdit.html")
                     If FileInfo.Exists Then
                         url = url.Replace("\", "/")
@@ -2206,7 +2206,7 @@ Partial Public Class pinEditWinFormControl
             ElseIf m_sInstallPath = "" Then
                 Try
                     url = System.Reflection.Assembly.GetEntryAssembly.Location()
-                    url = url.Substring(0, url.LastIndexOf("\"))
+                    url = System.IO.Path.GetDirectoryName(url)
                     Dim FileInfo As New System.IO.FileInfo(url & "\editor\pinEdit.html")
                     If FileInfo.Exists Then
                         url = url.Replace("\", "/")
@@ -2676,25 +2676,25 @@ Partial Public Class pinEditWinFormControl
                     ExecuteScript("try{globalPDFResolution = '" & PdfResolution & "';} catch(Error) {}")
                 End If
                 If m_sPDFTitle <> "" Then
-                    ExecuteScript("try{globalPDFTitle = '" & ScriptString(PdfTitle) & "';} catch(Error) {}")
+                    ExecuteScript("try{globalPDFTitle = '" & ScriptString(m_sPDFTitle) & "';} catch(Error) {}")
                 End If
                 If m_sPDFAuthor <> "" Then
-                    ExecuteScript("try{globalPDFAuthor = '" & ScriptString(PdfAuthor) & "';} catch(Error) {}")
+                    ExecuteScript("try{globalPDFAuthor = '" & ScriptString(m_sPDFAuthor) & "';} catch(Error) {}")
                 End If
                 If m_sPDFSubject <> "" Then
-                    ExecuteScript("try{globalPDFSubject = '" & ScriptString(PdfSubject) & "';} catch(Error) {}")
+                    ExecuteScript("try{globalPDFSubject = '" & ScriptString(m_sPDFSubject) & "';} catch(Error) {}")
                 End If
                 If m_sPDFCreator <> "" Then
-                    ExecuteScript("try{globalPDFCreator = '" & ScriptString(PdfCreator) & "';} catch(Error) {}")
+                    ExecuteScript("try{globalPDFCreator = '" & ScriptString(m_sPDFCreator) & "';} catch(Error) {}")
                 End If
                 If m_sPDFKeyWords <> "" Then
-                    ExecuteScript("try{globalPDFKeyWords = '" & ScriptString(PdfKeyWords) & "';} catch(Error) {}")
+                    ExecuteScript("try{globalPDFKeyWords = '" & ScriptString(m_sPDFKeyWords) & "';} catch(Error) {}")
                 End If
                 If m_sPDFHeader <> "" Then
-                    ExecuteScript("try{globalPDFHeader = '" & ScriptString(PdfHeader) & "';} catch(Error) {}")
+                    ExecuteScript("try{globalPDFHeader = '" & ScriptString(m_sPDFHeader) & "';} catch(Error) {}")
                 End If
                 If m_sPDFFooter <> "" Then
-                    ExecuteScript("try{globalPDFFooter = '" & ScriptString(PdfFooter) & "';} catch(Error) {}")
+                    ExecuteScript("try{globalPDFFooter = '" & ScriptString(m_sPDFFooter) & "';} catch(Error) {}")
                 End If
 
                 If m_enPDFUnit = enPDFUnit.inches Then
@@ -2718,10 +2718,10 @@ Partial Public Class pinEditWinFormControl
                 ExecuteScript("try{globalPDFConvertLinks = " & IIf(PdfConvertLink, "1", "0") & ";} catch(Error) {}")
 
                 If m_sPDFOwnerpassword <> "" Then
-                    ExecuteScript("try{globalPDFOwnerPassword = '" & ScriptString(PdfOwnerPassword) & "';} catch(Error) {}")
+                    ExecuteScript("try{globalPDFOwnerPassword = '" & ScriptString(m_sPDFOwnerpassword) & "';} catch(Error) {}")
                 End If
                 If m_sPDFUserpassword <> "" Then
-                    ExecuteScript("try{globalPDFUserPassword = '" & ScriptString(PdfUserPassword) & "';} catch(Error) {}")
+                    ExecuteScript("try{globalPDFUserPassword = '" & ScriptString(m_sPDFUserpassword) & "';} catch(Error) {}")
                 End If
             ElseIf sKey = "PREVIEW" Then
                 EditPreview()
