@@ -107,7 +107,7 @@ Module Utility
             
         End If
 
-        Dim position As Long
+        Dim position As Integer
         position = InStr(strString, "'")
         Do While position > 0
             strString = Left(strString, position) & "'" & Mid(strString, position + 1)

@@ -41,12 +41,12 @@ Partial Class ctlLookup
         '
         'cboField
         '
-        Me.cboField.AutoSearch = VBP_Controls.clsControls.AutoSearchType.ctlAutoSearchNone
+        Me.cboField.AutoSearch = VBP_Controls.clsControls.AutoSearchType.None
         Me.cboField.BackColorDDSel = System.Drawing.Color.Empty
         Me.cboField.BackColorFixed = System.Drawing.Color.Empty
         Me.cboField.BackColorSel = System.Drawing.Color.Empty
         Me.cboField.BranchCol = 0
-        Me.cboField.ColAlign = New Object() {VBP_Controls.ctlComboBox.ColAlignType.ctlGeneral}
+        Me.cboField.ColAlign = New Object() {VBP_Controls.ctlComboBox.ColAlignType.AlignGeneral}
         Me.cboField.ColDelim = ""
         Me.cboField.Cols = 1
         Me.cboField.ColWidths = Nothing
@@ -66,10 +66,10 @@ Partial Class ctlLookup
         Me.cboField.Name = "cboField"
         Me.cboField.RowHiLite = False
         Me.cboField.RowHiLtColor = System.Drawing.Color.Empty
-        Me.cboField.ScrollBars = VBP_Controls.ctlComboBox.ScrollBarType.ctlScrollBarNone
+        Me.cboField.ScrollBars = VBP_Controls.ctlComboBox.ScrollBarType.ScrollBarNone
         Me.cboField.ShowColumnHeader = True
         Me.cboField.Size = New System.Drawing.Size(74, 23)
-        Me.cboField.Style = VBP_Controls.ctlComboBox.StyleType.ctlCombo
+        Me.cboField.Style = VBP_Controls.ctlComboBox.StyleType.DropDown_Combo
         Me.cboField.TabIndex = 2
         Me.cboField.ToolTip = ""
         Me.cboField.ValueCol = 0
@@ -88,7 +88,7 @@ Partial Class ctlLookup
         Me.dblField.MouseIcon = System.Windows.Forms.Cursors.Default
         Me.dblField.Name = "dblField"
         Me.dblField.Size = New System.Drawing.Size(139, 26)
-        Me.dblField.Spin = VBP_Controls.clsControls.SpinType.ctlSpinNone
+        Me.dblField.Spin = VBP_Controls.clsControls.SpinType.No_Spin
         Me.dblField.SpinChange = 1R
         Me.dblField.TabIndex = 3
         Me.dblField.TextColor = System.Drawing.SystemColors.WindowText
@@ -99,7 +99,7 @@ Partial Class ctlLookup
         '
         Me.txtField.Alignment = System.Windows.Forms.HorizontalAlignment.Left
         Me.txtField.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.txtField.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.ctlCaseNone
+        Me.txtField.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
         Me.txtField.CharacterTable = ""
         Me.txtField.FillChar = "_"
         Me.txtField.FocusSelect = False

@@ -274,9 +274,9 @@ SQL_Error:
                 intWidth = intWidth + arrDefinitions(intReturnColCtr, pDEFCSIZE)
                 ' Numeric types N, A and S are right-aligned.
                 If InStr("N|A|S", arrDefinitions(intReturnColCtr, pDEFCTYPE)) > 0 Then
-                    cboField.ColAlignment(intReturnColCtr) = VBP_Controls.ctlComboBox.ColAlignType.ctlRightCenter
+                    cboField.ColAlignment(intReturnColCtr) = VBP_Controls.ctlComboBox.ColAlignType.AlignRightCenter
                 Else
-                    cboField.ColAlignment(intReturnColCtr) = VBP_Controls.ctlComboBox.ColAlignType.ctlCenterLeft
+                    cboField.ColAlignment(intReturnColCtr) = VBP_Controls.ctlComboBox.ColAlignType.AlignLeftCenter
                 End If
 
                 ' With no flag set, the value and branch columns stay 0. With several flagged, the
@@ -583,6 +583,24 @@ SQLError:
             End Select
         End Set
     End Property
+    ''' <summary>
+    ''' Counts the rows: up to MaxRows they fill the combo, more are picked through the text box, or
+    ''' the number box for a numeric column 0, with the ellipsis button.
+    ''' </summary>
+    Public Shadows Sub Refresh()
+        intCtlType = pCOMBO
+        If NumRows() > MaxRows Then
+            intCtlType = IIf(InStr("N|A|S", CC(arrDefinitions(0, pDEFCTYPE))) > 0, pNUMERIC, pCHARACTER)
+        Else
+            FillCombo()
+        End If
+        cboField.Visible = (intCtlType = pCOMBO)
+        txtField.Visible = (intCtlType = pCHARACTER)
+        dblField.Visible = (intCtlType = pNUMERIC)
+        cmdElipse.Visible = (intCtlType <> pCOMBO)
+        cmdTree.Visible = ShowTree()
+        ResizeLookup()
+    End Sub
     Public ReadOnly Property ValueColType() As String
         Get
             ValueColType = arrDefinitions(0, pDEFCTYPE)
@@ -1017,7 +1035,7 @@ SQLError:
     Private Sub dblField_KeyPress(ByVal v_blnUniqueID As Object, ByRef KeyAscii As Integer) Handles dblField.KeyPress
         RaiseEvent KeyPress(UniqueID, KeyAscii)
         ' Every key except Tab counts as a change.
-        If KeyAscii <> vbKeyTab Then
+        If KeyAscii <> Keys.Tab Then
             RaiseEvent Change(UniqueID)
         End If
     End Sub
@@ -1073,7 +1091,7 @@ SQLError:
             If CC(arrDefinitions(0, pDEFCUCASE)) = "Y" Then KeyAscii = KeyAscii - 32
         End If
         RaiseEvent KeyPress(UniqueID, KeyAscii)
-        If KeyAscii <> vbKeyTab Then
+        If KeyAscii <> Keys.Tab Then
             RaiseEvent Change(UniqueID)
         End If
     End Sub

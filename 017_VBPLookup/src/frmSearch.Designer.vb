@@ -62,7 +62,7 @@ Partial Class frmSearch
         '
         Me.txtSearch.Alignment = System.Windows.Forms.HorizontalAlignment.Left
         Me.txtSearch.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.txtSearch.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.Normal
+        Me.txtSearch.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
         Me.txtSearch.CharacterTable = ""
         Me.txtSearch.FillChar = "_"
         Me.txtSearch.FocusSelect = True

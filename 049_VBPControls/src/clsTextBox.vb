@@ -139,7 +139,7 @@ Inherits System.Windows.Forms.TextBox
                     If arrUnCaps(i) = strWord Then
                         MyBase.Text = Strings.Left(strText, intPos) & _
                                   LCase(arrUnCaps(i)) & Mid$(strText, intSelStart + 1)
-                        r_strText = Strings.Left(strText, intPos) & LCase(arrUnCaps(i))
+                        r_strText = Strings.Left(r_strText, intPos) & LCase(arrUnCaps(i))
                         Me.SelStart = Len(MyBase.Text)
                         Exit For
                     End If
@@ -666,7 +666,7 @@ Inherits System.Windows.Forms.TextBox
                         Else
                             intPos = Len(strText)
                         End If
-                        Text = Utility.PadRight(strText, FillChar, MaxLength)
+                        Text = Utility.PadRight(strText, MaxLength, FillChar)
                         SelStart = intPos
                         KeyAscii = 0
                     End If
@@ -681,7 +681,7 @@ Inherits System.Windows.Forms.TextBox
     Private Function AddFillChar(ByVal strText As String) As String
         If Len(Mask) = 0 Then
             If (UseFillChar And MaxLength > 0) Then
-                AddFillChar = Utility.PadRight(strText, FillChar, MaxLength)
+                AddFillChar = Utility.PadRight(strText, MaxLength, FillChar)
             Else
                 AddFillChar = strText
             End If

@@ -11,12 +11,12 @@ Public Class ctlComboBox
     Public Event DropDownChange(ByVal UniqueID)
     Public Event Click(ByVal UniqueID)
     Public Event GotFocus(ByVal UniqueID)
-    Public Event KeyDown(ByVal UniqueID, ByRef e As System.Windows.Forms.KeyEventArgs)
-    Public Event KeyPress(ByVal UniqueID, ByVal KeyAscii As Integer)
-    Public Event KeyUp(ByVal UniqueID, ByVal KeyCode As Integer, ByVal Shift As Integer)
-    Public Event MouseDown(ByVal UniqueID, ByVal Button As Integer, ByVal x As Single, ByVal y As Single)
-    Public Event MouseMove(ByVal UniqueID, ByVal Button As Integer, ByVal x As Single, ByVal y As Single)
-    Public Event MouseUp(ByVal UniqueID, ByVal Button As Integer, ByVal x As Single, ByVal y As Single)
+    Public Event KeyDown(ByVal UniqueID As Object, ByRef e As System.Windows.Forms.KeyEventArgs)
+    Public Event KeyPress(ByVal UniqueID As Object, ByVal KeyAscii As Integer)
+    Public Event KeyUp(ByVal UniqueID As Object, ByVal KeyCode As Integer, ByVal Shift As Integer)
+    Public Event MouseDown(ByVal UniqueID As Object, ByVal Button As Integer, ByVal x As Single, ByVal y As Single)
+    Public Event MouseMove(ByVal UniqueID As Object, ByVal Button As Integer, ByVal x As Single, ByVal y As Single)
+    Public Event MouseUp(ByVal UniqueID As Object, ByVal Button As Integer, ByVal x As Single, ByVal y As Single)
     Public Event ComboEdit(ByVal UniqueID)
 
     Public UniqueID As Object
@@ -136,6 +136,20 @@ Public Class ctlComboBox
 
         RaiseEvent ComboEdit(Me.UniqueID)
         r_aGrid = aGrid
+
+    End Sub
+
+    Public Sub AddItem(ByVal v_strItem As String)
+
+        ' ColDelim splits the text into the row's columns; NewIndex is the new row's index.
+        Dim r As New ListRow
+        Dim arrCols() As String = Split(v_strItem, pstrColDelim)
+        For intLoop As Integer = 0 To UBound(arrCols)
+            r(intLoop + 1) = arrCols(intLoop)
+        Next
+        r.Index = aGrid.Count
+        aGrid.Add(r)
+        NewIndex = r.Index
 
     End Sub
 

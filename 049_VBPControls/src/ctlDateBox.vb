@@ -3,7 +3,13 @@ Option Explicit On
 
 Public Class ctlDateBox
 
-    Private Declare Function GetLocaleInfo Lib "kernel32" Alias "GetLocaleInfoA" (ByVal Locale As IntPtr, ByVal lctype As IntPtr, ByVal lpLCData As String, ByVal cchData As IntPtr) As Long
+    ' kernel32 GetLocaleInfoA is not there under Mono: the date patterns come from .NET's CultureInfo.
+    Private Function GetLocaleInfo(ByVal Locale As Integer, ByVal lctype As Integer, ByRef lpLCData As String, ByVal cchData As Integer) As Long
+        With Globalization.CultureInfo.CurrentCulture.DateTimeFormat
+            lpLCData = Strings.Left(IIf(lctype = LOCALE_SLONGDATE, .LongDatePattern, .ShortDatePattern), cchData)
+        End With
+        Return Len(lpLCData)
+    End Function
 
     Const LOCALE_USER_DEFAULT As Integer = &H400
     Const LOCALE_SSHORTDATE As Integer = &H1F

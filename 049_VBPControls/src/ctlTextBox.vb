@@ -7,13 +7,13 @@ Public Class ctlTextBox
     ''' <summary>
     ''' KeyEventArgs is passed ByRef as the same object, so handlers can set e.Handled.
     ''' </summary>
-    Public Event KeyDown(ByVal UniqueID, ByRef e As KeyEventArgs)
-    Public Event KeyPress(ByVal UniqueID, ByVal KeyAscii As Integer)
-    Public Event KeyUp(ByVal UniqueID, ByVal KeyCode As Integer, ByVal Shift As Integer)
+    Public Event KeyDown(ByVal UniqueID As Object, ByRef e As KeyEventArgs)
+    Public Event KeyPress(ByVal UniqueID As Object, ByVal KeyAscii As Integer)
+    Public Event KeyUp(ByVal UniqueID As Object, ByVal KeyCode As Integer, ByVal Shift As Integer)
     Public Event LostFocus(ByVal UniqueID)
-    Public Event MouseDown(ByVal UniqueID, ByVal Button As Integer, ByVal x As Single, ByVal y As Single)
-    Public Event MouseMove(ByVal UniqueID, ByVal Button As Integer, ByVal x As Single, ByVal y As Single)
-    Public Event MouseUp(ByVal UniqueID, ByVal Button As Integer, ByVal x As Single, ByVal y As Single)
+    Public Event MouseDown(ByVal UniqueID As Object, ByVal Button As Integer, ByVal x As Single, ByVal y As Single)
+    Public Event MouseMove(ByVal UniqueID As Object, ByVal Button As Integer, ByVal x As Single, ByVal y As Single)
+    Public Event MouseUp(ByVal UniqueID As Object, ByVal Button As Integer, ByVal x As Single, ByVal y As Single)
 
     Public UniqueID As Object          ' public Identifier. Maintained for developer's use.
     Private pintCaseStyle As Integer
@@ -98,7 +98,7 @@ Public Class ctlTextBox
                         For i = 0 To UBound(arrProperCaseOKWords)
                             If arrProperCaseOKWords(i) = strPrevWord Then
                                 txtTextBox.Text = Microsoft.VisualBasic.Left$(strText, intPos) & LCase$(arrProperCaseOKWords(i)) & Mid$(strText, intSelStart + 1)
-                                r_strText = Microsoft.VisualBasic.Left$(strText, intPos) & LCase$(arrProperCaseOKWords(i))
+                                r_strText = Microsoft.VisualBasic.Left$(r_strText, intPos) & LCase$(arrProperCaseOKWords(i))
                                 ' The caret moves to the end of the text, not back to where it
                                 ' was.
                                 SelStart = Microsoft.VisualBasic.Len(txtTextBox.Text)

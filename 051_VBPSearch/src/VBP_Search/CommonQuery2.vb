@@ -82,12 +82,12 @@ Module CommonQuery2
                     objTableRange(i, 2) = arrUDFCombo(i, 5)
                     objTableRange(i, 3) = arrUDFCombo(i, 6)
                     objTableRange(i, 4) = arrUDFCombo(i, 7)
-                    objTableRange(i, 5) = CC(arrUDFCombo(i, 8))
-
-                    objTableRange(i, 6) = CC(arrUDFCombo(i, 10))
-                    objTableRange(i, 7) = CC(arrUDFCombo(i, 12)) 'Custom format
-                    objTableRange(i, 8) = UCase(CC(arrUDFCombo(i, 13))) 'BranchCol
-                    objTableRange(i, 10) = CC(arrUDFCombo(i, 18)) 'DispNode; Fault 3117
+                    objTableRange(i, 5) = CC(arrUDFCombo(i, 4))
+                    objTableRange(i, 6) = CC(arrUDFCombo(i, 8))
+                    objTableRange(i, 8) = CC(arrUDFCombo(i, 10))
+                    objTableRange(i, 9) = CC(arrUDFCombo(i, 12)) 'Custom format
+                    objTableRange(i, 10) = UCase(CC(arrUDFCombo(i, 13))) 'BranchCol
+                    objTableRange(i, 14) = CC(arrUDFCombo(i, 18)) 'DispNode; Fault 3117
 
                     'Fault 5739
                     If objTableRange(i, 6) = "Y" Then

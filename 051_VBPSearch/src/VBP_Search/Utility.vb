@@ -144,7 +144,7 @@ Public Module Utility
 		dteTemp = DateAdd(DateInterval.Month, 1, v_dteDate)
 		dteTemp = CStr(Year(dteTemp)) & "-" & CStr(Month(dteTemp)) & "-01"
 		dteTemp = DateAdd(DateInterval.Day, -1, dteTemp)
-		EOM = Day(dteTemp)
+		EOM = DateAndTime.Day(dteTemp)
 
 	End Function
 	Public Function AddDateScript(ByVal v_strServerName As String, Optional ByVal v_blnFromSW As Boolean = False, Optional ByVal v_strReturnScript As String = "", Optional ByVal v_strFormName As String = "Form1") As String
@@ -284,7 +284,7 @@ Public Module Utility
 		aryMonth(12) = "December"
 
 		If Not IsEmptyDate(v_varValue) Then
-			intDay = Day(CDate(v_varValue))
+			intDay = DateAndTime.Day(CDate(v_varValue))
 			intMonth = Month(CDate(v_varValue))
 			intYear = Year(CDate(v_varValue))
 			If v_blnInclTime Then
@@ -365,7 +365,7 @@ Public Module Utility
 		Return IIf(Len(Trim(v_strWord)) > 0, ", ", "") & Trim(v_strWord)
 	End Function
 	Public Function DynamicPassword() As Long
-		Return Year(Now()) * Day(Now()) * Month(Now()) * Hour(Now())
+		Return Year(Now()) * DateAndTime.Day(Now()) * Month(Now()) * Hour(Now())
 	End Function
 	Public Function xx_crypt3(ByVal v_strWord As String) As String
 		Return xx_crypt(v_strWord)
@@ -804,10 +804,10 @@ Public Module Utility
 
 		Select Case VarType(eValue)
 			Case vbEmpty, vbNull : valEmpty = True
-			Case vbByte, vbChar, vbString
+			Case vbByte, VariantType.Char, vbString
 				strValue = CStr(eValue)
 				valEmpty = Trim(strValue) = ""
-			Case vbDecimal, vbDouble, vbInteger, vbLong, vbSingle, vbShort
+			Case vbDecimal, vbDouble, vbInteger, vbLong, vbSingle, VariantType.Short
 				valEmpty = eValue = 0
 			Case vbDate
 				valEmpty = DatePart("yyyy", eValue) = 1899

@@ -610,7 +610,7 @@ Public Class ctlSearch
                 If arrSearch(v_lngMaxSrchCtrl, pSRCHSORTSEARCH) = "Y" Then
                     intSortSearchCount = intSortSearchCount + 1
                     v_cboSearchType = New VBP_Controls.ctlComboBox            'Add new combo box to the form
-                    v_cboSearchType.Style = VBP_Controls.ctlComboBox.StyleType.Dropdown
+                    v_cboSearchType.Style = VBP_Controls.ctlComboBox.StyleType.DropDown_List
                     v_cboSearchType.HeaderText = "Code"
                     v_cboSearchType.ShowColumnHeader = False
                     AddHandler v_cboSearchType.Change, AddressOf cboSearchType_Change
@@ -622,7 +622,7 @@ Public Class ctlSearch
 
                         Case "D"        'Search field a date/time field
                             v_txtTextBox1 = New VBP_Controls.ctlDateBox        'Add new control to the form
-                            v_txtTextBox1.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.h24
+                            v_txtTextBox1.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
                             v_txtTextBox1.UseAMPM = False
                             v_txtTextBox1.ShowDateDrop = True
                             v_txtTextBox1.ShowSpinner = True
@@ -630,7 +630,7 @@ Public Class ctlSearch
                             v_txtTextBox1.ShowTime = False
                             Me.Controls.Add(v_txtTextBox1)
                             v_txtTextBox2 = New VBP_Controls.ctlDateBox        'Add new control to the form
-                            v_txtTextBox2.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.h24
+                            v_txtTextBox2.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
                             v_txtTextBox2.UseAMPM = False
                             v_txtTextBox2.ShowDateDrop = True
                             v_txtTextBox2.ShowSpinner = True

@@ -6,8 +6,8 @@ Option Explicit On
 
 Imports System.Windows.Forms
 Imports CommonDBLayer
-Imports VALROTIA_Controls
-Imports VALROTIA_Lookup
+Imports VBP_Controls
+Imports VBP_Lookup
 
 Namespace ZenveTec
 Public Module CommonRef
@@ -350,7 +350,7 @@ Public Module CommonRef
                 ' mask and, for dates, is not an empty date; other rows add nothing. A filled
                 ' range makes an inclusive pair: text "10" with range "20" gives "T.F >= 10" and
                 ' "T.F <= 20".
-                If (arrSearch(lngCounter, pRANGETEXT) <> arrSearch(lngCounter, pSRCHMASK) And Trim$(arrSearch(lngCounter, pRANGETEXT)) <> "") _
+                If (Trim$(arrSearch(lngCounter, pRANGETEXT)) <> Trim(arrSearch(lngCounter, pSRCHMASK)) And Trim$(arrSearch(lngCounter, pRANGETEXT)) <> "") _
                And (arrSearch(lngCounter, pSRCHFIELDTYPE) <> "D" Or (arrSearch(lngCounter, pSRCHFIELDTYPE) = "D" And IsEmptyDate(arrSearch(lngCounter, pRANGETEXT)) = False)) Then
                     strWhere = strWhere & arrSearch(lngCounter, pSRCHTABLENAME) & "." & arrSearch(lngCounter, pSRCHFIELDNAME) & " >= " & SQLFieldType(arrSearch(lngCounter, pSRCHTEXT), arrSearch(lngCounter, pSRCHFIELDTYPE), arrSearch(lngCounter, pSRCHENCRYPT), arrSearch(lngCounter, pSRCHINCLTIME), intDBType, , arrSearch(lngCounter, pSRCHCHECKTYPE), "") & strAndOR
                     strWhere = strWhere & arrSearch(lngCounter, pSRCHTABLENAME) & "." & arrSearch(lngCounter, pSRCHFIELDNAME) & " <= " & SQLFieldType(arrSearch(lngCounter, pRANGETEXT), arrSearch(lngCounter, pSRCHFIELDTYPE), arrSearch(lngCounter, pSRCHENCRYPT), arrSearch(lngCounter, pSRCHINCLTIME), intDBType, , arrSearch(lngCounter, pSRCHCHECKTYPE), "") & strAndOR
