@@ -196,6 +196,17 @@ Public Class clsCommonDB
         ApConv = strString
     End Function
 
+    ''' <summary>
+    ''' The ODBC path reaches MariaDB, which has no SELECT TOP n: the statement is sent as
+    ''' SELECT ... LIMIT n. Everything else is sent as written.
+    ''' </summary>
+    Private Function ODBCDialect(ByVal v_strSQL As String) As String
+        Dim l_objMatch As System.Text.RegularExpressions.Match
+        l_objMatch = System.Text.RegularExpressions.Regex.Match(v_strSQL, "^\s*SELECT\s+(DISTINCT\s+)?TOP\s+(\d+)\s+", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+        If Not l_objMatch.Success Then Return v_strSQL
+        Return "SELECT " & l_objMatch.Groups(1).Value & v_strSQL.Substring(l_objMatch.Length).TrimEnd(" "c, ";"c) & " LIMIT " & l_objMatch.Groups(2).Value
+    End Function
+
     Private m_blnLastContinuousConnection As Boolean
 
     Public Sub BeginTrans()
@@ -361,7 +372,7 @@ Public Class clsCommonDB
                             l_adoCommand.Transaction = M_adoTrans
                         Else
                             l_odbcCommand = M_odbcConn.CreateCommand
-                            l_odbcCommand.CommandText = v_strSQL
+                            l_odbcCommand.CommandText = ODBCDialect(v_strSQL)
                             l_odbcCommand.CommandTimeout = 600
                             l_odbcCommand.Transaction = M_odbcTrans
                         End If
@@ -622,7 +633,7 @@ OpenConnection_ErrorHandler:
                             l_objDataTable = l_objDataSet.Tables(0)
                         Else
                             l_odbcCommand = M_odbcConn.CreateCommand
-                            l_odbcCommand.CommandText = v_strSQL
+                            l_odbcCommand.CommandText = ODBCDialect(v_strSQL)
                             l_odbcCommand.CommandTimeout = 600
                             l_odbcCommand.Transaction = M_odbcTrans
                             l_odbcDBAdapter = New Odbc.OdbcDataAdapter
@@ -867,7 +878,7 @@ OpenSQL_ErrorHandler:
                         l_adoDBAdapter.Fill(r_objDataSet, v_strDataSetName)
                     Else
                         l_odbcCommand = M_odbcConn.CreateCommand
-                        l_odbcCommand.CommandText = v_strSQL
+                        l_odbcCommand.CommandText = ODBCDialect(v_strSQL)
                         l_odbcCommand.CommandTimeout = 600
                         l_odbcDBAdapter = New Odbc.OdbcDataAdapter
                         l_odbcDBAdapter.SelectCommand = l_odbcCommand
@@ -1145,7 +1156,7 @@ OpenSQLDataSet_ErrorHandler:
                     Else
 
                         l_odbcCommand = M_odbcConn.CreateCommand
-                        l_odbcCommand.CommandText = l_strSQL
+                        l_odbcCommand.CommandText = ODBCDialect(l_strSQL)
                         l_odbcCommand.CommandTimeout = 600
                         l_odbcCommand.Transaction = M_odbcTrans
                         l_odbcDBAdapter = New Odbc.OdbcDataAdapter

@@ -100,7 +100,7 @@ public class CommonDBLayerTests
     }
 
     [Fact]
-    public void RowWindowAndMaxRecordsLimitOpenSQL()
+    public void RowWindowMaxRecordsAndTopLimitOpenSQL()
     {
         var db = Table("DBLayerTest4");
         db.ExecuteSQL("INSERT INTO DBLayerTest4 (ID, Name) VALUES (1,'a'),(2,'b'),(3,'c'),(4,'d'),(5,'e')");
@@ -115,5 +115,11 @@ public class CommonDBLayerTests
         rows = null;
         Assert.True(db2.OpenSQL("SELECT ID FROM DBLayerTest4 ORDER BY ID", ref rows, ref defs));
         Assert.Equal(2, ((object[,])rows).GetLength(0));
+        // SELECT TOP n, as the callers write it, runs on MariaDB
+        rows = null;
+        Assert.True(Open().OpenSQL("SELECT TOP 2 ID FROM DBLayerTest4 ORDER BY ID DESC", ref rows, ref defs));
+        var top = (object[,])rows;
+        Assert.Equal(2, top.GetLength(0));
+        Assert.Equal(4, System.Convert.ToInt32(top[1, 0]));
     }
 }
