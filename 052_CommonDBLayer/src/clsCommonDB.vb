@@ -7,6 +7,7 @@ Imports System.Data.SqlDbType
 Imports System.Data.Odbc
 Imports System.Data.OleDb
 Imports System.Data.OleDb.OleDbConnection
+Imports System.Text.RegularExpressions
 
 Public Class clsCommonDB
 
@@ -197,14 +198,26 @@ Public Class clsCommonDB
     End Function
 
     ''' <summary>
-    ''' The ODBC path reaches MariaDB, which has no SELECT TOP n: the statement is sent as
-    ''' SELECT ... LIMIT n. Everything else is sent as written.
+    ''' The ODBC path reaches MariaDB, which lacks some T-SQL that the callers write. Right before a
+    ''' command runs: SELECT TOP n becomes LIMIT n, IsNull(a, b) IFNULL(a, b), CONVERT(DateTime,
+    ''' 'MM/dd/yyyy ...', 101) a date literal, a table-qualified ORDER BY after a UNION names the
+    ''' result's columns, and SET NOCOUNT ON INSERT ... SELECT @@IDENTITY As X is INSERT ... RETURNING X.
+    ''' Everything else is sent as written.
     ''' </summary>
     Private Function ODBCDialect(ByVal v_strSQL As String) As String
-        Dim l_objMatch As System.Text.RegularExpressions.Match
-        l_objMatch = System.Text.RegularExpressions.Regex.Match(v_strSQL, "^\s*SELECT\s+(DISTINCT\s+)?TOP\s+(\d+)\s+", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
-        If Not l_objMatch.Success Then Return v_strSQL
-        Return "SELECT " & l_objMatch.Groups(1).Value & v_strSQL.Substring(l_objMatch.Length).TrimEnd(" "c, ";"c) & " LIMIT " & l_objMatch.Groups(2).Value
+        Dim l_objMatch As Match
+        l_objMatch = Regex.Match(v_strSQL, "^\s*SELECT\s+(DISTINCT\s+)?TOP\s+(\d+)\s+", RegexOptions.IgnoreCase)
+        If l_objMatch.Success Then
+            v_strSQL = "SELECT " & l_objMatch.Groups(1).Value & v_strSQL.Substring(l_objMatch.Length).TrimEnd(" "c, ";"c) & " LIMIT " & l_objMatch.Groups(2).Value
+        End If
+        If Regex.IsMatch(v_strSQL, "\bUNION\b", RegexOptions.IgnoreCase) Then
+            l_objMatch = Regex.Match(v_strSQL, "\bORDER\s+BY\s+(?<o>[^()]*)$", RegexOptions.IgnoreCase)
+            If l_objMatch.Success Then v_strSQL = v_strSQL.Substring(0, l_objMatch.Groups("o").Index) & Regex.Replace(l_objMatch.Groups("o").Value, "\b\w+\.(\w+)", "$1")
+        End If
+        v_strSQL = Regex.Replace(v_strSQL, "\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
+        v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)
+        v_strSQL = Regex.Replace(v_strSQL, "^\s*SET NOCOUNT ON\s+(INSERT\b.*?)\s+SELECT @@IDENTITY As (\w+)\s*$", "$1 RETURNING $2", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        Return v_strSQL
     End Function
 
     Private m_blnLastContinuousConnection As Boolean

@@ -17,6 +17,12 @@ Public Class clsCommonDBLayer
     Dim pstrOLEDBPassword As String
     Public plngMaxRecords As Long
     Public ServerName As String
+    ''' <summary>The database kinds that screen definitions name (Access, Oracle, SQL Server).</summary>
+    Public Enum SWDBTypeEnum
+        swAccess = 0
+        swOracle = 1
+        swSQLServer = 2
+    End Enum
     Enum ConnectionTypeType
         DBNetwork
         DBInternet

@@ -100,6 +100,21 @@ public class CommonDBLayerTests
     }
 
     [Fact]
+    public void TSqlThatMariaDBLacksIsTranslatedOnTheODBCPath()
+    {
+        var db = Table("DBLayerTest5");
+        db.ExecuteSQL("ALTER TABLE DBLayerTest5 MODIFY ID int AUTO_INCREMENT, ADD Made datetime");
+        object rows = null, defs = null;
+        Assert.True(db.OpenSQL("SET NOCOUNT ON INSERT INTO DBLayerTest5 (Name, Made) VALUES (IsNull(NULL, 'x'), CONVERT(DateTime, '12/31/2020 10:20:30:000', 101)) SELECT @@IDENTITY As ID", ref rows, ref defs));
+        Assert.Equal(1, System.Convert.ToInt32(((object[,])rows)[0, 0]));
+        rows = null;
+        Assert.True(db.OpenSQL("SELECT DBLayerTest5.Name, Made FROM DBLayerTest5 UNION SELECT 'a', NULL ORDER BY DBLayerTest5.Name DESC", ref rows, ref defs));
+        var arr = (object[,])rows;
+        Assert.Equal("x", arr[0, 0]);
+        Assert.Equal(new System.DateTime(2020, 12, 31, 10, 20, 30), arr[0, 1]);
+    }
+
+    [Fact]
     public void RowWindowMaxRecordsAndTopLimitOpenSQL()
     {
         var db = Table("DBLayerTest4");
