@@ -68,7 +68,7 @@ namespace BelnoRen
         }
         
         /// <summary>Access was denied to '{message}'; the client lacks the necessary authority to perform the requested action</summary>
-        public AccessDenied(String message, Exception innerException)
+        public AccessDenied(String message, Exception innerException = null)
             : this(innerException, -1593835519, global::BelnoRen.General.ExceptionStrings.SafeFormat(global::BelnoRen.General.ExceptionStrings.AccessDenied_string_message_, message))
         {
             // The raw message goes to the event log as an argument, separately from the formatted

@@ -88,7 +88,7 @@ namespace BelnoRen
     /// <summary>Constructs the typed exception with default message.</summary>
     /// <param name='innerException'>Inner exception, if any or null.</param>
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
-    public ServiceAlreadyExistsException(Object _0, Exception innerException) : this(innerException, -520093683, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.ServiceAlreadyExistsException, _0)) { WriteEvent(_0); }
+    public ServiceAlreadyExistsException(Object _0, Exception innerException = null) : this(innerException, -520093683, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.ServiceAlreadyExistsException, _0)) { WriteEvent(_0); }
     #endregion
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
     private void WriteEvent(Object _0)
@@ -140,7 +140,7 @@ namespace BelnoRen
     /// <summary>Constructs the typed exception with default message.</summary>
     /// <param name='innerException'>Inner exception, if any or null.</param>
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
-    public ServiceDoesNotExistException(Object _0, Exception innerException) : this(innerException, -520093682, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.ServiceDoesNotExistException, _0)) { WriteEvent(_0); }
+    public ServiceDoesNotExistException(Object _0, Exception innerException = null) : this(innerException, -520093682, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.ServiceDoesNotExistException, _0)) { WriteEvent(_0); }
     #endregion
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
     private void WriteEvent(Object _0)
@@ -300,7 +300,7 @@ namespace BelnoRen
     /// <summary>Constructs the typed exception with custom state values.</summary>
     /// <param name='innerException'>Inner exception, if any or null.</param>
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
-    public WriteVersionConflictedException(Object objectIdentity, UInt32 currentVersion, UInt32 existingVersion, Exception innerException) : this(innerException, -520093680, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.WriteVersionConflictedException_object_ObjectIdentity__uint_CurrentVersion__uint_ExistingVersion_, objectIdentity, currentVersion, existingVersion))
+    public WriteVersionConflictedException(Object objectIdentity, UInt32 currentVersion, UInt32 existingVersion, Exception innerException = null) : this(innerException, -520093680, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.WriteVersionConflictedException_object_ObjectIdentity__uint_CurrentVersion__uint_ExistingVersion_, objectIdentity, currentVersion, existingVersion))
     { 
       // The state is stored in Data before WriteEvent runs. Data travels with the exception
       // through serialization, so the properties above can still read it after a round trip, where
@@ -367,7 +367,7 @@ namespace BelnoRen
     /// <summary>Constructs the typed exception with default message.</summary>
     /// <param name='innerException'>Inner exception, if any or null.</param>
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
-    public UnknownException(Object _0, Exception innerException) : this(innerException, -520028161, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.UnknownException, _0)) { WriteEvent(_0); }
+    public UnknownException(Object _0, Exception innerException = null) : this(innerException, -520028161, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.UnknownException, _0)) { WriteEvent(_0); }
     #endregion
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
     private void WriteEvent(Object _0)
@@ -414,7 +414,7 @@ namespace BelnoRen
     /// <summary>Constructs the typed exception with default message.</summary>
     /// <param name='innerException'>Inner exception, if any or null.</param>
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
-    public InvalidBase32StringException(Object _0, Exception innerException) : this(innerException, -520093678, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.InvalidBase32StringException, _0)) { WriteEvent(_0); }
+    public InvalidBase32StringException(Object _0, Exception innerException = null) : this(innerException, -520093678, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.InvalidBase32StringException, _0)) { WriteEvent(_0); }
     #endregion
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
     private void WriteEvent(Object _0)
@@ -460,7 +460,7 @@ namespace BelnoRen
     /// <summary>Constructs the typed exception with default message.</summary>
     /// <param name='innerException'>Inner exception, if any or null.</param>
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
-    public InvalidVersionException(Object _0, Exception innerException) : this(innerException, -520093677, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.InvalidVersionException, _0)) { WriteEvent(_0); }
+    public InvalidVersionException(Object _0, Exception innerException = null) : this(innerException, -520093677, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.InvalidVersionException, _0)) { WriteEvent(_0); }
     #endregion
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
     private void WriteEvent(Object _0)
@@ -554,7 +554,7 @@ namespace BelnoRen
     /// <summary>Constructs the typed exception with default message.</summary>
     /// <param name='innerException'>Inner exception, if any or null.</param>
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
-    public UnknownArgumentException(Object _0, Exception innerException) : this(innerException, -520093675, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.UnknownArgumentException, _0)) { WriteEvent(_0); }
+    public UnknownArgumentException(Object _0, Exception innerException = null) : this(innerException, -520093675, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.UnknownArgumentException, _0)) { WriteEvent(_0); }
     #endregion
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
     private void WriteEvent(Object _0)
@@ -601,7 +601,7 @@ namespace BelnoRen
     /// <param name='innerException'>Inner exception, if any or null.</param>
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "1", Justification = "No distinction by null or non-empty.")]
-    public ValueDoesNotExistException(Object _0, Object _1, Exception innerException) : this(innerException, -520093674, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.ValueDoesNotExistException, _0, _1)) { WriteEvent(_0, _1); }
+    public ValueDoesNotExistException(Object _0, Object _1, Exception innerException = null) : this(innerException, -520093674, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.ValueDoesNotExistException, _0, _1)) { WriteEvent(_0, _1); }
     #endregion
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
     private void WriteEvent(Object _0, Object _1)
@@ -651,7 +651,7 @@ namespace BelnoRen
     /// <param name='innerException'>Inner exception, if any or null.</param>
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "1", Justification = "No distinction by null or non-empty.")]
-    public ValueNotEqualException(Object _0, Object _1, Exception innerException) : this(innerException, -520093673, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.ValueNotEqualException, _0, _1)) { WriteEvent(_0, _1); }
+    public ValueNotEqualException(Object _0, Object _1, Exception innerException = null) : this(innerException, -520093673, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.ValueNotEqualException, _0, _1)) { WriteEvent(_0, _1); }
     #endregion
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
     private void WriteEvent(Object _0, Object _1)
@@ -748,7 +748,7 @@ namespace BelnoRen
     /// <param name='innerException'>Inner exception, if any or null.</param>
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "1", Justification = "No distinction by null or non-empty.")]
-    public LoadException(Object _0, Object _1, Exception innerException) : this(innerException, -520093671, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.LoadException, _0, _1)) { WriteEvent(_0, _1); }
+    public LoadException(Object _0, Object _1, Exception innerException = null) : this(innerException, -520093671, General.ExceptionStrings.SafeFormat(General.ExceptionStrings.LoadException, _0, _1)) { WriteEvent(_0, _1); }
     #endregion
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1062:ValidateArgumentsOfPublicMethods", MessageId = "0", Justification = "No distinction by null or non-empty.")]
     private void WriteEvent(Object _0, Object _1)

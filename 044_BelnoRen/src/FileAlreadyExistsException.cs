@@ -66,7 +66,7 @@ namespace BelnoRen
         }
         
         /// <summary>An item named '{name}' already exists in the destination folder and the requested action could not be completed</summary>
-        public FileAlreadyExistsException(String name, Exception innerException)
+        public FileAlreadyExistsException(String name, Exception innerException = null)
             : this(innerException, -1593835517, global::BelnoRen.General.ExceptionStrings.SafeFormat(global::BelnoRen.General.ExceptionStrings.FileAlreadyExistsException_string_name_, name))
         {
             // The named form logs under a different event ID from the unnamed form, passing the

@@ -38,7 +38,7 @@ namespace BelnoRen
         }
         
         /// <summary>Could not complete the requested operation; {0} is null</summary>
-        public InstanceIsNullException(object _0, Exception innerException)
+        public InstanceIsNullException(object _0, Exception innerException = null)
             : this(innerException, -520093691, global::BelnoRen.General.ExceptionStrings.SafeFormat(global::BelnoRen.General.ExceptionStrings.InstanceIsNullException, _0))
         {
             // The argument is logged separately from the formatted message.

@@ -39,7 +39,7 @@ namespace BelnoRen
         }
         
         /// <summary>Could not complete the requested operation; {0} is invalid</summary>
-        public InvalidDataType(object _0, Exception innerException)
+        public InvalidDataType(object _0, Exception innerException = null)
             : this(innerException, -520093690, global::BelnoRen.General.ExceptionStrings.SafeFormat(global::BelnoRen.General.ExceptionStrings.InvalidDataType, _0))
         {
             // Only the single-argument form exists, so every raise of this type logs one argument.

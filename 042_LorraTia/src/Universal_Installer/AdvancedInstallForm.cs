@@ -274,7 +274,9 @@ namespace Universal_Installer
 
             // This is a case-insensitive prefix test. For example, "c:\program files (x86)\Data"
             // is rejected when the special folder is "C:\Program Files (x86)".
-            if (dataPath.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86), StringComparison.OrdinalIgnoreCase))
+            // Mono has no Program Files folder: its path is empty, and every folder would start with it.
+            string programFiles = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86);
+            if (programFiles != "" && dataPath.StartsWith(programFiles, StringComparison.OrdinalIgnoreCase))
             {
                 System.Windows.Forms.MessageBox.Show(this, "The data folder can not be inside of Program Files. Please change the data folder.", "Invalid Folder Locations", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error);
                 return;

@@ -27,7 +27,7 @@ namespace BelnoRen.Client
 			HelpLink = Client.ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
 		}
 
-		public CouldNotDeleteCorruptedUpdateFileException(object _0, Exception innerException)
+		public CouldNotDeleteCorruptedUpdateFileException(object _0, Exception innerException = null)
 			: this(innerException, unchecked((int)0xE0040002), Client.ExceptionStrings.SafeFormat(Client.ExceptionStrings.CouldNotDeleteCorruptedUpdateFileException, _0))
 		{
 			WriteEvent(_0);

@@ -229,7 +229,7 @@ namespace BelnoRen.Client
 		[System.CodeDom.Compiler.GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358")]
 		[System.Diagnostics.DebuggerNonUserCode]
 		[System.Diagnostics.DebuggerStepThrough]
-		public static class ExceptionStrings
+		public class ExceptionStrings
 		{
 
 			internal static string SafeFormat(string message, params object[] args)

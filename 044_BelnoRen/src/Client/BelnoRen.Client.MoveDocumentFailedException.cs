@@ -27,7 +27,7 @@ namespace BelnoRen.Client
 			HelpLink = Client.ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
 		}
 
-		public MoveDocumentFailedException(object _0, Exception innerException)
+		public MoveDocumentFailedException(object _0, Exception innerException = null)
 			: this(innerException, unchecked((int)0xE0040001), Client.ExceptionStrings.SafeFormat(Client.ExceptionStrings.MoveDocumentFailedException, _0))
 		{
 			WriteEvent(_0);

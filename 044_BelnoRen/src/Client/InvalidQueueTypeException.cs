@@ -33,7 +33,7 @@ namespace BelnoRen.Client
 		/// <summary>
 		/// Constructs a new exception using the general resource string InvalidQueueTypeException.
 		/// </summary>
-		public InvalidQueueTypeException(object argumentZero, Exception innerException)
+		public InvalidQueueTypeException(object argumentZero, Exception innerException = null)
 			: this(innerException, unchecked((int)3775070258), Client.ExceptionStrings.SafeFormat(Client.ExceptionStrings.InvalidQueueTypeException, argumentZero))
 		{
 			WriteEvent(argumentZero);

@@ -33,7 +33,7 @@ namespace BelnoRen.Client
 		/// <summary>
 		/// Constructs a new exception using the general resource string InvalidTargetQueueException.
 		/// </summary>
-		public InvalidTargetQueueException(object argumentZero, object argumentOne, Exception innerException)
+		public InvalidTargetQueueException(object argumentZero, object argumentOne, Exception innerException = null)
 			: this(innerException, unchecked((int)3775070248), Client.ExceptionStrings.SafeFormat(Client.ExceptionStrings.InvalidTargetQueueException, argumentZero, argumentOne))
 		{
 			WriteEvent(argumentZero, argumentOne);

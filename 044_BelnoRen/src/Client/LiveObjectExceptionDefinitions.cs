@@ -183,7 +183,7 @@ namespace BelnoRen.Client
 		}
 
 		public ELTABEX_ErrorSavingDocumentInformationException(string message,
-			System.Exception innerException) : this(innerException, -519831542, SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_ErrorSavingDocumentInformationException_string_message_, message)) 
+			System.Exception innerException = null) : this(innerException, -519831542, SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_ErrorSavingDocumentInformationException_string_message_, message)) 
 		{ 
 			WriteEvent(message);
 		}
@@ -239,7 +239,7 @@ namespace BelnoRen.Client
 			this.HelpLink = SDK10.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
 		}
 		public ELTABEX_MaintenanceWindowException(object _0,
-			System.Exception innerException) : this(innerException, -519831540, SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_MaintenanceWindowException, _0)) 
+			System.Exception innerException = null) : this(innerException, -519831540, SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_MaintenanceWindowException, _0)) 
 		{ 
 			WriteEvent(_0);
 		}
@@ -295,7 +295,7 @@ namespace BelnoRen.Client
 			this.HelpLink = SDK10.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
 		}
 		public ELTABEX_InvalidDocumentAttributesException(object _0,
-			System.Exception innerException) : this(innerException, -519831539, SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_InvalidDocumentAttributesException, _0)) 
+			System.Exception innerException = null) : this(innerException, -519831539, SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_InvalidDocumentAttributesException, _0)) 
 		{ 
 			WriteEvent(_0);
 		}
@@ -351,7 +351,7 @@ namespace BelnoRen.Client
 			this.HelpLink = SDK10.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
 		}
 		public ELTABEX_ErrorUploadingDocumentException(object _0,
-			System.Exception innerException) : this(innerException, -519831538, SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_ErrorUploadingDocumentException, _0)) 
+			System.Exception innerException = null) : this(innerException, -519831538, SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_ErrorUploadingDocumentException, _0)) 
 		{ 
 			WriteEvent(_0);
 		}
@@ -895,7 +895,7 @@ namespace BelnoRen.Client
 			this.HelpLink = SDK10.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
 		}
 		public ELTABEX_InvalidUriException(object _0,
-			System.Exception innerException) : this(innerException, -519831529, SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_InvalidUriException, _0)) 
+			System.Exception innerException = null) : this(innerException, -519831529, SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_InvalidUriException, _0)) 
 		{ 
 			WriteEvent(_0);
 		}

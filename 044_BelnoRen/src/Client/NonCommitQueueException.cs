@@ -33,7 +33,7 @@ namespace BelnoRen.Client
 		/// <summary>
 		/// Constructs a new exception using the general resource string NonCommitQueueException.
 		/// </summary>
-		public NonCommitQueueException(object argumentZero, Exception innerException)
+		public NonCommitQueueException(object argumentZero, Exception innerException = null)
 			: this(innerException, unchecked((int)3775070259), Client.ExceptionStrings.SafeFormat(Client.ExceptionStrings.NonCommitQueueException, argumentZero))
 		{
 			WriteEvent(argumentZero);

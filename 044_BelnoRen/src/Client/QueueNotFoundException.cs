@@ -33,7 +33,7 @@ namespace BelnoRen.Client
 		/// <summary>
 		/// Constructs a new exception using the general resource string QueueNotFoundException.
 		/// </summary>
-		public QueueNotFoundException(object argumentZero, Exception innerException)
+		public QueueNotFoundException(object argumentZero, Exception innerException = null)
 			: this(innerException, unchecked((int)3775070262), Client.ExceptionStrings.SafeFormat(Client.ExceptionStrings.QueueNotFoundException, argumentZero))
 		{
 			WriteEvent(argumentZero);

@@ -155,7 +155,7 @@ namespace BelnoRen.Client {
             this.HResult = hResult;
             this.HelpLink = SDK10.ExceptionStrings.HelpLinkFormat(this.HResult, GetType().FullName);
         }
-        public ELTABEX_InvalidTargetQueueException(Object _0, Object _1, System.Exception innerException) : this(innerException, unchecked((int)0xe1040005u), SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_InvalidTargetQueueException, _0, _1)) {
+        public ELTABEX_InvalidTargetQueueException(Object _0, Object _1, System.Exception innerException = null) : this(innerException, unchecked((int)0xe1040005u), SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_InvalidTargetQueueException, _0, _1)) {
             WriteEvent(_0, _1);
         }
 
@@ -217,7 +217,7 @@ namespace BelnoRen.Client {
             this.HResult = hResult;
             this.HelpLink = SDK10.ExceptionStrings.HelpLinkFormat(this.HResult, GetType().FullName);
         }
-        public ELTABEX_UnexpectedEndOfStreamException(Object _0, Object _1, System.Exception innerException) : this(innerException, unchecked((int)0xe1040007u), SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_UnexpectedEndOfStreamException, _0, _1)) {
+        public ELTABEX_UnexpectedEndOfStreamException(Object _0, Object _1, System.Exception innerException = null) : this(innerException, unchecked((int)0xe1040007u), SDK10.ExceptionStrings.SafeFormat(SDK10.ExceptionStrings.ELTABEX_UnexpectedEndOfStreamException, _0, _1)) {
             WriteEvent(_0, _1);
         }
 

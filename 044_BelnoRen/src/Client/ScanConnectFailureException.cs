@@ -33,7 +33,7 @@ namespace BelnoRen.Client
 		/// <summary>
 		/// Constructs a new exception using the general resource string ScanConnectFailureException.
 		/// </summary>
-		public ScanConnectFailureException(object argumentZero, Exception innerException)
+		public ScanConnectFailureException(object argumentZero, Exception innerException = null)
 			: this(innerException, unchecked((int)3775070252), Client.ExceptionStrings.SafeFormat(Client.ExceptionStrings.ScanConnectFailureException, argumentZero))
 		{
 			WriteEvent(argumentZero);

@@ -33,7 +33,7 @@ namespace BelnoRen.Client
 		/// <summary>
 		/// Constructs a new exception using the general resource string ScanFailedException.
 		/// </summary>
-		public ScanFailedException(object argumentZero, Exception innerException)
+		public ScanFailedException(object argumentZero, Exception innerException = null)
 			: this(innerException, unchecked((int)3775070256), Client.ExceptionStrings.SafeFormat(Client.ExceptionStrings.ScanFailedException, argumentZero))
 		{
 			WriteEvent(argumentZero);

@@ -33,7 +33,7 @@ namespace BelnoRen.Client
 		/// <summary>
 		/// Constructs a new exception using the general resource string SomeFilesFailedException.
 		/// </summary>
-		public SomeFilesFailedException(object argumentZero, Exception innerException)
+		public SomeFilesFailedException(object argumentZero, Exception innerException = null)
 			: this(innerException, unchecked((int)3775070263), Client.ExceptionStrings.SafeFormat(Client.ExceptionStrings.SomeFilesFailedException, argumentZero))
 		{
 			WriteEvent(argumentZero);

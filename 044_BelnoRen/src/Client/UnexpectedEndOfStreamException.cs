@@ -33,7 +33,7 @@ namespace BelnoRen.Client
 		/// <summary>
 		/// Constructs a new exception using the general resource string UnexpectedEndOfStreamException.
 		/// </summary>
-		public UnexpectedEndOfStreamException(object argumentZero, object argumentOne, Exception innerException)
+		public UnexpectedEndOfStreamException(object argumentZero, object argumentOne, Exception innerException = null)
 			: this(innerException, unchecked((int)3775070250), Client.ExceptionStrings.SafeFormat(Client.ExceptionStrings.UnexpectedEndOfStreamException, argumentZero, argumentOne))
 		{
 			WriteEvent(argumentZero, argumentOne);

@@ -88,7 +88,9 @@ namespace BelnoRen.Messages
                 // The log is cached per thread, so the first log and source used on a thread stay
                 // in use for later calls on it.
                 _belnoRenLog = _belnoRenLog ?? new EventLog(eventLog, LocalHost, eventSource);
-                _belnoRenLog.WriteEvent(new EventInstance(eventId, category, eventType), binaryDetails, messageArguments.ToArray());
+                // Mono's EventLog takes ids up to 0xFFFF only: the low word goes as the id, and the
+                // full code is already among the arguments above.
+                _belnoRenLog.WriteEvent(new EventInstance(eventId & 0xFFFF, category, eventType), binaryDetails, messageArguments.ToArray());
             }
         }
 

@@ -23,7 +23,7 @@ namespace BelnoRen.Server {
         /// </summary>
         /// <param name="customer">Localizable parameter, n.Name.</param>
         /// <param name="innerException">Inner exception to store within this exception.</param>
-        public AttemptToBillCustomerTwiceException(object customer, global::System.Exception innerException)
+        public AttemptToBillCustomerTwiceException(object customer, global::System.Exception innerException = null)
             : this(innerException, -519962539, global::BelnoRen.Server.ExceptionStrings.SafeFormat(global::BelnoRen.Server.ExceptionStrings.AttemptToBillCustomerTwiceException, customer))
         {
             this.WriteEvent(customer);

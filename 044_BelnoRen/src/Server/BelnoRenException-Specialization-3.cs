@@ -138,7 +138,7 @@ namespace BelnoRen.Server
         {
             return new NotAccountBaseGroupException(null, hResult, message);
         }
-        public NotAccountBaseGroupException(object _0,Exception innerException) : this(innerException, -519962490, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.NotAccountBaseGroupException, _0)) { WriteEvent(_0); }
+        public NotAccountBaseGroupException(object _0,Exception innerException = null) : this(innerException, -519962490, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.NotAccountBaseGroupException, _0)) { WriteEvent(_0); }
         private void WriteEvent(object _0) { string[] arguments = new string[] { Server.ExceptionStrings.SafeFormat("{0}",_0)}; Server.WriteEvent( Server.EventLogName, Server.EventSourceName, Server.EventCategoryId, System.Diagnostics.EventLogEntryType.Error, 0xC1020086, arguments, this); }
         public static void Assert(bool condition,object _0){ if ( !condition ) throw new NotAccountBaseGroupException(_0); }
     }

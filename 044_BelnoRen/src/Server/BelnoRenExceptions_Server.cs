@@ -30,7 +30,7 @@ namespace BelnoRen.Server
         }
 
         /// <include file='Documentation.xml' path='//member[@name="DatabaseConnectionRequiredException"]/*'/>
-        public DatabaseConnectionRequiredException(object _0, Exception innerException)
+        public DatabaseConnectionRequiredException(object _0, Exception innerException = null)
             : this(innerException, unchecked((Int32)0xe102006d), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.DatabaseConnectionRequiredException, _0))
         {
             this.WriteEvent(_0);
@@ -70,7 +70,7 @@ namespace BelnoRen.Server
         }
 
         /// <include file='Documentation.xml' path='//member[@name="InvalidMediaTypeTransitionException"]/*'/>
-        public InvalidMediaTypeTransitionException(object _0, object _1, Exception innerException)
+        public InvalidMediaTypeTransitionException(object _0, object _1, Exception innerException = null)
             : this(innerException, unchecked((Int32)0xe102006e), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.InvalidMediaTypeTransitionException, _0, _1))
         {
             this.WriteEvent(_0, _1);
@@ -157,7 +157,7 @@ namespace BelnoRen.Server
         }
 
         /// <include file='Documentation.xml' path='//member[@name="IncorrectMediaGenerationException"]/*'/>
-        public IncorrectMediaGenerationException(object _0, Exception innerException)
+        public IncorrectMediaGenerationException(object _0, Exception innerException = null)
             : this(innerException, unchecked((Int32)0xe1020070), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.IncorrectMediaGenerationException, _0))
         {
             this.WriteEvent(_0);
@@ -197,7 +197,7 @@ namespace BelnoRen.Server
         }
 
         /// <include file='Documentation.xml' path='//member[@name="ProgramFailedException"]/*'/>
-        public ProgramFailedException(object _0, object _1, object _2, Exception innerException)
+        public ProgramFailedException(object _0, object _1, object _2, Exception innerException = null)
             : this(innerException, unchecked((Int32)0xe1020071), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.ProgramFailedException, _0, _1, _2))
         {
             this.WriteEvent(_0, _1, _2);
@@ -237,7 +237,7 @@ namespace BelnoRen.Server
         }
 
         /// <include file='Documentation.xml' path='//member[@name="SlaveNotReplicatingDataException"]/*'/>
-        public SlaveNotReplicatingDataException(object _0, Exception innerException)
+        public SlaveNotReplicatingDataException(object _0, Exception innerException = null)
             : this(innerException, unchecked((Int32)0xe1020072), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.SlaveNotReplicatingDataException, _0))
         {
             this.WriteEvent(_0);
@@ -277,7 +277,7 @@ namespace BelnoRen.Server
         }
 
         /// <include file='Documentation.xml' path='//member[@name="VersionMismatchException"]/*'/>
-        public VersionMismatchException(object _0, object _1, Exception innerException)
+        public VersionMismatchException(object _0, object _1, Exception innerException = null)
             : this(innerException, unchecked((Int32)0xe1020073), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.VersionMismatchException, _0, _1))
         {
             this.WriteEvent(_0, _1);
@@ -317,7 +317,7 @@ namespace BelnoRen.Server
         }
 
         /// <include file='Documentation.xml' path='//member[@name="BackupOrRestoreOperationFailedException"]/*'/>
-        public BackupOrRestoreOperationFailedException(object _0, Exception innerException)
+        public BackupOrRestoreOperationFailedException(object _0, Exception innerException = null)
             : this(innerException, unchecked((Int32)0xe1020074), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.BackupOrRestoreOperationFailedException, _0))
         {
             this.WriteEvent(_0);
@@ -357,7 +357,7 @@ namespace BelnoRen.Server
         }
 
         /// <include file='Documentation.xml' path='//member[@name="ActivityNotFoundOrLockedException"]/*'/>
-        public ActivityNotFoundOrLockedException(object _0, Exception innerException)
+        public ActivityNotFoundOrLockedException(object _0, Exception innerException = null)
             : this(innerException, unchecked((Int32)0xe1020075), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.ActivityNotFoundOrLockedException, _0))
         {
             this.WriteEvent(_0);
@@ -397,7 +397,7 @@ namespace BelnoRen.Server
         }
 
         /// <include file='Documentation.xml' path='//member[@name="DocumentAlreadyCompleteException"]/*'/>
-        public DocumentAlreadyCompleteException(object _0, Exception innerException)
+        public DocumentAlreadyCompleteException(object _0, Exception innerException = null)
             : this(innerException, unchecked((Int32)0xe1020076), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.DocumentAlreadyCompleteException, _0))
         {
             this.WriteEvent(_0);
@@ -578,7 +578,7 @@ namespace BelnoRen.Server
         }
 
         /// <include file='Documentation.xml' path='//member[@name="ActivityMustBeLockedException"]/*'/>
-        public ActivityMustBeLockedException(object _0, object _1, Exception innerException)
+        public ActivityMustBeLockedException(object _0, object _1, Exception innerException = null)
             : this(innerException, unchecked((Int32)0xe102007a), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.ActivityMustBeLockedException, _0, _1))
         {
             this.WriteEvent(_0, _1);
@@ -712,7 +712,7 @@ namespace BelnoRen.Server
         }
 
         /// <include file='Documentation.xml' path='//member[@name="InvalidAuthorizeNetResponseException"]/*'/>
-        public InvalidAuthorizeNetResponseException(object _0, Exception innerException)
+        public InvalidAuthorizeNetResponseException(object _0, Exception innerException = null)
             : this(innerException, unchecked((Int32)0xe102007d), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.InvalidAuthorizeNetResponseException, _0))
         {
             this.WriteEvent(_0);

@@ -22,7 +22,7 @@ namespace BelnoRen.Server
 		/// <summary>
 		/// Creates a new CorruptDocumentException 
 		/// </summary>
-		public CorruptDocumentException(object _0, object _1, Exception innerException)
+		public CorruptDocumentException(object _0, object _1, Exception innerException = null)
 			: this(
 				innerException
 				, -519962583

@@ -32,7 +32,7 @@ namespace BelnoRen.Server
 			HelpLink = Server.ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
 		}
 
-		public CorruptFileDetectedException(object _0, Exception innerException)
+		public CorruptFileDetectedException(object _0, Exception innerException = null)
 			: this(innerException, unchecked((int)-519962530), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.CorruptFileDetectedException, _0)) { WriteEvent(_0); }
 		private void WriteEvent(object _0)
 		{

@@ -31,7 +31,7 @@ namespace BelnoRen.Server
 			HelpLink = Server.ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
 		}
 
-		public CouldNotConnectToReportingServerException(object _0, object _1, Exception innerException)
+		public CouldNotConnectToReportingServerException(object _0, object _1, Exception innerException = null)
 			: this(innerException, unchecked((int)-519962529), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.CouldNotConnectToReportingServerException, _0, _1)) { WriteEvent(_0, _1); }
 		private void WriteEvent(object _0, object _1)
 		{

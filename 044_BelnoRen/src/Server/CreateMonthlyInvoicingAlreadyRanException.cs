@@ -31,7 +31,7 @@ namespace BelnoRen.Server
 			HelpLink = Server.ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
 		}
 
-		public CreateMonthlyInvoicingAlreadyRanException(object _0, Exception innerException)
+		public CreateMonthlyInvoicingAlreadyRanException(object _0, Exception innerException = null)
 			: this(innerException, unchecked((int)-519962523), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.CreateMonthlyInvoicingAlreadyRanException, _0)) { WriteEvent(_0); }
 		private void WriteEvent(object _0)
 		{

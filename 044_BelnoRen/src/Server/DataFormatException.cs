@@ -33,7 +33,7 @@ namespace BelnoRen.Server
 		///  <param name="innerException"> 
 		/// 		The underlying exception, or null if there is none.
 		///  </param> 
-		public DataFormatException(System.Object _0, System.Object _1, System.Exception innerException)
+		public DataFormatException(System.Object _0, System.Object _1, System.Exception innerException = null)
 			: this(innerException, -0x1EFDFFF3, ExceptionStrings.SafeFormat(ExceptionStrings.DataFormatException, _0, _1))
 		{ WriteEvent(_0, _1); }
 		private void WriteEvent(System.Object _0, System.Object _1)

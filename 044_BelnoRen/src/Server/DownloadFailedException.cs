@@ -30,7 +30,7 @@ namespace BelnoRen.Server
 		///  <param name="innerException"> 
 		/// 		The underlying exception, or null if there is none.
 		///  </param> 
-		public DownloadFailedException(System.Object _0, System.Exception innerException)
+		public DownloadFailedException(System.Object _0, System.Exception innerException = null)
 			: this(innerException, -0x1EFDFFF0, ExceptionStrings.SafeFormat(ExceptionStrings.DownloadFailedException, _0))
 		{ WriteEvent(_0); }
 		private void WriteEvent(System.Object _0)

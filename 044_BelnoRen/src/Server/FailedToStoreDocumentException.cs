@@ -26,7 +26,7 @@ namespace BelnoRen.Server
 			base.HelpLink = Server.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
 		}
 
-		public FailedToStoreDocumentException(object _0, object _1, Exception innerException)
+		public FailedToStoreDocumentException(object _0, object _1, Exception innerException = null)
 			: this(innerException, -519962590, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.FailedToStoreDocumentException, _0, _1))
 		{
 			this.WriteEvent(_0, _1);

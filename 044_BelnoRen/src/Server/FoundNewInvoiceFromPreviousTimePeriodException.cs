@@ -31,7 +31,7 @@ namespace BelnoRen.Server
 			HelpLink = Server.ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
 		}
 
-		public FoundNewInvoiceFromPreviousTimePeriodException(object _0, object _1, Exception innerException)
+		public FoundNewInvoiceFromPreviousTimePeriodException(object _0, object _1, Exception innerException = null)
 			: this(innerException, unchecked((int)-519962522), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.FoundNewInvoiceFromPreviousTimePeriodException, _0, _1)) { WriteEvent(_0, _1); }
 		private void WriteEvent(object _0, object _1)
 		{

@@ -23,7 +23,7 @@ namespace BelnoRen.Server {
         /// </summary>
         /// <param name="guestEmail">Localizable parameter, guestEmail.</param>
         /// <param name="innerException">Inner exception to store within this exception.</param>
-        public GuestsCannotBeVaultManagerException(object guestEmail, global::System.Exception innerException)
+        public GuestsCannotBeVaultManagerException(object guestEmail, global::System.Exception innerException = null)
             : this(innerException, -519962534, global::BelnoRen.Server.ExceptionStrings.SafeFormat(global::BelnoRen.Server.ExceptionStrings.GuestsCannotBeVaultManagerException, guestEmail))
         {
             this.WriteEvent(guestEmail);

@@ -45,7 +45,7 @@ namespace BelnoRen.Server
 		///  <param name="innerException"> 
 		/// 		The underlying exception, or null if there is none.
 		///  </param> 
-		public HttpResponseException(System.Int32 errorNumber, System.String description, System.Exception innerException)
+		public HttpResponseException(System.Int32 errorNumber, System.String description, System.Exception innerException = null)
 		: this(innerException, -0x1EFDFFFF, ExceptionStrings.SafeFormat(ExceptionStrings.HttpResponseException_int_ErrorNumber__string_Description_, errorNumber, description))
 		{
 			Data["ErrorNumber"] = errorNumber;

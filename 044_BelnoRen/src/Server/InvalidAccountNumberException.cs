@@ -22,7 +22,7 @@ namespace BelnoRen.Server
 		/// <summary>
 		/// Creates a new InvalidAccountNumberException 
 		/// </summary>
-		public InvalidAccountNumberException(object _0, Exception innerException)
+		public InvalidAccountNumberException(object _0, Exception innerException = null)
 			: this(
 				innerException
 				, -519962579

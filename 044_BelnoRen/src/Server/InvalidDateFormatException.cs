@@ -22,7 +22,7 @@ namespace BelnoRen.Server
 		/// <summary>
 		/// Creates a new InvalidDateFormatException 
 		/// </summary>
-		public InvalidDateFormatException(object _0, Exception innerException)
+		public InvalidDateFormatException(object _0, Exception innerException = null)
 			: this(
 				innerException
 				, -519962581

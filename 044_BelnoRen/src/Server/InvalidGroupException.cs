@@ -22,7 +22,7 @@ namespace BelnoRen.Server
 		/// <summary>
 		/// Creates a new InvalidGroupException 
 		/// </summary>
-		public InvalidGroupException(object _0, object _1, Exception innerException)
+		public InvalidGroupException(object _0, object _1, Exception innerException = null)
 			: this(
 				innerException
 				, -519962578

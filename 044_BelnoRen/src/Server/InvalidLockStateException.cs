@@ -22,7 +22,7 @@ namespace BelnoRen.Server
 		/// <summary>
 		/// Creates a new InvalidLockStateException 
 		/// </summary>
-		public InvalidLockStateException(object _0, Exception innerException)
+		public InvalidLockStateException(object _0, Exception innerException = null)
 			: this(
 				innerException
 				, -519962580

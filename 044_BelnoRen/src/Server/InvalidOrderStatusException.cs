@@ -24,7 +24,7 @@ namespace BelnoRen.Server {
         /// <param name="status">Localizable parameter, statusName.</param>
         /// <param name="orderStatus">Localizable parameter, displayName.</param>
         /// <param name="innerException">Inner exception to store within this exception.</param>
-        public InvalidOrderStatusException(object status, object orderStatus, global::System.Exception innerException)
+        public InvalidOrderStatusException(object status, object orderStatus, global::System.Exception innerException = null)
             : this(innerException, -519962543, global::BelnoRen.Server.ExceptionStrings.SafeFormat(global::BelnoRen.Server.ExceptionStrings.InvalidOrderStatusException, status, orderStatus))
         {
             this.WriteEvent(status, orderStatus);

@@ -22,7 +22,7 @@ namespace BelnoRen.Server
 		/// <summary>
 		/// Creates a new MailMergePropertyCannotBeEmptyException 
 		/// </summary>
-		public MailMergePropertyCannotBeEmptyException(object _0, object _1, Exception innerException)
+		public MailMergePropertyCannotBeEmptyException(object _0, object _1, Exception innerException = null)
 			: this(
 				innerException
 				, -519962576

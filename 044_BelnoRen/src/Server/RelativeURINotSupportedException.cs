@@ -26,7 +26,7 @@ namespace BelnoRen.Server
 			base.HelpLink = Server.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
 		}
 
-		public RelativeURINotSupportedException(object _0, Exception innerException)
+		public RelativeURINotSupportedException(object _0, Exception innerException = null)
 			: this(innerException, -519962589, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.RelativeURINotSupportedException, _0))
 		{
 			this.WriteEvent(_0);

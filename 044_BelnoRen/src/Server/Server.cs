@@ -5,7 +5,6 @@ namespace BelnoRen.Server {
     using System.Diagnostics;
     using System.Globalization;
     using System.Resources;
-    using Draritia.Security.Util;
     using BelnoRen.Messages;
     
     [DebuggerNonUserCode]
@@ -56,7 +55,7 @@ namespace BelnoRen.Server {
         [GeneratedCode("CSharpTest.Net.Generators", "1.10.1124.358")]
         [DebuggerNonUserCode]
         [DebuggerStepThrough]
-        public static class ExceptionStrings {
+        public class ExceptionStrings {
             internal static string SafeFormat(string message, params object[] args) {
                 try { return string.Format(resourceCulture, message, args); }
                 catch { return message ?? string.Empty; }

@@ -26,7 +26,7 @@ namespace BelnoRen.Server
 			base.HelpLink = Server.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
 		}
 
-		public ServerDoesNotExistException(object _0, Exception innerException)
+		public ServerDoesNotExistException(object _0, Exception innerException = null)
 			: this(innerException, -519962588, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.ServerDoesNotExistException, _0))
 		{
 			this.WriteEvent(_0);

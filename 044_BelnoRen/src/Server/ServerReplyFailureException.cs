@@ -26,7 +26,7 @@ namespace BelnoRen.Server
 			base.HelpLink = Server.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
 		}
 
-		public ServerReplyFailureException(object _0, Exception innerException)
+		public ServerReplyFailureException(object _0, Exception innerException = null)
 			: this(innerException, -519962599, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.ServerReplyFailureException, _0))
 		{
 			this.WriteEvent(_0);

@@ -23,7 +23,7 @@ namespace BelnoRen.Server
             this.HelpLink = Server.ExceptionStrings.HelpLinkFormat(HResult, this.GetType().FullName);
         }
         
-        public UnknownDocumentTypeException(object documentTypeId, Exception innerException)
+        public UnknownDocumentTypeException(object documentTypeId, Exception innerException = null)
             : this(innerException, unchecked((int)0xE1020048), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.UnknownDocumentTypeException, documentTypeId))
 	    {
             WriteEvent(documentTypeId);

@@ -22,7 +22,7 @@ namespace BelnoRen.Server
 		/// <summary>
 		/// Creates a new UnknownNotifiicationArgumentException 
 		/// </summary>
-		public UnknownNotifiicationArgumentException(object _0, Exception innerException)
+		public UnknownNotifiicationArgumentException(object _0, Exception innerException = null)
 			: this(
 				innerException
 				, -519962575

@@ -26,7 +26,7 @@ namespace BelnoRen.Server
 			base.HelpLink = Server.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
 		}
 
-		public UnknownOperationException(object _0, Exception innerException)
+		public UnknownOperationException(object _0, Exception innerException = null)
 			: this(innerException, -519962587, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.UnknownOperationException, _0))
 		{
 			this.WriteEvent(_0);

@@ -23,7 +23,7 @@ namespace BelnoRen.Server {
         /// </summary>
         /// <param name="supervisor">Localizable parameter, supervisor.</param>
         /// <param name="innerException">Inner exception to store within this exception.</param>
-        public UnsupportedGroupInInvitationException(object supervisor, global::System.Exception innerException)
+        public UnsupportedGroupInInvitationException(object supervisor, global::System.Exception innerException = null)
             : this(innerException, -519962540, global::BelnoRen.Server.ExceptionStrings.SafeFormat(global::BelnoRen.Server.ExceptionStrings.UnsupportedGroupInInvitationException, supervisor))
         {
             this.WriteEvent(supervisor);

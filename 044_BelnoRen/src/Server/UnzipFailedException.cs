@@ -31,7 +31,7 @@ namespace BelnoRen.Server
 			HelpLink = Server.ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
 		}
 
-		public UnzipFailedException(object _0, Exception innerException)
+		public UnzipFailedException(object _0, Exception innerException = null)
 			: this(innerException, unchecked((int)-519962520), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.UnzipFailedException, _0)) { WriteEvent(_0); }
 		private void WriteEvent(object _0)
 		{

@@ -23,7 +23,7 @@ namespace BelnoRen.Server
             this.HelpLink = Server.ExceptionStrings.HelpLinkFormat(HResult, this.GetType().FullName);
         }
         
-        public UploadWillExceedLimitException(object documentCount, object allowedCount, object currentCount, Exception innerException)
+        public UploadWillExceedLimitException(object documentCount, object allowedCount, object currentCount, Exception innerException = null)
             : this(innerException, unchecked((int)0xE1020049), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.UploadWillExceedLimitException, documentCount, allowedCount, currentCount))
 	    {
             WriteEvent(documentCount, allowedCount, currentCount);

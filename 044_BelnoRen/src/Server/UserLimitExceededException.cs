@@ -23,7 +23,7 @@ namespace BelnoRen.Server {
         /// </summary>
         /// <param name="usernames">Localizable parameter, deviceName.</param>
         /// <param name="innerException">Inner exception to store within this exception.</param>
-        public UserLimitExceededException(object usernames, global::System.Exception innerException)
+        public UserLimitExceededException(object usernames, global::System.Exception innerException = null)
             : this(innerException, -519962545, global::BelnoRen.Server.ExceptionStrings.SafeFormat(global::BelnoRen.Server.ExceptionStrings.UserLimitExceededException, usernames))
         {
             this.WriteEvent(usernames);

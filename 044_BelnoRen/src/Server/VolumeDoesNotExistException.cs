@@ -22,7 +22,7 @@ namespace BelnoRen.Server
 		/// <summary>
 		/// Creates a new VolumeDoesNotExistException 
 		/// </summary>
-		public VolumeDoesNotExistException(object _0, Exception innerException)
+		public VolumeDoesNotExistException(object _0, Exception innerException = null)
 			: this(
 				innerException
 				, -519962586

@@ -26,7 +26,7 @@ namespace BelnoRen.Server
 			base.HelpLink = Server.ExceptionStrings.HelpLinkFormat(this.HResult, this.GetType().FullName);
 		}
 
-		public WebUploadFailedException(object _0, Exception innerException)
+		public WebUploadFailedException(object _0, Exception innerException = null)
 			: this(innerException, -519962597, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.WebUploadFailedException, _0))
 		{
 			this.WriteEvent(_0);

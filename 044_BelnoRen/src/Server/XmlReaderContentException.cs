@@ -22,7 +22,7 @@ namespace BelnoRen.Server
 		/// <summary>
 		/// Creates a new XmlReaderContentException 
 		/// </summary>
-		public XmlReaderContentException(object _0, Exception innerException)
+		public XmlReaderContentException(object _0, Exception innerException = null)
 			: this(
 				innerException
 				, -519962584

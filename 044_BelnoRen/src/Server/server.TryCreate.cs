@@ -1,5 +1,4 @@
 using System;
-using Draritia.Security.Util;
 using BelnoRen.Messages;
 
 namespace BelnoRen.Server {

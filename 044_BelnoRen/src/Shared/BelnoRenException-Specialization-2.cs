@@ -24,7 +24,7 @@ namespace BelnoRen.Shared
         {
             return new InvalidIdException(null, hResult, message);
         }
-        public InvalidIdException(object id,Exception innerException) : this(innerException, -520028159, Shared.ExceptionStrings.SafeFormat(Shared.ExceptionStrings.InvalidIdException_object_id_, id)) { WriteEvent(id); }
+        public InvalidIdException(object id,Exception innerException = null) : this(innerException, -520028159, Shared.ExceptionStrings.SafeFormat(Shared.ExceptionStrings.InvalidIdException_object_id_, id)) { WriteEvent(id); }
         private void WriteEvent(object id) { string[] arguments = new string[] { Shared.ExceptionStrings.SafeFormat("{0}",id)}; Shared.WriteEvent( Shared.EventLogName, Shared.EventSourceName, Shared.EventCategoryId, System.Diagnostics.EventLogEntryType.Error, 0xC1010017, arguments, this); }
         public static void Assert(bool condition,object id){ if ( !condition ) throw new InvalidIdException(id); }
         public InvalidIdException() : this(null, -520028159, Shared.ExceptionStrings.InvalidIdException) { WriteEvent(); }

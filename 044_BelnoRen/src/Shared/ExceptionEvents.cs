@@ -42,7 +42,7 @@ namespace BelnoRen.Shared
 		/// The message is built with SafeFormat from the stored template and both values, under
 		/// code 0xe1010005. As an int that is -518979579, which is why the cast needs unchecked.
 		/// </summary>
-		public PropNotFoundException(object _0, object _1, Exception innerException)
+		public PropNotFoundException(object _0, object _1, Exception innerException = null)
 			: this(innerException, unchecked((int)0xe1010005), Shared.ExceptionStrings.SafeFormat(Shared.ExceptionStrings.PropNotFoundException, _0, _1))
 		{
 			// This runs after the chained constructor, so HResult, HelpLink and Message are
@@ -502,7 +502,7 @@ namespace BelnoRen.Shared
 		/// Code 0xe101000e. The single value fills the message template and is also logged as the
 		/// one insertion string.
 		/// </summary>
-		public UnknownPropertyException(object _0, Exception innerException)
+		public UnknownPropertyException(object _0, Exception innerException = null)
 			: this(innerException, unchecked((int)0xe101000e), Shared.ExceptionStrings.SafeFormat(Shared.ExceptionStrings.UnknownPropertyException, _0))
 		{
 			WriteEvent(_0);
@@ -550,7 +550,7 @@ namespace BelnoRen.Shared
 		/// <summary>
 		/// Code 0xe101000f. The value is formatted into the message and logged alone.
 		/// </summary>
-		public ZipCompressionException(object _0, Exception innerException)
+		public ZipCompressionException(object _0, Exception innerException = null)
 			: this(innerException, unchecked((int)0xe101000f), Shared.ExceptionStrings.SafeFormat(Shared.ExceptionStrings.ZipCompressionException, _0))
 		{
 			WriteEvent(_0);
@@ -692,7 +692,7 @@ namespace BelnoRen.Shared
 		/// Code 0xe1010012. Both values fill the template, in order, and each is logged as a
 		/// separate insertion string.
 		/// </summary>
-		public ControlInvokeException(object _0, object _1, Exception innerException)
+		public ControlInvokeException(object _0, object _1, Exception innerException = null)
 			: this(innerException, unchecked((int)0xe1010012), Shared.ExceptionStrings.SafeFormat(Shared.ExceptionStrings.ControlInvokeException, _0, _1))
 		{
 			WriteEvent(_0, _1);
@@ -739,7 +739,7 @@ namespace BelnoRen.Shared
 		/// Code 0xe1010013. The two values are used in the same order for the message and for the
 		/// log strings.
 		/// </summary>
-		public CouldNotOpenZipException(object _0, object _1, Exception innerException)
+		public CouldNotOpenZipException(object _0, object _1, Exception innerException = null)
 			: this(innerException, unchecked((int)0xe1010013), Shared.ExceptionStrings.SafeFormat(Shared.ExceptionStrings.CouldNotOpenZipException, _0, _1))
 		{
 			WriteEvent(_0, _1);
@@ -786,7 +786,7 @@ namespace BelnoRen.Shared
 		/// Code 0xe1010014. The two values are used for the message and the event, as in
 		/// CouldNotOpenZipException.
 		/// </summary>
-		public CouldNotUnzipException(object _0, object _1, Exception innerException)
+		public CouldNotUnzipException(object _0, object _1, Exception innerException = null)
 			: this(innerException, unchecked((int)0xe1010014), Shared.ExceptionStrings.SafeFormat(Shared.ExceptionStrings.CouldNotUnzipException, _0, _1))
 		{
 			WriteEvent(_0, _1);

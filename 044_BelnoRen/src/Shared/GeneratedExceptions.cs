@@ -30,12 +30,12 @@ namespace BelnoRen.Shared
             HResult = hResult;
             HelpLink = ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
         }
-        public InvalidPathException(object _0, Exception innerException) : this(innerException, -520028136, ExceptionStrings.SafeFormat(ExceptionStrings.InvalidPathException, _0)) { WriteEvent(_0); }
+        public InvalidPathException(object _0, Exception innerException = null) : this(innerException, -520028136, ExceptionStrings.SafeFormat(ExceptionStrings.InvalidPathException, _0)) { WriteEvent(_0); }
 
         void WriteEvent(object _0)
         {
             string[] stringList = new[] { ExceptionStrings.SafeFormat("{0}", _0) };
-            WriteEvent(EventLogName, EventSourceName, EventCategoryId, EventLogEntryType.Error, 3238068248L, stringList, this);
+            Shared.WriteEvent(Shared.EventLogName, Shared.EventSourceName, Shared.EventCategoryId, EventLogEntryType.Error, 3238068248L, stringList, this);
         }
 
         public static void Assert(bool condition, object _0) { if (!condition) throw new InvalidPathException(_0); }
@@ -64,12 +64,12 @@ namespace BelnoRen.Shared
             HResult = hResult;
             HelpLink = ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
         }
-        public InvalidResumableFileException(object _0, Exception innerException) : this(innerException, -520028135, ExceptionStrings.SafeFormat(ExceptionStrings.InvalidResumableFileException, _0)) { WriteEvent(_0); }
+        public InvalidResumableFileException(object _0, Exception innerException = null) : this(innerException, -520028135, ExceptionStrings.SafeFormat(ExceptionStrings.InvalidResumableFileException, _0)) { WriteEvent(_0); }
 
         void WriteEvent(object _0)
         {
             string[] stringList = new[] { ExceptionStrings.SafeFormat("{0}", _0) };
-            WriteEvent(EventLogName, EventSourceName, EventCategoryId, EventLogEntryType.Error, 3238068249L, stringList, this);
+            Shared.WriteEvent(Shared.EventLogName, Shared.EventSourceName, Shared.EventCategoryId, EventLogEntryType.Error, 3238068249L, stringList, this);
         }
 
         public static void Assert(bool condition, object _0) { if (!condition) throw new InvalidResumableFileException(_0); }
@@ -97,12 +97,12 @@ namespace BelnoRen.Shared
             HResult = hResult;
             HelpLink = ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
         }
-        public ManifestDoesNotExistForResumableFileException(object _0, Exception innerException) : this(innerException, -520028134, ExceptionStrings.SafeFormat(ExceptionStrings.ManifestDoesNotExistForResumableFileException, _0)) { WriteEvent(_0); }
+        public ManifestDoesNotExistForResumableFileException(object _0, Exception innerException = null) : this(innerException, -520028134, ExceptionStrings.SafeFormat(ExceptionStrings.ManifestDoesNotExistForResumableFileException, _0)) { WriteEvent(_0); }
 
         void WriteEvent(object _0)
         {
             string[] stringList = new[] { ExceptionStrings.SafeFormat("{0}", _0) };
-            WriteEvent(EventLogName, EventSourceName, EventCategoryId, EventLogEntryType.Error, 3238068250L, stringList, this);
+            Shared.WriteEvent(Shared.EventLogName, Shared.EventSourceName, Shared.EventCategoryId, EventLogEntryType.Error, 3238068250L, stringList, this);
         }
 
         public static void Assert(bool condition, object _0) { if (!condition) throw new ManifestDoesNotExistForResumableFileException(_0); }
@@ -137,7 +137,7 @@ namespace BelnoRen.Shared
         void WriteEvent()
         {
             string[] stringList = new string[] { };
-            WriteEvent(EventLogName, EventSourceName, EventCategoryId, EventLogEntryType.Error, 3238068251L, stringList, this);
+            Shared.WriteEvent(Shared.EventLogName, Shared.EventSourceName, Shared.EventCategoryId, EventLogEntryType.Error, 3238068251L, stringList, this);
         }
 
         public static void Assert(bool condition) { if (!condition) throw new RestoreFilesAreInUseException(); }
@@ -172,7 +172,7 @@ namespace BelnoRen.Shared
         void WriteEvent()
         {
             string[] stringList = new string[] { };
-            WriteEvent(EventLogName, EventSourceName, EventCategoryId, EventLogEntryType.Error, 3238068252L, stringList, this);
+            Shared.WriteEvent(Shared.EventLogName, Shared.EventSourceName, Shared.EventCategoryId, EventLogEntryType.Error, 3238068252L, stringList, this);
         }
 
         public static void Assert(bool condition) { if (!condition) throw new ResumableFileMustExistException(); }
@@ -200,12 +200,12 @@ namespace BelnoRen.Shared
             HResult = hResult;
             HelpLink = ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
         }
-        public ResumeFileIsCorruptedException(object _0, Exception innerException) : this(innerException, -520028131, ExceptionStrings.SafeFormat(ExceptionStrings.ResumeFileIsCorruptedException, _0)) { WriteEvent(_0); }
+        public ResumeFileIsCorruptedException(object _0, Exception innerException = null) : this(innerException, -520028131, ExceptionStrings.SafeFormat(ExceptionStrings.ResumeFileIsCorruptedException, _0)) { WriteEvent(_0); }
 
         void WriteEvent(object _0)
         {
             string[] stringList = new[] { ExceptionStrings.SafeFormat("{0}", _0) };
-            WriteEvent(EventLogName, EventSourceName, EventCategoryId, EventLogEntryType.Error, 3238068253L, stringList, this);
+            Shared.WriteEvent(Shared.EventLogName, Shared.EventSourceName, Shared.EventCategoryId, EventLogEntryType.Error, 3238068253L, stringList, this);
         }
 
         public static void Assert(bool condition, object _0) { if (!condition) throw new ResumeFileIsCorruptedException(_0); }
@@ -234,12 +234,12 @@ namespace BelnoRen.Shared
             HResult = hResult;
             HelpLink = ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
         }
-        public TaskAlreadyStartedException(object _0, Exception innerException) : this(innerException, -520028130, ExceptionStrings.SafeFormat(ExceptionStrings.TaskAlreadyStartedException, _0)) { WriteEvent(_0); }
+        public TaskAlreadyStartedException(object _0, Exception innerException = null) : this(innerException, -520028130, ExceptionStrings.SafeFormat(ExceptionStrings.TaskAlreadyStartedException, _0)) { WriteEvent(_0); }
 
         void WriteEvent(object _0)
         {
             string[] stringList = new[] { ExceptionStrings.SafeFormat("{0}", _0) };
-            WriteEvent(EventLogName, EventSourceName, EventCategoryId, EventLogEntryType.Error, 3238068254L, stringList, this);
+            Shared.WriteEvent(Shared.EventLogName, Shared.EventSourceName, Shared.EventCategoryId, EventLogEntryType.Error, 3238068254L, stringList, this);
         }
 
         public static void Assert(bool condition, object _0) { if (!condition) throw new TaskAlreadyStartedException(_0); }
@@ -268,12 +268,12 @@ namespace BelnoRen.Shared
             HResult = hResult;
             HelpLink = ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
         }
-        public TaskDisposedException(object _0, Exception innerException) : this(innerException, -520028129, ExceptionStrings.SafeFormat(ExceptionStrings.TaskDisposedException, _0)) { WriteEvent(_0); }
+        public TaskDisposedException(object _0, Exception innerException = null) : this(innerException, -520028129, ExceptionStrings.SafeFormat(ExceptionStrings.TaskDisposedException, _0)) { WriteEvent(_0); }
 
         void WriteEvent(object _0)
         {
             string[] stringList = new[] { ExceptionStrings.SafeFormat("{0}", _0) };
-            WriteEvent(EventLogName, EventSourceName, EventCategoryId, EventLogEntryType.Error, 3238068255L, stringList, this);
+            Shared.WriteEvent(Shared.EventLogName, Shared.EventSourceName, Shared.EventCategoryId, EventLogEntryType.Error, 3238068255L, stringList, this);
         }
 
         public static void Assert(bool condition, object _0) { if (!condition) throw new TaskDisposedException(_0); }
@@ -302,12 +302,12 @@ namespace BelnoRen.Shared
             HResult = hResult;
             HelpLink = ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
         }
-        public TaskDisposedWhileRunningException(object _0, Exception innerException) : this(innerException, -520028128, ExceptionStrings.SafeFormat(ExceptionStrings.TaskDisposedWhileRunningException, _0)) { WriteEvent(_0); }
+        public TaskDisposedWhileRunningException(object _0, Exception innerException = null) : this(innerException, -520028128, ExceptionStrings.SafeFormat(ExceptionStrings.TaskDisposedWhileRunningException, _0)) { WriteEvent(_0); }
 
         void WriteEvent(object _0)
         {
             string[] stringList = new[] { ExceptionStrings.SafeFormat("{0}", _0) };
-            WriteEvent(EventLogName, EventSourceName, EventCategoryId, EventLogEntryType.Error, 3238068256L, stringList, this);
+            Shared.WriteEvent(Shared.EventLogName, Shared.EventSourceName, Shared.EventCategoryId, EventLogEntryType.Error, 3238068256L, stringList, this);
         }
 
         public static void Assert(bool condition, object _0) { if (!condition) throw new TaskDisposedWhileRunningException(_0); }
@@ -335,12 +335,12 @@ namespace BelnoRen.Shared
             HResult = hResult;
             HelpLink = ExceptionStrings.HelpLinkFormat(HResult, GetType().FullName);
         }
-        public TaskNotRunningException(object _0, Exception innerException) : this(innerException, -520028127, ExceptionStrings.SafeFormat(ExceptionStrings.TaskNotRunningException, _0)) { WriteEvent(_0); }
+        public TaskNotRunningException(object _0, Exception innerException = null) : this(innerException, -520028127, ExceptionStrings.SafeFormat(ExceptionStrings.TaskNotRunningException, _0)) { WriteEvent(_0); }
 
         void WriteEvent(object _0)
         {
             string[] stringList = new[] { ExceptionStrings.SafeFormat("{0}", _0) };
-            WriteEvent(EventLogName, EventSourceName, EventCategoryId, EventLogEntryType.Error, 3238068257L, stringList, this);
+            Shared.WriteEvent(Shared.EventLogName, Shared.EventSourceName, Shared.EventCategoryId, EventLogEntryType.Error, 3238068257L, stringList, this);
         }
 
         public static void Assert(bool condition, object _0) { if (!condition) throw new TaskNotRunningException(_0); }

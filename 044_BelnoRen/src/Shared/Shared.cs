@@ -77,7 +77,7 @@ namespace BelnoRen.Shared {
             return false;
         }
         [GeneratedCodeAttribute("CSharpTest.Net.Generators", "1.10.1124.358"), DebuggerNonUserCodeAttribute(), DebuggerStepThrough()]
-        public static class ExceptionStrings
+        public class ExceptionStrings
         {
             internal static string SafeFormat(string message, params object[] args)
             {

@@ -1,0 +1,7 @@
+namespace BelnoRen
+{
+    /// <summary>Marks the exceptions raised when an item of the same name already exists (file, folder, object).</summary>
+    public interface INameCollisionException
+    {
+    }
+}
