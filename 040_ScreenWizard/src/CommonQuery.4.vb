@@ -95,7 +95,7 @@ Partial Public Module CommonQuery
 
 		' Temporary queries idle 20 minutes are purged; at 10:30 the cutoff is 10:10.
 		dtmTempCutOne = DateAdd(DateInterval.Minute, -20, Now)
-		If Sys.DBType = clsSystem.DBTypeType.ADO Then
+		If Sys.DBType = clsSystem.DBTypeType.DBSqlServer Then
 			strSQL = "DELETE FROM QBProperties WHERE ActivityDate <= " & SQLDate(Sys.DBType, dtmTempCutOne, dtmTempCutOne) & " AND IsNull(QBTemp,0) <> 0"
 		Else
 			strSQL = "DELETE FROM QBProperties WHERE ActivityDate <= " & SQLDate(Sys.DBType, dtmTempCutOne, dtmTempCutOne) & " AND QBTemp <> 0"

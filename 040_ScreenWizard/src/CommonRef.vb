@@ -138,7 +138,7 @@ Module CommonRef
         ConvertTableNumber = CStr(v_lngConvertedTableNumber)
 
     End Function
-    Public Function BuildDateControlForSW(ByRef Sys As CommonSystem.clsSystem, ByVal v_strServerName As String, ByVal v_strFormName As String, ByVal v_intRow As Integer, ByVal v_strFont As String, ByVal v_intTabIndex As Integer, ByVal v_varValue As Object, ByVal v_blnNoDay As Boolean, ByVal v_blnInclTime As Boolean, ByVal v_blnUseAMPM As Boolean, ByVal v_strToolTip As String, ByVal v_strFieldReq As String, ByVal v_blnIE As Boolean, ByVal v_blnUseTextBox As Boolean, ByVal v_lngWidth As Long, Optional ByVal v_blnNoDisable As Boolean = False, Optional ByVal v_blnUse15MinIncrements As Boolean = False, Optional ByVal v_blnUse30MinIncrements As Boolean = False, Optional ByVal v_blnAutoPostBack As Boolean = False) As String
+    Public Function BuildDateControlForSW(ByRef Sys As CommonSystem.clsSystem, ByVal v_strServerName As String, ByVal v_strFormName As String, ByVal v_intRow As Integer, ByVal v_strFont As String, ByVal v_intTabIndex As Integer, ByVal v_varValue As Object, ByVal v_blnNoDay As Boolean, ByVal v_blnInclTime As Boolean, ByVal v_blnUseAMPM As Boolean, ByVal v_strToolTip As String, ByVal v_strFieldReq As String, ByVal v_blnIE As Boolean, Optional ByVal v_blnUseTextBox As Boolean = False, Optional ByVal v_lngWidth As Long = 0, Optional ByVal v_blnNoDisable As Boolean = False, Optional ByVal v_blnUse15MinIncrements As Boolean = False, Optional ByVal v_blnUse30MinIncrements As Boolean = False, Optional ByVal v_blnAutoPostBack As Boolean = False) As String
 
         Dim v_strTemp As String
         Dim intX As Integer, intD As Integer, intM As Integer, intY As Integer

@@ -1081,7 +1081,7 @@ LookupError:
                         .DefField("Tab_LinkID").Value = lngNewTab_LinkID
                         .DefField("Description").Value = strScreenName
                         .DefField("User_Reference").Value = strScreenName
-                        .AddToDB("")
+                        .AddToDB()
                     End If
                 End With
 
@@ -1101,7 +1101,7 @@ LookupError:
                             .MoveFirst()
                             Do Until .EOF
                                 .DefField("Tab_LinkID").Value = lngNewTab_LinkID
-                                .AddToDB("")
+                                .AddToDB()
                                 .MoveNext()
                             Loop
                         End If
@@ -1138,7 +1138,7 @@ LookupError:
                 'OPEN THE COMMON DB OBJECT
                 '************************************************************************
                 objImpCommonDB = New clsCommonDBLayer
-                objImpCommonDB.ConnectionType = clsCommonDBLayer.ConnectionTypeType.AccessConnection
+                objImpCommonDB.ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork
                 objImpCommonDB.DefNullBoolean = False
                 objImpCommonDB.DefNullNumeric = 0
                 objImpCommonDB.DefNullString = ""

@@ -872,7 +872,7 @@ Module QueryBuilder
       If Sys.objCommonDB.OpenArraySet(l_strSQL, l_rsSW) Then
         If Not l_rsSW.IsEmptySet Then
           If l_rsSW.DefField("CountOfTemp").Value = 0 Then
-            If Sys.DBType = CommonSystem.clsSystem.DBTypeType.CDBLMSSQL Then
+            If Sys.DBType = CommonSystem.clsSystem.DBTypeType.DBSqlServer Then
               'DoMSSQLInsert
               l_strSQL = "SET NOCOUNT ON " & _
                 "INSERT INTO QBProperties (ScreenNum, QueryID, Heading, PageSize, PageOrient, QueryType, ActivityDate, QBTemp, SecUsers_RowID) " & _
@@ -896,7 +896,7 @@ Module QueryBuilder
         End If
       End If
       Dim l_lngCurrentRowPtr As Integer = -1
-      If Sys.DBType = CommonSystem.clsSystem.DBTypeType.CDBLMSSQL Then
+      If Sys.DBType = CommonSystem.clsSystem.DBTypeType.DBSqlServer Then
         ' on MS master_detail style page, don't show in-progress query in drop downs
         l_strSQL = "SELECT RowID, QueryID, UseJoinForSelect, UseJoinForWhere FROM QBProperties WHERE ScreenNum = " & v_lngTableNumber _
           & " AND QueryType " & IIf(v_blnAdvancedSearch, "=", "<>") & " 'S' AND (IsNull(QBTemp,0) = 0 OR SecUsers_RowID = " & Sys.objSecurity.RowID & ") " _

@@ -39,7 +39,7 @@ Partial Module SWMain
     objRefCommonDB = New CommonDBLayer.clsCommonDBLayer
 
     With objCommonDB
-      .ConnectionType = CommonDBLayer.clsCommonDBLayer.ConnectionTypeType.CT_ODBC
+      .ConnectionType = CommonDBLayer.clsCommonDBLayer.ConnectionTypeType.DBNetwork
       ' A non-blank Access file name selects Access. Otherwise the ODBC data source is treated as
       ' SQL Server.
       If Len(VB.Trim$(objAccessType.strMSAccessDBName)) > 0 Then
@@ -72,7 +72,7 @@ Partial Module SWMain
     If Len(objAccessType.strRefMSAccessDBName) > 0 Then
       intRefDBType = pACCESS
       With objRefCommonDB
-        .ConnectionType = CommonDBLayer.clsCommonDBLayer.ConnectionTypeType.CT_ODBC
+        .ConnectionType = CommonDBLayer.clsCommonDBLayer.ConnectionTypeType.DBNetwork
         .MSAccessDBName = objAccessType.strRefMSAccessDBName
         If Len(objAccessType.strRefSystemDB) > 0 Then
           .MSAccessSystemDB = objAccessType.strRefSystemDB
@@ -98,7 +98,7 @@ Partial Module SWMain
 
     ' Initialise the SWRef database object
     objSWRefCommonDB = New CommonDBLayer.clsCommonDBLayer
-    objSWRefCommonDB.ConnectionType = CommonDBLayer.clsCommonDBLayer.ConnectionTypeType.CT_ODBC
+    objSWRefCommonDB.ConnectionType = CommonDBLayer.clsCommonDBLayer.ConnectionTypeType.DBNetwork
 
     ' An existing file path is opened as an Access file. Any other text is taken as a SQL Server
     ' name holding the SWRef database, using a trusted connection.
@@ -111,6 +111,11 @@ Partial Module SWMain
         objSWRefCommonDB.OLEDBConnect = "DATABASE=SWRef;SERVER=" & objAccessType.strSWRefMDBName & _
                   ";TRUSTED_CONNECTION=Yes;Connect Timeout=600;"
       End If
+    ElseIf intDBType = pSQLSERVER Then
+      ' On an ODBC data source the SWRef screens live in that same database.
+      objSWRefCommonDB.ODBCDSName = objCommonDB.ODBCDSName
+      objSWRefCommonDB.ODBCUserID = objCommonDB.ODBCUserID
+      objSWRefCommonDB.ODBCPassword = objCommonDB.ODBCPassword
     Else
       ' With no name given, swref.mdb in the current directory is used.
       objSWRefCommonDB.MSAccessDBName = CurDir() & "\swref.mdb"

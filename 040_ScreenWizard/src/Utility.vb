@@ -180,7 +180,7 @@ Module Utility
         ByVal v_intRow As Integer, _
         ByVal v_strFont As String, _
         ByVal v_intTabIndex As Integer, _
-        ByVal v_varValue, _
+        ByVal v_varValue As Object, _
         Optional ByVal v_blnNoDay As Boolean = False, _
         Optional ByVal v_blnInclTime As Boolean = False, _
         Optional ByVal v_blnUseAMPM As Boolean = False, _
@@ -214,7 +214,7 @@ Module Utility
         l_strMons(12) = "December"
 
         If Not IsEmptyDate(v_varValue) Then
-            l_intDay = Day(v_varValue)
+            l_intDay = Microsoft.VisualBasic.Day(v_varValue)
             l_intMonth = Month(v_varValue)
             l_intYear = Year(v_varValue)
             If v_blnInclTime Then
@@ -337,7 +337,7 @@ Module Utility
         AC = IIf(Len(Trim(v_strWord)) > 0, ", ", "") & Trim(v_strWord)
     End Function
     Public Function DynamicPassword() As Long
-        DynamicPassword = Year(Now) * Day(Now) * Month(Now) * Hour(Now)
+        DynamicPassword = Year(Now) * Microsoft.VisualBasic.Day(Now) * Month(Now) * Hour(Now)
     End Function
     Public Function xx_crypt3(ByVal v_strWord As String) As String
         Dim l_strCrypted As String = ""
@@ -402,7 +402,7 @@ Module Utility
     Public Function getchar(ByVal instring As String, ByVal InCount As Integer) As String
         Return Mid(instring, InCount, 1)
     End Function
-    Public Function Divz(ByVal lnTop, ByVal lnBottom, Optional ByVal lnResult As Long = 0)
+    Public Function Divz(ByVal lnTop As Object, ByVal lnBottom As Object, Optional ByVal lnResult As Long = 0)
         If lnBottom = 0 Then
             Return lnResult
         Else
@@ -452,7 +452,7 @@ Module Utility
         End If
         Min = varResult
     End Function
-    Public Function PadLeft(ByVal varString, ByVal intLength As Integer, Optional ByVal strPadChar As String = "") As String
+    Public Function PadLeft(ByVal varString As Object, ByVal intLength As Integer, Optional ByVal strPadChar As String = "") As String
         Dim strString As String
         varString = Trim(varString)
         If Len(Trim(strPadChar)) = 0 Then strPadChar = " "
@@ -468,7 +468,7 @@ Module Utility
             PadLeft = strString
         End If
     End Function
-    Public Function PadRight(ByVal varString, ByVal intLength As Integer, Optional ByVal strPadChar As String = "") As String
+    Public Function PadRight(ByVal varString As Object, ByVal intLength As Integer, Optional ByVal strPadChar As String = "") As String
 
         Dim strString As String
         varString = Trim(varString)
@@ -541,7 +541,7 @@ Module Utility
 #Region " Strings "
     Public Function ApConv(ByVal strString As String) As String
         'Purpose: Doubles every single quote sign in a string
-        Dim intLocCurSingleQuote As Long
+        Dim intLocCurSingleQuote As Integer
         If IsNothing(strString) Then
             ApConv = ""
         ElseIf strString = "" Then
@@ -737,7 +737,7 @@ Quit_Me:
 #End Region
 
 #Region " SQL Helpers "
-    Public Function SQLDate(ByVal intDBType As Int32, ByVal varDate As DateTime, Optional ByVal varTime = Nothing) As String
+    Public Function SQLDate(ByVal intDBType As Int32, ByVal varDate As DateTime, Optional ByVal varTime As Object = Nothing) As String
         SQLDate = ""
         Select Case intDBType
             Case pACCESS
@@ -748,7 +748,7 @@ Quit_Me:
                 SQLDate = SQLServerDate(varDate, varTime)
         End Select
     End Function
-    Public Function AccessDate(ByVal dDate As DateTime, Optional ByVal tTime = Nothing) As String
+    Public Function AccessDate(ByVal dDate As DateTime, Optional ByVal tTime As Object = Nothing) As String
         AccessDate = "Null"
         If IsDate(dDate) Then
             dDate = CType(dDate, Date)
@@ -762,7 +762,7 @@ Quit_Me:
         Return AccessDate
 
     End Function
-    Public Function ORADate(ByVal varDate As DateTime, Optional ByVal varTime = Nothing) As String
+    Public Function ORADate(ByVal varDate As DateTime, Optional ByVal varTime As Object = Nothing) As String
         ORADate = "Null"
         If IsDate(varDate) Then
             varDate = CType(varDate, Date)
@@ -775,7 +775,7 @@ Quit_Me:
         End If
         Return ORADate
     End Function
-    Public Function SQLServerDate(ByVal varDate As DateTime, Optional ByVal varTime = Nothing) As String
+    Public Function SQLServerDate(ByVal varDate As DateTime, Optional ByVal varTime As Object = Nothing) As String
         SQLServerDate = "Null"
         If IsDate(varDate) Then
             varDate = CType(varDate, Date)

@@ -13,12 +13,12 @@ Partial Public Class clsScreenWizard
     Private Function ValidCol( _
             ByRef Sys As CommonSystem.clsSystem, _
             ByRef arrFieldProp As Object, _
-            ByVal strColumnName As String, _
-            ByVal intValidType As Integer, _
-            ByVal TableNumber As Long, _
-            ByVal Activity As String, _
-            ByRef g_strAction As String, _
-            ByRef HideDelete As Boolean, _
+            Optional ByVal strColumnName As String = "", _
+            Optional ByVal intValidType As Integer = 0, _
+            Optional ByVal TableNumber As Long = 0, _
+            Optional ByVal Activity As String = "", _
+            Optional ByRef g_strAction As String = "", _
+            Optional ByRef HideDelete As Boolean = False, _
             Optional ByVal v_blnSpinUp As Boolean = False, _
             Optional ByRef arrData As Object = Nothing, _
             Optional ByRef r_arrGridData As Object = Nothing, _

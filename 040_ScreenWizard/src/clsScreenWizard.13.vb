@@ -9,7 +9,6 @@ Imports System.Web.HttpContext
 Imports CommonDBLayer
 Imports CommonWizardFunctions.clsWizardFunctions
 
-Imports CommonSystem.Utility
 #End Region
 
 Partial Public Class clsScreenWizard

@@ -15,8 +15,8 @@ Partial Public Class clsScreenWizard
     Private Function ScatterColumns(ByRef Sys As clsSystem, ByRef arrColumns As Object, ByRef arrFieldProp As Object, ByRef arrData As Object, ByVal v_lngContainer_Col_ID As Long, ByVal GridOnly As Boolean, ByVal Activity As String, ByVal ViewOnly As Boolean,
                             ByVal TableNumber As Long, ByVal strTableName As String, ByVal strSysRowID As String, ByVal strSysRowIDType As String, ByVal v_varSysRowID As Object, ByRef g_strAction As String, ByVal v_strSearchParam As String,
                             ByVal WhereClause As String, ByVal NewDefaults As String, ByVal HideAdd As Boolean, ByRef HideDelete As Boolean, ByVal FormOnly As Boolean,
-                            ByVal v_intCurrentUDFTab As Integer, ByVal v_blnDisplayNotOnScreen As Boolean, ByRef r_strBarButton As String, ByRef r_strDisableButtons As String,
-                            ByVal v_blnShowCombo As Boolean, ByRef r_arrGridDefs As Object, ByRef r_strBarButtonScript As String, ByRef r_strJustBeforeSubmit As String, ByVal v_intTab As Integer) As String
+                            ByVal v_intCurrentUDFTab As Integer, Optional ByVal v_blnDisplayNotOnScreen As Boolean = False, Optional ByRef r_strBarButton As String = "", Optional ByRef r_strDisableButtons As String = "",
+                            Optional ByVal v_blnShowCombo As Boolean = False, Optional ByRef r_arrGridDefs As Object = Nothing, Optional ByRef r_strBarButtonScript As String = "", Optional ByRef r_strJustBeforeSubmit As String = "", Optional ByVal v_intTab As Integer = 0) As String
 
         '********************
         'Setup up form elements based on type of "column to field" type

@@ -4,7 +4,6 @@ Option Explicit On
 Imports System.Runtime.InteropServices
 Imports System.Web.HttpUtility
 Imports System.Security.Cryptography
-Imports CommonSystem.utility
 Imports CommonDBLayer
 Imports System.Web
 Imports CommonSystem

@@ -377,6 +377,14 @@ Partial Public Class clsScreenWizard
 
     'Light version of MenuEvent for the client side part - clicking on an item ...
     Public Event Menu As MenuEventHandler
+    Public Event AddScript As AddScriptEventHandler
+    Public Event BeforeEdit As BeforeEditEventHandler
+    Public Event FillUDFGrid As FillUDFGridEventHandler
+    Public Event FillMainGrid As FillMainGridEventHandler
+    Public Event ChangeMainGrid As ChangeMainGridEventHandler
+    Public Event JustBeforeMerge As JustBeforeMergeEventHandler
+    Public Event JustBeforeReplace As JustBeforeReplaceEventHandler
+    Public Event MaskCCNo As MaskCCNoEventHandler
 
 
 End Class

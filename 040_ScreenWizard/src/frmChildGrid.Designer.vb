@@ -72,7 +72,7 @@ Partial Class frmChildGrid
         '
         Me.txtGridName.Alignment = System.Windows.Forms.HorizontalAlignment.Left
         Me.txtGridName.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.txtGridName.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.Normal
+        Me.txtGridName.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
         Me.txtGridName.CharacterTable = ""
         Me.txtGridName.FillChar = "_"
         Me.txtGridName.FocusSelect = False
@@ -153,7 +153,7 @@ Partial Class frmChildGrid
         Me.cboChildTables.BackColorFixed = System.Drawing.Color.Empty
         Me.cboChildTables.BackColorSel = System.Drawing.Color.Empty
         Me.cboChildTables.BranchCol = 0
-        Me.cboChildTables.ColAlign = New Object() {VBP_Controls.ctlComboBox.ColAlignType.LeftAlign}
+        Me.cboChildTables.ColAlign = New Object() {VBP_Controls.ctlComboBox.ColAlignType.AlignLeftCenter}
         Me.cboChildTables.ColDelim = ""
         Me.cboChildTables.Cols = 1
         Me.cboChildTables.ColWidths = Nothing
@@ -173,10 +173,10 @@ Partial Class frmChildGrid
         Me.cboChildTables.Name = "cboChildTables"
         Me.cboChildTables.RowHiLite = False
         Me.cboChildTables.RowHiLtColor = System.Drawing.Color.Empty
-        Me.cboChildTables.ScrollBars = VBP_Controls.ctlComboBox.ScrollBarType.None
+        Me.cboChildTables.ScrollBars = VBP_Controls.ctlComboBox.ScrollBarType.ScrollBarNone
         Me.cboChildTables.ShowColumnHeader = True
         Me.cboChildTables.Size = New System.Drawing.Size(139, 21)
-        Me.cboChildTables.Style = VBP_Controls.ctlComboBox.StyleType.DropDownLists
+        Me.cboChildTables.Style = VBP_Controls.ctlComboBox.StyleType.DropDown_List
         Me.cboChildTables.TabIndex = 8
         Me.cboChildTables.ToolTip = ""
         Me.cboChildTables.Value(False) = ""

@@ -67,12 +67,12 @@ Partial Class frmColumnLink
         '
         'cboChildTables
         '
-        Me.cboChildTables.AutoSearch = VALROTIA_Controls.clsControls.AutoSearchType.NoAutoSearch
+        Me.cboChildTables.AutoSearch = VALROTIA_Controls.clsControls.AutoSearchType.None
         Me.cboChildTables.BackColorDDSel = System.Drawing.Color.Empty
         Me.cboChildTables.BackColorFixed = System.Drawing.Color.Empty
         Me.cboChildTables.BackColorSel = System.Drawing.Color.Empty
         Me.cboChildTables.BranchCol = 0
-        Me.cboChildTables.ColAlign = New Object() {VALROTIA_Controls.ctlComboBox.ColAlignType.ColAlignGeneral}
+        Me.cboChildTables.ColAlign = New Object() {VALROTIA_Controls.ctlComboBox.ColAlignType.AlignLeftCenter}
         Me.cboChildTables.ColDelim = ""
         Me.cboChildTables.Cols = 1
         Me.cboChildTables.ColWidths = Nothing
@@ -92,10 +92,10 @@ Partial Class frmColumnLink
         Me.cboChildTables.Name = "cboChildTables"
         Me.cboChildTables.RowHiLite = False
         Me.cboChildTables.RowHiLtColor = System.Drawing.Color.Empty
-        Me.cboChildTables.ScrollBars = VALROTIA_Controls.ctlComboBox.ScrollBarType.VBNone
+        Me.cboChildTables.ScrollBars = VALROTIA_Controls.ctlComboBox.ScrollBarType.ScrollBarNone
         Me.cboChildTables.ShowColumnHeader = True
         Me.cboChildTables.Size = New System.Drawing.Size(122, 21)
-        Me.cboChildTables.Style = VALROTIA_Controls.ctlComboBox.StyleType.DropDownList
+        Me.cboChildTables.Style = VALROTIA_Controls.ctlComboBox.StyleType.DropDown_List
         Me.cboChildTables.TabIndex = 13
         Me.cboChildTables.ToolTip = ""
         Me.cboChildTables.Value = ""

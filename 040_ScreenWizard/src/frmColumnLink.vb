@@ -254,8 +254,8 @@ Public Class frmColumnLink
                 .Cols = 2
                 .ListBoxWidth = 200
                 .ColWidth(0) = 67
-                .ColAlignment(0) = VALROTIA_Controls.ctlComboBox.ColAlignType.ColAlignLeftCenter
-                .ColAlignment(1) = VALROTIA_Controls.ctlComboBox.ColAlignType.ColAlignLeftCenter
+                .ColAlignment(0) = VALROTIA_Controls.ctlComboBox.ColAlignType.AlignLeftCenter
+                .ColAlignment(1) = VALROTIA_Controls.ctlComboBox.ColAlignType.AlignLeftCenter
                 .ColWidth(1) = 133
                 .HeaderText = "Table | Name"
 

@@ -51,7 +51,7 @@ Partial Class frmCombo
         Me.cboRefParent.BackColorFixed = System.Drawing.Color.Empty
         Me.cboRefParent.BackColorSel = System.Drawing.Color.Empty
         Me.cboRefParent.BranchCol = 0
-        Me.cboRefParent.ColAlign = New Object() {VALROTIA_Controls.ctlComboBox.ColAlignType.Left, VALROTIA_Controls.ctlComboBox.ColAlignType.Left}
+        Me.cboRefParent.ColAlign = New Object() {VALROTIA_Controls.ctlComboBox.ColAlignType.AlignLeftCenter, VALROTIA_Controls.ctlComboBox.ColAlignType.AlignLeftCenter}
         Me.cboRefParent.ColDelim = ""
         Me.cboRefParent.Cols = 2
         Me.cboRefParent.ColWidths = Nothing
@@ -71,10 +71,10 @@ Partial Class frmCombo
         Me.cboRefParent.Name = "cboRefParent"
         Me.cboRefParent.RowHiLite = False
         Me.cboRefParent.RowHiLtColor = System.Drawing.Color.Empty
-        Me.cboRefParent.ScrollBars = VALROTIA_Controls.ctlComboBox.ScrollBarType.None
+        Me.cboRefParent.ScrollBars = VALROTIA_Controls.ctlComboBox.ScrollBarType.ScrollBarNone
         Me.cboRefParent.ShowColumnHeader = False
         Me.cboRefParent.Size = New System.Drawing.Size(180, 21)
-        Me.cboRefParent.Style = VALROTIA_Controls.ctlComboBox.StyleType.DropDownList
+        Me.cboRefParent.Style = VALROTIA_Controls.ctlComboBox.StyleType.DropDown_List
         Me.cboRefParent.TabIndex = 1
         Me.cboRefParent.ToolTip = ""
         Me.cboRefParent.Value = ""
@@ -142,7 +142,7 @@ Partial Class frmCombo
         Me.ctlMultiSelect1.LeftListCol = 1
         Me.ctlMultiSelect1.Location = New System.Drawing.Point(12, 63)
         Me.ctlMultiSelect1.Name = "ctlMultiSelect1"
-        Me.ctlMultiSelect1.Position = VALROTIA_MultiSelect.ctlMultiSelect.PositionType.All
+        Me.ctlMultiSelect1.Position = VALROTIA_MultiSelect.ctlMultiSelect.PositionType.LeftRight
         Me.ctlMultiSelect1.RightListCol = 1
         Me.ctlMultiSelect1.ShowSortButtons = True
         Me.ctlMultiSelect1.Size = New System.Drawing.Size(434, 168)

@@ -208,12 +208,12 @@ Partial Class frmGridColumn
         '
         'cboChildTables
         '
-        Me.cboChildTables.AutoSearch = VBP_Controls.clsControls.AutoSearchType.ascNone
+        Me.cboChildTables.AutoSearch = VBP_Controls.clsControls.AutoSearchType.None
         Me.cboChildTables.BackColorDDSel = System.Drawing.Color.Empty
         Me.cboChildTables.BackColorFixed = System.Drawing.Color.Empty
         Me.cboChildTables.BackColorSel = System.Drawing.Color.Empty
         Me.cboChildTables.BranchCol = 0
-        Me.cboChildTables.ColAlign = New Object() {VBP_Controls.ctlComboBox.ColAlignType.BylCol_Left}
+        Me.cboChildTables.ColAlign = New Object() {VBP_Controls.ctlComboBox.ColAlignType.AlignLeftCenter}
         Me.cboChildTables.ColDelim = Global.Microsoft.VisualBasic.ChrW(0)
         Me.cboChildTables.Cols = 1
         Me.cboChildTables.ColWidths = Nothing
@@ -233,10 +233,10 @@ Partial Class frmGridColumn
         Me.cboChildTables.Name = "cboChildTables"
         Me.cboChildTables.RowHiLite = False
         Me.cboChildTables.RowHiLtColor = System.Drawing.Color.Empty
-        Me.cboChildTables.ScrollBars = VBP_Controls.ctlComboBox.ScrollBarType.sbrNone
+        Me.cboChildTables.ScrollBars = VBP_Controls.ctlComboBox.ScrollBarType.ScrollBarNone
         Me.cboChildTables.ShowColumnHeader = True
         Me.cboChildTables.Size = New System.Drawing.Size(134, 21)
-        Me.cboChildTables.Style = VBP_Controls.ctlComboBox.StyleType.sDropdown
+        Me.cboChildTables.Style = VBP_Controls.ctlComboBox.StyleType.DropDown_Combo
         Me.cboChildTables.TabIndex = 10
         Me.cboChildTables.ToolTip = ""
         Me.cboChildTables.Value = False

@@ -91,7 +91,7 @@ Partial Public Module CommonQuery
                         End If
                     End If
                     If Len(strBuildF) = 0 Then
-                        strBuildFunction = BuildField(UCase(WF(CC(UCase(ars.DefField("PARENTTABLE").Value)), v_intDBType, v_blnCrystalReportsFormatted)), WF(CC(UCase(ars.DefField("Field2Display").Value)), v_intDBType, v_blnCrystalReportsFormatted), strCTable, strCkBox, False)
+                        strBuildFunction = BuildField(UCase(WF(CC(UCase(ars.DefField("PARENTTABLE").Value)), v_intDBType, v_blnCrystalReportsFormatted)), WF(CC(UCase(ars.DefField("Field2Display").Value)), v_intDBType, v_blnCrystalReportsFormatted), strCTable, strCkBox, False, False)
                     Else
                         strBuildFunction = strBuildF
                         If Len(strBuildF) > 0 Then
@@ -196,7 +196,7 @@ Partial Public Module CommonQuery
                         strCriteria = strCriteria & "("
                     End If
                     If Len(strBuildF) = 0 Then
-                        strBuildFunction = BuildField(UCase(WF(CC(UCase(ars.DefField("PARENTTABLE").Value)), v_intDBType, v_blnCrystalReportsFormatted)), WF(CC(UCase(ars.DefField("Field2Display").Value)), v_intDBType, v_blnCrystalReportsFormatted), strCTable, strCkBox, v_blnCrystalReportsFormatted)
+                        strBuildFunction = BuildField(UCase(WF(CC(UCase(ars.DefField("PARENTTABLE").Value)), v_intDBType, v_blnCrystalReportsFormatted)), WF(CC(UCase(ars.DefField("Field2Display").Value)), v_intDBType, v_blnCrystalReportsFormatted), strCTable, strCkBox, v_blnCrystalReportsFormatted, False)
                     Else
                         strBuildFunction = strBuildF
                         If v_blnCrystalReportsFormatted Then

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports CommonDBLayer
-Imports CommonSystem.Utility
 
 Partial Public Module CommonQuery
 

@@ -96,7 +96,7 @@ Partial Public Module CommonQuery
 
 		Dim strSQL As String
 		'delete any QBProperty's over 20 minutes old from the QBProperty table
-		If Sys.DBType = clsSystem.DBTypeType.SQLServerType Then
+		If Sys.DBType = clsSystem.DBTypeType.DBSqlServer Then
 			' IsNull makes a NULL QBTemp count as 0, so only rows flagged temporary are removed.
 			strSQL = "DELETE FROM QBProperties WHERE ActivityDate <= " & SQLDate(Sys.DBType, dtmNow, dtmNow) & " AND IsNull(QBTemp,0) <> 0"
 		Else

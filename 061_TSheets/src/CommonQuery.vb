@@ -151,7 +151,7 @@ Partial Public Module CommonQuery
                             ' use field and tab_link
                             strField = BuildField(UCase(WF(CC(UCase(arsParent.DefField("PARENTTABLE").Value)), v_intDBType, v_blnCrystalReportsFormatted)), _
                                 WF(CC(UCase(arsParent.DefField("Field2Display").Value)), _
-                                v_intDBType, v_blnCrystalReportsFormatted), strNewField, strTabulationType, False)
+                                v_intDBType, v_blnCrystalReportsFormatted), strNewField, strTabulationType, False, False)
                         Else
                             ' use combo relation modified name anyway
                             strField = strTemp2
@@ -274,7 +274,7 @@ Partial Public Module CommonQuery
                         ' use field and tab_link
                         strField = BuildField(UCase(WF(CC(UCase(arsParent.DefField("PARENTTABLE").Value)), v_intDBType, v_blnCrystalReportsFormatted)), _
                             WF(CC(UCase(arsParent.DefField("Field2Display").Value)), _
-                            v_intDBType, v_blnCrystalReportsFormatted), strNewField, strTabulationType, v_blnCrystalReportsFormatted)
+                            v_intDBType, v_blnCrystalReportsFormatted), strNewField, strTabulationType, v_blnCrystalReportsFormatted, False)
                     Else
                         ' use combo relation modified name
                         strField = strTemp2

@@ -8,8 +8,8 @@ Public Class ErrorLog
     ''' </summary>
     Public Shared Sub WriteEvent(ByVal Path As String, _
         ByVal Message As String, _
-        ByVal StackTrace As String, _
-        ByVal [Except] As String, _
+        Optional ByVal StackTrace As String = "", _
+        Optional ByVal [Except] As String = "", _
         Optional ByVal userName As String = Nothing)
 
         Dim strMessage As String

@@ -187,6 +187,12 @@ ErrorHandler:
 
     End Function
 
+    Function fnVELRIVIATesting() As Boolean
+        ' True while the session's testing flag (set from the testing cookie) is on: the pages then keep their test output.
+        Return HttpContext.Current IsNot Nothing AndAlso HttpContext.Current.Session IsNot Nothing AndAlso
+            CStr(HttpContext.Current.Session("VELRIVIATesting")) = "True"
+    End Function
+
     Sub WriteListToDisk(ByVal lstA As SortedList, ByVal FileName As String)
         Dim DictEnt As DictionaryEntry
         Dim l_intFileHd As Integer

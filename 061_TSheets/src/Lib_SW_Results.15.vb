@@ -1,6 +1,5 @@
 Imports System
 Imports System.Math
-Imports System.String
 Imports CommonSystem.clsSystem
 Imports CommonDBLayer
 Imports ScreenWizard.clsSW

@@ -503,7 +503,7 @@ Partial Public Module Lib_SW_Results
                 objMailMessage = New System.Net.Mail.MailMessage
 
                 ' create new mail message
-                If ActivityNotification(Sys, R_objSW.DefField("ActivityID").Value, , objMailMessage) Then
+                If ActivityNotification(Sys, R_objSW.DefField("ActivityID").Value, False, objMailMessage) Then
 
                     ' initialize the return address
                     strReturnAddress = String.Empty

@@ -279,7 +279,7 @@ Partial Public Module Lib_SW_Results
 
 
         ' The prefix is exactly 30 characters. Such activity lookups skip record restrictions.
-        If v_lngTableNumber = 57 And Left(r_objSWInit.WhereClause, 30) = "Results_Activities.ActivityID=" Then
+        If v_lngTableNumber = 57 And Strings.Left(r_objSWInit.WhereClause, 30) = "Results_Activities.ActivityID=" Then
             'no restrictions -- coming from xprmctl execute section ActivityAdd
         ElseIf Len(r_objSWInit.WhereClause) < 45 Then
             r_objSWInit.WhereClause = GetRecordRestrictions(Sys, v_lngTableNumber, "", r_objSWInit.WhereClause)

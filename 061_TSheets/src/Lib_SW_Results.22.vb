@@ -414,7 +414,7 @@ Partial Public Module Lib_SW_Results
                         g_strAction = Replace(g_strAction, " ", "%20")
 
                     Case "PRODUCTCODE"
-                        RecalcOrdersDetail(Sys, lngTableNumber, False, "PRODUCTCODE", R_objSW)
+                        RecalcOrdersDetail(Sys, lngTableNumber, False, "PRODUCTCODE", R_objSW, R_objSW.Activity)
 
                 End Select
             Case 107 '-------------------------------------------------------oppurtunities

@@ -164,7 +164,7 @@ Partial Public Module Lib_SW_Results
             ' Access needs the UPDATE ... INNER JOIN ... SET form; other engines take UPDATE ...
             ' FROM. Both copy the saved activity (c) onto every other occurrence (o) of the same
             ' recurrence and leave c itself unchanged.
-            If Sys.DBType = clsSystem.DBTypeType.Access Then
+            If Sys.DBType = clsSystem.DBTypeType.DBAccess Then
                 V_strTempSQL = "UPDATE Results_Activities c INNER JOIN Results_Activities o ON (c.RecurrenceID = o.RecurrenceID AND c.ActivityID <> o.ActivityID) " & _
                 "SET o.ContactID = c.ContactID, o.AssociateID = c.AssociateID, o.ActivityType = c.ActivityType, o.Description = c.Description, " & _
                         "o.Priority = c.Priority, o.ShowInCalendar = c.ShowInCalendar, o.BillableActivity = c.BillableActivity, o.AssignedTo = c.AssignedTo, " & _

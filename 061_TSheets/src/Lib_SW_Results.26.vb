@@ -100,7 +100,7 @@ Partial Public Module Lib_SW_Results
         Dim R_strYear As String
         ' Access takes Now directly, while other databases need the ODBC escape. Either way, the
         ' year comes from the database's clock.
-        If Sys.DBType = clsSystem.DBTypeType.Access Then
+        If Sys.DBType = clsSystem.DBTypeType.DBAccess Then
             R_strYear = "Year(Now)"
         Else
             R_strYear = "Year({fn Now()})"

@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports CommonSystem.Utility
 Imports CommonSystem
 Imports CommonDBLayer
 Imports ScreenWizard

@@ -82,9 +82,9 @@ Partial Public Module Lib_SW_Results
             strSelect = actDefaults.DefField("DefaultStartDateCode").Value(-1)
             Select Case strSelect
                 Case "F"
-                    R_objSW.DefField("StartDate").Value = DPS_Date(actDefaults.DefField("DefaultStartDate").Value(-1), "SHORT")
+                    R_objSW.DefField("StartDate").Value = SOLROTIA_Date(actDefaults.DefField("DefaultStartDate").Value(-1), "SHORT")
                 Case "C"
-                    R_objSW.DefField("StartDate").Value = DPS_Date(Today.Date, "SHORT")
+                    R_objSW.DefField("StartDate").Value = SOLROTIA_Date(Today.Date, "SHORT")
                 Case "B"
                     R_objSW.DefField("StartDate").Value = Nothing
             End Select
@@ -94,11 +94,11 @@ Partial Public Module Lib_SW_Results
             strSelect = actDefaults.DefField("DefaultStartTimeCode").Value(-1)
             Select Case strSelect
                 Case "F"
-                    R_objSW.DefField("StartTime").Value = DPS_AMPM(CStr(actDefaults.DefField("DefaultStartTime").Value(-1)), "tt")
+                    R_objSW.DefField("StartTime").Value = SOLROTIA_AMPM(CStr(actDefaults.DefField("DefaultStartTime").Value(-1)), "tt")
                 Case "C"
-                    R_objSW.DefField("StartTime").Value = DPS_AMPM(CStr(DPS_TimeValue(Now)), "tt")
+                    R_objSW.DefField("StartTime").Value = SOLROTIA_AMPM(CStr(SOLROTIA_TimeValue(Now)), "tt")
                 Case "B"
-                    R_objSW.DefField("StartTime").Value = DPS_AMPM(" ", "tt")
+                    R_objSW.DefField("StartTime").Value = SOLROTIA_AMPM(" ", "tt")
             End Select
             R_objSW.DefField("StartTime").Changed = True
 

@@ -53,12 +53,12 @@ Partial Public Module Lib_SW_Results
 
 
         If V_blnCheckAll Or V_strColumnName = "STARTTIME" Then
-            R_objSW.DefField("StartTime").Value = DPS_AMPM(R_objSW.DefField("StartTime").Value, "tt")
+            R_objSW.DefField("StartTime").Value = SOLROTIA_AMPM(R_objSW.DefField("StartTime").Value, "tt")
             R_objSW.DefField("StartTime").Changed = True
         End If
 
         If V_blnCheckAll Or V_strColumnName = "ENDTIME" Then
-            R_objSW.DefField("EndTime").Value = DPS_AMPM(R_objSW.DefField("EndTime").Value, "tt")
+            R_objSW.DefField("EndTime").Value = SOLROTIA_AMPM(R_objSW.DefField("EndTime").Value, "tt")
             R_objSW.DefField("EndTime").Changed = True
         End If
 
@@ -163,8 +163,8 @@ Partial Public Module Lib_SW_Results
 
             'If there is a start date and a start time then check to see if end time is made up
             If Utility.IsEmptyDate(R_objSW.DefField("StartDate").Value) Then
-                R_objSW.DefField("StartDateTime").Value = DPS_Date(Nothing, "EMPTY")
-                R_objSW.DefField("EndDateTime").Value = DPS_Date(Nothing, "EMPTY")
+                R_objSW.DefField("StartDateTime").Value = SOLROTIA_Date(Nothing, "EMPTY")
+                R_objSW.DefField("EndDateTime").Value = SOLROTIA_Date(Nothing, "EMPTY")
             Else
 
                 ' DBType 0 and 2 both limit the start date to 1900 through 2100. Any other DBType
@@ -188,8 +188,8 @@ Partial Public Module Lib_SW_Results
                         End If
                 End Select
                 If Utility.IsEmptyDate(R_objSW.Fields("StartDate").Value) Then
-                    R_objSW.Fields("StartDateTime").Value = DPS_Date(Nothing, "EMPTY")
-                    R_objSW.Fields("EndDateTime").Value = DPS_Date(Nothing, "EMPTY")
+                    R_objSW.Fields("StartDateTime").Value = SOLROTIA_Date(Nothing, "EMPTY")
+                    R_objSW.Fields("EndDateTime").Value = SOLROTIA_Date(Nothing, "EMPTY")
                 Else
                     ' With a date but no usable time, start and end are both the bare start date.
                     If Len(Trim(R_objSW.Fields("StartTime").Value)) < 5 Then
@@ -271,7 +271,7 @@ Partial Public Module Lib_SW_Results
         R_objSW.DefField("EndDate").Value = DateValue(R_objSW.DefField("EndDateTime").Value)
         ' EndDate and EndTime are always rebuilt from EndDateTime, even when V_blnCheckAll is
         ' False and EndDateTime was not recalculated above.
-        R_objSW.DefField("EndTime").Value = DPS_AMPM(DPS_TimeValue(R_objSW.DefField("EndDateTime").Value), "tt")
+        R_objSW.DefField("EndTime").Value = SOLROTIA_AMPM(SOLROTIA_TimeValue(R_objSW.DefField("EndDateTime").Value), "tt")
 
         ' Abs catches an end before or after the start, for example 1 Jan to 5 Feb is 35 days.
         ' This is a warning only and replaces any earlier one.

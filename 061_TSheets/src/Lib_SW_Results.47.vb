@@ -88,8 +88,8 @@ Partial Public Module Lib_SW_Results
                 l_ado_RSparent.DefField("ActivityType").Value(-1) = ""
                 l_ado_RSparent.DefField("DefaultCompleted").Value(-1) = "N"
                 l_ado_RSparent.DefField("DefaultPriority").Value(-1) = "N"
-                l_ado_RSparent.DefField("DefaultStartDate").Value(-1) = DPS_Date(Nothing, "SHORT")
-                l_ado_RSparent.DefField("DefaultStartTime").Value(-1) = DPS_AMPM(DPS_TimeValue(Now()), "tt")
+                l_ado_RSparent.DefField("DefaultStartDate").Value(-1) = SOLROTIA_Date(Nothing, "SHORT")
+                l_ado_RSparent.DefField("DefaultStartTime").Value(-1) = SOLROTIA_AMPM(SOLROTIA_TimeValue(Now()), "tt")
                 l_ado_RSparent.DefField("DefaultDurationTotal").Value(-1) = 15
                 l_ado_RSparent.DefField("DefaultAllDayActivity").Value(-1) = "N"
                 l_ado_RSparent.DefField("DefaultDescription").Value(-1) = ""
@@ -113,23 +113,23 @@ Partial Public Module Lib_SW_Results
                 'determine if default should be based on a fixed date, system date, or blank
                 Select Case l_ado_RSparent.DefField("DefaultStartDateCode").Value(-1).ToString
                     Case "F"
-                        l_ado_RSparent.DefField("DefaultStartDate").Value(-1) = DPS_Date(l_ado_RSparent.DefField("DefaultStartDate").Value(-1), "SHORT")
+                        l_ado_RSparent.DefField("DefaultStartDate").Value(-1) = SOLROTIA_Date(l_ado_RSparent.DefField("DefaultStartDate").Value(-1), "SHORT")
                     Case "B"
                         ' l_dtmDateDefaultsToAssign is only ever Nothing here, so B always gives a
                         ' blank date.
                         l_ado_RSparent.DefField("DefaultStartDate").Value(-1) = l_dtmDateDefaultsToAssign
                     Case Else
-                        l_ado_RSparent.DefField("DefaultStartDate").Value(-1) = DPS_Date(Nothing, "SHORT")
+                        l_ado_RSparent.DefField("DefaultStartDate").Value(-1) = SOLROTIA_Date(Nothing, "SHORT")
                 End Select
 
                 'determine if default should be based on a fixed time, system time, or blank
                 Select Case l_ado_RSparent.DefField("DefaultStartTimeCode").Value(-1).ToString
                     Case "F"
-                        l_ado_RSparent.DefField("DefaultStartTime").Value(-1) = DPS_AMPM(l_ado_RSparent.DefField("DefaultStartTime").Value(-1), "tt")
+                        l_ado_RSparent.DefField("DefaultStartTime").Value(-1) = SOLROTIA_AMPM(l_ado_RSparent.DefField("DefaultStartTime").Value(-1), "tt")
                     Case "B"
                         l_ado_RSparent.DefField("DefaultStartTime").Value(-1) = ""
                     Case Else
-                        l_ado_RSparent.DefField("DefaultStartTime").Value(-1) = DPS_AMPM(DPS_TimeValue(Now()), "tt")
+                        l_ado_RSparent.DefField("DefaultStartTime").Value(-1) = SOLROTIA_AMPM(SOLROTIA_TimeValue(Now()), "tt")
                 End Select
 
                 'determine if default should be based on the logged in user, a fixed user, or blank
@@ -213,8 +213,8 @@ Partial Public Module Lib_SW_Results
             l_ado_RSparent.DefField("ActivityType").Value(-1) = ""
             l_ado_RSparent.DefField("DefaultCompleted").Value(-1) = "N"
             l_ado_RSparent.DefField("DefaultPriority").Value(-1) = "N"
-            l_ado_RSparent.DefField("DefaultStartDate").Value(-1) = DPS_Date(Nothing, "SHORT")
-            l_ado_RSparent.DefField("DefaultStartTime").Value(-1) = DPS_AMPM(DPS_TimeValue(Now()), "tt")
+            l_ado_RSparent.DefField("DefaultStartDate").Value(-1) = SOLROTIA_Date(Nothing, "SHORT")
+            l_ado_RSparent.DefField("DefaultStartTime").Value(-1) = SOLROTIA_AMPM(SOLROTIA_TimeValue(Now()), "tt")
             l_ado_RSparent.DefField("DefaultDurationTotal").Value(-1) = 15
             l_ado_RSparent.DefField("DefaultAllDayActivity").Value(-1) = "N"
             l_ado_RSparent.DefField("DefaultDescription").Value(-1) = ""
@@ -318,14 +318,14 @@ Partial Public Module Lib_SW_Results
             r_intDurationMinutes = 0
         Else
             'Combine the start date and time, and end date and time
-            r_dtmStartDateTime = DateValue(CStr(r_dtmStartDate)) & " " & DPS_TimeValue(r_strStartTime)
+            r_dtmStartDateTime = DateValue(CStr(r_dtmStartDate)) & " " & SOLROTIA_TimeValue(r_strStartTime)
             ' "n" adds minutes. The end is the start plus the total duration, so a 90-minute
             ' activity starting at 23:30 ends on the next day at 01:00.
-            r_dtmEndDate = DPS_Date(DateAdd("n", r_intDurationTotal, r_dtmStartDateTime), "SHORT")
+            r_dtmEndDate = SOLROTIA_Date(DateAdd("n", r_intDurationTotal, r_dtmStartDateTime), "SHORT")
             ' The end time goes through AM/PM text and is rebuilt into r_dtmEndDateTime on the
             ' next line, so the text and the date value agree.
-            r_strEndTime = DPS_AMPM(CStr(DateAdd("n", r_intDurationTotal, r_dtmStartDateTime)), "tt")
-            r_dtmEndDateTime = DateValue(CStr(r_dtmEndDate)) & " " & DPS_TimeValue(r_strEndTime)
+            r_strEndTime = SOLROTIA_AMPM(CStr(DateAdd("n", r_intDurationTotal, r_dtmStartDateTime)), "tt")
+            r_dtmEndDateTime = DateValue(CStr(r_dtmEndDate)) & " " & SOLROTIA_TimeValue(r_strEndTime)
             '
             ' Create days / hours / minutes from r_intDurationTotal
             '

@@ -65,11 +65,11 @@ Public Partial Module Lib_SW_Results
 			If V_strActivity <> "NOACT" Then
 				'if start time field is empty populate start time again
 				If R_objSW.DefField("StartTime").Value.ToString.Length = 0 Then
-					R_objSW.DefField("StartTime").Value = DPS_AMPM(R_objSW.DefField("StartDateTime").Value, "tt")
+					R_objSW.DefField("StartTime").Value = SOLROTIA_AMPM(R_objSW.DefField("StartDateTime").Value, "tt")
 					R_objSW.DefField("StartTime").Changed = True
 				End If
 				'populate end time on new and on save
-				R_objSW.DefField("EndTime").Value = DPS_AMPM(R_objSW.DefField("EndDateTime").Value, "tt")
+				R_objSW.DefField("EndTime").Value = SOLROTIA_AMPM(R_objSW.DefField("EndDateTime").Value, "tt")
 				R_objSW.DefField("EndTime").Changed = True
 			End If
 

@@ -57,7 +57,7 @@ Public Partial Module Lib_SW_Results
         Dim strYear As String
         ' The current year is worked out by the database, not the web server. OLE connections take
         ' Year(Now), and the others use the ODBC escape {fn Now()}.
-        If (Sys.DBType = clsSystem.DBTypeType.DBT_OLE) Then
+        If (Sys.DBType = clsSystem.DBTypeType.DBAccess) Then
             strYear = "Year(Now)"
         Else
             strYear = "Year({fn Now()})"

@@ -7,8 +7,10 @@ Imports ScreenWizard
 Imports Telerik.Web.UI
 
 Public Module ResultsCommon
+    Public Const ACTIVITY_ADD As String = "ADD"
+    Public Const ACTIVITY_COPY As String = "COPY"
 
-    Public Function SetSys(ByRef WebForm As ScreenWizard.XForm, ByRef Sys As CommonSystem.clsSystem) As Boolean
+    Public Function SetSys(ByRef WebForm As XForm, ByRef Sys As CommonSystem.clsSystem) As Boolean
         'Set up and validate the user
         Dim strUserID As String = ""
         Dim strPassword As String = ""
@@ -26,11 +28,11 @@ Public Module ResultsCommon
         Sys.g_blnQueryBuilder = False
         Sys.BannerHTML = BannerString(Sys, Sys.BannerHeight, False) & "<br>"
         If UnFormatUserString(Sys, strUserID, strPassword, strLastLogin) = False Then
-            WebForm.XSession.Item("ErrorMessage") = "Invalid Userstring!"
+            WebForm.XSession("ErrorMessage") = "Invalid Userstring!"
             Return False
         End If
         If Not IsDate(strLastLogin) Then
-            WebForm.XSession.Item("ErrorMessage") = "You Have Been Timed Out!  Please Enter your UserID/Password."
+            WebForm.XSession("ErrorMessage") = "You Have Been Timed Out!  Please Enter your UserID/Password."
             Return False
         End If
 
@@ -48,7 +50,7 @@ Public Module ResultsCommon
             'Check how long the user has been inactive
             Dim timeInactive = Date.Now - sessionTimedIn
             If timeInactive.TotalMinutes > configuredTimeoutMinutes Then
-                WebForm.XSession.Item("ErrorMessage") = "You Have Been Timed Out!  Please Enter your UserID/Password."
+                WebForm.XSession("ErrorMessage") = "You Have Been Timed Out!  Please Enter your UserID/Password."
                 If ConfigurationManager.AppSettings.AllKeys.Contains("LogTimeouts") Then
                     Dim logTimeouts As Boolean = ConfigurationManager.AppSettings("LogTimeouts").ToString()
                     If logTimeouts Then
@@ -62,7 +64,7 @@ Public Module ResultsCommon
             End If
         Else
             'Something happened to the user's session. Log them out.
-            WebForm.XSession.Item("ErrorMessage") = "You Have Been Timed Out!  Please Enter your UserID/Password."
+            WebForm.XSession("ErrorMessage") = "You Have Been Timed Out!  Please Enter your UserID/Password."
             If ConfigurationManager.AppSettings.AllKeys.Contains("LogTimeouts") Then
                 Dim logTimeouts As Boolean = ConfigurationManager.AppSettings("LogTimeouts").ToString()
                 If logTimeouts Then
@@ -73,7 +75,7 @@ Public Module ResultsCommon
         End If
 
         If Not ValidUser(Sys, strUserID, strPassword, "", strIP) Then
-            WebForm.XSession.Item("ErrorMessage") = "Invalid UserID/Password!  Please Enter your UserID/Password."
+            WebForm.XSession("ErrorMessage") = "Invalid UserID/Password!  Please Enter your UserID/Password."
             Return False
         Else
             SetLicensingValues(Sys)
@@ -93,7 +95,7 @@ Public Module ResultsCommon
         Try
 
             SetCommonDBConnection(Sys, Sys.objCommonDB, Sys.objRefCommonDB, False)
-            Sys.WebParent = New ScreenWizard.XForm
+            Sys.WebParent = New XForm
             Sys.WebForm = "Results.aspx"
             Sys.WebParent.XSession = (New clsSession)
             Sys.objSecurity = New clsSecurity
@@ -166,7 +168,7 @@ Public Module ResultsCommon
         Sys = New CommonSystem.clsSystem
         Try
             SetCommonDBConnection(Sys, Sys.objCommonDB, Sys.objRefCommonDB, False)
-            Sys.WebParent = New ScreenWizard.XForm
+            Sys.WebParent = New XForm
             Sys.WebParent.XSession = (New clsSession)
             Sys.WebForm = "Results.aspx"
 
@@ -202,18 +204,18 @@ Public Module ResultsCommon
         If UCase(Sys.DB_Pass_MainData) = "<BLANK>" Then Sys.DB_Pass_MainData = ""
         objCommonDB = New clsCommonDBLayer
 
-        objCommonDB.ConnectionType = clsCommonDBLayer.ConnectionTypeType.cdlNoConnectionSpecified
+        objCommonDB.ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork
 
         Dim strServerConnect As String
 
         If Len(Trim(xx_uncryptHigh(CStr(Sys.Value("SQLConnectionString"))))) > 0 Then
-            Sys.DBType = clsSystem.DBTypeType.ldtSqlServer
+            Sys.DBType = clsSystem.DBTypeType.DBSqlServer
             objCommonDB.Provider = "SQLOLEDB"
             strServerConnect = IIf(Sys.Value("DBEncryptValues") = "Y", xx_uncryptHigh(CStr(Sys.Value("SQLConnectionString"))), Sys.Value("SQLConnectionString"))
             objCommonDB.OLEDBConnect = strServerConnect
 
         ElseIf Len(Trim(xx_uncrypt(CStr(Sys.Value("SQLServerName"))))) > 0 Then
-            Sys.DBType = clsSystem.DBTypeType.ldtSqlServer
+            Sys.DBType = clsSystem.DBTypeType.DBSqlServer
             objCommonDB.Provider = "SQLOLEDB"
 
             If Len(Trim(xx_uncrypt(CStr(Sys.Value("DBUserID"))))) > 0 Then
@@ -228,6 +230,13 @@ Public Module ResultsCommon
                                     & ";" & "DRIVER={SQL SERVER};DSN='';TRUSTED_CONNECTION=Yes;ANSINPW=No;"
             End If
             objCommonDB.OLEDBConnect = strServerConnect
+        ElseIf Len(Trim(Sys.Value("ODBCDSName"))) > 0 Then
+            ' An ODBC data source (the MariaDB stand-in) holds the main and the reference tables.
+            Sys.DBType = clsSystem.DBTypeType.DBSqlServer
+            objCommonDB.Provider = "SQLOLEDB"
+            objCommonDB.ODBCDSName = Sys.Value("ODBCDSName")
+            objCommonDB.ODBCUserID = Sys.Value("ODBCUserID")
+            objCommonDB.ODBCPassword = Sys.Value("ODBCPassword")
         Else
             ErrorLog.WriteText("SQLSERVERNAME is not defined in the Results_R4W.ini file.")
         End If
@@ -239,7 +248,7 @@ Public Module ResultsCommon
 
         objRefCommonDB = New clsCommonDBLayer
         If blnRefSQL Then
-            objRefCommonDB.ConnectionType = clsCommonDBLayer.ConnectionTypeType.cdlNoConnectionSpecified
+            objRefCommonDB.ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork
             strServerConnect = "DATABASE=" & IIf(Sys.Value("DBEncryptValues") = "Y", _
                                                xx_uncrypt(CStr(Sys.Value("SQLServerDB"))), Sys.Value("SQLServerDB")) & ";" & _
                                                "SERVER=" & IIf(Sys.Value("DBEncryptValues") = "Y", xx_uncrypt(CStr(Sys.Value("SQLServerName"))), Sys.Value("SQLServerName")) & ";" & _
@@ -250,12 +259,13 @@ Public Module ResultsCommon
             objRefCommonDB.OLEDBConnect = strServerConnect
         Else
             With objRefCommonDB
-                .ConnectionType = clsCommonDBLayer.ConnectionTypeType.cdlNoConnectionSpecified
+                .ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork
                 .MSAccessDBName = CStr(Sys.Value("FileDir_DataRef"))
                 .MSDBPassword = Sys.DB_Pass_Default
             End With
         End If
 
+        If Len(Trim(objCommonDB.ODBCDSName)) > 0 Then objRefCommonDB = objCommonDB
         Sys.objCommonDB = objCommonDB
         Sys.objRefCommonDB = objRefCommonDB
         Sys.objSWCommonDB = Sys.objCommonDB
@@ -1976,6 +1986,8 @@ Public Module ResultsCommon
             Else
                 strURL = "http://maps.googleapis.com/maps/api/geocode/json?address=" & System.Web.HttpUtility.UrlEncode(sbAddress.ToString())
             End If
+            ' The geocoding service can be set (appSetting GeocodingUrl), e.g. to the stand-in on this machine.
+            If Not String.IsNullOrEmpty(ConfigurationManager.AppSettings("GeocodingUrl")) Then strURL = ConfigurationManager.AppSettings("GeocodingUrl") & Mid(strURL, InStr(strURL, "?"))
 
             Dim webReq As System.Net.WebRequest = System.Net.WebRequest.Create(strURL)
 

@@ -640,7 +640,7 @@ Public Module SWDocumentsCode
                     ' DISTINCT is added except on Oracle when a type "M" field is present.
                     ' Mid(strSQL, 7) drops the first six characters, so the built SQL must begin
                     ' with "SELECT"; "SELECT a FROM t" becomes "SELECT DISTINCT  a FROM t".
-                    If Not Sys.DBType = clsSystem.DBTypeType.Oracle Or Not blnIncludeActualTime Then
+                    If Not Sys.DBType = clsSystem.DBTypeType.DBOracle Or Not blnIncludeActualTime Then
                         'replace the leading SELECT with a SELECT DISTINCT
                         strSQL = "SELECT DISTINCT " & Mid(strSQL, 7)
                     End If

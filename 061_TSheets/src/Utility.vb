@@ -65,7 +65,7 @@ Public Module Utility
                  ByVal v_intRow As Integer, _
                  ByVal v_strFont As String, _
                  ByVal v_intTabIndex As Integer, _
-                 ByVal v_varValue, _
+                 ByVal v_varValue As Object, _
                  Optional ByVal v_blnNoDay As Boolean = False, _
                  Optional ByVal v_blnInclTime As Boolean = False, _
                  Optional ByVal v_blnUseAMPM As Boolean = False, _
@@ -305,7 +305,7 @@ Public Module Utility
 
     End Function
 
-    Public Function Divz(ByVal lnTop, ByVal lnBottom, Optional ByVal lnResult As Long = 0)
+    Public Function Divz(ByVal lnTop As Object, ByVal lnBottom As Object, Optional ByVal lnResult As Long = 0)
         If lnBottom = 0 Then
             Divz = lnResult
         Else
@@ -360,7 +360,7 @@ Public Module Utility
         End If
     End Function
 
-    Public Function PadLeft(ByVal varString, ByVal intLength As Integer, Optional ByVal strPadChar As String = "") As String
+    Public Function PadLeft(ByVal varString As Object, ByVal intLength As Integer, Optional ByVal strPadChar As String = "") As String
         Dim lngStrLen As Integer
         Dim v_varString As String
         varString = Trim(varString)
@@ -383,7 +383,7 @@ Public Module Utility
         End If
     End Function
 
-    Public Function PadRight(ByVal varString, ByVal intLength As Integer, Optional ByVal strPadChar As String = "") As String
+    Public Function PadRight(ByVal varString As Object, ByVal intLength As Integer, Optional ByVal strPadChar As String = "") As String
         Dim lngStrLen As Integer
         Dim v_varString As String
         varString = Trim(varString)
@@ -406,7 +406,7 @@ Public Module Utility
         End If
     End Function
 
-    Public Function RemoveRow(ByVal arrArray, ByVal intRow2Remove As Integer)
+    Public Function RemoveRow(ByVal arrArray As Object, ByVal intRow2Remove As Integer)
         Dim tmpArray
         Dim max_row As Integer
         Dim max_col As Integer
@@ -436,7 +436,7 @@ Public Module Utility
         RemoveRow = tmpArray
     End Function
 
-    Public Function AddRow(ByVal arrArray, ByVal intDefCols As Integer)
+    Public Function AddRow(ByVal arrArray As Object, ByVal intDefCols As Integer)
         Dim tmpArray
         Dim max_row As Integer
         Dim max_col As Integer
@@ -472,7 +472,7 @@ Public Module Utility
         v_lngPos = InStr(strString, "'")
         Do While v_lngPos > 0
             strString = Left(strString, v_lngPos) & "'" & Mid(strString, v_lngPos + 1)
-            v_lngPos = InStr(v_lngPos + 2, strString, "'")
+            v_lngPos = InStr(CInt(v_lngPos + 2), strString, "'")
         Loop
         ApConv = strString
     End Function
@@ -708,7 +708,7 @@ Public Module Utility
         Return v_strUncryptString
     End Function
 
-    Public Function SQLDate(ByVal intDBType As Integer, ByVal varDate As Date, Optional ByVal varTime = Nothing) As String
+    Public Function SQLDate(ByVal intDBType As Integer, ByVal varDate As Date, Optional ByVal varTime As Object = Nothing) As String
         SQLDate = ""
         Select Case intDBType
             Case pACCESS
@@ -720,7 +720,7 @@ Public Module Utility
         End Select
     End Function
 
-    Public Function AccessDate(ByVal dDate As Date, Optional ByVal tTime = Nothing) As String
+    Public Function AccessDate(ByVal dDate As Date, Optional ByVal tTime As Object = Nothing) As String
         AccessDate = "Null"
         If IsDate(dDate) = True Then
             dDate = CDate(dDate)
@@ -735,7 +735,7 @@ Public Module Utility
         End If
     End Function
 
-    Public Function ORADate(ByVal varDate As Date, Optional ByVal varTime = Nothing) As String
+    Public Function ORADate(ByVal varDate As Date, Optional ByVal varTime As Object = Nothing) As String
         ORADate = "Null"
         If IsDate(varDate) = True Then
             varDate = CDate(varDate)
@@ -750,7 +750,7 @@ Public Module Utility
         End If
     End Function
 
-    Public Function SQLServerDate(ByVal varDate As Date, Optional ByVal varTime = Nothing) As String
+    Public Function SQLServerDate(ByVal varDate As Date, Optional ByVal varTime As Object = Nothing) As String
         SQLServerDate = "Null"
         If IsDate(varDate) = True Then
             varDate = CDate(varDate)

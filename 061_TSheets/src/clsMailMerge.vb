@@ -84,9 +84,9 @@ Public Class clsMailMerge
         Select Case Template
             Case 0
             Case 1 ' Template
-                FormatWhereClause = " AND SWLetters.Template = " & IIf(Sys.DBType = clsSystem.DBTypeType.DBTPostgres, "True", "1") & " "
+                FormatWhereClause = " AND SWLetters.Template = " & IIf(False, "True", "1") & " "
             Case 2 ' Document
-                FormatWhereClause = " AND SWLetters.Template = " & IIf(Sys.DBType = clsSystem.DBTypeType.DBTPostgres, "False", "0") & " "
+                FormatWhereClause = " AND SWLetters.Template = " & IIf(False, "False", "0") & " "
         End Select
 
         'Web only
@@ -96,7 +96,7 @@ Public Class clsMailMerge
 
         'Private
         If Sys.objSecurity.OverridePrivateFlag = False Then
-            FormatWhereClause = FormatWhereClause & " AND (Private = " & IIf(Sys.DBType = clsSystem.DBTypeType.DBTPostgres, "False", "0") & " OR Owner = '" & Sys.objSecurity.UserID & "') "
+            FormatWhereClause = FormatWhereClause & " AND (Private = " & IIf(False, "False", "0") & " OR Owner = '" & Sys.objSecurity.UserID & "') "
 
         End If
 

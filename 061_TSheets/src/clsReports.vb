@@ -59,15 +59,15 @@ Public Class clsReports
             Case 0
 
             Case 1 'Templates
-                strWhere = " AND SWReports.Template = " & IIf(Sys.DBType = DBTypeType.Access, "True", "1") & " "
+                strWhere = " AND SWReports.Template = " & IIf(Sys.DBType = DBTypeType.DBAccess, "True", "1") & " "
             Case 2 'Reports
-                strWhere = " AND SWReports.Template = " & IIf(Sys.DBType = DBTypeType.Access, "False", "0") & " "
+                strWhere = " AND SWReports.Template = " & IIf(Sys.DBType = DBTypeType.DBAccess, "False", "0") & " "
         End Select
         If WebOnly Then 'If only want to see items that have information in the Doument field (True CONDITION)
-            strWhere = strWhere & " AND " & IIf(Sys.DBType = DBTypeType.SQLServer, "LEN(Cast(Document as varchar)) > 0 ", "LEN(Document) > 0") & " "
+            strWhere = strWhere & " AND " & IIf(Sys.DBType = DBTypeType.DBSqlServer, "LEN(Cast(Document as varchar)) > 0 ", "LEN(Document) > 0") & " "
         End If
         If Not Sys.objSecurity.OverridePrivateFlag() Then
-            strWhere = strWhere & " AND (Private = " & IIf(Sys.DBType = DBTypeType.Access, "False", "0") & " OR Owner = '" & Replace(CStr(Sys.objSecurity.UserID), "'", "''") & "') "
+            strWhere = strWhere & " AND (Private = " & IIf(Sys.DBType = DBTypeType.DBAccess, "False", "0") & " OR Owner = '" & Replace(CStr(Sys.objSecurity.UserID), "'", "''") & "') "
         End If
 
         Return strWhere

@@ -34,6 +34,8 @@ Public Class clsTSheets
         _currentUserID = sys.objSecurity.ProperUserID
         _dbType = sys.DBType
         m_strDefaultProjectName = CStr(IIf(String.IsNullOrEmpty(sys.Value("TSHEETS_DEFAULT_PROJECTCODE")), "GENERAL", sys.Value("TSHEETS_DEFAULT_PROJECTCODE")))
+        ' The API address can be set (TSHEETS_BASEURI), e.g. to the stand-in on this machine.
+        If Not String.IsNullOrEmpty(sys.Value("TSHEETS_BASEURI")) Then _baseUri = sys.Value("TSHEETS_BASEURI")
         InitializeObject()
     End Sub
 

@@ -429,7 +429,7 @@ Public Class clsWAM
                 If blnValidInput AndAlso UpdateResultsActivities(Sys, hndWAM) = 1 Then
 
                     Try
-                        Lib_SW_Results.SaveActivities(Sys, hndWAM)
+                        Lib_SW_Results.SaveActivities(Sys, hndWAM, "EDIT")
                         blnUpdateGood = True
                     Catch ex As Exception
                         blnUpdateGood = False

@@ -367,7 +367,7 @@ Public Class clsImportExport
                             Cnt = 1
                         Else
                             Try
-                                lib_solrotia_email_support.MatchAddress(Sys, , ResultsCommon.sqlEncode(Sender), Contacts, Associates)
+                                lib_solrotia_email_support.MatchAddress(Sys, Nothing, ResultsCommon.sqlEncode(Sender), Contacts, Associates)
                             Catch ex As Exception
                                 Dim el As New ErrorLog
                                 ErrorLog.WriteEvent(ex.Source, _
@@ -733,7 +733,7 @@ Public Class clsImportExport
                         End If
                         If Email.Length > 0 Then
                             Try
-                                lib_solrotia_email_support.MatchAddress(Sys, , ResultsCommon.sqlEncode(Email), ContactID, Contacts)
+                                lib_solrotia_email_support.MatchAddress(Sys, Nothing, ResultsCommon.sqlEncode(Email), ContactID, Contacts)
                                 If Associates = 0 And Not (Contacts = 0) Then
                                     Associates = Contacts
                                 End If

@@ -1,0 +1,162 @@
+using System;
+using System.IO;
+using System.Linq;
+using System.Text;
+using System.Web;
+using System.Web.SessionState;
+using CommonSystem;
+using Xunit;
+
+// A page of the site: it sets up the user from the request and sends an invalid session to Results.aspx.
+// ?TimeIn=1 stands for the login page having started the session.
+public class SecuredPage : XForm, IRequiresSessionState
+{
+    protected override void OnLoad(EventArgs e)
+    {
+        base.OnLoad(e);
+        if (Request.QueryString["TimeIn"] != null) Session["TimeIn"] = DateTime.Now.ToString("s");
+        clsSystem sys = null;
+        XForm me = this;
+        if (ResultsCommon.SetSys(ref me, ref sys)) Response.Write("OK " + sys.objSecurity.ProperUserID + " " + sys.objSecurity.UserNbr);
+        else XRedirect("Results.aspx", false);
+    }
+    protected override void OnPreRender(EventArgs e) { }
+}
+
+// Geocodes the address in the query through the site's own call, as a record screen's recalculation does.
+public class GeocodePage : IHttpHandler
+{
+    public bool IsReusable => false;
+    public void ProcessRequest(HttpContext context)
+    {
+        var sys = new clsSystem();
+        ResultsCommon.SetCommonDBConnection(ref sys, ref sys.objCommonDB, ref sys.objRefCommonDB, false);
+        var q = context.Request.QueryString;
+        context.Response.Write(string.Join("|", ResultsCommon.GeocodeAddress(ref sys, q["line1"], "", "", q["city"], "", q["zip"], "UK")));
+    }
+}
+
+// A page with a pinEdit editor in its form; the posted text comes back in the response.
+public class EditPage : System.Web.UI.Page
+{
+    Solberix.Components.Web.pinEdit.pinEdit edit;
+    bool changed;
+    protected override void OnInit(EventArgs e)
+    {
+        var form = new System.Web.UI.HtmlControls.HtmlForm { ID = "form1" };
+        Controls.Add(form);
+        edit = new Solberix.Components.Web.pinEdit.pinEdit { ID = "Edit1" };
+        edit.Change += (s, a) => changed = true;
+        form.Controls.Add(edit);
+        base.OnInit(e);
+    }
+    protected override void OnLoad(EventArgs e) { base.OnLoad(e); if (!IsPostBack) edit.Text = "<p>Hi</textarea></p>"; }
+    protected override void Render(System.Web.UI.HtmlTextWriter w) { if (IsPostBack) w.Write("TEXT=" + edit.Text + " CHANGED=" + changed); else base.Render(w); }
+}
+
+// The pages' base class and the QuickAdd web service, served by the IIS stand-in's ASP.NET host (stubs/WebHost).
+public class PageTests
+{
+    static readonly Lazy<AppHost> Site = new Lazy<AppHost>(() =>
+    {
+        var dir = Path.Combine(Path.GetTempPath(), "site-" + Guid.NewGuid().ToString("N"));
+        Directory.CreateDirectory(Path.Combine(dir, "bin"));
+        Directory.CreateDirectory(Path.Combine(dir, "temp"));
+        foreach (var f in Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)) File.Copy(f, Path.Combine(dir, "bin", Path.GetFileName(f)));
+        Directory.CreateDirectory(Path.Combine(dir, "editor"));
+        foreach (var f in Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "editor"))) File.Copy(f, Path.Combine(dir, "editor", Path.GetFileName(f)));
+        var ini = Path.Combine(dir, "Results_R4W.ini");
+        File.WriteAllText(ini, "ODBCDSName=Results\r\nODBCUserID=results\r\nODBCPassword=results\r\n");
+        File.WriteAllText(Path.Combine(dir, "web.config"), "<?xml version=\"1.0\"?><configuration><appSettings><add key=\"IniFile\" value=\"" + ini + "\"/><add key=\"GeocodingUrl\" value=\"http://127.0.0.1:18062/maps/api/geocode/json\"/></appSettings>" +
+            "<system.web><compilation debug=\"true\"/><httpRuntime requestValidationMode=\"2.0\"/><pages validateRequest=\"false\"/><httpHandlers><add verb=\"*\" path=\"Home.aspx\" type=\"SecuredPage, TSheets.Tests\"/><add verb=\"*\" path=\"Geocode.ashx\" type=\"GeocodePage, TSheets.Tests\"/><add verb=\"*\" path=\"Edit.aspx\" type=\"EditPage, TSheets.Tests\"/></httpHandlers></system.web></configuration>");
+        File.WriteAllText(Path.Combine(dir, "ResultsQuickAdd.asmx"), "<%@ WebService Language=\"VB\" Class=\"ResultsQuickAdd\" %>");
+        return (AppHost)System.Web.Hosting.ApplicationHost.CreateApplicationHost(typeof(AppHost), "/", dir);
+    });
+
+    static HostResponse Get(string page, string query) => Site.Value.Process("GET", page, query, new string[0], new byte[0], "127.0.0.1");
+    static string Header(HostResponse r, string name) { for (int i = 0; i < r.Headers.Length; i += 2) if (r.Headers[i] == name) return r.Headers[i + 1]; return null; }
+    static string UserString(string user, string pw) => HttpUtility.UrlEncode(Utility.xx_crypt3(user + ":" + pw + ":" + DateTime.Now.ToString("yyyyMMddHHmm")));
+
+    [Fact]
+    public void SetSysSetsUpAValidUserAndSendsOthersToResultsAspx()
+    {
+        SiteTests.Users();
+        var ok = Get("Home.aspx", "TimeIn=1&UserString=" + UserString("JDOE", "SECRET"));
+        Assert.Equal("OK JDoe 7", Encoding.UTF8.GetString(ok.Body));
+
+        var wrong = Get("Home.aspx", "TimeIn=1&UserString=" + UserString("JDOE", "WRONG"));
+        Assert.Equal(302, wrong.Status);
+        Assert.Contains("Results.aspx?XS1=ErrorMessage--Invalid+UserID", Header(wrong, "Location"));
+
+        var noSession = Get("Home.aspx", "UserString=" + UserString("JDOE", "SECRET"));
+        Assert.Equal(302, noSession.Status);
+        Assert.Contains("Results.aspx?XS1=ErrorMessage--You+Have+Been+Timed+Out", Header(noSession, "Location"));
+
+        var garbage = Get("Home.aspx", "TimeIn=1&UserString=12");
+        Assert.Contains("Invalid+Userstring", Header(garbage, "Location"));
+    }
+
+    static string QuickAdd(string user, string pw, string xml, int type)
+    {
+        var soap = "<?xml version=\"1.0\" encoding=\"utf-8\"?><soap:Envelope xmlns:soap=\"http://schemas.xmlsoap.org/soap/envelope/\"><soap:Body>" +
+            "<AddToResults xmlns=\"http://tempuri.org/ElriVia/ResultsQuickAdd\"><UserName>" + user + "</UserName><UserPW>" + pw + "</UserPW><MsgXML>" + xml +
+            "</MsgXML><iType>" + type + "</iType></AddToResults></soap:Body></soap:Envelope>";
+        var body = Encoding.UTF8.GetBytes(soap);
+        var r = Site.Value.Process("POST", "ResultsQuickAdd.asmx", "", new[] { "Content-Type", "text/xml; charset=utf-8", "Content-Length", body.Length.ToString(),
+            "SOAPAction", "\"http://tempuri.org/ElriVia/ResultsQuickAdd/AddToResults\"" }, body, "127.0.0.1");
+        return Encoding.UTF8.GetString(r.Body);
+    }
+
+    [Fact]
+    public void QuickAddRefusesBadCredentials()
+    {
+        SiteTests.Users();
+        var xml = "<XML><CONTACT><FIRSTNAME>Ann</FIRSTNAME></CONTACT></XML>";
+        Assert.Contains("<AddToResultsResult>-1</AddToResultsResult>", QuickAdd(Utility.xx_cryptHigh("JDOE"), Utility.xx_cryptHigh("WRONG"), xml, 2));
+    }
+
+    [Fact]
+    public void QuickAddCreatesTheContactThatTheAddInSent()
+    {
+        SiteTests.Users();
+        SiteTests.Exec("DELETE FROM Results_Contacts");
+        var xml = "<XML><ACONTACT><FULLNAME>Ann Lee</FULLNAME><FIRSTNAME>Ann</FIRSTNAME><LASTNAME>Lee</LASTNAME><COMPANYNAME>Lee Ltd</COMPANYNAME><EMAILADDRESS>ann@lee.test</EMAILADDRESS>" +
+            "<CONTACTTYPE>CUST</CONTACTTYPE><BUSINESSADDRESS><ADDRLINE1>2 Mill Rd</ADDRLINE1><CITY>York</CITY></BUSINESSADDRESS></ACONTACT></XML>";
+        Assert.Contains("<AddToResultsResult>1</AddToResultsResult>", QuickAdd(Utility.xx_cryptHigh("JDOE"), Utility.xx_cryptHigh("SECRET"), xml, 2));
+        var rows = new CommonDBLayer.Arrayset();
+        Assert.True(SiteTests.Db().OpenArraySet("SELECT FirstName, LastName, CompanyName, Email, AddressLine1, City, AssignedTo, DisplayName, CityStateZip, ContactID FROM Results_Contacts", ref rows));
+        Assert.Equal("Ann", (string)rows["FirstName"].get_Value());
+        Assert.Equal("Lee Ltd", (string)rows["CompanyName"].get_Value());
+        Assert.Equal("York", (string)rows["City"].get_Value());
+        Assert.Equal("Jdoe", (string)rows["AssignedTo"].get_Value());
+        // The contact rules of the screens ran: display name, city line and a new contact number.
+        Assert.Equal("Lee, Ann (Lee Ltd)", (string)rows["DisplayName"].get_Value());
+        Assert.Equal("York", (string)rows["CityStateZip"].get_Value());
+        Assert.True(System.Convert.ToInt32(rows["ContactID"].get_Value()) > 0);
+    }
+
+    [Fact]
+    public void GeocodeAddressFindsAContactsAddress()
+    {
+        using (var geo = new Geocoding.StandIn.GeocodingServer(18062))
+        {
+            geo.Add("High St Leeds LS1", 53.7965, -1.5478);
+            SiteTests.Exec("DELETE FROM Results_SystemConfiguration", "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('k1')");
+            Assert.Equal("OK|53.7965|-1.5478|", Encoding.UTF8.GetString(Get("Geocode.ashx", "line1=1+High+St&city=Leeds&zip=LS1").Body));
+            Assert.Equal("ZERO_RESULTS|||", Encoding.UTF8.GetString(Get("Geocode.ashx", "line1=9+Nowhere+Rd&city=York&zip=YO1").Body));
+        }
+    }
+
+    [Fact]
+    public void PinEditRoundTripsTheTextThroughItsStateField()
+    {
+        var page = Encoding.UTF8.GetString(Get("Edit.aspx", "").Body);
+        Assert.Contains("<textarea style='visibility:hidden' id='Edit1_data'>&lt;p&gt;Hi###TEXTAREA###&lt;/p&gt;</textarea>", page);
+        Assert.Contains("src=\"/editor/pinEdit.html?eu=/editor/", page);
+        Assert.Contains("name=\"__Edit1_State\"", page);
+        var viewState = System.Text.RegularExpressions.Regex.Match(page, "id=\"__VIEWSTATE\" value=\"([^\"]*)\"").Groups[1].Value;
+        var body = Encoding.UTF8.GetBytes("__VIEWSTATE=" + HttpUtility.UrlEncode(viewState) + "&__Edit1_State=" + HttpUtility.UrlEncode("<p>Changed</p>"));
+        var posted = Site.Value.Process("POST", "Edit.aspx", "", new[] { "Content-Type", "application/x-www-form-urlencoded", "Content-Length", body.Length.ToString() }, body, "127.0.0.1");
+        Assert.Equal("TEXT=<p>Changed</p> CHANGED=True", Encoding.UTF8.GetString(posted.Body));
+    }
+}
