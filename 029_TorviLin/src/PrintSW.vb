@@ -88,22 +88,14 @@ Friend Module PrintSW
 
 		formImage = New Bitmap(sz.Width, sz.Height, gr)
 		formGraphics = Graphics.FromImage(formImage)
-		' The Graphics objects cannot be drawn on while their HDCs are held, so both are released
-		' right after the copy.
-		hdc = gr.GetHdc()
-		hdc2 = formGraphics.GetHdc()
 		titlebarheight = r_frmParent.Height - r_frmParent.ClientRectangle.Height
 		borderwidth = r_frmParent.Width - r_frmParent.ClientRectangle.Width
 		' This assumes the left and right borders are equal. The height difference includes the
 		' bottom border, so one border is subtracted to get the title bar alone.
 		actualborderwidth = borderwidth \ 2
 		actualtitlebarheightnoborder = titlebarheight - actualborderwidth
-		' The client-area DC's origin is the client's top-left corner, so negative source offsets
-		' pull in the frame. For example, a 816x639 form with an 800x600 client gives a border of
-		' 16 and a title bar of 39, so the copy is 816x639 starting at (-8,-31).
-		BitBlt(hdc2, 0, 0, r_frmParent.ClientRectangle.Width + borderwidth, r_frmParent.ClientRectangle.Height + titlebarheight, hdc, 0 - actualborderwidth, 0 - actualtitlebarheightnoborder, SRCCOPY)
-		gr.ReleaseHdc(hdc)
-		formGraphics.ReleaseHdc(hdc2)
+		' Drawn through WinForms itself, so no Win32 screen copy is needed.
+		r_frmParent.DrawToBitmap(formImage, New Rectangle(0, 0, sz.Width, sz.Height))
 
 	End Sub
 
@@ -113,18 +105,12 @@ Friend Module PrintSW
 		Dim hdc2 As Int32
 		Dim hWnd As Int32
 		Dim gr As Graphics
-		' The source is the main window's DC, so the copy starts at that window's corner, while
-		' the bitmap takes the primary screen's size.
+		' The bitmap takes the primary screen's size and the whole screen is copied into it.
 		hWnd = CurrentProcess.MainWindowHandle.ToInt32()
 		formImage = New Bitmap(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
 		gr = Graphics.FromImage(formImage)
-		hdc2 = CInt(GetWindowDC(CType(hWnd, IntPtr)))
-
-		hdc = gr.GetHdc
-		BitBlt(CType(hdc.ToInt32(), IntPtr), 0, 0, Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height, CType(hdc2, IntPtr), 0, 0, SRCCOPY)
+		gr.CopyFromScreen(0, 0, 0, 0, formImage.Size)
 		formImage.Save("c:\temp\image.jpg", Drawing.Imaging.ImageFormat.Jpeg)
-		gr.ReleaseHdc(hdc)
-		ReleaseDC(hWnd, hdc2)
 
 
 	End Sub

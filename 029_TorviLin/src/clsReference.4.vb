@@ -82,7 +82,7 @@ Partial Public Class clsReference
 			.Tag = intRow
 			.UniqueID = intRow
 			.ToolTip = arrColumns(intRow, 2)
-			.Spin = IIf(arrColumns(intRow, 45) = "Y", clsControls.SpinType.vbPOBpSpinOnly, clsControls.SpinType.vbPOBpNoSpin)
+			.Spin = IIf(arrColumns(intRow, 45) = "Y", clsControls.SpinType.Right_Spin, clsControls.SpinType.No_Spin)
 			.MinValue = NC(arrColumns(intRow, 63))
 			.MaxValue = NC(arrColumns(intRow, 64))
 			

@@ -3,8 +3,6 @@ Partial Public Class ctlReference
 
     ' Declaration Section
 
-    Public Property intDBType As Integer
-    Public Property strActivity As String
 
     ' Method Section
     Private Function Scatter( _
@@ -166,7 +164,7 @@ Partial Public Class ctlReference
             Next
             ScatterUDFGrid(-2, "", tabReference.SelectedIndex, 0)
         End If
-        ValidCol()
+        ValidCol("", SWEventType.ReCalc)
 
         rs = Nothing
 

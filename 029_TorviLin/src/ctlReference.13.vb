@@ -173,7 +173,7 @@ Partial Public Class ctlReference
 
             ' TAB was clamped to the tab count while the properties were read, so after this the
             ' value is a zero-based tab index from 0 to TabCount - 1. Null or 0 also gives tab 0.
-            arrRowData(intIdx, 20) = IIf(NC(arrRowData(intIdx, 20)) > 0, NC(arrRowData(intIdx, 20)) - 1, 0)
+            arrRowData(intIdx, 20) = CInt(IIf(NC(arrRowData(intIdx, 20)) > 0, NC(arrRowData(intIdx, 20)) - 1, 0))
 
             If arrFieldProp(intIdx, 1) <> "L" And arrFieldProp(intIdx, 1) <> "F" And arrFieldProp(intIdx, 1) <> "U" And arrFieldProp(intIdx, 1) <> "T" And arrFieldProp(intIdx, 1) <> "O" And arrFieldProp(intIdx, 1) <> "Z" And arrFieldProp(intIdx, 1) <> "I" And arrFieldProp(intIdx, 1) <> "H" Then
                 If arrFieldProp(intIdx, 16) = "Y" Then

@@ -1,5 +1,5 @@
 Imports VALROTIA_Controls
-Imports VALROTIA_Controls.clsTextBox
+Imports VBP_Controls.clsTextBox
 Imports CommonDBLayer.Base_Classes.Encapsulator
 Partial Public Class ctlReference
     Inherits System.Windows.Forms.UserControl
@@ -77,9 +77,9 @@ Partial Public Class ctlReference
                 Case "Y"
                     .CaseStyle = CaseStyleType.UPPERCASE
                 Case "P"
-                    .CaseStyle = CaseStyleType.PROPER
+                    .CaseStyle = CaseStyleType.ProperCase
                 Case "F"
-                    .CaseStyle = CaseStyleType.FIRST_LETTER_UPPER
+                    .CaseStyle = CaseStyleType.FirstCap
             End Select
 
             .Width = Utility.Twips2Pixel(1000)

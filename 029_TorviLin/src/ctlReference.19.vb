@@ -232,7 +232,7 @@ Partial Public Class ctlReference
         ' "&" is doubled so the status label shows it as text and not as a mnemonic prefix.
         lblDetailStatus.Text = Replace(arrFieldProp(UniqueID, 11), "&", "&&")
 
-        FieldLevelMenu(bolCheckControl, , UniqueID)
+        FieldLevelMenu(bolCheckControl, False, UniqueID)
 
         If ValidCol(arrFieldProp(UniqueID, 0), 13) = False Then Exit Sub
     End Sub

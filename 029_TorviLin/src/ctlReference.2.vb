@@ -171,10 +171,10 @@ Partial Public Class ctlReference
                             'UPGRADE_WARNING: Couldn't resolve default property of object arrFieldProp(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                             If Mid(arrFieldProp(v_intPropRow, ePropArrayMembers.eDefault), 5, 1) = "+" Then
                                 'UPGRADE_WARNING: Couldn't resolve default property of object arrFieldProp(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                                NewDefault = DateAdd(DateInterval.Day, Val(Mid(arrFieldProp(v_intPropRow, ePropArrayMembers.eDefault), 6)), Format(Now, "yyyy-MM-dd"))
+                                NewDefault = DateAdd(DateInterval.Day, Val(Mid(arrFieldProp(v_intPropRow, ePropArrayMembers.eDefault), 6)), CDate(Format(Now, "yyyy-MM-dd")))
                             Else
                                 'UPGRADE_WARNING: Couldn't resolve default property of object arrFieldProp(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                                NewDefault = DateAdd(DateInterval.Day, -Val(Mid(arrFieldProp(v_intPropRow, ePropArrayMembers.eDefault), 6)), Format(Now, "yyyy-MM-dd"))
+                                NewDefault = DateAdd(DateInterval.Day, -Val(Mid(arrFieldProp(v_intPropRow, ePropArrayMembers.eDefault), 6)), CDate(Format(Now, "yyyy-MM-dd")))
                             End If
                             'UPGRADE_WARNING: Couldn't resolve default property of object arrFieldProp(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                             If arrFieldProp(v_intPropRow, ePropArrayMembers.eDefaultTime) = "Y" Then

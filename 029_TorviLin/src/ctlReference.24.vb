@@ -196,7 +196,7 @@ Partial Public Class ctlReference
                     ' Hidden column 0 is kept for the record's row ID, so data columns start at
                     ' grid column 1.
                     .HeaderText = "Sys Row ID"
-                    .Width = 0
+                    .Width = .MinimumWidth
                     .Visible = False
                     .CellTemplate = New DataGridViewTextBoxCell()
                     .AutoSizeMode = DataGridViewAutoSizeColumnMode.None

@@ -797,8 +797,8 @@ Partial Public Class ctlReference
 
 							'Add buttons
 							arrGridProp(lngLI, lngGridPropAddButton).Enabled = arrGridProp(lngLI, lngGridPropGridaddeditsetting) <> "Y" And arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y"
-							arrGridProp(lngLI, lngGridPropEditButton).Enabled = arrGridProp(lngLI, lngGridPropGriddeletesetting) <> "Y" And arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y"
-							arrGridProp(lngLI, lngGridPropDeleteButton).Enabled = arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y"
+							arrGridProp(lngLI, lngGridPropDeleteButton).Enabled = arrGridProp(lngLI, lngGridPropGriddeletesetting) <> "Y" And arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y"
+							arrGridProp(lngLI, lngGridPropEditButton).Enabled = arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y"
 							arrGridProp(lngLI, lngGridPropReplicateButton).Enabled = arrGridProp(lngLI, lngGridPropGridreplicatesetting) <> "Y" And arrGridProp(lngLI, lngGridPropGridaddeditsetting) <> "Y" And arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y"
 							arrGridProp(lngLI, lngGridPropPrintButton).Enabled = arrGridProp(lngLI, glngGridpropGridPrintEnabled) <> "Y"
 							' The button states follow the stored settings rather than the
@@ -808,8 +808,8 @@ Partial Public Class ctlReference
 							grdGrid.Visible = objSWField.Visible
 							'Add Buttons
 							arrGridProp(lngLI, lngGridPropAddButton).Visible = arrGridProp(lngLI, lngGridPropGridaddeditsetting) <> "Y" And arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y" And objSWField.Visible
-							arrGridProp(lngLI, lngGridPropEditButton).Visible = arrGridProp(lngLI, lngGridPropGriddeletesetting) <> "Y" And arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y" And objSWField.Visible
-							arrGridProp(lngLI, lngGridPropDeleteButton).Visible = arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y" And objSWField.Visible
+							arrGridProp(lngLI, lngGridPropDeleteButton).Visible = arrGridProp(lngLI, lngGridPropGriddeletesetting) <> "Y" And arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y" And objSWField.Visible
+							arrGridProp(lngLI, lngGridPropEditButton).Visible = arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y" And objSWField.Visible
 							arrGridProp(lngLI, lngGridPropReplicateButton).Visible = arrGridProp(lngLI, lngGridPropGridreplicatesetting) <> "Y" And arrGridProp(lngLI, lngGridPropGridaddeditsetting) <> "Y" And arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y" And objSWField.Visible
 							arrGridProp(lngLI, lngGridPropPrintButton).Visible = arrGridProp(lngLI, glngGridpropGridPrintEnabled) <> "Y" And arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y" And objSWField.Visible
 

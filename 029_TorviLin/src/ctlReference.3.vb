@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports VB = Microsoft.VisualBasic
-Imports CommonDBLayer.Utility
 
 Partial Public Class ctlReference
 	Inherits UserControl
@@ -220,12 +219,5 @@ Partial Public Class ctlReference
 		Return blnOK
 	End Function
 
-	''' <summary>
-	''' The invariant culture keeps "." as the decimal separator. For example, 1234.5 gives "1234.5"
-	''' even where the locale writes "1234,5".
-	''' </summary>
-	Private Shared Function SQLNumber(ByVal v_varValue As Object) As String
-		Return CDec(v_varValue).ToString(System.Globalization.CultureInfo.InvariantCulture)
-	End Function
 
 End Class

@@ -207,7 +207,7 @@ Partial Public Class ctlReference
 
 		Application.DoEvents()
 
-		If strActivity = "NOACT" Then Exit Sub
+		If strActivity <> "NOACT" Then Exit Sub
 		If strActivity = "LOAD" Then Exit Sub
 
 		If IsSelected(grdReference, lvwItem, False) Then

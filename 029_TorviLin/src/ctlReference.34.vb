@@ -8,7 +8,6 @@ Partial Public Class ctlReference
 
 #Region "Declarations"
 
-    Public Property TableNumber As Long
 
 #End Region
 

@@ -37,7 +37,7 @@ Partial Public Class ctlReference
             For lngReturnValue = 0 To grdReference.Items.Count - 1
                 If grdReference.Items(lngReturnValue).Selected = True Then
                     'get the records to be deleted
-                    Scatter(grdReference.Items(lngReturnValue), True)
+                    Scatter((grdReference.Items(lngReturnValue)), True)
                     'Check that the record isn't in use as a combo box by another table record
                     blnDelete = RecordNotInUseAsCombo()
                     If blnDelete = True Then

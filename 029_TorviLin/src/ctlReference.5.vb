@@ -5,7 +5,6 @@ Imports CommonDBLayer
 Imports VBP_Controls
 Imports VBP_Lookup
 Imports ValvoTo
-Imports VBP_Search
 
 Partial Public Class ctlReference
     Inherits System.Windows.Forms.UserControl

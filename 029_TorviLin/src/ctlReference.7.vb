@@ -377,6 +377,7 @@ Partial Public Class ctlReference
         End If
 
         FindFirst(False)
+        InitReference = True
 
         If Not UnloadForm Then
             ' Field validation is skipped when the screen is about to close.

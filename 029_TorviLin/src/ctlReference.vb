@@ -10,11 +10,22 @@ Partial Public Class ctlReference
     Inherits System.Windows.Forms.UserControl
 
     ''' <summary>
-    ''' Win32 call that stops a window from repainting until it is called again with IntPtr.Zero.
+    ''' Stops a window from laying out until it is called again with IntPtr.Zero.
     ''' Only one window can be locked at a time, so locking while another is locked fails and
     ''' returns False. Every lock must be paired with an unlock, or the window stays frozen.
     ''' </summary>
-    Friend Declare Function LockWindowUpdate Lib "user32.dll" (ByVal ByValhWndLock As IntPtr) As Boolean
+    Friend Shared Function LockWindowUpdate(ByVal ByValhWndLock As IntPtr) As Boolean
+        If ByValhWndLock = IntPtr.Zero Then
+            If m_ctlLocked IsNot Nothing Then m_ctlLocked.ResumeLayout() : m_ctlLocked.Refresh()
+            m_ctlLocked = Nothing
+            Return True
+        End If
+        If m_ctlLocked IsNot Nothing Then Return False
+        m_ctlLocked = Control.FromHandle(ByValhWndLock)
+        If m_ctlLocked IsNot Nothing Then m_ctlLocked.SuspendLayout()
+        Return True
+    End Function
+    Private Shared m_ctlLocked As Control
 
     ''' <summary>
     ''' Untyped Consts take the type of their literal, so these are Integer, like pGRIDTABADJUST.

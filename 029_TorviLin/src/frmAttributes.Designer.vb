@@ -184,7 +184,7 @@ Partial Class frmAttributes
         '
         Me.dblLeft.Alignment = System.Windows.Forms.HorizontalAlignment.Left
         Me.dblLeft.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.dblLeft.CaseStyle = VALROTIA_Controls.ctlTextBox.CaseStyleType.NoChange
+        Me.dblLeft.CaseStyle = VALROTIA_Controls.ctlTextBox.CaseStyleType.MixedCase
         Me.dblLeft.CharacterTable = ""
         Me.dblLeft.FillChar = Global.Microsoft.VisualBasic.ChrW(95)
         Me.dblLeft.FocusSelect = False
@@ -220,7 +220,7 @@ Partial Class frmAttributes
         '
         Me.dblWidth.Alignment = System.Windows.Forms.HorizontalAlignment.Left
         Me.dblWidth.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.dblWidth.CaseStyle = VALROTIA_Controls.ctlTextBox.CaseStyleType.NoChange
+        Me.dblWidth.CaseStyle = VALROTIA_Controls.ctlTextBox.CaseStyleType.MixedCase
         Me.dblWidth.CharacterTable = ""
         Me.dblWidth.FillChar = Global.Microsoft.VisualBasic.ChrW(95)
         Me.dblWidth.FocusSelect = False
@@ -247,7 +247,7 @@ Partial Class frmAttributes
         '
         Me.dblTop.Alignment = System.Windows.Forms.HorizontalAlignment.Left
         Me.dblTop.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.dblTop.CaseStyle = VALROTIA_Controls.ctlTextBox.CaseStyleType.NoChange
+        Me.dblTop.CaseStyle = VALROTIA_Controls.ctlTextBox.CaseStyleType.MixedCase
         Me.dblTop.CharacterTable = ""
         Me.dblTop.FillChar = Global.Microsoft.VisualBasic.ChrW(95)
         Me.dblTop.FocusSelect = False
@@ -292,7 +292,7 @@ Partial Class frmAttributes
         '
         Me.dblHeight.Alignment = System.Windows.Forms.HorizontalAlignment.Left
         Me.dblHeight.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.dblHeight.CaseStyle = VALROTIA_Controls.ctlTextBox.CaseStyleType.NoChange
+        Me.dblHeight.CaseStyle = VALROTIA_Controls.ctlTextBox.CaseStyleType.MixedCase
         Me.dblHeight.CharacterTable = ""
         Me.dblHeight.FillChar = Global.Microsoft.VisualBasic.ChrW(95)
         Me.dblHeight.FocusSelect = False

@@ -495,7 +495,7 @@ Public Class frmImportData
             End If
         Next i
 
-        If Right(strField, 1) = "," Then BuildSQL = Mid(strField, 1, Len(strField) - 1)
+        If Strings.Right(strField, 1) = "," Then BuildSQL = Mid(strField, 1, Len(strField) - 1)
         Return BuildSQL
     End Function 'BuildSQL
     Private Function ImportData(ByVal v_index As Integer) As Object
@@ -553,7 +553,7 @@ Public Class frmImportData
             'UPGRADE_WARNING: Couldn't resolve default property of object sw.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6BA9B8D2-2A32-4B6E-8D36-44949974A5B4"'
             strFields = strFields & sw.Fields(cLoop).Name & ", "
         Next cLoop
-        strFields = Left(strFields, Len(strFields) - 2)
+        strFields = Strings.Left(strFields, Len(strFields) - 2)
 
 
         m_intStartLine = IIf(My.Forms.frmImportDataFields.chkFirstRowContainsFieldNames.Checked = True, 1, 0) 'Start the import from the 0th line or the 1st if the 0th is a header
@@ -622,10 +622,10 @@ Public Class frmImportData
                 End Select
             Next
 
-            If Len(strWhere) > 0 Then strWhere = Left(strWhere, Len(strWhere) - 2)
+            If Len(strWhere) > 0 Then strWhere = Strings.Left(strWhere, Len(strWhere) - 2)
 
             If bOK = True Then
-                strSQLValues = Left(strSQLValues, Len(strSQLValues) - 2)
+                strSQLValues = Strings.Left(strSQLValues, Len(strSQLValues) - 2)
                 strSQL = "INSERT INTO " & TableName & " (" &
                     strFields & ") VALUES (" & strSQLValues & ")"
                 On Error Resume Next

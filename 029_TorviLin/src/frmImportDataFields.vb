@@ -43,17 +43,17 @@ Partial Public Class frmImportDataFields
             End If
         End If
         If l_blnInStr Then
-            l_lngPos = InStr(r_lngLastPos + 1, v_strLine, IIf(l_blnInStr, v_strFieldDelim, "") & v_strFieldSep)
+            l_lngPos = InStr(CInt(r_lngLastPos + 1), v_strLine, IIf(l_blnInStr, v_strFieldDelim, "") & v_strFieldSep)
             l_lngPos = l_lngPos + 1
         Else
-            l_lngPos = InStr(r_lngLastPos + 1, v_strLine, v_strFieldSep)
+            l_lngPos = InStr(CInt(r_lngLastPos + 1), v_strLine, v_strFieldSep)
         End If
         If Len(v_strFieldDelim) > 0 Then
             ' When a delimiter is set, the separator found must be followed by a delimiter or
             ' another separator. Otherwise the search restarts for separator followed by
             ' delimiter.
             If Mid(v_strLine, l_lngPos + 1, 1) <> v_strFieldDelim And Mid(v_strLine, l_lngPos + 1, 1) <> v_strFieldSep Then
-                l_lngPos = InStr(r_lngLastPos + 1, v_strLine, v_strFieldSep & v_strFieldDelim)
+                l_lngPos = InStr(CInt(r_lngLastPos + 1), v_strLine, v_strFieldSep & v_strFieldDelim)
             End If
         End If
         If l_lngPos > 0 Then

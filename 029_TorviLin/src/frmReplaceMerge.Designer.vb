@@ -75,7 +75,7 @@ Partial Class frmReplaceMerge
         '
         Me.txtOrigValue.Alignment = System.Windows.Forms.HorizontalAlignment.Left
         Me.txtOrigValue.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.txtOrigValue.CaseStyle = VALROTIA_Controls.ctlTextBox.CaseStyleType.AsTyped
+        Me.txtOrigValue.CaseStyle = VALROTIA_Controls.ctlTextBox.CaseStyleType.MixedCase
         Me.txtOrigValue.CharacterTable = ""
         Me.txtOrigValue.Enabled = False
         Me.txtOrigValue.FillChar = "_"
@@ -104,7 +104,7 @@ Partial Class frmReplaceMerge
         '
         Me.txtNewValue.Alignment = System.Windows.Forms.HorizontalAlignment.Left
         Me.txtNewValue.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.txtNewValue.CaseStyle = VALROTIA_Controls.ctlTextBox.CaseStyleType.AsTyped
+        Me.txtNewValue.CaseStyle = VALROTIA_Controls.ctlTextBox.CaseStyleType.MixedCase
         Me.txtNewValue.CharacterTable = ""
         Me.txtNewValue.FillChar = "_"
         Me.txtNewValue.FocusSelect = False
@@ -144,7 +144,7 @@ Partial Class frmReplaceMerge
         Me.dblOrigValue.Name = "dblOrigValue"
         Me.dblOrigValue.SelText = ""
         Me.dblOrigValue.Size = New System.Drawing.Size(122, 20)
-        Me.dblOrigValue.Spin = VALROTIA_Controls.clsControls.SpinType.Standard
+        Me.dblOrigValue.Spin = VALROTIA_Controls.clsControls.SpinType.Right_Spin
         Me.dblOrigValue.SpinChange = 1.0R
         Me.dblOrigValue.TabIndex = 6
         Me.dblOrigValue.TextColor = System.Drawing.SystemColors.WindowText
@@ -167,7 +167,7 @@ Partial Class frmReplaceMerge
         Me.dblNewValue.Name = "dblNewValue"
         Me.dblNewValue.SelText = ""
         Me.dblNewValue.Size = New System.Drawing.Size(122, 20)
-        Me.dblNewValue.Spin = VALROTIA_Controls.clsControls.SpinType.Standard
+        Me.dblNewValue.Spin = VALROTIA_Controls.clsControls.SpinType.Right_Spin
         Me.dblNewValue.SpinChange = 1.0R
         Me.dblNewValue.TabIndex = 7
         Me.dblNewValue.TextColor = System.Drawing.SystemColors.WindowText
@@ -178,7 +178,7 @@ Partial Class frmReplaceMerge
         'dteOrigValue
         '
         Me.dteOrigValue.Enabled = False
-        Me.dteOrigValue.HourFormat = VALROTIA_Controls.ctlDateBox.HourFormatType.State24Hour
+        Me.dteOrigValue.HourFormat = VALROTIA_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dteOrigValue.Location = New System.Drawing.Point(99, 12)
         Me.dteOrigValue.MinuteChange = 0
         Me.dteOrigValue.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -199,7 +199,7 @@ Partial Class frmReplaceMerge
         '
         'dteNewValue
         '
-        Me.dteNewValue.HourFormat = VALROTIA_Controls.ctlDateBox.HourFormatType.State24Hour
+        Me.dteNewValue.HourFormat = VALROTIA_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dteNewValue.Location = New System.Drawing.Point(99, 38)
         Me.dteNewValue.MinuteChange = 0
         Me.dteNewValue.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -15,7 +15,7 @@ Partial Module SWMain
       "HideDelete 10 1|HidePrint 10 1|HideReplicate 10 1|ShowLetters 10 1|Flags 10 50|" & _
       "WrapJustBeforeImportOfEachRecord 10 1|Description 10 255|AdvancedFind 10 1|ReplaceMerge 10 1|" & _
       "ThreeLevel 10 1|UseTabTitles 10 1|UseTitle 10 1|ListOrder 10 255|WebHelpFile 10 255|FontName 10 50|" & _
-      "FontSize 4|FontBold 10 1|FontItalic 10 1", _
+      "FontSize 4|FontBold 10 1|FontItalic 10 1|ShowImport 10 1", _
       "RefColumn|Tab_LinkID 4|Col_ID 4|CName 10 128|SLabel 10 50|CType 10 1|Encrypt 10 1|CUCase 10 1|" & _
       "CustomFormat 10 50|Reference 10 1|Link_Tab_LinkID 4|Link_Col_ID 4|Link_Disp_Col_ID 4|Column_Ref 4|" & _
       "Description 10 255|CSize 4|CHeight 4|CMask 10 100|CMask_Char_Table 10 100|CReq 10 1|CDefVal 10 255|" & _
@@ -50,7 +50,7 @@ Partial Module SWMain
       "RefDBSpecific|Tab_LinkID 4|DBType 4|SysRowIDType 10 1|SysRowID 10 100", _
       "RefProperties|Flags 10 50|RedForRequired 10 1|SnapToIncr 4", _
       "REFFIELDLOOKUP|Tab_LinkID 4|Col_ID 4", _
-      "SeqNumbers|Tab_LinkID 4"}
+      "SeqNumbers|Tab_LinkID 4|Column_Ref 4"}
     Dim arrColDefs(UBound(arrTables), 1) As Object
     Dim j As Integer, i As Integer
     For j = 0 To UBound(arrTables)

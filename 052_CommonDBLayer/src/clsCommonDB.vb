@@ -201,7 +201,8 @@ Public Class clsCommonDB
     ''' The ODBC path reaches MariaDB, which lacks some T-SQL that the callers write. Right before a
     ''' command runs: SELECT TOP n becomes LIMIT n, IsNull(a, b) IFNULL(a, b), CONVERT(DateTime,
     ''' 'MM/dd/yyyy ...', 101) a date literal, a table-qualified ORDER BY after a UNION names the
-    ''' result's columns, and SET NOCOUNT ON INSERT ... SELECT @@IDENTITY As X is INSERT ... RETURNING X.
+    ''' result's columns, SET NOCOUNT ON INSERT ... SELECT @@IDENTITY As X is INSERT ... RETURNING X, and
+    ''' the column MaxValue is quoted.
     ''' Everything else is sent as written.
     ''' </summary>
     Private Function ODBCDialect(ByVal v_strSQL As String) As String
@@ -216,6 +217,8 @@ Public Class clsCommonDB
         End If
         v_strSQL = Regex.Replace(v_strSQL, "\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)
+        ' MaxValue, a column of the screen definitions, is a reserved word in MariaDB: quoted outside literals.
+        v_strSQL = Regex.Replace(v_strSQL, "(?<![\[\w'])MaxValue(?![\]\w'])", "[MaxValue]", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "^\s*SET NOCOUNT ON\s+(INSERT\b.*?)\s+SELECT @@IDENTITY As (\w+)\s*$", "$1 RETURNING $2", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         Return v_strSQL
     End Function

@@ -16,6 +16,20 @@ Partial Public Module CommonQuery
         Main_Screen = 1
         Grids_On_Main = 2
         Grids_On_Grids_On_Main = 3
+        ' Names the hosts use: the same four depths.
+        Advanced = 0
+        GlobalLevel = 0
+        Search = 0
+        ltAllSavedQueries = 0
+        FieldLevel = 1
+        intCurrent = 1
+        Medium = 2
+        Filters = 2
+        QUERY = 2
+        intDetails = 2
+        lvlWizard = 2
+        LevelThree = 3
+        Maxlevel = 3
     End Enum
 
     ''' <summary>

@@ -299,7 +299,7 @@ Partial Public Module CommonQuery
 								Case Else
 									If colWhere(intLoop1).CurrDatePlus Then colWhere(intLoop1).Value = DateAdd("d", colWhere(intLoop1).Value, Now())
 									strWhere = strWhere & strAddCommand & strSelectField & " " & Trim(colWhere(intLoop1).Operation)
-									strWhere = strWhere & " Date(" & Year(colWhere(intLoop1).Value) & ", " & Month(colWhere(intLoop1).Value) & ", " & Day(colWhere(intLoop1).Value) & ")" & IIf(Len(Trim(strAddCommand)) > 0, ")", "")
+									strWhere = strWhere & " Date(" & Year(colWhere(intLoop1).Value) & ", " & Month(colWhere(intLoop1).Value) & ", " & DateAndTime.Day(colWhere(intLoop1).Value) & ")" & IIf(Len(Trim(strAddCommand)) > 0, ")", "")
 
 							End Select
 

@@ -95,7 +95,7 @@ Partial Class frmDisplayFields
         Me.txtFieldSize.MouseIcon = System.Windows.Forms.Cursors.Default
         Me.txtFieldSize.Name = "txtFieldSize"
         Me.txtFieldSize.Size = New System.Drawing.Size(102, 20)
-        Me.txtFieldSize.Spin = VALROTIA_Controls.clsControls.SpinType.Standard
+        Me.txtFieldSize.Spin = VALROTIA_Controls.clsControls.SpinType.Right_Spin
         Me.txtFieldSize.SpinChange = 1
         Me.txtFieldSize.TabIndex = 2
         Me.txtFieldSize.TextColor = System.Drawing.SystemColors.WindowText
@@ -215,7 +215,7 @@ Partial Class frmDisplayFields
         Me.txtFieldNumChars.MouseIcon = System.Windows.Forms.Cursors.Default
         Me.txtFieldNumChars.Name = "txtFieldNumChars"
         Me.txtFieldNumChars.Size = New System.Drawing.Size(71, 20)
-        Me.txtFieldNumChars.Spin = VALROTIA_Controls.clsControls.SpinType.Standard
+        Me.txtFieldNumChars.Spin = VALROTIA_Controls.clsControls.SpinType.Right_Spin
         Me.txtFieldNumChars.SpinChange = 1
         Me.txtFieldNumChars.TabIndex = 8
         Me.txtFieldNumChars.TextColor = System.Drawing.SystemColors.WindowText
@@ -245,7 +245,7 @@ Partial Class frmDisplayFields
         Me.txtFmtIntDigits.MouseIcon = System.Windows.Forms.Cursors.Default
         Me.txtFmtIntDigits.Name = "txtFmtIntDigits"
         Me.txtFmtIntDigits.Size = New System.Drawing.Size(41, 20)
-        Me.txtFmtIntDigits.Spin = VALROTIA_Controls.clsControls.SpinType.Standard
+        Me.txtFmtIntDigits.Spin = VALROTIA_Controls.clsControls.SpinType.Right_Spin
         Me.txtFmtIntDigits.SpinChange = 1
         Me.txtFmtIntDigits.TabIndex = 9
         Me.txtFmtIntDigits.TextColor = System.Drawing.SystemColors.WindowText
@@ -275,7 +275,7 @@ Partial Class frmDisplayFields
         Me.txtFmtDecDigits.MouseIcon = System.Windows.Forms.Cursors.Default
         Me.txtFmtDecDigits.Name = "txtFmtDecDigits"
         Me.txtFmtDecDigits.Size = New System.Drawing.Size(41, 20)
-        Me.txtFmtDecDigits.Spin = VALROTIA_Controls.clsControls.SpinType.Standard
+        Me.txtFmtDecDigits.Spin = VALROTIA_Controls.clsControls.SpinType.Right_Spin
         Me.txtFmtDecDigits.SpinChange = 1
         Me.txtFmtDecDigits.TabIndex = 10
         Me.txtFmtDecDigits.TextColor = System.Drawing.SystemColors.WindowText

@@ -144,7 +144,7 @@ Partial Class frmFilterFields
         '
         'dteValue
         '
-        Me.dteValue.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.E12
+        Me.dteValue.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dteValue.Location = New System.Drawing.Point(127, 87)
         Me.dteValue.MinuteChange = 0
         Me.dteValue.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -195,7 +195,7 @@ Partial Class frmFilterFields
         Me.dblValue.MouseIcon = System.Windows.Forms.Cursors.Default
         Me.dblValue.Name = "dblValue"
         Me.dblValue.Size = New System.Drawing.Size(76, 21)
-        Me.dblValue.Spin = VBP_Controls.clsControls.SpinType.None
+        Me.dblValue.Spin = VBP_Controls.clsControls.SpinType.No_Spin
         Me.dblValue.SpinChange = 1.0R
         Me.dblValue.TabIndex = 8
         Me.dblValue.TextColor = System.Drawing.SystemColors.WindowText
@@ -206,7 +206,7 @@ Partial Class frmFilterFields
         '
         Me.txtValue.Alignment = System.Windows.Forms.HorizontalAlignment.Left
         Me.txtValue.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.txtValue.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.[Default]
+        Me.txtValue.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
         Me.txtValue.CharacterTable = ""
         Me.txtValue.FillChar = "_"
         Me.txtValue.FocusSelect = False

@@ -56,7 +56,7 @@ Public Class frmOpenQuery
             ' Both restores are keyed by RowID, not by the displayed name.
             QBParent.RestoreSelect(lstThis.Value)
             QBParent.RestoreWhere(lstThis.Value)
-            QBParent.QueryID = lstThis.Text
+            QBParent.QueryID(lstThis.Value) = lstThis.Text
             Me.Close()
         Else
             MsgBox("Please Select a Query!", MsgBoxStyle.OkOnly, "Query Builder")

@@ -70,7 +70,7 @@ Partial Class frmPageSetup
         Me.txtCopies.MouseIcon = System.Windows.Forms.Cursors.Default
         Me.txtCopies.Name = "txtCopies"
         Me.txtCopies.Size = New System.Drawing.Size(49, 20)
-        Me.txtCopies.Spin = VALROTIA_Controls.clsControls.SpinType.ctlcSpinUpDown
+        Me.txtCopies.Spin = VALROTIA_Controls.clsControls.SpinType.Right_Spin
         Me.txtCopies.SpinChange = 1.0R
         Me.txtCopies.TabIndex = 1
         Me.txtCopies.TextColor = System.Drawing.SystemColors.WindowText

@@ -10,6 +10,8 @@ Public Module Utility
 		Dim l_lngHBorderWidght As Integer
 		Dim l_lngVBorderHeight As Integer
 
+		' A control not yet placed on a form has no borders to read; callers then use their defaults.
+		If r_objForm Is Nothing Then Return False
 		With r_objForm
 			l_lngHBorderWidght = (.Width - .ClientSize.Width) / 2
 			l_lngVBorderHeight = (.Height - .ClientSize.Height)
@@ -684,7 +686,7 @@ Public Module Utility
 				l_lngPos = InStr(strString, "'")
 				While l_lngPos > 0
 					strString = Left(strString, l_lngPos) & "'" & Mid(strString, l_lngPos + 1)
-					l_lngPos = InStr(l_lngPos + 2, strString, "'")
+					l_lngPos = InStr(CInt(l_lngPos + 2), strString, "'")
 				End While
 				ApConv = strString
 			End If

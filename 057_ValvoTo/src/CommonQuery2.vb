@@ -1,4 +1,4 @@
-Module CommonQuery2
+Public Module CommonQuery2
   ''' <summary>
   ''' Applies per-table dataset and filter rules when the DPS flag is present. The table name is
   ''' matched case-insensitively.
