@@ -132,3 +132,8 @@ ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS IncludeInLookupList VarChar(1), AD
 -- 030_ElriVia: the main menu that its pages show (SecurityHTML.SOLROTIAMainMenu).
 CREATE TABLE IF NOT EXISTS ScreenText (RowID Int AUTO_INCREMENT PRIMARY KEY);
 ALTER TABLE ScreenText ADD COLUMN IF NOT EXISTS Section1 VarChar(50), ADD COLUMN IF NOT EXISTS SubSection VarChar(50), ADD COLUMN IF NOT EXISTS MenuOrder Int, ADD COLUMN IF NOT EXISTS TextOrder Int, ADD COLUMN IF NOT EXISTS ScreenLink VarChar(255), ADD COLUMN IF NOT EXISTS PictureURL VarChar(255), ADD COLUMN IF NOT EXISTS Target VarChar(50), ADD COLUMN IF NOT EXISTS SubMenu VarChar(50), ADD COLUMN IF NOT EXISTS Field6 VarChar(50), ADD COLUMN IF NOT EXISTS English VarChar(255);
+-- 056_ASP / 031_ASP (the web site's login, web/layout): the per-user session row that SecurityHTML.InitializeVariable
+-- writes at login, and a user to log in with from the start command: ADMIN, password RESULTS (Field values in their xx_crypt form).
+CREATE TABLE IF NOT EXISTS SessionVariables (UserID VarChar(50) PRIMARY KEY, ContactID Int, projectType VarChar(50), QBRedirect VarChar(255), returnUrl VarChar(255), SystemRowID Int, TableNumber Int, QtyOrdered Double, QtyShipped Double, TotalPrice Double, TaxAmount Double);
+INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) VALUES ('Admin', '26', '4277868287', '4277868287', '4245545055', '55', '59466062536160', 'Y', '26', 'Y', 1, 0, '');
+INSERT INTO SecGroups (Field1, Field2) VALUES ('26', '4277868287829293917493889192');

@@ -12,7 +12,6 @@ using System.Windows.Forms.Design;
 using System.Drawing.Text;
 
 using BRIRENEX.WebPlanner;
-using BRIRENEX.WebPlanner.Attributes;
 using BRIRENEX.WebPlanner.Design;
 
 namespace BRIRENEX.WebPlanner {

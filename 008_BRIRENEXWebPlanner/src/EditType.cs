@@ -30,6 +30,7 @@ namespace BRIRENEX.WebPlanner
 		/// <summary>
 		/// Editing functionality is disabled.
 		/// </summary>
-		None
+		None,
+		Default
 	}
 }

@@ -12,7 +12,6 @@ namespace BRIRENEX.WebPlanner
 	using System.Web.UI.HtmlControls;
 
 	using BRIRENEX.WebPlanner.Design;
-	using BRIRENEX.WebPlanner.DataStore;
 
 	public partial class MonthPlanner : System.Web.UI.WebControls.DataBoundControl, IPostBackEventHandler, IPostBackDataHandler, IPlanner
 	{

@@ -99,7 +99,7 @@ namespace BRIRENEX.WebPlanner
 					 
 						string strid = e.Substring(9);
 						var args = new PlannerCellsSelectedDTEventArgs(_selectedEventBegin, _selectedEventEnd);
-						if (ay != null) ay(this, args);
+						if (CellsSelected != null) CellsSelected(this, args);
 					}
 
 					if (e.IndexOf("UpdEdit") >= 0) //update Edit
@@ -143,7 +143,7 @@ namespace BRIRENEX.WebPlanner
 							e = e.Remove(0, 12);
 							String[] par = e.Split(Convert.ToChar("^"));
 							var args = new LinkRefClickEventArgs(par[0], int.Parse(par[1]));
-							if (ax != null) ax(this, args);
+							if (EventLinkClicked != null) EventLinkClicked(this, args);
 
 						}
 						

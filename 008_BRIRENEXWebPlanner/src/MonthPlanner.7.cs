@@ -381,10 +381,10 @@ namespace BRIRENEX.WebPlanner
 
 				TT = anEvent.Hint;
 
-				if (OnEventHint!=null)
+				if (bv!=null)
 				{ 
 					PlannerEventHintEventArgs args = new PlannerEventHintEventArgs(Items.IndexOf(anEvent),anEvent,TT);
-					OnEventHint(this,args);
+					bv(this,args);
 					TT=args.Hint.Replace("\"","'");
 				}				
 
@@ -402,7 +402,7 @@ namespace BRIRENEX.WebPlanner
 				if (ClientEvents.EventDoubleClick!=string.Empty) MouseEvents +=  " ondblclick=\"" + ElementID + "ceDC(" + Items.IndexOf(anEvent).ToString() + ");\"";
 
 
-				if (anEvent.Hint!=string.Empty || OnEventHint!=null)
+				if (anEvent.Hint!=string.Empty || bv!=null)
 					_hiddenHints.Append("<DIV id=\"" + ElementID + "HNT" + _events.IndexOf(anEvent).ToString() + "\" class=\"" +  ElementID.Replace("_","") + "Hint\">" + TT + "</DIV>");
 
 
@@ -853,7 +853,7 @@ namespace BRIRENEX.WebPlanner
 									",event,true,'" + anEvent.ShowViewTarget.ToString().ToLower() + "')";
 							}
 							else
-								if (OnEventCustomClick != null)
+								if (bh != null)
 							{
 								vC+="__doPostBack('" + ElementID + "','CustomClick#" + _events.IndexOf(anEvent).ToString() + "')";
 							}

@@ -13,72 +13,7 @@ namespace BRIRENEX.WebPlanner
   using BRIRENEX.WebPlanner.Design;
   using System.Drawing.Imaging;
 
-  #region Event delegates
 
-  /// <summary>
-  /// delegate for PlannerEvent double-click
-  /// </summary>
-  public delegate void PlannerDoubleClickEventDTHandler(object sender, PlannerCellDTEventArgs e);
-
-  /// <summary>
-  /// delegate for PlannerCell related click event
-  /// </summary>
-  public delegate void MonthPlannerClickHandler(object sender, PlannerCellEventArgs e);
-
-  /// <summary>
-  /// Handler for click events on a single planner event, such as caption changes, custom glyph
-  /// clicks, custom edits and selection.
-  /// </summary>
-  public delegate void PlannerEventClickHandler(object sender, PlannerEventClickEventArgs e);
-
-  /// <summary>
-  /// Handler for notifications that carry one planner event, used for create, delete, edit, insert,
-  /// retrieve and update.
-  /// </summary>
-  public delegate void PlannerEventEventHandler(object sender, PlannerEventEventArgs e);
-
-  /// <summary>
-  /// Handler raised before a planner event is deleted; its args type is separate from the
-  /// after-delete handler.
-  /// </summary>
-  public delegate void PlannerEventDeletingEventHandler(object sender, PlannerEventDeletingEventArgs e);
-
-  /// <summary>
-  /// Handler raised before a planner event is inserted into the data store.
-  /// </summary>
-  public delegate void PlannerEventInsertingEventHandler(object sender, PlannerEventInsertingEventArgs e);
-
-  /// <summary>
-  /// Handler for a move of a planner event; it is also used for the FailedMove event.
-  /// </summary>
-  public delegate void PlannerEventMoveDTHandler(object sender, PlannerEventMoveDTEventArgs e);
-
-  /// <summary>
-  /// Handler for a resize of a planner event; it is also used for the FailedResize event.
-  /// </summary>
-  public delegate void PlannerEventResizeDTHandler(object sender, PlannerEventResizeDTEventArgs e);
-
-  /// <summary>
-  /// Handler raised once after the whole set of planner events has been retrieved.
-  /// </summary>
-  public delegate void PlannerCollectionEventHandler(object sender, PlannerCollectionEventArgs e);
-
-  /// <summary>
-  /// Handler raised while each planner event is rendered, so the hint text can be customized.
-  /// </summary>
-  public delegate void PlannerEventHintHandler(object sender, PlannerEventHintEventArgs e);
-
-  /// <summary>
-  /// Handler for the ChangeSelectQuery event in the Data category.
-  /// </summary>
-  public delegate void ChangeSelectQueryEventHandler(object sender, ChangeSelectQueryEventArgs e);
-
-  /// <summary>
-  /// Handler for a failed creation of a planner event.
-  /// </summary>
-  public delegate void PlannerEventCreateDTHandler(object sender, PlannerEventCreateDTEventArgs e);
-
-  #endregion
 
   #region EventArgs
 

@@ -9,7 +9,6 @@ using System.Text;
 using System.IO;
 using System.Threading;
 using System.Globalization;
-using AxSHDocVw;
 
 namespace BRIRENEX.WebPlanner
 {
@@ -58,8 +57,8 @@ namespace BRIRENEX.WebPlanner
             // and resource lookup does not. Handlers of CultureChanged run after the thread
             // culture is already set.
             Thread.CurrentThread.CurrentCulture = ci;
-            if (CultureChanged != null)
-              CultureChanged(this,EventArgs.Empty);
+            if (f != null)
+              f(this,EventArgs.Empty);
           }
           
         }

@@ -6,8 +6,6 @@ using System.ComponentModel;
 using System.ComponentModel.Design;
 using System.Text;
 using System.Drawing;
-using SHDocVw;
-using IPNCOLORCODE;
 using System.Drawing.Design;
 using System.ComponentModel.Design.Serialization;
 using System.Resources;

@@ -15,7 +15,6 @@ using System.Security.Policy;
 #region COM interfaces
 
 #if (!GECKO)
-using SHDocVw;
 #endif
 
 #endregion

@@ -46,7 +46,7 @@ namespace BRIRENEX.WebPlanner
                     // the script text is built.
                     System.Threading.Thread.CurrentThread.CurrentCulture = userCulture;
                     //user culture overrules private culture
-                    if (null != az) az(this, EventArgs.Empty);
+                    if (null != CultureChanged) CultureChanged(this, EventArgs.Empty);
                 }
             }
                         
@@ -422,7 +422,7 @@ namespace BRIRENEX.WebPlanner
                 this.EventCaption.ShowChangeConfirm.ToString() + @"','" + this.EventCaption.ChangeConfirmText.Replace("'","&#39;") + @"','" + 
                 // 2002-07-27 ready for drop invalid news
                 this.Alerts.DroppedInvalidPeriod  + @"','" + 
-                (this.ay != null).ToString() + @"','" + (this.bi != null).ToString() + @"','" + (this.bs != null).ToString() + @"','" + l_SelMode + @"','" + this.KeyboardEnabled.ToString() + 
+                (this.CellsSelected != null).ToString() + @"','" + (this.bi != null).ToString() + @"','" + (this.bs != null).ToString() + @"','" + l_SelMode + @"','" + this.KeyboardEnabled.ToString() + 
                 @"','" + l_UseDetailEdit + @"','" + l_DetailEditEditTarget + @"','" + l_DetailEditViewTarget + @"','" + l_RecurrencyTarget + @"','" + l_CustomPageTarget + @"','" + 
                 this.DetailEdit.Width.ToString() + @"','" + this.DetailEdit.Height.ToString() + @"','" + this.DetailEdit.Left.ToString() + @"','" + this.DetailEdit.Top.ToString() + @"','" + 
                 l_DetailEditRequestParams + @"','" + l_DetailEditPosition + @"','" + l_DroppedOnIvalid + @"'," + 

@@ -11,10 +11,10 @@ Imports System.Data.OleDb
 
 
 Partial Public Class Calendar
-    Inherits System.Web.UI.Page
+    Inherits XForm
 
     Dim Sys As CommonSystem.clsSystem
-    Public CalendarActivities As WebActivities.clsCalendar
+    Public CalendarActivities As clsCalendar
     Private pageTitle As System.Web.UI.HtmlControls.HtmlGenericControl
 
 #Region " Web Form Designer Generated Code "
@@ -49,7 +49,7 @@ Partial Public Class Calendar
 
             Sys.BannerHTML = ResultsCommon.BannerString(Sys, Sys.BannerHeight, True)
 
-            CalendarActivities = New ElriVia.WebActivities.clsCalendar
+            CalendarActivities = New clsCalendar
 
             CalendarActivities.Sys = Sys
             CalendarActivities.Sys.objCommonDB.ContinuousConnection = False
@@ -216,7 +216,7 @@ Partial Public Class Calendar
         ' For all users the day shows one column per user resource. Items use the True filter,
         ' while resources use the False filter.
         If CalendarActivities.UserList = 0 Then
-            ResultsDayController.DayMapping = DayMapType.MultipleResources
+            ResultsDayController.DayMapping = DayMapType.MultiResource
         End If
 
     End Sub

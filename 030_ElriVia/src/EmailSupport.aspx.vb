@@ -7,7 +7,7 @@ Imports System.Web.UI.HtmlControls
 Imports CommonSystem
 Imports clientsecurity
 Public Class EmailSupport
-    Inherits System.Web.UI.Page
+    Inherits XForm
     Protected WithEvents Form1 As System.Web.UI.HtmlControls.HtmlForm
     Protected WithEvents ltlHeader As System.Web.UI.WebControls.Literal
     Protected WithEvents MainMenu As System.Web.UI.WebControls.Literal
@@ -66,7 +66,7 @@ Public Class EmailSupport
     Protected WithEvents dgPager As clsDataGridPager
     Protected WithEvents lblPage As System.Web.UI.WebControls.Label
     Protected WithEvents vsFilters As System.Web.UI.WebControls.ValidationSummary
-    Public EmailActivities As WebActivities.clsEmails
+    Public EmailActivities As clsEmails
     Dim Sys As clsSystem
     Dim title As HtmlGenericControl
     Dim m_strSysRowID As String
@@ -97,7 +97,7 @@ Public Class EmailSupport
 
         SetLicensingValues(Sys)
         Sys.BannerHTML = BannerString(Sys, Sys.BannerHeight, True)
-        EmailActivities = New WebActivities.clsEmails
+        EmailActivities = New clsEmails
         EmailActivities.Sys = Sys
         EmailActivities.Sys.objCommonDB.ContinuousConnection = False
 

@@ -5,7 +5,7 @@ Imports Utility
 Imports devBiz.Net.Mail
 Imports devBiz.Net.Mail.Imap
 
-Module Lib_SOLROTIA_Email_Support
+Public Module Lib_SOLROTIA_Email_Support
 
     Public Sub GetEmailValues(ByVal Sys As CommonSystem.clsSystem, _
                 ByVal R_objSW As ScreenWizard.clsSW)

@@ -5,7 +5,7 @@ Imports ElriVia.WebActivities
 #End Region
 
 Public Class RapidComplete
-Inherits System.Web.UI.Page
+Inherits XForm
 
 #Region " Web Form Designer Generated Code "
 
@@ -97,7 +97,7 @@ Inherits System.Web.UI.Page
 		Dim iAutoEventID As String
 		Dim strBillable As String
 		Dim strOverridePrice As String
-		Dim WAM As WebActivities.clsWAM
+		Dim WAM As clsWAM
 		Dim strSQL As String
 
 		' Validators are only enforced for billable activities; a failed check leaves without

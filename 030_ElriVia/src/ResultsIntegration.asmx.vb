@@ -210,7 +210,7 @@ EndStep:
         Dim strUser As String = ""
         Dim strPW As String = ""
         Dim xmlDoc As New XmlDataDocument
-        Dim importContacts As ElriVia.ValroRixImportExport.clsImportExport
+        Dim importContacts As ValroRixImportExport.clsImportExport
         Dim xmlError As XmlDataDocument = Nothing
         Dim dsAssociates As DataSet
 

@@ -8,8 +8,8 @@ Imports CommonDBLayer
 ''' reused by the postback handlers.
 ''' </summary>
 Public Class SWPreview
-    Inherits System.Web.UI.Page
-    Public MailMerge As WebActivities.clsMailMerge
+    Inherits XForm
+    Public MailMerge As clsMailMerge
     Private Sys As clsSystem
 
     Private m_strEMailTo As String = ""
@@ -18,7 +18,7 @@ Public Class SWPreview
     Private m_strSysRow As String = ""
     Private m_strLettersWhereClause As String = ""
 
-    Private title As System.Web.UI.HtmlControls.HtmlGenericControl
+    Protected title As System.Web.UI.HtmlControls.HtmlGenericControl
 
 #Region " Web Form Designer Generated Code "
 
@@ -45,7 +45,7 @@ Public Class SWPreview
             Response.Redirect("Login.aspx?activity=security")
         Else
 
-            MailMerge = New WebActivities.clsMailMerge
+            MailMerge = New clsMailMerge
             MailMerge.Sys = Sys
             MailMerge.Sys.objCommonDB.ContinuousConnection = False
 
@@ -134,7 +134,7 @@ Public Class SWPreview
     Private Function GetText() As String
         Dim MergeText As String
         Dim RecordSet As New Arrayset
-        SWDocumentsCode.LoadMergeFields(Sys.objRefCommonDB, Val(m_lngTableNumber), RecordSet, True, Nothing)
+        SWDocumentsCode.LoadMergeFields(Sys, Sys.objRefCommonDB, Val(m_lngTableNumber), RecordSet, True, Nothing)
         If CC(Session.Item("LettersWhereClause")).Length > 0 Then
             MergeText = SWDocumentsCode.MergeDocument(Sys, m_lngTableNumber, RecordSet, Session.Item("LettersWhereClause"), MailMerge.GetDocumentText(m_lngLetterID), "", 0, "", "", "", "", "", False, "")
 

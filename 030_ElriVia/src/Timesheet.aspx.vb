@@ -5,10 +5,10 @@ Imports System.Web.UI.WebControls
 Imports System.Drawing
 
 Public Class Timesheet
-    Inherits System.Web.UI.Page
+    Inherits XForm
 
     Private Sys As CommonSystem.clsSystem
-    Public TimesheetModule As WebActivities.clsTimesheet
+    Public TimesheetModule As clsTimesheet
 
 #Region " Web Form Designer Generated Code "
 
@@ -43,7 +43,7 @@ Public Class Timesheet
             ResultsCommon.SetLicensingValues(Sys)
 
             Sys.BannerHTML = ResultsCommon.BannerString(Sys, Sys.BannerHeight, True)
-            TimesheetModule = New WebActivities.clsTimesheet
+            TimesheetModule = New clsTimesheet
             TimesheetModule.Sys = Sys
             TimesheetModule.Sys.objCommonDB.ContinuousConnection = False
             lblErrors.Visible = False
@@ -293,7 +293,7 @@ Public Class Timesheet
 
     Public Function GetSummaryURL(ByVal URLType As String, Optional ByVal ContactID As String = "", Optional ByVal ProjectCode As String = "", Optional ByVal ActivityType As String = "") As String
         Dim strResult As String
-        Dim objTimeSheetModule As New WebActivities.clsTimesheet
+        Dim objTimeSheetModule As New clsTimesheet
         Dim strWhereClause As String = ""
         Dim strSortClause As String = ""
         Dim bolDetailsView As Boolean
@@ -451,7 +451,7 @@ Public Class Timesheet
 
     Public Sub dgTimeEntryGrid_Update(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs)
 
-        Dim objTimeSheetModule As New WebActivities.clsTimesheet
+        Dim objTimeSheetModule As New clsTimesheet
         Dim intResult As Integer
         Dim intUpdateCount As Integer
         Dim strUser As String
@@ -562,7 +562,7 @@ Public Class Timesheet
 
     Public Sub TimeEntryGridAction(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles dgTimeEntryGrid.ItemCommand
 
-        Dim objTimeSheetModule As New WebActivities.clsTimesheet
+        Dim objTimeSheetModule As New clsTimesheet
         Dim intResult As Integer
 
         Dim strUser As String

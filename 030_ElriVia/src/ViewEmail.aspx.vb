@@ -1,7 +1,7 @@
 Imports devBiz.Net.Mail
 
 Public Class ViewEmail
-    Inherits System.Web.UI.Page
+    Inherits XForm
 
     Protected WithEvents Form1 As System.Web.UI.HtmlControls.HtmlForm
     Protected WithEvents ltlHeader As System.Web.UI.WebControls.Literal

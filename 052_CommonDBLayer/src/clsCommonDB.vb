@@ -215,6 +215,8 @@ Public Class clsCommonDB
             l_objMatch = Regex.Match(v_strSQL, "\bORDER\s+BY\s+(?<o>[^()]*)$", RegexOptions.IgnoreCase)
             If l_objMatch.Success Then v_strSQL = v_strSQL.Substring(0, l_objMatch.Groups("o").Index) & Regex.Replace(l_objMatch.Groups("o").Value, "\b\w+\.(\w+)", "$1")
         End If
+        ' A batch of two SELECTs, the first ending in ORDER BY, needs a separator (the DSN allows several statements).
+        v_strSQL = Regex.Replace(v_strSQL, "(?<=\bORDER\s+BY\s+[\w.\[\], ]+?)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)
         ' MaxValue, a column of the screen definitions, is a reserved word in MariaDB: quoted outside literals.

@@ -35,7 +35,7 @@ Public Class BackgroundWorker
     ''' A second call while running starts another thread and replaces the arguments and the tracked
     ''' thread.
     ''' </summary>
-    Public Sub RunWorker(ByVal arguments() As Object)
+    Public Sub RunWorker(ByVal ParamArray arguments() As Object)
         _arguments = arguments
         _innerThread = New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf Worker))
         _innerThread.Start()

@@ -1,6 +1,6 @@
 Imports System.Xml
 
-Module ConstantContact
+Public Module ConstantContact
     ''' <summary>
     ''' Module fields are shared by every request and session in the application, not kept per user.
     ''' </summary>

@@ -112,7 +112,7 @@ ErrorHandler:
     End Function
 
     Public Function TextBetween(ByVal v_strLine As String, ByVal v_strStartChar As String, ByVal v_strEndChar As String, _
-           ByVal v_blnInclusive As Boolean) As String
+           Optional ByVal v_blnInclusive As Boolean = False) As String
         Dim l_intStartPosition As Integer, l_intEndPosition As Integer
 
         TextBetween = ""

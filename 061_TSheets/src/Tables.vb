@@ -88,6 +88,7 @@ Namespace Results
         SALES_QUOTES_DETAILS = 108
         XCONTACT_RELATIONS = 502
         XFILE_SECURITY_BY_USER = 72
+        CONTACTCATEGORIES = 26 ' 028's number for Results_ContactCategories
     End Enum
 End Namespace
 

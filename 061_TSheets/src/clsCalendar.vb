@@ -9,6 +9,15 @@ Public Class clsCalendar
     Inherits WebActivities
 #Region " Class Properties "
 
+    Public Property CalendarRefresh() As Boolean
+        Get
+            Return CType(Sys.WebParent.Session("CalendarRefresh"), Boolean)
+        End Get
+        Set(ByVal Value As Boolean)
+            Sys.WebParent.Session("CalendarRefresh") = Value
+        End Set
+    End Property
+
     Public Property CalendarIsParent() As Boolean
         Get
             Return CBool(Sys.WebParent.XSession()("CIP"))

@@ -47,6 +47,7 @@ namespace devBiz.Net.Mail
             MessageDateTime = message.Date.LocalDateTime;
             From = AddressCollection.From(message.From).FirstOrDefault() ?? new Address("");
             To = AddressCollection.From(message.To);
+            Cc = AddressCollection.From(message.Cc);
             PlainMessage = new MessageBody { Body = message.TextBody ?? "" };
             HtmlMessage = new MessageBody { Body = message.HtmlBody ?? "" };
             Attachments.AddRange(message.Attachments.Select(a => new Attachment(a)));
@@ -57,6 +58,7 @@ namespace devBiz.Net.Mail
         public DateTime Date => MessageDateTime;
         public Address From { get; set; }
         public AddressCollection To { get; set; }
+        public AddressCollection Cc { get; set; }
         public MessageBody PlainMessage { get; set; }
         public MessageBody HtmlMessage { get; set; }
         public AttachmentCollection Attachments { get; } = new AttachmentCollection();
