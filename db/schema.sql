@@ -126,7 +126,7 @@ UPDATE SeqNumbers SET Column_Ref = 100000 WHERE IFNULL(Column_Ref, 0) < 100000;
 
 -- 030_ElriVia (its calendar page, through 061's clsCalendar and WebActivities): the day's activities with their
 -- user, contact and activity type, and the users of the user list.
-ALTER TABLE Results_Activities ADD COLUMN IF NOT EXISTS Completed VarChar(1), ADD COLUMN IF NOT EXISTS StartDate DateTime, ADD COLUMN IF NOT EXISTS StartTime DateTime, ADD COLUMN IF NOT EXISTS EndDate DateTime, ADD COLUMN IF NOT EXISTS EndTime DateTime, ADD COLUMN IF NOT EXISTS AllDayActivity VarChar(1), ADD COLUMN IF NOT EXISTS ShowLinkedInfo VarChar(1), ADD COLUMN IF NOT EXISTS AlarmIsSet VarChar(1), ADD COLUMN IF NOT EXISTS AlarmRemindBefore Int, ADD COLUMN IF NOT EXISTS NextAlarm DateTime, ADD COLUMN IF NOT EXISTS ActivityType VarChar(50), ADD COLUMN IF NOT EXISTS Priority VarChar(20), ADD COLUMN IF NOT EXISTS DurationTotal Double, ADD COLUMN IF NOT EXISTS AssociateID Int, ADD COLUMN IF NOT EXISTS DocumentID Int, ADD COLUMN IF NOT EXISTS ColorInCalendar Int, ADD COLUMN IF NOT EXISTS AssignedTo VarChar(50), ADD COLUMN IF NOT EXISTS ShowInCalendar VarChar(1), ADD COLUMN IF NOT EXISTS ShowInTaskPad VarChar(1), ADD COLUMN IF NOT EXISTS Private VarChar(1);
+ALTER TABLE Results_Activities ADD COLUMN IF NOT EXISTS Completed VarChar(1), ADD COLUMN IF NOT EXISTS StartDate DateTime, ADD COLUMN IF NOT EXISTS StartTime VarChar(8), ADD COLUMN IF NOT EXISTS EndDate DateTime, ADD COLUMN IF NOT EXISTS EndTime VarChar(8), ADD COLUMN IF NOT EXISTS AllDayActivity VarChar(1), ADD COLUMN IF NOT EXISTS ShowLinkedInfo VarChar(1), ADD COLUMN IF NOT EXISTS AlarmIsSet VarChar(1), ADD COLUMN IF NOT EXISTS AlarmRemindBefore Int, ADD COLUMN IF NOT EXISTS NextAlarm DateTime, ADD COLUMN IF NOT EXISTS ActivityType VarChar(50), ADD COLUMN IF NOT EXISTS Priority VarChar(20), ADD COLUMN IF NOT EXISTS DurationTotal Double, ADD COLUMN IF NOT EXISTS AssociateID Int, ADD COLUMN IF NOT EXISTS DocumentID Int, ADD COLUMN IF NOT EXISTS ColorInCalendar Int, ADD COLUMN IF NOT EXISTS AssignedTo VarChar(50), ADD COLUMN IF NOT EXISTS ShowInCalendar VarChar(1), ADD COLUMN IF NOT EXISTS ShowInTaskPad VarChar(1), ADD COLUMN IF NOT EXISTS Private VarChar(1);
 CREATE TABLE IF NOT EXISTS Lookup_ActivityTypes (Code VarChar(50), DEFAULTCOLORINCALENDAR Int);
 ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS IncludeInLookupList VarChar(1), ADD COLUMN IF NOT EXISTS FullName VarChar(100);
 -- 030_ElriVia: the main menu that its pages show (SecurityHTML.SOLROTIAMainMenu).
@@ -137,3 +137,43 @@ ALTER TABLE ScreenText ADD COLUMN IF NOT EXISTS Section1 VarChar(50), ADD COLUMN
 CREATE TABLE IF NOT EXISTS SessionVariables (UserID VarChar(50) PRIMARY KEY, ContactID Int, projectType VarChar(50), QBRedirect VarChar(255), returnUrl VarChar(255), SystemRowID Int, TableNumber Int, QtyOrdered Double, QtyShipped Double, TotalPrice Double, TaxAmount Double);
 INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) VALUES ('Admin', '26', '4277868287', '4277868287', '4245545055', '55', '59466062536160', 'Y', '26', 'Y', 1, 0, '');
 INSERT INTO SecGroups (Field1, Field2) VALUES ('26', '4277868287829293917493889192');
+
+-- 022_LorraTiaResultsFramework, 034_LorraTiaResultsBusinessLogic, 014_LorraTiaResultsFrameworkIntegrat:
+-- the framework's start (MappingMeta.init in EmbeddedAPI) makes the tables and columns of the 034
+-- and 014 mapping classes itself. Here: the SeqNumbers row and the counters that DatabaseHelper's
+-- inserts read, and the columns above whose types MappingMeta.init checks against the 034 mapping
+-- classes (the SQL Server types: bit, money, text, image as tinyint(1), decimal, text, mediumblob).
+CREATE TABLE IF NOT EXISTS SeqNumbers (results_activities Int);
+ALTER TABLE SeqNumbers ADD COLUMN IF NOT EXISTS results_activities Int, ADD COLUMN IF NOT EXISTS results_fenmedor_configuration Int, ADD COLUMN IF NOT EXISTS results_fenmedor_productsordered Int, ADD COLUMN IF NOT EXISTS results_fenmedor_productsordereddetail Int;
+INSERT INTO SeqNumbers (results_activities) SELECT NULL FROM DUAL WHERE NOT EXISTS (SELECT * FROM SeqNumbers);
+ALTER TABLE IF EXISTS qbproperties MODIFY COLUMN IF EXISTS qbtemp tinyint(1);
+ALTER TABLE IF EXISTS qbselect MODIFY COLUMN IF EXISTS leadingzeros tinyint(1);
+ALTER TABLE IF EXISTS qbwhere MODIFY COLUMN IF EXISTS begingroup tinyint(1), MODIFY COLUMN IF EXISTS endgroup tinyint(1), MODIFY COLUMN IF EXISTS currdateplus tinyint(1);
+ALTER TABLE IF EXISTS refcolumn MODIFY COLUMN IF EXISTS cimage mediumblob, MODIFY COLUMN IF EXISTS labeltext text, MODIFY COLUMN IF EXISTS targetwindow int, MODIFY COLUMN IF EXISTS linetype varchar(1);
+ALTER TABLE IF EXISTS refgrid MODIFY COLUMN IF EXISTS sort varchar(1);
+ALTER TABLE IF EXISTS refgridsfields MODIFY COLUMN IF EXISTS sort varchar(1);
+ALTER TABLE IF EXISTS refparent MODIFY COLUMN IF EXISTS replacemerge smallint;
+ALTER TABLE IF EXISTS results_activities MODIFY COLUMN IF EXISTS starttime varchar(8), MODIFY COLUMN IF EXISTS endtime varchar(8), MODIFY COLUMN IF EXISTS alarmremindbefore double;
+ALTER TABLE IF EXISTS results_contacts MODIFY COLUMN IF EXISTS user19 decimal(19,4), MODIFY COLUMN IF EXISTS user20 decimal(19,4), MODIFY COLUMN IF EXISTS invcreditlimit decimal(19,4), MODIFY COLUMN IF EXISTS invytdpaid decimal(19,4), MODIFY COLUMN IF EXISTS invytdbilled decimal(19,4), MODIFY COLUMN IF EXISTS invhtdpaid decimal(19,4), MODIFY COLUMN IF EXISTS invhtdbilled decimal(19,4), MODIFY COLUMN IF EXISTS invbalancedue decimal(19,4);
+ALTER TABLE IF EXISTS results_systemconfiguration MODIFY COLUMN IF EXISTS lic_opt_count varchar(20), MODIFY COLUMN IF EXISTS lic_reports tinyint(1) DEFAULT 0;
+ALTER TABLE IF EXISTS screentext MODIFY COLUMN IF EXISTS field6 int;
+ALTER TABLE IF EXISTS secusers MODIFY COLUMN IF EXISTS wam tinyint(1) DEFAULT 0, MODIFY COLUMN IF EXISTS valrorix tinyint(1) DEFAULT 0;
+ALTER TABLE IF EXISTS sessionvariables MODIFY COLUMN IF EXISTS qbredirect text, MODIFY COLUMN IF EXISTS returnurl text, MODIFY COLUMN IF EXISTS totalprice decimal(19,4), MODIFY COLUMN IF EXISTS taxamount decimal(19,4);
+
+-- 018_ASP (the events pages): the site's style and image (Events_Selection.SetStyleSheetAndImage) and the events open for registration.
+CREATE TABLE IF NOT EXISTS Results_ERP_Settings (CSSFileName VarChar(255), ImageFileName VarChar(255));
+CREATE TABLE IF NOT EXISTS Results_ERP_Events (EventCode VarChar(50), ShortDescription VarChar(255), EventStartDate DateTime,
+  RegistrationOpens DateTime, RegistrationCloses DateTime, CSSFileName VarChar(255), WhoImageFileName VarChar(255),
+  LoginImageFileName VarChar(255), ProductsImageFileName VarChar(255), ReviewImageFileName VarChar(255), PromoCodes Text,
+  EMailFrom VarChar(255), EMailSubject VarChar(255), EMailPreambleHTML Text, EMailPostscriptHTML Text, SendNotificationEMailsTo VarChar(255),
+  LandingURL VarChar(255), InvoiceClassCode VarChar(50), ContactTypeMain VarChar(50), ContactTypeSecondary VarChar(50),
+  AppendGuestToDescrYN VarChar(1), SecondaryAreAssocYN VarChar(1));
+-- 023_ASP (Events_Contact, Donations_Start): a guest contact's portal login and remarks.
+ALTER TABLE Results_Contacts ADD COLUMN IF NOT EXISTS Remarks Text, ADD COLUMN IF NOT EXISTS PortalLoginPassword VarChar(50),
+  ADD COLUMN IF NOT EXISTS QBI_ImportBy VarChar(50), ADD COLUMN IF NOT EXISTS QBI_ImportOn DateTime, ADD COLUMN IF NOT EXISTS QBI_ExportBy VarChar(50),
+  ADD COLUMN IF NOT EXISTS QBI_ExportOn DateTime, ADD COLUMN IF NOT EXISTS PhoneOtherExt VarChar(10); -- 061 FixData reads these
+-- 032_ASP (InvPmt_Invoices): a contact's open invoices, each with its first detail line.
+CREATE TABLE IF NOT EXISTS Results_Orders (InvoiceID Int PRIMARY KEY, ContactID Int, InvoiceDate DateTime, InvoiceAmount Decimal(19,4),
+  BalanceDueAmount Decimal(19,4));
+CREATE TABLE IF NOT EXISTS Results_OrdersDetail (OrdersDetailID Int PRIMARY KEY, InvoiceID Int, PrintSequence Int, Description VarChar(255));
+ALTER TABLE Results_SystemConfiguration ADD COLUMN IF NOT EXISTS InvPmt_PortalHomePageURL VarChar(255);

@@ -1,6 +1,5 @@
 using AlneBex.Common.ServiceModel.Authentication;
 using AlneBex.Common.ServiceModel.Http.Requests;
-using ResultsFramework;
 using Newtonsoft.Json;
 using AlneBex.Common.ServiceModel;
 

@@ -90,6 +90,17 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
         {
         }
 
+        /// <summary>
+        /// The configuration row has no derived fields.
+        /// </summary>
+        public override void computeAdd()
+        {
+        }
+
+        public override void computeEdit()
+        {
+        }
+
         public override void validate()
         {
             // The interval is in minutes and is multiplied by 60000 for Thread.Sleep, so zero

@@ -662,7 +662,7 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
             // prepare update query
             var r = new QueryParams()
             {
-                verb = QueryCommand.edit,
+                verb = QueryCommand.UPDATE,
                 key = id,
                 table = configTable,
                 values = new Dictionary<SqlColumn, object>()
@@ -673,6 +673,7 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 
             // run update query
             var global = new FENMEDORConfigurationRecord(r);
+            global.readFromDatabase();
             global.readFromRequest();
             global.validate();
             global.persist();
@@ -692,7 +693,7 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 
             var r = new QueryParams()
             {
-                verb = QueryCommand.edit,
+                verb = QueryCommand.UPDATE,
                 key = getConfigRecordID(),
                 table = configTable,
                 values = new Dictionary<SqlColumn, object>()
@@ -709,6 +710,7 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
             };
 
             var global = new FENMEDORConfigurationRecord(r);
+            global.readFromDatabase();
             global.readFromRequest();
             global.validate();
 
@@ -744,7 +746,7 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
             // prepare get query
             var r = new QueryParams()
             {
-                verb = QueryCommand.get,
+                verb = QueryCommand.READ,
                 table = configTable,
                 key = record
             };
@@ -777,7 +779,7 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
                 // create the params with our values
                 var c = new QueryParams()
                 {
-                    verb = QueryCommand.insert,
+                    verb = QueryCommand.CREATE,
                     table = configTable,
                     values = new Dictionary<SqlColumn, object>()
                         {

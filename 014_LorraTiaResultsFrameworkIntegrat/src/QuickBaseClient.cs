@@ -40,7 +40,7 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 		
 		public QuickBaseClient(FENMEDORIntegration parent, bool productionServer = true)
 		{
-			this._baseAddress = "https://corp-realm.example/db/";
+			this._baseAddress = Environment.GetEnvironmentVariable("QuickBaseURL") ?? "https://corp-realm.example/db/";
 			Parent = parent;
 			
 			if (productionServer)
@@ -286,7 +286,7 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 		{
 			var encodedData = Encoding.UTF8.GetBytes(content);
 
-			string _baseAddress = "https://corp-realm.example/db/";
+			string _baseAddress = Environment.GetEnvironmentVariable("QuickBaseURL") ?? "https://corp-realm.example/db/";
 
 
 			HttpWebRequest request = (HttpWebRequest)HttpWebRequest.Create(_baseAddress + database);

@@ -32,15 +32,13 @@ namespace LorraTia.Results.Framework
                 ";persist security info=" + true.ToString() +
                 ";user id=" + db_userid +
                 ";password=" + db_password +
-                ";MultipleActiveResultSets=" + false.ToString() +
-                ";App=ResultsAPI;";
+                ";Application Name=ResultsAPI;";
             }
             return "data source=" + db_server +
                 ";initial catalog=" + db_database +
                 ";persist security info=" + true.ToString() +
                 ";Integrated Security=" + true.ToString() +
-                ";MultipleActiveResultSets=" + false.ToString() +
-                ";App=ResultsAPI;";
+                ";Application Name=ResultsAPI;";
         }
 
         private static void _init(bool windowsAuth, string server, string database, string username = null, string password = null)
@@ -69,7 +67,7 @@ namespace LorraTia.Results.Framework
         /// </summary>
         public static void handleSqlException(SqlException ex, int failures)
         {
-            switch (ex.Class)
+            switch (SqlClass(ex))
             {
                 case 12:
                 case 13:
@@ -131,14 +129,92 @@ namespace LorraTia.Results.Framework
                     Thread.Sleep(sleepTime);
                 }
             }
+            using (SqlCommand mode = new SqlCommand("SET sql_mode='MSSQL'", connection)) mode.ExecuteNonQuery();
             return connection;
+        }
+
+        /// <summary>
+        /// The SQL Server severity class that the code expects for a MariaDB connection error.
+        /// </summary>
+        private static int SqlClass(SqlException ex)
+        {
+            switch (ex.ErrorCode)
+            {
+                case MySqlConnector.MySqlErrorCode.AccessDenied: return 14;
+                case MySqlConnector.MySqlErrorCode.UnknownDatabase:
+                case MySqlConnector.MySqlErrorCode.DatabaseAccessDenied: return 11;
+                case MySqlConnector.MySqlErrorCode.UnableToConnectToHost: return 20;
+                default: return 0;
+            }
+        }
+
+        /// <summary>
+        /// Rewrites the T-SQL that MariaDB can't parse, right before a command runs: [dbo]., bit
+        /// literals, column names that MariaDB reserves, column types in CREATE and ALTER TABLE,
+        /// ISNULL, TOP n, OUTPUT INSERTED and the SQL Server catalog query of Schema.init.
+        /// </summary>
+        public static string ToMariaDb(string sql)
+        {
+            sql = sql.Replace("[dbo].", "");
+            sql = Regex.Replace(sql, @"=\s*'(true|false)'", m => m.Groups[1].Value == "true" ? "= 1" : "= 0");
+            sql = Regex.Replace(sql, @"(?<!['\[])\b(long|maxvalue)\b(?![\]'])", "[$1]", RegexOptions.IgnoreCase);
+            if (Regex.IsMatch(sql, @"^\s*(CREATE|ALTER)\s+TABLE", RegexOptions.IgnoreCase))
+            {
+                // Column types: the catalog query below maps them back to the SQL Server names.
+                sql = Regex.Replace(sql, @"\bALTER COLUMN\b", "MODIFY COLUMN");
+                sql = Regex.Replace(sql, @"^(\s*ALTER\s+TABLE\s+\S+\s+ADD)\s+(?!PRIMARY\b)(.*)$", "$1 ($2)", RegexOptions.Singleline);
+                sql = Regex.Replace(sql, @"\bn?varchar\(MAX\)|\bntext\b", "mediumtext");
+                sql = Regex.Replace(sql, @"\bmoney\b", "decimal(19,4)");
+                sql = Regex.Replace(sql, @"\bfloat\b", "double");
+                sql = Regex.Replace(sql, @"\bdatetime2\b", "datetime");
+                sql = Regex.Replace(sql, @"\bbit\b", "tinyint(1)");
+                sql = Regex.Replace(sql, @"\bimage\b", "mediumblob");
+            }
+            sql = Regex.Replace(sql, @"\bISNULL\s*\(([^,()]+),\s*('\d{4}-\d\d-\d\d')\)", "IFNULL($1, CAST($2 AS DATETIME))", RegexOptions.IgnoreCase);
+            sql = Regex.Replace(sql, @"\bISNULL\s*\(", "IFNULL(", RegexOptions.IgnoreCase);
+            sql = sql.Replace("COLUMNPROPERTY(object_id(TABLE_SCHEMA+'.'+TABLE_NAME), COLUMN_NAME, 'IsIdentity')", "(EXTRA LIKE '%auto_increment%')")
+                .Replace(" DATA_TYPE,", " CASE WHEN DATA_TYPE = 'varchar' AND CHARACTER_SET_NAME = 'utf8mb3' THEN 'nvarchar' WHEN DATA_TYPE = 'double' THEN 'float' WHEN DATA_TYPE = 'decimal' THEN 'money' WHEN DATA_TYPE = 'tinyint' THEN 'bit' WHEN DATA_TYPE = 'mediumtext' THEN 'ntext' WHEN DATA_TYPE = 'mediumblob' THEN 'image' ELSE DATA_TYPE END AS DATA_TYPE,")
+                .Replace("INFORMATION_SCHEMA.KEY_COLUMN_USAGE where", "INFORMATION_SCHEMA.KEY_COLUMN_USAGE where CONSTRAINT_NAME = 'PRIMARY' AND");
+            sql = Regex.Replace(sql, @"INFORMATION_SCHEMA\.(\w+) where", "INFORMATION_SCHEMA.$1 where TABLE_SCHEMA = DATABASE() AND");
+            Match output = Regex.Match(sql, @"\s+OUTPUT\s+INSERTED\.(\w+)", RegexOptions.IgnoreCase);
+            if (output.Success)
+            {
+                sql = sql.Remove(output.Index, output.Length) + " RETURNING " + output.Groups[1].Value;
+            }
+            Match top;
+            while ((top = Regex.Match(sql, @"\bSELECT\s+TOP\s*\(?\s*(\d+)\s*\)?\s", RegexOptions.IgnoreCase)).Success)
+            {
+                // LIMIT goes where the SELECT ends: at its closing bracket or at the end.
+                int depth = 0, end = top.Index + top.Length;
+                for (; end < sql.Length && depth >= 0; end++)
+                {
+                    if (sql[end] == '(') depth++;
+                    else if (sql[end] == ')') depth--;
+                }
+                if (depth < 0) end--;
+                sql = sql.Substring(0, end).TrimEnd() + " LIMIT " + top.Groups[1].Value + sql.Substring(end);
+                sql = sql.Remove(top.Index, top.Length).Insert(top.Index, "SELECT ");
+            }
+            return sql;
+        }
+
+        /// <summary>
+        /// Gives a MariaDB value the type SQL Server returns: whole numbers (COUNT, catalog
+        /// lengths) as int when they fit.
+        /// </summary>
+        private static object FromDb(object value)
+        {
+            if (value is long l && l >= int.MinValue && l <= int.MaxValue) return (int)l;
+            if (value is ulong u && u <= int.MaxValue) return (int)u;
+            if (value is uint ui && ui <= int.MaxValue) return (int)ui;
+            return value;
         }
 
         public static List<Dictionary<string, object>> Read(string query, Dictionary<string, object> parameters = null, bool lowercaseKeys = false)
         {
             using (SqlConnection connection = getConnection())
             {
-                using (SqlCommand cmd = new SqlCommand(query, connection))
+                using (SqlCommand cmd = new SqlCommand(ToMariaDb(query), connection))
                 {
                     if (parameters != null)
                     {
@@ -156,13 +232,13 @@ namespace LorraTia.Results.Framework
                         // list, never null.
                         while (reader.Read() && reader.HasRows)
                         {
-                            Dictionary<string, object> tempDict = new Dictionary<string, object>();
+                            Dictionary<string, object> tempDict = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
                             for (int i = 0; i < reader.FieldCount; i++)
                             {
                                 if (lowercaseKeys)
-                                    tempDict.Add(reader.GetName(i).ToLower(), reader.IsDBNull(i) ? null : reader.GetValue(i));
+                                    tempDict.Add(reader.GetName(i).ToLower(), reader.IsDBNull(i) ? null : FromDb(reader.GetValue(i)));
                                 else
-                                    tempDict.Add(reader.GetName(i), reader.IsDBNull(i) ? null : reader.GetValue(i));
+                                    tempDict.Add(reader.GetName(i), reader.IsDBNull(i) ? null : FromDb(reader.GetValue(i)));
                             }
                             results.Add(tempDict);
                         }
@@ -177,7 +253,7 @@ namespace LorraTia.Results.Framework
         /// </summary>
         public static List<Dictionary<string, object>> Read(SqlConnection connection, string query, Dictionary<string, object> parameters = null, bool lowercaseKeys = false)
         {
-            using (SqlCommand cmd = new SqlCommand(query, connection))
+            using (SqlCommand cmd = new SqlCommand(ToMariaDb(query), connection))
             {
                 if (parameters != null)
                 {
@@ -193,13 +269,13 @@ namespace LorraTia.Results.Framework
 
                     while (reader.Read() && reader.HasRows)
                     {
-                        Dictionary<string, object> tempDict = new Dictionary<string, object>();
+                        Dictionary<string, object> tempDict = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
                         for (int i = 0; i < reader.FieldCount; i++)
                         {
                             if (lowercaseKeys)
-                                tempDict.Add(reader.GetName(i).ToLower(), reader.IsDBNull(i) ? null : reader.GetValue(i));
+                                tempDict.Add(reader.GetName(i).ToLower(), reader.IsDBNull(i) ? null : FromDb(reader.GetValue(i)));
                             else
-                                tempDict.Add(reader.GetName(i), reader.IsDBNull(i) ? null : reader.GetValue(i));
+                                tempDict.Add(reader.GetName(i), reader.IsDBNull(i) ? null : FromDb(reader.GetValue(i)));
                         }
                         results.Add(tempDict);
                     }
@@ -212,7 +288,7 @@ namespace LorraTia.Results.Framework
         {
             using (SqlConnection connection = getConnection())
             {
-                using (SqlCommand cmd = new SqlCommand(query, connection))
+                using (SqlCommand cmd = new SqlCommand(ToMariaDb(query), connection))
                 {
                     if (parameters != null)
                     {
@@ -222,7 +298,7 @@ namespace LorraTia.Results.Framework
                         }
                     }
 
-                    return cmd.ExecuteScalar();
+                    return FromDb(cmd.ExecuteScalar());
                 }
             }
         }
@@ -286,7 +362,7 @@ namespace LorraTia.Results.Framework
         {
             using (SqlConnection connection = getConnection())
             {
-                using (SqlCommand cmd = new SqlCommand(command, connection))
+                using (SqlCommand cmd = new SqlCommand(ToMariaDb(command), connection))
                 {
                     if (parameters != null)
                     {
@@ -308,7 +384,7 @@ namespace LorraTia.Results.Framework
 
         public static int Command(SqlConnection connection, string command, Dictionary<string, object> parameters = null)
         {
-            using (SqlCommand cmd = new SqlCommand(command, connection))
+            using (SqlCommand cmd = new SqlCommand(ToMariaDb(command), connection))
             {
                 if (parameters != null)
                 {
@@ -328,7 +404,7 @@ namespace LorraTia.Results.Framework
         {
             using (SqlConnection connection = getConnection())
             {
-                using (SqlCommand cmd = new SqlCommand(command, connection))
+                using (SqlCommand cmd = new SqlCommand(ToMariaDb(command), connection))
                 {
                     if (parameters != null)
                     {
@@ -345,7 +421,7 @@ namespace LorraTia.Results.Framework
                     {
                         try
                         {
-                            object resultObject = cmd.ExecuteScalar();
+                            object resultObject = FromDb(cmd.ExecuteScalar());
                             // A null scalar, meaning no row returned, leaves result at 0. A
                             // non-int scalar throws on the cast, and that failure is retried like
                             // any other.
@@ -365,7 +441,7 @@ namespace LorraTia.Results.Framework
 
         public static int CommandScalar(SqlConnection connection, string command, Dictionary<string, object> parameters = null)
         {
-            using (SqlCommand cmd = new SqlCommand(command, connection))
+            using (SqlCommand cmd = new SqlCommand(ToMariaDb(command), connection))
             {
                 if (parameters != null)
                 {
@@ -376,7 +452,7 @@ namespace LorraTia.Results.Framework
                 }
                 // Unlike the pooled overload, a null scalar makes this cast throw, and there is no
                 // retry.
-                return (int)cmd.ExecuteScalar();
+                return (int)FromDb(cmd.ExecuteScalar());
             }
         }
 
@@ -439,7 +515,7 @@ namespace LorraTia.Results.Framework
                                 cmd.Parameters.AddWithValue(parameter.Key, parameter.Value);
                             }
                         }
-                        cmd.CommandText = command[i];
+                        cmd.CommandText = ToMariaDb(command[i]);
                         returnData[i] = cmd.ExecuteNonQuery();
                     }
                     return returnData;

@@ -272,7 +272,7 @@ namespace LorraTia.Results.Framework
 
                 // Every clause in a block shares the block's one AND or OR; nested blocks come
                 // back already in brackets.
-                return "(" + string.Join(block.logic == WhereBlockLogic.AND ? " AND " : " OR ", subClauses) + ")";
+                return "(" + string.Join(block.logic == ClauseBooleanArgument.AND ? " AND " : " OR ", subClauses) + ")";
             }
 
             return "";

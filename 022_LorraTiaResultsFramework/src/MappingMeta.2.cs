@@ -143,6 +143,14 @@ namespace LorraTia.Results.Framework
         }
 
         /// <summary>
+        /// For a key held as object, such as QueryParams.key: an int key or else its text.
+        /// </summary>
+        public static RelationalMapping get(string name, object id, QueryCommand verb)
+        {
+            return id is int intId ? get(name, intId, verb) : get(name, id.ToString(), verb);
+        }
+
+        /// <summary>
         /// A null id makes the cast throw InvalidOperationException.
         /// </summary>
         public static RelationalMapping get(string name, int? id)
@@ -486,7 +494,7 @@ namespace LorraTia.Results.Framework
         /// </summary>
         static void _loadExistingTable(Type toLoad, string tableName)
         {
-            var mySchemaTable = Schema.get(tableName);
+            var mySchemaTable = Schema.get(tableName, true);
             Dictionary<string, SqlColumn> colData = new Dictionary<string, SqlColumn>();
 
             foreach (var field in toLoad.GetFields())
@@ -537,7 +545,7 @@ namespace LorraTia.Results.Framework
                     ApiError.UNKNOWN
                 );
             }
-            if (Schema.tableExists(tableName))
+            if (Schema.tableExists(tableName, true))
             {
                 _loadExistingTable(toLoad, tableName);
             }

@@ -188,7 +188,7 @@ namespace LorraTia.Results.Framework
         public void dynamicDeserialize()
         {
             using (SqlConnection sqlcon = DatabaseHelper.getConnection())
-            using (SqlCommand readall = new SqlCommand(sqlReadQuery, sqlcon))
+            using (SqlCommand readall = new SqlCommand(DatabaseHelper.ToMariaDb(sqlReadQuery), sqlcon))
             {
                 readall.Parameters.AddWithValue("@key", request.key);
                 using (var i = readall.ExecuteReader())

@@ -46,11 +46,11 @@ namespace LorraTia.Results.BusinessLogic
             ResultsUser user = (ResultsUser)request.user;
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Contacts Management", ref readOnly))
             {
-                return new CreateResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new CreateResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             else if (readOnly)
             {
-                return new CreateResponse { success = false, errorCode = ApiError.NO_ACCESS, usrMessage = "Contacts are read only for this user." };
+                return new CreateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Contacts are read only for this user." };
             }
 
             int contactId = (int)ProcessMeta.get("results_contacts").ProcessAdd(request);
@@ -67,7 +67,7 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Contacts Management", ref readOnly))
             {
-                return new ReadResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new ReadResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
 
             List<Dictionary<string, object>> records = DatabaseHelper.Read(request, false);
@@ -194,20 +194,20 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Contacts Management", ref readOnly))
             {
-                return new UpdateResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             else if (readOnly)
             {
-                return new UpdateResponse { success = false, errorCode = ApiError.NO_ACCESS, usrMessage = "Contacts are read only for this user." };
+                return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Contacts are read only for this user." };
             }
 
             if (user.limitToAssigned)
             {
-                request.where &= new WhereBlock(ClauseBooleanArgument.OR, new WhereClause(request.table["assignedto"], WhereType.EQUAL, user.userName), new WhereClause(request.table["private"], WhereType.EQUAL, "E"));
+                request.where &= new WhereBlock(ClauseBooleanArgument.OR, new WhereClause(request.table["assignedto"], WhereType.EQUALS, user.userName), new WhereClause(request.table["private"], WhereType.EQUALS, "E"));
             }
             else if (!user.overridePrivate)
             {
-                request.where &= new WhereBlock(ClauseBooleanArgument.OR, new WhereClause(request.table["private"], WhereType.NOT_EQUAL, "Y"), new WhereClause(request.table["assignedto"], WhereType.EQUAL, user.userName));
+                request.where &= new WhereBlock(ClauseBooleanArgument.OR, new WhereClause(request.table["private"], WhereType.NOTEQUALS, "Y"), new WhereClause(request.table["assignedto"], WhereType.EQUALS, user.userName));
             }
 
             int rowsModified = (int)ProcessMeta.get("results_contacts").ProcessEdit(request);
@@ -219,7 +219,7 @@ namespace LorraTia.Results.BusinessLogic
         {
             if (!ResultsDesktopAuthProvider.CanModify("&Contacts Management", request))
             {
-                throw new ApiException("This user cannot delete contacts.", null, ApiError.NO_ACCESS);
+                throw new ApiException("This user cannot delete contacts.", null, ApiError.ACCESS_DENIED);
             }
 
             applySecurity(request);
@@ -233,7 +233,7 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Contacts Management", ref readOnly))
             {
-                return new CountResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new CountResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
 
             this.applySecurity(request);
@@ -310,7 +310,7 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Contacts Management", ref readOnly))
             {
-                return new CountResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new CountResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
 
             List<string> conditions = new List<string>();

@@ -30,9 +30,9 @@ namespace LorraTia.Results.BusinessLogic
             QueryParams query = new QueryParams
             {
                 table = table,
-                verb = QueryCommand.SELECT,
+                verb = QueryCommand.READ,
                 columns = new List<SqlColumn> { table["store_value"] },
-                where = new WhereBlock(ClauseBooleanArgument.AND, new WhereClause(table["username"], WhereType.EQUAL, us.userName), new WhereClause(table["store_key"], WhereType.EQUAL, key as string))
+                where = new WhereBlock(ClauseBooleanArgument.AND, new WhereClause(table["username"], WhereType.EQUALS, us.userName), new WhereClause(table["store_key"], WhereType.EQUALS, key as string))
             };
 
             List<Dictionary<String, Object>> data = DatabaseHelper.Read(query);
@@ -63,9 +63,9 @@ namespace LorraTia.Results.BusinessLogic
             QueryParams query = new QueryParams
             {
                 table = table,
-                verb = QueryCommand.SELECT,
+                verb = QueryCommand.READ,
                 columns = new List<SqlColumn> { table["store_value"] },
-                where = new WhereBlock(ClauseBooleanArgument.AND, new WhereClause(table["username"], WhereType.EQUAL, us.userName), new WhereClause(table["store_key"], WhereType.EQUAL, key as string))
+                where = new WhereBlock(ClauseBooleanArgument.AND, new WhereClause(table["username"], WhereType.EQUALS, us.userName), new WhereClause(table["store_key"], WhereType.EQUALS, key as string))
             };
 
             // An update happens only when exactly one row exists; any other count, zero or more,
@@ -76,7 +76,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     table = table,
                     verb = QueryCommand.UPDATE,
-                    where = new WhereBlock(ClauseBooleanArgument.AND, new WhereClause(table["username"], WhereType.EQUAL, us.userName), new WhereClause(table["store_key"], WhereType.EQUAL, key as string)),
+                    where = new WhereBlock(ClauseBooleanArgument.AND, new WhereClause(table["username"], WhereType.EQUALS, us.userName), new WhereClause(table["store_key"], WhereType.EQUALS, key as string)),
                     values = new Dictionary<SqlColumn, object> { { table["store_value"], query_args["value"] } }
                 };
             }
@@ -86,7 +86,7 @@ namespace LorraTia.Results.BusinessLogic
                 query = new QueryParams
                 {
                     table = table,
-                    verb = QueryCommand.INSERT,
+                    verb = QueryCommand.CREATE,
                     values = new Dictionary<SqlColumn, object> { { table["store_value"], query_args["value"] }, { table["username"], us.userName }, { table["store_key"], key as string } }
                 };
             }

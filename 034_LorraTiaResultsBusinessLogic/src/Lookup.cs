@@ -2,7 +2,6 @@ using System;
 using System.CodeDom.Compiler;
 using System.Data.SqlClient;
 using System.Runtime.Serialization.Json;
-using System.Web.Http;
 using LorraTia.Results.Framework;
 
 namespace LorraTia.Results.BusinessLogic

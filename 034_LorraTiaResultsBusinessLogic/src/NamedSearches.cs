@@ -17,15 +17,15 @@ namespace LorraTia.Results.BusinessLogic
             QueryParams qpSearches = new QueryParams
             {
                 table = searchesTable,
-                verb = QueryCommand.Select,
+                verb = QueryCommand.READ,
                 columns = new List<SqlColumn> { searchesTable["hpdatacenterid"], searchesTable["hpnamedsearchid"], searchesTable["hpsearchdescr"] },
             };
             if (user.limitToAssigned)
             {
-                qpSearches.where = new WhereBlock(ClauseBooleanArgument.or, new Where[]
+                qpSearches.where = new WhereBlock(ClauseBooleanArgument.OR, new Where[]
                 {
-                    new WhereClause(searchesTable["hpassignedto"],WhereType.Equals, user.userName),
-                    new WhereClause(searchesTable["hpassignedto"],WhereType.Equals, "<All Users>"),
+                    new WhereClause(searchesTable["hpassignedto"],WhereType.EQUALS, user.userName),
+                    new WhereClause(searchesTable["hpassignedto"],WhereType.EQUALS, "<All Users>"),
                 });
             }
             var searchesOut = DatabaseHelper.Read(qpSearches);
@@ -131,17 +131,17 @@ namespace LorraTia.Results.BusinessLogic
             #region Security
             if (!ResultsDesktopAuthProvider.ValidUser(_user, "&Activities Management", ref readOnly))
             {
-                return new CreateResponse { success = false, errorCode = ApiError.Restricted };
+                return new CreateResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             #endregion
             if (!readOnly)
             {
-                int pk = ProcessMeta.get("results_activities").ProcessAdd(request);
+                int pk = (int)ProcessMeta.get("results_activities").ProcessAdd(request);
                 return new CreateResponse { rowsAdded = 1, success = true, primaryKey = pk.ToString() };
             }
             else
             {
-                return new CreateResponse { success = false, errorCode = ApiError.Restricted, usrMessage = "Activities are read only for this user." };
+                return new CreateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Activities are read only for this user." };
             }
         }
 
@@ -153,7 +153,7 @@ namespace LorraTia.Results.BusinessLogic
             #region Security
             if (!ResultsDesktopAuthProvider.ValidUser(_user, "&Activities Management", ref readOnly))
             {
-                return new ReadResponse { success = false, errorCode = ApiError.Restricted };
+                return new ReadResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             #endregion
             List<Dictionary<string, object>> records = DatabaseHelper.Read(request);
@@ -167,18 +167,18 @@ namespace LorraTia.Results.BusinessLogic
             #region Security
             if (!ResultsDesktopAuthProvider.ValidUser(_user, "&Activities Management", ref readOnly))
             {
-                return new UpdateResponse { success = false, errorCode = ApiError.Restricted };
+                return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             #endregion
             if (!readOnly)
             {
                 applySecurity(request);
-                int rows = ProcessMeta.get("results_activities").ProcessEdit(request);
+                int rows = (int)ProcessMeta.get("results_activities").ProcessEdit(request);
                 return new UpdateResponse { rowsModified = rows, success = rows > 0 };
             }
             else
             {
-                return new UpdateResponse { success = false, errorCode = ApiError.Restricted, usrMessage = "Activities are read only for this user." };
+                return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Activities are read only for this user." };
             }
         }
 
@@ -186,7 +186,7 @@ namespace LorraTia.Results.BusinessLogic
         {
             if (!ResultsDesktopAuthProvider.CanModify("&Activities Management", request))
             {
-                throw new ApiException("This user cannot delete activities.", errorCode: ApiError.Restricted);
+                throw new ApiException("This user cannot delete activities.", eCode: ApiError.ACCESS_DENIED);
             }
             applySecurity(request);
             int rows = DatabaseHelper.Command(request);
@@ -200,7 +200,7 @@ namespace LorraTia.Results.BusinessLogic
             bool readOnly = false;
             if (!ResultsDesktopAuthProvider.ValidUser(_user, "&Activities Management", ref readOnly))
             {
-                return new CountResponse { success = false, errorCode = ApiError.Restricted };
+                return new CountResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             #endregion
             applySecurity(request);
@@ -254,17 +254,17 @@ namespace LorraTia.Results.BusinessLogic
             #region Security
             if (!ResultsDesktopAuthProvider.ValidUser(_user, "&Contacts Management", ref readOnly))
             {
-                return new CreateResponse { success = false, errorCode = ApiError.Restricted };
+                return new CreateResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             #endregion
             if (!readOnly)
             {
-                int pk = ProcessMeta.get("results_contactassociates").ProcessAdd(request);
+                int pk = (int)ProcessMeta.get("results_contactassociates").ProcessAdd(request);
                 return new CreateResponse { rowsAdded = 1, success = true, primaryKey = pk.ToString() };
             }
             else
             {
-                return new CreateResponse { success = false, errorCode = ApiError.Restricted, usrMessage = "Associates are read only for this user." };
+                return new CreateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Associates are read only for this user." };
             }
         }
 
@@ -276,7 +276,7 @@ namespace LorraTia.Results.BusinessLogic
             #region Security
             if (!ResultsDesktopAuthProvider.ValidUser(_user, "&Contacts Management", ref readOnly))
             {
-                return new ReadResponse { success = false, errorCode = ApiError.Restricted };
+                return new ReadResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             #endregion
             List<Dictionary<string, object>> records = DatabaseHelper.Read(request);
@@ -290,17 +290,17 @@ namespace LorraTia.Results.BusinessLogic
             #region Security
             if (!ResultsDesktopAuthProvider.ValidUser(_user, "&Contacts Management", ref readOnly))
             {
-                return new UpdateResponse { success = false, errorCode = ApiError.Restricted };
+                return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             #endregion
             if (!readOnly)
             {
-                int rows = ProcessMeta.get("results_contactassociates").ProcessEdit(request);
+                int rows = (int)ProcessMeta.get("results_contactassociates").ProcessEdit(request);
                 return new UpdateResponse { rowsModified = rows, success = rows > 0 };
             }
             else
             {
-                return new UpdateResponse { success = false, errorCode = ApiError.Restricted, usrMessage = "Associates are read only for this user." };
+                return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Associates are read only for this user." };
             }
         }
 
@@ -308,7 +308,7 @@ namespace LorraTia.Results.BusinessLogic
         {
             if (!ResultsDesktopAuthProvider.CanModify("&Contacts Management", request))
             {
-                throw new ApiException("This user cannot delete associates.", errorCode: ApiError.Restricted);
+                throw new ApiException("This user cannot delete associates.", eCode: ApiError.ACCESS_DENIED);
             }
             applySecurity(request);
             int rows = DatabaseHelper.Command(request);
@@ -322,7 +322,7 @@ namespace LorraTia.Results.BusinessLogic
             #region Security
             if (!ResultsDesktopAuthProvider.ValidUser(_user, "&Contacts Management", ref readOnly))
             {
-                return new CountResponse { success = false, errorCode = ApiError.Restricted };
+                return new CountResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             #endregion
             applySecurity(request);
@@ -365,17 +365,17 @@ namespace LorraTia.Results.BusinessLogic
             #region Security
             if (!ResultsDesktopAuthProvider.ValidUser(_user, "&Contacts Management", ref readOnly))
             {
-                return new CreateResponse { success = false, errorCode = ApiError.Restricted };
+                return new CreateResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             #endregion
             if (!readOnly)
             {
-                int pk = ProcessMeta.get("results_contactrelations").ProcessAdd(request);
+                int pk = (int)ProcessMeta.get("results_contactrelations").ProcessAdd(request);
                 return new CreateResponse { rowsAdded = 1, success = true, primaryKey = pk.ToString() };
             }
             else
             {
-                return new CreateResponse { success = false, errorCode = ApiError.Restricted, usrMessage = "Contact Relations are read only for this user." };
+                return new CreateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Contact Relations are read only for this user." };
             }
         }
 
@@ -386,7 +386,7 @@ namespace LorraTia.Results.BusinessLogic
             #region Security
             if (!ResultsDesktopAuthProvider.ValidUser(_user, "&Contacts Management", ref readOnly))
             {
-                return new ReadResponse { success = false, errorCode = ApiError.Restricted };
+                return new ReadResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             #endregion
             List<Dictionary<string, object>> records = DatabaseHelper.Read(request);
@@ -400,17 +400,17 @@ namespace LorraTia.Results.BusinessLogic
             #region Security
             if (!ResultsDesktopAuthProvider.ValidUser(_user, "&Contacts Management", ref readOnly))
             {
-                return new UpdateResponse { success = false, errorCode = ApiError.Restricted };
+                return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             #endregion
             if (!readOnly)
             {
-                int rows = ProcessMeta.get("results_contactrelations").ProcessEdit(request);
+                int rows = (int)ProcessMeta.get("results_contactrelations").ProcessEdit(request);
                 return new UpdateResponse { rowsModified = rows, success = rows > 0 };
             }
             else
             {
-                return new UpdateResponse { success = false, errorCode = ApiError.Restricted, usrMessage = "Contacts are read only for this user." };
+                return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Contacts are read only for this user." };
             }
         }
 
@@ -418,7 +418,7 @@ namespace LorraTia.Results.BusinessLogic
         {
             if (!ResultsDesktopAuthProvider.CanModify("&Contacts Management", request))
             {
-                throw new ApiException("This user cannot delete contact relations.", errorCode: ApiError.Restricted);
+                throw new ApiException("This user cannot delete contact relations.", eCode: ApiError.ACCESS_DENIED);
             }
             return base.Delete(request);
         }
@@ -430,7 +430,7 @@ namespace LorraTia.Results.BusinessLogic
             #region Security
             if (!ResultsDesktopAuthProvider.ValidUser(_user, "&Contacts Management", ref readOnly))
             {
-                return new CountResponse { success = false, errorCode = ApiError.Restricted };
+                return new CountResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             #endregion
             List<Dictionary<string, object>> records = DatabaseHelper.Read(request);

@@ -19,7 +19,7 @@ namespace LorraTia.Results.BusinessLogic
                 if (readOnly == false)
                 {
                     int pk;
-                    pk = ProcessMeta.get("results_ordersdetail").ProcessAdd(request);
+                    pk = (int)ProcessMeta.get("results_ordersdetail").ProcessAdd(request);
                     CreateResponse retVal = new CreateResponse();
                     retVal.rowsAdded = 1;
                     retVal.success = true;
@@ -30,7 +30,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     CreateResponse resp = new CreateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Invoices are read only for this user.";
                     return resp;
                 }
@@ -39,7 +39,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 CreateResponse resp = new CreateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -60,7 +60,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 ReadResponse resp = new ReadResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -72,7 +72,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 if (readOnly == false)
                 {
-                    int pk = ProcessMeta.get("results_ordersdetail").ProcessEdit(request);
+                    int pk = (int)ProcessMeta.get("results_ordersdetail").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
                     retVal.rowsModified = pk;
                     retVal.success = (pk > 0);
@@ -82,7 +82,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     UpdateResponse resp = new UpdateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                    resp.errorCode = ApiError.ACCESS_DENIED;
                     resp.usrMessage = "Quotes are read only for this user.";
                     return resp;
                 }
@@ -91,7 +91,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 UpdateResponse resp = new UpdateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
 		}
@@ -101,9 +101,9 @@ namespace LorraTia.Results.BusinessLogic
             // delete the line item, then update the order total
             if (!ResultsDesktopAuthProvider.CanModify("&Quotes Management", request))
             {
-                throw new ApiException("This user cannot delete quote line items.", null, ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER);
+                throw new ApiException("This user cannot delete quote line items.", null, ApiError.ACCESS_DENIED);
             }
-            results_ordersdetail t = (results_ordersdetail)MappingMeta.get("results_ordersdetail", request.key, QueryCommand.Read);
+            results_ordersdetail t = (results_ordersdetail)MappingMeta.get("results_ordersdetail", request.key, QueryCommand.READ);
             applySecurity(request);
             DeleteResponse retVal = base.Delete(request);
 
@@ -130,7 +130,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 CountResponse resp = new CountResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
 

@@ -33,7 +33,7 @@ namespace LorraTia.Results.BusinessLogic
                 if (readOnly == false)
                 {
                     int pk;
-                    pk = ProcessMeta.get("results_orders").ProcessAdd(request);
+                    pk = (int)ProcessMeta.get("results_orders").ProcessAdd(request);
                     CreateResponse retVal = new CreateResponse();
                     retVal.rowsAdded = 1;
                     retVal.success = true;
@@ -44,7 +44,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     CreateResponse resp = new CreateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Invoices are read only for this user.";
                     return resp;
 
@@ -54,7 +54,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 CreateResponse resp = new CreateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
 		}
@@ -77,7 +77,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 ReadResponse resp = new ReadResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -91,7 +91,7 @@ namespace LorraTia.Results.BusinessLogic
                 if (readOnly == false)
                 {
                     int pk;
-                    pk = ProcessMeta.get("results_orders").ProcessEdit(request);
+                    pk = (int)ProcessMeta.get("results_orders").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
                     retVal.rowsModified = pk;
                     retVal.success = (pk > 0);
@@ -101,7 +101,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     UpdateResponse resp = new UpdateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Invoices are read only for this user.";
                     return resp;
                 }
@@ -110,7 +110,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 UpdateResponse resp = new UpdateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -119,7 +119,7 @@ namespace LorraTia.Results.BusinessLogic
 		{
             if (!ResultsDesktopAuthProvider.CanModify("&Quotes Management", request))
             {
-                throw new ApiException("This user cannot delete invoices.", null, ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER);
+                throw new ApiException("This user cannot delete invoices.", null, ApiError.ACCESS_DENIED);
             }
             applySecurity(request);
             int status = DatabaseHelper.Command(request);
@@ -144,7 +144,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 CountResponse resp = new CountResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }

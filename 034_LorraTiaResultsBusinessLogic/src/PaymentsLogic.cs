@@ -20,7 +20,7 @@ namespace LorraTia.Results.BusinessLogic
                 if (readOnly == false)
                 {
                     int pk;
-                    pk = ProcessMeta.get("results_payments").ProcessAdd(request);
+                    pk = (int)ProcessMeta.get("results_payments").ProcessAdd(request);
                     CreateResponse retVal = new CreateResponse();
                     retVal.rowsAdded = 1;
                     retVal.success = true;
@@ -31,7 +31,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     CreateResponse resp = new CreateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Quotes are read only for this user.";
                     return resp;
 
@@ -41,7 +41,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 CreateResponse resp = new CreateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -63,7 +63,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 ReadResponse resp = new ReadResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -77,7 +77,7 @@ namespace LorraTia.Results.BusinessLogic
                 if (readOnly == false)
                 {
                     int pk;
-                    pk = ProcessMeta.get("results_payments").ProcessEdit(request);
+                    pk = (int)ProcessMeta.get("results_payments").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
                     retVal.rowsModified = pk;
                     retVal.success = (pk > 0);                    
@@ -87,7 +87,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     UpdateResponse resp = new UpdateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Quotes are read only for this user.";
                     return resp;
                 }
@@ -96,7 +96,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 UpdateResponse resp = new UpdateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -105,7 +105,7 @@ namespace LorraTia.Results.BusinessLogic
         {
             DeleteResponse resp = new DeleteResponse();
             resp.success = false;
-            resp.errorCode = ApiError.INVALID_PARAMETERS;
+            resp.errorCode = ApiError.VALIDATION;
             resp.usrMessage = "In order to keep a proper audit trail, payment records cannot be deleted. Instead, you can change the payment amount to 0.";
             return resp;
         }
@@ -126,7 +126,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 CountResponse resp = new CountResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }

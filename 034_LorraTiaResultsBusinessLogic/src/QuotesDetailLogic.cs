@@ -18,13 +18,13 @@ namespace LorraTia.Results.BusinessLogic
 			bool read_only = false;
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref read_only))
             {
-                return new CreateResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+                return new CreateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             
 			if(!read_only) {
 				return new CreateResponse() {rowsAdded=1, success = true, primaryKey = ProcessMeta.get("results_quotesdetail").ProcessAdd(request).ToString()};
 			}
-			return new CreateResponse() { success = false, errorCode = ApiError.UserNotAuthorized, usrMessage = "Quotes are read only for this user." };
+			return new CreateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Quotes are read only for this user." };
 		}
 
 		public override ReadResponse Read(QueryParams request)
@@ -36,7 +36,7 @@ namespace LorraTia.Results.BusinessLogic
                 List<Dictionary<string, object>> dataSet = DatabaseHelper.Read(request);
                 return new ReadResponse() { records = dataSet, recordCount = dataSet.Count, readOnly = read_only };
             }
-            return new ReadResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+            return new ReadResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
 			
 		}
 
@@ -46,7 +46,7 @@ namespace LorraTia.Results.BusinessLogic
             bool read_only = false;
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref read_only))
             {
-                return new UpdateResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+                return new UpdateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             
 
@@ -54,17 +54,17 @@ namespace LorraTia.Results.BusinessLogic
 				int modified = (int)ProcessMeta.get("results_quotesdetail").ProcessEdit(request);
 				return new UpdateResponse() {rowsModified=modified, success=(modified > 0)};
 			}
-			return new UpdateResponse() { success = false, errorCode = ApiError.UserNotAuthorized, usrMessage = "Quotes are read only for this user." };
+			return new UpdateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Quotes are read only for this user." };
 		}
 
         public override DeleteResponse Delete(QueryParams request)
         {
             if (!ResultsDesktopAuthProvider.CanModify("&Quotes Management", request))
             {
-                throw new ApiException("This user cannot delete quote line items.", null, ApiError.UserNotAuthorized);
+                throw new ApiException("This user cannot delete quote line items.", null, ApiError.ACCESS_DENIED);
             }
 
-            var detail_record=(results_quotesdetail)MappingMeta.get("results_quotesdetail",(int)request.key, QueryCommand.DeleteQuery) ;            
+            var detail_record=(results_quotesdetail)MappingMeta.get("results_quotesdetail",(int)request.key, QueryCommand.DELETE) ;            
             var response= base.Delete(request);
             var main_record = (results_quotes)MappingMeta.get("results_quotes", detail_record.quoteid);
             main_record.CalculateTotals(null);
@@ -78,7 +78,7 @@ namespace LorraTia.Results.BusinessLogic
             bool read_only = false;
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref read_only))
             {
-                return new CountResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+                return new CountResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             List<Dictionary<string, object>> dataSet = DatabaseHelper.Read(request);
             return new CountResponse() { count = (int)dataSet[0]["Count"] };

@@ -28,13 +28,13 @@ namespace LorraTia.Results.BusinessLogic
 			bool read_only = false;
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref read_only))
             {
-                return new CreateResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+                return new CreateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             
 			if(!read_only) {
 				return new CreateResponse() {rowsAdded=1, success = true, primaryKey = ProcessMeta.get("results_quotes").ProcessAdd(request).ToString()};
 			}
-			return new CreateResponse() { success = false, errorCode = ApiError.UserNotAuthorized, usrMessage = "Quotes are read only for this user." };
+			return new CreateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Quotes are read only for this user." };
 		}
 
 		public override ReadResponse Read(QueryParams request)
@@ -47,7 +47,7 @@ namespace LorraTia.Results.BusinessLogic
                 List<Dictionary<string, object>> dataSet = DatabaseHelper.Read(request);
                 return new ReadResponse() { records = dataSet, recordCount = dataSet.Count, readOnly = read_only };
             }
-            return new ReadResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+            return new ReadResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
 			
 		}
 
@@ -57,7 +57,7 @@ namespace LorraTia.Results.BusinessLogic
             bool read_only = false;
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref read_only))
             {
-                return new UpdateResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+                return new UpdateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             
 
@@ -65,14 +65,14 @@ namespace LorraTia.Results.BusinessLogic
 				int modified = (int)ProcessMeta.get("results_quotes").ProcessEdit(request);
 				return new UpdateResponse() {rowsModified=modified, success=(modified > 0)};
             }
-			return new UpdateResponse() { success = false, errorCode = ApiError.UserNotAuthorized, usrMessage = "Quotes are read only for this user." };
+			return new UpdateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Quotes are read only for this user." };
 		}
 
         public override DeleteResponse Delete(QueryParams request)
         {
             if (!ResultsDesktopAuthProvider.CanModify("&Quotes Management", request))
             {
-                throw new ApiException("This user cannot delete quotes.", null, ApiError.UserNotAuthorized);
+                throw new ApiException("This user cannot delete quotes.", null, ApiError.ACCESS_DENIED);
             }
             applySecurity(request);
             int results = DatabaseHelper.Command(request);
@@ -85,7 +85,7 @@ namespace LorraTia.Results.BusinessLogic
             bool read_only = false;
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref read_only))
             {
-                return new CountResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+                return new CountResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             applySecurity(request);
             List<Dictionary<string, object>> dataSet = DatabaseHelper.Read(request);

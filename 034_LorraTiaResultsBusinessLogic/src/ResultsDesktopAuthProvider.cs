@@ -34,7 +34,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     if ((credCheck[0]["FIELD8"] as string) != "N" && !BCrypt.Net.BCrypt.Verify(password, credCheck[0]["passwordhashbcrypt"] as string, false, BCrypt.Net.HashType.SHA384))
                     {
-                        throw new ApiException("The provided username and/or password was incorrect.", "Invalid login credentials.", ApiError.AUTHENTICATION_FAILURE);
+                        throw new ApiException("The provided username and/or password was incorrect.", "Invalid login credentials.", ApiError.INVALID_LOGIN_CREDENTIALS);
                     }
                     try
                     {
@@ -91,7 +91,7 @@ namespace LorraTia.Results.BusinessLogic
                     }
                 }
             }
-            throw new ApiException("The provided username and/or password was incorrect.", "Invalid login credentials.", ApiError.AUTHENTICATION_FAILURE); //throw CREDENTIALS ID mismatch - wrong credentials.
+            throw new ApiException("The provided username and/or password was incorrect.", "Invalid login credentials.", ApiError.INVALID_LOGIN_CREDENTIALS); //throw CREDENTIALS ID mismatch - wrong credentials.
         }
 
         void IAuthenticationProvider<ResultsUser>.init()
@@ -220,7 +220,7 @@ namespace LorraTia.Results.BusinessLogic
                     }
                 }
             }
-            throw new ApiException("The provided username and/or password was incorrect.", "Invalid login credentials.", ApiError.AUTHENTICATION_FAILURE); //throw CREDENTIALS ID mismatch - wrong credentials.
+            throw new ApiException("The provided username and/or password was incorrect.", "Invalid login credentials.", ApiError.INVALID_LOGIN_CREDENTIALS); //throw CREDENTIALS ID mismatch - wrong credentials.
         }
 
         public static bool ValidUser(ResultsUser user, string node, ref bool viewOnly)
@@ -287,7 +287,7 @@ namespace LorraTia.Results.BusinessLogic
             var user = request.user as ResultsUser;
             if (user.limitToAssigned && request.table.hasColumn("assignedto"))
             {
-                request.where &= new WhereBlock(new WhereClause(request.table["assignedto"], WhereType.EQUAL_TO, user.userName));
+                request.where &= new WhereBlock(new WhereClause(request.table["assignedto"], WhereType.EQUALS, user.userName));
             }
             if (!user.overridePrivate) //try to add a filter for privately added data
             {
@@ -295,14 +295,14 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     request.where &= new WhereBlock(
                         ClauseBooleanArgument.OR,
-                        new WhereClause(request.table["private"], WhereType.EQUAL_TO, "N"),
-                        new WhereClause(request.table["private"], WhereType.EQUAL_TO, "E"),
-                        new WhereClause(request.table["addedby"], WhereType.EQUAL_TO, user.userName)
+                        new WhereClause(request.table["private"], WhereType.EQUALS, "N"),
+                        new WhereClause(request.table["private"], WhereType.EQUALS, "E"),
+                        new WhereClause(request.table["addedby"], WhereType.EQUALS, user.userName)
                         );
                 }
                 else if (request.table.hasColumn("addedby"))
                 {
-                    request.where &= new WhereClause(request.table["addedby"], WhereType.EQUAL_TO, user.userName);
+                    request.where &= new WhereClause(request.table["addedby"], WhereType.EQUALS, user.userName);
                 }
             }
             var viewOnly = false;

@@ -24,11 +24,11 @@ namespace LorraTia.Results.BusinessLogic
             ResultsUser user = (ResultsUser)request.user;
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Documents Management", ref readOnly))
             {
-                return new CreateResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new CreateResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             else if (readOnly)
             {
-                return new CreateResponse { success = false, errorCode = ApiError.NO_ACCESS, usrMessage = "Contacts are read only for this user." };
+                return new CreateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Contacts are read only for this user." };
             }
 
             int contactId = (int)ProcessMeta.get("results_documents").ProcessAdd(request);
@@ -45,7 +45,7 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Documents Management", ref readOnly))
             {
-                return new ReadResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new ReadResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
 
             List<Dictionary<string, object>> records = DatabaseHelper.Read(request, false);
@@ -60,11 +60,11 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Documents Management", ref readOnly))
             {
-                return new UpdateResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             else if (readOnly)
             {
-                return new UpdateResponse { success = false, errorCode = ApiError.NO_ACCESS, usrMessage = "Contacts are read only for this user." };
+                return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Contacts are read only for this user." };
             }
 
             this.applySecurity(request);
@@ -77,7 +77,7 @@ namespace LorraTia.Results.BusinessLogic
         {
             if (!ResultsDesktopAuthProvider.CanModify("&Documents Management", request))
             {
-                throw new ApiException("This user cannot delete contacts.", null, ApiError.NO_ACCESS);
+                throw new ApiException("This user cannot delete contacts.", null, ApiError.ACCESS_DENIED);
             }
 
             applySecurity(request);
@@ -92,7 +92,7 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Documents Management", ref readOnly))
             {
-                return new CountResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new CountResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
 
             this.applySecurity(request);

@@ -70,7 +70,7 @@ namespace LorraTia.Results.BusinessLogic
         {
             if (!ResultsDesktopAuthProvider.CanModify(securityModule, request))
             {
-                throw new ApiException("This user cannot delete users.", null, ApiError.NO_ACCESS);
+                throw new ApiException("This user cannot delete users.", null, ApiError.ACCESS_DENIED);
             }
 
             DatabaseHelper.CommandScalar("DELETE FROM Results_EventsDetail WHERE EventID = @id", new Dictionary<string, object>()

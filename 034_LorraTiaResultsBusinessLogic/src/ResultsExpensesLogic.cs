@@ -23,11 +23,11 @@ namespace LorraTia.Results.BusinessLogic
             ResultsUser user = (ResultsUser)request.user;
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref readOnly))
             {
-                return new CreateResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new CreateResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             else if (readOnly)
             {
-                return new CreateResponse { success = false, errorCode = ApiError.NO_ACCESS, usrMessage = "Expenses are read only for this user." };
+                return new CreateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Expenses are read only for this user." };
             }
             int key = (int)ProcessMeta.get("results_expenses").ProcessAdd(request);
 
@@ -41,7 +41,7 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref readOnly))
             {
-                return new ReadResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new ReadResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
 
             this.applySecurity(request);
@@ -58,11 +58,11 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref readOnly))
             {
-                return new UpdateResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             else if (readOnly)
             {
-                return new UpdateResponse { success = false, errorCode = ApiError.NO_ACCESS, usrMessage = "Expenses are read only for this user." };
+                return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Expenses are read only for this user." };
             }
 
             var records = ProcessMeta.get("results_expenses").ProcessEdit(request);
@@ -75,7 +75,7 @@ namespace LorraTia.Results.BusinessLogic
         {
             if (!ResultsDesktopAuthProvider.CanModify("&Quotes Management", request))
             {
-                throw new ApiException("This user cannot delete expenses.", null, ApiError.NO_ACCESS);
+                throw new ApiException("This user cannot delete expenses.", null, ApiError.ACCESS_DENIED);
             }
 
             applySecurity(request);
@@ -90,7 +90,7 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Quotes Management", ref readOnly))
             {
-                return new CountResponse { success = false, errorCode = ApiError.NO_ACCESS };
+                return new CountResponse { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
 
             this.applySecurity(request);

@@ -37,7 +37,7 @@ namespace LorraTia.Results.BusinessLogic
                 if (readOnly == false)
                 {
                     int pk;
-                    pk = ProcessMeta.get("results_products").ProcessAdd(request);
+                    pk = (int)ProcessMeta.get("results_products").ProcessAdd(request);
                     CreateResponse retVal = new CreateResponse();
                     retVal.rowsAdded = 1;
                     retVal.success = true;
@@ -48,7 +48,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     CreateResponse resp = new CreateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Products are read only for this user.";
                     return resp;
                 }
@@ -57,7 +57,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 CreateResponse resp = new CreateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -70,7 +70,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 if (readOnly == false)
                 {
-                    int pk = ProcessMeta.get("results_products").ProcessEdit(request);
+                    int pk = (int)ProcessMeta.get("results_products").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
                     retVal.rowsModified = pk;
                     retVal.success = (pk > 0);
@@ -80,7 +80,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     UpdateResponse resp = new UpdateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Products are read only for this user.";
                     return resp;
                 }
@@ -89,7 +89,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 UpdateResponse resp = new UpdateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -98,7 +98,7 @@ namespace LorraTia.Results.BusinessLogic
 		{
             if (!ResultsDesktopAuthProvider.CanModify("P&roducts && Pricing Management", request))
             {
-                throw new ApiException("This user cannot delete products.", null, ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER);
+                throw new ApiException("This user cannot delete products.", null, ApiError.ACCESS_DENIED);
             }
             return base.Delete(request);
         }

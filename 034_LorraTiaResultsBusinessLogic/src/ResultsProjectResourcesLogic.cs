@@ -18,7 +18,7 @@ namespace LorraTia.Results.BusinessLogic
                 if (readOnly == false)
                 {
                     int pk;
-                    pk = ProcessMeta.get("results_projectresources").ProcessAdd(request);
+                    pk = (int)ProcessMeta.get("results_projectresources").ProcessAdd(request);
                     CreateResponse retVal = new CreateResponse();
                     retVal.rowsAdded = 1;
                     retVal.success = true;
@@ -29,7 +29,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     CreateResponse resp = new CreateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Project resources are read only for this user.";
                     return resp;
                 }
@@ -38,7 +38,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 CreateResponse resp = new CreateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -50,7 +50,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 if (readOnly == false)
                 {
-                    int pk = ProcessMeta.get("results_projectresources").ProcessEdit(request);
+                    int pk = (int)ProcessMeta.get("results_projectresources").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
                     retVal.rowsModified = pk;
                     retVal.success = (pk > 0);
@@ -60,7 +60,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     UpdateResponse resp = new UpdateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Project resources are read only for this user.";
                     return resp;
                 }
@@ -69,7 +69,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 UpdateResponse resp = new UpdateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -77,7 +77,7 @@ namespace LorraTia.Results.BusinessLogic
         {
             if (!ResultsDesktopAuthProvider.CanModify("&Projects && Contracts Management", request))
             {
-                throw new ApiException("This user cannot delete project resources.", null, ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER);
+                throw new ApiException("This user cannot delete project resources.", null, ApiError.ACCESS_DENIED);
             }
             return base.Delete(request);
         }

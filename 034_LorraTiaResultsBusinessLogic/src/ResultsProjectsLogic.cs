@@ -64,7 +64,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     CreateResponse resp = new CreateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Sales Opportunities are read only for this user.";
                     return resp;
                 }
@@ -73,7 +73,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 CreateResponse resp = new CreateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -96,7 +96,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     CreateResponse resp = new CreateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Projects are read only for this user.";
                     return resp;
                 }
@@ -105,7 +105,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 CreateResponse resp = new CreateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -127,7 +127,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 ReadResponse resp = new ReadResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -135,7 +135,7 @@ namespace LorraTia.Results.BusinessLogic
         public override UpdateResponse Update(QueryParams request)
 		{
             results_projects j = new results_projects(request);
-            results_projects stored = (results_projects)MappingMeta.get("results_projects", request.key, QueryCommand.Read);
+            results_projects stored = (results_projects)MappingMeta.get("results_projects", request.key, QueryCommand.READ);
             if (stored != null && (stored.isopportunity == "Y") != (j.isopportunity == "Y"))
             {
                 String storedModule = stored.isopportunity == "Y" ? "&Sales Opportunities Management" : "&Projects && Contracts Management";
@@ -143,7 +143,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     UpdateResponse resp = new UpdateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                    resp.errorCode = ApiError.ACCESS_DENIED;
                     return resp;
                 }
             }
@@ -160,7 +160,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 if (readOnly == false)
                 {
-                    int pk = ProcessMeta.get("results_salesopps").ProcessEdit(request);
+                    int pk = (int)ProcessMeta.get("results_salesopps").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
                     retVal.rowsModified = pk;
                     retVal.success = (pk > 0);
@@ -170,7 +170,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     UpdateResponse resp = new UpdateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Sales Opportunities are read only for this user.";
                     return resp;
                 }
@@ -179,7 +179,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 UpdateResponse resp = new UpdateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
@@ -192,7 +192,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 if (readOnly == false)
                 {
-                    int pk = ProcessMeta.get("results_projects").ProcessEdit(request);
+                    int pk = (int)ProcessMeta.get("results_projects").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
                     retVal.success = true;
                     return retVal;
@@ -201,7 +201,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     UpdateResponse resp = new UpdateResponse();
                     resp.success = false;
-                    resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER; //LOGGED_IN_USER_IS_READ_ONLY
+                    resp.errorCode = ApiError.ACCESS_DENIED; //LOGGED_IN_USER_IS_READ_ONLY
                     resp.usrMessage = "Projects are read only for this user.";
                     return resp;
                 }
@@ -210,14 +210,14 @@ namespace LorraTia.Results.BusinessLogic
             {
                 UpdateResponse resp = new UpdateResponse();
                 resp.success = false;
-                resp.errorCode = ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER;
+                resp.errorCode = ApiError.ACCESS_DENIED;
                 return resp;
             }
         }
 
         public override DeleteResponse Delete(QueryParams request)
         {
-            results_projects j = (results_projects)MappingMeta.get("results_projects", request.key, QueryCommand.Read);
+            results_projects j = (results_projects)MappingMeta.get("results_projects", request.key, QueryCommand.READ);
             if (j == null)
             {
                 j = new results_projects(request);
@@ -237,7 +237,7 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.CanModify(module, request))
             {
-                throw new ApiException(string.Format("This user cannot delete {0}.", type), null, ApiError.OPERATION_NOT_PERMITED_FOR_THIS_USER);
+                throw new ApiException(string.Format("This user cannot delete {0}.", type), null, ApiError.ACCESS_DENIED);
             }
             applySecurity(request);
             int status = DatabaseHelper.Command(request);

@@ -28,12 +28,12 @@ namespace LorraTia.Results.BusinessLogic
 			bool read_only = false;
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Invoices Management", ref read_only))
             {
-                return new CreateResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+                return new CreateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
 			if(!read_only) {
 				return new CreateResponse() {rowsAdded=1, success = true, primaryKey = ProcessMeta.get("results_purchaseorders").ProcessAdd(request).ToString()};
 			}
-			return new CreateResponse() { success = false, errorCode = ApiError.UserNotAuthorized, usrMessage = "Purchase Orders are ready only for this user." };
+			return new CreateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Purchase Orders are ready only for this user." };
 		}
 
 		public override ReadResponse Read(QueryParams request)
@@ -46,7 +46,7 @@ namespace LorraTia.Results.BusinessLogic
                 List<Dictionary<string, object>> dataSet = DatabaseHelper.Read(request);
                 return new ReadResponse() { records = dataSet, recordCount = dataSet.Count, readOnly = read_only };
             }
-            return new ReadResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+            return new ReadResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
 			
 		}
 
@@ -56,20 +56,20 @@ namespace LorraTia.Results.BusinessLogic
             bool read_only = false;
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Invoices Management", ref read_only))
             {
-                return new UpdateResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+                return new UpdateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
             } 
 			if(!read_only) {
 				int modified = (int)ProcessMeta.get("results_purchaseorders").ProcessEdit(request);
 				return new UpdateResponse() {rowsModified=modified, success=(modified > 0)};
 			}
-			return new UpdateResponse() { success = false, errorCode = ApiError.UserNotAuthorized, usrMessage = "Purchase Orders are read only for this user." };
+			return new UpdateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Purchase Orders are read only for this user." };
 		}
 		
         public override DeleteResponse Delete(QueryParams request)
         {
             if (!ResultsDesktopAuthProvider.CanModify("&Invoices Management", request))
             {
-                throw new ApiException("There user cannot delete purchase orders.", null, ApiError.UserNotAuthorized);
+                throw new ApiException("There user cannot delete purchase orders.", null, ApiError.ACCESS_DENIED);
             }
             applySecurity(request);
             int results = DatabaseHelper.Command(request);
@@ -81,7 +81,7 @@ namespace LorraTia.Results.BusinessLogic
             bool read_only = false;
             if (!ResultsDesktopAuthProvider.ValidUser(user, "&Invoices Management", ref read_only))
             {
-                return new CountResponse() { success = false, errorCode = ApiError.UserNotAuthorized };
+                return new CountResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
             }
             applySecurity(request);
             List<Dictionary<string, object>> dataSet = DatabaseHelper.Read(request);

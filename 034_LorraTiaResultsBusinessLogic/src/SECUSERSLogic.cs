@@ -13,7 +13,7 @@ namespace LorraTia.Results.BusinessLogic
     [Logic]
     [CustomEndpoint("secusers")]
     [Revision("1.0.0.0")]
-    public class SECUSERSLogic : LorraTia.Results.Framework.ResultsBaseBusinessLogic
+    public class SECUSERSLogic : ResultsBaseBusinessLogic
     {
 
         /// <summary>

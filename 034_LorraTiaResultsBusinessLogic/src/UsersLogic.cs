@@ -54,7 +54,7 @@ namespace LorraTia.Results.BusinessLogic
 
             if(!ResultsDesktopAuthProvider.ValidUser(currentUser,"&Users Maintenance", ref isAccessRights))
             {
-                return new ReadResponse { success = false, errorCode = Framework.ApiError.UnAuthorized };
+                return new ReadResponse { success = false, errorCode = Framework.ApiError.ACCESS_DENIED };
             }
 
             updateKey(request);
@@ -122,7 +122,7 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.ValidUser(currentUser, "&Users Maintenance", ref isAccessRights))
             {
-                return new CountResponse { success = false, errorCode = Framework.ApiError.UnAuthorized };
+                return new CountResponse { success = false, errorCode = Framework.ApiError.ACCESS_DENIED };
             }
             if (request.where != null)
             {
@@ -148,7 +148,7 @@ namespace LorraTia.Results.BusinessLogic
             var isAccessRights = false;
             if (!ResultsDesktopAuthProvider.ValidUser(currentUser, "&Users Maintenance", ref isAccessRights))
             {
-                return new CreateResponse { success = false, errorCode = Framework.ApiError.UnAuthorized };
+                return new CreateResponse { success = false, errorCode = Framework.ApiError.ACCESS_DENIED };
             }
             encryptField(request.values, "Field2");
             encryptField(request.values, "Field3");
@@ -156,7 +156,7 @@ namespace LorraTia.Results.BusinessLogic
             request.values[request.table["field4"]] = ((request.values[request.table["field4"]]as string).ToUpper());
             encryptField(request.values, "Field4");
 
-            ProcessMeta processMeta = ProcessMeta.get("secusers");
+            RequestProcessor processMeta = ProcessMeta.get("secusers");
 
             secusers secusersProcess = (secusers)processMeta.ProcessAdd(request);
             return new CreateResponse { rowsAdded = 1, success = true, primaryKey = request.values[request.table["userid"]].ToString() };
@@ -169,13 +169,13 @@ namespace LorraTia.Results.BusinessLogic
 
             if (!ResultsDesktopAuthProvider.ValidUser(currentUser, "&Users Maintenance", ref isAccessRights))
             {
-                return new UpdateResponse { success = false, errorCode = Framework.ApiError.UnAuthorized };
+                return new UpdateResponse { success = false, errorCode = Framework.ApiError.ACCESS_DENIED };
             }
             updateKey(request);
             encryptField(request.values, "Field2");
             encryptField(request.values, "Field3");
 
-            ProcessMeta processMeta = ProcessMeta.get("secusers");
+            RequestProcessor processMeta = ProcessMeta.get("secusers");
             secusers secusersProcess = (secusers)processMeta.ProcessEdit(request);
 
             return base.Update(request);
@@ -185,7 +185,7 @@ namespace LorraTia.Results.BusinessLogic
         {
             if(!ResultsDesktopAuthProvider.CanModify("&Users Maintenance", request))
             {
-                throw new ApiException("This user cannot delete users.", null, Framework.ApiError.UnAuthorized);
+                throw new ApiException("This user cannot delete users.", null, Framework.ApiError.ACCESS_DENIED);
             }
             updateKey(request);
             return base.Delete(request);

@@ -608,7 +608,7 @@ namespace LorraTia.Results.BusinessLogic
                 var param2 = new QueryParams()
                 {
                     table = fields,
-                    verb = QueryCommand.Add,
+                    verb = QueryCommand.CREATE,
                     user = this.user,
                     values = values,
                     fromClient = false

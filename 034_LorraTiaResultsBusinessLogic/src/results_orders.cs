@@ -6,7 +6,7 @@ namespace LorraTia.Results.BusinessLogic
 {
     [MappingClass("results_orders", "invoices")]
     [Revision("1.0.0.0")]
-    public class results_orders : LorraTia.Results.Framework.FinancialHeadMapping
+    public class results_orders : FinancialHeadMapping
     {
         [Field("invoiceid"), SqlType("int", -1), NotNull, PrimaryKey()]
         public int? invoiceid;

@@ -237,14 +237,14 @@ namespace LorraTia.Results.BusinessLogic
             results_ordersdetail oldDetail = null;
             // The product is fetched with the update verb, as is the previous product below, so
             // both can be written back after their quantities change.
-            results_products product = (results_products)MappingMeta.get("results_products", productcode, QueryCommand.SQL_UPDATE);
+            results_products product = (results_products)MappingMeta.get("results_products", productcode, QueryCommand.UPDATE);
             results_products oldProduct = null;
             results_contacts contact = (results_contacts)MappingMeta.get("results_contacts", contactid);
             results_contacts oldContact = null;
 
             // Only an update has a stored copy; it is read before this save overwrites it, so it
             // still holds the previous amounts and quantities.
-            if(request.verb == QueryCommand.SQL_UPDATE)
+            if(request.verb == QueryCommand.UPDATE)
             {
                 oldDetail = (results_ordersdetail)MappingMeta.get("results_ordersdetail", ordersdetailid);
 
@@ -256,7 +256,7 @@ namespace LorraTia.Results.BusinessLogic
 
                 if(oldDetail.productcode != productcode)
                 {
-                    oldProduct = (results_products)MappingMeta.get("results_products", oldDetail.productcode, QueryCommand.SQL_UPDATE);
+                    oldProduct = (results_products)MappingMeta.get("results_products", oldDetail.productcode, QueryCommand.UPDATE);
                 }
             }
 

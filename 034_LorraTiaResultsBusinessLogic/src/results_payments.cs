@@ -90,7 +90,7 @@ namespace LorraTia.Results.BusinessLogic
     results_payments before = null;
     // On an edit the stored row is loaded before any change, so that its amount, contact, invoice
     // and product can be backed out. On an add, before stays null and the full amount counts.
-    if(request.verb == QueryCommand.PUT)before = (results_payments)MappingMeta.get("results_payments",paymentid);
+    if(request.verb == QueryCommand.UPDATE)before = (results_payments)MappingMeta.get("results_payments",paymentid);
     double? newamount = paymentamount;
     results_contacts oldc=(results_contacts)MappingMeta.get("results_contacts",contactid);
     
@@ -144,7 +144,7 @@ namespace LorraTia.Results.BusinessLogic
     if(!String.IsNullOrEmpty(productcode))//Modify product qtys
      if(before == null || before.productcode != productcode)
       {
-      results_products newp = (results_products)MappingMeta.get("results_products",productcode,QueryCommand.PUT);
+      results_products newp = (results_products)MappingMeta.get("results_products",productcode,QueryCommand.UPDATE);
       newp.soldqtytodate = newp.soldqtytodate + 1;
       // On-hand stock only moves when the product tracks it with "Y".
       if(newp.trackqtyonhand == "Y") newp.qtyonhand = newp.qtyonhand - 1;//If not, don't care
@@ -153,7 +153,7 @@ namespace LorraTia.Results.BusinessLogic
     // Undoes the one unit counted for the earlier product when the product is changed or cleared.
     if(before != null && !String.IsNullOrEmpty(before.productcode) && before.productcode != productcode)//removing qty from previous products
       {
-      results_products oldp = (results_products)MappingMeta.get("results_products",before.productcode,QueryCommand.PUT);
+      results_products oldp = (results_products)MappingMeta.get("results_products",before.productcode,QueryCommand.UPDATE);
       oldp.soldqtytodate = oldp.soldqtytodate - 1;
       if(oldp.trackqtyonhand == "Y") oldp.qtyonhand = oldp.qtyonhand + 1;//If not, don't care
       oldp.persist();

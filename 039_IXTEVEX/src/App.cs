@@ -54,9 +54,10 @@ namespace IXTEVEX
 
             config = serviceConfig;
             kernel = AlneBexBootstrapper.Initialize();
-            // Binds every class in this assembly to its default interface, which is how
-            // IOTXService resolves to IXTEVEXService.
+            // Binds every class in this assembly to its default interface (Name to IName).
+            // IXTEVEXService's interface is named IOTXService, so that one is bound by name.
             kernel.Bind(x => x.FromThisAssembly().SelectAllClasses().BindDefaultInterface());
+            kernel.Rebind<IOTXService>().To<IXTEVEXService>();
 
             // Rebind replaces any existing NancyWcfGenericService binding so the host uses a
             // bootstrapper over this same kernel.

@@ -38,10 +38,12 @@ namespace IXTEVEX
             // Blocks on the async lookup so startup finishes only once the client is resolved; a
             // failure surfaces here and App wraps it.
             var client = authCache.GetClientAsync(GetLicense()).GetAwaiter().GetResult();
-            // Order matters: the relay listener is initialized with the resources, so they must be
+            // Order matters: the listeners are initialized with the resources, so they must be
             // initialized from the client first.
             azureResources.Initialize(client);
             relayListener.Initialize(azureResources);
+            transportListener.Initialize(azureResources);
+            serviceBusQueue.Initialize(azureResources);
         }
 
         /// <summary>

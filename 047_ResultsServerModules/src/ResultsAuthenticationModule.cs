@@ -1,8 +1,4 @@
 using Microsoft.ApplicationBlocks.ExceptionManagement;
-using AlneBex.Common.ModelBase.Exceptions;
-using AlneBex.Common.ModelBase.Utility;
-using IXTEVEX.Server.Classic.Common;
-using ResultsIXTEVEXCommon.Enums;
 using System;
 using System.Collections.Generic;
 using System.Collections.Specialized;

@@ -37,7 +37,7 @@ public static class WebHostProgram
             var headers = new List<string>();
             foreach (string name in req.Headers.AllKeys) { headers.Add(name); headers.Add(req.Headers[name]); }
             var result = host.Process(req.HttpMethod, Uri.UnescapeDataString(req.Url.AbsolutePath), req.Url.Query.TrimStart('?'),
-                headers.ToArray(), body.ToArray(), req.RemoteEndPoint.Address.ToString());
+                headers.ToArray(), body.ToArray(), req.RemoteEndPoint.Address.ToString(), req.LocalEndPoint.Port);
             ctx.Response.StatusCode = result.Status;
             for (int i = 0; i < result.Headers.Length; i += 2)
             {
@@ -70,9 +70,9 @@ public class AppHost : MarshalByRefObject
 {
     public override object InitializeLifetimeService() { return null; }
 
-    public HostResponse Process(string verb, string path, string query, string[] headers, byte[] body, string remote)
+    public HostResponse Process(string verb, string path, string query, string[] headers, byte[] body, string remote, int port = 80)
     {
-        var wr = new ListenerWorkerRequest(verb, path.TrimStart('/'), query, headers, body, remote);
+        var wr = new ListenerWorkerRequest(verb, path.TrimStart('/'), query, headers, body, remote, port);
         HttpRuntime.ProcessRequest(wr);
         wr.Done.WaitOne();
         return wr.Result();
@@ -82,6 +82,7 @@ public class AppHost : MarshalByRefObject
 class ListenerWorkerRequest : SimpleWorkerRequest
 {
     readonly string verb, remote;
+    readonly int port;
     readonly string[] headers;
     readonly byte[] body;
     int status = 200;
@@ -89,10 +90,10 @@ class ListenerWorkerRequest : SimpleWorkerRequest
     readonly MemoryStream output = new MemoryStream();
     public readonly ManualResetEvent Done = new ManualResetEvent(false);
 
-    public ListenerWorkerRequest(string verb, string page, string query, string[] headers, byte[] body, string remote)
+    public ListenerWorkerRequest(string verb, string page, string query, string[] headers, byte[] body, string remote, int port = 80)
         : base(page, query, TextWriter.Null)
     {
-        this.verb = verb; this.headers = headers; this.body = body; this.remote = remote;
+        this.verb = verb; this.headers = headers; this.body = body; this.remote = remote; this.port = port;
     }
 
     public HostResponse Result() { return new HostResponse { Status = status, Headers = responseHeaders.ToArray(), Body = output.ToArray() }; }
@@ -105,6 +106,8 @@ class ListenerWorkerRequest : SimpleWorkerRequest
 
     public override string GetHttpVerbName() { return verb; }
     public override string GetRemoteAddress() { return remote; }
+    public override string GetLocalAddress() { return "127.0.0.1"; }
+    public override int GetLocalPort() { return port; }
     public override string GetKnownRequestHeader(int index) { return Header(GetKnownRequestHeaderName(index)); }
     public override string GetUnknownRequestHeader(string name) { return Header(name); }
     public override string[][] GetUnknownRequestHeaders()

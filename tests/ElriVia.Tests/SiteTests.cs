@@ -85,9 +85,9 @@ public class SiteTests
         var user = LoggedIn();
         var today = DateTime.Today.ToString("yyyy-MM-dd");
         Exec("DELETE FROM Results_Activities",
-            // The time of day is stored on the zero date, as the site's other screens store it.
+            // The time of day is stored as its own text (varchar(8)), as 034's mapping declares it.
             "INSERT INTO Results_Activities (ActivityID, Description, StartDate, EndDate, StartTime, DurationTotal, AssignedTo, ShowInCalendar, Completed) VALUES " +
-            $"(501, 'Call the bank', '{today}', '{today}', '1899-12-30 09:00:00', 60, 'JDoe', 'Y', 'N')");
+            $"(501, 'Call the bank', '{today}', '{today}', '09:00 AM', 60, 'JDoe', 'Y', 'N')");
         var html = Get("Calendar.aspx", user);
         Assert.Contains("function PE(", html);                           // 008's client script
         Assert.Contains("PE(ResultsWebPlannermyplanner,", html);          // the activity as a planner event

@@ -320,7 +320,7 @@ namespace AlneBex.Core.Client.Transport
 
                     var relayClient = new HybridConnectionClient(
                         ServiceBusEnvironment.CreateServiceUri("sb", client.azureResources.RelayNamespace, hybridConnectionResource.ResourceName),
-                        TokenProvider.CreateSharedAccessSignatureTokenProvider(hybridConnectionResource.Token.TokenString));
+                        Microsoft.Azure.Relay.TokenProvider.CreateSharedAccessSignatureTokenProvider(hybridConnectionResource.Token.TokenString));
 
                     var connectTask = relayClient.CreateConnectionAsync();
                     connectTask.OnCompleted(clientResult =>

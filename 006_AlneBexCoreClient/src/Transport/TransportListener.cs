@@ -61,7 +61,7 @@ namespace AlneBex.Core.Client.Transport {
 		public void EnqueueMessage(TransportMessage message) {
 			lock (sync) {
 				foreach (ITransportConnection conn in transportConnections.Where(x => x.Connected && x.Acknowledged).ToList()) {
-					if (message.To == TransportClientType.Unspecified)
+					if (message.To == TransportClientType.All)
 						conn.Enqueue(message);
 					else if ((message.To & conn.Acknowledgement.ClientType) == conn.Acknowledgement.ClientType)
 						conn.Enqueue(message);
@@ -268,7 +268,7 @@ namespace AlneBex.Core.Client.Transport {
 					if (message.MessageLabel != "Transport.Ack") {
 						MessageReceived?.Invoke(this, new TransportMessageReceivedEventArgs(message));
 
-						if (message.To == TransportClientType.LiveExecution)
+						if (message.To == TransportClientType.Service)
 							HandleIXTEVEXMessage(message, conn);
 						else 
 							EnqueueMessage(message);

@@ -35,6 +35,11 @@ namespace AlneBex.Common.ServiceModel.Transport
         /// <summary>
         /// IXTEVEX Manager App
         /// </summary>
-        IXTEVEXManagerApp = 32
+        IXTEVEXManagerApp = 32,
+
+        /// <summary>
+        /// Addressed to the service end of the transport (the listener's own handlers, PING)
+        /// </summary>
+        Service = 64
     }
 }

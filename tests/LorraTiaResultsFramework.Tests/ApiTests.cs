@@ -1,0 +1,82 @@
+using System.Linq;
+using LorraTia.Results.Framework;
+using Newtonsoft.Json.Linq;
+using Xunit;
+
+namespace LorraTiaResultsFramework.Tests
+{
+    /// <summary>
+    /// Requests as the desktop program's JavaScriptInterop sends them to EmbeddedAPI.ProcessApiRequest.
+    /// </summary>
+    public class ApiTests
+    {
+        private static JObject Send(EmbeddedAPI api, string url, QueryCommand cmd, string body = null, string formData = null)
+        {
+            return JObject.Parse(api.ProcessApiRequest(url, cmd, body, formData));
+        }
+
+        /// <summary>A column of a returned record; the name's case is the database's.</summary>
+        private static string Column(JToken record, string name)
+        {
+            return (string)((JObject)record).GetValue(name, System.StringComparison.OrdinalIgnoreCase);
+        }
+
+        [Fact]
+        public void ActivitiesAreCreatedListedReadUpdatedAndDeleted()
+        {
+            var api = ApiFixture.As("ADMIN", "ADMINPASS");
+            DatabaseHelper.Command("DELETE FROM Results_Activities WHERE Description LIKE 'fw-test %'");
+            var keys = new[] { "fw-test b", "fw-test a", "fw-test c" }
+                .Select(d => (string)Send(api, "activities", QueryCommand.CREATE, "{\"description\":\"" + d + "\",\"assignedto\":\"ADMIN\"}")["primaryKey"])
+                .ToArray();
+
+            string filter = "{\"where\":{\"description\":{\"like\":\"fw-test %\"}},\"order\":[{\"field\":\"description\",\"isAsc\":false}],\"skip\":1,\"limit\":1}";
+            var page = Send(api, "get/activities", QueryCommand.READ, null, new JObject { ["filter"] = filter }.ToString());
+            Assert.True((bool)page["success"], page.ToString());
+            Assert.Equal("fw-test b", Column(page["records"].Single(), "description"));
+
+            Assert.Single(Send(api, "get/activities", QueryCommand.READ, null, new JObject { ["filter"] = "{\"limit\":1}" }.ToString())["records"]);
+            Assert.Equal(3, (int)Send(api, "count/activities", QueryCommand.READ, null, new JObject { ["filter"] = "{\"where\":{\"description\":{\"like\":\"fw-test %\"}}}" }.ToString())["count"]);
+
+            Assert.True((bool)Send(api, "activities/" + keys[0], QueryCommand.UPDATE, "{\"description\":\"fw-test renamed\"}")["success"]);
+            Assert.Equal("fw-test renamed", Column(Send(api, "get/activities/" + keys[0], QueryCommand.READ)["records"].Single(), "description"));
+
+            Assert.True((bool)Send(api, "activities/" + keys[0], QueryCommand.DELETE)["success"]);
+            Assert.Empty(Send(api, "get/activities/" + keys[0], QueryCommand.READ)["records"]);
+        }
+
+        [Fact]
+        public void AnUnknownEntityAnswersUnknownError()
+        {
+            var reply = Send(ApiFixture.As("ADMIN", "ADMINPASS"), "nosuchthing", QueryCommand.CREATE, "{}");
+            Assert.False((bool)reply["success"]);
+            Assert.Equal((int)ApiError.UNKNOWN, (int)reply["errorCode"]);
+        }
+
+        [Fact]
+        public void AUserWithoutActivitiesAccessIsRefused()
+        {
+            var reply = Send(ApiFixture.As("CLERK", "CLERKPASS"), "get/activities", QueryCommand.READ);
+            Assert.False((bool)reply["success"]);
+            Assert.Equal((int)ApiError.ACCESS_DENIED, (int)reply["errorCode"]);
+        }
+
+        [Fact]
+        public void ADeleteWithoutAKeyIsRefused()
+        {
+            var api = ApiFixture.As("ADMIN", "ADMINPASS");
+            string key = (string)Send(api, "activities", QueryCommand.CREATE, "{\"description\":\"fw-test keep\",\"assignedto\":\"ADMIN\"}")["primaryKey"];
+            var reply = Send(api, "activities", QueryCommand.DELETE);
+            Assert.False((bool)reply["success"]);
+            Assert.Single(Send(api, "get/activities/" + key, QueryCommand.READ)["records"]);
+        }
+
+        [Fact]
+        public void ReadRequestSqlShowsTheFilterWithItsValues()
+        {
+            var api = ApiFixture.As("ADMIN", "ADMINPASS");
+            var form = new System.Collections.Specialized.NameValueCollection { { "filter", "{\"where\":{\"description\":{\"eq\":\"O'Neil\"}}}" } };
+            Assert.Contains("description = 'O''Neil'", api.GetReadRequestSQL("activities", form));
+        }
+    }
+}
