@@ -4,19 +4,6 @@ Module MyIniCon
     Public g_intDefaultIniOptionNo As Integer
 
 
-    Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (
-       ByVal lpApplicationName As String,
-       ByVal lpKeyName As String,
-       ByVal lpDefault As String,
-       ByVal lpReturnedString As String,
-       ByVal nSize As Integer,
-       ByVal lpFileName As String) As Integer
-    Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (
-      ByVal lpApplicationName As String,
-      ByVal lpKeyName As String,
-      ByVal lpString As String,
-      ByVal lpFileName As String) As Integer
-
     Function GetIniParam(ByVal v_strIniFile As String, ByVal v_strSection As String, ByVal v_strParam As String, ByVal v_strDefault As String) As String
         Dim l_strValue As String
         Dim l_intLen As Short

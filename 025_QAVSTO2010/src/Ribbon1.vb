@@ -157,10 +157,10 @@ Public Class Ribbon1
         If IniTabData.blnLoaded = False Then
 120:        LoadIniTabFromINI()
 130:    End If
-140:    t = IniTabData.blnCBQAVisible
+140:    t = IniTabData.opbQANewMsg(0)
 
 200:
-        LogMe("QACompose GetVisible: [" & IniTabData.opbOutputTo.Item(0) & "][" & control.Id & "]")
+        LogMe("QACompose GetVisible: [" & IniTabData.opbOutputTo(0) & "][" & control.Id & "]")
 
         Return t
 
@@ -205,11 +205,11 @@ Public Class Ribbon1
 100:
         Dim t As Boolean
 
-        LogMe("BlankButton GetVisible: [" & IniTabData.opbOutputTo.Item(0) & "][" & control.Id & "]")
+        LogMe("BlankButton GetVisible: [" & IniTabData.opbOutputTo(0) & "][" & control.Id & "]")
 110:    If IniTabData.blnLoaded = False Then
 120:        LoadIniTabFromINI()
 130:    End If
-140:    t = IniTabData.opbOutputTo.Item(0)
+140:    t = IniTabData.opbOutputTo(0)
         ' The blank button is visible only when the first output option is set, matching the check
         ' in BlankButton_Action.
         Return t
@@ -275,7 +275,7 @@ Err_BlankButton_GetVisible:
     End Sub
     Public Sub BlankButton_Action(ByVal control As IRibbonControl)
 
-        If IniTabData.opbOutputTo.Item(0) = True Then
+        If IniTabData.opbOutputTo(0) = True Then
             CBAddActivity(Nothing, False)
         Else
             MsgBox("Sorry, you can not create a blank activity using R4W -- it will not be available the next time Outlook is started")

@@ -1,7 +1,7 @@
 Imports Outlook = Microsoft.Office.Interop.Outlook
 Imports Microsoft.Office.Core
 
-Namespace QA_VSTO_2010
+Namespace Global.QA_VSTO_2010
 Module modOutlook
     Public Const strVer As String = "5.10b"
     Public strVerLabel As String = ""
@@ -46,11 +46,6 @@ Module modOutlook
 
     Public Declare Function GetTempPath Lib "kernel32" Alias "GetTempPathA" (ByVal nBufferLength As Long, ByVal lpBuffer As String) As Long
     Public Declare Function SetWindowPos Lib "user32" (ByVal hwnd As Long, ByVal hWndInsertAfter As Long, ByVal x As Long, ByVal y As Long, ByVal cx As Long, ByVal cy As Long, ByVal wFlags As Long) As Long
-    ''' <summary>
-    ''' Fills lpReturnedString in place and returns the number of characters copied, not counting
-    ''' the terminating null. GetIniParam uses that count to trim the buffer.
-    ''' </summary>
-    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
 
     ''' <summary>
     ''' Builds a path such as "\Personal Folders\Inbox" by walking Parent upwards. The walk stops at
