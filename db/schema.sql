@@ -177,3 +177,17 @@ CREATE TABLE IF NOT EXISTS Results_Orders (InvoiceID Int PRIMARY KEY, ContactID 
   BalanceDueAmount Decimal(19,4));
 CREATE TABLE IF NOT EXISTS Results_OrdersDetail (OrdersDetailID Int PRIMARY KEY, InvoiceID Int, PrintSequence Int, Description VarChar(255));
 ALTER TABLE Results_SystemConfiguration ADD COLUMN IF NOT EXISTS InvPmt_PortalHomePageURL VarChar(255);
+-- 005_ASP / 023_ASP (061 Events_Utility.GetCustomTextFromTable): a page's custom texts by control ID.
+CREATE TABLE IF NOT EXISTS Lookup_UserStrings (AppID VarChar(50), StringID VarChar(50), StringText Text);
+-- 020_ASP (Events_Payment.LoadMyControls): the card types offered.
+CREATE TABLE IF NOT EXISTS Lookup_PaymentTypes (Code VarChar(20), Description VarChar(100), IsCreditCard VarChar(1));
+-- 002_ASP / 056_ASP (FindAChurch(HQ), ContCatAdd, UpdateContacts): the states, the churches (contacts by type and their CHURCH-LOC
+-- associate's address), the contact category codes and the categories ContCatAdd adds.
+CREATE TABLE IF NOT EXISTS Lookup_States (Code VarChar(10), Description VarChar(100));
+ALTER TABLE Results_Contacts ADD COLUMN IF NOT EXISTS ContactType VarChar(20), ADD COLUMN IF NOT EXISTS DisplayName VarChar(255), ADD COLUMN IF NOT EXISTS AddressLine1 VarChar(50), ADD COLUMN IF NOT EXISTS City VarChar(50), ADD COLUMN IF NOT EXISTS State VarChar(50), ADD COLUMN IF NOT EXISTS ZipCode VarChar(20);
+ALTER TABLE Results_ContactAssociates ADD COLUMN IF NOT EXISTS AssociateType VarChar(20), ADD COLUMN IF NOT EXISTS AddressLine2 VarChar(255), ADD COLUMN IF NOT EXISTS AddressLine3 VarChar(255), ADD COLUMN IF NOT EXISTS CityStateZip VarChar(255), ADD COLUMN IF NOT EXISTS Country VarChar(50);
+CREATE TABLE IF NOT EXISTS Lookup_ContactCategoryCodes (Code VarChar(20), Description VarChar(100), ProjectCategory VarChar(50));
+CREATE TABLE IF NOT EXISTS Results_ContactCategories (CategoryID Int, ContactID Int, CategoryCode VarChar(20), AddedBy VarChar(50), UpdatedBy VarChar(50), AddedOn DateTime, UpdatedOn DateTime);
+ALTER TABLE SeqNumbers ADD COLUMN IF NOT EXISTS RESULTS_CONTACTCATEGORIES Int;
+-- 002_ASP (UpdateContacts): T-SQL's LEN, which MariaDB lacks (trailing spaces not counted).
+CREATE FUNCTION IF NOT EXISTS Len(s LongText) RETURNS Int DETERMINISTIC RETURN CHAR_LENGTH(RTRIM(s));

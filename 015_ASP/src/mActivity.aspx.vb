@@ -395,7 +395,7 @@ Partial Class Mobile_mActivity
                     row("DocumentLocation") = strLocation.Replace("\", "/")
 
                     If strLocationType = "W" Or strLocationType = "S" Or strLocationType = "D" Then
-                        If Left(strLocation, 4).ToUpper = "HTTP" Then
+                        If Strings.Left(strLocation, 4).ToUpper = "HTTP" Then
                             row("FilePath") = strLocation
                         Else
                             Dim strPath As String = strLocation.Replace(objSystem.Value("DIR_ATTACHMENTS"), "")
@@ -625,25 +625,25 @@ Partial Class Mobile_mActivity
             oSW.DefField("AssignedTo").Value = Trim(assignedTo)
             oSW.DefField("Private").Value = IIf(isPrivate = True, "Y", "N")
             oSW.DefField("Notes").Value = Trim(notes)
-            oSW.DefField("Notes").Changed() = True
+            oSW.DefField("Notes").Changed = True
             oSW.DefField("InternalNotes").Value = Trim(internalNotes)
-            oSW.DefField("InternalNotes").Changed() = True
+            oSW.DefField("InternalNotes").Changed = True
             oSW.DefField("Resolution").Value = Trim(resolution)
-            oSW.DefField("Resolution").Changed() = True
+            oSW.DefField("Resolution").Changed = True
             oSW.DefField("Location").Value = Trim(location)
-            oSW.DefField("Location").Changed() = True
+            oSW.DefField("Location").Changed = True
             status = status.Trim()
             If String.Equals(status, "unselected") OrElse String.Equals(status, "null") Then
                 status = String.Empty
             End If
             oSW.DefField("ActivityStatus").Value = Trim(status)
-            oSW.DefField("ActivityStatus").Changed() = True
+            oSW.DefField("ActivityStatus").Changed = True
             priority = priority.Trim()
             If String.Equals(priority, "unselected") OrElse String.Equals(priority, "null") Then
                 priority = String.Empty
             End If
             oSW.DefField("Priority").Value = priority
-            oSW.DefField("Priority").Changed() = True
+            oSW.DefField("Priority").Changed = True
 
             'set start date and time
             If (DateTime.TryParse(Trim(startDate) & " " & Trim(startTime), dtmStartDate)) Then
@@ -666,8 +666,8 @@ Partial Class Mobile_mActivity
                     oSW.DefField("DurationMinutes").Value = tsDuration.Minutes
 
                     'convert to variant date
-                    oSW.DefField("StartDateTime").Value = CVar(dtmStartDate)
-                    oSW.DefField("EndDateTime").Value = CVar(dtmEndDate)
+                    oSW.DefField("StartDateTime").Value = CObj(dtmStartDate)
+                    oSW.DefField("EndDateTime").Value = CObj(dtmEndDate)
 
                 Else
                     Throw New ArgumentException("Invalid End Date and Time")
@@ -678,33 +678,33 @@ Partial Class Mobile_mActivity
 
             If Not String.IsNullOrEmpty(contactLink) Then
                 oSW.DefField("ContactID").Value = Trim(contactLink)
-                oSW.DefField("ContactID").Changed() = True
+                oSW.DefField("ContactID").Changed = True
             Else
                 contactLink = "0"
                 oSW.DefField("ContactID").Value = 0
-                oSW.DefField("ContactID").Changed() = False
+                oSW.DefField("ContactID").Changed = False
             End If
 
             If Not String.IsNullOrEmpty(associateLink) Then
                 oSW.DefField("AssociateID").Value = Trim(associateLink)
-                oSW.DefField("AssociateID").Changed() = True
+                oSW.DefField("AssociateID").Changed = True
             Else
                 associateLink = "0"
                 oSW.DefField("AssociateID").Value = 0
-                oSW.DefField("AssociateID").Changed() = False
+                oSW.DefField("AssociateID").Changed = False
             End If
 
             If Not String.IsNullOrEmpty(projectLink) Then
                 oSW.DefField("CategoryCode").Value = Trim(projectLink)
-                oSW.DefField("CategoryCode").Changed() = True
+                oSW.DefField("CategoryCode").Changed = True
             Else
                 projectLink = String.Empty
                 oSW.DefField("CategoryCode").Value = String.Empty
-                oSW.DefField("CategoryCode").Changed() = False
+                oSW.DefField("CategoryCode").Changed = False
             End If
 
             oSW.DefField("Followup_ActivityID").Value = followupActivity
-            oSW.DefField("Followup_ActivityID").Changed() = True
+            oSW.DefField("Followup_ActivityID").Changed = True
 
             oSW.DefField("BillableActivity").Value = "N"
             oSW.DefField("DocumentID").Value = 0
@@ -887,31 +887,31 @@ Partial Class Mobile_mActivity
                     tsDuration = dtmEndDate.Subtract(dtmStartDate)
                     If (oSW.DefField("DurationTotal").Value <> tsDuration.TotalMinutes) Then
                         oSW.DefField("DurationTotal").Value = tsDuration.TotalMinutes
-                        oSW.DefField("DurationTotal").Changed() = True
+                        oSW.DefField("DurationTotal").Changed = True
                         oSW.DefField("DurationDays").Value = tsDuration.Days
-                        oSW.DefField("DurationDays").Changed() = True
+                        oSW.DefField("DurationDays").Changed = True
                         oSW.DefField("DurationHours").Value = tsDuration.Hours
-                        oSW.DefField("DurationHours").Changed() = True
+                        oSW.DefField("DurationHours").Changed = True
                         oSW.DefField("DurationMinutes").Value = tsDuration.Minutes
-                        oSW.DefField("DurationMinutes").Changed() = True
+                        oSW.DefField("DurationMinutes").Changed = True
                     End If
 
                     If (oSW.DefField("StartDateTime").Value <> dtmStartDate) Then
                         oSW.DefField("StartDateTime").Value = dtmStartDate
-                        oSW.DefField("StartDateTime").Changed() = True
+                        oSW.DefField("StartDateTime").Changed = True
                         oSW.DefField("StartDate").Value = dtmStartDate.Date
-                        oSW.DefField("StartDate").Changed() = True
+                        oSW.DefField("StartDate").Changed = True
                         oSW.DefField("StartTime").Value = Trim(startTime)
-                        oSW.DefField("StartTime").Changed() = True
+                        oSW.DefField("StartTime").Changed = True
                     End If
 
                     If (oSW.DefField("EndDateTime").Value <> dtmEndDate) Then
                         oSW.DefField("EndDateTime").Value = dtmEndDate
-                        oSW.DefField("EndDateTime").Changed() = True
+                        oSW.DefField("EndDateTime").Changed = True
                         oSW.DefField("EndDate").Value = dtmEndDate.Date
-                        oSW.DefField("EndDate").Changed() = True
+                        oSW.DefField("EndDate").Changed = True
                         oSW.DefField("EndTime").Value = Trim(endTime)
-                        oSW.DefField("EndTime").Changed() = True
+                        oSW.DefField("EndTime").Changed = True
                     End If
                 Else
                     Throw New ArgumentException("Invalid End Date and Time")
@@ -927,12 +927,12 @@ Partial Class Mobile_mActivity
                     notifyPM = True
                 End If
                 oSW.DefField("Completed").Value = strCompleted
-                oSW.DefField("Completed").Changed() = True
+                oSW.DefField("Completed").Changed = True
             End If
 
             If Not ((oSW.DefField("ActivityType").Value).ToString.Equals(Trim(activityType))) Then
                 oSW.DefField("ActivityType").Value = Trim(activityType)
-                oSW.DefField("ActivityType").Changed() = True
+                oSW.DefField("ActivityType").Changed = True
             End If
 
             priority = priority.Trim()
@@ -941,25 +941,25 @@ Partial Class Mobile_mActivity
             End If
             If Not ((oSW.DefField("Priority").Value).ToString.Equals(Trim(priority))) Then
                 oSW.DefField("Priority").Value = Trim(priority)
-                oSW.DefField("Priority").Changed() = True
+                oSW.DefField("Priority").Changed = True
             End If
 
             Dim strAllDay As String = IIf(isAllDay = True, "Y", "N")
             If Not ((oSW.DefField("AllDayActivity").Value).ToString.Equals(strAllDay)) Then
                 oSW.DefField("AllDayActivity").Value = strAllDay
-                oSW.DefField("AllDayActivity").Changed() = True
+                oSW.DefField("AllDayActivity").Changed = True
             End If
 
             'Description
             If Not ((oSW.DefField("Description").Value).ToString.Equals(Trim(description))) Then
                 oSW.DefField("Description").Value = Trim(description)
-                oSW.DefField("Description").Changed() = True
+                oSW.DefField("Description").Changed = True
             End If
 
             'Location
             If Not ((oSW.DefField("Location").Value).ToString.Equals(Trim(location))) Then
                 oSW.DefField("Location").Value = Trim(location)
-                oSW.DefField("Location").Changed() = True
+                oSW.DefField("Location").Changed = True
             End If
 
             status = status.Trim()
@@ -968,36 +968,36 @@ Partial Class Mobile_mActivity
             End If
             If Not ((oSW.DefField("ActivityStatus").Value).ToString.Equals(Trim(status))) Then
                 oSW.DefField("ActivityStatus").Value = Trim(status)
-                oSW.DefField("ActivityStatus").Changed() = True
+                oSW.DefField("ActivityStatus").Changed = True
             End If
 
             'AssignedTo
             If Not ((oSW.DefField("AssignedTo").Value).ToString.Equals(Trim(assignedTo))) Then
                 oSW.DefField("AssignedTo").Value = Trim(assignedTo)
-                oSW.DefField("AssignedTo").Changed() = True
+                oSW.DefField("AssignedTo").Changed = True
             End If
 
             'Private
             Dim strPrivate As String = IIf(isPrivate = True, "Y", "N")
             If Not ((oSW.DefField("Private").Value).ToString.Equals(strPrivate)) Then
                 oSW.DefField("Private").Value = strPrivate
-                oSW.DefField("Private").Changed() = True
+                oSW.DefField("Private").Changed = True
             End If
 
             'Notes
             If Not ((oSW.DefField("Notes").Value).ToString.Equals(Trim(notes))) Then
                 oSW.DefField("Notes").Value = Trim(notes)
-                oSW.DefField("Notes").Changed() = True
+                oSW.DefField("Notes").Changed = True
             End If
             'InternalNotes
             If Not ((oSW.DefField("InternalNotes").Value).ToString.Equals(Trim(internalNotes))) Then
                 oSW.DefField("InternalNotes").Value = Trim(internalNotes)
-                oSW.DefField("InternalNotes").Changed() = True
+                oSW.DefField("InternalNotes").Changed = True
             End If
             'Resolution
             If Not ((oSW.DefField("Resolution").Value).ToString.Equals(Trim(resolution))) Then
                 oSW.DefField("Resolution").Value = Trim(resolution)
-                oSW.DefField("Resolution").Changed() = True
+                oSW.DefField("Resolution").Changed = True
             End If
 
             If String.IsNullOrEmpty(contactLink) Then
@@ -1005,7 +1005,7 @@ Partial Class Mobile_mActivity
             End If
             If Not ((oSW.DefField("ContactID").Value).ToString.Equals(Trim(contactLink))) Then
                 oSW.DefField("ContactID").Value = Trim(contactLink)
-                oSW.DefField("ContactID").Changed() = True
+                oSW.DefField("ContactID").Changed = True
             End If
 
             If String.IsNullOrEmpty(associateLink) Then
@@ -1013,12 +1013,12 @@ Partial Class Mobile_mActivity
             End If
             If Not ((oSW.DefField("AssociateID").Value).ToString.Equals(Trim(associateLink))) Then
                 oSW.DefField("AssociateID").Value = Trim(associateLink)
-                oSW.DefField("AssociateID").Changed() = True
+                oSW.DefField("AssociateID").Changed = True
             End If
 
             If Not ((oSW.DefField("CategoryCode").Value).ToString.Equals(Trim(projectLink))) Then
                 oSW.DefField("CategoryCode").Value = Trim(projectLink)
-                oSW.DefField("CategoryCode").Changed() = True
+                oSW.DefField("CategoryCode").Changed = True
             End If
 
             If IsNothing(recurrenceID) Then
@@ -1026,7 +1026,7 @@ Partial Class Mobile_mActivity
             End If
             If Not ((oSW.DefField("RecurrenceID").Value).ToString.Equals(Trim(recurrenceID))) Then
                 oSW.DefField("RecurrenceID").Value = Trim(recurrenceID)
-                oSW.DefField("RecurrenceID").Changed() = True
+                oSW.DefField("RecurrenceID").Changed = True
             End If
 
             'declare variables
@@ -1035,9 +1035,9 @@ Partial Class Mobile_mActivity
             Dim strLoginIPAddress As String = String.Empty
             SecurityHTML.UnFormatUserString(userString, strLoginUserID, strLoginPassword, strLoginIPAddress)
             oSW.DefField("UpdatedOn").Value = Now()
-            oSW.DefField("UpdatedOn").Changed() = True
+            oSW.DefField("UpdatedOn").Changed = True
             oSW.DefField("UpdatedBy").Value = Trim(strLoginUserID)
-            oSW.DefField("UpdatedBy").Changed() = True
+            oSW.DefField("UpdatedBy").Changed = True
 
             blnSaved = Lib_SW_Results.ActivitiesValidInput(objSystem, oSW, True, 0, String.Empty, String.Empty)
 
@@ -1386,7 +1386,7 @@ Partial Class Mobile_mActivity
                     row("Location") = strLocation.Replace("\", "/")
 
                     If strLocatonType = "W" Or strLocatonType = "S" Or strLocatonType = "D" Then
-                        If Left(strLocation, 4).ToUpper = "HTTP" Then
+                        If Strings.Left(strLocation, 4).ToUpper = "HTTP" Then
                             row("FilePath") = strLocation
                         Else
                             Dim strPath As String = strLocation.Replace(objSystem.Value("DIR_ATTACHMENTS"), "")
@@ -1885,7 +1885,7 @@ Partial Class Mobile_mActivity
                 'PRODUCT ITEM CODE
                 If Not ((oSW.DefField("QTYOrdered").Value).Equals(qtyFinal)) Then
                     oSW.DefField("QTYOrdered").Value = qtyFinal
-                    oSW.DefField("QTYOrdered").Changed() = True
+                    oSW.DefField("QTYOrdered").Changed = True
                 End If
 
                 oSW.DefField("AddedOn").Value = Now

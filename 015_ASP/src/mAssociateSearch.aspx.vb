@@ -13,7 +13,7 @@ Imports CommonDBLayer
 
 
 <ScriptService>
-Partial Class Mobile_mAssociateSearch
+Partial Public Class Mobile_mAssociateSearch
     Inherits Page
 
     <ScriptMethod(ResponseFormat:=ResponseFormat.Xml), WebMethod>
@@ -156,7 +156,7 @@ Partial Class Mobile_mAssociateSearch
 
                 Dim ds As New DataSet()
                 If objSystem.objCommonDB.OpenDataSet(sqlResults.ToString, ds, "Associate") Then
-                    Dim doc As New Xml.XmlDocument
+                    Dim doc As New System.Xml.XmlDocument
                     doc.LoadXml(ds.GetXml())
                     ' For example, 120 matches with MaxRecords 50 returns at most 50 rows with
                     ' Count="120".

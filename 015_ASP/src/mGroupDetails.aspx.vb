@@ -264,7 +264,7 @@ Public Class Mobile_mGroupDetails
 
 
             If valid Then
-                swvalid = ResultsCommon.ResultsMobileUpdate(objSystem, swObj, ScreenWizard.tables.CONTACTCATEGORIES)
+                swvalid = ResultsCommon.ResultsMobileUpdate(objSystem, swObj, Results.Tables.CONTACTCATEGORIES)
             Else
                 Throw New ArgumentException("Validation Error - " & objSystem.m_strErrors)
             End If
@@ -389,9 +389,9 @@ Public Class Mobile_mGroupDetails
             swObj.DefField("UpdatedOn").Value = Now
             swObj.DefField("UpdatedBy").Value = objSystem.objSecurity.ProperUserID
 
-            Lib_SW_Results.SWJustBeforeSave(objSystem, ScreenWizard.tables.CONTACTCATEGORIES, swObj, "ADD")
-            docID = ResultsCommon.ResultsMobileAdd(objSystem, swObj, ScreenWizard.tables.CONTACTCATEGORIES)
-            Lib_SW_Results.SWJustAfterSave(objSystem, ScreenWizard.tables.CONTACTCATEGORIES, swObj, "ADD")
+            Lib_SW_Results.SWJustBeforeSave(objSystem, Results.Tables.CONTACTCATEGORIES, swObj, "ADD")
+            docID = ResultsCommon.ResultsMobileAdd(objSystem, swObj, Results.Tables.CONTACTCATEGORIES)
+            Lib_SW_Results.SWJustAfterSave(objSystem, Results.Tables.CONTACTCATEGORIES, swObj, "ADD")
 
             strResult = docID.ToString
 

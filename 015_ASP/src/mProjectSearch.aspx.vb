@@ -18,7 +18,7 @@ Imports System.ComponentModel
 Imports CommonSystem
 
 <ScriptService()>
-Partial Class Mobile_mProjectSearch
+Partial Public Class Mobile_mProjectSearch
     Inherits System.Web.UI.Page
 
     ''' <summary>
@@ -127,7 +127,7 @@ Partial Class Mobile_mProjectSearch
 
             ' An empty restriction means the user's permissions add no condition on projects.
             Dim restriction As String = String.Empty
-            restriction = GetRecordRestrictions(objSystem, MTypes.Project, "", "")
+            restriction = GetRecordRestrictions(objSystem, Global.Results.Tables.PROJECTS, "", "")
             If restriction.Length > 0 Then
                 sqlString &= " AND " & restriction
             End If
@@ -202,7 +202,7 @@ Partial Class Mobile_mProjectSearch
 End Class
 
 <ScriptService()>
-Partial Class Mobile_mActivitySearch
+Partial Public Class Mobile_mActivitySearch
     Inherits System.Web.UI.Page
 
     ''' <summary>
@@ -389,7 +389,7 @@ Partial Class Mobile_mActivitySearch
             End If
 
             Dim restriction As String = String.Empty
-            restriction = GetRecordRestrictions(objSystem, MTypes.Activity, "", "")
+            restriction = GetRecordRestrictions(objSystem, Global.Results.Tables.ACTIVITIES, "", "")
             If restriction.Length > 0 Then
                 sqlString &= " AND " & restriction
             End If

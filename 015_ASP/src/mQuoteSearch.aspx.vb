@@ -181,7 +181,7 @@ Public Class Mobile_mQuoteSearch
                 ' The table name "Quote" makes each row a Quote element. If this call fails, an
                 ' empty string is returned.
                 If clsSystem.objCommonDB.OpenDataSet(strQuerySelect.ToString, rsData, "Quote") Then
-                    Dim xmlQDoc As New Xml.XmlDocument
+                    Dim xmlQDoc As New System.Xml.XmlDocument
                     xmlQDoc.LoadXml(rsData.GetXml)
                     ' With Count 120 and MaxRecords 50, the client shows "Search Results: 50 of
                     ' 120".

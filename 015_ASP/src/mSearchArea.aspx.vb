@@ -209,8 +209,8 @@ Partial Class Mobile_mSearchArea
             Dim intNumberResults As Integer = 0, intMaxResults As Integer
 
             ' A missing or non-integer MobileMaxResults setting falls back to 50 results.
-            If Configuration.ConfigurationManager.AppSettings.AllKeys.Contains("MobileMaxResults") Then
-                Dim strMaxResults As String = Configuration.ConfigurationManager.AppSettings("MobileMaxResults").ToString()
+            If System.Configuration.ConfigurationManager.AppSettings.AllKeys.Contains("MobileMaxResults") Then
+                Dim strMaxResults As String = System.Configuration.ConfigurationManager.AppSettings("MobileMaxResults").ToString()
 
                 If Not Integer.TryParse(strMaxResults, intMaxResults) Then intMaxResults = 50
 

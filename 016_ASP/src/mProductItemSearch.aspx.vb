@@ -18,7 +18,7 @@ Imports System.Web.Mail
 Imports System.Data
 
 <ScriptService()> _
-Partial Class Mobile_mProductItemSearch
+Partial Public Class Mobile_mProductItemSearch
     Inherits System.Web.UI.Page
 
 	<ScriptMethod(ResponseFormat:=ResponseFormat.Xml)> _

@@ -85,7 +85,7 @@ Partial Public Class Events_Events_Login
     End Sub
 
     Public Sub InitializeCommonDB()
-        CommonSystem.ResultsCommon.SetCommonDBConnection(sys, sys.objCommonDB, sys.objRefCommonDB, False)
+        ResultsCommon.SetCommonDBConnection(sys, sys.objCommonDB, sys.objRefCommonDB, False)
         sys.WebParent = Me
         sys.g_blnQueryBuilder = sys.LIC_OptionsPack
 

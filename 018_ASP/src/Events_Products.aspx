@@ -1,4 +1,4 @@
-<%@ Page Language="VB" CodeFile="Events_Products.aspx.vb" Inherits="Events_Events_Products"  
+<%@ Page Language="VB" AutoEventWireup="false" CodeFile="Events_Products.aspx.vb" Inherits="Events_Events_Products"  
       EnableSessionState="True"%>
 
 

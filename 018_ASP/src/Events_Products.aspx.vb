@@ -5,7 +5,7 @@ Imports System.Web.UI.WebControls
 Imports CommonSystem
 Imports CommonDBLayer
 
-Partial Class Events_Events_Products
+Partial Public Class Events_Events_Products
     Inherits System.Web.UI.Page
 
     Protected WithEvents FinalStyle As System.Web.UI.HtmlControls.HtmlLink

@@ -530,7 +530,7 @@ MyErrorHandlerFIS:
     End Function
 
     Public Sub LoadResponseStructure()
-        Dim objResponseXML As New Xml.XmlDocument
+        Dim objResponseXML As New System.Xml.XmlDocument
         Dim PayTypeResultsList As XmlNodeList
         Dim PayTypeResults As XmlNode
 

@@ -52,7 +52,7 @@ Partial Public Class Events_Events_Contact
         'Save info that is not part of model into session variables and disk
         SaveDataIntoSession()
         Session("GuestName") = Trim(txtFullName.Text)
-        strWhere = "Donations_Entry.aspx"
+        strWhere = "../Donations/Donations_Entry.aspx"
         Response.Redirect(strWhere)
         Exit Sub
       End If
@@ -276,7 +276,7 @@ err:
     Protected Sub cmdBack_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdBack.Click
       ' #3605
       ' Go back to the start of the cart
-      Dim strNext As String = "Donations_Start.aspx"
+      Dim strNext As String = "../Donations/Donations_Start.aspx"
 
       Response.Redirect(strNext)
     End Sub

@@ -4,7 +4,7 @@ Imports System.Web.Script.Services
 Imports CommonSystem
 
 <ScriptService()> _
-Partial Class Mobile_mActivityAvailable
+Partial Public Class Mobile_mActivityAvailable
     Inherits System.Web.UI.Page
 
 #Region "Methods"

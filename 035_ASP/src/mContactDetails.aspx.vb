@@ -65,7 +65,7 @@ Partial Class Mobile_mContactDetails
 
             Dim rstResults As New DataSet
             If objSystem.objCommonDB.OpenDataSet(sbSQL.ToString, rstResults, "Contact") Then
-                Dim xDoc As New Xml.XmlDocument
+                Dim xDoc As New System.Xml.XmlDocument
                 xDoc.LoadXml(rstResults.GetXml)
                 xDoc.DocumentElement.SetAttribute("userID", objSystem.objSecurity.ProperUserID)
                 sReturn = xDoc.OuterXml

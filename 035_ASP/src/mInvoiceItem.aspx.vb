@@ -266,7 +266,7 @@ Public Class Mobile_mInvoiceItem
             objSW.Fields.Remove("Dbl_Weight")
 
             If blnValidated = True Then
-                blnRecordSaved = ResultsCommon.ResultsMobileUpdate(objSystem, objSW, ModuleFormID.OrdersDetail)
+                blnRecordSaved = ResultsCommon.ResultsMobileUpdate(objSystem, objSW, TblNum.OrdersDetail)
 
                 ''Save Track_Qty_on hand
                 Dim objNewField3 As New ScreenWizard.SWField
@@ -305,7 +305,7 @@ Public Class Mobile_mInvoiceItem
 
         Try
             Dim blnSuccess As Boolean = True
-            Lib_SW_Results.SWJustBeforeDelete(objSystem, ModuleFormID.OrdersDetail, "OrdersDetailID", CStr(invoiceItemID), blnSuccess)
+            Lib_SW_Results.SWJustBeforeDelete(objSystem, TblNum.OrdersDetail, "OrdersDetailID", CStr(invoiceItemID), blnSuccess)
 
             If blnSuccess Then
                 Dim strSqlDelete As String = "DELETE FROM Results_OrdersDetail WHERE OrdersDetailID = " & invoiceItemID

@@ -961,8 +961,8 @@ Partial Class Mobile_mQuote
             Throw New System.UnauthorizedAccessException(sSQL) 'SetSysMobile sets sSQL to an error
         End If
 
-        Dim client As New Mail.SmtpClient()
-        Dim mail As New Mail.MailMessage()
+        Dim client As New System.Net.Mail.SmtpClient()
+        Dim mail As New System.Net.Mail.MailMessage()
 
         Try
             reportName = System.Web.HttpUtility.UrlDecode(reportName).Trim()
@@ -975,13 +975,13 @@ Partial Class Mobile_mQuote
 
             'From
             If Not String.IsNullOrEmpty(emailFrom) Then
-                Dim from As New Mail.MailAddress(emailFrom)
+                Dim from As New System.Net.Mail.MailAddress(emailFrom)
                 mail.From = from
             End If
 
             'To
             If Not String.IsNullOrEmpty(emailTo) Then
-                Dim recipient As New Mail.MailAddress(emailTo)
+                Dim recipient As New System.Net.Mail.MailAddress(emailTo)
                 mail.To.Add(recipient)
             End If
 
@@ -991,7 +991,7 @@ Partial Class Mobile_mQuote
             mail.Body = emailBody
 
             'Attachments
-            Dim att As Mail.Attachment
+            Dim att As System.Net.Mail.Attachment
             Dim myReport As clsReport
             Dim myReportDoc As ReportDocument
             Dim strFileName As String = String.Empty
@@ -1009,7 +1009,7 @@ Partial Class Mobile_mQuote
             strFileName = myReport.ExportReport(objSystem, "Quote", quoteID, reportName, strRecordRestriction)
 
             'Add attachment to message
-            att = New Mail.Attachment(strFileName)
+            att = New System.Net.Mail.Attachment(strFileName)
             mail.Attachments.Add(att)
 
             client.Send(mail)

@@ -5,7 +5,7 @@ Imports System.Data
 Imports System.Configuration
 
 <ScriptService()>
-Partial Class Mobile_mUsersSearch
+Partial Public Class Mobile_mUsersSearch
     Inherits System.Web.UI.Page
 
 

@@ -77,7 +77,7 @@ Public Class Info_Invoices
         Session("requestString") = requestString
 
         ' This throws if the InvoicesNameSearch setting is missing or not numeric.
-        m_lngTableNumber = CInt(Configuration.ConfigurationManager.AppSettings("InvoicesNameSearch").ToString())
+        m_lngTableNumber = CInt(System.Configuration.ConfigurationManager.AppSettings("InvoicesNameSearch").ToString())
         Dim strRENVARELConnection As String = BuildRENVARELConnectionString(Sys)
 
         SetGridQuery()

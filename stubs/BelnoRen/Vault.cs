@@ -27,7 +27,7 @@ namespace BelnoRen.Proto
         public string DownloadUri { get; set; }
         public string DavUri { get; set; }
     }
-    public class NodeMessage
+    public class NodeMessage : Node // the node itself, after an upload
     {
         public List<Node> ChildrenList { get; } = new List<Node>();
         public int ChildrenCount => ChildrenList.Count;
@@ -108,6 +108,9 @@ namespace BelnoRen.Rest
             File.WriteAllText(file + ".desc", description ?? "");
             var response = Navigate(path, new NodeOptions { RecordID = recordId });
             response.Message.ChildrenList.RemoveAll(n => n.Name != name);
+            var node = response.Message.ChildrenList[0];
+            response.Message.Name = node.Name; response.Message.Description = node.Description; response.Message.Size = node.Size;
+            response.Message.CreatedOn = node.CreatedOn; response.Message.DownloadUri = node.DownloadUri; response.Message.DavUri = node.DavUri;
             return response;
         }
 

@@ -94,7 +94,16 @@ class ListenerWorkerRequest : SimpleWorkerRequest
         : base(page, query, TextWriter.Null)
     {
         this.verb = verb; this.headers = headers; this.body = body; this.remote = remote; this.port = port;
+        // The file path ends at the first .aspx/.asmx/.ashx/.axd segment; the rest is path info (page methods: X.aspx/Method).
+        var m = System.Text.RegularExpressions.Regex.Match(page, @"^[^?]*?\.(aspx|asmx|ashx|axd)(?=/)", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+        file = "/" + (m.Success ? m.Value : page); pathInfo = m.Success ? page.Substring(m.Length) : "";
     }
+
+    readonly string file, pathInfo;
+    public override string GetUriPath() { return file + pathInfo; }
+    public override string GetFilePath() { return file; }
+    public override string GetPathInfo() { return pathInfo; }
+    public override string GetFilePathTranslated() { return Path.Combine(HttpRuntime.AppDomainAppPath, file.TrimStart('/')); }
 
     public HostResponse Result() { return new HostResponse { Status = status, Headers = responseHeaders.ToArray(), Body = output.ToArray() }; }
 

@@ -18,7 +18,7 @@ Public Class donations_donations_contact_aspx
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/Donations/Donations_Contact.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            ' Mono finds no string resource in the DLL: '__stringResource = Me.ReadStringResource()
             Dim dependencies(2) As String
             dependencies(0) = "~/Donations/Donations_Contact.aspx"
             dependencies(1) = "~/Donations/Donations_Contact.aspx.vb"
@@ -70,7 +70,7 @@ Public Class donations_donations_contact_aspx
         parser.AddParsedSubObject(styleLink)
         title = __BuildControl__control3()
         parser.AddParsedSubObject(title)
-        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 2965, True))
+        parser.AddParsedSubObject(If(Me.CreateResourceBasedLiteralControl(0, 2965, True), New LiteralControl()))
         finalLink = __BuildControlFinalStyle()
         parser.AddParsedSubObject(finalLink)
         Return head
@@ -1461,7 +1461,7 @@ Public Class donations_donations_contact_aspx
             "  " & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab))
         backButton = __BuildControlcmdBack()
         parser.AddParsedSubObject(backButton)
-        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(2965, 367, True))
+        parser.AddParsedSubObject(If(Me.CreateResourceBasedLiteralControl(2965, 367, True), New LiteralControl()))
         testButton = __BuildControlcmdTest()
         parser.AddParsedSubObject(testButton)
         parser.AddParsedSubObject(New LiteralControl(" " & vbCrLf &

@@ -17,7 +17,7 @@ Namespace ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/Donations/Donations_Test.aspx"
             If Not donations_donations_test_aspx.__initialized Then
-                donations_donations_test_aspx.__stringResource = Me.ReadStringResource()
+                ' Mono finds no string resource in the DLL: 'donations_donations_test_aspx.__stringResource = Me.ReadStringResource()
                 Dim dependencies(2) As String
                 dependencies(0) = "~/Donations/Donations_Test.aspx"
                 dependencies(1) = "~/Donations/Donations_Test.aspx.vb"
@@ -1208,7 +1208,7 @@ Namespace ASP
             parser.AddParsedSubObject(Me.__BuildControllblWelcome())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & " " & StrDup(4, vbTab) & "</td>" & vbCrLf & StrDup(3, vbTab) & "</tr>" & vbCrLf & StrDup(2, vbTab) & "</table>" & vbCrLf & "    <br />" & vbCrLf & vbCrLf & StrDup(2, vbTab) & "<!-- ***************** CONTACT DATA ENTRY TABLE IS HERE *************** -->" & vbCrLf & StrDup(3, vbTab) & "<center>"))
             parser.AddParsedSubObject(Me.__BuildControltblContactTable())
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3332, 380, True))
+            parser.AddParsedSubObject(If(Me.CreateResourceBasedLiteralControl(3332, 380, True), New LiteralControl()))
             Return form
         End Function
 

@@ -17,7 +17,7 @@ Namespace ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/Mobile/mQuoteSearch.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                ' Mono finds no string resource in the DLL: '__stringResource = Me.ReadStringResource()
                 Dim dependencies() As String = New String(1) {}
                 dependencies(0) = "~/Mobile/mQuoteSearch.aspx"
                 dependencies(1) = "~/Mobile/mQuoteSearch.aspx.vb"

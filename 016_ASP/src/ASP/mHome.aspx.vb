@@ -26,7 +26,7 @@ Public Class mobile_mhome_aspx
         ' The resource and the dependency list live in shared fields. Only the first instance in
         ' the application domain loads them, and every later instance reuses the same objects.
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            ' Mono finds no string resource in the DLL: '__stringResource = Me.ReadStringResource()
             ' Both the markup file and this code file are listed, so a change to either one
             ' invalidates the cached page.
             Dim dependencies As String() = New String() {"~/Mobile/mHome.aspx", "~/Mobile/mHome.aspx.vb"}

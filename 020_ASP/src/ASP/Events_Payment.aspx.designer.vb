@@ -18,7 +18,7 @@ Public Class events_events_payment_aspx
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/Events/Events_Payment.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            ' Mono finds no string resource in the DLL: '__stringResource = Me.ReadStringResource()
             Dim dependencies(4) As String
             dependencies(0) = "~/Events/Events_Payment.aspx"
             dependencies(1) = "~/Events/Events_Payment.aspx.vb"
@@ -63,10 +63,10 @@ Public Class events_events_payment_aspx
         Head1 = ctrl
         ctrl.ID = "Head1"
         Dim parser As IParserAccessor = ctrl
-        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 391, True))
+        parser.AddParsedSubObject(If(Me.CreateResourceBasedLiteralControl(0, 391, True), New LiteralControl()))
         parser.AddParsedSubObject(__BuildControl__control2())
         parser.AddParsedSubObject(__BuildControl__control3())
-        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(391, 3232, True))
+        parser.AddParsedSubObject(If(Me.CreateResourceBasedLiteralControl(391, 3232, True), New LiteralControl()))
         parser.AddParsedSubObject(__BuildControlFinalStyle())
         Return ctrl
     End Function
@@ -1553,7 +1553,7 @@ Public Class events_events_payment_aspx
         parser.AddParsedSubObject(__BuildControlcmdGo())
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbTab & "          </center>" & vbCrLf & "          </td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "<td width=""15%"" align=""right"">&nbsp" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab))
         parser.AddParsedSubObject(__BuildControlcmdTest())
-        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3623, 786, True))
+        parser.AddParsedSubObject(If(Me.CreateResourceBasedLiteralControl(3623, 786, True), New LiteralControl()))
         Return ctrl
     End Function
 

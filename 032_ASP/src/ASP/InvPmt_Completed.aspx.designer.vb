@@ -27,6 +27,13 @@ Public Class invoicepmt_invpmt_completed_aspx
         Server.ScriptTimeout = 30000000
     End Sub
 
+    ' The code-behind wires its events with Handles, as the other generated pages say.
+    Protected Overrides ReadOnly Property SupportAutoEvents As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
     <DebuggerNonUserCode()>
     Private Function BuildDocTypeLiteral() As LiteralControl
         Dim literal As New LiteralControl(vbCrLf & vbCrLf & vbCrLf &

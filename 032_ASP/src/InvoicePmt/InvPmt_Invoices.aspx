@@ -1,4 +1,4 @@
-<%@ Page Language="VB" CodeFile="InvPmt_Invoices.aspx.vb" Inherits="InvPmt_Invoices" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeFile="InvPmt_Invoices.aspx.vb" Inherits="InvPmt_Invoices" %>
 
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">

@@ -17,7 +17,7 @@ Namespace ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/Mobile/mAssociateDetails.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                ' Mono finds no string resource in the DLL: '__stringResource = Me.ReadStringResource()
                 Dim dependencies(1) As String
                 dependencies(0) = "~/Mobile/mAssociateDetails.aspx"
                 dependencies(1) = "~/Mobile/mAssociateDetails.aspx.vb"

@@ -17,7 +17,7 @@ Public Class mobile_mcontactadd_aspx
         MyBase.New()
         Me.AppRelativeVirtualPath = "~/Mobile/mContactAdd.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            ' Mono finds no string resource in the DLL: '__stringResource = Me.ReadStringResource()
             Dim dependencies(1) As String
             dependencies(0) = "~/Mobile/mContactAdd.aspx"
             dependencies(1) = "~/Mobile/mContactAdd.aspx.vb"

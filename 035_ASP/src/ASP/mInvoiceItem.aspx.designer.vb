@@ -14,7 +14,7 @@ Namespace ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/Mobile/mInvoiceItem.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                ' Mono finds no string resource in the DLL: '__stringResource = Me.ReadStringResource()
                 Dim dependencies(1) As String
                 dependencies(0) = "~/Mobile/mInvoiceItem.aspx"
                 dependencies(1) = "~/Mobile/mInvoiceItem.aspx.vb"
