@@ -6,7 +6,7 @@ Imports System.Web.HttpContext
 Imports Solberix.Components.Web.pinEdit
 Imports Solberix.Components.Web.pinToolbar
 
-Class SWDocument
+Public Class SWDocument
 	Inherits XForm
 	Implements System.Web.SessionState.IRequiresSessionState
 

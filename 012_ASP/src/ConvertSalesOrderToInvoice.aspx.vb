@@ -11,6 +11,7 @@ Imports System.Configuration
 
 Public Class ConvertSalesOrderToInvoice
     Inherits XForm
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Dim Sys As CommonSystem.clsSystem
 

@@ -1,7 +1,6 @@
 Imports System.Web.UI
 Imports Telerik.Web.UI
 Imports System.Configuration
-Imports CommonSystem.Utility
 Partial Public Class ConvertToInvoice
     Inherits XForm
     Implements System.Web.SessionState.IRequiresSessionState

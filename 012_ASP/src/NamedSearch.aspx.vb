@@ -3,11 +3,11 @@ Option Explicit On
 
 Imports System.Data.OleDb
 Imports CommonSystem
-Imports CommonSystem.Utility
 Imports CommonDBLayer
 
 Public Class NamedSearch
     Inherits XForm
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Protected WithEvents lblErrors As System.Web.UI.WebControls.Label
     Protected WithEvents ddlNamedSearch As System.Web.UI.WebControls.DropDownList
@@ -83,7 +83,7 @@ Public Class NamedSearch
             dsSearches.Tables(0).Columns.Add("RowID")
             dsSearches.Tables(0).Columns.Add("QueryID")
 
-            If Sys.DBType = clsSystem.DBTypeType.SERVER Then
+            If Sys.DBType = clsSystem.DBTypeType.DBSqlServer Then
                 ' multiTable is always True here, so only QueryType 'S' rows are listed. They must
                 ' have QBTemp 0 or belong to the current user.
                 strEndString = "SELECT RowID, QueryID FROM QBProperties" & _

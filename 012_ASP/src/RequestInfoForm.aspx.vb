@@ -114,7 +114,7 @@ Partial Class RequestInfoForm
     ''' as a message string.
     ''' </summary>
     <ScriptMethod(ResponseFormat:=ResponseFormat.Json)> _
-    <WebMethod()> _
+    <WebMethod(EnableSession:=True)> _
     Public Shared Function SubmitInfo(ByVal firstName As String, ByVal lastName As String, ByVal companyName As String, ByVal jobTitle As String, ByVal addressLine1 As String, ByVal addressLine2 As String, ByVal country As String, ByVal city As String, ByVal state As String, ByVal zip As String, ByVal workPhone As String, ByVal workPhoneExt As String, ByVal mobilePhone As String, ByVal mobilePhoneExt As String, ByVal website As String, ByVal email As String, ByVal remarks As String) As String
         Dim objSystem As New clsSystem
         Dim strMessage As String = String.Empty
@@ -428,7 +428,7 @@ Partial Class RequestInfoForm
     ''' The method returns the XML as a string, so the response format is XML and not JSON.
     ''' </summary>
     <ScriptMethod(ResponseFormat:=ResponseFormat.Xml)> _
-    <WebMethod()> _
+    <WebMethod(EnableSession:=True)> _
     Public Shared Function GetFormData() As String
         Dim objSystem As New clsSystem
         SetCommonDBConnection(objSystem, objSystem.objCommonDB, objSystem.objRefCommonDB)

@@ -29,7 +29,7 @@ Partial Class SignaturePage
     ''' <param name="categoryCode">Category Code of the Document; See GetCategoryDocument Result</param>
     ''' <param name="signature">Signature Points</param>
     ''' <returns>Success Message</returns>
-    <WebMethod()> _
+    <WebMethod(EnableSession:=True)> _
     <ScriptMethod(ResponseFormat:=ResponseFormat.Json)> _
     Public Shared Function AddSignature(ByVal userString As String, ByVal objectType As String, ByVal objectID As Integer, ByVal contactID As String, ByVal categoryCode As String, ByVal signature As String) As String
 
@@ -172,7 +172,7 @@ Partial Class SignaturePage
     ''' </param>
     ''' <param name="objectID">ID of the Object</param>
     ''' <returns>Signature Points of the Signature Document</returns>
-    <WebMethod()> _
+    <WebMethod(EnableSession:=True)> _
     <ScriptMethod(ResponseFormat:=ResponseFormat.Json)> _
     Public Shared Function GetSignature(ByVal userString As String, ByVal objectType As String, ByVal objectID As Integer) As String
 

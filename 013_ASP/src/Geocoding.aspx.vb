@@ -90,9 +90,9 @@ Public Class Geocoding
         ' An AssociateID that is empty or "0" means the row is a contact itself, so the contact
         ' form opens instead of the associate form.
         If String.IsNullOrEmpty(AssociateID) OrElse AssociateID.Equals("0") Then
-            strNav = "Results.aspx?TableNumber=" & Results_Tables.Results_Contacts & "&WhereClause=(Results_Contacts.ContactID=" & ContactID & ")&UserString=" & Sys.objSecurity.UserString & "&ActType=Edit&FormOnly=Y"
+            strNav = "Results.aspx?TableNumber=" & Results.Tables.CONTACTS & "&WhereClause=(Results_Contacts.ContactID=" & ContactID & ")&UserString=" & Sys.objSecurity.UserString & "&ActType=Edit&FormOnly=Y"
         Else
-            strNav = "Results.aspx?TableNumber=" & Results_Tables.Results_ContactAssociates & "&WhereClause=(Results_ContactAssociates.AssociateID=" & AssociateID & ")&UserString=" & Sys.objSecurity.UserString & "&ActType=Edit&FormOnly=Y"
+            strNav = "Results.aspx?TableNumber=" & Results.Tables.CONTACTS_ASSOCIATES & "&WhereClause=(Results_ContactAssociates.AssociateID=" & AssociateID & ")&UserString=" & Sys.objSecurity.UserString & "&ActType=Edit&FormOnly=Y"
         End If
 
         getNavForQuickView = strNav

@@ -11,7 +11,8 @@ Imports System.Web.UI.WebControls
 
 
 Partial Class RENVAREL_Products
-    Inherits CommonSystem.XForm
+    Inherits XForm
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Private Sys As clsSystem
     Private m_lngTableNumber As Integer = 0

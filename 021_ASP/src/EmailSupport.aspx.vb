@@ -2,6 +2,7 @@ Imports System.Configuration
 
 Partial Class EmailSupport
     Inherits XForm
+    Implements System.Web.SessionState.IRequiresSessionState
     ''' <summary>
     ''' A new instance is created on every request in Page_Load. Values set on it, such as
     ''' EmailPassword, do not survive a postback.

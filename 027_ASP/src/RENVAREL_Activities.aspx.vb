@@ -11,6 +11,7 @@ Imports System.Configuration
 
 Partial Public Class RENVAREL_Activities
     Inherits XForm
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Dim Sys As clsSystem
     Private m_lngTableNumber As Int32 = 0

@@ -7,6 +7,7 @@ Imports Telerik.Web.UI.PersistenceFramework
 
 Partial Public Class RENVAREL_Payments
     Inherits XForm
+    Implements System.Web.SessionState.IRequiresSessionState
 
 #Region "Local variables."
 

@@ -7,6 +7,7 @@ Imports System.Web.Caching
 Imports System.Data.SqlClient
 
 Imports Telerik.Web.UI
+Imports Globalization = System.Globalization
 
 
 Partial Public Class RENVAREL_Quotes

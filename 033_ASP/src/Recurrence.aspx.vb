@@ -3,9 +3,11 @@ Imports CommonDBLayer
 Imports CommonSystem
 Imports System.Configuration
 Imports System.Globalization
+Imports FirstDayOfWeek = Microsoft.VisualBasic.FirstDayOfWeek
 
 Partial Class Recurrence
     Inherits XForm
+    Implements System.Web.SessionState.IRequiresSessionState
 
 
 #Region " Web Form Designer Generated Code "

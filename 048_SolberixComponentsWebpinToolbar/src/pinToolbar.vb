@@ -18,6 +18,16 @@ Public Class pinToolbar
 
     Public Event ButtonClick(ByVal sender As Object, ByVal Item As ToolbarObject)
 
+    ' The toolbar's look, as pinEdit names its four; every style renders the same here.
+    Public Enum enStyle
+        Style1
+        Style2
+        Style3
+        Style4
+    End Enum
+
+    Public Property DisplayStyle As enStyle
+
     <PersistenceMode(PersistenceMode.InnerProperty), DesignerSerializationVisibility(DesignerSerializationVisibility.Content)> _
     Public ReadOnly Property Items() As ToolbarCollection
         Get

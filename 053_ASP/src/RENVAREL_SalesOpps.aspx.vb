@@ -49,7 +49,7 @@ Partial Public Class RENVAREL_SalesOpps
 
         ' The screen number filters QBProperties and builds the "QBID" session key; a missing or
         ' non-numeric setting throws here.
-        m_lngTableNumber = CType(Configuration.ConfigurationManager.AppSettings("SaleOppsNameSearch").ToString(), Int32)
+        m_lngTableNumber = CType(System.Configuration.ConfigurationManager.AppSettings("SaleOppsNameSearch").ToString(), Int32)
 
         Dim strDICConnectionString As String = String.Empty
         strDICConnectionString = SecurityHTML.BuildRENVARELConnectionString(Sys)

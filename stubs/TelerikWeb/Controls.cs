@@ -13,6 +13,8 @@ using System.Web;
 using System.Web.UI;
 using System.Web.UI.WebControls;
 
+[assembly: System.Web.UI.WebResource("Telerik.Web.UI.Common.Core.js", "application/x-javascript")]
+
 namespace Telerik.Web.UI
 {
     public enum RenderMode { Auto, Classic, Lightweight, Native, Mobile }

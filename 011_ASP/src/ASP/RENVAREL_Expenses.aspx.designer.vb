@@ -22,7 +22,7 @@ Namespace ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/RENVAREL_Expenses.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies As String() = New String() {"~/RENVAREL_Expenses.aspx", "~/Results.master", "~/Results.master.vb", "~/RENVAREL_Expenses.aspx.vb"}
                 __fileDependencies = Me.GetWrappedFileDependencies(dependencies)
                 __initialized = True

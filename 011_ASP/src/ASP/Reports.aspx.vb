@@ -26,7 +26,7 @@ Namespace ASP
         Public Sub New()
             AppRelativeVirtualPath = "~/Reports.aspx"
             If Not pageInitialized Then
-                pageStringResource = ReadStringResource()
+                pageStringResource = Nothing
                 ' VB arrays are declared by upper bound, so (5) holds six entries, indices 0 to 5.
                 Dim dependencies(5) As String
                 dependencies(0) = "~/Reports.aspx"

@@ -32,7 +32,7 @@ Namespace ASP
             Me.AppRelativeVirtualPath = "~/SWDocument.aspx"
             ' Guards the one-time reads. Later instances use the shared values as they are.
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 ' In VB the bound is the top index, so dependencies(3) holds four entries, indexes
                 ' 0 to 3. Adding a fifth file means raising the bound to 4. Results.master and its
                 ' code-behind are listed so that an edit to the master also recompiles this page.

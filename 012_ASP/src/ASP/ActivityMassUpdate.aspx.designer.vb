@@ -31,7 +31,7 @@ Namespace ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/ActivityMassUpdate.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(1) As String
                 dependencies(0) = "~/ActivityMassUpdate.aspx"
                 dependencies(1) = "~/ActivityMassUpdate.aspx.vb"

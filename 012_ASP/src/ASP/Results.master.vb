@@ -26,7 +26,7 @@ Namespace ASP
             ' The resource is shared by all instances and is read only by the first instance
             ' built.
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 __initialized = True
             End If
             ' These keys name the placeholders that content pages can fill. __BuildControlhead
@@ -79,7 +79,7 @@ Namespace ASP
             End If
         End Function
 
-        Private Sub __PageInspector_SetTraceData(ByVal parameters As Object())
+        Private Sub __PageInspector_SetTraceData(ByVal ParamArray parameters As Object())
             ' This guard makes the trace calls optional, so page rendering never depends on the
             ' helper being present.
             If __PageInspector_SetTraceDataMethod IsNot Nothing Then

@@ -33,7 +33,7 @@ Namespace ASP
             Me.AppRelativeVirtualPath = "~/RequestInfoForm.aspx"
             ' Only the first instance reads the string resource and builds the dependency list.
             If Not requestinfoform_aspx.__initialized Then
-                requestinfoform_aspx.__stringResource = Me.ReadStringResource()
+                requestinfoform_aspx.__stringResource = Nothing
                 ' VB arrays are sized by upper bound, so (1) gives two slots, 0 and 1.
                 Dim dependencies(1) As String
                 dependencies(0) = "~/RequestInfoForm.aspx"

@@ -20,7 +20,7 @@ Namespace ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/RENVAREL_Documents.aspx"
             If Not initialized Then
-                stringResource = Me.ReadStringResource()
+                stringResource = Nothing
                 Dim dependencies(3) As String
                 dependencies(0) = "~/RENVAREL_Documents.aspx"
                 dependencies(1) = "~/Results.master"

@@ -36,7 +36,7 @@ Namespace ASP
             Me.AppRelativeVirtualPath = "~/RENVAREL_Products.aspx"
             ' The resource and the dependency list are read only once, guarded by __initialized.
             If Not renvarel_products_aspx.__initialized Then
-                renvarel_products_aspx.__stringResource = Me.ReadStringResource()
+                renvarel_products_aspx.__stringResource = Nothing
                 ' The page is rebuilt when any of these files changes: the markup, the master
                 ' page, or either code file.
                 Dim dependencies As String() = New String() {"~/RENVAREL_Products.aspx", "~/Results.master", "~/Results.master.vb", "~/RENVAREL_Products.aspx.vb"}

@@ -21,7 +21,7 @@ Namespace ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/Geocoding.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies As String() = New String() {"~/Geocoding.aspx", "~/Results.master", "~/Results.master.vb", "~/Geocoding.aspx.vb"}
                 __fileDependencies = Me.GetWrappedFileDependencies(dependencies)
                 __initialized = True

@@ -24,7 +24,7 @@ Namespace ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/Calendar2.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(3) As String
                 dependencies(0) = "~/Calendar2.aspx"
                 dependencies(1) = "~/Results.master"

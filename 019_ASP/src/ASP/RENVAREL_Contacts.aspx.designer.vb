@@ -20,7 +20,7 @@ Partial Public Class renvarel_contacts_aspx
         MyBase.New()
         Me.AppRelativeVirtualPath = "~/RENVAREL_Contacts.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies(3) As String
             dependencies(0) = "~/RENVAREL_Contacts.aspx"
             dependencies(1) = "~/Results.master"

@@ -40,7 +40,7 @@ Public Class renvarel_serviceorders_aspx
         ' every later instance reuses them. The flag is set last, after both shared fields hold
         ' their values.
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             ' VB array bounds are inclusive, so dependencies(3) holds four entries, indexes 0 to
             ' 3. Adding a fifth file means raising the bound to 4.
             Dim dependencies(3) As String

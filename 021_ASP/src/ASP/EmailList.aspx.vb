@@ -6,21 +6,6 @@ Namespace ASP
     Public Class emaillist_aspx
         Inherits Global.EmailSupport
 
-        Protected WithEvents lblUser As Label
-        Protected WithEvents tboReturnContact As Solberix.Components.Web.pinToolbar.Button
-        Protected WithEvents lblTitle As Label
-        Protected WithEvents lblSMTP As Label
-        Protected WithEvents txtbSMTP As TextBox
-        Protected WithEvents Label2 As Label
-        Protected WithEvents txtbUserName As TextBox
-        Protected WithEvents Label3 As Label
-        Protected WithEvents txtbPassword As TextBox
-        Protected WithEvents Label10 As Label
-        Protected WithEvents txtbConfirm As TextBox
-        Protected WithEvents btnGrid As Button
-        Protected WithEvents btnCancel As Button
-        Protected WithEvents lblErrors As Label
-        Protected WithEvents vsFilters As ValidationSummary
 
         Private Shared __initialized As Boolean
         Private Shared __fileDependencies As Object

@@ -31,7 +31,7 @@ Namespace ASP
             ' instances reuse them. The array bound of 3 gives four entries, so adding a path
             ' means raising the bound.
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies As String() = New String(3) {}
                 dependencies(0) = "~/PortalDocuments.aspx"
                 dependencies(1) = "~/Results.master"

@@ -29,7 +29,7 @@ Namespace ASP
             ' Only the virtual path above is set again on every instance.
             Me.AppRelativeVirtualPath = "~/RENVAREL_Activities.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 ' New String(3) declares an upper bound of 3, so this array holds four entries,
                 ' indexes 0 to 3. Adding a fifth dependency means raising the bound to 4 as well
                 ' as adding the assignment.

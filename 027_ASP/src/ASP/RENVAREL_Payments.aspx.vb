@@ -18,20 +18,6 @@ Public Class renvarel_payments_aspx
     Private Shared stringResource As Object
     Private Shared fileDependencies As Object
 
-    Protected WithEvents Label2 As Global.System.Web.UI.WebControls.Label
-    Protected WithEvents lblErrors As Global.System.Web.UI.WebControls.Label
-    Protected WithEvents txtInvoiceID As Global.System.Web.UI.WebControls.TextBox
-    Protected WithEvents rngtxtbInvoiceID As Global.System.Web.UI.WebControls.RangeValidator
-    Protected WithEvents txtDispName As Global.System.Web.UI.WebControls.TextBox
-    Protected WithEvents chkDispNameSoundex As Global.System.Web.UI.WebControls.CheckBox
-    Protected WithEvents cmdSearchBasic As Global.System.Web.UI.WebControls.Button
-    Protected WithEvents cmdResetBasic As Global.System.Web.UI.WebControls.Button
-    Protected WithEvents ValidationSummary As Global.System.Web.UI.WebControls.ValidationSummary
-    Protected WithEvents pnlBasicSearch As Global.System.Web.UI.WebControls.Panel
-    Protected WithEvents ddlNamedSearch As Global.System.Web.UI.WebControls.DropDownList
-    Protected WithEvents cmdSearchNamed As Global.System.Web.UI.WebControls.Button
-    Protected WithEvents SqlNamedSearch As Global.System.Web.UI.WebControls.SqlDataSource
-    Protected WithEvents pnlNamedSearch As Global.System.Web.UI.WebControls.Panel
 
     <DebuggerNonUserCode()>
     Public Sub New()
@@ -40,7 +26,7 @@ Public Class renvarel_payments_aspx
         ' The string resource and dependency list are shared by all instances in the application
         ' domain and are built only by the first instance that finds initialized False.
         If Not initialized Then
-            stringResource = Me.ReadStringResource()
+            stringResource = Nothing
             ' A VB upper bound of 3 gives four slots, 0 to 3, one for each file below.
             Dim dependencies(3) As String
             dependencies(0) = "~/RENVAREL_Payments.aspx"

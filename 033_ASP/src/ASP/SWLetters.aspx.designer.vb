@@ -19,7 +19,7 @@ Namespace ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/SWLetters.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies As String() = {"~/SWLetters.aspx", "~/SWLetters.aspx.vb", "~/Results.master", "~/Results.master.vb", "~/DataGridPager.ascx", "~/DataGridPager.ascx.vb"}
                 __fileDependencies = Me.GetWrappedFileDependencies(dependencies)
                 __initialized = True

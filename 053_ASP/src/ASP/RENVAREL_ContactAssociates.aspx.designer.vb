@@ -24,7 +24,7 @@ Partial Public Class renvarel_contactassociates_aspx
         MyBase.New()
         Me.AppRelativeVirtualPath = "~/RENVAREL_ContactAssociates.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies(3) As String
             dependencies(0) = "~/RENVAREL_ContactAssociates.aspx"
             dependencies(1) = "~/Results.master"
@@ -59,7 +59,7 @@ Partial Public Class renvarel_contactassociates_aspx
         End If
     End Function
 
-    Private Sub __PageInspector_SetTraceData(ByVal parameters As Object())
+    Private Sub __PageInspector_SetTraceData(ByVal ParamArray parameters As Object())
         If __PageInspector_SetTraceDataMethod IsNot Nothing Then
             __PageInspector_SetTraceDataMethod.Invoke(Nothing, parameters)
         End If

@@ -10,34 +10,6 @@ Namespace ASP
 Public Class renvarel_purchaseorders_aspx
     Inherits Global.RENVAREL_PurchaseOrders
 
-    Protected WithEvents lblInfo As Global.System.Web.UI.WebControls.Label
-
-    Protected WithEvents lblErrors As Global.System.Web.UI.WebControls.Label
-
-    Protected WithEvents txtbPurchaseOrder As Global.System.Web.UI.WebControls.TextBox
-
-    Protected WithEvents txtbQBPurchaseOrder As Global.System.Web.UI.WebControls.TextBox
-
-    Protected WithEvents txtbDisplayName As Global.System.Web.UI.WebControls.TextBox
-
-    Protected WithEvents txtbVendorID As Global.System.Web.UI.WebControls.TextBox
-
-    Protected WithEvents CboProjStat As Global.System.Web.UI.WebControls.DropDownList
-
-    Protected WithEvents cmdSearchBasic As Global.System.Web.UI.WebControls.Button
-
-    Protected WithEvents cmdResetBasic As Global.System.Web.UI.WebControls.Button
-
-    Protected WithEvents pnlBasicSearch As Global.System.Web.UI.WebControls.Panel
-
-    Protected WithEvents ddlNamedSearch As Global.System.Web.UI.WebControls.DropDownList
-
-    Protected WithEvents cmdSearchNamed As Global.System.Web.UI.WebControls.Button
-
-    Protected WithEvents SqlNamedSearch As Global.System.Web.UI.WebControls.SqlDataSource
-
-    Protected WithEvents pnlNamedSearch As Global.System.Web.UI.WebControls.Panel
-
     Private Shared __initialized As Boolean
     Private Shared __stringResource As Object
     Private Shared __fileDependencies As Object
@@ -46,7 +18,7 @@ Public Class renvarel_purchaseorders_aspx
         MyBase.New()
         Me.AppRelativeVirtualPath = "~/RENVAREL_PurchaseOrders.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies(3) As String
             dependencies(0) = "~/RENVAREL_PurchaseOrders.aspx"
             dependencies(1) = "~/Results.master"

@@ -11,121 +11,6 @@ Namespace ASP
 Public Class renvarel_salesopps_aspx
     Inherits Global.RENVAREL_SalesOpps
 
-    '''<summary>
-    '''Label2 control.
-    '''</summary>
-    Protected WithEvents Label2 As Global.System.Web.UI.WebControls.Label
-
-    '''<summary>
-    '''lblErrors control.
-    '''</summary>
-    Protected WithEvents lblErrors As Global.System.Web.UI.WebControls.Label
-
-    '''<summary>
-    '''chkIncludeActiveProjOnly control.
-    '''</summary>
-    Protected WithEvents chkIncludeActiveProjOnly As Global.System.Web.UI.WebControls.CheckBox
-
-    '''<summary>
-    '''chkWon control.
-    '''</summary>
-    Protected WithEvents chkWon As Global.System.Web.UI.WebControls.CheckBox
-
-    '''<summary>
-    '''chkLost control.
-    '''</summary>
-    Protected WithEvents chkLost As Global.System.Web.UI.WebControls.CheckBox
-
-    '''<summary>
-    '''ddlAssignedTo control.
-    '''</summary>
-    Protected WithEvents ddlAssignedTo As Global.System.Web.UI.WebControls.DropDownList
-
-    '''<summary>
-    '''CboProjStat control.
-    '''</summary>
-    Protected WithEvents CboProjStat As Global.System.Web.UI.WebControls.DropDownList
-
-    '''<summary>
-    '''cboSource control.
-    '''</summary>
-    Protected WithEvents cboSource As Global.System.Web.UI.WebControls.DropDownList
-
-    '''<summary>
-    '''cboProjStage control.
-    '''</summary>
-    Protected WithEvents cboProjStage As Global.System.Web.UI.WebControls.DropDownList
-
-    '''<summary>
-    '''txtOppCode control.
-    '''</summary>
-    Protected WithEvents txtOppCode As Global.System.Web.UI.WebControls.TextBox
-
-    '''<summary>
-    '''txtDispName control.
-    '''</summary>
-    Protected WithEvents txtDispName As Global.System.Web.UI.WebControls.TextBox
-
-    '''<summary>
-    '''chkDispNameSoundex control.
-    '''</summary>
-    Protected WithEvents chkDispNameSoundex As Global.System.Web.UI.WebControls.CheckBox
-
-    '''<summary>
-    '''cmdSearchBasic control.
-    '''</summary>
-    Protected WithEvents cmdSearchBasic As Global.System.Web.UI.WebControls.Button
-
-    '''<summary>
-    '''cmdResetBasic control.
-    '''</summary>
-    Protected WithEvents cmdResetBasic As Global.System.Web.UI.WebControls.Button
-
-    '''<summary>
-    '''SqlAssignedTo control.
-    '''</summary>
-    Protected WithEvents SqlAssignedTo As Global.System.Web.UI.WebControls.SqlDataSource
-
-    '''<summary>
-    '''SqlProjSource control.
-    '''</summary>
-    Protected WithEvents SqlProjSource As Global.System.Web.UI.WebControls.SqlDataSource
-
-    '''<summary>
-    '''SqlProjStat control.
-    '''</summary>
-    Protected WithEvents SqlProjStat As Global.System.Web.UI.WebControls.SqlDataSource
-
-    '''<summary>
-    '''SqlProjStage control.
-    '''</summary>
-    Protected WithEvents SqlProjStage As Global.System.Web.UI.WebControls.SqlDataSource
-
-    '''<summary>
-    '''pnlBasicSearch control.
-    '''</summary>
-    Protected WithEvents pnlBasicSearch As Global.System.Web.UI.WebControls.Panel
-
-    '''<summary>
-    '''ddlNamedSearch control.
-    '''</summary>
-    Protected WithEvents ddlNamedSearch As Global.System.Web.UI.WebControls.DropDownList
-
-    '''<summary>
-    '''cmdSearchNamed control.
-    '''</summary>
-    Protected WithEvents cmdSearchNamed As Global.System.Web.UI.WebControls.Button
-
-    '''<summary>
-    '''SqlNamedSearch control.
-    '''</summary>
-    Protected WithEvents SqlNamedSearch As Global.System.Web.UI.WebControls.SqlDataSource
-
-    '''<summary>
-    '''pnlNamedSearch control.
-    '''</summary>
-    Protected WithEvents pnlNamedSearch As Global.System.Web.UI.WebControls.Panel
-
     Private Shared __initialized As Boolean
     Private Shared __stringResource As Object
     Private Shared __fileDependencies As Object
@@ -137,7 +22,7 @@ Public Class renvarel_salesopps_aspx
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/RENVAREL_SalesOpps.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies As String() = New String(3) {}
             dependencies(0) = "~/RENVAREL_SalesOpps.aspx"
             dependencies(1) = "~/Results.master"

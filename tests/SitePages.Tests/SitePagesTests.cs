@@ -1,0 +1,130 @@
+using System;
+using System.Collections.Generic;
+using System.Data.Odbc;
+using System.Diagnostics;
+using System.IO;
+using System.Net;
+using System.Net.Http;
+using System.Net.Sockets;
+using System.Text.RegularExpressions;
+using Xunit;
+
+// The laid-out site (web/layout) on the IIS stand-in, against MariaDB. session.aspx stands for the portal login
+// (002 PortalEntry), which starts the session the pages check: LoggedIn and TimeIn.
+public class PagesSite : IDisposable
+{
+    public readonly string Url;
+    readonly Process host;
+    readonly string dir;
+
+    public PagesSite()
+    {
+        var root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."));
+        dir = Path.Combine(Path.GetTempPath(), "site-" + Guid.NewGuid().ToString("N"));
+        var p = Process.Start(new ProcessStartInfo("python3", $"\"{root}/web/layout\" \"{dir}\" --no-build") { UseShellExecute = false, RedirectStandardOutput = true });
+        p.StandardOutput.ReadToEnd(); p.WaitForExit();
+        File.WriteAllText(Path.Combine(dir, "session.aspx"), "<%@ Page Language=\"C#\" %><% Session[\"LoggedIn\"] = \"true\"; Session[\"TimeIn\"] = DateTime.Now; %>");
+        var l = new TcpListener(IPAddress.Loopback, 0); l.Start(); int port = ((IPEndPoint)l.LocalEndpoint).Port; l.Stop();
+        Directory.CreateDirectory(Path.Combine(dir, "temp")); // ErrorLog's temp/WebErrorLog.log
+        var psi = new ProcessStartInfo("mono", $"\"{dir}/bin/WebHost.exe\" \"{dir}\" {port}") { UseShellExecute = false, RedirectStandardOutput = true, WorkingDirectory = dir };
+        psi.EnvironmentVariables["PATH"] = root + "/stubs:" + Environment.GetEnvironmentVariable("PATH");
+        host = Process.Start(psi);
+        host.StandardOutput.ReadLine();
+        Url = $"http://127.0.0.1:{port}/";
+    }
+
+    public void Dispose() { try { host.Kill(); host.WaitForExit(); Directory.Delete(dir, true); } catch { } }
+}
+
+public class SitePagesTests : IClassFixture<PagesSite>
+{
+    readonly PagesSite site;
+    readonly HttpClient http = new HttpClient(new HttpClientHandler { AllowAutoRedirect = false, UseCookies = true }) { Timeout = TimeSpan.FromMinutes(3) };
+
+    public SitePagesTests(PagesSite site)
+    {
+        this.site = site;
+        // JDOE (password SECRET), a user with no access rows: every node is refused. ADMIN (password RESULTS) passes every node.
+        string c(string s) => Utility.xx_crypt(s);
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            foreach (var sql in new[] { "DELETE FROM SecUsers WHERE UserID IN ('JDoe', 'Admin')",
+                "INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " +
+                "VALUES ('Admin', '26', '4277868287', '4277868287', '4245545055', '55', '59466062536160', 'Y', '26', 'Y', 1, 0, '')",
+                $"INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " +
+                $"VALUES ('JDoe', '{c("8")}', '{c("Jane")}', '{c("Doe")}', '{c("JDOE")}', '{c("N")}', '{c("SECRET")}', 'Y', '{c("3")}', 'Y', 1, 0, '')" })
+                new OdbcCommand(sql, db).ExecuteNonQuery();
+        }
+    }
+
+    string UserString(string user = "jdoe", string password = "secret")
+    {
+        var login = http.PostAsync(site.Url + "Results.aspx?Activity=LOGIN", new FormUrlEncodedContent(new Dictionary<string, string> { ["TXTUSERID"] = user, ["TXTPASSWORD"] = password })).Result;
+        http.GetAsync(site.Url + "session.aspx").Result.EnsureSuccessStatusCode();
+        return Regex.Match(login.Headers.Location.OriginalString, "UserString=[A-Z0-9]+").Value;
+    }
+
+    static Dictionary<string, string> Form(string html, params string[] fields)
+    {
+        var form = new Dictionary<string, string>();
+        foreach (Match m in Regex.Matches(html, "<input type=\"hidden\" name=\"(__[A-Z]+)\" id=\"[^\"]*\" value=\"([^\"]*)\""))
+            form[m.Groups[1].Value] = WebUtility.HtmlDecode(m.Groups[2].Value);
+        for (int i = 0; i < fields.Length; i += 2) form[fields[i]] = fields[i + 1];
+        return form;
+    }
+
+    string Post(string page, Dictionary<string, string> form) => http.PostAsync(site.Url + page, new FormUrlEncodedContent(form)).Result.Content.ReadAsStringAsync().Result;
+
+    [Fact]
+    public void NamedSearchIsChosenAppliedAndCleared()
+    {
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            new OdbcCommand("DELETE FROM QBProperties WHERE ScreenNum = 109", db).ExecuteNonQuery();
+            new OdbcCommand("INSERT INTO QBProperties (ScreenNum, QueryID, QueryType, QBTemp) VALUES (109, 'Open quotes', 'S', 0)", db).ExecuteNonQuery();
+        }
+        var page = "NamedSearch.aspx?TableNumber=109&" + UserString("admin", "results");
+        var html = http.GetAsync(site.Url + page).Result.Content.ReadAsStringAsync().Result;
+        var id = Regex.Match(html, "<option value=\"(\\d+)\">Open quotes</option>").Groups[1].Value;
+        Assert.NotEqual("", id);
+        html = Post(page, Form(html, "__EVENTTARGET", "ddlNamedSearch", "ddlNamedSearch", id));
+        html = Post(page, Form(html, "ddlNamedSearch", id, "btnApply", "Apply Filter"));
+        Assert.Matches("window.opener.parent.location.href=\"[^\"]*Results.aspx\\?TableNumber=109&UserString=[A-Z0-9]+[^\"]*&Activity=SEARCH", html);
+        html = Post(page, Form(html, "ddlNamedSearch", id, "btnClear", "Clear Filter"));
+        Assert.Matches("window.opener.parent.location.href=\"[^\"]*Results.aspx\\?TableNumber=109&UserString=[A-Z0-9]+(&WHERECLAUSE=[^&\"]*)?\"", html);
+    }
+
+    [Fact]
+    public void TheRibbonRoutesToADataCenter()
+    {
+        var us = UserString("admin", "results");
+        var html = http.GetAsync(site.Url + "Unauthorized.aspx?" + us).Result.Content.ReadAsStringAsync().Result;
+        var click = Regex.Match(WebUtility.HtmlDecode(html), "_value:'mylinks.contacts'.*?__doPostBack\\('([^']*)','([^']*)'\\)");
+        Assert.True(click.Success);
+        var routed = http.PostAsync(site.Url + "Unauthorized.aspx?" + us, new FormUrlEncodedContent(Form(html, "__EVENTTARGET", click.Groups[1].Value, "__EVENTARGUMENT", click.Groups[2].Value))).Result;
+        Assert.Equal(HttpStatusCode.Found, routed.StatusCode);
+        Assert.Matches("^/RENVAREL_Contacts.aspx\\?UserString=[A-Z0-9]+&viewmode=my$", routed.Headers.Location.OriginalString);
+    }
+
+    [Fact]
+    public void ARefusedUserIsSentToUnauthorizedWhichReturnsHome()
+    {
+        var us = UserString();
+        var refused = http.GetAsync(site.Url + "RENVAREL_SalesOpps.aspx?" + us).Result;
+        Assert.Equal(HttpStatusCode.Found, refused.StatusCode);
+        Assert.Equal("/Unauthorized.aspx?" + us, refused.Headers.Location.OriginalString);
+
+        var page = http.GetAsync(site.Url + "Unauthorized.aspx?" + us).Result;
+        var html = page.Content.ReadAsStringAsync().Result;
+        Assert.Equal(HttpStatusCode.OK, page.StatusCode);
+        Assert.Contains("You do not have Access Rights", html);
+        Assert.Contains(">JDOE<", html);          // lblUser
+        Assert.Contains("Contacts", html);        // the master page's ribbon
+
+        var back = http.PostAsync(site.Url + "Unauthorized.aspx?" + us, new FormUrlEncodedContent(Form(html, "ctl00$ContentPlaceHolder1$Button1", "Return"))).Result;
+        Assert.Equal(HttpStatusCode.Found, back.StatusCode);
+        Assert.EndsWith("ResultsHome.aspx?" + us, back.Headers.Location.OriginalString);
+    }
+}
