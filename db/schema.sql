@@ -191,3 +191,5 @@ CREATE TABLE IF NOT EXISTS Results_ContactCategories (CategoryID Int, ContactID 
 ALTER TABLE SeqNumbers ADD COLUMN IF NOT EXISTS RESULTS_CONTACTCATEGORIES Int;
 -- 002_ASP (UpdateContacts): T-SQL's LEN, which MariaDB lacks (trailing spaces not counted).
 CREATE FUNCTION IF NOT EXISTS Len(s LongText) RETURNS Int DETERMINISTIC RETURN CHAR_LENGTH(RTRIM(s));
+-- 056_ASP (CRPreview, EmailModule): a report's own record filter.
+CREATE TABLE IF NOT EXISTS Results_Reports (ReportName VarChar(100), ReportFilter VarChar(255));

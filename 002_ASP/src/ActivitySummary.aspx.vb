@@ -4,6 +4,7 @@ Imports Solberix.Components.Web.pinToolbar
 
 Partial Public Class ActivitySummary
     Inherits XForm
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Public WAMActivities As clsWAM
     Dim Sys As clsSystem

@@ -7,6 +7,7 @@ Imports devBiz.Net.Mail
 
 Public Class UpdateContacts
     Inherits Xform
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Protected WithEvents form1 As Global.System.Web.UI.HtmlControls.HtmlForm
 
@@ -32,11 +33,11 @@ Public Class UpdateContacts
 
         Dim arrSet As New Arrayset
 
-        ' Only contacts whose field is blank or null are selected, so stored codes are never
+        ' Only contacts whose Soundex code is blank or null are selected, so stored codes are never
         ' recomputed. SoundexField is joined into the SQL text, so callers must pass a column
         ' name.
         strSelect = "Select ContactID, " & SoundexField & " From Results_Contacts "  & _
-                    " Where Len(RTrim(" & SoundexField & ")) = 0 or " & SoundexField & " Is Null"
+                    " Where Len(RTrim(SoundEx" & SoundexField & ")) = 0 or SoundEx" & SoundexField & " Is Null"
 
 
         ' If the query fails, this field is skipped and Page_Load goes on with the next field.
@@ -47,8 +48,9 @@ Public Class UpdateContacts
         With arrSet
             If Not .IsEmptySet() Then
                 Do While Not .EOF
-                    strUpdate = "Update Results_Contacts Set " & SoundexField & " = '" & Soundex(CStr(arrSet.DefField("FirstName").Value)) & "'" & _
+                    strUpdate = "Update Results_Contacts Set SoundEx" & SoundexField & " = '" & Soundex(CStr(arrSet.DefField(SoundexField).Value)) & "'" & _
                             " WHERE ContactID = " & arrSet.DefField("ContactID").Value
+                    Sys.objCommonDB.ExecuteSQL(strUpdate)
                     .MoveNext()
                 Loop
             End If

@@ -5,6 +5,7 @@ Imports System.Web.UI
 
 Partial Public Class ActivityImageViewer
     Inherits XForm
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Private Sys As CommonSystem.clsSystem
     Private docmentIDs As String

@@ -7,6 +7,7 @@ Imports System.Web.UI
 
 Partial Class AttachAssociate
     Inherits XForm
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Dim Sys As clsSystem
 

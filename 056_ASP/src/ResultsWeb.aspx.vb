@@ -110,6 +110,8 @@ Partial Class ResultsWeb
                 If ValidUser(objSystem, GetCgiValue(objSystem, "TXTUSERID"), GetCgiValue(objSystem, "TXTPASSWORD"), GetCgiValue(objSystem, "TXTNEWPASSWORD"), sLastAccess) Then
                     '--- Initialize certain variables
                     InitializeVariable(objSystem)
+                    Me.Session("LoggedIn") = "true"
+                    Me.Session("TimeIn") = DateTime.Now
                     If objSystem.objSecurity.ValroRix Then
                         '--- Redirect to Results Home Page
                         Me.XSession("HideSearch") = "Y"

@@ -6,6 +6,7 @@ Imports SWDocumentsCode
 
 Public Class SWDocumentFields
     Inherits XForm
+    Implements System.Web.SessionState.IRequiresSessionState
 
 #Region " Web Form Designer Generated Code "
 

@@ -1,4 +1,5 @@
 <%@ Page Language="VB" AutoEventWireup="false" CodeFile="SV_View2.aspx.vb" Inherits="BelnoRen_SV_View2" %>
+<%@ Import Namespace="Microsoft.VisualBasic" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.1//EN" "http://www.w3.org/TR/xhtml11/DTD/xhtml11.dtd">
 <html xmlns='http://www.w3.org/1999/xhtml'>

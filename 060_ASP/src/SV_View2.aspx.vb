@@ -101,6 +101,20 @@ Partial Public Class BelnoRen_SV_View2
             Events_Utility.MesgBox("Failed to update file. " & ex.Message)
         End Try
     End Sub
+    Protected Sub RadGrid1_ItemCommand(ByVal source As Object, ByVal e As Telerik.Web.UI.GridCommandEventArgs)
+        If e.CommandName = "SVOpen" Then
+            Dim item As GridDataItem = TryCast(e.Item, GridDataItem)
+            PushFileToClientFromStream(BelnoRen_DownloadStream(CStr(item.GetDataKeyValue("DownloadUri"))), CStr(item.GetDataKeyValue("Name")))
+        End If
+    End Sub
+    Protected Sub RadGrid1_DeleteCommand(ByVal source As Object, ByVal e As Telerik.Web.UI.GridCommandEventArgs)
+        Try
+            BelnoRen_Delete(CStr(TryCast(e.Item, GridDataItem).GetDataKeyValue("DavUri")))
+        Catch ex As Exception
+            ErrorLog.WriteEvent(ex.Source, ex.Message, ex.StackTrace, ex.GetBaseException.ToString, Nothing)
+            Events_Utility.MesgBox("Failed to delete file. " & ex.Message)
+        End Try
+    End Sub
     Private Sub PushFileToClient(ByVal v_strFilePath As String)
         Dim fiSVFile As New FileInfo(v_strFilePath)
 

@@ -16,11 +16,14 @@ namespace CrystalDecisions.Shared
     public class ConnectionInfo { public string ServerName { get; set; } public string DatabaseName { get; set; } public string UserID { get; set; } public string Password { get; set; } public bool IntegratedSecurity { get; set; } public string RedirectUri { get; set; } }
     public class TableLogOnInfo { public ConnectionInfo ConnectionInfo { get; set; } = new ConnectionInfo(); public string TableName { get; set; } }
     public class DiskFileDestinationOptions { public string DiskFileName { get; set; } }
+    public class HTMLFormatOptions { public string HTMLBaseFolderName { get; set; } public string HTMLFileName { get; set; } public bool HTMLEnableSeparatedPages { get; set; } public bool HTMLHasPageNavigator { get; set; } public int FirstPageNumber { get; set; } public int LastPageNumber { get; set; } }
     public class ExportOptions
     {
         public ExportFormatType ExportFormatType { get; set; }
         public ExportDestinationType ExportDestinationType { get; set; }
         public object ExportDestinationOptions { get; set; }
+        public object DestinationOptions { get => ExportDestinationOptions; set => ExportDestinationOptions = value; }
+        public object FormatOptions { get; set; }
         public static DiskFileDestinationOptions CreateDiskFileDestinationOptions() => new DiskFileDestinationOptions();
     }
     public class ParameterDiscreteValue { public object Value { get; set; } }

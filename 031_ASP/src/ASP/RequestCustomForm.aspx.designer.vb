@@ -30,7 +30,7 @@ Namespace ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/RequestCustomForm.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                ' Mono finds no string resource in the DLL: '__stringResource = Me.ReadStringResource()
                 Dim dependencies As String() = New String(1) {}
                 dependencies(0) = "~/RequestCustomForm.aspx"
                 dependencies(1) = "~/RequestCustomForm.aspx.vb"
@@ -116,13 +116,13 @@ Namespace ASP
 
         Private Sub __RenderRadCodeBlock1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
             Me.__PageInspector_BeginRenderTracing(New Object() {__w, "/RequestCustomForm.aspx", 615, 282, True})
-            Me.WriteUTF8ResourceString(__w, 0, 282, True)
+            ' Mono finds no string resource in the DLL: 'Me.WriteUTF8ResourceString(__w, 0, 282, True)
             Me.__PageInspector_EndRenderTracing(New Object() {__w})
             Me.__PageInspector_BeginRenderTracing(New Object() {__w, "/RequestCustomForm.aspx", 897, 32, False})
             __w.Write(Me.rcbElevatorStops.ClientID)
             Me.__PageInspector_EndRenderTracing(New Object() {__w})
             Me.__PageInspector_BeginRenderTracing(New Object() {__w, "/RequestCustomForm.aspx", 929, 833, True})
-            Me.WriteUTF8ResourceString(__w, 282, 833, True)
+            ' Mono finds no string resource in the DLL: 'Me.WriteUTF8ResourceString(__w, 282, 833, True)
             Me.__PageInspector_EndRenderTracing(New Object() {__w})
         End Sub
 

@@ -1,0 +1,193 @@
+using System;
+using System.Collections.Generic;
+using System.Data.Odbc;
+using System.Diagnostics;
+using System.IO;
+using System.Net;
+using System.Net.Http;
+using System.Net.Sockets;
+using System.Text;
+using System.Text.RegularExpressions;
+using System.Web;
+using Xunit;
+
+// The site laid out by web/layout and served by stubs/WebHost on a free 127.0.0.1 port, against MariaDB.
+public class Site16 : IDisposable
+{
+    public readonly string Url, Dir;
+    readonly Process host;
+
+    public Site16()
+    {
+        var root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."));
+        var dir = Path.Combine(Path.GetTempPath(), "site-" + Guid.NewGuid().ToString("N"));
+        var p = Process.Start(new ProcessStartInfo("python3", $"\"{root}/web/layout\" \"{dir}\" --no-build") { UseShellExecute = false, RedirectStandardOutput = true });
+        p.StandardOutput.ReadToEnd(); p.WaitForExit();
+        // The site's settings the portal jobs read: the Info portal's Activities tab, the LanvoDor portal's login.
+        File.AppendAllText(Path.Combine(dir, "Results.INI"), "\nINFO_TAB_SHOW_ACTIVITIES=True\nPORTAL_LOGIN_LanvoDor_ID=lv\nPORTAL_LOGIN_LanvoDor_Password=lvpw\nDIR_REPORTS=" + dir + "/reports/\nDIR_ATTACHMENTS=" + dir + "/att/\n");
+        Directory.CreateDirectory(Path.Combine(dir, "att"));
+        Directory.CreateDirectory(Path.Combine(dir, "reports"));
+        File.WriteAllText(Path.Combine(dir, "reports", "Contacts.rpt"), "");
+        var l = new TcpListener(IPAddress.Loopback, 0); l.Start(); int port = ((IPEndPoint)l.LocalEndpoint).Port; l.Stop();
+        var psi = new ProcessStartInfo("mono", $"\"{dir}/bin/WebHost.exe\" \"{dir}\" {port}") { UseShellExecute = false, RedirectStandardOutput = true };
+        psi.EnvironmentVariables["PATH"] = root + "/stubs:" + Environment.GetEnvironmentVariable("PATH");
+        psi.EnvironmentVariables["MONO_IOMAP"] = "all";
+        host = Process.Start(psi);
+        host.StandardOutput.ReadLine();
+        Url = $"http://127.0.0.1:{port}/"; Dir = dir;
+    }
+
+    public void Dispose() { try { host.Kill(); } catch { } }
+}
+
+public class SitePages16Tests : IClassFixture<Site16>
+{
+    readonly Site16 site;
+    readonly HttpClient http = new HttpClient(new HttpClientHandler { AllowAutoRedirect = false, CookieContainer = new CookieContainer() }) { Timeout = TimeSpan.FromMinutes(3) };
+
+    public SitePages16Tests(Site16 site)
+    {
+        this.site = site;
+        http.DefaultRequestHeaders.Add("User-Agent", "Mozilla/5.0"); // PortalEntry reads the browser's agent
+        Sql("DELETE FROM SecUsers", "DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates",
+            $"INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " +
+            $"VALUES ('JDoe', '{Utility.xx_crypt("7")}', '{Utility.xx_crypt("John")}', '{Utility.xx_crypt("Doe")}', '{Utility.xx_crypt("JDOE")}', '{Utility.xx_crypt("N")}', '{Utility.xx_crypt("SECRET")}', 'Y', '{Utility.xx_crypt("3")}', 'Y', 1, 0, '')");
+    }
+
+    static string Sql(params string[] sqls)
+    {
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            object last = null;
+            foreach (var sql in sqls) last = new OdbcCommand(sql, db).ExecuteScalar();
+            return Convert.ToString(last);
+        }
+    }
+
+    string Get(string page) => http.GetAsync(site.Url + page).Result.Content.ReadAsStringAsync().Result;
+
+    HttpResponseMessage Post(string page, string html, Dictionary<string, string> fields)
+    {
+        foreach (Match m in Regex.Matches(html, "name=\"(__[A-Z]+)\"[^>]*value=\"([^\"]*)\"")) fields[m.Groups[1].Value] = m.Groups[2].Value;
+        return http.PostAsync(site.Url + page, new FormUrlEncodedContent(fields)).Result;
+    }
+
+    string LogIn()
+    {
+        var r = http.PostAsync(site.Url + "Results.aspx?Activity=LOGIN", new FormUrlEncodedContent(new Dictionary<string, string> { ["TXTUSERID"] = "jdoe", ["TXTPASSWORD"] = "secret" })).Result;
+        return HttpUtility.UrlEncode(HttpUtility.ParseQueryString(r.Headers.Location.Query)["UserString"]);
+    }
+
+    string PageMethod(string page, string json) =>
+        Regex.Unescape(http.PostAsync(site.Url + page, new StringContent(json, Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result);
+
+    [Fact]
+    public void PortalEntryLogsAPortalContactInAndRoutesToItsPortal()
+    {
+        Sql("INSERT INTO Results_Contacts (ContactID, FirstName, LastName, DisplayName, PortalLoginUserName, PortalLoginPassword) VALUES (5, 'Ann', 'Lee', 'Lee, Ann', 'ann', 'pw')");
+        Assert.Contains("TestForCookies.aspx?redirect=", http.GetAsync(site.Url + "PortalEntry.aspx?id=INFO").Result.Headers.Location.OriginalString);
+        var page = "PortalEntry.aspx?id=INFO&AcceptsCookies=true";
+        var login = new Dictionary<string, string> { ["TXTUSERID"] = "ann", ["TXTPASSWORD"] = "pw", ["CmdLogin"] = "Login" };
+        Assert.StartsWith("/Info/Info_Activities.aspx?UserString=", Post(page, Get(page), login).Headers.Location.OriginalString);
+        login["TXTPASSWORD"] = "bad";
+        Assert.Contains("Login Error - Invalid Password, try again!", Post(page, Get(page), login).Content.ReadAsStringAsync().Result);
+        page = "PortalEntry.aspx?id=LANVODOR&AcceptsCookies=true";
+        login["TXTUSERID"] = "lv"; login["TXTPASSWORD"] = "lvpw";
+        Assert.StartsWith("/ActivityDocumentsLookup.aspx?UserString=", Post(page, Get(page), login).Headers.Location.OriginalString);
+    }
+
+    [Fact]
+    public void UpdateContactsFillsTheMissingSoundexCodes()
+    {
+        Sql("INSERT INTO Results_Contacts (ContactID, FirstName, LastName, CompanyName, SoundExCompanyName) VALUES (6, 'Robert', 'Rupert', 'Acme', 'KEEP')");
+        Get("UpdateContacts.aspx?UserString=" + LogIn());
+        Assert.Equal("R163|R163|KEEP", Sql("SELECT CONCAT(RTRIM(SoundExFirstName), '|', RTRIM(SoundExLastName), '|', SoundExCompanyName) FROM Results_Contacts WHERE ContactID = 6"));
+    }
+
+    [Fact]
+    public void ContCatAddAddsTheTickedCategoriesToTheContact()
+    {
+        Sql("DELETE FROM Lookup_ContactCategoryCodes", "DELETE FROM Results_ContactCategories",
+            "INSERT INTO Lookup_ContactCategoryCodes (Code, Description, ProjectCategory) VALUES ('NEWS', 'Newsletter', 'Mail'), ('VIP', 'Very important', 'Sales')");
+        var page = "ContCatAdd.aspx?ContactID=9&UserString=" + LogIn();
+        var html = Get(page);
+        Assert.Contains("Very important", html);
+        Post(page, html, new Dictionary<string, string> { ["treCategories_cs_1_0"] = "on", ["btnAddAndExit"] = "Add and Exit" });
+        Assert.Equal("9 VIP JDoe", Sql("SELECT CONCAT(ContactID, ' ', CategoryCode, ' ', AddedBy) FROM Results_ContactCategories"));
+    }
+
+    [Fact]
+    public void FindAChurchListsTheStatesAndTheChurchesOfAState()
+    {
+        Sql("DELETE FROM Lookup_States", "INSERT INTO Lookup_States (Code, Description) VALUES ('TX', 'Texas'), ('OH', 'Ohio')",
+            "INSERT INTO Results_Contacts (ContactID, CompanyName, ContactType, City, State, ZipCode) VALUES (11, 'First Church', 'C-CH', 'Austin', 'TX', '73301'), (12, 'Ohio Church', 'C-CH', 'Akron', 'OH', '44301'), (13, 'A Shop', 'CUST', 'Austin', 'TX', '73301')",
+            "INSERT INTO Results_ContactAssociates (AssociateID, ContactID, AssociateType, City, State, ZipCode) VALUES (1, 12, 'CHURCH-LOC', 'Dallas', 'TX', '75201')");
+        Assert.Matches("<code>OH</code>.*<description>Ohio</description>.*<code>TX</code>", PageMethod("FindAChurch.aspx/GetFormData", "{}").Replace("\n", ""));
+        var churches = PageMethod("FindAChurch.aspx/GetChurchSearchResults", "{\"city\":\"\",\"state\":\"TX\",\"zipcode\":\"\"}");
+        Assert.Contains("Count=\"2\"", churches);
+        Assert.Contains("First Church", churches);
+        Assert.Contains("Ohio Church", churches);
+        Assert.DoesNotContain("A Shop", churches);
+        Assert.Contains("First Church", PageMethod("FindAChurchHQ.aspx/GetChurchSearchResults", "{\"city\":\"Austin\",\"state\":\"unselected\",\"zipcode\":\"\"}"));
+    }
+
+    [Fact]
+    public void SubmitFullNameforContactOffersDisplayNamesAndSavesTheName()
+    {
+        var page = "SubmitFullNameforContact.aspx?Prefix=Dr&FirstName=Ann&LastName=Lee&Company=Acme";
+        var html = Get(page);
+        Assert.Contains(">Lee,Ann(Acme)</option>", html);
+        Assert.Contains(">Acme(Lee,Ann)</option>", html);
+        var saved = Post(page, html, new Dictionary<string, string> { ["txtPrefix"] = "Dr", ["txtFirst"] = "Ann", ["txtLast"] = "Lee", ["txtCompany"] = "Acme", ["ddisplayName"] = "Acme", ["btnOk"] = "OK" });
+        Assert.Contains("window.opener.onSave()", saved.Content.ReadAsStringAsync().Result);
+        html = Get("SubmitFullNameforContact.aspx");
+        Assert.Contains("value=\"Dr Ann Lee \" name=\"txtFullName\"", html);
+        Assert.Contains("value=\"Dr Lee\" name=\"txtSalutation\"", html);
+    }
+
+    [Fact]
+    public void CRPreviewShowsTheReportWithItsOwnFilter()
+    {
+        Sql("DELETE FROM Results_Reports", "INSERT INTO Results_Reports (ReportName, ReportFilter) VALUES ('Contacts.rpt', '{Results_Contacts.State} = ''TX''')");
+        var us = LogIn();
+        Assert.Contains("Contacts<br/>{Results_Contacts.State} = &#39;TX&#39;", Get("CRPreview.aspx?ReportName=Contacts.rpt&UserString=" + us));
+        Assert.Contains("Report ../web.config does not exist!", Get("CRPreview.aspx?ReportName=../web.config&UserString=" + us));
+    }
+
+    [Fact]
+    public void SubmitFullNameforContactAssociateOffersTheAssociatesDisplayNames()
+    {
+        var html = Get("SubmitFullNameforContactAssociate.aspx?FirstNameforAssoc=Ann&LastNameforAssoc=Lee&CompanyforAssoc=Acme");
+        Assert.Contains(">Lee,Ann(Acme)</option>", html);
+        Assert.Contains(">Acme(Lee,Ann)</option>", html);
+    }
+
+    [Fact]
+    public void TheVaultPageAsksForCredentialsSavesThemAndGetsAPinUrl()
+    {
+        Sql("DELETE FROM Results_SystemConfiguration", "INSERT INTO Results_SystemConfiguration (BelnoRenID, BelnoRenQBFileID) VALUES ('F1', 'Q1')");
+        var page = "BelnoRen/SV_View2.aspx?UserString=" + LogIn();
+        var html = Get(page);
+        Assert.Contains("id=\"divCredentials\"", html);
+        Assert.DoesNotContain("id=\"divMain\"", html);
+        var pin = Post(page, html, new Dictionary<string, string> { ["txtSVEmail"] = "a@b.example", ["txtSVPin"] = "", ["cmdGetPin"] = "Get PIN" });
+        Assert.Contains("window.open('https://rest.belnoren.com/pin?email=a%40b.example'", pin.Content.ReadAsStringAsync().Result);
+        // No company folder in the vault yet: the setup is saved and the credentials form stays.
+        html = Post(page, html, new Dictionary<string, string> { ["txtSVEmail"] = "a@b.example", ["txtSVPin"] = "1234", ["CmdGo"] = "Save and Proceed" }).Content.ReadAsStringAsync().Result;
+        Assert.Contains("id=\"divCredentials\"", html);
+        Assert.Equal("a@b.example 1234", Sql("SELECT CONCAT(BelnoRenRestEMail, ' ', BelnoRenRestPin) FROM Results_SystemConfiguration"));
+    }
+
+    [Fact]
+    public void AttachmentsUploadsTheFileToTheAttachmentsFolder()
+    {
+        var page = "Attachments.aspx?UserString=" + LogIn();
+        var form = new MultipartFormDataContent();
+        foreach (Match m in Regex.Matches(Get(page), "name=\"(__[A-Z]+)\"[^>]*value=\"([^\"]*)\"")) form.Add(new StringContent(m.Groups[2].Value), m.Groups[1].Value);
+        form.Add(new ByteArrayContent(Encoding.ASCII.GetBytes("hello")), "MyFile", "note.txt");
+        form.Add(new StringContent("Upload"), "cmdUpload");
+        Assert.Contains("Your File Uploaded Sucessfully", http.PostAsync(site.Url + page, form).Result.Content.ReadAsStringAsync().Result);
+        Assert.Equal("hello", File.ReadAllText(Path.Combine(site.Dir, "att", "note.txt")));
+    }
+}
