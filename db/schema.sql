@@ -193,3 +193,21 @@ ALTER TABLE SeqNumbers ADD COLUMN IF NOT EXISTS RESULTS_CONTACTCATEGORIES Int;
 CREATE FUNCTION IF NOT EXISTS Len(s LongText) RETURNS Int DETERMINISTIC RETURN CHAR_LENGTH(RTRIM(s));
 -- 056_ASP (CRPreview, EmailModule): a report's own record filter.
 CREATE TABLE IF NOT EXISTS Results_Reports (ReportName VarChar(100), ReportFilter VarChar(255));
+
+-- 028_Results (the desktop's start: Program.ReadUserConfiguration after the login): the user's mail login,
+-- logout date and rights. Results_Contacts (CheckDatabaseCredentials' count) and the other SecUsers and
+-- Results_SystemConfiguration columns come from the sections above.
+ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS EMailUser VarChar(100), ADD COLUMN IF NOT EXISTS EMailPassword VarChar(100), ADD COLUMN IF NOT EXISTS LastLogout DateTime, ADD COLUMN IF NOT EXISTS AllowExport VarChar(1), ADD COLUMN IF NOT EXISTS AllowCombineContacts VarChar(1);
+
+-- 056_ASP (Results.aspx?TableNumber=640 through 061 clsSWCustom.SWMainNew, the web Screen Wizard's record screen): a
+-- user-defined contact card, screen 640 over Results_Contacts keyed by ContactID (Column_Ref 6401..).
+DELETE FROM RefParent WHERE Tab_LinkID = 640;
+DELETE FROM RefColumn WHERE Tab_LinkID = 640;
+DELETE FROM RefTab WHERE Tab_LinkID = 640;
+DELETE FROM RefGrid WHERE Tab_LinkID = 640;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 640;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, UseTabTitles) VALUES (640, 'Results_Contacts', 'Contacts', 'Y');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (640, -1, 'N', 'ContactID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (640, 1, 'General');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo) VALUES (640, 1, 6401, 'FirstName', 'First Name', 'First Name', 'C', 2000, 100, 1800, 1, 1, 'N', 'Y', 'Y', 'N'), (640, 2, 6402, 'LastName', 'Last Name', 'Last Name', 'C', 2000, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N'), (640, 3, 6403, 'CompanyName', 'Company', 'Company', 'C', 3000, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N'), (640, 4, 6404, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 1300, 1800, 1, 4, 'N', 'Y', 'N', 'N'), (640, 5, 6405, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 1300, 4500, 1, 5, 'N', 'Y', 'N', 'N');
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (640, 1, 1, 'First Name', 1500, 'Y', 0), (640, 2, 2, 'Last Name', 1500, 'Y', 0), (640, 3, 3, 'Company', 2000, 'Y', 0);

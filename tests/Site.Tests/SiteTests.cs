@@ -113,4 +113,44 @@ public class SiteTests : IClassFixture<Site>
         Assert.Equal(back + "&AcceptsCookies=true", Location(Get("TestForCookies.aspx?redirect=" + HttpUtility.UrlEncode(back), "TestCookie=ok")));
         Assert.Equal(back + "&AcceptsCookies=false", Location(Get("TestForCookies.aspx?redirect=" + HttpUtility.UrlEncode(back))));
     }
+
+    [Fact]
+    public void AScreenWizardRecordScreenOpensForARecordAndSavesAnEdit()
+    {
+        // Screen 640 (db/schema.sql, 056 section) and a contact to open on it.
+        var root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."));
+        var schema = File.ReadAllText(Path.Combine(root, "db/schema.sql"));
+        var section = schema.Substring(schema.IndexOf("-- 056_ASP (Results.aspx?TableNumber=640")).Split(new[] { "\n\n" }, StringSplitOptions.None)[0];
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            foreach (var sql in section.Split('\n')) if (sql.Length > 0 && !sql.StartsWith("--")) new OdbcCommand(sql, db).ExecuteNonQuery();
+            // ADMIN, whom clsSecurity.ValidUser lets into the contacts center (node 1020).
+            new OdbcCommand($"INSERT INTO SecUsers (UserID, Field1, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) VALUES ('Admin', '{Utility.xx_crypt("8")}', '{Utility.xx_crypt("ADMIN")}', '{Utility.xx_crypt("N")}', '{Utility.xx_crypt("SECRET")}', 'Y', '{Utility.xx_crypt("3")}', 'Y', 1, 0, '')", db).ExecuteNonQuery();
+            new OdbcCommand("DELETE FROM Results_Contacts WHERE ContactID = 7001", db).ExecuteNonQuery();
+            new OdbcCommand("INSERT INTO Results_Contacts (ContactID, FirstName, LastName, CompanyName) VALUES (7001, 'Ann', 'Lee', 'Acme')", db).ExecuteNonQuery();
+        }
+        var login = Login("admin", "secret");
+        var cookie = string.Join("; ", login.Headers.GetValues("Set-Cookie")).Split(';')[0];
+        var userString = Uri.EscapeDataString(HttpUtility.ParseQueryString(new Uri(Location(login)).Query)["UserString"]);
+        // The contacts center starts the session's page list, then its record link opens the screen.
+        Get("RENVAREL_Contacts.aspx?UserString=" + userString, cookie);
+        var page = Get("Results.aspx?TableNumber=640&WhereClause=(Results_Contacts.ContactID=7001)&UserString=" + userString + "&ActType=Edit&FormOnly=Y", cookie).Content.ReadAsStringAsync().Result;
+        Assert.Contains("value = \"Acme\"", page);
+        var action = HttpUtility.HtmlDecode(System.Text.RegularExpressions.Regex.Match(page, "<form id=SWMain [^>]*action=\"([^\"]*)\"").Groups[1].Value);
+        Assert.Contains("SysRowID=7001&Activity=EDIT", action);
+        // Save, as the toolbar's onSave submits the form.
+        var save = new HttpRequestMessage(HttpMethod.Post, action) { Content = new FormUrlEncodedContent(new Dictionary<string, string> {
+            ["Tab"] = "1", ["UDFTab"] = "1", ["AutoPostBack"] = "N", ["AutoPostBackCol_ID"] = "0", ["SW1"] = "Ann", ["SW2"] = "Lee", ["SW3"] = "Globex", ["SW4"] = "", ["SW5"] = "" }) };
+        save.Headers.Add("Cookie", cookie);
+        Assert.Equal(HttpStatusCode.OK, http.SendAsync(save).Result.StatusCode);
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            var r = new OdbcCommand("SELECT CompanyName, UpdatedBy FROM Results_Contacts WHERE ContactID = 7001", db).ExecuteReader();
+            Assert.True(r.Read());
+            Assert.Equal("Globex", r.GetString(0));
+            Assert.Equal("Admin", r.GetString(1));
+        }
+    }
 }
