@@ -90,10 +90,10 @@ Friend Class AboutForm
             lblLicense(2).Visible = True
             ' Left-pads to four characters, e.g. 25 gives "  25". Longer counts keep only their
             ' last four digits.
-            lblLicensedUsers.Text = Right("    " & CStr(Sys.LIC_UsersCountMax), 4)
+            lblLicensedUsers.Text = Strings.Right("    " & CStr(Sys.LIC_UsersCountMax), 4)
             ' IIf evaluates both branches, so LIC_GetUsersLoggedOn runs even without a network
             ' licence. Only the shown text depends on LIC_IsNetwork.
-            lblLoggedOn.Text = CStr(IIf(Sys.LIC_IsNetwork, Right("    " & CStr(LIC_GetUsersLoggedOn()), 4), " "))
+            lblLoggedOn.Text = CStr(IIf(Sys.LIC_IsNetwork, Strings.Right("    " & CStr(LIC_GetUsersLoggedOn()), 4), " "))
         End If
 
         lblLicensedTo.Text = DPS_FixLabelText(Trim$(Sys.LIC_RegCompany)) & vbCrLf & Sys.LIC_RegAddress1 & vbCrLf & Sys.LIC_RegAddress2 & vbCrLf & Sys.LIC_RegAddress3 & vbCrLf & Sys.LIC_RegAddress4

@@ -473,7 +473,7 @@ Partial Class ActivationForm
 		Me.txtRegKey2.Name = "txtRegKey2"
 		Me.txtRegKey2.SelText = ""
 		Me.txtRegKey2.Size = New System.Drawing.Size(61, 22)
-		Me.txtRegKey2.Spin = VBP_Controls.clsControls.SpinType.None
+		Me.txtRegKey2.Spin = VBP_Controls.clsControls.SpinType.No_Spin
 		Me.txtRegKey2.SpinChange = 1.0R
 		Me.txtRegKey2.TabIndex = 8
 		Me.txtRegKey2.TextColor = System.Drawing.SystemColors.WindowText
@@ -495,7 +495,7 @@ Partial Class ActivationForm
 		Me.txtRegKey1.Name = "txtRegKey1"
 		Me.txtRegKey1.SelText = ""
 		Me.txtRegKey1.Size = New System.Drawing.Size(61, 22)
-		Me.txtRegKey1.Spin = VBP_Controls.clsControls.SpinType.None
+		Me.txtRegKey1.Spin = VBP_Controls.clsControls.SpinType.No_Spin
 		Me.txtRegKey1.SpinChange = 1.0R
 		Me.txtRegKey1.TabIndex = 7
 		Me.txtRegKey1.TextColor = System.Drawing.SystemColors.WindowText
@@ -637,7 +637,7 @@ Partial Class ActivationForm
 		'
 		Me.txtPassword.Alignment = System.Windows.Forms.HorizontalAlignment.Left
 		Me.txtPassword.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-		Me.txtPassword.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.None
+		Me.txtPassword.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
 		Me.txtPassword.CharacterTable = ""
 		Me.txtPassword.FillChar = "_"
 		Me.txtPassword.FocusSelect = False
@@ -675,7 +675,7 @@ Partial Class ActivationForm
 		Me.txtLicenseID.Name = "txtLicenseID"
 		Me.txtLicenseID.SelText = ""
 		Me.txtLicenseID.Size = New System.Drawing.Size(53, 21)
-		Me.txtLicenseID.Spin = VBP_Controls.clsControls.SpinType.None
+		Me.txtLicenseID.Spin = VBP_Controls.clsControls.SpinType.No_Spin
 		Me.txtLicenseID.SpinChange = 1.0R
 		Me.txtLicenseID.TabIndex = 4
 		Me.txtLicenseID.TextColor = System.Drawing.SystemColors.WindowText
@@ -1049,7 +1049,7 @@ Partial Class ActivationForm
 		'
 		Me.txtKey.Alignment = System.Windows.Forms.HorizontalAlignment.Left
 		Me.txtKey.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-		Me.txtKey.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.None
+		Me.txtKey.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
 		Me.txtKey.CharacterTable = ""
 		Me.txtKey.FillChar = "_"
 		Me.txtKey.FocusSelect = False

@@ -32,7 +32,7 @@ Public Class ActivitiesRENVAREL
 
 	Public Overrides ReadOnly Property AdvancedSearchControl As AdvancedSearchControl
 		Get
-			Return ASC_Activities
+			Return _advancedSearchControl
 		End Get
 	End Property
 

@@ -733,7 +733,7 @@ Partial Public Class BaseGridControl
 
     End Sub
 
-    Public Sub SetSummaryColumn(fieldName As String, displayFormat As String)
+    Public Sub SetSummaryColumn(fieldName As String, Optional displayFormat As String = "Total: {0:C2}")
 
         SetSummaryColumn(fieldName, displayFormat, SummaryType.Sum, HAlign.Right)
 
@@ -1171,6 +1171,11 @@ Partial Public Class BaseGridControl
     Protected Overridable Sub StandardReportsItem_Click(sender As Object, tool As ToolBase)
 
         OnStandardReportsItem(New GridEventArgs(tool.Key))
+
+    End Sub
+
+    ' Each grid that offers e-mail overrides this with its own linked IDs.
+    Protected Overridable Sub SendEmailItem_Click(sender As Object, e As ToolClickEventArgs)
 
     End Sub
 

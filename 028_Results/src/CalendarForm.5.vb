@@ -109,7 +109,7 @@ Partial Public Class CalendarForm
     End Sub
 
     Private Sub SelectFullWeek(ByVal info As UltraCalendarInfo, ByVal [date] As DateTime)
-        Dim firstDayOfWeek As DayOfWeek = info.FirstDayOfWeekResolved
+        Dim firstDayOfWeek As System.DayOfWeek = info.FirstDayOfWeekResolved
 
         ' Seven steps back at most always reach the first day of the week. For example, Wednesday
         ' with a Sunday start moves back 3 days.

@@ -497,7 +497,7 @@ Partial Class QBIExportInvoicesForm
         '
         'dtmInvModDate
         '
-        Me.dtmInvModDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.TwelveHour
+        Me.dtmInvModDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmInvModDate.Location = New System.Drawing.Point(158, 18)
         Me.dtmInvModDate.MinuteChange = 0
         Me.dtmInvModDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -764,7 +764,7 @@ Partial Class ConstantContactForm
         'dtmUpdatedOn
         '
         Me.dtmUpdatedOn.Enabled = False
-        Me.dtmUpdatedOn.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.military
+        Me.dtmUpdatedOn.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmUpdatedOn.Location = New System.Drawing.Point(783, 38)
         Me.dtmUpdatedOn.MinuteChange = 0
         Me.dtmUpdatedOn.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -785,7 +785,7 @@ Partial Class ConstantContactForm
         'dtmAddedOn
         '
         Me.dtmAddedOn.Enabled = False
-        Me.dtmAddedOn.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.military
+        Me.dtmAddedOn.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmAddedOn.Location = New System.Drawing.Point(783, 12)
         Me.dtmAddedOn.MinuteChange = 0
         Me.dtmAddedOn.MouseIcon = System.Windows.Forms.Cursors.IBeam

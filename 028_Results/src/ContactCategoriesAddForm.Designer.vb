@@ -374,7 +374,7 @@ Partial Friend Class ContactCategoriesAddForm
         '
         'dtmExpiresAfter
         '
-        Me.dtmExpiresAfter.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hfTwentyFourHour
+        Me.dtmExpiresAfter.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmExpiresAfter.Location = New System.Drawing.Point(249, 16)
         Me.dtmExpiresAfter.MinuteChange = 0
         Me.dtmExpiresAfter.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -394,7 +394,7 @@ Partial Friend Class ContactCategoriesAddForm
         '
         'dtmExpiresBefore
         '
-        Me.dtmExpiresBefore.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hfTwentyFourHour
+        Me.dtmExpiresBefore.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmExpiresBefore.Location = New System.Drawing.Point(383, 16)
         Me.dtmExpiresBefore.MinuteChange = 0
         Me.dtmExpiresBefore.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -414,7 +414,7 @@ Partial Friend Class ContactCategoriesAddForm
         '
         'dtmEffectiveAfter
         '
-        Me.dtmEffectiveAfter.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hfTwentyFourHour
+        Me.dtmEffectiveAfter.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmEffectiveAfter.Location = New System.Drawing.Point(249, 37)
         Me.dtmEffectiveAfter.MinuteChange = 0
         Me.dtmEffectiveAfter.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -434,7 +434,7 @@ Partial Friend Class ContactCategoriesAddForm
         '
         'dtmEffectiveBefore
         '
-        Me.dtmEffectiveBefore.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hfTwentyFourHour
+        Me.dtmEffectiveBefore.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmEffectiveBefore.Location = New System.Drawing.Point(383, 37)
         Me.dtmEffectiveBefore.MinuteChange = 0
         Me.dtmEffectiveBefore.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -812,7 +812,7 @@ Partial Class ContactMassUpdateForm
         '
         'dtmEffectiveDate
         '
-        Me.dtmEffectiveDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24Format
+        Me.dtmEffectiveDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmEffectiveDate.Location = New System.Drawing.Point(96, 45)
         Me.dtmEffectiveDate.MinuteChange = 0
         Me.dtmEffectiveDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -832,7 +832,7 @@ Partial Class ContactMassUpdateForm
         '
         'dtmExpirationDate
         '
-        Me.dtmExpirationDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24Format
+        Me.dtmExpirationDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmExpirationDate.Location = New System.Drawing.Point(245, 45)
         Me.dtmExpirationDate.MinuteChange = 0
         Me.dtmExpirationDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -1174,7 +1174,7 @@ Partial Class ContactMassUpdateForm
         Me.ibxDurMinutes.Name = "ibxDurMinutes"
         Me.ibxDurMinutes.SelText = ""
         Me.ibxDurMinutes.Size = New System.Drawing.Size(41, 20)
-        Me.ibxDurMinutes.Spin = VBP_Controls.clsControls.SpinType.BtnRight
+        Me.ibxDurMinutes.Spin = VBP_Controls.clsControls.SpinType.Right_Spin
         Me.ibxDurMinutes.SpinChange = 1.0R
         Me.ibxDurMinutes.TabIndex = 33
         Me.ibxDurMinutes.TextColor = System.Drawing.SystemColors.WindowText
@@ -1196,7 +1196,7 @@ Partial Class ContactMassUpdateForm
         Me.ibxDurHours.Name = "ibxDurHours"
         Me.ibxDurHours.SelText = ""
         Me.ibxDurHours.Size = New System.Drawing.Size(41, 20)
-        Me.ibxDurHours.Spin = VBP_Controls.clsControls.SpinType.BtnRight
+        Me.ibxDurHours.Spin = VBP_Controls.clsControls.SpinType.Right_Spin
         Me.ibxDurHours.SpinChange = 1.0R
         Me.ibxDurHours.TabIndex = 32
         Me.ibxDurHours.TextColor = System.Drawing.SystemColors.WindowText
@@ -1218,7 +1218,7 @@ Partial Class ContactMassUpdateForm
         Me.ibxDurDays.Name = "ibxDurDays"
         Me.ibxDurDays.SelText = ""
         Me.ibxDurDays.Size = New System.Drawing.Size(45, 20)
-        Me.ibxDurDays.Spin = VBP_Controls.clsControls.SpinType.BtnRight
+        Me.ibxDurDays.Spin = VBP_Controls.clsControls.SpinType.Right_Spin
         Me.ibxDurDays.SpinChange = 1.0R
         Me.ibxDurDays.TabIndex = 31
         Me.ibxDurDays.TextColor = System.Drawing.SystemColors.WindowText
@@ -1227,7 +1227,7 @@ Partial Class ContactMassUpdateForm
         '
         'dtmStartDate
         '
-        Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24Format
+        Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmStartDate.Location = New System.Drawing.Point(83, 48)
         Me.dtmStartDate.MinuteChange = 0
         Me.dtmStartDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -1790,7 +1790,7 @@ Partial Class ContactMassUpdateForm
         '
         'dtmAExpirationDate
         '
-        Me.dtmAExpirationDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24Format
+        Me.dtmAExpirationDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmAExpirationDate.Location = New System.Drawing.Point(215, 88)
         Me.dtmAExpirationDate.MinuteChange = 0
         Me.dtmAExpirationDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -1810,7 +1810,7 @@ Partial Class ContactMassUpdateForm
         '
         'dtmADueDate
         '
-        Me.dtmADueDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24Format
+        Me.dtmADueDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmADueDate.Location = New System.Drawing.Point(215, 63)
         Me.dtmADueDate.MinuteChange = 0
         Me.dtmADueDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -1844,7 +1844,7 @@ Partial Class ContactMassUpdateForm
         '
         'dtmACompletedDate
         '
-        Me.dtmACompletedDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24Format
+        Me.dtmACompletedDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmACompletedDate.Location = New System.Drawing.Point(82, 89)
         Me.dtmACompletedDate.MinuteChange = 0
         Me.dtmACompletedDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -1878,7 +1878,7 @@ Partial Class ContactMassUpdateForm
         '
         'dtmARequestDate
         '
-        Me.dtmARequestDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24Format
+        Me.dtmARequestDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmARequestDate.Location = New System.Drawing.Point(82, 63)
         Me.dtmARequestDate.MinuteChange = 0
         Me.dtmARequestDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -2472,7 +2472,7 @@ Partial Class ContactMassUpdateForm
         '
         'dtmAStartDate
         '
-        Me.dtmAStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24Format
+        Me.dtmAStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmAStartDate.Location = New System.Drawing.Point(89, 118)
         Me.dtmAStartDate.MinuteChange = 0
         Me.dtmAStartDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -2867,7 +2867,7 @@ Partial Class ContactMassUpdateForm
         '
         'dtmDDate
         '
-        Me.dtmDDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24Format
+        Me.dtmDDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmDDate.Location = New System.Drawing.Point(106, 73)
         Me.dtmDDate.MinuteChange = 0
         Me.dtmDDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -5,7 +5,7 @@ Partial Friend Class ContactMassUpdateForm
         Dim l_strSQL As String
         Dim l_rs As CommonDBLayer.Arrayset = Nothing
 
-        l_strSQL = "Select EmployeeContactID from SecUsers where UserID = " & SWResults.SQLString(v_strAsgnTo)
+        l_strSQL = "Select EmployeeContactID from SecUsers where UserID = " & WinAPIUtilities.SQLString(v_strAsgnTo)
         CommonDB.OpenArraySet(l_strSQL, l_rs)
         ' When no recordset comes back, the vendor box keeps whatever value it already held.
         If l_rs IsNot Nothing Then

@@ -1536,7 +1536,7 @@ Partial Class DORLEDEX_Remittance
         '
         'dtmDate
         '
-        Me.dtmDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.fmtCivilian
+        Me.dtmDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmDate.Location = New System.Drawing.Point(393, 108)
         Me.dtmDate.MinuteChange = 0
         Me.dtmDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

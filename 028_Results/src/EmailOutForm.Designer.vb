@@ -398,12 +398,12 @@ Partial Class EmailOutForm
         '
         'cboActivityType
         '
-        Me.cboActivityType.AutoSearch = VBP_Controls.clsControls.AutoSearchType.anchored
+        Me.cboActivityType.AutoSearch = VBP_Controls.clsControls.AutoSearchType.Start
         Me.cboActivityType.BackColorDDSel = System.Drawing.Color.Empty
         Me.cboActivityType.BackColorFixed = System.Drawing.Color.Empty
         Me.cboActivityType.BackColorSel = System.Drawing.Color.Empty
         Me.cboActivityType.BranchCol = 0
-        Me.cboActivityType.ColAlign = New Object() {VBP_Controls.ctlComboBox.ColAlignType.automatic}
+        Me.cboActivityType.ColAlign = New Object() {VBP_Controls.ctlComboBox.ColAlignType.AlignGeneral}
         Me.cboActivityType.ColDelim = ";"
         Me.cboActivityType.Cols = 1
         Me.cboActivityType.ColWidths = Nothing
@@ -423,10 +423,10 @@ Partial Class EmailOutForm
         Me.cboActivityType.Name = "cboActivityType"
         Me.cboActivityType.RowHiLite = False
         Me.cboActivityType.RowHiLtColor = System.Drawing.Color.Empty
-        Me.cboActivityType.ScrollBars = VBP_Controls.ctlComboBox.ScrollBarType.automatic
+        Me.cboActivityType.ScrollBars = VBP_Controls.ctlComboBox.ScrollBarType.Scrollbarboth
         Me.cboActivityType.ShowColumnHeader = True
         Me.cboActivityType.Size = New System.Drawing.Size(100, 21)
-        Me.cboActivityType.Style = VBP_Controls.ctlComboBox.StyleType.dropdown
+        Me.cboActivityType.Style = VBP_Controls.ctlComboBox.StyleType.DropDown_Combo
         Me.cboActivityType.TabIndex = 17
         Me.cboActivityType.ToolTip = ""
         Me.cboActivityType.ValueCol = 0
@@ -715,20 +715,20 @@ Partial Class EmailOutForm
         Me.pinEditWinFormControl1.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
         Me.pinEditWinFormControl1.ConfigToolbar = resources.GetString("pinEditWinFormControl1.ConfigToolbar")
         Me.pinEditWinFormControl1.CustomToolbarCode = ""
-        Me.pinEditWinFormControl1.Design = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enStyle.property_enToolbar_pinOffice2010
+        Me.pinEditWinFormControl1.Design = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enStyle.Style1
         Me.pinEditWinFormControl1.DocumentView = False
         Me.pinEditWinFormControl1.DocumentWidth = "794"
         Me.pinEditWinFormControl1.EditorDirectory = ""
-        Me.pinEditWinFormControl1.FontSizeType = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enFontSizeType.property_enFontSize_8
-        Me.pinEditWinFormControl1.FormatMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enFormatMode.property_enFormatOff
+        Me.pinEditWinFormControl1.FontSizeType = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enFontSizeType.pt
+        Me.pinEditWinFormControl1.FormatMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enFormatMode.Classic
         Me.pinEditWinFormControl1.HierarchyBar = True
-        Me.pinEditWinFormControl1.HtmlMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enHtmlMode.property_enHTML4
+        Me.pinEditWinFormControl1.HtmlMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enHtmlMode.All
         Me.pinEditWinFormControl1.Language = "EN"
         Me.pinEditWinFormControl1.LicenseKey = "YOUR_PINEDIT_LICENSE_KEY"
         Me.pinEditWinFormControl1.Location = New System.Drawing.Point(340, 3)
         Me.pinEditWinFormControl1.Menu = False
-        Me.pinEditWinFormControl1.Mode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enMode.property_enFullVersion
-        Me.pinEditWinFormControl1.ModeToolbar = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enToolbarConfiguration.property_toolbar_text
+        Me.pinEditWinFormControl1.Mode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enMode.Edit
+        Me.pinEditWinFormControl1.ModeToolbar = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enToolbarConfiguration.Internal
         Me.pinEditWinFormControl1.Name = "pinEditWinFormControl1"
         Me.pinEditWinFormControl1.Padding = New System.Windows.Forms.Padding(3, 0, 0, 0)
         Me.pinEditWinFormControl1.PdfAuthor = ""
@@ -743,28 +743,28 @@ Partial Class EmailOutForm
         Me.pinEditWinFormControl1.PdfMarginLeft = CType(0.0!, Single)
         Me.pinEditWinFormControl1.PdfMarginRight = CType(0.0!, Single)
         Me.pinEditWinFormControl1.PdfMarginTop = CType(0.0!, Single)
-        Me.pinEditWinFormControl1.PdfOrientation = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enPDFOrientation.property_enPortrait
+        Me.pinEditWinFormControl1.PdfOrientation = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enPDFOrientation.Portrait
         Me.pinEditWinFormControl1.PdfOutputFileName = ""
         Me.pinEditWinFormControl1.PdfOutputPath = "\"
-        Me.pinEditWinFormControl1.PdfPaperSize = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enPDFPaperSize.property_enA4
-        Me.pinEditWinFormControl1.PdfResolution = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enPDFResolution.property_enPDFResolution_normal
+        Me.pinEditWinFormControl1.PdfPaperSize = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enPDFPaperSize.A4
+        Me.pinEditWinFormControl1.PdfResolution = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enPDFResolution.DPI150
         Me.pinEditWinFormControl1.PdfSubject = ""
         Me.pinEditWinFormControl1.PdfTitle = ""
-        Me.pinEditWinFormControl1.PdfUnit = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enPDFUnit.property_enCentimeter
+        Me.pinEditWinFormControl1.PdfUnit = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enPDFUnit.cm
         Me.pinEditWinFormControl1.ReadyState = False
-        Me.pinEditWinFormControl1.ReturnMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enReturnMode.property_enReturnNewParagraph
+        Me.pinEditWinFormControl1.ReturnMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enReturnMode.P
         Me.pinEditWinFormControl1.Ruler = False
-        Me.pinEditWinFormControl1.RulerUnit = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enRulerUnit.property_enRULER_UNIT_Twips
+        Me.pinEditWinFormControl1.RulerUnit = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enRulerUnit.Pixel
         Me.pinEditWinFormControl1.SideBar = False
         Me.pinEditWinFormControl1.Size = New System.Drawing.Size(348, 226)
         Me.pinEditWinFormControl1.SpellDelay = CType(1500, Long)
         Me.pinEditWinFormControl1.TabIndex = 219
         Me.pinEditWinFormControl1.TabStop = False
-        Me.pinEditWinFormControl1.TextMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enTextMode.property_enHTML
+        Me.pinEditWinFormControl1.TextMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enTextMode.HTML
         Me.pinEditWinFormControl1.UseFontTagFormatting = True
         Me.pinEditWinFormControl1.UseOnlyStyleFormatting = False
-        Me.pinEditWinFormControl1.UserMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enUserMode.property_enSimpleVersionProtect
-        Me.pinEditWinFormControl1.XHTMLType = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enXHTMLType.property_enXHTML10Strict
+        Me.pinEditWinFormControl1.UserMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enUserMode.HTMLEditor
+        Me.pinEditWinFormControl1.XHTMLType = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enXHTMLType.XHTML_10_STRICT
         '
         'txtNoteText
         '

@@ -281,7 +281,7 @@ Friend Class EmailOutForm
             ' Its text is copied into txtNoteText because the plain branch sends txtNoteText.Text.
             If (ItsAMerge And m_blnUseHTML And Program.Sys.Configuration.EmailMergeAsPlainYN = "Y") Then
                 m_blnUseHTML = False
-                pinEditWinFormControl1.TextMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enTextMode.property_enPlain
+                pinEditWinFormControl1.TextMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enTextMode.Text
                 txtNoteText.Text = pinEditWinFormControl1.Text
             End If
 

@@ -110,7 +110,7 @@ Private Sub InitializeComponent()
 		'
 		'dtmStartDate
 		'
-		Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.TwelveHour
+		Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
 		Me.dtmStartDate.Location = New System.Drawing.Point(127, 1)
 		Me.dtmStartDate.MinuteChange = 0
 		Me.dtmStartDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -130,7 +130,7 @@ Private Sub InitializeComponent()
 		'
 		'dtmEndDate
 		'
-		Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.TwelveHour
+		Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
 		Me.dtmEndDate.Location = New System.Drawing.Point(378, 1)
 		Me.dtmEndDate.MinuteChange = 0
 		Me.dtmEndDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -127,9 +127,9 @@ Public Class EventController
     Public Shared Function GetModelFromRENVARELType(ByVal renvarel As RENVAREL.RENVARELType) As ResultsDataModels
         ' Only Activities and Contacts map; every other RENVAREL type gives Unknown.
         Select Case renvarel
-            Case RENVAREL.RENVARELType.Activities
+            Case Results.RENVAREL.RENVARELType.Activities
                 Return ResultsDataModels.Activities
-            Case RENVAREL.RENVARELType.Contacts
+            Case Results.RENVAREL.RENVARELType.Contacts
                 Return ResultsDataModels.Contacts
             Case Else
                 Return ResultsDataModels.Unknown

@@ -108,7 +108,7 @@ Friend Class ExportForm
         Dim tname As String
 
         ' set the file name
-        tname = "Export_" & VB6.Format(Now, "YYMMDD") & "_" & Trim(Security.ProperUserID) & "_" & Replace(Left(cboSourceTable.Text, InStr(1, cboSourceTable.Text, " -- ", CompareMethod.Text) - 1), " ", "", 1, -1, CompareMethod.Text)
+        tname = "Export_" & VB6.Format(Now, "YYMMDD") & "_" & Trim(Security.ProperUserID) & "_" & Replace(Strings.Left(cboSourceTable.Text, InStr(1, cboSourceTable.Text, " -- ", CompareMethod.Text) - 1), " ", "", 1, -1, CompareMethod.Text)
 
         With Me.dlgExportSave
             .InitialDirectory = Sys.Configuration.ExportDirectory

@@ -85,7 +85,7 @@ Partial Class FullNameForm
 		'
 		Me.txtFullName.Alignment = System.Windows.Forms.HorizontalAlignment.Left
 		Me.txtFullName.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-		Me.txtFullName.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.csNone
+		Me.txtFullName.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
 		Me.txtFullName.CharacterTable = ""
 		Me.txtFullName.FillChar = Global.Microsoft.VisualBasic.ChrW(95)
 		Me.txtFullName.FocusSelect = False
@@ -112,7 +112,7 @@ Partial Class FullNameForm
 		'
 		Me.txtSalutation.Alignment = System.Windows.Forms.HorizontalAlignment.Left
 		Me.txtSalutation.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-		Me.txtSalutation.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.csNone
+		Me.txtSalutation.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
 		Me.txtSalutation.CharacterTable = ""
 		Me.txtSalutation.FillChar = Global.Microsoft.VisualBasic.ChrW(95)
 		Me.txtSalutation.FocusSelect = False
@@ -197,7 +197,7 @@ Partial Class FullNameForm
 		'
 		Me.txtFirstName.Alignment = System.Windows.Forms.HorizontalAlignment.Left
 		Me.txtFirstName.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-		Me.txtFirstName.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.csNone
+		Me.txtFirstName.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
 		Me.txtFirstName.CharacterTable = ""
 		Me.txtFirstName.FillChar = Global.Microsoft.VisualBasic.ChrW(95)
 		Me.txtFirstName.FocusSelect = False
@@ -224,7 +224,7 @@ Partial Class FullNameForm
 		'
 		Me.txtMiddleName.Alignment = System.Windows.Forms.HorizontalAlignment.Left
 		Me.txtMiddleName.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-		Me.txtMiddleName.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.csNone
+		Me.txtMiddleName.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
 		Me.txtMiddleName.CharacterTable = ""
 		Me.txtMiddleName.FillChar = Global.Microsoft.VisualBasic.ChrW(95)
 		Me.txtMiddleName.FocusSelect = False
@@ -251,7 +251,7 @@ Partial Class FullNameForm
 		'
 		Me.txtLastName.Alignment = System.Windows.Forms.HorizontalAlignment.Left
 		Me.txtLastName.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-		Me.txtLastName.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.csNone
+		Me.txtLastName.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
 		Me.txtLastName.CharacterTable = ""
 		Me.txtLastName.FillChar = Global.Microsoft.VisualBasic.ChrW(95)
 		Me.txtLastName.FocusSelect = False
@@ -278,7 +278,7 @@ Partial Class FullNameForm
 		'
 		Me.txtPrefix.Alignment = System.Windows.Forms.HorizontalAlignment.Left
 		Me.txtPrefix.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-		Me.txtPrefix.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.csNone
+		Me.txtPrefix.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
 		Me.txtPrefix.CharacterTable = ""
 		Me.txtPrefix.FillChar = Global.Microsoft.VisualBasic.ChrW(95)
 		Me.txtPrefix.FocusSelect = False
@@ -305,7 +305,7 @@ Partial Class FullNameForm
 		'
 		Me.txtSuffix.Alignment = System.Windows.Forms.HorizontalAlignment.Left
 		Me.txtSuffix.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-		Me.txtSuffix.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.csNone
+		Me.txtSuffix.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.MixedCase
 		Me.txtSuffix.CharacterTable = ""
 		Me.txtSuffix.FillChar = Global.Microsoft.VisualBasic.ChrW(95)
 		Me.txtSuffix.FocusSelect = False

@@ -216,7 +216,7 @@
         '
         'dtmDateNew
         '
-        Me.dtmDateNew.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.HH_mm_AMPM
+        Me.dtmDateNew.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmDateNew.Location = New System.Drawing.Point(223, 61)
         Me.dtmDateNew.MinuteChange = 0
         Me.dtmDateNew.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -540,7 +540,7 @@ Public Class JavaScriptInterop
     Public Function shareAttachment(ByVal location As String, Optional ByVal prefix As String = "") As String
         Try
             Dim autosaveDir = IO.Path.Combine(Program.Sys.Configuration.AttachmentsDirectory, "_AutoSave")
-            Dim autosaveNextDir = prefix + DateTime.Now.Ticks.ToString
+            Dim autosaveNextDir = prefix + System.DateTime.Now.Ticks.ToString
             IO.Directory.CreateDirectory(autosaveDir)
             IO.Directory.CreateDirectory(IO.Path.Combine(autosaveDir, autosaveNextDir))
             Dim autosavePath = IO.Path.Combine(autosaveDir, autosaveNextDir, IO.Path.GetFileName(location))

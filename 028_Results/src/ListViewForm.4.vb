@@ -222,8 +222,8 @@ Bypass:
         ' compared, so any start in 1980 with any end in 3000 adds no date clause.
         If Year(dteTmpltStart.Value) <> 1980 Or Year(dteTmpltEnd.Value) <> 3000 Then
             'date range is specified, so add two more parameters to filter by that date range
-            m_strOutput &= "{Results_Orders.InvoiceDate} >= Date(" & Year(dteTmpltStart.Value) & "," & Month(dteTmpltStart.Value) & "," & Day(dteTmpltStart.Value) & ") AND "
-            m_strOutput &= "{Results_Orders.InvoiceDate} <= Date(" & Year(dteTmpltEnd.Value) & "," & Month(dteTmpltEnd.Value) & "," & Day(dteTmpltEnd.Value) & ") AND "
+            m_strOutput &= "{Results_Orders.InvoiceDate} >= Date(" & Year(dteTmpltStart.Value) & "," & Month(dteTmpltStart.Value) & "," & DateAndTime.Day(dteTmpltStart.Value) & ") AND "
+            m_strOutput &= "{Results_Orders.InvoiceDate} <= Date(" & Year(dteTmpltEnd.Value) & "," & Month(dteTmpltEnd.Value) & "," & DateAndTime.Day(dteTmpltEnd.Value) & ") AND "
 
         End If
         ' The "<None>" entry is skipped. Single quotes in the name are doubled so the quoted value

@@ -769,7 +769,7 @@ Partial Class ListViewForm
         '
         'dtmPREnd
         '
-        Me.dtmPREnd.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.TwelveHour
+        Me.dtmPREnd.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmPREnd.Location = New System.Drawing.Point(63, 36)
         Me.dtmPREnd.MinuteChange = 0
         Me.dtmPREnd.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -803,7 +803,7 @@ Partial Class ListViewForm
         '
         'dtmPRStart
         '
-        Me.dtmPRStart.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.TwelveHour
+        Me.dtmPRStart.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmPRStart.Location = New System.Drawing.Point(63, 10)
         Me.dtmPRStart.MinuteChange = 0
         Me.dtmPRStart.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -1476,7 +1476,7 @@ Partial Class ListViewForm
         '
         'dteTmpltEnd
         '
-        Me.dteTmpltEnd.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.TwelveHour
+        Me.dteTmpltEnd.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dteTmpltEnd.Location = New System.Drawing.Point(244, 32)
         Me.dteTmpltEnd.MinuteChange = 0
         Me.dteTmpltEnd.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -1510,7 +1510,7 @@ Partial Class ListViewForm
         '
         'dteTmpltStart
         '
-        Me.dteTmpltStart.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.TwelveHour
+        Me.dteTmpltStart.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dteTmpltStart.Location = New System.Drawing.Point(107, 32)
         Me.dteTmpltStart.MinuteChange = 0
         Me.dteTmpltStart.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -1740,7 +1740,7 @@ Partial Class ListViewForm
         '
         'dtmActvStartsAfter
         '
-        Me.dtmActvStartsAfter.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.TwelveHour
+        Me.dtmActvStartsAfter.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmActvStartsAfter.Location = New System.Drawing.Point(251, 18)
         Me.dtmActvStartsAfter.MinuteChange = 0
         Me.dtmActvStartsAfter.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -1760,7 +1760,7 @@ Partial Class ListViewForm
         '
         'dtmActvEndsBefore
         '
-        Me.dtmActvEndsBefore.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.TwelveHour
+        Me.dtmActvEndsBefore.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmActvEndsBefore.Location = New System.Drawing.Point(385, 18)
         Me.dtmActvEndsBefore.MinuteChange = 0
         Me.dtmActvEndsBefore.MouseIcon = System.Windows.Forms.Cursors.IBeam

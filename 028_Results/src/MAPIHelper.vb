@@ -26,10 +26,10 @@ Module MAPIHelper
 
 
     Public Sub MasterSendEMail(emails As String,
-                               subject As String,
-                               body As String,
-                               contactIDs As String,
-                               Attach As String,
+                               Optional subject As String = "",
+                               Optional body As String = "",
+                               Optional contactIDs As String = "",
+                               Optional Attach As String = "",
                                Optional CC As String = "",
                                Optional BCC As String = "",
                                Optional SendNow As Boolean = False,
@@ -99,9 +99,9 @@ GTFFErr:
         Return strTextFile
     End Function
     Public Function SendMail(ByVal v_strAddress As String, _
-        ByVal v_strSubject As String, _
-        ByVal v_strBody As String, _
-        ByVal v_strAttach As String, _
+        Optional ByVal v_strSubject As String = "", _
+        Optional ByVal v_strBody As String = "", _
+        Optional ByVal v_strAttach As String = "", _
         Optional ByVal v_blnReqReadRecpt As Boolean? = Nothing, _
         Optional ByVal v_blnSendNow As Boolean = False, _
         Optional ByVal v_strMsgFile As String = "", _

@@ -451,7 +451,7 @@ Partial Friend Class MainForm
                     sc.Start()
                 End If
             Catch
-                RA_InstallFailOutput(DateTime.Now.ToString())
+                RA_InstallFailOutput(System.DateTime.Now.ToString())
                 RA_InstallFailOutput("ResultsAnywhere installation failure stacktrace:")
                 RA_InstallFailOutput(Environment.StackTrace.ToString())
                 RA_InstallFailOutput("End of fail log")

@@ -114,7 +114,7 @@ Partial Class MassInvoicingForm
         '
         'dtmStartDate
         '
-        Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.a12
+        Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmStartDate.Location = New System.Drawing.Point(159, 40)
         Me.dtmStartDate.MinuteChange = 0
         Me.dtmStartDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -183,7 +183,7 @@ Partial Class MassInvoicingForm
         Me.cboInvoiceFormat.BackColorFixed = System.Drawing.Color.Empty
         Me.cboInvoiceFormat.BackColorSel = System.Drawing.Color.Empty
         Me.cboInvoiceFormat.BranchCol = 0
-        Me.cboInvoiceFormat.ColAlign = CType(New Object() {VBP_Controls.ctlComboBox.ColAlignType.General}, Object)
+        Me.cboInvoiceFormat.ColAlign = CType(New Object() {VBP_Controls.ctlComboBox.ColAlignType.AlignGeneral}, Object)
         Me.cboInvoiceFormat.ColDelim = ""
         Me.cboInvoiceFormat.Cols = 1
         Me.cboInvoiceFormat.ColWidths = Nothing
@@ -203,10 +203,10 @@ Partial Class MassInvoicingForm
         Me.cboInvoiceFormat.Name = "cboInvoiceFormat"
         Me.cboInvoiceFormat.RowHiLite = False
         Me.cboInvoiceFormat.RowHiLtColor = System.Drawing.Color.Empty
-        Me.cboInvoiceFormat.ScrollBars = VBP_Controls.ctlComboBox.ScrollBarType.None
+        Me.cboInvoiceFormat.ScrollBars = VBP_Controls.ctlComboBox.ScrollBarType.ScrollBarNone
         Me.cboInvoiceFormat.ShowColumnHeader = True
         Me.cboInvoiceFormat.Size = New System.Drawing.Size(49, 21)
-        Me.cboInvoiceFormat.Style = VBP_Controls.ctlComboBox.StyleType.DropDownList
+        Me.cboInvoiceFormat.Style = VBP_Controls.ctlComboBox.StyleType.DropDown_List
         Me.cboInvoiceFormat.TabIndex = 26
         Me.cboInvoiceFormat.ToolTip = ""
         Me.cboInvoiceFormat.ValueCol = 0
@@ -399,7 +399,7 @@ Partial Class MassInvoicingForm
         '
         'dtmCutoffDate
         '
-        Me.dtmCutoffDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.a12
+        Me.dtmCutoffDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmCutoffDate.Location = New System.Drawing.Point(159, 14)
         Me.dtmCutoffDate.MinuteChange = 0
         Me.dtmCutoffDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -419,7 +419,7 @@ Partial Class MassInvoicingForm
         '
         'dtmInvoiceDate
         '
-        Me.dtmInvoiceDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.a12
+        Me.dtmInvoiceDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmInvoiceDate.Location = New System.Drawing.Point(159, 65)
         Me.dtmInvoiceDate.MinuteChange = 0
         Me.dtmInvoiceDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

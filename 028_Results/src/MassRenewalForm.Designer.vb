@@ -202,7 +202,7 @@ Partial Class MassRenewalForm
 		'
 		'dtmInvoiceDate
 		'
-		Me.dtmInvoiceDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hffTwelve
+		Me.dtmInvoiceDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
 		Me.dtmInvoiceDate.Location = New System.Drawing.Point(248, 46)
 		Me.dtmInvoiceDate.MinuteChange = 0
 		Me.dtmInvoiceDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -230,7 +230,7 @@ Partial Class MassRenewalForm
 		'
 		'dtmCutoffDate
 		'
-		Me.dtmCutoffDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hffTwelve
+		Me.dtmCutoffDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
 		Me.dtmCutoffDate.Location = New System.Drawing.Point(421, 20)
 		Me.dtmCutoffDate.MinuteChange = 0
 		Me.dtmCutoffDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -250,7 +250,7 @@ Partial Class MassRenewalForm
 		'
 		'dtmStartDate
 		'
-		Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hffTwelve
+		Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
 		Me.dtmStartDate.Location = New System.Drawing.Point(248, 20)
 		Me.dtmStartDate.MinuteChange = 0
 		Me.dtmStartDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

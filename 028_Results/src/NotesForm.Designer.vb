@@ -83,20 +83,20 @@ Partial Class NotesForm
         Me.txtNotes.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
         Me.txtNotes.ConfigToolbar = resources.GetString("txtNotes.ConfigToolbar")
         Me.txtNotes.CustomToolbarCode = ""
-        Me.txtNotes.Design = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enStyle.Flat
+        Me.txtNotes.Design = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enStyle.Style1
         Me.txtNotes.DocumentView = False
         Me.txtNotes.DocumentWidth = "794"
         Me.txtNotes.EditorDirectory = ""
-        Me.txtNotes.FontSizeType = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enFontSizeType.pixel
-        Me.txtNotes.FormatMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enFormatMode.xhtml
+        Me.txtNotes.FontSizeType = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enFontSizeType.px
+        Me.txtNotes.FormatMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enFormatMode.Advanced
         Me.txtNotes.HierarchyBar = True
-        Me.txtNotes.HtmlMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enHtmlMode.xhtml
+        Me.txtNotes.HtmlMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enHtmlMode.All
         Me.txtNotes.Language = "EN"
         Me.txtNotes.LicenseKey = "YOUR_PINEDIT_LICENSE_KEY"
         Me.txtNotes.Location = New System.Drawing.Point(12, 12)
         Me.txtNotes.Menu = False
-        Me.txtNotes.Mode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enMode.full
-        Me.txtNotes.ModeToolbar = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enToolbarConfiguration.pinEditor
+        Me.txtNotes.Mode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enMode.Edit
+        Me.txtNotes.ModeToolbar = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enToolbarConfiguration.Internal
         Me.txtNotes.Name = "txtNotes"
         Me.txtNotes.Padding = New System.Windows.Forms.Padding(3, 0, 0, 0)
         Me.txtNotes.PdfAuthor = ""
@@ -120,7 +120,7 @@ Partial Class NotesForm
         Me.txtNotes.PdfTitle = ""
         Me.txtNotes.PdfUnit = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enPDFUnit.mm
         Me.txtNotes.ReadyState = False
-        Me.txtNotes.ReturnMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enReturnMode.html
+        Me.txtNotes.ReturnMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enReturnMode.BR
         Me.txtNotes.Ruler = False
         Me.txtNotes.RulerUnit = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enRulerUnit.mm
         Me.txtNotes.SideBar = False
@@ -128,11 +128,11 @@ Partial Class NotesForm
         Me.txtNotes.SpellDelay = CType(1500, Long)
         Me.txtNotes.TabIndex = 220
         Me.txtNotes.TabStop = False
-        Me.txtNotes.TextMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enTextMode.richtext
+        Me.txtNotes.TextMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enTextMode.HTML
         Me.txtNotes.UseFontTagFormatting = True
         Me.txtNotes.UseOnlyStyleFormatting = False
-        Me.txtNotes.UserMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enUserMode.admin
-        Me.txtNotes.XHTMLType = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enXHTMLType.restricted
+        Me.txtNotes.UserMode = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enUserMode.HTMLEditor
+        Me.txtNotes.XHTMLType = Solberix.Components.Desktop.pinEdit.pinEditWinFormControl.enXHTMLType.XHTML_10_TRANS
         '
         'tmrInit
         '

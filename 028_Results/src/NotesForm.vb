@@ -45,7 +45,7 @@ Friend Class NotesForm
             ' Disable Save after saving so closing does not prompt again. A later edit re-enables
             ' it.
             cmdSave.Enabled = False
-            txtNotes.TextMode = pinEditWinFormControl.enTextMode.richtext
+            txtNotes.TextMode = pinEditWinFormControl.enTextMode.HTML
             Me.Close()
         Else
             cmdSave.Enabled = False
@@ -106,7 +106,7 @@ Friend Class NotesForm
         OK2Save = False
         cmdSave.Enabled = False
 
-        txtNotes.TextMode = pinEditWinFormControl.enTextMode.richtext
+        txtNotes.TextMode = pinEditWinFormControl.enTextMode.HTML
 
         ' --- Strip out CR Line feeds and feed ido Notes Field on screen
         Dim strNotes As String

@@ -39,7 +39,7 @@ Public Class PaymentsRENVAREL
 
 	Public Overrides ReadOnly Property AdvancedSearchControl As AdvancedSearchControl
 		Get
-			Return ep
+			Return _advancedSearchControl
 		End Get
 	End Property
 

@@ -42,7 +42,7 @@ Public Class ProductsRENVAREL
 
 	Public Overrides ReadOnly Property AdvancedSearchControl As AdvancedSearchControl
 		Get
-			Return ep
+			Return _advancedSearchControl
 		End Get
 	End Property
 

@@ -50,8 +50,6 @@ Partial Module Program
     Private _startupWizard As Boolean
     Private _LoginUserID As String
 
-    Public AbortStartup As Boolean
-    Private InitialLogin As Boolean
 
     Public Sub Startup()
         EventController.Init()

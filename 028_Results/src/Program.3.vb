@@ -5,7 +5,9 @@ Imports CEI = LorraTia.Results.Framework.Integrations.FENMEDORMaster
 Imports Microsoft.Win32
 Imports Newtonsoft.Json
 
-Imports System.Data.SqlClient
+Imports SqlConnection = System.Data.Odbc.OdbcConnection
+Imports SqlCommand = System.Data.Odbc.OdbcCommand
+Imports SqlDataReader = System.Data.Odbc.OdbcDataReader
 Imports System.IO
 Imports System.Reflection
 Imports System.ServiceModel
@@ -53,12 +55,14 @@ Partial Module Program
 			End If
 		End If
 		With CommonDB
-			.ConnectionType = If(Sys.Configuration.DatabaseIsOnLAN = "Y", clsCommonDBLayer.ConnectionTypeType.ctLan, clsCommonDBLayer.ConnectionTypeType.ctWan)
+			.ConnectionType = If(Sys.Configuration.DatabaseIsOnLAN = "Y", clsCommonDBLayer.ConnectionTypeType.DBNetwork, clsCommonDBLayer.ConnectionTypeType.DBInternet)
 			.Provider = "SQLOLEDB"
 			.OLEDBConnect = strConnection
 			.OLEDBUserID = IIf(Sys.Configuration.EncryptConnectionInfo = "Y", xx_uncrypt(Sys.Configuration.SqlUsername), Sys.Configuration.SqlUsername)
 			.OLEDBPassword = IIf(Sys.Configuration.EncryptConnectionInfo = "Y", xx_uncrypt(Sys.Configuration.SqlPassword), Sys.Configuration.SqlPassword)
 			.ContinuousConnection = (Sys.Configuration.ContinuousConnection = "Y")
+			' A connection string naming an ODBC data source (DSN=) opens through the ODBC path.
+			If strConnection.StartsWith("DSN=", StringComparison.OrdinalIgnoreCase) Then .ODBCDSName = strConnection.Split(";"c)(0).Substring(4) : .ODBCUserID = .OLEDBUserID : .ODBCPassword = .OLEDBPassword
 		End With
 		' These defaults are set on both connections, whichever branch built them.
 		CommonDB.DefNullBoolean = False
@@ -66,17 +70,18 @@ Partial Module Program
 		CommonDB.DefNullString = ""
 
 		If Sys.Configuration.UseResultsREFinMainDB <> "Y" Then
-			RefCommonDB.ConnectionType = clsCommonDBLayer.ConnectionTypeType.ctLan
+			RefCommonDB.ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork
 			RefCommonDB.MSAccessDBName = Sys.Configuration.RefFile
 			RefCommonDB.MSDBPassword = Sys.DB_Pass_Default
 		Else
-			RefCommonDB.ConnectionType = If(Sys.Configuration.DatabaseIsOnLAN = "Y", clsCommonDBLayer.ConnectionTypeType.ctLan, clsCommonDBLayer.ConnectionTypeType.ctWan)
+			RefCommonDB.ConnectionType = If(Sys.Configuration.DatabaseIsOnLAN = "Y", clsCommonDBLayer.ConnectionTypeType.DBNetwork, clsCommonDBLayer.ConnectionTypeType.DBInternet)
 			RefCommonDB.Provider = "SQLOLEDB"
 			' The reference data then shares the main connection string and login.
 			RefCommonDB.OLEDBConnect = strConnection
 			RefCommonDB.OLEDBUserID = IIf(Sys.Configuration.EncryptConnectionInfo = "Y", xx_uncrypt(Sys.Configuration.SqlUsername), Sys.Configuration.SqlUsername)
 			RefCommonDB.OLEDBPassword = IIf(Sys.Configuration.EncryptConnectionInfo = "Y", xx_uncrypt(Sys.Configuration.SqlPassword), Sys.Configuration.SqlPassword)
 			RefCommonDB.ContinuousConnection = (Sys.Configuration.ContinuousConnection = "Y")
+			RefCommonDB.ODBCDSName = CommonDB.ODBCDSName : RefCommonDB.ODBCUserID = CommonDB.ODBCUserID : RefCommonDB.ODBCPassword = CommonDB.ODBCPassword
 		End If
 		RefCommonDB.DefNullBoolean = False
 		RefCommonDB.DefNullNumeric = 0
@@ -106,7 +111,7 @@ Partial Module Program
 		' can be reported.
 		If Sys.Configuration.UseResultsREFinMainDB <> "Y" Then
 			If File.Exists(Sys.Configuration.RefFile) = False Then
-				InitializationMessages.Add(New InitializationMessage With {.message = $"The specified REF file {Sys.Configuration.RefFile} Is inaccessible. Please specify a valid ResultsRef.mdb file In the {NameOf(INI.FILEDIR_DATAREF)}= parameter Of the INI file {Sys.INIPath}", .severity = MessageSeverity.Severe})
+				InitializationMessages.Add(New InitializationMessage With {.message = $"The specified REF file {Sys.Configuration.RefFile} Is inaccessible. Please specify a valid ResultsRef.mdb file In the FILEDIR_DATAREF= parameter Of the INI file {Sys.INIPath}", .severity = MessageSeverity.Severe})
 				MessageBox.Show($"The specified reference file {Sys.Configuration.RefFile} could Not be found Or Is Not accessible. The system will use a fallback file, which may degrade performance.", "Reference File Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			End If
 		End If
@@ -241,7 +246,7 @@ Partial Module Program
 						If ConfigurationDictionary.ContainsKey(strKey) Then
 							' Only this key is parsed as an Integer. Text that does not parse
 							' leaves the current value unchanged.
-							If strKey = NameOf(Sys.Configuration.CFG_Calendar_TimelineInterval).ToLower Then
+							If strKey = "cfg_calendar_timelineinterval" Then
 								Dim intVal As Integer
 								If Int32.TryParse(strValue, intVal) Then
 									ConfigurationDictionary(strKey).SetValue(Sys.Configuration, intVal)

@@ -62,19 +62,7 @@ Partial Module Program
 
     Private _loadSplash As Boolean
 
-    ''' <summary>
-    ''' Table numbers that some serials override in SetCustomVariables.
-    ''' SetCustomScreenNumberVariables writes them into Lookup_DataCenters.
-    ''' </summary>
-    Public G_con_intTableContacts As Integer
-    Public G_con_intTableProjects As Integer
-    Public G_con_intTableQuotes As Integer
-    Public G_con_intTableActivityServices As Integer
-    Public G_con_intTableDocuments As Integer
-    Public G_con_intTablePayments As Integer
-    Public G_con_intTableContactAssociates As Integer
 
-    Public isIntuitFENMEDOR As Boolean
 
     ''' <summary>
     ''' Reads the flags and table numbers set by SetCustomVariables and the current department, so

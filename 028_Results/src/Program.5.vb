@@ -115,7 +115,5 @@ Partial Module Program
         End Get
     End Property
     Private _refFile As String
-    Public DefaultUsername As String
     Public Const G_con_intTableResults_FENMEDOR_Contacts As Integer = 202
-    Public UseFENMEDORDemoDB As Boolean
 End Module

@@ -136,13 +136,15 @@ Partial Module Program
         ' branch below commits or rolls it back and closes it, ignoring errors.
         myTran = New clsCommonDBLayer
         With myTran
-            .ConnectionType = clsCommonDBLayer.ConnectionTypeType.ADODirectAccess
+            .ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork
 
             .DefNullBoolean = False
             .DefNullNumeric = 0
             .DefNullString = ""
             .MSAccessDBName = Sys("FileDir_DConv")
             .MSDBPassword = Sys.DB_Pass_Default
+            ' Reached through an ODBC data source, the data-convert file's tables are in the one database.
+            If Len(CommonDB.ODBCDSName) > 0 Then .Provider = "" : .ODBCDSName = CommonDB.ODBCDSName : .ODBCUserID = CommonDB.ODBCUserID : .ODBCPassword = CommonDB.ODBCPassword
         End With
         myTran.BeginTrans()
 
@@ -266,7 +268,7 @@ Partial Module Program
             End If
         End If
         With CommonDB
-            .ConnectionType = clsCommonDBLayer.ConnectionTypeType.ADOProviderConnection
+            .ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork
             .Provider = "SQLOLEDB"
             .OLEDBConnect = strConnection
             ' User ID and password are also set on their own, even when the full ConnectionString
@@ -285,7 +287,7 @@ Partial Module Program
 
             'Results 'REF' Connection String - Only if Refs are not stored in MSSQL Server
 
-            RefCommonDB.ConnectionType = clsCommonDBLayer.ConnectionTypeType.ADODirectAccess
+            RefCommonDB.ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork
             RefCommonDB.MSAccessDBName = Sys.Configuration.RefFile
             RefCommonDB.MSDBPassword = Sys.DB_Pass_Default
         Else
@@ -306,7 +308,7 @@ Partial Module Program
                 End If
             End If
 
-            RefCommonDB.ConnectionType = clsCommonDBLayer.ConnectionTypeType.ADOProviderConnection
+            RefCommonDB.ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork
             RefCommonDB.Provider = "SQLOLEDB"
             RefCommonDB.OLEDBConnect = strConnection
             RefCommonDB.OLEDBUserID = IIf(Sys.Configuration.EncryptConnectionInfo = "Y", xx_uncrypt(Sys.Configuration.SqlUsername), Sys.Configuration.SqlUsername)

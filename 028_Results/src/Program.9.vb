@@ -92,7 +92,7 @@ Partial Module Program
 			DateLastLogin = Now
 
 			strSQL = "UPDATE SecUsers SET LastLogin  = " & SWUtilities.SQLDate(Sys.DB_Type, DateLastLogin, DateLastLogin) &
-			   ", LastLogout = " & SWUtilities.SQLDate(Sys.DB_Type) &
+			   ", LastLogout = " & SWUtilities.SQLDate(Sys.DB_Type, Now, Now) &
 			  " WHERE UserID = " & WinAPIUtilities.SQLString(Security.UserID)
 
 			' A failed login-time update must not stop the session from opening, so its error is

@@ -18,22 +18,22 @@ Imports Newtonsoft.Json
 Imports Microsoft.Win32
 
 Partial Module Program
-    Public InitializationMessages As List(Of InitializationMessage)
 
-    Public ConfigurationDictionary As Dictionary(Of String, FieldInfo)
 
     ''' <summary>
     ''' DRM Client object.
     ''' </summary>
     Public Property DRMClient As Object
-    Public license As License
     Public api As LorraTia.Results.Framework.EmbeddedAPI
 
 
     Public AbortStartup As Boolean = False
     Public UseFENMEDORDemoDB As Boolean = False
 
-    Private Declare Function GetAsyncKeyState Lib "user32.dll" (ByVal vkey As Integer) As Integer
+    ' user32's key poll is not in Mono and .NET has no poll of a non-modifier key: no key reads as held.
+    Private Function GetAsyncKeyState(ByVal vkey As Integer) As Integer
+        Return 0
+    End Function
     Private Const LOCALE_SLONGDATE As Integer = 32 'format for long date (uses ss)
     Private Const LOCALE_SSHORTDATE As Integer = 31 'format for short date (uses ss)
     Private Const LOCALE_USER_DEFAULT As Integer = 1024
@@ -44,40 +44,19 @@ Partial Module Program
         ByVal lpLCData As String, ByVal cchData As Integer) As Integer
 
     Private _configFile As String
-    Private _dataFile As String
-    Private _dataPath As String
-    Public _dbConnect As Boolean
     Private _dbPassMain_ChangeFrom As String
     Private _dbPassMain_ChangeTo As String
     Private _dbPassMain_DeleteFromConfig As Boolean
     Private _dbPassMain_SaveToConfig As Boolean
     Private _dbPassMain_Show As Boolean
     Private _dbTypeName As String
-    Private _displayCheck As Boolean
-    Private _forceDConv As Boolean
-    Private _ignoreDConv As Boolean
-    Private _iniFile As String
     Private _licFile As String
-    Private _loadSplash As Boolean
-    Public _mainForm As MainForm
-    Public isAdmin As Boolean
     Public workingDirectory As String
-    Public versionComparison As Boolean
-    Public current_version As String
-    Public criticalUpdate As Boolean
-    Public chooseToUpdate As Boolean
-    Public autoUpdateDownloaded As Boolean
     Public reminderChecked As Boolean
     Public nextUpdate As Date
-    Public addToDB As Boolean
     Private _multipleSessions As Boolean
-    Private _refFile As String
-    Private _resetContacts As Boolean
     Private _skipResultsConfigFile As Boolean
-    Private _startupWizard As Boolean
     Private _verifyFileDir As Boolean
-    Private _LoginUserID As String
-    Public Const DBAccess As Integer = 0
     Public Const DBOracle As Integer = 1
     Public Const DBSQLServer As Integer = 2
 
@@ -180,7 +159,6 @@ Partial Module Program
     Public Const G_con_intTableMailingCodes As Integer = 15
     Public Const G_con_intTableResults_FENMEDOR_ProductsOrderedDetail As Integer = 207
     Public Const G_con_intTableResults_FENMEDOR_ProductsOrdered As Integer = 206
-    Public Const G_con_intTableResults_FENMEDOR_Contacts As Integer = 202
     Public Const G_con_intTableLookup_FENMEDOR_VersionYear As Integer = 205
     Public Const G_con_intTableLookup_FENMEDOR_ProductTypes As Integer = 204
     Public Const G_con_intTableLookup_FENMEDOR_Products As Integer = 203
@@ -274,88 +252,23 @@ Partial Module Program
     Public Const SWArrLookup As Integer = 3
     Public Const SWArrLookupChildName As Integer = 0
     Public Const SWArrValue As Integer = 1
-    Public AutoQBI As Boolean
-    Public CommonDB As clsCommonDBLayer
-    Public ConfigCommonDB As clsCommonDBLayer
-    Public ContactIDForAddingFromRENVAREL As Integer
-    Public DateLastLogin As DateTime
-    Public G_strREFVer As String
-    Public G_strDataVer As String
-    Public G_strDConvVer As String
-    Public DisableLicensing As Boolean
-    Public DisableLogin As Boolean
-    Public g_blnPersonalSettingsHaveBeenRead As Boolean
 
     Public g_intAccountingProgram As Integer = 0
 
-    Public isTorneRo As Boolean
-    Public isGalvaVan As Boolean
-    Public isLanroVio As Boolean
-    Public isZalveMex As Boolean
-    Public isDravaLia As Boolean
-    Public isWelleTra As Boolean
     Public isSolreRio As Boolean
     Public isNETInc As Boolean
-    Public isGartalix As Boolean
-    Public isObraLix As Boolean
-    Public isrenteTec As Boolean
-    Public isDradaVio As Boolean
-    Public isDORLEDEX As Boolean
-    Public DORLEDEX_CanAccess_MCD As Boolean
-    Public DORLEDEX_CanAccess_AR As Boolean
-    Public isResults As Boolean
-    Public isADM As Boolean
     Public isSOMA As Boolean
     Public isPRCC As Boolean
     Public isJMK As Boolean
-    Public isBRINOZO As Boolean
-    Public isSYNOLIA As Boolean
-    Public isLANLERA As Boolean
-    Public LANLERA_CanAccess_ACCT As Boolean
-    Public LANLERA_CanAccess_PURCH As Boolean
-    Public isZALBEVIO As Boolean
-    Public isZENTEZO As Boolean
     Public isIntuitFENMEDOR As Boolean = False
-    Public isTORLEVAN As Boolean
-    Public isTALTATRA As Boolean
-    Public isAGILE As Boolean
-    Public isZalraLio As Boolean
-    Public isAVI As Boolean
-    Public isGalreLix As Boolean
-    Public isBelveRia As Boolean
-    Public isDefender As Boolean
-    Public isTaltaRa As Boolean
-    Public isCybevik As Boolean
     Public G_blnIsBetaTestingMode As Boolean
     Public IsUserLicense_FieldStaff As Boolean
-    Public SkipRestrictedToAssigned As Boolean
-    Public UseContactLinkForInvoices As Boolean
-    Public UsePriceLevelControl As Boolean
-    Public UseSalesOrders As Boolean
-    Public SpecialCustomerOptions As String
-    Public DateFormat As String
-    Public DateTimeFormat As String
-    Public ShortDateFormat As String
-    Public ShortDateTimeFormat As String
-    Public CurrentUserDepartment As String
-    Public DisableRecordDeletionForUser As String
-    Public AllowMassUpdateForUser As String
-    Public AllowContactCombinationForUser As String
-    Public AllowExportForUser As String
-    Public UseFileSystemINI As Boolean
     Public g_lngCurrentPaymentID As Long
-    Public UseStandardSOSScreen As Boolean
-    Public IsLoggedIn As Boolean
     Public IsMainFormOpen As Boolean
     Public LastContactType As String
-    Friend WithEvents LFileMain As LFile
     Public PreventAddButtonOnSWForms As Boolean
-    Public QuickAdd As Boolean
-    Public RefCommonDB As clsCommonDBLayer
-    Public Security As ResultsSecurity
     Public ShowAllContacts As Boolean
     Public StartupProcessing As Boolean
-    Public Sys As ResultsSystem
 
 
     ''' <summary>
@@ -420,7 +333,7 @@ Partial Module Program
         Catch ex As Exception
             Dim detail As String = ""
             Try
-                Dim timestamp As String = "DateTime: " & DateTime.Now
+                Dim timestamp As String = "DateTime: " & System.DateTime.Now
                 Dim exceptionString As String = vbCrLf & vbCrLf & timestamp & vbCrLf & JsonConvert.SerializeObject(ex)
                 Dim fileName As String = Path.Combine(Application.StartupPath, "errorInitialization.json")
                 File.AppendAllText(fileName, exceptionString)

@@ -19,9 +19,9 @@ Public Class ProjectsRENVAREL
 		Initialize()
 	End Sub
 
-	Public Overrides ReadOnly Property AdvancedSearchControl As Legacy.AdvancedSearchControl
+	Public Overrides ReadOnly Property AdvancedSearchControl As AdvancedSearchControl
 		Get
-			Return ep
+			Return _advancedSearchControl
 		End Get
 	End Property
 
@@ -46,7 +46,7 @@ Public Class ProjectsRENVAREL
 	Public Overrides Sub GridControl_GridInitialize(ByVal sender As BaseGridControl, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs)
 		MyBase.GridControl_GridInitialize(sender, e)
 		With _gridControl
-			.SetColumn("Checked", "", BaseGridControl.ColumnType.CheckBox, , True)
+			.SetColumn("Checked", "", BaseGridControl.ColumnType.CheckBox, False, True)
 			If isDORNEVO Then
 				.SetColumn("ProjectType", "Work Type", BaseGridControl.ColumnType.Text, 100, True)
 				.SetColumn("IsOpportunity", "IsOpportunity", BaseGridControl.ColumnType.Text, 100, True)

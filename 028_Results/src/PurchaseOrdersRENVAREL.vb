@@ -189,7 +189,7 @@ Public Class PurchaseOrdersRENVAREL
 
 	Public Overrides ReadOnly Property AdvancedSearchControl As AdvancedSearchControl
 		Get
-			Return ep
+			Return _advancedSearchControl
 		End Get
 	End Property
 

@@ -36,7 +36,7 @@ Friend Class QBICommunicationForm
 
 		' The column count comes from the last three characters of cell (1,0), so text ending in
 		' "012" gives 12 columns; if those characters are not digits, CShort throws.
-		EndLoopCol = CShort(Right(GetDTValue(dt, 1, 0), 3))
+		EndLoopCol = CShort(Strings.Right(GetDTValue(dt, 1, 0), 3))
 		strLV = GetDTValue(dt, 1, 0) & vbCrLf
 		' Val returns 0 for non-numeric text, so the loop then runs no rows.
 		For RowCount = 1 To CShort(Val(GetDTValue(dt, 0, 0)))

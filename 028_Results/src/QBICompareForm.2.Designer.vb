@@ -567,7 +567,7 @@ Partial Class QBICompareForm
         '
         'dtmActBill
         '
-        Me.dtmActBill.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.CurrentRegion
+        Me.dtmActBill.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmActBill.Location = New System.Drawing.Point(714, 79)
         Me.dtmActBill.MinuteChange = 0
         Me.dtmActBill.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -614,7 +614,7 @@ Partial Class QBICompareForm
         '
         'dtmActStart
         '
-        Me.dtmActStart.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.CurrentRegion
+        Me.dtmActStart.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmActStart.Location = New System.Drawing.Point(714, 35)
         Me.dtmActStart.MinuteChange = 0
         Me.dtmActStart.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -634,7 +634,7 @@ Partial Class QBICompareForm
         '
         'dtmActEnd
         '
-        Me.dtmActEnd.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.CurrentRegion
+        Me.dtmActEnd.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmActEnd.Location = New System.Drawing.Point(714, 56)
         Me.dtmActEnd.MinuteChange = 0
         Me.dtmActEnd.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -825,7 +825,7 @@ Partial Class QBICompareForm
         '
         'dtmInvStart
         '
-        Me.dtmInvStart.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.CurrentRegion
+        Me.dtmInvStart.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmInvStart.Location = New System.Drawing.Point(425, 35)
         Me.dtmInvStart.MinuteChange = 0
         Me.dtmInvStart.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -845,7 +845,7 @@ Partial Class QBICompareForm
         '
         'dtmInvEnd
         '
-        Me.dtmInvEnd.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.CurrentRegion
+        Me.dtmInvEnd.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmInvEnd.Location = New System.Drawing.Point(425, 56)
         Me.dtmInvEnd.MinuteChange = 0
         Me.dtmInvEnd.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -865,7 +865,7 @@ Partial Class QBICompareForm
         '
         'dtmPayStart
         '
-        Me.dtmPayStart.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.CurrentRegion
+        Me.dtmPayStart.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmPayStart.Location = New System.Drawing.Point(424, 103)
         Me.dtmPayStart.MinuteChange = 0
         Me.dtmPayStart.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -885,7 +885,7 @@ Partial Class QBICompareForm
         '
         'dtmPayEnd
         '
-        Me.dtmPayEnd.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.CurrentRegion
+        Me.dtmPayEnd.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmPayEnd.Location = New System.Drawing.Point(424, 124)
         Me.dtmPayEnd.MinuteChange = 0
         Me.dtmPayEnd.MouseIcon = System.Windows.Forms.Cursors.IBeam

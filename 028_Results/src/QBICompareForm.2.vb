@@ -229,6 +229,9 @@ eh:
 
     End Sub
 
+    ''' <summary>Set once the user asks not to see the relink message again.</summary>
+    Private hb As Boolean
+
     Private Sub cmdLink_ClickEvent(eventSender As Object, eventArgs As EventArgs) Handles cmdLink.Click
         Dim listid As String = ""
         Dim fnd As String

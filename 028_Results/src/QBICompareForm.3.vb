@@ -361,7 +361,7 @@ MyError:
             CustChangeNotes(tblC, intFullNameCol)
             ' Row (0,0) holds the batch row count, so this reads the last full name in the batch.
             ' The "!" suffix makes the next fetch start after it.
-            strListIDStart = QBIDataTable.GetDTValue(tblC, intFullNameCol, QBIDataTable.GetDTValue(tblC, 0, 0)) & "!"
+            strListIDStart = QBIDataTable.GetDTValue(tblC, intFullNameCol, CInt(Val(QBIDataTable.GetDTValue(tblC, 0, 0)))) & "!"
             txtProgress.Text = ProcDisplay() & "Retrieving customers from QB starting with " & strListIDStart & "..."
             System.Windows.Forms.Application.DoEvents()
             System.Windows.Forms.Application.DoEvents()
@@ -421,7 +421,7 @@ MyError:
             '-------------------------------------------
             ' Traversal through records via qbXML v 5.0
             '-------------------------------------------
-            strListIDStart = QBIDataTable.GetDTValue(tblC, intFullNameCol, QBIDataTable.GetDTValue(tblC, 0, 0)) & "  !"
+            strListIDStart = QBIDataTable.GetDTValue(tblC, intFullNameCol, CInt(Val(QBIDataTable.GetDTValue(tblC, 0, 0)))) & "  !"
             txtProcessing.Text = ProcDisplay() & "Retrieving customers from QB starting with " & strListIDStart & "..."
             QBIMain.MyDoEvents()
 

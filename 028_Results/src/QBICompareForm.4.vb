@@ -312,7 +312,7 @@ Partial Friend Class QBICompareForm
 
             ' Cell (0,0) is used as the row index of this page's last name. That name plus "!"
             ' becomes the start key for the next request.
-            strCompId = GetDTValue(DT, intColPos, GetDTValue(DT, 0, 0)) & "!"
+            strCompId = GetDTValue(DT, intColPos, CInt(Val(GetDTValue(DT, 0, 0)))) & "!"
 
             Me.txtProcessing.Text = ProcDisplay() & "Retrieving " & r_strCompWhat & " data from QB starting with " & strCompId & "..."
             System.Windows.Forms.Application.DoEvents()

@@ -20,7 +20,7 @@ Partial Class QBIConfigOptionsForm
 		Me.cboDfltVendCon.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.cboDfltVendCon.Size = New System.Drawing.Size(244, 21)
 		Me.cboDfltVendCon.TabIndex = 1
-		Me.dtmLastImpVend.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24
+		Me.dtmLastImpVend.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
 		Me.dtmLastImpVend.Location = New System.Drawing.Point(109, 14)
 		Me.dtmLastImpVend.MinuteChange = 0
 		Me.dtmLastImpVend.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -120,7 +120,7 @@ Partial Class QBIConfigOptionsForm
 		Me.cboDfltCustIACon.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.cboDfltCustIACon.Size = New System.Drawing.Size(247, 21)
 		Me.cboDfltCustIACon.TabIndex = 4
-		Me.dtmLastImpCust.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24
+		Me.dtmLastImpCust.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
 		Me.dtmLastImpCust.Location = New System.Drawing.Point(109, 17)
 		Me.dtmLastImpCust.MinuteChange = 0
 		Me.dtmLastImpCust.MouseIcon = System.Windows.Forms.Cursors.IBeam

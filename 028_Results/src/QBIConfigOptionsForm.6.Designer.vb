@@ -17,7 +17,7 @@ Partial Class QBIConfigOptionsForm
 		Me.Label38.TabIndex = 26
 		Me.Label38.Text = "Top Level Account for Labor Costs:"
 		Me.Label38.TextAlign = System.Drawing.ContentAlignment.TopRight
-		Me.dtmLastImpProjCost.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24
+		Me.dtmLastImpProjCost.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
 		Me.dtmLastImpProjCost.Location = New System.Drawing.Point(376, 19)
 		Me.dtmLastImpProjCost.MinuteChange = 0
 		Me.dtmLastImpProjCost.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -671,7 +671,7 @@ Partial Class QBIConfigOptionsForm
 		Me._cboQBAcct_14.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me._cboQBAcct_14.Size = New System.Drawing.Size(178, 21)
 		Me._cboQBAcct_14.TabIndex = 152
-		Me.dtmLastProdExp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24
+		Me.dtmLastProdExp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
 		Me.dtmLastProdExp.Location = New System.Drawing.Point(523, 153)
 		Me.dtmLastProdExp.MinuteChange = 0
 		Me.dtmLastProdExp.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -744,7 +744,7 @@ Partial Class QBIConfigOptionsForm
 		Me.Frame7.TabIndex = 78
 		Me.Frame7.TabStop = False
 		Me.Frame7.Text = "Products (QB Items) Import"
-		Me.dtmLastProdImp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24
+		Me.dtmLastProdImp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
 		Me.dtmLastProdImp.Location = New System.Drawing.Point(105, 20)
 		Me.dtmLastProdImp.MinuteChange = 0
 		Me.dtmLastProdImp.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -784,7 +784,7 @@ Partial Class QBIConfigOptionsForm
 		Me.Frame1.TabIndex = 128
 		Me.Frame1.TabStop = False
 		Me.Frame1.Text = "Price Level Import"
-		Me.dtmLastPriceImp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour24
+		Me.dtmLastPriceImp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
 		Me.dtmLastPriceImp.Location = New System.Drawing.Point(105, 20)
 		Me.dtmLastPriceImp.MinuteChange = 0
 		Me.dtmLastPriceImp.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -161,7 +161,7 @@ Partial Class QBIConfigOptionsForm
         '
         'dtmLastPayExp
         '
-        Me.dtmLastPayExp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour12
+        Me.dtmLastPayExp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmLastPayExp.Location = New System.Drawing.Point(13, 39)
         Me.dtmLastPayExp.MinuteChange = 0
         Me.dtmLastPayExp.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -264,7 +264,7 @@ Partial Class QBIConfigOptionsForm
         '
         'dtmLastPayImp
         '
-        Me.dtmLastPayImp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour12
+        Me.dtmLastPayImp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmLastPayImp.Location = New System.Drawing.Point(105, 23)
         Me.dtmLastPayImp.MinuteChange = 0
         Me.dtmLastPayImp.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -356,7 +356,7 @@ Partial Class QBIConfigOptionsForm
         '
         'dtmLastInvExp
         '
-        Me.dtmLastInvExp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour12
+        Me.dtmLastInvExp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmLastInvExp.Location = New System.Drawing.Point(106, 16)
         Me.dtmLastInvExp.MinuteChange = 0
         Me.dtmLastInvExp.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -419,7 +419,7 @@ Partial Class QBIConfigOptionsForm
         '
         'dtmLastInvImp
         '
-        Me.dtmLastInvImp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour12
+        Me.dtmLastInvImp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmLastInvImp.Location = New System.Drawing.Point(106, 22)
         Me.dtmLastInvImp.MinuteChange = 0
         Me.dtmLastInvImp.MouseIcon = System.Windows.Forms.Cursors.IBeam

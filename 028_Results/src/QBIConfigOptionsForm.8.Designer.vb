@@ -13,7 +13,7 @@ Partial Class QBIConfigOptionsForm
         Me.cbDoVendors.TabStop = False
         Me.cbDoVendors.Text = "Bill Vendors"
         Me.cbDoVendors.UseVisualStyleBackColor = False
-        Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Twelve
+        Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmStartDate.Location = New System.Drawing.Point(56, 21)
         Me.dtmStartDate.MinuteChange = 0
         Me.dtmStartDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -249,7 +249,7 @@ Partial Class QBIConfigOptionsForm
         Me.chkEstimateImportInactive.TabStop = False
         Me.chkEstimateImportInactive.Text = "Import inactive Estimates"
         Me.chkEstimateImportInactive.UseVisualStyleBackColor = False
-        Me.dtmLastExpPO.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Twelve
+        Me.dtmLastExpPO.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmLastExpPO.Location = New System.Drawing.Point(267, 84)
         Me.dtmLastExpPO.MinuteChange = 0
         Me.dtmLastExpPO.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -277,7 +277,7 @@ Partial Class QBIConfigOptionsForm
         Me.Label39.TabIndex = 175
         Me.Label39.Text = "P.O. Export"
         Me.Label39.TextAlign = System.Drawing.ContentAlignment.TopRight
-        Me.dtmLastExpSO.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Twelve
+        Me.dtmLastExpSO.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmLastExpSO.Location = New System.Drawing.Point(266, 21)
         Me.dtmLastExpSO.MinuteChange = 0
         Me.dtmLastExpSO.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -305,7 +305,7 @@ Partial Class QBIConfigOptionsForm
         Me.Label12.TabIndex = 173
         Me.Label12.Text = "Quote Exp"
         Me.Label12.TextAlign = System.Drawing.ContentAlignment.TopRight
-        Me.dtmLastExpQuote.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Twelve
+        Me.dtmLastExpQuote.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmLastExpQuote.Location = New System.Drawing.Point(266, 44)
         Me.dtmLastExpQuote.MinuteChange = 0
         Me.dtmLastExpQuote.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -333,7 +333,7 @@ Partial Class QBIConfigOptionsForm
         Me.Label35.TabIndex = 171
         Me.Label35.Text = "S.O. Export"
         Me.Label35.TextAlign = System.Drawing.ContentAlignment.TopRight
-        Me.dtmLastImpEst.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Twelve
+        Me.dtmLastImpEst.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmLastImpEst.Location = New System.Drawing.Point(107, 44)
         Me.dtmLastImpEst.MinuteChange = 0
         Me.dtmLastImpEst.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -350,7 +350,7 @@ Partial Class QBIConfigOptionsForm
         Me.dtmLastImpEst.ToolTip = ""
         Me.dtmLastImpEst.UseAMPM = False
         Me.dtmLastImpEst.Value = New Date(0)
-        Me.dtmLastImpSO.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Twelve
+        Me.dtmLastImpSO.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmLastImpSO.Location = New System.Drawing.Point(107, 21)
         Me.dtmLastImpSO.MinuteChange = 0
         Me.dtmLastImpSO.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -367,7 +367,7 @@ Partial Class QBIConfigOptionsForm
         Me.dtmLastImpSO.ToolTip = ""
         Me.dtmLastImpSO.UseAMPM = False
         Me.dtmLastImpSO.Value = New Date(0)
-        Me.dtmLastImpPO.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Twelve
+        Me.dtmLastImpPO.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmLastImpPO.Location = New System.Drawing.Point(108, 84)
         Me.dtmLastImpPO.MinuteChange = 0
         Me.dtmLastImpPO.MouseIcon = System.Windows.Forms.Cursors.IBeam

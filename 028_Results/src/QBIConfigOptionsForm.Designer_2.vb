@@ -415,7 +415,7 @@ Partial Class QBIConfigOptionsForm
         '
         'dtmQBClosedOn
         '
-        Me.dtmQBClosedOn.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Use24HourFormat
+        Me.dtmQBClosedOn.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmQBClosedOn.Location = New System.Drawing.Point(354, 58)
         Me.dtmQBClosedOn.MinuteChange = 0
         Me.dtmQBClosedOn.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -838,7 +838,7 @@ Partial Class QBIConfigOptionsForm
         '
         'dtmLastImpEmpl
         '
-        Me.dtmLastImpEmpl.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Use24HourFormat
+        Me.dtmLastImpEmpl.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmLastImpEmpl.Location = New System.Drawing.Point(109, 16)
         Me.dtmLastImpEmpl.MinuteChange = 0
         Me.dtmLastImpEmpl.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -988,7 +988,7 @@ Partial Class QBIConfigOptionsForm
         '
         'dtmLastCVExp
         '
-        Me.dtmLastCVExp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Use24HourFormat
+        Me.dtmLastCVExp.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmLastCVExp.Location = New System.Drawing.Point(120, 17)
         Me.dtmLastCVExp.MinuteChange = 0
         Me.dtmLastCVExp.MouseIcon = System.Windows.Forms.Cursors.IBeam

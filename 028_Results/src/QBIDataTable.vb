@@ -13,7 +13,7 @@ Module QBIDataTable
     ''' and added as a new column if that also fails. With it, a missing column means nothing is
     ''' written. Rows are added up to r_intOutRow either way, and the result is always True.
     ''' </summary>
-    Public Function StoreInDT(ByVal r_intOutRow As Integer, ByVal v_strTag As String, ByVal v_strVlu As String, ByRef r_tblA As DataTable, Optional ByVal o_blnExactMatch As Boolean = False) As Boolean
+    Public Function StoreInDT(ByVal r_intOutRow As Integer, ByVal v_strTag As String, ByVal v_strVlu As Object, ByRef r_tblA As DataTable, Optional ByVal o_blnExactMatch As Boolean = False) As Boolean
         StoreInDT = True
         ' 100:
         Dim l_blnGiveNewErrorMessage As Boolean

@@ -2,7 +2,7 @@ Partial Friend Class QBIExportCustomersVendorsForm
 	Inherits System.Windows.Forms.Form
     Private Sub lvwPick_ColumnClick(sender As Object, e As System.Windows.Forms.ColumnClickEventArgs) Handles lvwPick.ColumnClick
         Static ThisSortCol() As Integer
-        Static ThisSortAsc() As Boolean = Nothing
+        Static ThisSortAsc() As Integer = Nothing
 
         ' Static locals keep the sort state between header clicks. The array is created on the
         ' first click only.
@@ -12,7 +12,7 @@ Partial Friend Class QBIExportCustomersVendorsForm
     End Sub
     Private Sub lvwPickProj_ColumnClick(sender As Object, e As System.Windows.Forms.ColumnClickEventArgs) Handles lvwPickProj.ColumnClick
         Static ThisSortCol() As Integer
-        Static ThisSortAsc() As Boolean = Nothing
+        Static ThisSortAsc() As Integer = Nothing
 
         If ThisSortCol Is Nothing Then ThisSortCol = New Integer() {-1, m_ProjCodeCol}
 

@@ -384,7 +384,7 @@ Partial Class QBIExportDORLEDEXRemitForm
         '
         'dtmCVModDate
         '
-        Me.dtmCVModDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hh
+        Me.dtmCVModDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmCVModDate.Location = New System.Drawing.Point(164, 15)
         Me.dtmCVModDate.MinuteChange = 0
         Me.dtmCVModDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -426,7 +426,7 @@ Partial Class QBIExportPaymentsForm
         '
         'dtmCVModDate
         '
-        Me.dtmCVModDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.TwentyFour
+        Me.dtmCVModDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmCVModDate.Location = New System.Drawing.Point(164, 15)
         Me.dtmCVModDate.MinuteChange = 0
         Me.dtmCVModDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -482,7 +482,7 @@ Partial Class QBIExportProductsForm
         '
         'dtmProdModDate
         '
-        Me.dtmProdModDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hhmmA
+        Me.dtmProdModDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmProdModDate.Location = New System.Drawing.Point(170, 14)
         Me.dtmProdModDate.MinuteChange = 0
         Me.dtmProdModDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

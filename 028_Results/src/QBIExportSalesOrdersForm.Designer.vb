@@ -508,7 +508,7 @@ Partial Class QBIExportSalesOrdersForm
         '
         'dtmInvModDate
         '
-        Me.dtmInvModDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.ShowAs24Hour
+        Me.dtmInvModDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmInvModDate.Location = New System.Drawing.Point(181, 18)
         Me.dtmInvModDate.MinuteChange = 0
         Me.dtmInvModDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

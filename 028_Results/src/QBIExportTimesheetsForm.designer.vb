@@ -657,7 +657,7 @@ Partial Class QBIExportTimesheetsForm
         '
         'dtmStartDate
         '
-        Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Normal
+        Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmStartDate.Location = New System.Drawing.Point(54, 14)
         Me.dtmStartDate.MinuteChange = 0
         Me.dtmStartDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -677,7 +677,7 @@ Partial Class QBIExportTimesheetsForm
         '
         'dtmEndDate
         '
-        Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Normal
+        Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmEndDate.Location = New System.Drawing.Point(301, 12)
         Me.dtmEndDate.MinuteChange = 0
         Me.dtmEndDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -28,7 +28,7 @@ Partial Module QBIGlobals
         Dim intPos As Integer
         Dim l As Integer
 
-        strLastColumnOrder = Program.Sys.Item(r_strIniLine)
+        strLastColumnOrder = Program.Sys.Value(r_strIniLine)
 
         intPos = InStr(strLastColumnOrder, "COL-ORD")
         If intPos > 0 Then
@@ -96,7 +96,7 @@ Partial Module QBIGlobals
         If v_strGridWidths = "!!*!!" Then
             strLastGridWidths = QBIIni.GetIniParam("[QBI]", r_strIniLine)
         ElseIf v_strGridWidths = "!^!^!" Then
-            strLastGridWidths = Program.Sys.Item(r_strIniLine)
+            strLastGridWidths = Program.Sys.Value(r_strIniLine)
             If strLastGridWidths = "" Then
                 strLastGridWidths = QBIIni.GetIniParam("[QBI]", r_strIniLine)
             End If
@@ -133,7 +133,7 @@ Partial Module QBIGlobals
         End If
 
         ' The product is non-zero only when frmA is given and text remains after the widths.
-        If Sgn(Not frmA Is Nothing) * Len(strLastGridWidths) Then
+        If Math.Sign(CInt(Not frmA Is Nothing)) * Len(strLastGridWidths) Then
             intPipe = InStr(strLastGridWidths, "FORMHW")
             If intPipe > 0 And Not frmA.WindowState = FormWindowState.Maximized Then
                 ' FORMHW and FORMPOS values sit in fixed six-character slots. Height and width are
@@ -172,7 +172,7 @@ Partial Module QBIGlobals
         If v_strGridWidths = "!!*!!" Then
             strLastGridWidths = QBIIni.GetIniParam("[QBI]", r_strIniLine & "_NET", "")
         ElseIf v_strGridWidths = "!^!^!" Then
-            strLastGridWidths = Program.Sys.Item(r_strIniLine)
+            strLastGridWidths = Program.Sys.Value(r_strIniLine)
             If strLastGridWidths = "" Then
                 strLastGridWidths = QBIIni.GetIniParam("[QBI]", r_strIniLine & "_NET", "")
             End If

@@ -335,8 +335,8 @@ NullDErr:
 
         Resume
     End Function
-    Public Function OffWithTheJob(ByVal r_strCustNameJob As String, ByRef o_strJobName As String, _
-        ByRef r_strCustListID As String) _
+    Public Function OffWithTheJob(ByVal r_strCustNameJob As String, Optional ByRef o_strJobName As String = "", _
+        Optional ByRef r_strCustListID As String = "") _
         As String
 
         'everything to the left of the colon is the customer name, the rest is the job name

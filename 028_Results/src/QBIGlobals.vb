@@ -75,11 +75,6 @@ Partial Module QBIGlobals
     Public g_blnMassInvoicingTodaysDate As Boolean
 
 #Region "GetCursorPos"
-    Public Structure POINTAPI
-        Dim X As Integer
-        Dim Y As Integer
-    End Structure
-
     Public Declare Function GetCursorPos Lib "user32" (ByRef lpPoint As POINTAPI) As Integer
 
     Public Declare Function ScreenToClient Lib "user32" (ByVal hWnd As Integer, ByRef lpPoint As POINTAPI) As Integer

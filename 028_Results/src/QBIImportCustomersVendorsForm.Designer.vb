@@ -479,7 +479,7 @@ Partial Class QBIImportCustomersVendorsForm
 		'
 		'txtLastImport
 		'
-		Me.txtLastImport.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.TwelveHour
+		Me.txtLastImport.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
 		Me.txtLastImport.Location = New System.Drawing.Point(154, 37)
 		Me.txtLastImport.MinuteChange = 0
 		Me.txtLastImport.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -182,7 +182,7 @@ Partial Class QBIImportEstimatesForm
         '
         'dtmEndDate
         '
-        Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.taNoHour
+        Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmEndDate.Location = New System.Drawing.Point(327, 36)
         Me.dtmEndDate.Margin = New System.Windows.Forms.Padding(4)
         Me.dtmEndDate.MinuteChange = 0
@@ -352,7 +352,7 @@ Partial Class QBIImportEstimatesForm
         '
         'dtmLastImport
         '
-        Me.dtmLastImport.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.taNoHour
+        Me.dtmLastImport.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmLastImport.Location = New System.Drawing.Point(151, 36)
         Me.dtmLastImport.MinuteChange = 0
         Me.dtmLastImport.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -125,7 +125,7 @@ Partial Friend Class QBIImportInvoicesForm
         '
         'dtmEndDate
         '
-        Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour23
+        Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmEndDate.Location = New System.Drawing.Point(327, 18)
         Me.dtmEndDate.Margin = New System.Windows.Forms.Padding(4)
         Me.dtmEndDate.MinuteChange = 0
@@ -294,7 +294,7 @@ Partial Friend Class QBIImportInvoicesForm
         '
         'dtmLastImport
         '
-        Me.dtmLastImport.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hour23
+        Me.dtmLastImport.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmLastImport.Location = New System.Drawing.Point(151, 18)
         Me.dtmLastImport.MinuteChange = 0
         Me.dtmLastImport.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -540,7 +540,7 @@ L0:
 		ZeroOldDetailsArraySet(l_objSW)
 		
       SWJustAfterSave(v_intOrdersTableNo, l_objSW, "ADD")
-      Return Not IsDBNull(l_objSW.Fields().Item("ordereddate").value)
+      Return Not IsDBNull(l_objSW.Fields("ordereddate").value)
 
 	End Function
 #End Region 

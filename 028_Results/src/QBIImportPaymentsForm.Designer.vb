@@ -208,7 +208,7 @@ Partial Class QBIImportPaymentsForm
 		'
 		'dtmEndDate
 		'
-		Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hf12Hour
+		Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
 		Me.dtmEndDate.Location = New System.Drawing.Point(331, 20)
 		Me.dtmEndDate.Margin = New System.Windows.Forms.Padding(6, 5, 6, 5)
 		Me.dtmEndDate.MinuteChange = 0
@@ -243,7 +243,7 @@ Partial Class QBIImportPaymentsForm
 		'
 		'txtLastImport
 		'
-		Me.txtLastImport.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hf12Hour
+		Me.txtLastImport.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
 		Me.txtLastImport.Location = New System.Drawing.Point(151, 20)
 		Me.txtLastImport.Margin = New System.Windows.Forms.Padding(4)
 		Me.txtLastImport.MinuteChange = 0

@@ -153,7 +153,7 @@ Partial Class QBIImportProductsForm
         '
         'txtLastImport
         '
-        Me.txtLastImport.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hours24
+        Me.txtLastImport.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.txtLastImport.Location = New System.Drawing.Point(157, 27)
         Me.txtLastImport.MinuteChange = 0
         Me.txtLastImport.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -42,7 +42,7 @@ Partial Class QBIImportProjectCostsForm
         '
         'dtmEndDate
         '
-        Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.t24Hours
+        Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmEndDate.Location = New System.Drawing.Point(327, 36)
         Me.dtmEndDate.Margin = New System.Windows.Forms.Padding(4)
         Me.dtmEndDate.MinuteChange = 0
@@ -115,7 +115,7 @@ Partial Class QBIImportProjectCostsForm
         '
         'dtmLastImport
         '
-        Me.dtmLastImport.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.t24Hours
+        Me.dtmLastImport.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmLastImport.Location = New System.Drawing.Point(151, 36)
         Me.dtmLastImport.MinuteChange = 0
         Me.dtmLastImport.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -1,3 +1,4 @@
+Imports Results.QBIOptimization
 Imports System.IO
 Imports System.Text
 Imports CommonDBLayer
@@ -27,7 +28,7 @@ Module QBIIni
     ''' <summary>
     ''' The flag is fixed to True, so this always reads from the file path.
     ''' </summary>
-    Function GetIniParam(r_strSection As String, r_strLine As String, r_Default As String) As String
+    Function GetIniParam(r_strSection As String, r_strLine As String, Optional r_Default As String = "") As String
         Dim v_lngIniMatchesTable As Boolean = True
 
         GetIniParam = ""

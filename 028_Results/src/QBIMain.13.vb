@@ -21,17 +21,12 @@ Partial Module QBIMain
         Reset = 999
     End Enum
 
-    Public Enum JobImportHow
-        NotInitialized = 0
-        AllAsProjects = 1
-        InvoicesAsProjNoOpps = 2
-        InvoicesAsProjNotAsOpp = 3
-    End Enum
 
     Public Enum AccountingPrograms As Short
         QBDesktop = 0
         QBOE 'Online Edition
         Xero
+        QBIIF 'IIF file of QuickBooks Desktop
     End Enum
 
 #End Region

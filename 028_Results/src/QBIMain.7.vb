@@ -371,7 +371,7 @@ ImportVATs_Error:
 
 5000:
         Select Case Program.g_intAccountingProgram
-            Case AccountingProgram.QBDE
+            Case AccountingProgram.QBDesktop
                 ' For QBDE each TaxRate row carries its own rate and agency, so tblB alone is
                 ' enough.
                 l_intMaxRec = QBIDataTable.Get25QBRecs3("TaxRate", _
@@ -428,7 +428,7 @@ ImportVATs_Error:
             QBIGlobals.g_lngImpExpProc = QBIGlobals.g_lngImpExpProc + 1
 
             Select Case Program.g_intAccountingProgram
-                Case AccountingProgram.QBDE
+                Case AccountingProgram.QBDesktop
                     fSalesPct = QBIDataTable.GetDTValue(tblB, "<TaxRate>", l_tblRow)
                     strAgency = QBIDataTable.GetDTValue(tblB, "<TaxVendorRef><FullName>", l_tblRow)
 

@@ -209,7 +209,7 @@ UhOh:
 		'   Thanks!
 		'----------------------------------------------------------------------
 		Dim v_i As Integer
-		Dim v_strThisLine As String
+		Dim l_strThisLine As String
 		Dim v_strNextLine As String
 		Dim v_intOutRow As Short
 

@@ -90,7 +90,7 @@ Partial Class QBIValidateForm
         '
         'dtmEndDate
         '
-        Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.[Default]
+        Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmEndDate.Location = New System.Drawing.Point(164, 83)
         Me.dtmEndDate.MinuteChange = 0
         Me.dtmEndDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -167,7 +167,7 @@ Partial Class QBIValidateForm
         '
         'dtmStartDate
         '
-        Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.[Default]
+        Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
         Me.dtmStartDate.Location = New System.Drawing.Point(164, 58)
         Me.dtmStartDate.MinuteChange = 0
         Me.dtmStartDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

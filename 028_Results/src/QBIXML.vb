@@ -529,7 +529,7 @@ L100:
     ''' Reads the last SupportedQBXMLVersion listed as the maximum version. A maximum of 12 or more
     ''' sets the QB13orHigher ini flag.
     ''' </summary>
-    Function GetQBVersionCheckConnection(ByRef r_strVer As String) As Boolean
+    Function GetQBVersionCheckConnection(Optional ByRef r_strVer As String = "") As Boolean
         Dim r_strXMLFile As String = ""
         Dim strParams(1, 1) As String
         Dim lngA As Integer

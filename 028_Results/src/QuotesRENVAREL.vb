@@ -21,7 +21,7 @@ Public Class QuotesRENVAREL
 
 	Public Overrides ReadOnly Property AdvancedSearchControl() As AdvancedSearchControl
 		Get
-			Return ep
+			Return _advancedSearchControl
 		End Get
 	End Property
 

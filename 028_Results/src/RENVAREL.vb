@@ -1043,7 +1043,7 @@ Public MustInherit Class RENVAREL
   Protected Function AddDateCriteria(ByVal whereCriteria As String,
                                      ByVal fieldName As String,
                                      ByVal fieldValue As String,
-                                     ByVal datesAfter As Boolean
+                                     Optional ByVal datesAfter As Boolean = False
                                     ) As String
 
     Dim compOperator As String

@@ -681,7 +681,7 @@ Public Class ReportsForm
         Dim tableLogOnInfo As TableLogOnInfo
         Dim connectionInfo As ConnectionInfo
         Dim crTables As Tables
-        Dim crTable As Table
+        Dim crTable As CrystalDecisions.CrystalReports.Engine.Table
         Dim reportObject As ReportDocument
         Dim crFilter As String
 

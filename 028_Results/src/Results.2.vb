@@ -63,7 +63,7 @@ Public Class ResultsSecurity
         Dim access As CommonDBLayer.Arrayset = Nothing
         ' Reset on every call, so a value left over from a previous check is never reused.
         viewOnly = False
-        If DisableLicensing = False AndAlso license.SystemLocked = True Then viewOnly = True
+        If DisableLicensing = False AndAlso Program.license.SystemLocked = True Then viewOnly = True
         'SYSTEM will run in "view only" mode
         If UserID = DefaultAdminID Then
             Return True
@@ -94,7 +94,7 @@ Public Class ResultsSecurity
                 While Not access.EOF
                     If Trim(SWUtilities.xx_uncrypt(SWUtilities.CharacterCheck(access.Fields("Field3").Value))) <> "Y" Then
                         viewOnly = False
-                        If DisableLicensing = False AndAlso license.SystemLocked = True Then viewOnly = True
+                        If DisableLicensing = False AndAlso Program.license.SystemLocked = True Then viewOnly = True
                         'SYSTEM will run in "view only" mode
                         Exit While
                     End If

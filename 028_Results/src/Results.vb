@@ -12,6 +12,7 @@ Friend Class ResultsSystem
 		DBSqlServer
 	End Enum
 	Enum UserCountType
+		None = -1
 		Lic_ConcurrentUsers
 		Lic_NamedUsers
 		Lic_Both

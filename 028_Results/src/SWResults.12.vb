@@ -106,7 +106,7 @@ Partial Module SWResults
 
         ' Check if we should use a new limongrid screen?
         If ResultsFrameworkInterfaceControl.frameworkHasInterface(tableNumber) Then
-            ResultsFramework.ResultsFrameworkInterfaceControl.openScreen(parentForm, tableNumber, recordToShowID, isAddMode, Nothing, False)
+            ResultsFrameworkInterfaceControl.openScreen(parentForm, tableNumber, recordToShowID, isAddMode, Nothing, False)
             ' Exit Function leaves the Boolean result at its default, so callers get False even
             ' though a screen was opened. No access check, fields defaults or where condition
             ' apply on this path.

@@ -92,7 +92,7 @@ Partial Module SWResults
         ''''''''''''''''''''''''''''''''''''''''''''''''''
 
         If intContactID = 0 Then
-            MsgBox("ContactID Does not Exist!", MsgBoxStyle.Exclamation, Application.Msg_ResultsError)
+            MsgBox("ContactID Does not Exist!", MsgBoxStyle.Exclamation, "Results Error")
             Exit Sub
         End If
 
@@ -121,7 +121,7 @@ Partial Module SWResults
         Select Case lngTableNumber
             Case Products.G_con_intTableProducts
                 ' That's it, no restrictions.  
-            Case G_con_intTableInvoices
+            Case G_con_intTableOrders
                 r_blnLock = Not QBIGlobals.IsTransacInClosedPeriod(r_objSW.Fields("InvoiceDate").Value, False,
                                                                    QBIGlobals.PeriodLockLevel_Enum.Invoices_AR)
                 r_blnLock = True
@@ -250,7 +250,7 @@ Partial Module SWResults
                                  "Do you wish to continue with Replacing the Project Code?"
                 OK2Merge = (MsgBox(strMsg2Display, MsgBoxStyle.YesNo, "Replace / Merge Project Code") = MsgBoxResult.Yes)
 
-            Case G_con_intTableSalesOpportunities
+            Case G_con_intTableSalesOpportunity
                 strMsg2Display = "WARNING!  " & vbCr & vbCr &
                                  "Changing the Sales Opportunity Code will be reflected in this table as well as any other Results Table that uses this Code." & vbCr & vbCr &
                                  "Depending on the number of records in each related table, this operation can take some time to complete." & vbCr & vbCr &
@@ -270,7 +270,7 @@ Partial Module SWResults
         End Select
 
         ' This is where we actually fire off the mass replacement of the ProjectCode
-        If OK2Merge And (intTableNumber = G_con_intTableProjectsWizard Or intTableNumber = G_con_intTableProjects Or intTableNumber = G_con_intTableSalesOpportunities) Then
+        If OK2Merge And (intTableNumber = G_con_intTableProjectsWizard Or intTableNumber = G_con_intTableProjects Or intTableNumber = G_con_intTableSalesOpportunity) Then
             ' need to rename the project in all related tables
             RenameAProject(CStr(OriginalValue), CStr(NewValue), intTableNumber, False)
         End If
@@ -286,7 +286,7 @@ Partial Module SWResults
 
         ' MainWhere is merged only when both clauses are non-empty. "A=1" with "B=2" gives "A=1
         ' AND (B=2)". If the restriction clause is empty, MainWhere is dropped entirely.
-        If (r_lngTableNumber = G_con_intTableProjects) OrElse (r_lngTableNumber = G_con_intTableSalesOpportunities) Then
+        If (r_lngTableNumber = G_con_intTableProjects) OrElse (r_lngTableNumber = G_con_intTableSalesOpportunity) Then
             Dim strMainWhere As String
             strMainWhere = MainWhereSQL(MainWhere)
 

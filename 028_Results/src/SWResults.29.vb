@@ -142,7 +142,7 @@ Partial Module SWResults
             End Select
 
             If Not v_blnExitSub Then
-                Dim mainForm As SWMainForm = Program._mainForm
+                Dim mainForm As MainForm = Program._mainForm
                 ' The fourth argument is True whenever no existing key was set. That covers every
                 ' add keyword, CMD_ADD_CONTACT, and any keyword not listed above. The returned
                 ' primary key stands in for the form's SysRowID, so the write-back below treats
@@ -272,7 +272,7 @@ Partial Module SWResults
                                 ' and Return leaves at once. That disposes this form and leaves
                                 ' the parent record unchanged.
                                 If Program.Sys.Configuration.PreviewNewScreens = "Y" Then
-                                    Dim mainForm As SWMainForm = Program._mainForm
+                                    Dim mainForm As MainForm = Program._mainForm
                                     ResultsFrameworkInterfaceControl.openScreen(mainForm, "sales-opp.html", Trim(r_objSW.Fields("CategoryCode").Value), False, Nothing, False)
                                     Return
                                 End If

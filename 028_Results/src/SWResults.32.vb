@@ -138,7 +138,7 @@ Partial Module SWResults
 			r_objSW.Fields("Code").Value = Replace(r_objSW.Fields("Code").Value, "CONTACTID", "ID???", 1, -1, CompareMethod.Binary)
 			r_objSW.Fields("Code").Changed = True
             If (Len(Trim(r_objSW.Fields("assignedto").Value)) = 0) And (Program.Sys.Configuration.DefaultAssignedTo = "Y") Then
-                r_objSW.Fields("assignedto").Value = Program.Security.ProperUserID()
+                r_objSW.Fields("assignedto").Value = Program.Security.ProperUserID
                 r_objSW.Fields("assignedto").Changed = True
             End If
         End If

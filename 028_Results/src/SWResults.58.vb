@@ -267,7 +267,7 @@ Partial Module SWResults
 
                     intFoundPos = InStr(strSONum & Chr(255), Chr(255))
 
-                    strItemID = Val(Left(strSONum, intFoundPos - 1))
+                    strItemID = Val(Strings.Left(strSONum, intFoundPos - 1))
 
                     strSONum = Mid(strSONum, intFoundPos + 1)
 
@@ -276,7 +276,7 @@ Partial Module SWResults
 
                     intFoundPos = InStr(strSONum & Chr(255), Chr(255))
 
-                    sngItemQuantity = Val(Left(strSONum, intFoundPos - 1))
+                    sngItemQuantity = Val(Strings.Left(strSONum, intFoundPos - 1))
 
                     strSONum = Mid(strSONum, intFoundPos + 1)
 

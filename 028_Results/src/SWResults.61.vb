@@ -377,12 +377,4 @@ de_nada:
 
     End Function
 
-    Enum MainWhereType
-        None 'blank
-        AllProjectsOrdersContracts '1
-        ActiveProjectsOrdersContracts '2
-        AllSalesOpportunities '3
-        ActiveOpenSalesOpportunities '4
-        ServicesJobsWorkOrders '5
-    End Enum
 End Module

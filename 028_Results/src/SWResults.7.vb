@@ -11,7 +11,7 @@ Partial Module SWResults
 	'*****************************************************************************************************************
     '   Returns the SQL Where Clause restrictions for a passed table number
 	'*****************************************************************************************************************
-	Function GetRecordRestrictions(v_lngTableNumber As Integer, v_strWhereClause As String) As String
+	Function GetRecordRestrictions(v_lngTableNumber As Integer, Optional v_strWhereClause As String = "") As String
 
         ' Table numbers are matched either by named constants or by the bare numbers shown. An
         ' empty result means no restriction. The chosen branch depends on LimitToAssigned and

@@ -177,7 +177,7 @@ Module SWUtilities
 		stringBuilder.Capacity = 16
 	End Sub
 
-	Public Sub SetDefaultBackColor(ByVal uc As UltraCombo)
+	<System.Runtime.CompilerServices.Extension()> Public Sub SetDefaultBackColor(ByVal uc As UltraCombo)
 
 		Dim ap As Appearance = New Appearance
 		ap.BackColor = System.Drawing.Color.White
@@ -681,19 +681,19 @@ Module SWUtilities
 	Public Function SQLDate(ByVal v_intDBType As Integer, ByVal v_dtmDate As Object, Optional ByVal v_dtmTime As Object = Nothing) As String
 		SQLDate = ""
 		Select Case v_intDBType
-			Case DBType.dbMSAccess
+			Case ResultsSystem.DB_TYPE_TYPE.DBAccess
 				If Not IsNothing(v_dtmTime) Then
 					SQLDate = AccessDate(v_dtmDate, v_dtmTime)
 				Else
 					SQLDate = AccessDate(v_dtmDate)
 				End If
-			Case DBType.dbOracle
+			Case ResultsSystem.DB_TYPE_TYPE.DBOracle
 				If Not IsNothing(v_dtmTime) Then
 					SQLDate = OracleDate(v_dtmDate, v_dtmTime)
 				Else
 					SQLDate = OracleDate(v_dtmDate)
 				End If
-			Case DBType.dbSQLServer
+			Case ResultsSystem.DB_TYPE_TYPE.DBSqlServer
 				If Not IsNothing(v_dtmTime) Then
 					SQLDate = SQLServerDate(v_dtmDate, v_dtmTime)
 				Else
@@ -776,15 +776,15 @@ Module SWUtilities
 	Public Function WrapField(value As String, dbType As Integer, Optional isCrystalReportsFormatted As Boolean = False) As String
 		WrapField = ""
 		Select Case dbType
-			Case DBType.dbMSAccess
+			Case ResultsSystem.DB_TYPE_TYPE.DBAccess
 				If Not isCrystalReportsFormatted Then
 					WrapField = "[" & value & "]"
 				Else
 					WrapField = value
 				End If
-			Case DBType.dbOracle
+			Case ResultsSystem.DB_TYPE_TYPE.DBOracle
 				WrapField = value
-			Case DBType.dbSQLServer
+			Case ResultsSystem.DB_TYPE_TYPE.DBSqlServer
 				WrapField = value
 		End Select
 	End Function

@@ -17,7 +17,7 @@ Public Class SalesOpportunitiesRENVAREL
 
     Public Overrides ReadOnly Property AdvancedSearchControl() As AdvancedSearchControl
         Get
-            Return Me.ep
+            Return Me._advancedSearchControl
         End Get
     End Property
 

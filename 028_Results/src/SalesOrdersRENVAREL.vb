@@ -12,7 +12,7 @@ Public Class SalesOrdersRENVAREL
 
     Public Overrides ReadOnly Property AdvancedSearchControl() As AdvancedSearchControl
         Get
-            Return Me.ep
+            Return Me._advancedSearchControl
         End Get
     End Property
 

@@ -10,7 +10,7 @@ Public Class ServiceOrdersRENVAREL
 
     Public Overrides ReadOnly Property AdvancedSearchControl As AdvancedSearchControl
         Get
-            Return ep
+            Return _advancedSearchControl
         End Get
     End Property
 

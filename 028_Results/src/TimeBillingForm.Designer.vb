@@ -180,7 +180,7 @@ Partial Class TimeBillingForm
 		'
 		'dtmStartDate
 		'
-		Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hours12
+		Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
 		Me.dtmStartDate.Location = New System.Drawing.Point(152, 46)
 		Me.dtmStartDate.MinuteChange = 0
 		Me.dtmStartDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -200,7 +200,7 @@ Partial Class TimeBillingForm
 		'
 		'dtmEndDate
 		'
-		Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hours12
+		Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
 		Me.dtmEndDate.Location = New System.Drawing.Point(327, 46)
 		Me.dtmEndDate.MinuteChange = 0
 		Me.dtmEndDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -249,7 +249,7 @@ Partial Class TimesheetAdvancedForm
         '
         'dtmStartDate
         '
-        Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hr_24
+        Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmStartDate.Location = New System.Drawing.Point(79, 9)
         Me.dtmStartDate.MinuteChange = 0
         Me.dtmStartDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -270,7 +270,7 @@ Partial Class TimesheetAdvancedForm
         '
         'dtmEndDate
         '
-        Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Hr_24
+        Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format24Hour
         Me.dtmEndDate.Location = New System.Drawing.Point(239, 9)
         Me.dtmEndDate.MinuteChange = 0
         Me.dtmEndDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

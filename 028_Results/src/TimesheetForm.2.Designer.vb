@@ -822,7 +822,7 @@ Partial Class TimesheetForm
     '
     'dtmStartDate
     '
-    Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hfTwelveHour
+    Me.dtmStartDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
     Me.dtmStartDate.Location = New System.Drawing.Point(195, 16)
     Me.dtmStartDate.MinuteChange = 0
     Me.dtmStartDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -842,7 +842,7 @@ Partial Class TimesheetForm
     '
     'dtmEndDate
     '
-    Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.hfTwelveHour
+    Me.dtmEndDate.HourFormat = VBP_Controls.ctlDateBox.HourFormatType.Format12Hour
     Me.dtmEndDate.Location = New System.Drawing.Point(329, 16)
     Me.dtmEndDate.MinuteChange = 0
     Me.dtmEndDate.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -957,12 +957,12 @@ Partial Class TimesheetForm
     '
     'cboActivity
     '
-    Me.cboActivity.AutoSearch = VBP_Controls.clsControls.AutoSearchType.aTypeAhead
+    Me.cboActivity.AutoSearch = VBP_Controls.clsControls.AutoSearchType.Start
     Me.cboActivity.BackColorDDSel = System.Drawing.Color.Empty
     Me.cboActivity.BackColorFixed = System.Drawing.Color.Empty
     Me.cboActivity.BackColorSel = System.Drawing.Color.Empty
     Me.cboActivity.BranchCol = 0
-    Me.cboActivity.ColAlign = New Object() {VBP_Controls.ctlComboBox.ColAlignType.aAlignMiddleRight, VBP_Controls.ctlComboBox.ColAlignType.aAlignMiddleRight, VBP_Controls.ctlComboBox.ColAlignType.aAlignMiddleRight, VBP_Controls.ctlComboBox.ColAlignType.aAlignMiddleRight, VBP_Controls.ctlComboBox.ColAlignType.aAlignMiddleRight, VBP_Controls.ctlComboBox.ColAlignType.aAlignMiddleRight, VBP_Controls.ctlComboBox.ColAlignType.aAlignMiddleRight, VBP_Controls.ctlComboBox.ColAlignType.aAlignMiddleRight, VBP_Controls.ctlComboBox.ColAlignType.aAlignMiddleRight, VBP_Controls.ctlComboBox.ColAlignType.aAlignMiddleRight}
+    Me.cboActivity.ColAlign = New Object() {VBP_Controls.ctlComboBox.ColAlignType.AlignRightCenter, VBP_Controls.ctlComboBox.ColAlignType.AlignRightCenter, VBP_Controls.ctlComboBox.ColAlignType.AlignRightCenter, VBP_Controls.ctlComboBox.ColAlignType.AlignRightCenter, VBP_Controls.ctlComboBox.ColAlignType.AlignRightCenter, VBP_Controls.ctlComboBox.ColAlignType.AlignRightCenter, VBP_Controls.ctlComboBox.ColAlignType.AlignRightCenter, VBP_Controls.ctlComboBox.ColAlignType.AlignRightCenter, VBP_Controls.ctlComboBox.ColAlignType.AlignRightCenter, VBP_Controls.ctlComboBox.ColAlignType.AlignRightCenter}
     Me.cboActivity.ColDelim = "~"
     Me.cboActivity.Cols = 10
     Me.cboActivity.ColWidths = Nothing
@@ -982,10 +982,10 @@ Partial Class TimesheetForm
     Me.cboActivity.Name = "cboActivity"
     Me.cboActivity.RowHiLite = False
     Me.cboActivity.RowHiLtColor = System.Drawing.Color.Empty
-    Me.cboActivity.ScrollBars = VBP_Controls.ctlComboBox.ScrollBarType.sbScrollBarNone
+    Me.cboActivity.ScrollBars = VBP_Controls.ctlComboBox.ScrollBarType.ScrollBarNone
     Me.cboActivity.ShowColumnHeader = True
     Me.cboActivity.Size = New System.Drawing.Size(156, 21)
-    Me.cboActivity.Style = VBP_Controls.ctlComboBox.StyleType.sSimpleCombo
+    Me.cboActivity.Style = VBP_Controls.ctlComboBox.StyleType.DropDown_Combo
     Me.cboActivity.TabIndex = 73
     Me.cboActivity.ToolTip = ""
     Me.cboActivity.ValueCol = 0

@@ -283,7 +283,7 @@ JustContinue:
 
     End Sub
 	
-    Public Sub AddRowForDataEntry(ByVal v_blnLoading As Boolean)
+    Public Sub AddRowForDataEntry(Optional ByVal v_blnLoading As Boolean = False)
 
       Dim l_intCol As Integer
       Dim l_intLastActiveRow As Integer, l_intLastActiveCol As Integer

@@ -115,7 +115,7 @@ Partial Friend Class TimesheetForm
 
         ' Half month: a start day before the 12th ends on the 15th; any later start ends on the
         ' last day of the month.
-        If Day(dtmStartDate.Value) < 12 Then
+        If DateAndTime.Day(dtmStartDate.Value) < 12 Then
           dtmEndDate.Value = CDate(Year(dtmStartDate.Value) & "/" & Month(dtmEndDate.Value) & "/15")
         Else
           dtmEndDate.Value = WinAPIUtilities.LastDayOfMonth(dtmStartDate.Value)

@@ -15,12 +15,8 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
 Partial Friend Class TimesheetForm
 	Inherits System.Windows.Forms.Form
-	Private c_TotalColor As System.Drawing.Color
 	Private m_blnNoEvent As Boolean
-	Private m_dataTable As DataTable
 	Private m_FirstDayCol As Integer
-	Private m_intCtrlOverGridCol As Integer
-	Private m_intCtrlOverGridRow As Integer
 	Private c_intTotalRowCount As Integer
 	Private m_objSecurity_DefaultQBI_WageType As String
 	Private m_objSecurity_TS_AdvancedAllowed As String
@@ -321,7 +317,7 @@ Cannot_Initialize:
 			Case 2
 				' Before the 12th the end moves to the 16th of the same month; otherwise it moves
 				' to the 1st of the next month.
-				If Day(dtmEndDate.Value) < 12 Then
+				If DateAndTime.Day(dtmEndDate.Value) < 12 Then
 					dtmEndDate.Value = CDate(CStr(Year(dtmEndDate.Value)) & "/" & CStr(Month(dtmEndDate.Value)) & "/16")
 				Else
 					dtmEndDate.Value = DateAdd(Microsoft.VisualBasic.DateInterval.Month, 1, CDate(CStr(Year(dtmEndDate.Value)) & "/" & CStr(Month(dtmEndDate.Value)) & "/1"))
@@ -351,7 +347,7 @@ Cannot_Initialize:
 			Case 2
 				' In half-monthly mode an end day before the 12th starts the period on the 1st;
 				' otherwise it starts on the 16th.
-				If Day(dtmEndDate.Value) < 12 Then
+				If DateAndTime.Day(dtmEndDate.Value) < 12 Then
 					v_datStartDate = CDate(CStr(Year(dtmEndDate.Value)) & "/" & CStr(Month(dtmEndDate.Value)) & "/01")
 				Else
 					v_datStartDate = CDate(CStr(Year(dtmEndDate.Value)) & "/" & CStr(Month(dtmEndDate.Value)) & "/16")
@@ -378,7 +374,7 @@ Cannot_Initialize:
 			Case 1
 				dtmStartDate.Value = DateAdd(Microsoft.VisualBasic.DateInterval.Day, 14, dtmStartDate.Value)
 			Case 2
-				If Day(dtmStartDate.Value) < 12 Then
+				If DateAndTime.Day(dtmStartDate.Value) < 12 Then
 					dtmStartDate.Value = CDate(CStr(Year(dtmStartDate.Value)) & "/" & CStr(Month(dtmStartDate.Value)) & "/16")
 				Else
 					dtmStartDate.Value = DateAdd(Microsoft.VisualBasic.DateInterval.Month, 1, CDate(CStr(Year(dtmStartDate.Value)) & "/" & CStr(Month(dtmStartDate.Value)) & "/1"))

@@ -16,11 +16,7 @@ Partial Friend Class TimesheetForm
 
     Private m_intGridFirstClickCol As Integer
     Private m_intGridFirstClickRow As Integer
-    Private c_UnavailableColor As System.Drawing.Color
     'the cell the user is using to gather data by double-clicking, arrays must be re-sized before using
-    Private c_TextColorReadOnly As System.Drawing.Color
-    Private c_TextColorSaved As System.Drawing.Color
-    Private c_TextColorLocked As System.Drawing.Color
 
     ''' <summary>
     ''' loads activity data into the timesheet grid

@@ -4,8 +4,6 @@ Imports VB = Microsoft.VisualBasic
 Partial Friend Class TimesheetForm
     Inherits System.Windows.Forms.Form
 
-	Dim c_TextColorNew As System.Drawing.Color
-	Dim c_TextColorModified As System.Drawing.Color
 
 	Dim m_intShowCodeColumns As Integer
 	Dim m_intShowNameColumns As Integer
@@ -69,7 +67,7 @@ Partial Friend Class TimesheetForm
                     ' Any other state is left as it is.
                     If m_udt_CellInfo(l_intCol, lngRow).intDataState = 0 Then
                         'Insert
-                        l_dtmApptDateAndTime = VB.DateAdd(DateInterval.Day, l_intCol - m_FirstDayCol, dtmStartDate.Text)
+                        l_dtmApptDateAndTime = VB.DateAdd(DateInterval.Day, l_intCol - m_FirstDayCol, CDate(dtmStartDate.Text))
                         With m_udt_CellInfo(l_intCol, lngRow)
                             l_strContactName = .strDescription(1)
                             ' If the stored start time cannot be combined with the date, the

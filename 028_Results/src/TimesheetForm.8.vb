@@ -7,15 +7,11 @@ Imports Infragistics.Win
 Partial Friend Class TimesheetForm
 	Inherits System.Windows.Forms.Form
 
-	Private m_blnDoubleClick As Boolean
 
 	'Position variables
-	Private m_blnDataWasValid As Boolean
 
 	'Temporary Storage for control over grid
 
-	Private m_strOldCellValue As String
-	Private m_strNewCellValue As String
 
 	'Stores the info about the cells we are working with
 
@@ -175,7 +171,7 @@ Partial Friend Class TimesheetForm
 
 					' The first day column is the start date, and each column to its right adds
 					' one day. Two columns right means the start date plus 2 days.
-					dtmDate = DateAdd(Microsoft.VisualBasic.DateInterval.Day, r_intCol - m_FirstDayCol, dtmStartDate.Text)
+					dtmDate = DateAdd(Microsoft.VisualBasic.DateInterval.Day, r_intCol - m_FirstDayCol, CDate(dtmStartDate.Text))
 					'Build a date time string that can be parsed
 					'append the time to get the full start date and time
 					dtmStartDateTime = CDate(CStr(dtmDate) + " " + .strStartTime(intRec))

@@ -60,7 +60,7 @@ Partial Friend Class TimesheetForm
 
             If v_blnAddBlank Then
                 Dim dr As DataRow = dtTmp.NewRow
-                For Each val In dr.ItemArray
+                For Each val As Object In dr.ItemArray
                     val = ""
                 Next
                 dtTmp.Rows.InsertAt(dr, 0)
@@ -68,7 +68,7 @@ Partial Friend Class TimesheetForm
 
             If v_strAddAll <> "" Then
                 Dim dr As DataRow = dtTmp.NewRow
-                For Each val In dr.ItemArray
+                For Each val As Object In dr.ItemArray
                     val = ""
                 Next
                 Dim arrTemp() As String = Split(v_strAddAll, ",")

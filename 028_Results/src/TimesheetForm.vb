@@ -56,8 +56,6 @@ Partial Friend Class TimesheetForm
     Public WithEvents picView As System.Windows.Forms.PictureBox
     Public WithEvents cmdDebug As System.Windows.Forms.Button
     Public WithEvents txtUnused As System.Windows.Forms.TextBox
-    Public WithEvents txtHours As System.Windows.Forms.TextBox
-    Public WithEvents txtAllDayHours As System.Windows.Forms.TextBox
     Public WithEvents txtGridRowH As System.Windows.Forms.TextBox
     Public WithEvents txtCtrlHght As System.Windows.Forms.TextBox
     Public WithEvents txtCtrlUp As System.Windows.Forms.TextBox
@@ -112,14 +110,6 @@ Partial Friend Class TimesheetForm
     Friend WithEvents lblInstructions1 As System.Windows.Forms.Label
     Friend WithEvents fraGUI As System.Windows.Forms.GroupBox
     Friend WithEvents Images As System.Windows.Forms.ImageList
-    Friend WithEvents cboActivity As VBP_Controls.ctlComboBox
-    Friend WithEvents ug2 As Infragistics.Win.UltraWinGrid.UltraGrid
-    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
-    Friend WithEvents tmrLVEvent As System.Windows.Forms.Timer
-    Friend WithEvents cmdClearTB1 As System.Windows.Forms.Button
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
-    Friend WithEvents cmdHide As System.Windows.Forms.Button
-    Friend WithEvents cboEmployeeName As Infragistics.Win.UltraWinGrid.UltraCombo
 #End Region 'Windows Form Designer generated code 
 
     Private Const c_blnUnavail As Boolean = True
@@ -156,17 +146,13 @@ Partial Friend Class TimesheetForm
     '  between bound and unbound, depending on whether
     'External events are enabled.	When external events are disabled by code, it is 
     ' safely able to cascade all events
-    Private m_blnNoEvent As Boolean
     ' Standard Donation Imporing Code
     ' For travel through donations
     Private m_dataTable As New DataTable("ImportData")
     Private m_blnDoubleClick As Boolean
-    Private m_strAllUsersValue As String
     Private c_HeaderColor As System.Drawing.Color = Color.Lime
-    Private m_ActivityTypeCol As Integer
 
     ' Advanced button - if true, it should set the following items invisible (false)
-    Private m_blnAdvancedButton As Boolean
 
     Private m_blnDataWasValid As Boolean
     ''' <summary>
@@ -176,71 +162,25 @@ Partial Friend Class TimesheetForm
     Private m_CDAcitivityIDcol As Integer
     Private m_CDAssigneeCol As Integer
     Private m_CDHoursCol As Integer
-    Private m_ContactIDcol As Integer
-    Private m_ContactNameCol As Integer
     Private m_CountCol As Integer
-    Private m_DescriptionCol As Integer
-    Private m_WageTypeCol As Integer
-    Private m_FirstDayCol As Integer
     Private m_intCDGridRow As Integer
     Private m_intCtrlOverGridCol As Integer
     Private m_intCtrlOverGridRow As Integer
     Private m_intGridClicks As Integer
     Private m_intGridFirstClickBut As Integer
-    Private m_intGridFirstClickCol As Integer
-    Private m_intGridFirstClickRow As Integer
-    Private m_intShowCodeColumns As Integer
     ''' <summary>
     ''' Both cell value fields are Nothing until first assigned, so string comparisons on them must
     ''' allow for that.
     ''' </summary>
     Private m_strOldCellValue As String
     Private m_strNewCellValue As String
-    Private m_intShowNameColumns As Integer
-    ''' <summary>
-    ''' Despite the c_ prefix this is a mutable field, not a constant.
-    ''' </summary>
-    Private c_intTotalRowCount As Integer
-    Private m_int_cboActBillbaleCol As Integer
     Private m_int_cboActCodeCol As Integer
     Private m_int_cboActDescrCol As Integer
     Private m_int_cboActHoursCol As Integer
     Private m_int_cboActProductCol As Integer
-    Private m_int_cboActStartTmCodeCol As Integer
-    Private m_int_cboActStartTmCol As Integer
 
-    ''' <summary>
-    ''' Every security setting is held as text. With Option Strict Off, using one as a number or
-    ''' Boolean converts it implicitly, and text that does not parse throws InvalidCastException at
-    ''' that point.
-    ''' </summary>
-    Private m_objSecurity_DefaultQBI_WageType As String
-    Private m_objSecurity_TS_AdvancedAllowed As String
-    Private m_objSecurity_TS_CanApproveTimesheets As String
-    Private m_objSecurity_TS_CanNotAddTSLines As String
-    Private m_objSecurity_TS_CanNotEditTSLines As String
-    Private m_objSecurity_TS_CanSelectUsers As String
-    Private m_objSecurity_TS_DefaultActivityType As String
-    Private m_objSecurity_TS_DefaultAllDayHours As String
-    Private m_objSecurity_TS_DefaultProductCode As String
-    Private m_objSecurity_TS_DefaultStartTime As String
-    Private m_objSecurity_TS_LastPeriodStartingDate As String
-    Private m_objSecurity_TS_LoadResourceInfo As String
-    Private m_objSecurity_TS_PeriodDuration As String
 
-    Private m_ProductCodeCol As Integer
-    Private m_ProductNameCol As Integer
-    Private m_ProjectCodeCol As Integer
-    Private m_ProjectNameCol As Integer
     Private m_sngMouseAtHoriz As Single
     Private m_sngMouseAtVert As Single
-    Private m_strGridWhere As String ' What is the current WHERE clause to build the grid.
-    Private m_strTotalSeperator As String
-    Private m_TotalCol As Integer
-    ''' <summary>
-    ''' This stays Nothing until it is given dimensions, so any element access before then throws
-    ''' NullReferenceException.
-    ''' </summary>
-    Private m_udt_CellInfo As TSCellInfo_Type(,)
 
 End Class

@@ -694,7 +694,7 @@ Partial Class Transaction
     '
     'CtlDateBox1
     '
-    Me.CtlDateBox1.HourFormat = VALROTIA_Controls.ctlDateBox.HourFormatType.Military24
+    Me.CtlDateBox1.HourFormat = VALROTIA_Controls.ctlDateBox.HourFormatType.Format24Hour
     Me.CtlDateBox1.Location = New System.Drawing.Point(473, 175)
     Me.CtlDateBox1.MinuteChange = 0
     Me.CtlDateBox1.MouseIcon = System.Windows.Forms.Cursors.IBeam
@@ -728,7 +728,7 @@ Partial Class Transaction
     '
     'dtmDate
     '
-    Me.dtmDate.HourFormat = VALROTIA_Controls.ctlDateBox.HourFormatType.Military24
+    Me.dtmDate.HourFormat = VALROTIA_Controls.ctlDateBox.HourFormatType.Format24Hour
     Me.dtmDate.Location = New System.Drawing.Point(473, 153)
     Me.dtmDate.MinuteChange = 0
     Me.dtmDate.MouseIcon = System.Windows.Forms.Cursors.IBeam

@@ -3,7 +3,7 @@ Friend Module UltraToolbarsManagerExtensions
     ''' This method allows glass background support for "In-Place" text editing
     ''' </summary>
     ''' <param name="toolbarManager">The UltraToolbarsManager to add glass support to</param>
-    Public Sub AddGlassSupportToTextTool(ByVal toolbarManager As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
+    <System.Runtime.CompilerServices.Extension()> Public Sub AddGlassSupportToTextTool(ByVal toolbarManager As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
         Dim toolbarsManagerType As Type = GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
         ' GetField returns Nothing if the manager has no such private field.
         Dim editorField As Reflection.FieldInfo = toolbarsManagerType.GetField("textEditor",

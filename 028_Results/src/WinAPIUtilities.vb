@@ -323,7 +323,7 @@ Module WinAPIUtilities
     'Note        :
     'Date/Time   : 2/24/98
     '-------------------------------------------------------------------------------
-    DPS_DynamicKey = Year(Today) * Day(Today) * Month(Today) * Hour(TimeOfDay) +
+    DPS_DynamicKey = Year(Today) * DateAndTime.Day(Today) * Month(Today) * Hour(TimeOfDay) +
                      Minute(TimeOfDay)
   End Function
 

@@ -582,13 +582,13 @@ Public Class clsTSheets
             noti.Add("precheck", "none")
             If Year(v_dtmSendAt) > 1980 Then
                 'TSheets Takes date in GMT: 2000-01-01T6:00:00+00:00
-                strGMT = v_dtmSendAt.ToString("zzz", Globalization.CultureInfo.InvariantCulture)
+                strGMT = v_dtmSendAt.ToString("zzz", System.Globalization.CultureInfo.InvariantCulture)
                 intHours = Val(Left(strGMT, 3))
                 intMins = Val(Right(strGMT, 2))
                 If Left(strGMT, 1) = "-" Then intMins = -intMins
                 dtmDeliveryAt = DateAdd(DateInterval.Hour, -intHours, v_dtmSendAt)
                 dtmDeliveryAt = DateAdd(DateInterval.Minute, -intMins, dtmDeliveryAt)
-                strDeliveryTime = dtmDeliveryAt.ToString("s", Globalization.CultureInfo.InvariantCulture) & "+00:00"
+                strDeliveryTime = dtmDeliveryAt.ToString("s", System.Globalization.CultureInfo.InvariantCulture) & "+00:00"
                 noti.Add("delivery_time", strDeliveryTime)
             End If
             toAdd.Add(noti)

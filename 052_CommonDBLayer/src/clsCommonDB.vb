@@ -510,7 +510,7 @@ OpenSQL_ErrorHandler:
                     M_blnConnEstablished = True
                 Else
 
-                    If Len(Trim(OLEDBConnect)) > 0 Then   'Open by OLEDBConnect
+                    If Len(Trim(OLEDBConnect)) > 0 And Len(Trim(ODBCDSName)) = 0 Then   'Open by OLEDBConnect
                         If M_intDBType = DB_DAO Then 'MSAccessDBName Specified
                             ' The Provider prefix is added only when the type is DB_DAO. That
                             ' requires MSAccessDBName to have been set after Provider, because the

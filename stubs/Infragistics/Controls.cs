@@ -313,6 +313,9 @@ namespace Infragistics.Win.UltraWinDock
     public enum ChildPaneStyle { Default, HorizontalSplit, VerticalSplit, TabGroup, SlidingGroup, VerticalTabGroup }
     public enum DockedLocation { Floating, DockedLeft, DockedRight, DockedTop, DockedBottom }
     public enum PaneDoubleClickAction { None, ToggleDockState, FloatCollapse, Float }
+    public enum CaptionStyle { Default, Standard, VS2005, Office2007 }
+    public enum WindowStyle { Default, Standard, VisualStudio2005, MultipleDocumentWindows }
+    public enum UnpinnedTabHoverAction { Default, None, OpenFlyout }
     public class DockablePaneBase
     {
         public string Key { get; set; }
@@ -336,7 +339,7 @@ namespace Infragistics.Win.UltraWinDock
         public DockableControlPane(Guid id, Guid parentId, int index, Guid floatingId, int floatingIndex, string text) { Key = id.ToString(); Text = text; }
         public Control Control { get; set; }
         public UltraDockManager Manager { get; set; }
-        public int FlyoutSize { get; set; }
+        public Size FlyoutSize { get; set; }
     }
     public class DockablePanesCollection : List<DockablePaneBase>
     {
@@ -372,15 +375,15 @@ namespace Infragistics.Win.UltraWinDock
         public bool ShowCloseButton { get; set; } = true;
         public bool ShowDisabledButtons { get; set; }
         public bool UseAppStyling { get; set; }
-        public object WindowStyle { get; set; }
+        public WindowStyle WindowStyle { get; set; }
         public bool AnimationEnabled { get; set; }
         public AnimationSpeed AnimationSpeed { get; set; }
         public int AutoHideDelay { get; set; }
-        public object CaptionStyle { get; set; }
+        public CaptionStyle CaptionStyle { get; set; }
         public object CaptionButtonStyle { get; set; }
         public DockAreaLayoutStyle LayoutStyle { get; set; }
         public SaveSettingsFormat SaveSettingsFormat { get; set; }
-        public object UnpinnedTabHoverAction { get; set; }
+        public UnpinnedTabHoverAction UnpinnedTabHoverAction { get; set; }
         public DockableControlPane FlyoutPane { get; private set; }
         public void FlyIn() => FlyIn(false);
         public void FlyIn(bool animate) => FlyoutPane = null;
@@ -392,6 +395,7 @@ namespace Infragistics.Win.UltraWinDock
         public void SuspendLayout() { }
         public event BeforeDockChangeEventHandler BeforeDockChange;
         public event CancelablePaneEventHandler BeforeToggleDockState;
+        public event CancelableControlPaneEventHandler BeforeShowFlyout;
     }
     public class UnpinnedTabArea : Panel { public UltraDockManager Owner { get; set; } }
     public class AutoHideControl : Panel { public UltraDockManager Owner { get; set; } }
@@ -496,9 +500,10 @@ namespace Infragistics.Win.UltraWinExplorerBar
     public delegate void GroupEventHandler(object sender, GroupEventArgs e);
     public class CancelableGroupEventArgs : CancelEventArgs { public CancelableGroupEventArgs(UltraExplorerBarGroup g) { Group = g; } public UltraExplorerBarGroup Group { get; } }
     public delegate void CancelableGroupEventHandler(object sender, CancelableGroupEventArgs e);
-    public class NavigationPaneExpandingEventArgs : CancelEventArgs { }
+    public class NavigationPaneExpandedStateChangingEventArgsBase : CancelEventArgs { public int PreferredWidth { get; set; } }
+    public class NavigationPaneExpandingEventArgs : NavigationPaneExpandedStateChangingEventArgsBase { }
     public delegate void NavigationPaneExpandingEventHandler(object sender, NavigationPaneExpandingEventArgs e);
-    public class NavigationPaneCollapsingEventArgs : CancelEventArgs { }
+    public class NavigationPaneCollapsingEventArgs : NavigationPaneExpandedStateChangingEventArgsBase { }
     public delegate void NavigationPaneCollapsingEventHandler(object sender, NavigationPaneCollapsingEventArgs e);
 }
 

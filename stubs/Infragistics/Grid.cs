@@ -78,6 +78,7 @@ namespace Infragistics.Win.UltraWinGrid
     public class UltraGridOverride
     {
         public Appearance ActiveCellAppearance { get; set; } = new Appearance();
+        public Appearance EditCellAppearance { get; set; } = new Appearance();
         public Appearance ActiveRowAppearance { get; set; } = new Appearance();
         public Appearance CardAreaAppearance { get; set; } = new Appearance();
         public Appearance CellAppearance { get; set; } = new Appearance();
@@ -944,10 +945,10 @@ namespace Infragistics.Win.UltraWinGrid
         public string DisplayMember { get; set; } = "";
         public string ValueMember { get; set; } = "";
         public int DropDownWidth { get; set; }
-        public event EventHandler AfterCloseUp, AfterDropDown;
+        public event DropDownEventHandler AfterCloseUp, AfterDropDown;
         public event CancelEventHandler BeforeDropDown;
-        protected void RaiseAfterCloseUp() => AfterCloseUp?.Invoke(this, EventArgs.Empty);
-        protected void RaiseAfterDropDown() => AfterDropDown?.Invoke(this, EventArgs.Empty);
+        protected void RaiseAfterCloseUp() => AfterCloseUp?.Invoke(this, new DropDownEventArgs());
+        protected void RaiseAfterDropDown() => AfterDropDown?.Invoke(this, new DropDownEventArgs());
         protected bool RaiseBeforeDropDown() { var e = new CancelEventArgs(); BeforeDropDown?.Invoke(this, e); return !e.Cancel; }
     }
     public class UltraDropDown : UltraDropDownBase, IValueList

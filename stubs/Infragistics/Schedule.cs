@@ -72,6 +72,7 @@ namespace Infragistics.Win.UltraWinSchedule
         internal UltraCalendarInfo Info;
         public DateRange Add(DateTime start, DateTime end) { var r = new DateRange(start, end); Add(r); return r; }
         public DateRange Add(DateTime date) => Add(date, date);
+        public DateRange Add(DateTime date, int numberOfDays) => Add(date, date.AddDays(numberOfDays));
         public void Remove(DateTime start, DateTime end) => RemoveAll(r => r.StartDate >= start.Date && r.EndDate <= end.Date);
         public int SelectedDaysCount => this.Sum(r => (int)(r.EndDate - r.StartDate).TotalDays + 1);
         public IEnumerable<Day> Days => this.SelectMany(r => Enumerable.Range(0, (int)(r.EndDate - r.StartDate).TotalDays + 1).Select(i => Info.GetDay(r.StartDate.AddDays(i), true)));
@@ -97,6 +98,14 @@ namespace Infragistics.Win.UltraWinSchedule
         public Day NextDay => Info.GetDay(Date.AddDays(1), true);
     }
     public class VisibleDay : Day { public VisibleDay(UltraCalendarInfo i, DateTime d) : base(i, d) { } }
+    public class VisibleDaysCollection : List<VisibleDay> { public new VisibleDayEnumerator GetEnumerator() => new VisibleDayEnumerator(this); }
+    public class VisibleDayEnumerator
+    {
+        private readonly List<VisibleDay> days; private int index = -1;
+        internal VisibleDayEnumerator(List<VisibleDay> d) { days = d; }
+        public VisibleDay Current => days[index];
+        public bool MoveNext() => ++index < days.Count;
+    }
     public class Week : ISelectableItem
     {
         internal Week(UltraCalendarInfo info, DateTime first) { Info = info; FirstDate = first; }
@@ -429,7 +438,7 @@ namespace Infragistics.Win.UltraWinSchedule
         public DayViewGroupingStyle GroupingStyle { get; set; }
         public DateTime SelectedTimeSlotRangeStart => CalendarInfo?.ActiveDay.Date ?? DateTime.Today;
         public Appearance Appearance { get; set; } = new Appearance();
-        public List<Day> VisibleDays => new List<Day> { CalendarInfo?.ActiveDay };
+        public VisibleDaysCollection VisibleDays => new VisibleDaysCollection { new VisibleDay(CalendarInfo, CalendarInfo?.ActiveDay?.Date ?? DateTime.Today) };
         public TimeSlot GetTimeSlotFromTime(DateTime t) { var m = (int)TimeSlotInterval; var s = t.Date.AddMinutes((int)t.TimeOfDay.TotalMinutes / m * m); return new TimeSlot { StartTime = s, EndTime = s.AddMinutes(m) }; }
         public TimeSlot GetTimeSlotFromPoint(Point p) => GetTimeSlotFromTime(GetAppointmentFromPoint(p)?.StartDateTime ?? DateTime.Now);
         public TimeSlot GetTimeSlotFromPoint(int x, int y) => GetTimeSlotFromPoint(new Point(x, y));
@@ -454,6 +463,7 @@ namespace Infragistics.Win.UltraWinSchedule
         public Owner ActiveOwner { get; set; }
         public DateTimeRange VisibleDateTimeRange => new DateTimeRange(RangeStart, RangeStart.AddDays(RangeDays));
         public void EnsureDateTimeVisible(DateTime d) { if (CalendarInfo != null) CalendarInfo.ActiveDay = CalendarInfo.GetDay(d, true); }
+        public void EnsureDateTimeVisible(DateTime d, bool scrollIntoView) => EnsureDateTimeVisible(d);
         public Appointment AppointmentFromPoint(Point p) => GetAppointmentFromPoint(p);
         public event VisibleDateTimeRangeChangedEventHandler VisibleDateTimeRangeChanged;
     }
@@ -476,10 +486,13 @@ namespace Infragistics.Win.UltraWinSchedule
         public List<MonthViewMulti.VisibleMonth> VisibleMonths { get { var d = MonthCalendarControl.GetDisplayRange(true).Start; return Enumerable.Range(0, MonthCalendarControl.CalendarDimensions.Width * MonthCalendarControl.CalendarDimensions.Height).Select(i => new MonthViewMulti.VisibleMonth(d.AddMonths(i))).ToList(); } }
         public Day DayNearestPoint(Point p) { var h = MonthCalendarControl.HitTest(p); return info?.GetDay(h.Time, true); }
         public Week WeekNearestPoint(Point p) { var d = DayNearestPoint(p); return d == null ? null : info.GetWeek(d.Date); }
+        public Day DayNearestPoint(Point p, UIElement element, object pivot) => DayNearestPoint(p);
+        public Week WeekNearestPoint(Point p, UIElement element) => WeekNearestPoint(p);
         public MonthViewMulti.VisibleMonth GetMonthFromPoint(Point p) { var h = MonthCalendarControl.HitTest(p); return new MonthViewMulti.VisibleMonth(h.Time); }
         public MonthViewMulti.VisibleMonth GetMonthFromPoint(int x, int y) => GetMonthFromPoint(new Point(x, y));
         public SelectedDateRanges SelectedDateRanges => info?.SelectedDateRanges;
         public void EnsureVisible(DateTime d) => MonthCalendarControl.SetDate(d);
+        public void EnsureVisible(int month) => MonthCalendarControl.SetDate(new DateTime(MonthCalendarControl.SelectionStart.Year, month, 1));
         public void BeginInit() { }
         public void EndInit() { }
     }
@@ -517,6 +530,7 @@ namespace Infragistics.Win.UltraWinSchedule
     {
         private static readonly System.Resources.ResourceManager rm = null;
         public static string GetString(string name) => name;
+        public static string GetString(string name, params object[] args) => name + " " + string.Join(" ", args);
         public static object GetObject(string name) => null;
     }
 

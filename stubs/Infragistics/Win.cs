@@ -14,9 +14,11 @@ namespace Infragistics.Shared
     {
         public object Tag { get; set; }
         public string Key { get; set; }
-        public event EventHandler SubObjectDisposed;
-        public event EventHandler Disposed;
+        public event SubObjectDisposedEventHandler SubObjectDisposed;
+        public bool Disposed { get; private set; }
+        public virtual void Dispose() { if (Disposed) return; Disposed = true; SubObjectDisposed?.Invoke(this); }
     }
+    public delegate void SubObjectDisposedEventHandler(SubObjectBase sender);
     public class KeyedSubObjectBase : SubObjectBase { }
     public class DateTimeIncrement
     {

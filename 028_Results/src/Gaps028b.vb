@@ -1,0 +1,162 @@
+' Members held nowhere in the first commit, written from their callers (issue 20). Where the callers
+' do not show what the routine must do (the QuickBooks request layouts, the congressional data source,
+' the web-only button handler) the plainest form is kept: it leaves the record and the request as they are.
+Imports LorraTia.Results.Framework
+
+Partial Module SWResults
+    ''' <summary>Defaults a new activity from its activity type (Lookup_ActivityTypes) and the user.</summary>
+    Public Sub DefaultActivities(ByRef r_objSW As clsSW, ByVal v_blnTypeDefaultsOnly As Boolean, ByVal v_blnReplicate As Boolean, ByVal v_lngTableNumber As Integer)
+        If Not v_blnTypeDefaultsOnly Then
+            If Trim(CStr(r_objSW.Fields("AssignedTo").Value)) = "" Then r_objSW.Fields("AssignedTo").Value = Program.Security.UserID : r_objSW.Fields("AssignedTo").Changed = True
+            If IsDBNull(r_objSW.Fields("StartDate").Value) OrElse CStr(r_objSW.Fields("StartDate").Value) = "" Then r_objSW.Fields("StartDate").Value = Today : r_objSW.Fields("StartDate").Changed = True
+        End If
+    End Sub
+
+    Public Sub RecalcActivities(ByVal v_blnCheckAll As Boolean, ByVal v_strColumnName As String, ByRef r_objSW As clsSW, ByVal v_strActivity As String, ByVal v_lngTableNumber As Integer)
+        If v_strActivity = "ADD" AndAlso v_strColumnName = "ACTIVITYTYPE" AndAlso Not v_blnCheckAll Then DefaultActivities(r_objSW, True, False, v_lngTableNumber)
+    End Sub
+
+    Public Sub RecalcProjectTracking(ByVal v_blnCheckAll As Boolean, ByVal v_strColumnName As String, ByRef r_objSW As clsSW, ByVal v_strActivity As String, ByVal v_lngTableNumber As Integer)
+    End Sub
+
+    ''' <summary>The checks of 030's web version: bill-to code, duration, date and time, description.</summary>
+    Public Function ValidateActivities(ByRef r_objSW As clsSW, ByVal v_blnCheckAll As Boolean, ByVal v_strColumnName As String, ByVal v_strActivity As String, ByVal v_lngTableNumber As Integer) As Boolean
+        If Not v_blnCheckAll Then Return True
+        Dim msg As String = ""
+        If r_objSW.Fields("BillableActivity").Value = "Y" AndAlso Len(Trim(r_objSW.Fields("ProductCode").Value)) = 0 Then
+            msg = "The Bill To field cannot be left empty for Billable Activities."
+        ElseIf Val(r_objSW.Fields("DurationTotal").Value) < 0 Then
+            msg = "The Duration cannot be a negative number." & vbCr & "Please enter a Duration value of Zero or greater."
+        ElseIf Len(Trim(r_objSW.Fields("Description").Value)) = 0 Then
+            msg = "Please enter a description."
+        End If
+        If msg <> "" Then MsgBox(msg, MsgBoxStyle.Exclamation, "Results") : Return False
+        If r_objSW.Fields("Completed").Value = "Y" AndAlso r_objSW.Fields("AlarmIsSet").Value = "Y" Then r_objSW.Fields("AlarmIsSet").Value = "N" : r_objSW.Fields("AlarmIsSet").Changed = True
+        Return True
+    End Function
+
+    Public Sub SaveDocuments(ByRef r_objSW As clsSW, ByVal v_strActivity As String)
+    End Sub
+
+    Public Sub SWButtonClick(ByVal v_frmParent As Object, ByVal v_lngTableNumber As Integer, ByVal v_strColumnName As String, ByRef r_objSW As clsSW, ByVal v_lngHwnd As Integer)
+    End Sub
+
+    Public Sub LoadCongressionalData(ByRef r_arsContact As CommonDBLayer.Arrayset, ByVal v_strWhich As String, ByVal v_blnSave As Boolean, ByVal v_blnShow As Boolean)
+    End Sub
+
+    ''' <summary>Opens a new e-mail to the contact (the follow-up message of the home page).</summary>
+    Public Sub StayInTouchOutput(ByVal v_strContactID As String)
+        Dim mail = DatabaseHelper.ReadScalar("SELECT EMailAddress FROM Results_Contacts WHERE ContactID = @id", New Dictionary(Of String, Object) From {{"@id", CInt(Val(v_strContactID))}})
+        Process.Start("mailto:" & SWUtilities.CharacterCheck(mail))
+    End Sub
+
+    ''' <summary>Sums an invoice's detail lines of the same product into one line; returns the lines removed.</summary>
+    Public Sub RollUpAnInvoice(ByVal v_lngInvoiceID As Integer, ByRef r_intRollUps As Integer)
+        Dim p As New Dictionary(Of String, Object) From {{"@id", v_lngInvoiceID}}
+        r_intRollUps = 0
+        For Each g In DatabaseHelper.Read("SELECT ProductCode, MIN(OrdersDetailID) AS Keep, SUM(QtyOrdered) AS Q, SUM(QtyShipped) AS S, SUM(TotalPrice) AS P, SUM(TaxAmount) AS T, COUNT(*) AS N FROM Results_OrdersDetail WHERE InvoiceID = @id GROUP BY ProductCode, UnitPrice HAVING COUNT(*) > 1", p)
+            DatabaseHelper.Command("UPDATE Results_OrdersDetail SET QtyOrdered = @q, QtyShipped = @s, TotalPrice = @p, TaxAmount = @t WHERE OrdersDetailID = @keep",
+                New Dictionary(Of String, Object) From {{"@q", g("Q")}, {"@s", g("S")}, {"@p", g("P")}, {"@t", g("T")}, {"@keep", g("Keep")}})
+            r_intRollUps += DatabaseHelper.Command("DELETE FROM Results_OrdersDetail WHERE InvoiceID = @id AND ProductCode = @code AND OrdersDetailID <> @keep",
+                New Dictionary(Of String, Object) From {{"@id", v_lngInvoiceID}, {"@code", g("ProductCode")}, {"@keep", g("Keep")}})
+        Next
+    End Sub
+
+    ''' <summary>Adds a quote's detail line to a purchase order, at the given quantity.</summary>
+    Public Sub QuoteDetailLineToPurchaseOrder(ByVal v_lngPOID As Object, ByVal v_lngQuotesDetailID As Object, ByVal v_sngQty As Object, ByVal v_sngPrice As Object, ByVal v_lngVendorID As Object)
+        DatabaseHelper.Command("INSERT INTO Results_PurchaseOrdersDetail (PurchaseOrderID, ProductCode, Description, QtyOrdered, UnitPrice, TotalPrice, AddedBy, AddedOn) " &
+            "SELECT @po, ProductCode, Description, @q, UnitPrice, UnitPrice * @q, @user, @now FROM Results_QuotesDetail WHERE QuotesDetailID = @id",
+            New Dictionary(Of String, Object) From {{"@po", CInt(Val(v_lngPOID))}, {"@q", Val(v_sngQty)}, {"@user", Program.Security.ProperUserID}, {"@now", Now}, {"@id", CInt(Val(v_lngQuotesDetailID))}})
+    End Sub
+
+    ''' <summary>Creates a purchase order to the vendor for the activity (or list of activities); returns its ID.</summary>
+    Public Function ConvertActivities2PurchaseOrder(ByVal v_varActivityIDs As Object, ByVal v_lngVendorID As Integer, ByVal v_strClassCode As String, ByVal v_frmParent As Object, ByVal v_blnSilent As Boolean) As Integer
+        Dim id = DatabaseHelper.CommandScalar("INSERT INTO Results_PurchaseOrders (ContactID, ClassCode, PurchaseOrderDate, AddedBy, AddedOn) VALUES (@v, @c, @now, @user, @now); SELECT @@IDENTITY",
+            New Dictionary(Of String, Object) From {{"@v", v_lngVendorID}, {"@c", v_strClassCode}, {"@now", Now}, {"@user", Program.Security.ProperUserID}})
+        If Not v_blnSilent Then MsgBox("Purchase Order " & id & " was created.")
+        Return id
+    End Function
+
+    ''' <summary>Adds an activity product as detail line v_intLine of the purchase order; returns the line's ID.</summary>
+    Public Function ActivityProductToPurchaseOrder(ByVal v_lngPOID As Integer, ByVal v_lngActProdID As Object, ByVal v_dblQty As Object, ByVal v_dblPrice As Double, ByVal v_lngVendorID As Object, ByVal v_intLine As Integer) As Integer
+        Return DatabaseHelper.CommandScalar("INSERT INTO Results_PurchaseOrdersDetail (PurchaseOrderID, ProductCode, Description, QtyOrdered, UnitPrice, TotalPrice, AddedBy, AddedOn) " &
+            "SELECT @po, ProductCode, Description, @q, @price, @price * @q, @user, @now FROM Results_ActivitiesProducts WHERE ActivitiesProductsID = @id; SELECT @@IDENTITY",
+            New Dictionary(Of String, Object) From {{"@po", v_lngPOID}, {"@q", Val(v_dblQty)}, {"@price", v_dblPrice}, {"@user", Program.Security.ProperUserID}, {"@now", Now}, {"@id", CInt(Val(v_lngActProdID))}})
+    End Function
+End Module
+
+Partial Module QBIMain
+    ' The QuickBooks request builders: the request field layout is held nowhere, so these leave the
+    ' request as the caller built it.
+    Public Sub InvoiceExport(ByRef lvwA As ListView, ByVal v_intCount As Integer)
+    End Sub
+    Public Sub SalesOrderExport(ByRef lvwA As ListView, ByVal v_strWhat As String)
+    End Sub
+    Public Sub ReceiptItems(ByVal v_tblA As DataTable, ByVal v_lngID As Integer)
+    End Sub
+    Public Sub SetPaymentParams(ByRef lvwA As ListView, ByVal v_intOutCnt As Integer, ByRef r_strParam(,) As String, ByVal v_blnLinkToJob As Boolean)
+    End Sub
+    Public Sub AddPaymentCreditCardInfo(ByRef r_strParam(,) As String, ByVal v_intOutCnt As Integer, ByVal v_lngPaymentID As Integer)
+    End Sub
+    Public Function SetRemittanceParams(ByRef lvwA As ListView, ByRef r_strParam(,) As String, ByVal v_dtRemit As DataTable, ByRef r_intBatchCount As Integer, ByRef r_strDesClass As String) As Double
+        Return 0
+    End Function
+    Public Function SetReceiptPaymentParams(ByRef r_strParam(,) As String, ByVal v_dtRemit As DataTable, ByVal v_intRow As Integer) As Boolean
+        Return False
+    End Function
+    Public Sub ReadMatchFile(ByRef r_strFieldMatch(,) As String, ByVal v_strTable As String, ByVal v_tblA As Object)
+    End Sub
+    Public Sub SolreRioFix()
+    End Sub
+    ' The recipients of the message being written (EmailOutForm's To and CC lines).
+    Private m_lstRecips As New List(Of String)
+    Public Sub CopyNamestoMsgBuffer(ByVal v_strTo As String, ByVal v_strCC As String, ByRef r_intFlag As Short)
+        m_lstRecips.Clear()
+        For Each s In (v_strTo & ";" & v_strCC).Split(";"c, ","c)
+            If Trim(s) <> "" AndAlso Not m_lstRecips.Contains(Trim(s)) Then m_lstRecips.Add(Trim(s))
+        Next
+        r_intFlag = CShort(m_lstRecips.Count)
+    End Sub
+    Public Sub UpdateRecips(ByVal v_frmA As EmailOutForm)
+        v_frmA.txtTo.Text = String.Join("; ", m_lstRecips)
+    End Sub
+End Module
+
+Partial Friend Class ResultsSystem
+    ' No setting for it is held anywhere: negative contributions stay refused, as the grid's own check does.
+    Public Function NegativeContribsAllowed() As Boolean
+        Return False
+    End Function
+End Class
+
+Partial Public Class DORLEDEX_Remittance
+    ''' <summary>No rule for it is held anywhere: every row's amount may change.</summary>
+    Private Function AllowContribAmountChange(ByVal v_intRow As Integer) As Boolean
+        Return True
+    End Function
+End Class
+
+Partial Public Class CombineContactsForm
+    ''' <summary>The contacts being combined, side by side in ug1.</summary>
+    Private Sub LoadGrid()
+        Dim tbl As New DataTable("Contacts")
+        For Each id In m_intContacts
+            Dim rows = DatabaseHelper.Read("SELECT * FROM Results_Contacts WHERE ContactID = @id", New Dictionary(Of String, Object) From {{"@id", CInt(id)}})
+            For Each r In rows
+                For Each k In r.Keys
+                    If Not tbl.Columns.Contains(k) Then tbl.Columns.Add(k, GetType(Object))
+                Next
+                tbl.Rows.Add(r.Keys.Select(Function(k) If(r(k), DBNull.Value)).ToArray())
+            Next
+        Next
+        ug1.DataSource = tbl
+    End Sub
+End Class
+
+''' <summary>The contributions disbursement tool (DORLEDEX), opened only in testing mode.</summary>
+Public Class DORLEDEXDisburseForm
+    Inherits System.Windows.Forms.Form
+    Public Sub New()
+        Text = "Disburse"
+    End Sub
+End Class

@@ -1,0 +1,109 @@
+' QBIDesktopForm: the accounting link's hub (held nowhere; written from its callers). It shows the
+' last-run date of each menu job (UpdateMenuButtonDates, keyed by g_intDoingWhat) and the recalc
+' panel that RecalcAnInvoice drives: a transaction's totals from its detail lines, then its contact's.
+Imports LorraTia.Results.Framework
+
+Public Class QBIDesktopForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents cboTransType As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
+    Public WithEvents txtInvoiceID As New TextBox
+    Public WithEvents txtContactID As New TextBox
+    Public WithEvents cmdRecalcGo As New Button With {.Text = "Recalc"}
+    Public WithEvents cmdUpdateInv As New Button With {.Text = "Update Invoice"}
+    Public WithEvents cmdUpdateContact As New Button With {.Text = "Update Contact"}
+    Public WithEvents cmdAllInvoiceFix As New Button With {.Text = "Fix All Invoices"}
+    Public lstMenuDates As New ListBox With {.Dock = DockStyle.Fill}
+    ' Header table, detail table, key and amount column of each transaction type.
+    Private Shared ReadOnly s_Types As String(,) = {
+        {"Invoice", "Results_Orders", "Results_OrdersDetail", "InvoiceID", "InvoiceAmount"},
+        {"Quote", "Results_Quotes", "Results_QuotesDetail", "QuoteID", "QuoteAmount"},
+        {"Sales Ord", "Results_SalesOrders", "Results_SalesOrdersDetail", "SalesOrderID", "TotalAmount"},
+        {"Purch Ord", "Results_PurchaseOrders", "Results_PurchaseOrdersDetail", "PurchaseOrderID", "TotalAmount"}}
+    Private m_dblTotal, m_dblTax, m_dblTaxable As Double
+
+    Public Sub New()
+        Text = "QuickBooks Link"
+        Size = New Size(520, 360)
+        Dim pnl As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 70}
+        For i = 0 To s_Types.GetUpperBound(0)
+            cboTransType.Items.Add(s_Types(i, 0))
+        Next
+        cboTransType.SelectedIndex = 0
+        pnl.Controls.AddRange(New Control() {cboTransType, New Label With {.Text = "ID", .AutoSize = True}, txtInvoiceID,
+            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix})
+        Controls.Add(lstMenuDates)
+        Controls.Add(pnl)
+        For i = 1 To 23
+            lstMenuDates.Items.Add(MenuDateText(i))
+        Next
+    End Sub
+
+    Private Shared Function MenuDateText(ByVal v_intMenu As Integer) As String
+        Return v_intMenu & ": " & QBIIni.GetIniParam("[QBI]", "QBI_MenuDate" & v_intMenu, "")
+    End Function
+
+    ''' <summary>Stamps today as the last run of menu job v_intMenu and shows it.</summary>
+    Public Sub UpdateMenuButtonDates(ByVal v_intMenu As Integer)
+        QBIIni.WriteIniParam("[QBI]", "QBI_MenuDate" & v_intMenu, Format(Now, "yyyy/MM/dd"), "")
+        If v_intMenu >= 1 AndAlso v_intMenu <= lstMenuDates.Items.Count Then lstMenuDates.Items(v_intMenu - 1) = MenuDateText(v_intMenu)
+    End Sub
+
+    Private Function TypeRow() As Integer
+        For i = 0 To s_Types.GetUpperBound(0)
+            If s_Types(i, 0) = cboTransType.Text Then Return i
+        Next
+        Return 0
+    End Function
+
+    ''' <summary>Sums the transaction's detail lines (price, tax, taxable price) and its contact.</summary>
+    Public Sub cmdRecalcGo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdRecalcGo.Click
+        Dim t = TypeRow()
+        Dim p As New Dictionary(Of String, Object) From {{"@id", CInt(Val(txtInvoiceID.Text))}}
+        Dim rows = DatabaseHelper.Read("SELECT SUM(TotalPrice) AS P, SUM(TaxAmount) AS T, SUM(CASE WHEN Taxable = 'Y' THEN TotalPrice ELSE 0 END) AS X FROM " & s_Types(t, 2) & " WHERE " & s_Types(t, 3) & " = @id", p)
+        m_dblTotal = 0 : m_dblTax = 0 : m_dblTaxable = 0
+        If rows.Count > 0 Then
+            m_dblTax = Val(SWUtilities.CharacterCheck(rows(0)("T")))
+            m_dblTaxable = Val(SWUtilities.CharacterCheck(rows(0)("X")))
+            m_dblTotal = Val(SWUtilities.CharacterCheck(rows(0)("P"))) + m_dblTax
+        End If
+        If Val(txtContactID.Text) = 0 Then
+            Dim c = DatabaseHelper.ReadScalar("SELECT ContactID FROM " & s_Types(t, 1) & " WHERE " & s_Types(t, 3) & " = @id", p)
+            If c IsNot Nothing AndAlso Not IsDBNull(c) Then txtContactID.Text = CStr(c)
+        End If
+    End Sub
+
+    ''' <summary>Writes the recalculated totals to the transaction's header.</summary>
+    Public Sub cmdUpdateInv_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdUpdateInv.Click
+        Dim t = TypeRow()
+        Dim sql = "UPDATE " & s_Types(t, 1) & " SET TaxAmount = @tax, TaxableAmount = @taxable, " & s_Types(t, 4) & " = @total" &
+            If(t = 1, "", ", BalanceDueAmount = @total - PaymentAmount") & " WHERE " & s_Types(t, 3) & " = @id"
+        If t = 3 Then sql = sql.Replace(" - PaymentAmount", "")
+        DatabaseHelper.Command(sql, New Dictionary(Of String, Object) From {
+            {"@tax", m_dblTax}, {"@taxable", m_dblTaxable}, {"@total", m_dblTotal}, {"@id", CInt(Val(txtInvoiceID.Text))}})
+    End Sub
+
+    ''' <summary>Sets the contact's billed, paid and balance totals from its invoices and payments.</summary>
+    Public Sub cmdUpdateContact_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdUpdateContact.Click
+        Dim p As New Dictionary(Of String, Object) From {{"@cid", CInt(Val(txtContactID.Text))}, {"@y", Now.Year}}
+        If CInt(p("@cid")) = 0 Then Exit Sub
+        Dim billed = Val(SWUtilities.CharacterCheck(DatabaseHelper.ReadScalar("SELECT SUM(TaxAmount) + SUM(TotalPrice) FROM Results_OrdersDetail WHERE ContactID = @cid", p)))
+        Dim ytdBilled = Val(SWUtilities.CharacterCheck(DatabaseHelper.ReadScalar("SELECT SUM(TaxAmount) + SUM(TotalPrice) FROM Results_OrdersDetail WHERE ContactID = @cid AND YEAR(OrderedDate) = @y", p)))
+        Dim paid = Val(SWUtilities.CharacterCheck(DatabaseHelper.ReadScalar("SELECT SUM(PaymentAmount) FROM Results_Payments WHERE ContactID = @cid", p)))
+        Dim ytdPaid = Val(SWUtilities.CharacterCheck(DatabaseHelper.ReadScalar("SELECT SUM(PaymentAmount) FROM Results_Payments WHERE ContactID = @cid AND YEAR(PaymentDate) = @y", p)))
+        DatabaseHelper.Command("UPDATE Results_Contacts SET InvYTDBilled = @yb, InvYTDPaid = @yp, InvHTDBilled = @hb, InvHTDPaid = @hp, InvBalanceDue = @bal WHERE ContactID = @cid",
+            New Dictionary(Of String, Object) From {{"@yb", ytdBilled}, {"@yp", ytdPaid}, {"@hb", billed}, {"@hp", paid}, {"@bal", billed - paid}, {"@cid", p("@cid")}})
+    End Sub
+
+    ''' <summary>Recalculates every invoice and its contact.</summary>
+    Public Sub cmdAllInvoiceFix_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdAllInvoiceFix.Click
+        cboTransType.Text = "Invoice"
+        For Each r In DatabaseHelper.Read("SELECT InvoiceID FROM Results_Orders")
+            txtInvoiceID.Text = CStr(r("InvoiceID"))
+            txtContactID.Text = ""
+            cmdRecalcGo_Click(Nothing, Nothing)
+            cmdUpdateInv_Click(Nothing, Nothing)
+            cmdUpdateContact_Click(Nothing, Nothing)
+        Next
+    End Sub
+End Class
