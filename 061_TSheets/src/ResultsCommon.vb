@@ -237,6 +237,10 @@ Public Module ResultsCommon
             objCommonDB.ODBCDSName = Sys.Value("ODBCDSName")
             objCommonDB.ODBCUserID = Sys.Value("ODBCUserID")
             objCommonDB.ODBCPassword = Sys.Value("ODBCPassword")
+            ' The grid pages reach the same data through SqlClient (BuildRENVARELConnectionString): the SQL Server stand-in.
+            objCommonDB.OLEDBConnect = "DATABASE=" & Sys.Value("ODBCSQLServerDB") & ";SERVER=" & Sys.Value("ODBCSQLServerName") & ";TRUSTED_CONNECTION=No;"
+            objCommonDB.OLEDBUserID = Sys.Value("ODBCUserID")
+            objCommonDB.OLEDBPassword = Sys.Value("ODBCPassword")
         Else
             ErrorLog.WriteText("SQLSERVERNAME is not defined in the Results_R4W.ini file.")
         End If

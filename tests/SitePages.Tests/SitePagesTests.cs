@@ -16,6 +16,7 @@ public class PagesSite : IDisposable
     public readonly string Url;
     readonly Process host;
     readonly string dir;
+    readonly SqlServerStandIn.TdsServer sql = new SqlServerStandIn.TdsServer(0); // the grid pages' SQL Server
 
     public PagesSite()
     {
@@ -23,6 +24,8 @@ public class PagesSite : IDisposable
         dir = Path.Combine(Path.GetTempPath(), "site-" + Guid.NewGuid().ToString("N"));
         var p = Process.Start(new ProcessStartInfo("python3", $"\"{root}/web/layout\" \"{dir}\" --no-build") { UseShellExecute = false, RedirectStandardOutput = true });
         p.StandardOutput.ReadToEnd(); p.WaitForExit();
+        var ini = Path.Combine(dir, "Results.INI");
+        File.WriteAllText(ini, File.ReadAllText(ini).Replace("127.0.0.1,1433", "127.0.0.1," + sql.Port));
         File.WriteAllText(Path.Combine(dir, "session.aspx"), "<%@ Page Language=\"C#\" %><% Session[\"LoggedIn\"] = \"true\"; Session[\"TimeIn\"] = DateTime.Now; %>");
         var l = new TcpListener(IPAddress.Loopback, 0); l.Start(); int port = ((IPEndPoint)l.LocalEndpoint).Port; l.Stop();
         Directory.CreateDirectory(Path.Combine(dir, "temp")); // ErrorLog's temp/WebErrorLog.log
@@ -33,7 +36,7 @@ public class PagesSite : IDisposable
         Url = $"http://127.0.0.1:{port}/";
     }
 
-    public void Dispose() { try { host.Kill(); host.WaitForExit(); Directory.Delete(dir, true); } catch { } }
+    public void Dispose() { sql.Dispose(); try { host.Kill(); host.WaitForExit(); Directory.Delete(dir, true); } catch { } }
 }
 
 public class SitePagesTests : IClassFixture<PagesSite>
@@ -94,6 +97,22 @@ public class SitePagesTests : IClassFixture<PagesSite>
         Assert.Matches("window.opener.parent.location.href=\"[^\"]*Results.aspx\\?TableNumber=109&UserString=[A-Z0-9]+[^\"]*&Activity=SEARCH", html);
         html = Post(page, Form(html, "ddlNamedSearch", id, "btnClear", "Clear Filter"));
         Assert.Matches("window.opener.parent.location.href=\"[^\"]*Results.aspx\\?TableNumber=109&UserString=[A-Z0-9]+(&WHERECLAUSE=[^&\"]*)?\"", html);
+    }
+
+    [Fact]
+    public void TheSalesOppsGridListsOpportunitiesFromTheDatabase()
+    {
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            foreach (var sql in new[] { "DELETE FROM Results_Projects WHERE Code IN ('OPP1', 'PRJ1')", "DELETE FROM Results_Contacts WHERE ContactID = 99001",
+                "INSERT INTO Results_Contacts (ContactID, DisplayName) VALUES (99001, 'Hall Church')",
+                "INSERT INTO Results_Projects (Code, ProjectName, ContactID, IsOpportunity) VALUES ('OPP1', 'Roof for the hall', 99001, 'Y'), ('PRJ1', 'Plain project', 99001, 'N')" })
+                new OdbcCommand(sql, db).ExecuteNonQuery();
+        }
+        var html = http.GetAsync(site.Url + "RENVAREL_SalesOpps.aspx?" + UserString("admin", "results")).Result.Content.ReadAsStringAsync().Result;
+        Assert.Matches("data-key-Code=\"OPP1\"(.|\n)*>Hall Church<(.|\n)*>Roof for the hall<", html);
+        Assert.DoesNotContain("Plain project", html);
     }
 
     [Fact]
