@@ -220,4 +220,4 @@ CREATE TABLE IF NOT EXISTS Lookup_ContactSources (Code VarChar(35) NOT NULL PRIM
 CREATE TABLE IF NOT EXISTS Lookup_OpportunityStatus (Code VarChar(20) NOT NULL PRIMARY KEY, Description VarChar(100));
 CREATE TABLE IF NOT EXISTS Lookup_OpportunityStage (Code VarChar(20) NOT NULL PRIMARY KEY, Description VarChar(100));
 -- the grid's saved layout per user (UserSettings: SettingName, SettingValue).
-CREATE TABLE IF NOT EXISTS UserSettings (SettingName VarChar(255) NOT NULL PRIMARY KEY, SettingValue LongText);
+CREATE TABLE IF NOT EXISTS UserSettings (SettingName VarChar(255) NOT NULL PRIMARY KEY, SettingValue Text);
