@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Data.Odbc;
 using System.Diagnostics;
 using System.IO;
+using System.Linq;
 using System.Net;
 using System.Net.Http;
 using System.Net.Sockets;
@@ -189,5 +190,24 @@ public class SitePages16Tests : IClassFixture<Site16>
         form.Add(new StringContent("Upload"), "cmdUpload");
         Assert.Contains("Your File Uploaded Sucessfully", http.PostAsync(site.Url + page, form).Result.Content.ReadAsStringAsync().Result);
         Assert.Equal("hello", File.ReadAllText(Path.Combine(site.Dir, "att", "note.txt")));
+    }
+
+    [Fact]
+    public void MobileEmailReportMailsTheActivityReportThroughTheSitesMailServer()
+    {
+        var mail = Path.Combine(site.Dir, "mail");
+        var smtp = new SmtpServer(mail, 2525); // web.config mailSettings: 127.0.0.1:2525
+        try
+        {
+            var us = HttpUtility.UrlDecode(LogIn());
+            var answer = PageMethod("Mobile/mActivity.aspx/EmailReport", "{\"userString\":\"" + us + "\",\"activityID\":9,\"reportName\":\"Contacts.rpt\"," +
+                "\"emailFrom\":\"jdoe%40example.com\",\"emailTo\":\"ann%40example.com\",\"emailSubject\":\"Activity+9\",\"emailBody\":\"See+attached\"}");
+            Assert.Contains("Email Sent", answer);
+            var eml = File.ReadAllText(Directory.GetFiles(mail, "*.eml").Single());
+            Assert.Contains("To: ann@example.com", eml);
+            Assert.Contains("Subject: Activity 9", eml);
+            Assert.Contains("Activity_9.pdf", eml);
+        }
+        finally { smtp.Stop(); }
     }
 }
