@@ -133,7 +133,7 @@ public class SitePagesTests : IClassFixture<PagesSite>
         var us = UserString();
         var refused = http.GetAsync(site.Url + "RENVAREL_SalesOpps.aspx?" + us).Result;
         Assert.Equal(HttpStatusCode.Found, refused.StatusCode);
-        Assert.Equal("/Unauthorized.aspx?" + us, refused.Headers.Location.OriginalString);
+        Assert.StartsWith("/Unauthorized.aspx?UserString=", refused.Headers.Location.OriginalString);   // with a user string made anew
 
         var page = http.GetAsync(site.Url + "Unauthorized.aspx?" + us).Result;
         var html = page.Content.ReadAsStringAsync().Result;
@@ -144,6 +144,6 @@ public class SitePagesTests : IClassFixture<PagesSite>
 
         var back = http.PostAsync(site.Url + "Unauthorized.aspx?" + us, new FormUrlEncodedContent(Form(html, "ctl00$ContentPlaceHolder1$Button1", "Return"))).Result;
         Assert.Equal(HttpStatusCode.Found, back.StatusCode);
-        Assert.EndsWith("ResultsHome.aspx?" + us, back.Headers.Location.OriginalString);
+        Assert.Matches("ResultsHome.aspx\\?UserString=[A-Z0-9]+$", back.Headers.Location.OriginalString);
     }
 }
