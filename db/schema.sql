@@ -40,9 +40,11 @@ CREATE TABLE IF NOT EXISTS RefProperties (Flags VarChar(50), RedForRequired VarC
 CREATE TABLE IF NOT EXISTS RefParent (Tab_LinkID Int);
 ALTER TABLE RefParent ADD COLUMN IF NOT EXISTS TableName VarChar(100), ADD COLUMN IF NOT EXISTS User_Reference VarChar(100), ADD COLUMN IF NOT EXISTS DefWhereClause VarChar(255), ADD COLUMN IF NOT EXISTS AddOnFly VarChar(1), ADD COLUMN IF NOT EXISTS ViewOnly VarChar(1), ADD COLUMN IF NOT EXISTS GridOnly VarChar(1), ADD COLUMN IF NOT EXISTS FormOnly VarChar(1), ADD COLUMN IF NOT EXISTS AutoSize VarChar(1), ADD COLUMN IF NOT EXISTS DefHeight Int, ADD COLUMN IF NOT EXISTS DefWidth Int, ADD COLUMN IF NOT EXISTS ReqColor Int, ADD COLUMN IF NOT EXISTS UnReqColor Int, ADD COLUMN IF NOT EXISTS CursorColor Int, ADD COLUMN IF NOT EXISTS HelpFile VarChar(255), ADD COLUMN IF NOT EXISTS HelpContextID Int, ADD COLUMN IF NOT EXISTS LookupContextID Int, ADD COLUMN IF NOT EXISTS SearchContextID Int, ADD COLUMN IF NOT EXISTS AdvSearchContextID Int, ADD COLUMN IF NOT EXISTS QBContextID Int, ADD COLUMN IF NOT EXISTS MergeContextID Int, ADD COLUMN IF NOT EXISTS DocumentContextID Int, ADD COLUMN IF NOT EXISTS EditorContextID Int, ADD COLUMN IF NOT EXISTS UseDetailStatus VarChar(1), ADD COLUMN IF NOT EXISTS Default2Search VarChar(100), ADD COLUMN IF NOT EXISTS BusLock VarChar(1), ADD COLUMN IF NOT EXISTS AuditTable VarChar(1), ADD COLUMN IF NOT EXISTS LeftGridWidth Int, ADD COLUMN IF NOT EXISTS HideAdd VarChar(1), ADD COLUMN IF NOT EXISTS HideDelete VarChar(1), ADD COLUMN IF NOT EXISTS HidePrint VarChar(1), ADD COLUMN IF NOT EXISTS HideReplicate VarChar(1), ADD COLUMN IF NOT EXISTS ShowLetters VarChar(1), ADD COLUMN IF NOT EXISTS Flags VarChar(50), ADD COLUMN IF NOT EXISTS WrapJustBeforeImportOfEachRecord VarChar(1);
 CREATE TABLE IF NOT EXISTS RefTab (Tab_LinkID Int, TabID Int, TabDescription VarChar(100));
+ALTER TABLE RefTab ADD COLUMN IF NOT EXISTS RowID Int NOT NULL AUTO_INCREMENT UNIQUE;
 CREATE TABLE IF NOT EXISTS RefColumn (Tab_LinkID Int);
 ALTER TABLE RefColumn ADD COLUMN IF NOT EXISTS Col_ID Int, ADD COLUMN IF NOT EXISTS Column_Ref Int, ADD COLUMN IF NOT EXISTS SLabel VarChar(100), ADD COLUMN IF NOT EXISTS CName VarChar(100), ADD COLUMN IF NOT EXISTS Description VarChar(255), ADD COLUMN IF NOT EXISTS CSize Int, ADD COLUMN IF NOT EXISTS CHeight Int, ADD COLUMN IF NOT EXISTS CMask VarChar(100), ADD COLUMN IF NOT EXISTS CMask_Char_Table VarChar(100), ADD COLUMN IF NOT EXISTS CType VarChar(1), ADD COLUMN IF NOT EXISTS CReq VarChar(1), ADD COLUMN IF NOT EXISTS CDefVal VarChar(255), ADD COLUMN IF NOT EXISTS CProp VarChar(50), ADD COLUMN IF NOT EXISTS CMaxChars Int, ADD COLUMN IF NOT EXISTS CUCase VarChar(1), ADD COLUMN IF NOT EXISTS CIntDigits Int, ADD COLUMN IF NOT EXISTS CDecDigits Int, ADD COLUMN IF NOT EXISTS CCombo VarChar(1), ADD COLUMN IF NOT EXISTS Encrypt VarChar(1), ADD COLUMN IF NOT EXISTS SuperEncrypt VarChar(1), ADD COLUMN IF NOT EXISTS CCNo VarChar(1), ADD COLUMN IF NOT EXISTS CTop Int, ADD COLUMN IF NOT EXISTS CLeft Int, ADD COLUMN IF NOT EXISTS Tab Int, ADD COLUMN IF NOT EXISTS SeqName VarChar(100), ADD COLUMN IF NOT EXISTS SeqFieldName VarChar(100), ADD COLUMN IF NOT EXISTS Visible VarChar(1), ADD COLUMN IF NOT EXISTS Enabled VarChar(1), ADD COLUMN IF NOT EXISTS Reference VarChar(1), ADD COLUMN IF NOT EXISTS Link_Tab_LinkID Int, ADD COLUMN IF NOT EXISTS Link_Col_ID Int, ADD COLUMN IF NOT EXISTS Link_Disp_Col_ID Int, ADD COLUMN IF NOT EXISTS LabelText VarChar(255), ADD COLUMN IF NOT EXISTS DefNull VarChar(1), ADD COLUMN IF NOT EXISTS InclTime VarChar(1), ADD COLUMN IF NOT EXISTS DefaultFocus VarChar(1), ADD COLUMN IF NOT EXISTS Container_Col_ID Int, ADD COLUMN IF NOT EXISTS Container_Tab Int, ADD COLUMN IF NOT EXISTS Container_CTop Int, ADD COLUMN IF NOT EXISTS Container_CLeft Int, ADD COLUMN IF NOT EXISTS FontName VarChar(50), ADD COLUMN IF NOT EXISTS FontSize Int, ADD COLUMN IF NOT EXISTS FontBold VarChar(1), ADD COLUMN IF NOT EXISTS FontItalic VarChar(1), ADD COLUMN IF NOT EXISTS ButtonType Int, ADD COLUMN IF NOT EXISTS UDFTabs Int, ADD COLUMN IF NOT EXISTS UDFTabsPerRow Int, ADD COLUMN IF NOT EXISTS TabIndex Int, ADD COLUMN IF NOT EXISTS UseRTF VarChar(1), ADD COLUMN IF NOT EXISTS CheckType VarChar(1), ADD COLUMN IF NOT EXISTS CImage VarChar(255), ADD COLUMN IF NOT EXISTS TabStop VarChar(1), ADD COLUMN IF NOT EXISTS MultiLine VarChar(1), ADD COLUMN IF NOT EXISTS LblFontName VarChar(50), ADD COLUMN IF NOT EXISTS LblFontSize Int, ADD COLUMN IF NOT EXISTS LblFontBold VarChar(1), ADD COLUMN IF NOT EXISTS LblFontItalic VarChar(1), ADD COLUMN IF NOT EXISTS DateSpinner VarChar(1), ADD COLUMN IF NOT EXISTS DateDrop VarChar(1), ADD COLUMN IF NOT EXISTS MemoLabelLeft VarChar(1), ADD COLUMN IF NOT EXISTS UseAMPM VarChar(1), ADD COLUMN IF NOT EXISTS SoundEx VarChar(1), ADD COLUMN IF NOT EXISTS SoundExFieldName VarChar(100), ADD COLUMN IF NOT EXISTS CustomFormat VarChar(50), ADD COLUMN IF NOT EXISTS ComboNotReq VarChar(1), ADD COLUMN IF NOT EXISTS URL VarChar(1), ADD COLUMN IF NOT EXISTS LineType Int, ADD COLUMN IF NOT EXISTS MinValue Int, ADD COLUMN IF NOT EXISTS `MaxValue` Int, ADD COLUMN IF NOT EXISTS ResizeField VarChar(1), ADD COLUMN IF NOT EXISTS AllowDblClick VarChar(1), ADD COLUMN IF NOT EXISTS DistanceFromBottom Int, ADD COLUMN IF NOT EXISTS NoBorder VarChar(1), ADD COLUMN IF NOT EXISTS HiddenField VarChar(1), ADD COLUMN IF NOT EXISTS Flags VarChar(50), ADD COLUMN IF NOT EXISTS QBField VarChar(1), ADD COLUMN IF NOT EXISTS LabelWidth Int;
-CREATE TABLE IF NOT EXISTS RefGrid (Tab_LinkID Int, Col_ID Int, Grid_Ref Int, SLabel VarChar(100), CSize Int, Display VarChar(1), Sort Int, SortSearch VarChar(1), SumField VarChar(1), Link VarChar(1), Link_Tab_LinkID Int, Link_Col_ID Int, Link_Disp_Col_ID Int);
+ALTER TABLE RefColumn ADD COLUMN IF NOT EXISTS ShowInImport VarChar(1);
+CREATE TABLE IF NOT EXISTS RefGrid (Tab_LinkID Int, Col_ID Int, Grid_Ref Int, SLabel VarChar(100), CSize Int, Display VarChar(1), Sort VarChar(1), SortSearch VarChar(1), SumField VarChar(1), Link VarChar(1), Link_Tab_LinkID Int, Link_Col_ID Int, Link_Disp_Col_ID Int);
 CREATE TABLE IF NOT EXISTS RefCombo (Tab_LinkID Int);
 ALTER TABLE RefCombo ADD COLUMN IF NOT EXISTS Col_ID Int, ADD COLUMN IF NOT EXISTS Combo_Ref Int, ADD COLUMN IF NOT EXISTS Combo_Tab_LinkID Int, ADD COLUMN IF NOT EXISTS Combo_Col_ID Int, ADD COLUMN IF NOT EXISTS Add_Col_ID Int, ADD COLUMN IF NOT EXISTS Col2Bind VarChar(1), ADD COLUMN IF NOT EXISTS Col2Sort VarChar(1), ADD COLUMN IF NOT EXISTS CSize Int, ADD COLUMN IF NOT EXISTS BranchCol VarChar(1), ADD COLUMN IF NOT EXISTS DispNode VarChar(1);
 CREATE TABLE IF NOT EXISTS RefUDFCombo (Tab_LinkID Int);
@@ -50,7 +52,7 @@ ALTER TABLE RefUDFCombo ADD COLUMN IF NOT EXISTS Col_ID Int, ADD COLUMN IF NOT E
 CREATE TABLE IF NOT EXISTS RefAddLinks (Tab_LinkID Int, Col_ID Int, Column_Ref Int, Grid_ID Int, Parent_Col_ID Int, Link_Tab_LinkID Int, Link_Col_ID Int, LinkType VarChar(1));
 CREATE TABLE IF NOT EXISTS RefGrids (Tab_LinkID Int, Grid_ID Int, Child_Tab_LinkID Int, Grid_Name VarChar(100), GridTab Int, GridTop Int, GridLeft Int, GridWidth Int, GridHeight Int, GridEdit VarChar(1), GridViewOnly VarChar(1), GridHideAdd VarChar(1), GridHideReplicate VarChar(1), GridHideDelete VarChar(1), GridHidePrint VarChar(1), UDFGrid VarChar(1), Container_Col_ID Int, Container_Tab Int, DefWhereClause VarChar(255), DistanceFromBottom Int, ResizeField VarChar(1), Flags VarChar(50));
 CREATE TABLE IF NOT EXISTS RefGridsLink (Tab_LinkID Int, Grid_ID Int, Col_ID Int, Child_Col_ID Int);
-CREATE TABLE IF NOT EXISTS RefGridsFields (Tab_LinkID Int, Grid_ID Int, Column_Ref Int, Child_Col_ID Int, SLabel VarChar(100), CSize Int, Sort Int, Link VarChar(1), Link_Tab_LinkID Int, Link_Col_ID Int, Link_Disp_Col_ID Int);
+CREATE TABLE IF NOT EXISTS RefGridsFields (Tab_LinkID Int, Grid_ID Int, Column_Ref Int, Child_Col_ID Int, SLabel VarChar(100), CSize Int, Sort VarChar(1), Link VarChar(1), Link_Tab_LinkID Int, Link_Col_ID Int, Link_Disp_Col_ID Int);
 CREATE TABLE IF NOT EXISTS RefDelete (Tab_LinkID Int, Col_ID Int, XRef_TableName VarChar(100), XRef_CName VarChar(100));
 CREATE TABLE IF NOT EXISTS RefDBSpecific (Tab_LinkID Int, DBType Int, SysRowIDType VarChar(1), SysRowID VarChar(100));
 CREATE TABLE IF NOT EXISTS LockTable (TableName VarChar(100), LockID VarChar(100), StaID VarChar(100), OpName VarChar(100));
@@ -95,15 +97,16 @@ CREATE TABLE IF NOT EXISTS Lookup_ContactTypes (Code VarChar(10) PRIMARY KEY, Ev
 ALTER TABLE Results_SystemConfiguration ADD COLUMN IF NOT EXISTS GeocodingKey VarChar(100);
 
 -- 040_ScreenWizard: the designer's own screens (its SWRef store, swref.mdb before): 1 screen definitions (RefParent),
--- 4 fields (RefColumn). CProp 'A' marks the key a new row is found by; Tab_LinkID and Column_Ref come from SeqNumbers.
-DELETE FROM RefParent WHERE Tab_LinkID IN (1,4);
-DELETE FROM RefColumn WHERE Tab_LinkID IN (1,4);
-DELETE FROM RefTab WHERE Tab_LinkID IN (1,4);
-DELETE FROM RefGrid WHERE Tab_LinkID IN (1,4);
-DELETE FROM RefGrids WHERE Tab_LinkID IN (1,4);
-DELETE FROM RefGridsLink WHERE Tab_LinkID IN (1,4);
-DELETE FROM RefGridsFields WHERE Tab_LinkID IN (1,4);
-DELETE FROM RefDBSpecific WHERE Tab_LinkID IN (1,4);
+-- 2 tabs (RefTab, keyed by RowID; a child grid of screen 1), 4 fields (RefColumn). CProp 'A' marks the key a new row
+-- is found by; Tab_LinkID and Column_Ref come from SeqNumbers.
+DELETE FROM RefParent WHERE Tab_LinkID IN (1,2,4);
+DELETE FROM RefColumn WHERE Tab_LinkID IN (1,2,4);
+DELETE FROM RefTab WHERE Tab_LinkID IN (1,2,4);
+DELETE FROM RefGrid WHERE Tab_LinkID IN (1,2,4);
+DELETE FROM RefGrids WHERE Tab_LinkID IN (1,2,4);
+DELETE FROM RefGridsLink WHERE Tab_LinkID IN (1,2,4);
+DELETE FROM RefGridsFields WHERE Tab_LinkID IN (1,2,4);
+DELETE FROM RefDBSpecific WHERE Tab_LinkID IN (1,2,4);
 INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (1, 'RefParent', 'Screen Definitions');
 INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (1, -1, 'N', 'Tab_LinkID');
 INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (1, 1, 'Screen Definitions');
@@ -112,6 +115,14 @@ INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (1, 2, 2, 'Table Name', 1500, 'Y', 0);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (1, 3, 3, 'Title', 1500, 'Y', 0);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (1, 4, 4, 'Description', 1500, 'Y', 0);
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (2, 'RefTab', 'Tabs', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (2, -1, 'N', 'RowID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (2, 1, 'Tabs');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CTop, CLeft, CSize, CHeight, Tab, TabIndex, Reference, Visible, Enabled, CReq, CProp) VALUES (2, 1, 201, 'RowID', 'Row', 'Row', 'A', 100, 1800, 1000, 285, 1, 1, 'N', 'N', 'N', 'N', 'A'), (2, 2, 202, 'Tab_LinkID', 'Screen Number', 'Screen Number', 'N', 100, 1800, 1000, 285, 1, 2, 'N', 'Y', 'Y', 'Y', NULL), (2, 3, 203, 'TabID', 'Tab Number', 'Tab Number', 'N', 500, 1800, 1000, 285, 1, 3, 'N', 'Y', 'Y', 'Y', NULL), (2, 4, 204, 'TabDescription', 'Caption', 'Caption', 'C', 900, 1800, 3000, 285, 1, 4, 'N', 'Y', 'Y', 'Y', NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Sort, Link_Tab_LinkID) VALUES (2, 3, 1, 'Tab Number', 1000, 'Y', 'A', 0), (2, 4, 2, 'Caption', 2000, 'Y', NULL, 0);
+INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab) VALUES (1, 1, 2, 'TABS', 1, 2500, 100, 1500, 5000, 0, 0);
+INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (1, 1, 1, 2);
+INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize, Sort) VALUES (1, 1, 1, 3, 'Tab', 1000, 'A'), (1, 1, 2, 4, 'Caption', 2000, NULL);
 INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (4, 'RefColumn', 'Fields');
 INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (4, -1, 'N', 'Column_Ref');
 INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (4, 1, 'Fields');

@@ -216,7 +216,7 @@ Public Class frmImportData
             'Get the file to import from
             .ShowDialog()
 
-            If InStr(1, .FileName, "\", CompareMethod.Text) = 0 Then Exit Sub
+            If InStr(1, .FileName, IO.Path.DirectorySeparatorChar, CompareMethod.Text) = 0 Then Exit Sub
 
             'Check the chosen file against the selected format. If no match, do nothing
             If IsValidSource() Then

@@ -166,7 +166,7 @@ Partial Public Class frmImportDataFields
 
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
         myParent.prgImport.Value = myParent.prgImport.Minimum
-        Hide()
+        DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
@@ -186,9 +186,10 @@ Partial Public Class frmImportDataFields
         Else
             myParent.prgImport.Value = myParent.prgImport.Minimum
 
-            ' Stays False on Cancel. Hide keeps the form and its data for the caller.
+            ' Stays False on Cancel. Ending the dialog by its result hides the form and keeps its data
+            ' for the caller (a Hide alone leaves the calling form disabled under Mono).
             M_blnSetupComplete = True
-            Hide()
+            DialogResult = System.Windows.Forms.DialogResult.OK
         End If
 
     End Sub
@@ -383,9 +384,9 @@ Partial Public Class frmImportDataFields
             errDisplay.ShowDialog()
             System.Windows.Forms.Application.DoEvents()
         End If
-        ' Example: 5 matching lines whose parse has UBound 2 give rows 0 to 5 and columns 0 to 2.
+        ' Example: 5 matching lines whose parse has UBound 2 give rows 0 to 4 and columns 0 to 2.
         ' The second pass fills rows from 0 with no gaps for skipped lines.
-        ReDim m_ArrFileData(l_lngCounter, l_lngNumOfFields)
+        ReDim m_ArrFileData(l_lngCounter - 1, l_lngNumOfFields)
         ReDim m_ArrSizeData(l_lngNumOfFields)
         'FOR displaying the progress  {begin}
         If Not myParent.prgImport.Visible Then

@@ -391,7 +391,7 @@ Partial Public Class ctlReference
 
         Dim intIndex As Integer = ctlCheck.Tag
 
-        PrintReportSubGrid(lblTitle.Text & ":  " & tabReference.TabPages(tabReference.SelectedIndex).Text, arrGridProp(intIndex), True)
+        PrintReportSubGrid(lblTitle.Text & ":  " & tabReference.TabPages(tabReference.SelectedIndex).Text, arrGridProp(intIndex, 13), True)
 
     End Sub
 

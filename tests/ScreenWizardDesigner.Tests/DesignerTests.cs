@@ -222,4 +222,55 @@ public class DesignerTests
         Assert.Contains("Tab caption", preview);
         form.Dispose();
     }
+
+    // Runs show(); the child screen that the grid menu opens (a modal frmRefModal) gets onOpen, then closes.
+    // Message boxes are answered Yes (or OK).
+    static void WhileChild(Action show, Action<object> onOpen)
+    {
+        var timer = new Timer { Interval = 100 };
+        timer.Tick += (s, e) =>
+        {
+            foreach (var f in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible).ToArray())
+            {
+                if (f.GetType().Name == "MessageBoxForm") { All(f).OfType<Button>().First(x => x.Text.Replace("&", "") == "Yes" || x.Text == "OK").PerformClick(); continue; }
+                onOpen(f.GetType().GetProperty("ctlReference1", Any | BindingFlags.IgnoreCase).GetValue(f));
+                f.Close();
+            }
+        };
+        timer.Start();
+        try { show(); } finally { timer.Stop(); }
+    }
+
+    [Fact]
+    public void AddsEditsAndDeletesATabOfAScreenDefinition()
+    {
+        var db = Connect();
+        Exec(db, "DELETE FROM RefParent WHERE Tab_LinkID = 952", "DELETE FROM RefTab WHERE Tab_LinkID = 952",
+            "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (952, 'RefTab', 'Tabbed')",
+            "INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (952, 1, 'Main')");
+        var form = Open(db, 1);
+        var ctl = Ref(form);
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, new object[] { true, "952", false, true });
+        var grid = (DataGridView)((object[,])ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl))[0, 13];
+        string[] Tabs() => grid.Rows.Cast<DataGridViewRow>().Where(r => !r.IsNewRow).Select(r => r.Cells[1].Value + "=" + r.Cells[2].Value).ToArray();
+        string[] Stored() { var r = Rows(db, "SELECT TabID, TabDescription FROM RefTab WHERE Tab_LinkID = 952 ORDER BY TabID"); return r == null ? new string[0] : Enumerable.Range(0, r.GetLength(0)).Select(i => r[i, 0] + "=" + r[i, 1]).ToArray(); }
+        Assert.Equal(new[] { "1=Main" }, Tabs());
+        ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, grid);
+        void Menu(string item) { ctl.GetType().GetMethod("GridAttr_" + item + "_Click", Any).Invoke(ctl, new object[] { null, EventArgs.Empty }); Application.DoEvents(); }
+
+        WhileChild(() => Menu("Add"), child => { Set(child, "TabID", 2); Set(child, "TabDescription", "Notes"); Press(child, "cmdSave_Click"); });
+        Assert.Equal(new[] { "1=Main", "2=Notes" }, Stored());
+        Assert.Equal(new[] { "1=Main", "2=Notes" }, Tabs());
+
+        grid.CurrentCell = grid.Rows[1].Cells[1];
+        WhileChild(() => Menu("Open"), child => { Set(child, "TabDescription", "Remarks"); Press(child, "cmdSave_Click"); });
+        Assert.Equal(new[] { "1=Main", "2=Remarks" }, Stored());
+
+        grid.CurrentCell = grid.Rows[1].Cells[1];
+        grid.ClearSelection();
+        grid.Rows[1].Selected = true;
+        WhileChild(() => Menu("Delete"), child => { });
+        Assert.Equal(new[] { "1=Main" }, Stored());
+        form.Dispose();
+    }
 }

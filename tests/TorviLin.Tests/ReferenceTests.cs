@@ -50,7 +50,7 @@ public class ReferenceTests
             "(902, 90201, 1, 'Name', 'NAME', 'Name', 'C', 'Y', 2000, 50, 100, 1500, 0, 1, 'Y', 'Y', 'N', 0, 0, 0), (902, 90202, 2, 'Amount', 'AMOUNT', 'Amount', 'N', 'N', 1000, 10, 500, 1500, 0, 2, 'Y', 'Y', 'N', 0, 0, 0), " +
             "(902, 90203, 3, 'Row', 'ROWID', 'Row', 'A', 'N', 1000, 10, 900, 1500, 0, 3, 'N', 'N', 'N', 0, 0, 0)",
             "UPDATE RefColumn SET CProp = 'A' WHERE Col_ID = 90203",
-            "INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Sort, Link_Tab_LinkID) VALUES (902, 90201, 1, 'Name', 1500, 'Y', 1, 0), (902, 90202, 2, 'Amount', 1000, 'Y', 0, 0)");
+            "INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Sort, Link_Tab_LinkID) VALUES (902, 90201, 1, 'Name', 1500, 'Y', 'A', 0), (902, 90202, 2, 'Amount', 1000, 'Y', 'N', 0)");
         return db;
     }
 
@@ -75,8 +75,7 @@ public class ReferenceTests
             }
         };
         timer.Start();
-        show();
-        timer.Stop();
+        try { show(); } finally { timer.Stop(); }
         return seen;
     }
 
@@ -246,10 +245,10 @@ public class ReferenceTests
         host.Close();
     }
 
-    [Fact]
-    public void TheChildGridShowsTheRecordsRowsAndItsMenuDeletesOne()
+    // Screen 902 with a child grid of notes (screen 904 over TVTNOTE): contact 1 has two notes.
+    static DataGridView SeedNotes(out clsCommonDBLayer db, out ctlReference reference, out Form host)
     {
-        var db = Seed();
+        db = Seed();
         Exec(db, "DROP TABLE IF EXISTS TVTNOTE", "CREATE TABLE TVTNOTE (ROWID Int AUTO_INCREMENT PRIMARY KEY, CONTACTID Int, NOTE VarChar(50))",
             "INSERT INTO TVTNOTE (CONTACTID, NOTE) VALUES (1, 'call back'), (1, 'sent offer'), (2, 'new')",
             "DELETE FROM RefParent WHERE Tab_LinkID = 904", "DELETE FROM RefColumn WHERE Tab_LinkID = 904", "DELETE FROM RefGrid WHERE Tab_LinkID = 904",
@@ -258,13 +257,20 @@ public class ReferenceTests
             "INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (904, -1, 'N', 'ROWID')",
             "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, SLabel, CName, Description, CType, CProp, Tab, TabIndex, Visible, Enabled, Reference, Link_Tab_LinkID, Container_Col_ID, Container_Tab) VALUES " +
             "(904, 90401, 1, 'Row', 'ROWID', 'Row', 'A', 'A', 0, 1, 'N', 'N', 'N', 0, 0, 0), (904, 90402, 2, 'Contact', 'CONTACTID', 'Contact', 'N', '', 0, 2, 'Y', 'Y', 'N', 0, 0, 0), (904, 90403, 3, 'Note', 'NOTE', 'Note', 'C', '', 0, 3, 'Y', 'Y', 'N', 0, 0, 0)",
+            "INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Sort, Link_Tab_LinkID) VALUES (904, 90403, 1, 'Note', 1500, 'Y', 'A', 0)",
             "INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab) VALUES (902, 1, 904, 'NOTES', 1, 1500, 100, 1500, 4000, 0, 0)",
             "INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (902, 1, 90203, 90402)",
             "INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize) VALUES (902, 1, 1, 90403, 'Note', 1500)");
-        var reference = Open(db, out var host);
-        var grid = (DataGridView)((object[,])Get(reference, "arrGridProp"))[0, 13];
-        string[] Notes() => grid.Rows.Cast<DataGridViewRow>().Where(r => !r.IsNewRow).Select(r => string.Join("|", r.Cells.Cast<DataGridViewCell>().Skip(1).Select(c => c.Value))).ToArray();
-        Assert.Equal(new[] { "call back", "sent offer" }, Notes());
+        reference = Open(db, out host);
+        return (DataGridView)((object[,])Get(reference, "arrGridProp"))[0, 13];
+    }
+    static string[] Notes(DataGridView grid) => grid.Rows.Cast<DataGridViewRow>().Where(r => !r.IsNewRow).Select(r => string.Join("|", r.Cells.Cast<DataGridViewCell>().Skip(1).Select(c => c.Value))).ToArray();
+
+    [Fact]
+    public void TheChildGridShowsTheRecordsRowsAndItsMenuDeletesOne()
+    {
+        var grid = SeedNotes(out var db, out var reference, out var host);
+        Assert.Equal(new[] { "call back", "sent offer" }, Notes(grid));
 
         Set(reference, "ctlCheck", grid);
         Call(reference, "GridAttr_Opening", null, new System.ComponentModel.CancelEventArgs());
@@ -272,9 +278,134 @@ public class ReferenceTests
         grid.ClearSelection();
         grid.Rows[0].Selected = true;
         WhileModal<Form>(() => Call(reference, "GridAttr_Delete_Click", null, EventArgs.Empty), Click("Yes"));
-        Assert.Equal(new[] { "sent offer" }, Notes());
+        Assert.Equal(new[] { "sent offer" }, Notes(grid));
         Assert.Equal(2, Rows(db, "SELECT NOTE FROM TVTNOTE").GetLength(0));
         Assert.Empty(unexpected);
+        host.Close();
+    }
+
+    // In the child screen's dialog (frmRefModal over screen 904), the note is set and saved.
+    static Action<frmRefModal> SaveNote(string note, List<string> seen) => f =>
+    {
+        var child = (ctlReference)Get(f, "ctlReference1");
+        seen.Add((string)Field(child, 2).Text);
+        Field(child, 2).Text = note;
+        Call(child, "cmdSave_Click", null, EventArgs.Empty);
+    };
+
+    [Fact]
+    public void TheGridMenuAddsARowThroughTheChildScreen()
+    {
+        var grid = SeedNotes(out var db, out var reference, out var host);
+        Set(reference, "ctlCheck", grid);
+        var seen = new List<string>();
+        Assert.NotNull(WhileModal(() => Call(reference, "GridAttr_Add_Click", null, EventArgs.Empty), SaveNote("call again", seen)));
+        Assert.Equal(new[] { "" }, seen);
+        Assert.Equal(new[] { "call back", "sent offer", "call again" }, Notes(grid));
+        Assert.Equal(1, Convert.ToInt32(Rows(db, "SELECT CONTACTID FROM TVTNOTE WHERE NOTE = 'call again'")[0, 0]));
+        Assert.Empty(unexpected);
+        host.Close();
+    }
+
+    [Fact]
+    public void TheGridMenuOpensTheSelectedRow()
+    {
+        var grid = SeedNotes(out var db, out var reference, out var host);
+        Set(reference, "ctlCheck", grid);
+        grid.CurrentCell = grid.Rows[1].Cells[1];
+        var seen = new List<string>();
+        WhileModal(() => Call(reference, "GridAttr_Open_Click", null, EventArgs.Empty), SaveNote("offer signed", seen));
+        Assert.Equal(new[] { "sent offer" }, seen);
+        Assert.Equal(new[] { "call back", "offer signed" }, Notes(grid));
+        Assert.Empty(unexpected);
+        host.Close();
+    }
+
+    [Fact]
+    public void TheGridMenuReplicatesTheSelectedRow()
+    {
+        var grid = SeedNotes(out var db, out var reference, out var host);
+        Set(reference, "ctlCheck", grid);
+        grid.CurrentCell = grid.Rows[0].Cells[1];
+        var seen = new List<string>();
+        WhileModal(() => Call(reference, "GridAttr_Replicate_Click", null, EventArgs.Empty), SaveNote("call back twice", seen));
+        Assert.Equal(new[] { "call back" }, seen);
+        Assert.Equal(new[] { "call back", "sent offer", "call back twice" }, Notes(grid));
+        Assert.Empty(unexpected);
+        host.Close();
+    }
+
+    [Fact]
+    public void TheGridMenuShowsTheGridsProperties()
+    {
+        var grid = SeedNotes(out var db, out var reference, out var host);
+        Set(reference, "ctlCheck", grid);
+        string name = null;
+        WhileModal<frmAttributes>(() => Call(reference, "GridAttr_Properties_Click", null, EventArgs.Empty), f => name = f.FieldName);
+        Assert.StartsWith("Grid (", name);
+        Assert.Empty(unexpected);
+        host.Close();
+    }
+
+    static IEnumerable<Control> Descendants(Control c) => c.Controls.Cast<Control>().SelectMany(x => new[] { x }.Concat(Descendants(x)));
+
+    // Import: a tab-separated file (each field followed by a tab) whose first column goes to Name
+    // and second to Amount. The file is picked in the file dialog; the messages are kept.
+    [Fact]
+    public void ImportsRecordsFromATextFile()
+    {
+        var db = Seed();
+        Exec(db, "UPDATE RefColumn SET ShowInImport = 'Y' WHERE Tab_LinkID = 902 AND Col_ID IN (90201, 90202)");
+        var file = Path.Combine(Path.GetTempPath(), "tvtimport.tsv");
+        File.WriteAllText(file, "Dee\t5\t\nEve\t6\t\n");
+        var reference = Open(db, out var host);
+        var shown = new List<string>();
+        bool started = false;
+        int waited = 0;
+        var timer = new Timer { Interval = 50 };
+        timer.Tick += (s, e) =>
+        {
+            foreach (var f in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible).ToArray())
+            {
+                if (f is frmImportData import)
+                {
+                    // A form that stays open 10 s after its Exit is closed here and the test fails.
+                    if (started) { if (++waited > 200) { shown.Add("still open"); import.DialogResult = DialogResult.Cancel; } continue; }
+                    started = true;
+                    import.BeginInvoke(new Action(() =>
+                    {
+                        Call(import, "cmdSelectSource_Click", null, EventArgs.Empty);
+                        Call(import, "cmdSelectFields_Click", null, EventArgs.Empty);
+                        Call(import, "cmdImport_Click", null, EventArgs.Empty);
+                        Call(import, "cmdExit_Click", null, EventArgs.Empty);
+                    }));
+                }
+                else if (f is frmImportDataFields fields)
+                {
+                    var map = (DataGridView)Get(fields, "MSFlexGrid1");
+                    map.Rows[0].Cells[3].Value = "Name";
+                    map.Rows[1].Cells[3].Value = "Amount";
+                    Call(fields, "cmdOK_Click", null, EventArgs.Empty);
+                }
+                else if (f.GetType().Name == "DialogForm")
+                {
+                    var all = Descendants(f).ToArray();
+                    all.OfType<ComboBox>().First(c => c.DropDownStyle == ComboBoxStyle.DropDown).Text = file;
+                    all.OfType<Button>().First(b => b.Text.Replace("&", "") == "Open").PerformClick();
+                }
+                else
+                {
+                    shown.Add(f.GetType().Name == "MessageBoxForm" ? (string)Get(f, "msgbox_text") : f.GetType().Name);
+                    f.Close();
+                }
+            }
+        };
+        timer.Start();
+        try { Call(reference, "cmdImport_Click", null, EventArgs.Empty); } finally { timer.Stop(); }
+        Assert.Equal(new[] { "Ann=10", "Bob=3", "Dee=5", "Eve=6" }, Table(db));
+        Assert.Contains("Dee|5", List(reference));
+        Assert.Contains(shown, m => m.Contains("You have Imported 2 Records!"));
+        Assert.DoesNotContain("still open", shown);
         host.Close();
     }
 }
