@@ -232,3 +232,16 @@ CREATE TABLE IF NOT EXISTS Lookup_OpportunityStatus (Code VarChar(20) NOT NULL P
 CREATE TABLE IF NOT EXISTS Lookup_OpportunityStage (Code VarChar(20) NOT NULL PRIMARY KEY, Description VarChar(100));
 -- the grid's saved layout per user (UserSettings: SettingName, SettingValue).
 CREATE TABLE IF NOT EXISTS UserSettings (SettingName VarChar(255) NOT NULL PRIMARY KEY, SettingValue Text);
+
+-- 061_TSheets (ConstantContact.GetQBMSInfo, the card gateway of 020's Events_Payment): the merchant's gateway settings.
+ALTER TABLE Results_ERP_Settings ADD COLUMN IF NOT EXISTS QBMS_AppID VarChar(100), ADD COLUMN IF NOT EXISTS QBMS_AppLogin VarChar(100), ADD COLUMN IF NOT EXISTS QBMS_ConnectionTicket VarChar(255), ADD COLUMN IF NOT EXISTS QBMS_ProductionYN VarChar(1), ADD COLUMN IF NOT EXISTS CC_PaymentType VarChar(50);
+-- 061_TSheets (Lib_SW_Results: an invoice line's recalculation and save, an activity's save into its project; types as 034's mapping classes).
+CREATE TABLE IF NOT EXISTS Results_Products (ProductCode VarChar(35) NOT NULL PRIMARY KEY);
+ALTER TABLE Results_Products ADD COLUMN IF NOT EXISTS ProductDescription Text, ADD COLUMN IF NOT EXISTS ProductInformation VarChar(254), ADD COLUMN IF NOT EXISTS UnitOfMeasure VarChar(5), ADD COLUMN IF NOT EXISTS Weight Double, ADD COLUMN IF NOT EXISTS Cost Decimal(19,4), ADD COLUMN IF NOT EXISTS Price Decimal(19,4), ADD COLUMN IF NOT EXISTS Taxable VarChar(1), ADD COLUMN IF NOT EXISTS Service VarChar(1), ADD COLUMN IF NOT EXISTS TrackQtyOnHand VarChar(1), ADD COLUMN IF NOT EXISTS QtyOnHand Double, ADD COLUMN IF NOT EXISTS SoldQtyToDate Double, ADD COLUMN IF NOT EXISTS SoldLastDate DateTime;
+ALTER TABLE Results_Orders ADD COLUMN IF NOT EXISTS TaxRate Double, ADD COLUMN IF NOT EXISTS TaxableAmount Decimal(19,4), ADD COLUMN IF NOT EXISTS TaxAmount Decimal(19,4), ADD COLUMN IF NOT EXISTS PaymentAmount Decimal(19,4);
+ALTER TABLE Results_OrdersDetail ADD COLUMN IF NOT EXISTS ContactID Int, ADD COLUMN IF NOT EXISTS ProductCode VarChar(35), ADD COLUMN IF NOT EXISTS QtyOrdered Double, ADD COLUMN IF NOT EXISTS QtyShipped Double, ADD COLUMN IF NOT EXISTS TotalPrice Decimal(19,4), ADD COLUMN IF NOT EXISTS Taxable VarChar(1), ADD COLUMN IF NOT EXISTS TaxAmount Decimal(19,4);
+CREATE TABLE IF NOT EXISTS Results_Payments (PaymentID Int NOT NULL PRIMARY KEY);
+ALTER TABLE Results_Payments ADD COLUMN IF NOT EXISTS ContactID Int, ADD COLUMN IF NOT EXISTS InvoiceID Int, ADD COLUMN IF NOT EXISTS PaymentAmount Decimal(19,4), ADD COLUMN IF NOT EXISTS PaymentDate DateTime;
+ALTER TABLE Results_Contacts ADD COLUMN IF NOT EXISTS InvLastDetailAdded Int;
+ALTER TABLE Results_Activities ADD COLUMN IF NOT EXISTS CategoryCode VarChar(85), ADD COLUMN IF NOT EXISTS Notes Text, ADD COLUMN IF NOT EXISTS UpdatedBy VarChar(20);
+ALTER TABLE Lookup_ActivityTypes ADD COLUMN IF NOT EXISTS UpdateProjectStageTo VarChar(20);

@@ -755,7 +755,8 @@ OpenConnection_ErrorHandler:
                                 l_objDataTable = l_objDataSet.Tables(0)
                             Else
                                 l_objDataSet = New DataSet
-                                l_odbcDBAdapter.FillSchema(l_objDataSet, SchemaType.Mapped)
+                                ' Mono's ODBC FillSchema (its key-info query) crashes the MariaDB driver: the columns come from the data call.
+                                l_objDataSet.Tables.Add(l_objDataTable.Clone())
                                 If Err.Number <> 0 Then GoTo OpenSQL_ErrorHandler
                                 On Error GoTo 0
                                 l_objDataTable = l_objDataSet.Tables(0)

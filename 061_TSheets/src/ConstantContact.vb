@@ -30,9 +30,9 @@ Public Module ConstantContact
 
 
             strRequestFile = System.Web.HttpContext.Current.Request.PhysicalPath
+            strRequestFile = Replace(strRequestFile, "/", "\")
             lngLastBSPos = InStrRev(strRequestFile, "\")
             If lngLastBSPos > 1 Then strRequestFile = Left(strRequestFile, lngLastBSPos)
-            strRequestFile = Replace(strRequestFile, "/", "\")
             ' The page's folder is always prepended, so l_strXMLFile must be relative. Page
             ' C:\site\app\Pay.aspx with "X.txt" gives C:\site\app\..\Scripts\XML\X.txt.
             l_strXMLFile = strRequestFile & l_strXMLFile
@@ -126,6 +126,8 @@ Public Module ConstantContact
         ' The production host is used only after GetQBMSInfo has set g_bln_QBMS_Production; until
         ' then requests go to the test host.
         If g_bln_QBMS_Production Then m_strQBMS_Http = Replace(m_strQBMS_Http, ".ptc", "")
+        ' The gateway can be set (appSetting QBMSUrl), e.g. to the stand-in on this machine.
+        If Not String.IsNullOrEmpty(System.Configuration.ConfigurationManager.AppSettings("QBMSUrl")) Then m_strQBMS_Http = System.Configuration.ConfigurationManager.AppSettings("QBMSUrl")
     End Function
 
     'Loading in a QB XML File into the global variable XMlRequest

@@ -143,7 +143,7 @@ Partial Public Module Lib_SW_Results
         End If
         'End for HTD
         ' Set Client Year
-        If Sys.DBType = CommonSystem.clsSystem.DBTypeType.DBSqlServer Then
+        If Sys.DBType = CommonSystem.clsSystem.DBTypeType.DBAccess Then
             Str_year = "Year(Now)"
         Else
             Str_year = "Year({fn Now()})"

@@ -217,7 +217,7 @@ Partial Public Module Lib_SW_Results
                                           r_strSQL As String, _
                                           Optional r_varArryReturned As Object = Nothing) As Boolean
 
-        Dim strMessage As String = ""
+        Dim strMessage As Object = Nothing
         Dim blnReturnStatus As Boolean = False
 
         If sys.objCommonDB.OpenSQL(r_strSQL, r_varArryReturned, strMessage, False) Then

@@ -36,6 +36,26 @@ public class GeocodePage : IHttpHandler
     }
 }
 
+// Charges a card the way 020's Events_Payment does: the gateway settings from Results_ERP_Settings, then its
+// parameter rows sent through the request template (the page lies in ~/Events, the templates in ~/Scripts/XML).
+public class ChargePage : IHttpHandler
+{
+    public bool IsReusable => false;
+    public void ProcessRequest(HttpContext context)
+    {
+        var sys = new clsSystem();
+        ResultsCommon.SetCommonDBConnection(ref sys, ref sys.objCommonDB, ref sys.objRefCommonDB, false);
+        string paymentType = "";
+        var info = ConstantContact.GetQBMSInfo(sys.objCommonDB, ref paymentType);
+        var q = context.Request.QueryString;
+        var p = new string[41, 2];
+        p[8, 1] = q["card"]; p[9, 1] = "03"; p[10, 1] = q["year"]; p[11, 1] = "0"; p[12, 1] = q["amount"]; p[13, 1] = "Ann Lee";
+        p[14, 1] = "2 Mill Rd"; p[15, 1] = "YO1"; p[17, 1] = "767"; p[26, 1] = "0_" + Guid.NewGuid();
+        var rs = (System.Xml.XmlElement)ConstantContact.QBMS_SendRequest("QBMS_ChargeRequest.txt", p, info).GetElementsByTagName("CustomerCreditCardChargeRs")[0];
+        context.Response.Write(rs.GetAttribute("statusCode") + "|" + rs.GetAttribute("statusMessage") + "|" + paymentType);
+    }
+}
+
 // A page with a pinEdit editor in its form; the posted text comes back in the response.
 public class EditPage : System.Web.UI.Page
 {
@@ -57,6 +77,18 @@ public class EditPage : System.Web.UI.Page
 // The pages' base class and the QuickAdd web service, served by the IIS stand-in's ASP.NET host (stubs/WebHost).
 public class PageTests
 {
+    // Two free ports for the gateway and geocoding stand-ins, both held while they are picked so they differ.
+    static readonly int[] Ports = FreePorts();
+    static readonly int QbmsPort = Ports[0], GeoPort = Ports[1];
+    static int[] FreePorts()
+    {
+        var ls = new[] { new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0), new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0) };
+        foreach (var l in ls) l.Start();
+        var ports = ls.Select(l => ((System.Net.IPEndPoint)l.LocalEndpoint).Port).ToArray();
+        foreach (var l in ls) l.Stop();
+        return ports;
+    }
+
     static readonly Lazy<AppHost> Site = new Lazy<AppHost>(() =>
     {
         var dir = Path.Combine(Path.GetTempPath(), "site-" + Guid.NewGuid().ToString("N"));
@@ -65,10 +97,12 @@ public class PageTests
         foreach (var f in Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)) File.Copy(f, Path.Combine(dir, "bin", Path.GetFileName(f)));
         Directory.CreateDirectory(Path.Combine(dir, "editor"));
         foreach (var f in Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "editor"))) File.Copy(f, Path.Combine(dir, "editor", Path.GetFileName(f)));
+        Directory.CreateDirectory(Path.Combine(dir, "Scripts", "XML"));
+        foreach (var f in Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Scripts", "XML"))) File.Copy(f, Path.Combine(dir, "Scripts", "XML", Path.GetFileName(f)));
         var ini = Path.Combine(dir, "Results_R4W.ini");
         File.WriteAllText(ini, "ODBCDSName=Results\r\nODBCUserID=results\r\nODBCPassword=results\r\n");
-        File.WriteAllText(Path.Combine(dir, "web.config"), "<?xml version=\"1.0\"?><configuration><appSettings><add key=\"IniFile\" value=\"" + ini + "\"/><add key=\"GeocodingUrl\" value=\"http://127.0.0.1:18062/maps/api/geocode/json\"/></appSettings>" +
-            "<system.web><compilation debug=\"true\"/><httpRuntime requestValidationMode=\"2.0\"/><pages validateRequest=\"false\"/><httpHandlers><add verb=\"*\" path=\"Home.aspx\" type=\"SecuredPage, TSheets.Tests\"/><add verb=\"*\" path=\"Geocode.ashx\" type=\"GeocodePage, TSheets.Tests\"/><add verb=\"*\" path=\"Edit.aspx\" type=\"EditPage, TSheets.Tests\"/></httpHandlers></system.web></configuration>");
+        File.WriteAllText(Path.Combine(dir, "web.config"), "<?xml version=\"1.0\"?><configuration><appSettings><add key=\"IniFile\" value=\"" + ini + "\"/><add key=\"GeocodingUrl\" value=\"http://127.0.0.1:" + GeoPort + "/maps/api/geocode/json\"/><add key=\"QBMSUrl\" value=\"http://127.0.0.1:" + QbmsPort + "/j/AppGateway\"/></appSettings>" +
+            "<system.web><compilation debug=\"true\"/><httpRuntime requestValidationMode=\"2.0\"/><pages validateRequest=\"false\"/><httpHandlers><add verb=\"*\" path=\"Home.aspx\" type=\"SecuredPage, TSheets.Tests\"/><add verb=\"*\" path=\"Geocode.ashx\" type=\"GeocodePage, TSheets.Tests\"/><add verb=\"*\" path=\"Edit.aspx\" type=\"EditPage, TSheets.Tests\"/><add verb=\"*\" path=\"Charge.ashx\" type=\"ChargePage, TSheets.Tests\"/></httpHandlers></system.web></configuration>");
         File.WriteAllText(Path.Combine(dir, "ResultsQuickAdd.asmx"), "<%@ WebService Language=\"VB\" Class=\"ResultsQuickAdd\" %>");
         return (AppHost)System.Web.Hosting.ApplicationHost.CreateApplicationHost(typeof(AppHost), "/", dir);
     });
@@ -138,12 +172,26 @@ public class PageTests
     [Fact]
     public void GeocodeAddressFindsAContactsAddress()
     {
-        using (var geo = new Geocoding.StandIn.GeocodingServer(18062))
+        using (var geo = new Geocoding.StandIn.GeocodingServer(GeoPort))
         {
             geo.Add("High St Leeds LS1", 53.7965, -1.5478);
             SiteTests.Exec("DELETE FROM Results_SystemConfiguration", "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('k1')");
             Assert.Equal("OK|53.7965|-1.5478|", Encoding.UTF8.GetString(Get("Geocode.ashx", "line1=1+High+St&city=Leeds&zip=LS1").Body));
             Assert.Equal("ZERO_RESULTS|||", Encoding.UTF8.GetString(Get("Geocode.ashx", "line1=9+Nowhere+Rd&city=York&zip=YO1").Body));
+        }
+    }
+
+    [Fact]
+    public void ACardChargeIsApprovedByTheGatewayAndABadCardDeclined()
+    {
+        SiteTests.Exec("DELETE FROM Results_ERP_Settings", "INSERT INTO Results_ERP_Settings (QBMS_AppID, QBMS_AppLogin, QBMS_ConnectionTicket, QBMS_ProductionYN, CC_PaymentType) VALUES ('1', 'shop.example', 'TKT-1', 'N', 'VISA')");
+        using (var gateway = new QBMS.StandIn.GatewayServer(QbmsPort, "shop.example", "TKT-1"))
+        {
+            var year = (DateTime.Today.Year + 2).ToString();
+            Assert.Equal("0|Status OK|VISA", Encoding.UTF8.GetString(Get("Events/Charge.ashx", "card=4111111111111111&year=" + year + "&amount=25.5").Body));
+            Assert.Equal(new[] { "Ann Lee 25.50" }, gateway.Charges);
+            Assert.Equal("10401|Request was declined.|VISA", Encoding.UTF8.GetString(Get("Events/Charge.ashx", "card=4111111111111112&year=" + year + "&amount=25.5").Body));
+            Assert.Single(gateway.Charges);
         }
     }
 
