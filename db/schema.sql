@@ -245,3 +245,6 @@ ALTER TABLE Results_Payments ADD COLUMN IF NOT EXISTS ContactID Int, ADD COLUMN 
 ALTER TABLE Results_Contacts ADD COLUMN IF NOT EXISTS InvLastDetailAdded Int;
 ALTER TABLE Results_Activities ADD COLUMN IF NOT EXISTS CategoryCode VarChar(85), ADD COLUMN IF NOT EXISTS Notes Text, ADD COLUMN IF NOT EXISTS UpdatedBy VarChar(20);
 ALTER TABLE Lookup_ActivityTypes ADD COLUMN IF NOT EXISTS UpdateProjectStageTo VarChar(20);
+
+-- 028_Results integrations (OutlookHelper.SendContacts): the contact type's description, written into the Outlook contact's categories.
+ALTER TABLE Lookup_ContactTypes ADD COLUMN IF NOT EXISTS Description VarChar(50);

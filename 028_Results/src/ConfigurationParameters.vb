@@ -465,6 +465,9 @@ Public Class ConfigurationParameters
     '
     <INI("CFG_CURRENCY_SYMBOL")> Public CurrencySymbol As String = ""
 
+    ' The TSheets API address (rest.tsheets.com when empty), e.g. the stand-in on this machine.
+    <INI("TSHEETS_BASEURI")> Public TSheetsBaseUri As String = ""
+
     ''' <summary>
     ''' The body is empty, but the field initializers run as part of this constructor. Every new
     ''' instance therefore starts from the defaults shown here. Fields declared without an

@@ -50,6 +50,7 @@ Public Class clsTSheets
 
     Private Sub InitializeObject()
         Try
+            If Not String.IsNullOrEmpty(Program.Sys.Configuration.TSheetsBaseUri) Then _baseUri = Program.Sys.Configuration.TSheetsBaseUri
             Dim strSQL As String = "SELECT TSheetsClientID, TSheetsClientSecret, TSheetsRedirectUri, TSheetsToken, TSheetsRefreshToken FROM Results_SystemConfiguration"
             Dim objRetrieve As CommonDBLayer.Arrayset = New CommonDBLayer.Arrayset
             If _objCommonDB.OpenArraySet(strSQL, objRetrieve) AndAlso Not objRetrieve.IsEmptySet Then

@@ -55,6 +55,8 @@ namespace Microsoft.Office.Interop.Outlook
         public Folders Folders { get; } = new Folders();
         public object MAPIOBJECT => this;
         public MAPIFolder GetDefaultFolder(OlDefaultFolders FolderType) => defaults[FolderType];
+        /// <summary>Opens a personal folders file as one more store, named after the file.</summary>
+        public void AddStore(object Store) => Folders.list.Add(new Folder(Application, Path.GetFileNameWithoutExtension(Convert.ToString(Store)), this, OlItemType.olMailItem, Guid.NewGuid().ToString("N").ToUpper()));
         public object GetItemFromID(string EntryIDItem, object EntryIDStore = null)
         {
             IEnumerable<MAPIFolder> All(Folders fs) => fs.list.SelectMany(f => new[] { f }.Concat(All(f.Folders)));
@@ -86,7 +88,9 @@ namespace Microsoft.Office.Interop.Outlook
         public MAPIFolder Add(string Name, object Type = null)
         {
             var owner = parentFolder ?? throw new COMException("Cannot create a folder here.");
-            var f = new Folder(owner.Application, Name, owner, Type == null ? owner.DefaultItemType : (OlItemType)Type, owner.StoreID);
+            // Type is the kind of folder (OlDefaultFolders: 9 calendar, 10 contacts, 13 tasks, else mail).
+            var kind = Type == null ? owner.DefaultItemType : Type is OlItemType t ? t : Convert.ToInt32(Type) == 9 ? OlItemType.olAppointmentItem : Convert.ToInt32(Type) == 10 ? OlItemType.olContactItem : Convert.ToInt32(Type) == 13 ? OlItemType.olTaskItem : OlItemType.olMailItem;
+            var f = new Folder(owner.Application, Name, owner, kind, owner.StoreID);
             list.Add(f);
             return f;
         }
@@ -107,18 +111,17 @@ namespace Microsoft.Office.Interop.Outlook
             item.Save();
             return item;
         }
-        /// <summary>Filters of the form [Property] = "value" (and, or); the first matching item or null.</summary>
+        /// <summary>Filters of the form [Property] = "value" joined by and, or and brackets ([Customer ID] is CustomerID); the first matching item or null.</summary>
         public object Find(string Filter)
         {
-            var terms = Regex.Matches(Filter, "\\[(\\w+)\\]\\s*=\\s*(\"[^\"]*\"|'[^']*'|\\S+)").Cast<Match>().ToList();
-            if (terms.Count == 0) throw new COMException("Cannot parse condition. Error at \"" + Filter + "\".");
-            bool or = Regex.IsMatch(Filter, "\\]\\s*=.*\\bor\\b", RegexOptions.IgnoreCase);
+            const string term = "\\[([\\w ]+)\\]\\s*=\\s*(\"[^\"]*\"|'[^']*'|[^\\s)]+)";
+            if (!Regex.IsMatch(Filter, term)) throw new COMException("Cannot parse condition. Error at \"" + Filter + "\".");
             bool Has(ItemBase i, Match t)
             {
-                var p = i.GetType().GetProperty(t.Groups[1].Value);
+                var p = i.GetType().GetProperty(t.Groups[1].Value.Replace(" ", ""));
                 return p != null && string.Equals(Convert.ToString(p.GetValue(i)), t.Groups[2].Value.Trim('"', '\''), StringComparison.OrdinalIgnoreCase);
             }
-            return list.FirstOrDefault(i => or ? terms.Any(t => Has(i, t)) : terms.All(t => Has(i, t)));
+            return list.FirstOrDefault(i => (bool)new System.Data.DataTable().Compute(Regex.Replace(Filter, term, t => Has(i, t) ? "true" : "false"), null));
         }
         public IEnumerator GetEnumerator() => list.GetEnumerator();
     }
@@ -325,6 +328,9 @@ namespace Microsoft.Office.Interop.Outlook
         public string CompanyName { get; set; } = "";
         public string JobTitle { get; set; } = "";
         public string CustomerID { get; set; } = "";
+        public string User1 { get; set; } = "";
+        public string WebPage { get; set; } = "";
+        public string BusinessAddressStreet { get; set; } = "";
         public string OrganizationalIDNumber { get; set; } = "";
         public string Email1Address { get; set; } = "";
         public string BusinessTelephoneNumber { get; set; } = "";

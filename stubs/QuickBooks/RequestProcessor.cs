@@ -28,6 +28,8 @@ namespace QBXMLRP2Lib
         public string BeginSession(string qbFileName, QBFileMode reqFileMode)
         {
             if (!open) throw new COMException("Connection not open");
+            // The company file named must exist, as QuickBooks opens it (0x80040406: the file does not exist).
+            if (qbFileName != "" && !System.IO.File.Exists(qbFileName)) throw new COMException("Could not find the QuickBooks company data file " + qbFileName, unchecked((int)0x80040406));
             return Guid.NewGuid().ToString("B");
         }
         public void EndSession(string ticket) { }
@@ -53,7 +55,7 @@ namespace QBXMLRP2Lib
                 else if (kind.EndsWith("Query"))
                 {
                     var type = kind.Substring(0, kind.Length - 5);
-                    if (type == "Host") r.Add(Status(0, "Status OK"), new XElement("HostRet", new XElement("ProductName", "QuickBooks stand-in"), new XElement("QBFileMode", "MultiUser")));
+                    if (type == "Host") r.Add(Status(0, "Status OK"), new XElement("HostRet", new XElement("ProductName", "QuickBooks stand-in"), new XElement("SupportedQBXMLVersion", "2.0"), new XElement("SupportedQBXMLVersion", "13.0"), new XElement("QBFileMode", "MultiUser")));
                     else if (held.TryGetValue(type, out var list) && list.Count > 0) r.Add(Status(0, "Status OK"), list);
                     else r.Add(Status(1, "A query request did not find a matching object in QuickBooks"));
                 }

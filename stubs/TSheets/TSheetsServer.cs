@@ -71,7 +71,7 @@ namespace TSheets.StandIn
                 var found = new JObject(rows.Select(r => new JProperty((string)r["id"], r)));
                 var jobcodes = new JObject(rows.Where(r => r["jobcode_id"] != null).Select(r => (int)r["jobcode_id"]).Distinct()
                     .Where(id => List("jobcodes").ContainsKey(id)).Select(id => new JProperty(id.ToString(), List("jobcodes")[id])));
-                Write(ctx, 200, new JObject(new JProperty("results", new JObject(new JProperty(name, found))),
+                Write(ctx, 200, new JObject(new JProperty("results", new JObject(new JProperty(name == "current_user" ? "users" : name, found))), // current_user answers as a users list
                     new JProperty("more", false), new JProperty("supplemental_data", new JObject(new JProperty("jobcodes", jobcodes)))));
                 return;
             }

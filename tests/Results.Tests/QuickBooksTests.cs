@@ -1,0 +1,30 @@
+using System.IO;
+using Results;
+using Xunit;
+
+// QuickBooks integration (QBI) against the qbXML request processor stand-in.
+public class QuickBooksTests
+{
+    // Mono runs a module's type initializer when a method that reads it is compiled; QBIGlobals' needs the started program.
+    public QuickBooksTests() { Integration.Start(); }
+
+    [Fact]
+    public void The_connection_check_reads_the_qbXML_versions_of_the_configured_company_file()
+    {
+        var company = Path.Combine(Path.GetTempPath(), "h22-company.qbw");
+        File.WriteAllText(company, "");
+        QBIXML.SetQBIMainVariables();
+        QBIIni.WriteIniParam("[QBI]", "QBI_QBDataFile", company);
+        QBIXML.SetQBIMainVariables();
+        Assert.Equal(company, QBIGlobals.g_strQBDataFile);
+        string ver = "";
+        Assert.True(QBIMain.CheckQBConnection(ref ver));
+        Assert.Equal("13.0", QBIGlobals.g_strMaxXMLVersion);
+        Assert.Equal("1", QBIIni.GetIniParam("[QBI]", "QBI_QB13orHigher"));
+
+        // With no company file configured nothing is asked of QuickBooks, and the check fails.
+        QBIGlobals.g_strQBDataFile = "";
+        Assert.False(QBIXML.GetQBVersionCheckConnection(ref ver));
+        Assert.Equal("", QBIGlobals.g_strXmlResponse);
+    }
+}
