@@ -248,3 +248,15 @@ ALTER TABLE Lookup_ActivityTypes ADD COLUMN IF NOT EXISTS UpdateProjectStageTo V
 
 -- 028_Results integrations (OutlookHelper.SendContacts): the contact type's description, written into the Outlook contact's categories.
 ALTER TABLE Lookup_ContactTypes ADD COLUMN IF NOT EXISTS Description VarChar(50);
+
+-- 035_ASP (mContactAdd.AddContact: every column it sets on the new contact).
+ALTER TABLE Results_Contacts ADD COLUMN IF NOT EXISTS Email2 VarChar(100);
+-- 035_ASP (mContactDetails.GetContactDetails) and 045_ASP (Info_Activities): the contact's sales rep, its activities and groups.
+ALTER TABLE Results_Contacts ADD COLUMN IF NOT EXISTS ContactSalesRep VarChar(50);
+ALTER TABLE Lookup_ContactTypes ADD COLUMN IF NOT EXISTS Description VarChar(100);
+ALTER TABLE Lookup_ActivityTypes ADD COLUMN IF NOT EXISTS Description VarChar(100);
+ALTER TABLE Results_Activities ADD COLUMN IF NOT EXISTS StartDateTime DateTime, ADD COLUMN IF NOT EXISTS EndDateTime DateTime,
+  ADD COLUMN IF NOT EXISTS Location VarChar(255), ADD COLUMN IF NOT EXISTS ActivityStatus VarChar(50), ADD COLUMN IF NOT EXISTS CategoryCode VarChar(20),
+  ADD COLUMN IF NOT EXISTS BillableActivity VarChar(1), ADD COLUMN IF NOT EXISTS BillQuantity Decimal(19,4), ADD COLUMN IF NOT EXISTS UpdatedOn DateTime,
+  ADD COLUMN IF NOT EXISTS UpdatedBy VarChar(50), ADD COLUMN IF NOT EXISTS BilledInvoiceID Int;
+ALTER TABLE Results_ContactCategories ADD COLUMN IF NOT EXISTS EffectiveDate DateTime, ADD COLUMN IF NOT EXISTS ExpirationDate DateTime, ADD COLUMN IF NOT EXISTS Remarks Text;

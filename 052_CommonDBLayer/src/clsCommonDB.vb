@@ -200,7 +200,8 @@ Public Class clsCommonDB
     ''' <summary>
     ''' The ODBC path reaches MariaDB, which lacks some T-SQL that the callers write. Right before a
     ''' command runs: SELECT TOP n becomes LIMIT n, IsNull(a, b) IFNULL(a, b), CONVERT(DateTime,
-    ''' 'MM/dd/yyyy ...', 101) a date literal, a table-qualified ORDER BY after a UNION names the
+    ''' 'MM/dd/yyyy ...', 101) a date literal, CONVERT(varchar, column, 101) DATE_FORMAT(column,
+    ''' '%m/%d/%Y'), a table-qualified ORDER BY after a UNION names the
     ''' result's columns, SET NOCOUNT ON INSERT ... SELECT @@IDENTITY As X is INSERT ... RETURNING X, and
     ''' the column MaxValue is quoted.
     ''' Everything else is sent as written.
@@ -217,8 +218,10 @@ Public Class clsCommonDB
         End If
         ' A batch of two SELECTs, the first ending in ORDER BY, needs a separator (the DSN allows several statements).
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bORDER\s+BY\s+[\w.\[\], ]+?)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase)
+        v_strSQL = Regex.Replace(v_strSQL, "(?<=\bFROM\s+\w+)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' so does one ending in FROM table
         v_strSQL = Regex.Replace(v_strSQL, "\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)
+        v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*varchar\s*,\s*([\w.]+)\s*,\s*101\s*\)", "DATE_FORMAT($1, '%m/%d/%Y')", RegexOptions.IgnoreCase)
         ' MaxValue, a column of the screen definitions, is a reserved word in MariaDB: quoted outside literals.
         v_strSQL = Regex.Replace(v_strSQL, "(?<![\[\w'])MaxValue(?![\]\w'])", "[MaxValue]", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "^\s*SET NOCOUNT ON\s+(INSERT\b.*?)\s+SELECT @@IDENTITY As (\w+)\s*$", "$1 RETURNING $2", RegexOptions.IgnoreCase Or RegexOptions.Singleline)

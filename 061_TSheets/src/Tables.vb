@@ -88,7 +88,7 @@ Namespace Results
         SALES_QUOTES_DETAILS = 108
         XCONTACT_RELATIONS = 502
         XFILE_SECURITY_BY_USER = 72
-        CONTACTCATEGORIES = 26 ' 028's number for Results_ContactCategories
+        CONTACTCATEGORIES = 9 ' Results_ContactCategories, as ResultsMobileAdd/ResultsMobileUpdate number it
     End Enum
 End Namespace
 

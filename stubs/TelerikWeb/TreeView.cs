@@ -118,7 +118,7 @@ namespace Telerik.Web.UI
         protected override void LoadViewState(object savedState)
         {
             var t = (Triplet)savedState; base.LoadViewState(t.First);
-            if (t.Third is object[] saved && Nodes.Count == 0) { loaded = true; foreach (object[] a in saved) Nodes.Add(Restore(a)); InstantiateTemplates(Nodes); }
+            if (t.Third is object[] saved) { loaded = true; Nodes.Clear(); foreach (object[] a in saved) Nodes.Add(Restore(a)); InstantiateTemplates(Nodes); }
             var state = (Dictionary<string, bool[]>)t.Second;
             foreach (var n in GetAllNodes()) if (state.TryGetValue(n.UniqueID, out var f)) { n.Checked = f[0]; n.Expanded = f[1]; n.Selected = f[2]; }
         }

@@ -25,6 +25,7 @@ public class EventsSite : IDisposable
         var l = new TcpListener(IPAddress.Loopback, 0); l.Start(); int port = ((IPEndPoint)l.LocalEndpoint).Port; l.Stop();
         var psi = new ProcessStartInfo("mono", $"\"{dir}/bin/WebHost.exe\" \"{dir}\" {port}") { UseShellExecute = false, RedirectStandardOutput = true };
         psi.EnvironmentVariables["PATH"] = root + "/stubs:" + Environment.GetEnvironmentVariable("PATH");
+        psi.EnvironmentVariables["MONO_IOMAP"] = "all"; // the pages' backslash paths (xml\DonationTree.xml)
         host = Process.Start(psi);
         host.StandardOutput.ReadLine(); // "Serving ..."
         Url = $"http://127.0.0.1:{port}/";
@@ -42,7 +43,7 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
     {
         this.site = site;
         Sql("DELETE FROM Results_ERP_Events", "DELETE FROM Results_ERP_Settings", "DELETE FROM Results_Contacts",
-            "DELETE FROM Results_Orders", "DELETE FROM Results_OrdersDetail",
+            "DELETE FROM Results_Orders", "DELETE FROM Results_OrdersDetail", "DELETE FROM Results_ContactCategories",
             "INSERT INTO Results_SystemConfiguration (InvPmt_PortalHomePageURL) SELECT '' FROM DUAL WHERE NOT EXISTS (SELECT * FROM Results_SystemConfiguration)",
             "INSERT INTO Results_ERP_Settings (CSSFileName, ImageFileName) VALUES ('', '')",
             "INSERT INTO Results_ERP_Events (EventCode, ShortDescription, EventStartDate, RegistrationOpens, RegistrationCloses, CSSFileName) " +
@@ -164,5 +165,83 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
     public void InfoLoginGoesToThePortalEntry()
     {
         Assert.EndsWith("/PortalEntry.aspx?id=info", Get("Info/Info_Login.aspx").Headers.Location.ToString());
+    }
+
+    [Fact]
+    public void DonationsEntryTotalsTheFundAmountsAndGoesOnToPayment()
+    {
+        var client = new HttpClient(new HttpClientHandler { AllowAutoRedirect = false, CookieContainer = new CookieContainer() });
+        PostBack("Events/Events_Contact.aspx", Guest("eve@example.org", "IL"), client);
+        // The fund tree of Donations/xml/DonationTree.xml: an amount box for each leaf fund.
+        var page = "Donations/Donations_Entry.aspx";
+        var boxes = new Dictionary<string, string>();
+        var html = client.GetStringAsync(site.Url + page).Result;
+        var names = Regex.Matches(html, "name=\"([^\"]+)\"[^>]*class=\"txtDonateAmt\"");
+        Assert.Equal(3, names.Count);
+        boxes[names[0].Groups[1].Value] = "25"; boxes[names[2].Groups[1].Value] = "10.50";
+        html = PostBack(page, new Dictionary<string, string>(boxes), client).Content.ReadAsStringAsync().Result;
+        Assert.Contains("id=\"txtTotalSoFar\" class=\"lblSoFar\">$ 35.50<", html);
+        boxes["cmdGoToPayment"] = "Proceed to Payment screen";
+        Assert.EndsWith("/Events/Events_Payment.aspx", PostBack(page, boxes, client).Headers.Location.ToString());
+    }
+
+    [Fact]
+    public void EventsLoginAcceptsAUserAndRefusesAWrongPassword()
+    {
+        var login = new Dictionary<string, string> { ["txtUserName"] = "admin", ["txtPassword"] = "results", ["cmdGo"] = "Login" };
+        Assert.EndsWith("/Events/Events_Contact.aspx", PostBack("Events/Events_Login.aspx", login).Headers.Location.ToString());
+        login["txtPassword"] = "wrong";
+        Assert.Contains("Login.aspx?msg=Login Error - Invalid Password", PostBack("Events/Events_Login.aspx", login).Headers.Location.OriginalString);
+    }
+
+    // A user logged in through Results.aspx (the seeded ADMIN), as the mobile client is: its user string and session.
+    (HttpClient, string) MobileUser()
+    {
+        var client = new HttpClient(new HttpClientHandler { AllowAutoRedirect = false, CookieContainer = new CookieContainer() });
+        var r = client.PostAsync(site.Url + "Results.aspx?Activity=LOGIN", new FormUrlEncodedContent(new Dictionary<string, string> { ["TXTUSERID"] = "admin", ["TXTPASSWORD"] = "results" })).Result;
+        return (client, Regex.Match(r.Headers.Location.Query, "UserString=([^&]+)").Groups[1].Value);
+    }
+
+    string Call(HttpClient client, string path, string json) =>
+        Regex.Unescape(client.PostAsync(site.Url + path, new StringContent(json, Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result);
+
+    [Fact]
+    public void MobileContactAddSavesTheContactAndTheDetailsReadItBack()
+    {
+        var (client, us) = MobileUser();
+        string Contact(string first, string last) => "{\"userString\":\"" + us + "\",\"firstName\":\"" + first + "\",\"lastName\":\"" + last + "\",\"companyName\":\"Acme\",\"title\":\"\"," +
+            "\"addressLine1\":\"1 Main\",\"addressLine2\":\"\",\"city\":\"Springfield\",\"state\":\"IL\",\"zip\":\"62701\",\"workPhone\":\"\",\"workPhoneExt\":\"\",\"mobilePhone\":\"\"," +
+            "\"mobilePhoneExt\":\"\",\"faxPhone\":\"\",\"faxPhoneExt\":\"\",\"homePhone\":\"\",\"homePhoneExt\":\"\",\"email\":\"ann%40example.org\",\"email2\":\"\",\"remarks\":\"\",\"contactType\":\"\"}";
+        var id = Regex.Match(Call(client, "Mobile/mContactAdd.aspx/AddContact", Contact("Ann", "Lee")), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        Assert.Equal("Lee, Ann", Scalar("SELECT DisplayName FROM Results_Contacts WHERE ContactID = " + id + " AND Email = 'ann@example.org' AND AddedBy = 'ADMIN'"));
+        var details = Call(client, "Mobile/mContactDetails.aspx/GetContactDetails", "{\"userString\":\"" + us + "\",\"contactID\":\"" + id + "\"}");
+        Assert.Contains("<City>Springfield</City>", details);
+        Assert.Contains("Failed To Add Contact.  Validation Error", Call(client, "Mobile/mContactAdd.aspx/AddContact", Contact("", "").Replace("Acme", "")));
+    }
+
+    [Fact]
+    public void MobileContactSearchListsTheMatchingContactsTheUserMaySee()
+    {
+        var (client, us) = MobileUser();
+        Sql("INSERT INTO Results_Contacts (ContactID, FirstName, LastName, Private) VALUES (21, 'Bo', 'Stone', 'N'), (22, 'Cy', 'Stoner', 'Y'), (23, 'Di', 'Hill', 'N')");
+        string Search(string id, string last) => Call(client, "Mobile/mContactSearch.aspx/GetContactSearchResults", "{\"userString\":\"" + us + "\",\"contactID\":\"" + id +
+            "\",\"includePhonetic\":false,\"firstName\":\"\",\"lastName\":\"" + last + "\",\"companyName\":\"\",\"contactType\":\"unselected\"}");
+        // Stoner is another user's private contact (the record restriction), Hill doesn't match.
+        Assert.Contains("<NewDataSet Count=\"1\" MaxRecords=\"100\"><Contact><ContactID>21</ContactID><LastName>Stone</LastName>", Search("", "Stone"));
+        Assert.Contains("Contact ID must be numeric", Search("x1", ""));
+    }
+
+    [Fact]
+    public void MobileGroupDetailsUpdatesAndDeletesAContactsGroup()
+    {
+        var (client, us) = MobileUser();
+        Sql("INSERT INTO Results_ContactCategories (CategoryID, ContactID, CategoryCode, EffectiveDate, Remarks) VALUES (5, 21, 'VIP', '2026-01-01', 'old')");
+        string Group(string method, string args) => Call(client, "Mobile/mGroupDetails.aspx/" + method, "{\"userString\":\"" + us + "\",\"categoryID\":5" + args + "}");
+        Assert.Contains("<CategoryCode>VIP</CategoryCode>", Group("GetGroupDetails", ""));
+        Assert.Contains("Group successfully updated.", Group("UpdateGroup", ",\"effectiveDate\":\"02/01/2026\",\"expirationDate\":\"12/31/2026\",\"remarks\":\"new\""));
+        Assert.Equal("new 2026-12-31", Scalar("SELECT CONCAT(Remarks, ' ', DATE(ExpirationDate)) FROM Results_ContactCategories WHERE CategoryID = 5"));
+        Assert.Contains("Invalid Expiration Date - it must be greater than the Effective Date.", Group("UpdateGroup", ",\"effectiveDate\":\"02/01/2026\",\"expirationDate\":\"01/01/2026\",\"remarks\":\"x\""));
+        Assert.Contains("\"d\":true", Group("DeleteGroup", ""));
+        Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Results_ContactCategories")));
     }
 }

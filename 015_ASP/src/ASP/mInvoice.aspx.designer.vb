@@ -3,6 +3,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class mobile_minvoice_aspx
         Inherits Global.Mobile_mInvoice
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
 

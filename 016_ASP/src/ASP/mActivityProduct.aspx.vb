@@ -6,6 +6,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class mobile_mactivityproduct_aspx
         Inherits Global.Mobile_mActivityProduct
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Public Sub New()
             ' This path must match where the .aspx file sits, because the relative links and

@@ -9,45 +9,10 @@ Namespace ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class donations_donations_entry_aspx
     Inherits Global.InvoicePmt_TreeView
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Private Shared __initialized As Boolean
     Private Shared __fileDependencies As Object
-
-    Protected WithEvents FinalStyle As Global.System.Web.UI.HtmlControls.HtmlLink
-
-    Protected WithEvents form1 As Global.System.Web.UI.HtmlControls.HtmlForm
-
-    Protected WithEvents logo2 As Global.System.Web.UI.WebControls.Image
-
-    Protected WithEvents nothinghere As Global.System.Web.UI.WebControls.Label
-
-    Protected WithEvents lblEntryWelcome As Global.System.Web.UI.WebControls.Label
-
-    Protected WithEvents lblInstructions As Global.System.Web.UI.WebControls.Label
-
-    Protected WithEvents txtDonationTotalAmt As Global.System.Web.UI.WebControls.TextBox
-
-    Protected WithEvents lblSoFar As Global.System.Web.UI.WebControls.Label
-
-    Protected WithEvents txtTotalSoFar As Global.System.Web.UI.WebControls.Label
-
-    Protected WithEvents lblPleaseEnterSomething As Global.System.Web.UI.WebControls.Label
-
-    Protected WithEvents txtRemaining As Global.System.Web.UI.WebControls.TextBox
-
-    Protected WithEvents cmdLoadXML As Global.System.Web.UI.WebControls.Button
-
-    Protected WithEvents cmdGoToPayment As Global.System.Web.UI.WebControls.Button
-
-    Protected WithEvents cmdBack As Global.System.Web.UI.WebControls.Button
-
-    Protected WithEvents lblSoFar2 As Global.System.Web.UI.WebControls.Label
-
-    Protected WithEvents txtTotalSoFar2 As Global.System.Web.UI.WebControls.Label
-
-    Protected WithEvents cmdGoToPayment2 As Global.System.Web.UI.WebControls.Button
-
-    Protected WithEvents cmdTest As Global.System.Web.UI.WebControls.Button
 
     <DebuggerNonUserCode()>
     Public Sub New()

@@ -10,6 +10,7 @@ Namespace ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class invoicepmt_invpmt_completed_aspx
     Inherits Global.InvPmt_Completed
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Private Shared pageInitialized As Boolean
     Private Shared fileDependencies As Object

@@ -3,6 +3,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class mobile_massociatedetails_aspx
         Inherits Global.Mobile_mAssociateDetails
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
 

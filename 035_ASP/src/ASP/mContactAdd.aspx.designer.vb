@@ -6,6 +6,7 @@ Namespace ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()> _
 Public Class mobile_mcontactadd_aspx
     Inherits Global.Mobile_mContactAdd
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Private Shared __initialized As Boolean
     Private Shared __stringResource As Object

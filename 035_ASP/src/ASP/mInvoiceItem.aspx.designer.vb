@@ -4,6 +4,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class mobile_minvoiceitem_aspx
         Inherits Global.Mobile_mInvoiceItem
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
         Private Shared __stringResource As Object

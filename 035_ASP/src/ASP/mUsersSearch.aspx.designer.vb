@@ -4,6 +4,7 @@ Option Explicit On
 Namespace ASP
 Public Class mobile_muserssearch_aspx
     Inherits Global.Mobile_mUsersSearch
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/Mobile/mUsersSearch.aspx"
