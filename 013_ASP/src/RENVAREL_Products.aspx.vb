@@ -114,7 +114,7 @@ Partial Class RENVAREL_Products
     End Sub
 
     Private Function SetGridQuery() As String
-        Dim pSQL As String = "SELECT distinct Results_Products.ProductCategory, Results_Products.ProductCode, Convert(varchar(max),Results_Products.ProductDescription), " & _
+        Dim pSQL As String = "SELECT distinct Results_Products.ProductCategory, Results_Products.ProductCode, Convert(varchar(max),Results_Products.ProductDescription) AS ProductDescription, " & _
             "Results_Products.Price, Results_Products.QTYOnhand, Results_Products.QTYUnbilled, Results_Products.SoldQTYToDate, Results_Products.SoldLastDate, Results_Products.TrackQTYOnhand, " & _
             "Results_Products.Weight, Results_Products.UnitOfMeasure, Results_Products.Service, Results_Products.Taxable, Results_Products.Discontinued,  Results_Products.ProductLocation, " & _
             "Results_Products.ProductInformation, " & _

@@ -220,6 +220,7 @@ Public Class clsCommonDB
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bORDER\s+BY\s+[\w.\[\], ]+?)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bFROM\s+\w+)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' so does one ending in FROM table
         v_strSQL = Regex.Replace(v_strSQL, "\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
+        v_strSQL = Regex.Replace(v_strSQL, "\bAS\s+n?varchar\s*\)", "AS CHAR)", RegexOptions.IgnoreCase) ' CAST(x AS varchar)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*varchar\s*,\s*([\w.]+)\s*,\s*101\s*\)", "DATE_FORMAT($1, '%m/%d/%Y')", RegexOptions.IgnoreCase)
         ' MaxValue, a column of the screen definitions, is a reserved word in MariaDB: quoted outside literals.

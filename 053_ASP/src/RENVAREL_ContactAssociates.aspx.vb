@@ -99,7 +99,7 @@ Partial Public Class RENVAREL_ContactAssociates
             sWhere = GetBasicSearchWhere()
         End If
         If sRestrict.Length > 0 Then sWhere = If(sWhere.Length > 0, sWhere & " AND ", "") & sRestrict
-        Dim sSql As String = "SELECT DISTINCT Results_ContactAssociates.* FROM " & sFrom & If(sWhere.Length > 0, " WHERE " & sWhere, "")
+        Dim sSql As String = "SELECT DISTINCT Results_ContactAssociates.*, (SELECT c.DisplayName FROM Results_Contacts c WHERE c.ContactID = Results_ContactAssociates.ContactID) AS ContactName, (SELECT c.ContactType FROM Results_Contacts c WHERE c.ContactID = Results_ContactAssociates.ContactID) AS ContactType FROM " & sFrom & If(sWhere.Length > 0, " WHERE " & sWhere, "")
         Using cn As New SqlConnection(BuildRENVARELConnectionString(Sys)), adp As New SqlDataAdapter(sSql, cn)
             adp.SelectCommand.Parameters.AddRange(m_SearchParameters.ToArray())
             adp.Fill(dt)

@@ -1,6 +1,7 @@
 // Stand-in for Microsoft SQL Server (TDS 7.4, no encryption, SQL logins, plain batches): each login
 // opens the MariaDB DSN "Results" with the login's user and password, each batch runs there and its
-// rows come back as nvarchar columns. The catalogue view sys.databases reads MariaDB's schemata, IsNull(a, b) is IFNULL.
+// rows come back as nvarchar columns. The catalogue view sys.databases reads MariaDB's schemata, IsNull(a, b) is IFNULL,
+// DateAdd is TIMESTAMPADD and CONVERT(varchar(max), x) is CAST(x AS CHAR).
 using System;
 using System.Collections.Generic;
 using System.Data.Odbc;
@@ -177,6 +178,8 @@ namespace SqlServerStandIn
         static void Batch(OdbcConnection db, string sql, MemoryStream reply)
         {
             sql = Regex.Replace(sql, @"\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase); // T-SQL's two-argument IsNull
+            sql = Regex.Replace(sql, @"\bDateAdd\s*\(", "TIMESTAMPADD(", RegexOptions.IgnoreCase); // same arguments: unit, count, date
+            sql = Regex.Replace(sql, @"\bCONVERT\s*\(\s*n?varchar\s*\(\s*max\s*\)\s*,\s*([^()]+?)\)", "CAST($1 AS CHAR)", RegexOptions.IgnoreCase);
             sql = Regex.Replace(sql, @"\bsys\.databases\b", "(SELECT SCHEMA_NAME AS name FROM information_schema.SCHEMATA) sysdatabases", RegexOptions.IgnoreCase);
             try
             {

@@ -214,7 +214,7 @@ namespace Telerik.Web.UI
 
     public class RadTimeView : WebControl { public TimeSpan Interval { get; set; } = TimeSpan.FromHours(1); public TimeSpan StartTime { get; set; } public TimeSpan EndTime { get; set; } = TimeSpan.FromHours(24); }
     // An HTML5 date input; SelectedDate is null when empty.
-    [ParseChildren(true), PersistChildren(false)]
+    [ParseChildren(true), PersistChildren(false), ValidationProperty("SelectedDate")]
     public class RadDatePicker : RadWebControl, IPostBackDataHandler
     {
         public RadDatePicker() : base(HtmlTextWriterTag.Input) { }
@@ -369,6 +369,9 @@ namespace Telerik.Web.UI
     public delegate void RadComboBoxSelectedIndexChangedEventHandler(object sender, RadComboBoxSelectedIndexChangedEventArgs e);
     public class RadComboBox : RadListControlBase<RadComboBoxItem>
     {
+        // A drop-down without an empty message shows its first item when none is selected.
+        public new RadComboBoxItem SelectedItem { get { return base.SelectedItem ?? (string.IsNullOrEmpty(EmptyMessage) ? Items.FirstOrDefault() : null); } }
+        public new string SelectedValue { get { return SelectedItem?.Value ?? ""; } set { base.SelectedValue = value; } }
         string oldValue, oldText;
         public string EmptyMessage { get; set; }
         public string Text { get { return SelectedItem?.Text ?? ""; } set { var i = FindItemByText(value); if (i != null) SelectedValue = i.Value; } }
@@ -605,7 +608,7 @@ namespace Telerik.Web.UI.SearchBox
     public class DropDownSettings
     {
         public ITemplate HeaderTemplate { get; set; }
-        public ITemplate ItemTemplate { get; set; }
+        [TemplateContainer(typeof(DropDownItem))] public ITemplate ItemTemplate { get; set; }
         public Unit Height { get; set; }
         public Unit Width { get; set; }
     }

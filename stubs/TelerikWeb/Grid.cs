@@ -77,7 +77,7 @@ namespace Telerik.Web.UI
         public virtual string DataField { get; set; }
         public string SortExpression { get; set; }
         public string DataFormatString { get; set; }
-        public Type DataType { get; set; }
+        [TypeConverter(typeof(TypeNameConverter))] public Type DataType { get; set; }
         public string FilterControlAltText { get; set; }
         public string CurrentFilterValue { get; set; }
         public string GroupByExpression { get; set; }
@@ -196,6 +196,22 @@ namespace Telerik.Web.UI
     }
 
     // ---- items ----
+    public class GridPagerItem : GridItem
+    {
+        public GridPagerItem(GridTableView owner) : base(owner, -1, GridItemType.Pager) { }
+        public GridPagingManager Paging { get { return new GridPagingManager(OwnerTableView); } }
+    }
+    public class GridPagingManager
+    {
+        readonly GridTableView t;
+        public GridPagingManager(GridTableView view) { t = view; }
+        public int PageSize { get { return t.PageSize; } }
+        public int CurrentPageIndex { get { return t.CurrentPageIndex; } }
+        public int PageCount { get { return t.PageCount; } }
+        public int DataSourceCount { get { return t.filteredCount; } }
+        public int FirstIndexInPage { get { return CurrentPageIndex * PageSize; } }
+        public int LastIndexInPage { get { return Math.Min(DataSourceCount, FirstIndexInPage + PageSize) - 1; } }
+    }
     public class GridItem : TableRow, INamingContainer, IDataItemContainer
     {
         public GridItem(GridTableView owner, int itemIndex, GridItemType itemType) { OwnerTableView = owner; ItemIndex = itemIndex; ItemType = itemType; }
@@ -296,7 +312,7 @@ namespace Telerik.Web.UI
         public GridCommandItemDisplay CommandItemDisplay { get; set; }
         public GridCommandItemSettings CommandItemSettings { get; } = new GridCommandItemSettings();
         [PersistenceMode(PersistenceMode.InnerProperty), TemplateContainer(typeof(GridCommandItem))] public ITemplate CommandItemTemplate { get; set; }
-        [PersistenceMode(PersistenceMode.InnerProperty), TemplateContainer(typeof(GridItem))] public ITemplate PagerTemplate { get; set; }
+        [PersistenceMode(PersistenceMode.InnerProperty), TemplateContainer(typeof(GridPagerItem))] public ITemplate PagerTemplate { get; set; }
         public GridEditFormSettings EditFormSettings { get; } = new GridEditFormSettings();
         public GridEditMode EditMode { get; set; }
         public GridRowIndicatorColumn RowIndicatorColumn { get; set; } = new GridRowIndicatorColumn();
@@ -315,7 +331,7 @@ namespace Telerik.Web.UI
         int? pageSize;
         public int PageSize { get { return pageSize ?? OwnerGrid?.PageSize ?? 10; } set { pageSize = value; } }
         public int CurrentPageIndex { get { return (int?)ViewState["Page"] ?? 0; } set { ViewState["Page"] = value; } }
-        int filteredCount;
+        internal int filteredCount;
         public int PageCount { get { return AllowPaging ? Math.Max(1, (filteredCount + PageSize - 1) / PageSize) : 1; } }
         public string SortExpression { get { return (string)ViewState["Sort"]; } set { ViewState["Sort"] = value; } }
         public bool SortDescending { get { return (bool?)ViewState["Desc"] ?? false; } set { ViewState["Desc"] = value; } }
@@ -475,7 +491,7 @@ namespace Telerik.Web.UI
 
         void AddPager()
         {
-            var pager = new GridItem(this, -1, GridItemType.Pager);
+            var pager = new GridPagerItem(this);
             var cell = new TableCell { ColumnSpan = Math.Max(1, RenderColumns.Count) }; pager.Cells.Add(cell);
             AddItem(pager, () =>
             {
@@ -494,8 +510,10 @@ namespace Telerik.Web.UI
             AllItems.Add(item);
             item.ID = item.ItemIndex >= 0 ? "r" + item.ItemIndex : item.ItemType.ToString() + AllItems.Count(i => i.ItemType == item.ItemType);
             Controls.Add(item);
+            bool template = item.ItemType == GridItemType.CommandItem; // its controls are there when ItemCreated runs
+            if (fill != null && template) fill();
             OwnerGrid?.OnItemCreated(new GridItemEventArgs(item));
-            if (fill != null) fill();
+            if (fill != null && !template) fill();
             if (item.DataItem != null || item.ItemType == GridItemType.CommandItem) { item.DataBind(); OwnerGrid?.OnItemDataBound(new GridItemEventArgs(item)); }
             return item;
         }
@@ -722,5 +740,11 @@ namespace Telerik.Web.UI
             base.AddAttributesToRender(writer);
             writer.AddAttribute(HtmlTextWriterAttribute.Class, "RadGrid" + (CssClass != "" ? " " + CssClass : ""));
         }
+    }
+    // Markup's DataType="System.DateTime" names the type.
+    public class TypeNameConverter : TypeConverter
+    {
+        public override bool CanConvertFrom(ITypeDescriptorContext context, Type sourceType) { return sourceType == typeof(string); }
+        public override object ConvertFrom(ITypeDescriptorContext context, System.Globalization.CultureInfo culture, object value) { return Type.GetType((string)value, true); }
     }
 }

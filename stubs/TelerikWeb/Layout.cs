@@ -69,6 +69,7 @@ namespace Telerik.Web.UI
     // ---- splitter ----
     public enum SplitterPaneScrolling { Both, X, Y, None }
     public enum SplitBarCollapseMode { None, Forward, Backward, Both }
+    [ParseChildren(false), PersistChildren(true)]
     public class RadSplitter : RadWebControl
     {
         public Orientation Orientation { get; set; } = Orientation.Vertical;
@@ -81,6 +82,7 @@ namespace Telerik.Web.UI
             base.AddAttributesToRender(writer);
         }
     }
+    [ParseChildren(false), PersistChildren(true)]
     public class RadPane : RadWebControl
     {
         public SplitterPaneScrolling Scrolling { get; set; }
@@ -100,11 +102,13 @@ namespace Telerik.Web.UI
         protected override void AddAttributesToRender(HtmlTextWriter writer) { Style["flex"] = "0 0 4px"; Style["background"] = "#ccc"; base.AddAttributesToRender(writer); }
     }
     // Sliding panes are shown as titled, collapsible sections (details elements).
+    [ParseChildren(false), PersistChildren(true)]
     public class RadSlidingZone : RadWebControl
     {
         public bool ClickToOpen { get; set; }
         public string DockedPaneId { get; set; }
     }
+    [ParseChildren(false), PersistChildren(true)]
     public class RadSlidingPane : RadWebControl
     {
         public RadSlidingPane() : base(HtmlTextWriterTag.Unknown) { }

@@ -29,12 +29,17 @@ public class PagesSite : IDisposable
         File.WriteAllText(Path.Combine(dir, "session.aspx"), "<%@ Page Language=\"C#\" %><% Session[\"LoggedIn\"] = \"true\"; Session[\"TimeIn\"] = DateTime.Now; %>");
         var l = new TcpListener(IPAddress.Loopback, 0); l.Start(); int port = ((IPEndPoint)l.LocalEndpoint).Port; l.Stop();
         Directory.CreateDirectory(Path.Combine(dir, "temp")); // ErrorLog's temp/WebErrorLog.log
+        var photos = Directory.CreateDirectory(Path.Combine(dir, "attachments"));  // the documents page's folder, by the name it uses
+        symlink(photos.FullName, dir + @"/C:\Projects\ResultsData\_Attachments\A202");
+        File.WriteAllBytes(Path.Combine(photos.FullName, "roof.png"), Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mP8z8BQDwAEhQGAhKmMIQAAAABJRU5ErkJggg=="));
         var psi = new ProcessStartInfo("mono", $"\"{dir}/bin/WebHost.exe\" \"{dir}\" {port}") { UseShellExecute = false, RedirectStandardOutput = true, WorkingDirectory = dir };
         psi.EnvironmentVariables["PATH"] = root + "/stubs:" + Environment.GetEnvironmentVariable("PATH");
         host = Process.Start(psi);
         host.StandardOutput.ReadLine();
         Url = $"http://127.0.0.1:{port}/";
     }
+
+    [System.Runtime.InteropServices.DllImport("libc")] static extern int symlink(string target, string link);
 
     public void Dispose() { sql.Dispose(); try { host.Kill(); host.WaitForExit(); Directory.Delete(dir, true); } catch { } }
 }
@@ -67,6 +72,17 @@ public class SitePagesTests : IClassFixture<PagesSite>
         http.GetAsync(site.Url + "session.aspx").Result.EnsureSuccessStatusCode();
         return Regex.Match(login.Headers.Location.OriginalString, "UserString=[A-Z0-9]+").Value;
     }
+
+    static void Sql(params string[] commands)
+    {
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            foreach (var sql in commands) new OdbcCommand(sql, db).ExecuteNonQuery();
+        }
+    }
+
+    string Get(string page, string us) => http.GetAsync(site.Url + page + (page.Contains("?") ? "&" : "?") + us).Result.Content.ReadAsStringAsync().Result;
 
     static Dictionary<string, string> Form(string html, params string[] fields)
     {
@@ -145,5 +161,107 @@ public class SitePagesTests : IClassFixture<PagesSite>
         var back = http.PostAsync(site.Url + "Unauthorized.aspx?" + us, new FormUrlEncodedContent(Form(html, "ctl00$ContentPlaceHolder1$Button1", "Return"))).Result;
         Assert.Equal(HttpStatusCode.Found, back.StatusCode);
         Assert.Matches("ResultsHome.aspx\\?UserString=[A-Z0-9]+$", back.Headers.Location.OriginalString);
+    }
+
+    // A contact (not private) with one row in each data center's table.
+    static void DataCenterRows() => Sql("DELETE FROM Results_Contacts WHERE ContactID = 99001", "DELETE FROM Results_Orders WHERE InvoiceID = 99011",
+        "DELETE FROM Results_SalesOrders WHERE SalesOrderID = 99012", "DELETE FROM Results_Quotes WHERE QuoteID = 99013", "DELETE FROM Results_Payments WHERE PaymentID = 99014",
+        "DELETE FROM Results_Expenses WHERE ExpenseID = 99015", "DELETE FROM Results_Activities WHERE ActivityID = 99001", "DELETE FROM Results_ContactAssociates WHERE AssociateID = 99017",
+        "DELETE FROM Results_Products WHERE ProductCode = 'SHINGLE'", "DELETE FROM Results_Projects WHERE Code = 'PRJ9'",
+        "INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, Private) VALUES (99001, 'Hall Church', 'Hall', 'N')",
+        "INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate) VALUES (99011, 99001, '2026-12-01')",
+        "INSERT INTO Results_SalesOrders (SalesOrderID, ContactID, OrderDate) VALUES (99012, 99001, '2026-12-01')",
+        "INSERT INTO Results_Quotes (QuoteID, ContactID, QuoteDate) VALUES (99013, 99001, '2026-12-01')",
+        "INSERT INTO Results_Payments (PaymentID, ContactID, PaymentDate, PaymentAmount) VALUES (99014, 99001, '2026-12-01', 12.5)",
+        "INSERT INTO Results_Expenses (ExpenseID, ContactID, ExpenseDate, ExpenseDescription) VALUES (99015, 99001, '2026-12-01', 'Taxi to the hall')",
+        "INSERT INTO Results_Activities (ActivityID, ContactID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo) VALUES (99001, 99001, 'Visit the hall', '2026-12-01', '2026-12-01 09:00', 60, 'N', 'ADMIN')",
+        "INSERT INTO Results_ContactAssociates (AssociateID, ContactID, DisplayName) VALUES (99017, 99001, 'Bob Verger')",
+        "INSERT INTO Results_Products (ProductCode, ProductDescription, Price) VALUES ('SHINGLE', 'Roof shingle', 3.5)",
+        "INSERT INTO Results_Projects (Code, ProjectName, ContactID, IsOpportunity) VALUES ('PRJ9', 'New hall roof', 99001, 'N')");
+
+    [Theory]
+    [InlineData("RENVAREL_Invoices.aspx", ">99011<", ">Hall Church<")]
+    [InlineData("RENVAREL_SalesOrders.aspx", ">99012<", ">Hall Church<")]
+    [InlineData("RENVAREL_Quotes.aspx", ">99013<", ">Hall Church<")]
+    [InlineData("RENVAREL_Payments.aspx", ">99014<", ">Hall Church<")]
+    [InlineData("RENVAREL_Expenses.aspx", ">Taxi to the hall<", ">Hall Church<")]
+    [InlineData("RENVAREL_Activities.aspx", ">Visit the hall<", ">Hall Church<")]
+    [InlineData("RENVAREL_Contacts.aspx", ">Hall Church<", ">Hall<")]
+    [InlineData("RENVAREL_ContactAssociates.aspx", ">Bob Verger<", ">Hall Church<")]
+    [InlineData("RENVAREL_Projects.aspx", ">New hall roof<", ">Hall Church<")]
+    [InlineData("RENVAREL_Products.aspx", ">SHINGLE<", ">Roof shingle<")]
+    public void ADataCenterListsItsRows(string page, string row, string contact)
+    {
+        DataCenterRows();
+        var html = Get(page, UserString("admin", "results"));
+        Assert.Contains(row, html);
+        Assert.Contains(contact, html);
+    }
+
+    [Fact]
+    public void TheDocumentsPageListsTheAttachedFilesAndZipsThem()
+    {
+        var us = UserString("admin", "results");
+        var html = Get("RENVAREL_Documents.aspx", us);
+        Assert.Contains("roof.png", html);
+        var zip = http.PostAsync(site.Url + "RENVAREL_Documents.aspx?" + us, new FormUrlEncodedContent(Form(html, "ctl00$ContentPlaceHolder1$Button2", "Download all images"))).Result.Content.ReadAsByteArrayAsync().Result;
+        Assert.Equal("PK", System.Text.Encoding.ASCII.GetString(zip, 0, 2));
+        Assert.Contains("roof.png", System.Text.Encoding.ASCII.GetString(zip));
+    }
+
+    [Fact]
+    public void NotifyStaffListsTheUsersKnownToTSheets()
+    {
+        Sql("UPDATE SecUsers SET TSheetsID = 7, FullName = 'Admin User', EmailAddress = 'admin@localhost' WHERE UserID = 'Admin'", "UPDATE SecUsers SET TSheetsID = NULL WHERE UserID = 'JDoe'");
+        var html = Get("NotifyStaff.aspx", UserString("admin", "results"));
+        Assert.Matches(">7<(.|\n)*>Admin User<(.|\n)*>admin@localhost<", html);
+        Assert.DoesNotContain(">Jane", html);
+    }
+
+    [Fact]
+    public void AQuoteIsConvertedToAnInvoice()
+    {
+        DataCenterRows();
+        var us = UserString("admin", "results");
+        var html = Get("ConvertToInvoice.aspx?QuoteID=99013", us);
+        Assert.Contains("Do you want to Convert this Quote to an Invoice?", html);
+        html = Post("ConvertToInvoice.aspx?QuoteID=99013&" + us, Form(html, "hfConvertSalesOpp", "false", "btnConvert", "Convert"));
+        var id = Regex.Match(html, "Created Invoice ID (\\d+)");
+        Assert.True(id.Success, Regex.Match(html, "Error creating Invoice[^<]*").Value);
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            Assert.Equal(99001, Convert.ToInt32(new OdbcCommand("SELECT ContactID FROM Results_Orders WHERE InvoiceID = " + id.Groups[1].Value, db).ExecuteScalar()));
+        }
+    }
+
+    [Fact]
+    public void TheRecurrenceFormOpensOnTheActivitysDateAndTime()
+    {
+        DataCenterRows();
+        var html = Get("Recurrence.aspx?ActivityID=99001", UserString("admin", "results"));
+        Assert.Matches("name=\"ctl00\\$ContentPlaceHolder1\\$dtmStartDate\" value=\"2026-12-01\"", html);
+        Assert.Matches("value=\"09:00:00\" name=\"ctl00\\$ContentPlaceHolder1\\$txtStartTime\"", html);
+    }
+
+    [Fact]
+    public void TheHomePageListsTheUsersDataCenterSearches()
+    {
+        Sql("DELETE FROM Results_HomePages WHERE HomePageID = 99001", "DELETE FROM Lookup_DataCenters WHERE DataCenterID = 99",
+            "INSERT INTO Lookup_DataCenters (DataCenterID, DCName, DCScreenNumber, DCSortOrder, DCMainTable, DCUniqueField) VALUES (99, 'Quotes', 109, 1, 'Results_Quotes', 'QuoteID')",
+            "INSERT INTO Results_HomePages (HomePageID, HPDataCenterID, HPSearchDescr, HPAssignedTo, HPNamedSearchID, HPSequence) VALUES (99001, 99, 'Quotes due this week', '<All Users>', 0, 1)");
+        var html = Get("ResultsHome.aspx", UserString("admin", "results"));
+        Assert.Contains("Named Search does not exist for &#39;Quotes due this week&#39;.", html);
+    }
+
+    [Fact]
+    public void TheCalendarShowsTheOwnersActivitiesOfToday()
+    {
+        var today = DateTime.Now.ToString("yyyy-MM-dd");
+        Sql("UPDATE SecUsers SET IncludeInLookupList = 'Y', FullName = 'Admin User' WHERE UserID = 'Admin'", "DELETE FROM Results_Activities WHERE ActivityID = 99002",
+            $"INSERT INTO Results_Activities (ActivityID, Description, StartDate, StartDateTime, EndDate, EndDateTime, DurationTotal, AllDayActivity, AssignedTo, ShowInCalendar) VALUES (99002, 'Choir practice', '{today}', '{today} 09:00', '{today}', '{today} 10:00', 60, 'N', 'ADMIN', 'Y')");
+        var html = Get("Calendar2.aspx", UserString("admin", "results"));
+        Assert.Contains("Admin User", html);       // the owners list
+        Assert.Contains("Choir practice", html);
     }
 }
