@@ -204,6 +204,17 @@ ALTER TABLE SeqNumbers ADD COLUMN IF NOT EXISTS RESULTS_CONTACTCATEGORIES Int;
 CREATE FUNCTION IF NOT EXISTS Len(s LongText) RETURNS Int DETERMINISTIC RETURN CHAR_LENGTH(RTRIM(s));
 -- 056_ASP (CRPreview, EmailModule): a report's own record filter.
 CREATE TABLE IF NOT EXISTS Results_Reports (ReportName VarChar(100), ReportFilter VarChar(255));
+-- 056_ASP (EmailModule): the report by its ID, the sender's address and the mail server (RetrieveSMTPValuesNew).
+ALTER TABLE Results_Reports ADD COLUMN IF NOT EXISTS ReportID Int;
+ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS EmailAddress VarChar(100);
+ALTER TABLE Results_SystemConfiguration ADD COLUMN IF NOT EXISTS SMTPServer VarChar(254), ADD COLUMN IF NOT EXISTS SMTPFrom VarChar(254), ADD COLUMN IF NOT EXISTS SMTPPassword VarChar(250), ADD COLUMN IF NOT EXISTS SMTPUserID VarChar(50);
+-- 056_ASP (TimeBilling): an activity's billing (types as 034's results_activities declares them).
+ALTER TABLE Results_Activities ADD COLUMN IF NOT EXISTS BillableActivity VarChar(1), ADD COLUMN IF NOT EXISTS BilledInvoiceID Int, ADD COLUMN IF NOT EXISTS CategoryCode VarChar(85), ADD COLUMN IF NOT EXISTS ProductCode VarChar(35), ADD COLUMN IF NOT EXISTS BillQuantity Double, ADD COLUMN IF NOT EXISTS OverrideProductPrice VarChar(1), ADD COLUMN IF NOT EXISTS BillUnitPrice Decimal(19,4), ADD COLUMN IF NOT EXISTS ProductsCount SmallInt;
+-- 002_ASP (ActivitySummary through 061 clsWAM.LoadData), 056_ASP (AttachAssociate's grid, ActivityImageViewer's documents).
+ALTER TABLE Results_Activities ADD COLUMN IF NOT EXISTS StartDateTime DateTime, ADD COLUMN IF NOT EXISTS EndDateTime DateTime;
+ALTER TABLE Results_ContactAssociates ADD COLUMN IF NOT EXISTS JobTitle VarChar(100), ADD COLUMN IF NOT EXISTS Remarks VarChar(254), ADD COLUMN IF NOT EXISTS LastName VarChar(30), ADD COLUMN IF NOT EXISTS FirstName VarChar(30), ADD COLUMN IF NOT EXISTS CompanyName VarChar(100);
+ALTER TABLE results_documents ADD COLUMN IF NOT EXISTS LocationType VarChar(1), ADD COLUMN IF NOT EXISTS DocumentType VarChar(20), ADD COLUMN IF NOT EXISTS DocumentDate DateTime, ADD COLUMN IF NOT EXISTS Private VarChar(1);
+CREATE TABLE IF NOT EXISTS Lookup_DocumentTypes (Code VarChar(20) NOT NULL PRIMARY KEY, Description VarChar(100), IncludeInClientPortal VarChar(1));
 
 -- 028_Results (the desktop's start: Program.ReadUserConfiguration after the login): the user's mail login,
 -- logout date and rights. Results_Contacts (CheckDatabaseCredentials' count) and the other SecUsers and

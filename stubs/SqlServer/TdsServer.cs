@@ -1,4 +1,5 @@
-// Stand-in for Microsoft SQL Server (TDS 7.4, no encryption, SQL logins, plain batches): each login
+// Stand-in for Microsoft SQL Server (TDS 7.4, no encryption, SQL logins, plain batches and sp_executesql calls,
+// whose parameters go into the statement as literals): each login
 // opens the MariaDB DSN "Results" with the login's user and password, each batch runs there and its
 // rows come back as nvarchar columns. The catalogue view sys.databases reads MariaDB's schemata, IsNull(a, b) is IFNULL,
 // DateAdd is TIMESTAMPADD and CONVERT(varchar(max), x) is CAST(x AS CHAR).
@@ -63,12 +64,14 @@ namespace SqlServerStandIn
                 {
                     byte type;
                     byte[] message;
+                    string rpc;
                     while ((message = Read(stream, out type)) != null)
                     {
                         var reply = new MemoryStream();
                         if (type == 0x12) PreLogin(reply);
                         else if (type == 0x10) db = Login(message, reply);
                         else if (type == 0x01 && db != null) Batch(db, Encoding.Unicode.GetString(message, BitConverter.ToInt32(message, 0), message.Length - BitConverter.ToInt32(message, 0)), reply);
+                        else if (type == 0x03 && db != null && (rpc = ExecuteSql(message)) != null) Batch(db, rpc, reply);
                         else if (type == 0x06) Done(reply, 0x20, 0);
                         else Error(reply, 50000, "The SQL Server stand-in takes plain batches only.");
                         Send(stream, reply.ToArray());
@@ -219,6 +222,52 @@ namespace SqlServerStandIn
             {
                 Error(reply, 50000, e.Errors.Count > 0 ? e.Errors[0].Message : e.Message);
             }
+        }
+
+        // An RPC request of sp_executesql (id 10): the statement, the declarations, then each parameter, whose value
+        // (nvarchar, varchar or int) replaces its @name in the statement as a literal.
+        static string ExecuteSql(byte[] m)
+        {
+            int at = BitConverter.ToInt32(m, 0);
+            if (BitConverter.ToUInt16(m, at) != 0xFFFF || BitConverter.ToUInt16(m, at + 2) != 10) return null;
+            at += 6;
+            string sql = null;
+            var values = new List<KeyValuePair<string, string>>();
+            for (int n = 0; at < m.Length; n++)
+            {
+                string name = Encoding.Unicode.GetString(m, at + 1, m[at] * 2);
+                at += 1 + m[at] * 2 + 1;
+                byte type = m[at++];
+                string value;
+                if (type == 0x26) { at++; value = m[at] == 0 ? "NULL" : m[at] == 8 ? BitConverter.ToInt64(m, at + 1).ToString() : m[at] == 2 ? BitConverter.ToInt16(m, at + 1).ToString() : m[at] == 1 ? m[at + 1].ToString() : BitConverter.ToInt32(m, at + 1).ToString(); at += 1 + (m[at] == 0xFF ? 0 : m[at]); }
+                else
+                {
+                    bool max = BitConverter.ToUInt16(m, at) == 0xFFFF;
+                    at += 2 + 5;
+                    var bytes = new MemoryStream();
+                    if (max)
+                    {
+                        bool isNull = BitConverter.ToUInt64(m, at) == ulong.MaxValue;
+                        at += 8;
+                        for (int len; !isNull && (len = BitConverter.ToInt32(m, at)) > 0; at += 4 + len) bytes.Write(m, at + 4, len);
+                        at += isNull ? 0 : 4;
+                        value = isNull ? null : "";
+                    }
+                    else
+                    {
+                        int len = BitConverter.ToUInt16(m, at);
+                        value = len == 0xFFFF ? null : "";
+                        if (len != 0xFFFF) bytes.Write(m, at + 2, len);
+                        at += 2 + (len == 0xFFFF ? 0 : len);
+                    }
+                    if (value != null) value = (type == 0xE7 ? Encoding.Unicode : Encoding.Default).GetString(bytes.ToArray());
+                    if (n == 0) { sql = value; continue; }
+                    value = value == null ? "NULL" : "'" + value.Replace("\\", "\\\\").Replace("'", "''") + "'";
+                }
+                if (n > 1) values.Add(new KeyValuePair<string, string>(name, value));
+            }
+            foreach (var v in values) sql = Regex.Replace(sql, Regex.Escape(v.Key) + @"\b", v.Value.Replace("$", "$$"), RegexOptions.IgnoreCase);
+            return sql;
         }
 
         // B_VARCHAR: a length in characters, then UCS-2.

@@ -17,6 +17,7 @@ public class Site16 : IDisposable
 {
     public readonly string Url, Dir;
     readonly Process host;
+    readonly SqlServerStandIn.TdsServer sql = new SqlServerStandIn.TdsServer(0); // the SqlClient pages' SQL Server
 
     public Site16()
     {
@@ -25,7 +26,9 @@ public class Site16 : IDisposable
         var p = Process.Start(new ProcessStartInfo("python3", $"\"{root}/web/layout\" \"{dir}\" --no-build") { UseShellExecute = false, RedirectStandardOutput = true });
         p.StandardOutput.ReadToEnd(); p.WaitForExit();
         // The site's settings the portal jobs read: the Info portal's Activities tab, the LanvoDor portal's login.
-        File.AppendAllText(Path.Combine(dir, "Results.INI"), "\nINFO_TAB_SHOW_ACTIVITIES=True\nPORTAL_LOGIN_LanvoDor_ID=lv\nPORTAL_LOGIN_LanvoDor_Password=lvpw\nDIR_REPORTS=" + dir + "/reports/\nDIR_ATTACHMENTS=" + dir + "/att/\n");
+        File.AppendAllText(Path.Combine(dir, "Results.INI"), "\nINFO_TAB_SHOW_ACTIVITIES=True\nPORTAL_LOGIN_LanvoDor_ID=lv\nPORTAL_LOGIN_LanvoDor_Password=lvpw\nDIR_REPORTS=" + dir + "/reports/\nDIR_ATTACHMENTS=" + dir + "/att/\nDIR_EMAILOUT=" + dir + "/out/\n");
+        var ini = Path.Combine(dir, "Results.INI");
+        File.WriteAllText(ini, File.ReadAllText(ini).Replace("127.0.0.1,1433", "127.0.0.1," + sql.Port));
         Directory.CreateDirectory(Path.Combine(dir, "att"));
         Directory.CreateDirectory(Path.Combine(dir, "reports"));
         File.WriteAllText(Path.Combine(dir, "reports", "Contacts.rpt"), "");
@@ -38,7 +41,7 @@ public class Site16 : IDisposable
         Url = $"http://127.0.0.1:{port}/"; Dir = dir;
     }
 
-    public void Dispose() { try { host.Kill(); } catch { } }
+    public void Dispose() { try { host.Kill(); } catch { } sql.Dispose(); }
 }
 
 public class SitePages16Tests : IClassFixture<Site16>
@@ -131,6 +134,7 @@ public class SitePages16Tests : IClassFixture<Site16>
         Assert.Contains("Ohio Church", churches);
         Assert.DoesNotContain("A Shop", churches);
         Assert.Contains("First Church", PageMethod("FindAChurchHQ.aspx/GetChurchSearchResults", "{\"city\":\"Austin\",\"state\":\"unselected\",\"zipcode\":\"\"}"));
+        Assert.Contains("<CompanyName>First Church</CompanyName>", PageMethod("ChurchDetails.aspx/GetChurchDetails", "{\"userString\":\"\",\"contactID\":\"11\"}"));
     }
 
     [Fact]
@@ -207,6 +211,106 @@ public class SitePages16Tests : IClassFixture<Site16>
             Assert.Contains("To: ann@example.com", eml);
             Assert.Contains("Subject: Activity 9", eml);
             Assert.Contains("Activity_9.pdf", eml);
+        }
+        finally { smtp.Stop(); }
+    }
+
+    [Fact]
+    public void TheScreensFieldsAreOfferedAsMergeFieldsAndInTheNamedSearchTree()
+    {
+        Sql("DELETE FROM RefParent WHERE Tab_LinkID = 901", "DELETE FROM RefColumn WHERE Tab_LinkID = 901",
+            "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (901, 'Results_Contacts', 'Members')",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, SLabel, Description, CType, Reference, QBField, CCombo, Tab, TabIndex) VALUES " +
+            "(901, 1, 'First', 'First Name', 'C', 'N', 'N', 'N', 1, 1), (901, 2, 'Notes', 'Notes', 'U', 'N', 'N', 'N', 1, 2), (901, 3, '', 'Home City', 'C', 'N', 'N', 'N', 1, 3)");
+        var us = LogIn();
+        var fields = Get("SWDocumentFields.aspx?TableNumber=901&UserString=" + us);
+        Assert.Contains("doSelect('\\nSW*901|1|0|0*-First (First Name)')", fields);
+        Assert.Contains("doSelect('\\nSW*901|3|0|0*-Home City')", fields);
+        Assert.DoesNotContain("Notes", fields);
+        var page = "NameSearchTestNew.aspx?tableNumber=901&QueryID=4&Activity=NAMEDSEARCH&oTableNumber=64&SysRowID=0&UserString=" + us;
+        var tree = Get(page);
+        Assert.Contains(">Members</a>", tree);
+        Assert.Contains("name=\"TreeView1_cs_0_0\" type=\"checkbox\" /><a id=\"TreeView1_0_0_txt\" class=\"TreeView1_0 TreeView1_1\" href=\"javascript:__doPostBack(&#39;TreeView1&#39;,&#39;sel|0_0&#39;)\">Home City</a>", tree);
+        var added = Post(page, tree, new Dictionary<string, string> { ["TreeView1_cs_0_0"] = "on", ["btnAdd"] = "Add & Exit" }).Headers.Location.OriginalString;
+        Assert.Contains("results.aspx?Activity=NAMEDSEARCH&ActType=SAVETREE&QueryID=4&TableNumber=64&UserString=", added);
+        Assert.EndsWith("&SaveType=WHERE&colWhere=0,901,3&SysRowID=0", added);
+    }
+
+    static void AddActivities() => Sql("DELETE FROM Results_Activities", "INSERT INTO Results_Contacts (ContactID, DisplayName) VALUES (5, 'Lee, Ann')",
+        "INSERT INTO Results_Activities (ActivityID, ContactID, BillableActivity, Completed, ProductCode, BillQuantity, DurationTotal, StartDate, StartDateTime, EndDateTime, StartTime, Description, AssignedTo, ActivityType) VALUES " +
+        "(21, 5, 'Y', 'Y', 'CONSULT', 1.5, 90, CURDATE(), NOW(), NOW(), '09:00AM', 'Site visit', 'JDoe', 'MEETING'), (22, 5, 'N', 'Y', 'CONSULT', 1, 60, CURDATE(), NOW(), NOW(), '10:00AM', 'Not billable', 'BOB', 'CALL'), " +
+        "(23, 6, 'Y', 'Y', 'CONSULT', 1, 60, CURDATE(), NOW(), NOW(), '10:00AM', 'Other contact', 'BOB', 'CALL')");
+
+    [Fact]
+    public void TimeBillingListsTheContactsBillableActivities()
+    {
+        AddActivities();
+        var page = "TimeBilling.aspx?ContactID=5&InvoiceID=0&UserString=" + LogIn();
+        var html = Get(page);
+        var today = Regex.Match(html, "value=\"([^\"]*)\"[^>]*name=\"txtbTBStartDate\"").Groups[1].Value;
+        html = Post(page, html, new Dictionary<string, string> { ["txtbTBStartDate"] = today, ["txtbTBEndDate"] = today, ["chkbCompletedOnly"] = "on", ["btnLoadGrid"] = "Load" }).Content.ReadAsStringAsync().Result;
+        Assert.Matches("CONSULT\\s*</td><td align=\"right\">\\s*1.50\\s*</td>(.|\\n)*Site visit", html);
+        Assert.DoesNotContain("Not billable", html);
+        Assert.DoesNotContain("Other contact", html);
+    }
+
+    [Fact]
+    public void ActivitySummaryListsTheActivitiesOfItsWhereClause()
+    {
+        AddActivities();
+        var html = Get("ActivitySummary.aspx?WhereClause=Results_Activities.ContactID+%3D+5&UserString=" + LogIn());
+        Assert.Matches("Site visit\\s*</td><td class=\"aspNetDisabled\" align=\"left\">\\s*Lee, Ann", html);
+        Assert.Contains("Not billable", html);
+        Assert.Contains("id=\"dgWAMActivities_ctl01_hlDetails_0\" class=\"aspNetDisabled\"", html); // JDOE lacks right 210: the grid is disabled
+        Assert.DoesNotContain("Other contact", html);
+    }
+
+    [Fact]
+    public void AttachAssociateListsTheContactsAssociates()
+    {
+        Sql("INSERT INTO Results_ContactAssociates (AssociateID, ContactID, FirstName, LastName, DisplayName, JobTitle) VALUES (3, 5, 'Bo', 'Kim', 'Kim, Bo', 'Pastor'), (4, 6, 'Al', 'Yu', 'Yu, Al', 'Clerk')");
+        var html = Get("AttachAssociate.aspx?ContactID=5&UserString=" + LogIn());
+        Assert.Contains("data-key-AssociateID=\"3\"", html);
+        Assert.Contains(">Kim, Bo</td>", html);
+        Assert.DoesNotContain("Yu, Al", html);
+    }
+
+    [Fact]
+    public void ActivityImageViewerShowsTheDocumentsTheClientPortalMayShow()
+    {
+        Sql("DELETE FROM results_documents", "DELETE FROM Lookup_DocumentTypes", "INSERT INTO Lookup_DocumentTypes (Code, IncludeInClientPortal) VALUES ('PHOTO', 'Y'), ('INTERNAL', 'N')",
+            "INSERT INTO results_documents (documentid, location, LocationType, DocumentType, DocumentDate, Description, Private) VALUES " +
+            $"(1, 'http://img.example/a.png', 'W', 'PHOTO', NOW(), 'A', 'N'), (2, '{site.Dir}/att/pics/b.png', 'D', 'PHOTO', NOW(), 'B', 'N'), (3, 'http://img.example/c.png', 'W', 'INTERNAL', NOW(), 'C', 'N'), (4, 'http://img.example/d.png', 'W', 'PHOTO', NOW(), 'D', 'Y')");
+        var html = Get("ActivityImageViewer.aspx?DocIDs=1,2,3,4&UserString=" + LogIn());
+        Assert.Contains("http://img.example/a.png", html);
+        Assert.Contains("/_Attachments/pics/b.png", html);
+        Assert.DoesNotContain("c.png", html);
+        Assert.DoesNotContain("d.png", html);
+    }
+
+    [Fact]
+    public void EmailModuleMailsTheExportedReportThroughTheConfiguredMailServer()
+    {
+        Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, Email) VALUES (5, 'Lee, Ann', 'ann@example.com')", "UPDATE SecUsers SET EmailAddress = 'jdoe@example.com'",
+            "DELETE FROM Results_Reports", "INSERT INTO Results_Reports (ReportID, ReportName) VALUES (7, 'Contacts.rpt')", "DELETE FROM Results_SystemConfiguration",
+            "INSERT INTO Results_SystemConfiguration (SMTPServer, SMTPFrom, SMTPUserID, SMTPPassword) VALUES ('127.0.0.1', 'results@example.com', 'mailer', 'pw')");
+        var mail = Path.Combine(site.Dir, "mail25");
+        var smtp = new SmtpServer(mail, 25); // EmailModule sends to SMTPServer on port 25
+        try
+        {
+            var us = LogIn();
+            Get("Reports.aspx?ReportsModule=CONTACTS&SysRowID=5&UserString=" + us); // the reports list keeps the module, record and filter in the session
+            var page = "EmailModule.aspx?ReportID=7&UserString=" + us;
+            var html = Get(page);
+            Assert.Contains("value=\"ann@example.com\" name=\"TxtTo\"", html);
+            var file = Regex.Match(html, "value=\"(Contacts\\.rpt\\d{14}PortableDoc\\.pdf)\"").Groups[1].Value;
+            Assert.True(File.Exists(Path.Combine(site.Dir, "out", file)));
+            html = Post(page, html, new Dictionary<string, string> { ["TxtTo"] = "ann@example.com", ["TxtFrom"] = "jdoe@example.com", ["txtSubject"] = "Your report", ["Txtbody"] = "Attached", ["BtnEmail"] = "Send" }).Content.ReadAsStringAsync().Result;
+            Assert.Contains("Email Sent Successfully.", html);
+            var eml = File.ReadAllText(Directory.GetFiles(mail, "*.eml").Single());
+            Assert.Contains("To: ann@example.com", eml);
+            Assert.Contains("Subject: Your report", eml);
+            Assert.Contains(file, eml);
         }
         finally { smtp.Stop(); }
     }
