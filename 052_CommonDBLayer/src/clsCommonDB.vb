@@ -219,6 +219,8 @@ Public Class clsCommonDB
         ' A batch of two SELECTs, the first ending in ORDER BY, needs a separator (the DSN allows several statements).
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bORDER\s+BY\s+[\w.\[\], ]+?)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bFROM\s+\w+)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' so does one ending in FROM table
+        ' T-SQL's column alias "Name = CASE ... END" as the last item before FROM is "CASE ... END AS Name".
+        v_strSQL = Regex.Replace(v_strSQL, ",\s*(\w+)\s*=\s*(case\b.*?\bend)\s+FROM\b", ", $2 AS $1 FROM", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         v_strSQL = Regex.Replace(v_strSQL, "\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "\bAS\s+n?varchar\s*\)", "AS CHAR)", RegexOptions.IgnoreCase) ' CAST(x AS varchar)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)

@@ -1,5 +1,5 @@
-// Stand-in for Microsoft SQL Server (TDS 7.4, no encryption, SQL logins, plain batches and sp_executesql calls,
-// whose parameters go into the statement as literals): each login
+// Stand-in for Microsoft SQL Server (TDS 7.4, no encryption, SQL logins, plain batches, stored procedure calls and sp_executesql
+// calls, whose parameters go into the statement as literals): each login
 // opens the MariaDB DSN "Results" with the login's user and password, each batch runs there and its
 // rows come back as nvarchar columns. The catalogue view sys.databases reads MariaDB's schemata, IsNull(a, b) is IFNULL,
 // DateAdd is TIMESTAMPADD and CONVERT(varchar(max), x) is CAST(x AS CHAR).
@@ -72,6 +72,7 @@ namespace SqlServerStandIn
                         else if (type == 0x10) db = Login(message, reply);
                         else if (type == 0x01 && db != null) Batch(db, Encoding.Unicode.GetString(message, BitConverter.ToInt32(message, 0), message.Length - BitConverter.ToInt32(message, 0)), reply);
                         else if (type == 0x03 && db != null && (rpc = ExecuteSql(message)) != null) Batch(db, rpc, reply);
+                        else if (type == 0x03 && db != null) Rpc(db, message, reply);
                         else if (type == 0x06) Done(reply, 0x20, 0);
                         else Error(reply, 50000, "The SQL Server stand-in takes plain batches only.");
                         Send(stream, reply.ToArray());
@@ -178,7 +179,30 @@ namespace SqlServerStandIn
             return db;
         }
 
-        static void Batch(OdbcConnection db, string sql, MemoryStream reply)
+        // RPC: a stored procedure by name with NVARCHAR parameters, run as CALL name(?, ...).
+        static void Rpc(OdbcConnection db, byte[] m, MemoryStream reply)
+        {
+            int p = BitConverter.ToInt32(m, 0), n = BitConverter.ToUInt16(m, p);
+            var name = Encoding.Unicode.GetString(m, p + 2, n * 2);
+            var args = new List<string>();
+            for (p += 4 + n * 2; p < m.Length && m[p + 1 + m[p] * 2 + 1] == 0xE7; )
+            {
+                p += 1 + m[p] * 2 + 1 + 8;              // name, status, NVARCHAR, max length, collation
+                n = BitConverter.ToUInt16(m, p);
+                args.Add(n == 0xFFFF ? null : Encoding.Unicode.GetString(m, p + 2, n));
+                p += 2 + (n == 0xFFFF ? 0 : n);
+            }
+            Batch(db, "CALL " + name + "(" + string.Join(", ", args.ConvertAll(a => "?")) + ")", reply, args.ToArray());
+        }
+
+        static OdbcCommand Command(OdbcConnection db, string sql, string[] args)
+        {
+            var command = new OdbcCommand(sql, db);
+            foreach (var a in args) command.Parameters.AddWithValue("", (object)a ?? DBNull.Value);
+            return command;
+        }
+
+        static void Batch(OdbcConnection db, string sql, MemoryStream reply, params string[] args)
         {
             sql = Regex.Replace(sql, @"\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase); // T-SQL's two-argument IsNull
             sql = Regex.Replace(sql, @"\bDateAdd\s*\(", "TIMESTAMPADD(", RegexOptions.IgnoreCase); // same arguments: unit, count, date
@@ -186,7 +210,7 @@ namespace SqlServerStandIn
             sql = Regex.Replace(sql, @"\bsys\.databases\b", "(SELECT SCHEMA_NAME AS name FROM information_schema.SCHEMATA) sysdatabases", RegexOptions.IgnoreCase);
             try
             {
-                using (var command = new OdbcCommand(sql, db))
+                using (var command = Command(db, sql, args))
                 using (var reader = command.ExecuteReader())
                 {
                     do

@@ -2,6 +2,7 @@ using System;
 using System.IO;
 using System.Linq;
 using System.Text;
+using System.Text.RegularExpressions;
 using System.Web;
 using System.Web.SessionState;
 using CommonDBLayer;
@@ -20,6 +21,8 @@ public class SiteTests
 {
     static readonly string Dir = Path.Combine(Path.GetTempPath(), "elrivia-" + Guid.NewGuid().ToString("N"));
 
+    static readonly SqlServerStandIn.TdsServer Sql = new SqlServerStandIn.TdsServer(0);
+
     static readonly Lazy<AppHost> Site = new Lazy<AppHost>(() =>
     {
         // Mono's page compiler runs vbnc for the VB markup: stubs/vbnc hands it to the SDK's vbc.
@@ -30,7 +33,8 @@ public class SiteTests
         foreach (var f in Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory))
             File.Copy(f, Path.Combine(f.EndsWith(".aspx") || f.EndsWith(".asmx") ? Dir : Path.Combine(Dir, "bin"), Path.GetFileName(f)));
         var ini = Path.Combine(Dir, "Results.ini");
-        File.WriteAllText(ini, "ODBCDSName=Results\r\nODBCUserID=results\r\nODBCPassword=results\r\nCFG_CALDEFINCR=30\r\n");
+        File.WriteAllText(ini, "ODBCDSName=Results\r\nODBCUserID=results\r\nODBCPassword=results\r\nCFG_CALDEFINCR=30\r\n" +
+            "ODBCSQLServerName=127.0.0.1," + Sql.Port + "\r\nODBCSQLServerDB=results\r\n");   // the web service's SqlClient
         File.WriteAllText(Path.Combine(Dir, "web.config"), "<?xml version=\"1.0\"?><configuration><appSettings><add key=\"IniFile\" value=\"" + ini + "\"/></appSettings>" +
             "<system.web><compilation debug=\"true\"/><httpRuntime requestValidationMode=\"2.0\"/><pages validateRequest=\"false\"/>" +
             "<httpHandlers><add verb=\"*\" path=\"Start.ashx\" type=\"StartSession, ElriVia.Tests\"/></httpHandlers></system.web></configuration>");
@@ -44,11 +48,29 @@ public class SiteTests
         var h = headers.Concat(new[] { "Cookie", cookie }).ToArray();
         var r = Site.Value.Process(verb, page, query, h, body, "127.0.0.1");
         for (int i = 0; i < r.Headers.Length; i += 2)
-            if (r.Headers[i] == "Set-Cookie") cookie = r.Headers[i + 1].Split(';')[0];
+            if (r.Headers[i] == "Set-Cookie" && r.Headers[i + 1].StartsWith("ASP.NET_SessionId")) cookie = r.Headers[i + 1].Split(';')[0];
         return r;
     }
 
     static string Get(string page, string query) => Encoding.UTF8.GetString(Send("GET", page, query, new byte[0]).Body);
+
+    static string Attr(string tag, string name) => Regex.Match(tag, "\\b" + name + "=\"([^\"]*)\"").Groups[1].Value;
+
+    // Posts the page's form back as a browser does: its hidden and text inputs, each list's selected (else first) option, and the given fields.
+    static string Post(string page, string query, string html, params string[] fields)
+    {
+        var form = new System.Collections.Generic.Dictionary<string, string>();
+        foreach (Match m in Regex.Matches(html, "<input[^>]*>"))
+            if (Attr(m.Value, "type") == "hidden" || Attr(m.Value, "type") == "text") form[Attr(m.Value, "name")] = HttpUtility.HtmlDecode(Attr(m.Value, "value"));
+        foreach (Match m in Regex.Matches(html, "<select[^>]*>.*?</select>", RegexOptions.Singleline))
+        {
+            var o = Regex.Matches(m.Value, "<option[^>]*>").Cast<Match>().Select(x => x.Value).ToList();
+            if (o.Count > 0) form[Attr(m.Value, "name")] = Attr(o.FirstOrDefault(x => x.Contains("selected")) ?? o[0], "value");
+        }
+        for (int i = 0; i < fields.Length; i += 2) form[fields[i]] = fields[i + 1];
+        var body = Encoding.UTF8.GetBytes(string.Join("&", form.Select(f => f.Key + "=" + HttpUtility.UrlEncode(f.Value))));
+        return Encoding.UTF8.GetString(Send("POST", page, query, body, "Content-Type", "application/x-www-form-urlencoded", "Content-Length", body.Length.ToString()).Body);
+    }
 
     static clsCommonDBLayer Db()
     {
@@ -95,6 +117,32 @@ public class SiteTests
         Assert.Contains("id=\"IR6C0\"", html);                           // at 09:00, the 7th half hour of the day from 06:00
     }
 
+    // The activity type CALL with its defaults, and no activities.
+    static readonly string[] CallType = { "DELETE FROM Results_Activities", "DELETE FROM Lookup_ActivityTypes",
+        "INSERT INTO Lookup_ActivityTypes (Code, Description, DefaultCompleted, DefaultPriority, DefaultStartTimeCode, DefaultStartTime, DefaultDurationTotal, DefaultBillQuantity, DefaultBillUnitPrice, DefaultColorInCalendar, DocumentID, EventID) " +
+        "VALUES ('CALL', 'Phone call', 'Y', 'N', 'F', '08:00AM', 15, 0, 0, 0, 0, 0)" };
+
+    [Fact]
+    public void TimesheetShowsTheHoursOfThePeriodByDayAndSavesHoursTypedIntoADay()
+    {
+        var user = LoggedIn();
+        var today = DateTime.Today.ToString("yyyy-MM-dd");
+        Exec(CallType.Concat(new[] { "INSERT INTO Results_Activities (ActivityID, Description, StartDate, ActivityType, ContactID, CategoryCode, ProductCode, DurationTotal, AssignedTo, Completed) VALUES " +
+            $"(601, 'Call the bank', '{today}', 'CALL', 5, 'PRJ1', 'P1', 90, 'JDoe', 'Y')" }).ToArray());
+        var html = Post("Timesheet.aspx", user, Get("Timesheet.aspx", user), "btnInitialize", "Load");
+        Assert.Contains("TOTALS", html);
+        Assert.Contains("PRJ1", html);
+        Assert.Contains(DateTime.Today.DayOfWeek.ToString().Substring(0, 3) + "<br>" + DateTime.Today.Month + "/" + DateTime.Today.Day, html);
+        Assert.Contains(">1.50<", html);                                  // 90 minutes, in today's column
+        // Hours typed into the footer's day column are saved as a new activity of that day.
+        string name(string id) => Regex.Match(html, "name=\"([^\"]*\\$" + id + ")\"").Groups[1].Value;
+        html = Post("Timesheet.aspx", user, html, name("ftrtxtbDay" + (int)DateTime.Today.DayOfWeek), "2", name("ftrtxtbActivityType"), "CALL", name("ftrbtnSave"), "Save");
+        var ds = new System.Data.DataSet();
+        Assert.True(Db().OpenDataSet("SELECT DurationTotal, StartDate FROM Results_Activities WHERE ActivityID <> 601 AND AssignedTo = 'JDoe' AND ActivityType = 'CALL'", ref ds, "a"));
+        Assert.Equal(120.0, Convert.ToDouble(ds.Tables[0].Rows[0][0]));
+        Assert.Equal(DateTime.Today, Convert.ToDateTime(ds.Tables[0].Rows[0][1]).Date);
+    }
+
     static string Soap(string method, string args)
     {
         var soap = "<?xml version=\"1.0\" encoding=\"utf-8\"?><soap:Envelope xmlns:soap=\"http://schemas.xmlsoap.org/soap/envelope/\"><soap:Body>" +
@@ -105,11 +153,27 @@ public class SiteTests
     }
 
     [Fact]
-    public void ResultsIntegrationRefusesAnUnknownPassword()
+    public void ResultsIntegrationRefusesAWrongPasswordListsFromTheDatabaseAndSavesPushedActivities()
     {
         Users();
         var xml = "<MsgXML><NewDataSet><Table><ACTIVITYTYPE>CALL</ACTIVITYTYPE><CONTACTID>5</CONTACTID></Table></NewDataSet></MsgXML>";
         Assert.Contains("<PushNewActivitiesResult>-2</PushNewActivitiesResult>", Soap("PushNewActivities", "<UserName>JDOE</UserName><UserPW>WRONG</UserPW><iType>2</iType>" + xml));
+        Exec(CallType);
+        var push = "<MsgXML><NewDataSet><Table><ACTIVITYTYPE>CALL</ACTIVITYTYPE><CONTACTID>5</CONTACTID><ASSIGNEDTO>JDoe</ASSIGNEDTO><STARTDATE>2026-12-01</STARTDATE>" +
+            "<DESCRIPTION>Called back</DESCRIPTION></Table></NewDataSet></MsgXML>";
+        Assert.Contains("<PushNewActivitiesResult>1</PushNewActivitiesResult>", Soap("PushNewActivities", "<UserName>JDOE</UserName><UserPW>SECRET</UserPW><iType>2</iType>" + push));
+        var ds = new System.Data.DataSet();
+        Assert.True(Db().OpenDataSet("SELECT Description, StartDate FROM Results_Activities WHERE ContactID = 5 AND AssignedTo = 'JDoe' AND ActivityType = 'CALL'", ref ds, "a"));
+        Assert.Equal("Called back", ds.Tables[0].Rows[0][0]);
+        Assert.Equal(new DateTime(2026, 12, 1), Convert.ToDateTime(ds.Tables[0].Rows[0][1]).Date);
+        // The lookup lists come from the database's stored procedures.
+        Assert.Contains("<Code>CALL</Code><Description>Phone call</Description>", Soap("ShowActivityTypes", "<UserName>JDOE</UserName><UserPW>SECRET</UserPW><iType>2</iType>"));
+        Exec("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactCategories", "INSERT INTO Results_ContactCategories (ContactID, CategoryCode) VALUES (5, 'CLIENTS')",
+            "INSERT INTO Results_Contacts (ContactID, DisplayName, ContactType, AssignedTo) VALUES (5, 'First Bank', 'CUSTOMER', 'JDoe'), (6, 'Supplies Inc', 'VENDOR', 'JDoe')");
+        var contacts = Soap("PullResultsContacts", "<UserName>JDOE</UserName><UserPW>SECRET</UserPW><ContactType>ALL</ContactType><AssignedUser>ALL</AssignedUser>" +
+            "<SalesRep>ALL</SalesRep><GroupCode>CLIENTS</GroupCode><ProjectCode>ALL</ProjectCode><iAssociates>1</iAssociates><iType>2</iType>");
+        Assert.Contains("<DisplayName>First Bank</DisplayName>", contacts);
+        Assert.DoesNotContain("Supplies Inc", contacts);
         Assert.Contains("<PushNewContactsResult>-1</PushNewContactsResult>", Soap("PushNewContacts", "<UserName>JDOE</UserName><UserPW>WRONG</UserPW><iType>2</iType>" + xml));
         Assert.Contains("<PushNewContactsResult>0</PushNewContactsResult>", Soap("PushNewContacts", "<UserName>JDOE</UserName><UserPW>SECRET</UserPW><iType>2</iType>" + xml));
     }

@@ -758,7 +758,7 @@ Public Class clsImportExport
                                             ResultsCommon.sqlEncode(AssignedTo), ResultsCommon.sqlEncode(StartDate), _
                                             ContactID, ResultsCommon.sqlEncode(Description), ResultsCommon.sqlEncode(Notes), _
                                             AddEmail, Associates, , ResultsCommon.sqlEncode(ProjectCode), _
-                                            ResultsCommon.sqlEncode(ActivityType), 0, ResultsCommon.sqlEncode(Username), 0, 0, 0, , False) = 0 Then
+                                            ResultsCommon.sqlEncode(ActivityType), 0, ResultsCommon.sqlEncode(Username), 0, 0, 0, , False) > 0 Then
 
                                 If ActivityAdded < 0 Then
                                     ActivityAdded = 0
