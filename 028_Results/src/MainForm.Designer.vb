@@ -43,6 +43,7 @@ Partial Class MainForm
         '
         Me.UltraToolbarsManager1.DockWithinContainer = Me
         Me.UltraToolbarsManager1.Tools.Add(New Infragistics.Win.UltraWinToolbars.TextBoxTool("Search For"))
+        Me.UltraToolbarsManager1.Ribbon.Tabs.Add("Time & Expenses Tab", "Time & Expenses").Groups.Add("TSheetsIntegrationGroup", "TSheets")
         Me._MainForm_Toolbars_Dock_Area_Left.Dock = System.Windows.Forms.DockStyle.Left
         Me._MainForm_Toolbars_Dock_Area_Left.ToolbarsManager = Me.UltraToolbarsManager1
         Me._MainForm_Toolbars_Dock_Area_Right.Dock = System.Windows.Forms.DockStyle.Right

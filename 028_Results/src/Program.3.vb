@@ -206,7 +206,7 @@ Partial Module Program
 			Connection.Open()
 
 			Dim UserCommand = Connection.CreateCommand()
-			UserCommand.CommandText = "SELECT [UserConfiguration] FROM [SECUSERS] WHERE [UserID] = @USERNAME"
+			UserCommand.CommandText = "SELECT [UserConfiguration] FROM [SECUSERS] WHERE [UserID] = ?"
 			UserCommand.Parameters.AddWithValue("@USERNAME", Security.ProperUserID)
 			Using result As SqlDataReader = UserCommand.ExecuteReader
 				If result.HasRows Then

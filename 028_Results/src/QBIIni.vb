@@ -17,13 +17,6 @@ Module QBIIni
      ByVal lpFileName As String) As Integer
 
 
-    Private Declare Auto Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileString" _
-                (ByVal lpAppName As String,
-                ByVal lpKeyName As String, _
-                ByVal lpDefault As String, _
-                ByVal lpReturnedString As StringBuilder, _
-                ByVal nSize As Integer,
-                ByVal lpFileName As String) As Integer
 
     ''' <summary>
     ''' The flag is fixed to True, so this always reads from the file path.

@@ -225,6 +225,7 @@ Public Class clsCommonDB
         v_strSQL = Regex.Replace(v_strSQL, "\bAS\s+n?varchar\s*\)", "AS CHAR)", RegexOptions.IgnoreCase) ' CAST(x AS varchar)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*varchar\s*,\s*([\w.]+)\s*,\s*101\s*\)", "DATE_FORMAT($1, '%m/%d/%Y')", RegexOptions.IgnoreCase)
+        v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d{4})/(\d\d)/(\d\d)( \d\d:\d\d:\d\d)?'\s*,\s*101\s*\)", "'$1-$2-$3$4'", RegexOptions.IgnoreCase)
         ' MaxValue, a column of the screen definitions, is a reserved word in MariaDB: quoted outside literals.
         v_strSQL = Regex.Replace(v_strSQL, "(?<![\[\w'])MaxValue(?![\]\w'])", "[MaxValue]", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "^\s*SET NOCOUNT ON\s+(INSERT\b.*?)\s+SELECT @@IDENTITY As (\w+)\s*$", "$1 RETURNING $2", RegexOptions.IgnoreCase Or RegexOptions.Singleline)

@@ -333,7 +333,7 @@ namespace Infragistics.Win.UltraWinGrid
         public ColumnHeader Header { get; }
         public UltraGridBand Band => Band_;
         public bool Hidden { get => Column != null ? !Column.Visible : hidden; set { hidden = value; if (Column != null) Column.Visible = !value; } }
-        public int Width { get => Column?.Width ?? Math.Max(width, 0); set { width = value; if (Column != null) Column.Width = Math.Max(value, 2); } }
+        public int Width { get => Column?.Width ?? Math.Max(width, 0); set { width = value; if (Column != null) Column.Width = Math.Max(value, Column.MinimumWidth); } }
         public int MinWidth { get; set; }
         public int MaxWidth { get; set; }
         public int MaxLength { get; set; }

@@ -211,8 +211,9 @@ namespace Infragistics.Win.UltraWinSchedule
         internal AppointmentsSubsetCollection(IEnumerable<Appointment> a) { list = a.ToList(); }
         public int Count => list.Count;
         public Appointment this[int i] => list[i];
-        public IEnumerator<Appointment> GetEnumerator() => list.GetEnumerator();
-        IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
+        public AppointmentSubsetEnumerator GetEnumerator() => new AppointmentSubsetEnumerator(list);
+        IEnumerator<Appointment> IEnumerable<Appointment>.GetEnumerator() => list.GetEnumerator();
+        IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
     }
     public class AppointmentSubsetEnumerator : IEnumerator<Appointment>
     {
@@ -298,7 +299,7 @@ namespace Infragistics.Win.UltraWinSchedule
         public DaysOfWeekCollection DaysOfWeek { get; } = new DaysOfWeekCollection();
         public AppointmentsDataBinding DataBindingsForAppointments { get; } = new AppointmentsDataBinding();
         public OwnersDataBinding DataBindingsForOwners { get; } = new OwnersDataBinding();
-        public Day ActiveDay { get => active ?? (active = GetDay(DateTime.Today, true)); set { active = value; AfterActiveDayChanged?.Invoke(this, new AfterActiveDayChangedEventArgs(value)); Changed(); } }
+        public Day ActiveDay { get => active ?? (active = GetDay(DateTime.Today, true)); set { if (value != null && active != null && value.Date == active.Date) return; active = value; AfterActiveDayChanged?.Invoke(this, new AfterActiveDayChangedEventArgs(value)); Changed(); } }
         public System.DayOfWeek FirstDayOfWeek { get; set; } = System.DayOfWeek.Sunday;
         public System.DayOfWeek FirstDayOfWeekResolved => FirstDayOfWeek;
         public IWin32Window DialogOwner { get; set; }
@@ -473,8 +474,9 @@ namespace Infragistics.Win.UltraWinSchedule
         private UltraCalendarInfo info;
         public UltraMonthViewMulti() { Controls.Add(MonthCalendarControl); MonthCalendarControl.DateSelected += (s, e) => { if (info != null) info.ActiveDay = info.GetDay(e.Start, true); }; }
         public MonthCalendar MonthCalendarControl { get; } = new MonthCalendar { Dock = DockStyle.Fill };
-        public UltraCalendarInfo CalendarInfo { get => info; set { info = value; if (value != null) MonthCalendarControl.SetDate(value.ActiveDay.Date); } }
-        public UltraCalendarLook CalendarLook { get; set; }
+        public UltraCalendarInfo CalendarInfo { get => info ?? (info = new UltraCalendarInfo()); set { info = value; if (value != null) MonthCalendarControl.SetDate(value.ActiveDay.Date); } }
+        private UltraCalendarLook look;
+        public UltraCalendarLook CalendarLook { get => look ?? (look = new UltraCalendarLook()); set => look = value; }
         public bool UseAlternateSelectedDateRanges { get; set; }
         public ISelectionStrategy SelectionStrategy { get; set; }
         public bool TrailingDaysVisible { get; set; } = true;
@@ -531,7 +533,7 @@ namespace Infragistics.Win.UltraWinSchedule
         private static readonly System.Resources.ResourceManager rm = null;
         public static string GetString(string name) => name;
         public static string GetString(string name, params object[] args) => name + " " + string.Join(" ", args);
-        public static object GetObject(string name) => null;
+        public static object GetObject(string name) => name.EndsWith("ButtonSize") ? (object)new System.Drawing.Size(83, 23) : null;
     }
 
     // UI element classes that draw and creation filters look for.

@@ -224,7 +224,7 @@ namespace Infragistics.Win.UltraWinToolbars
     }
     public class ToolbarsCollection : List<UltraToolbar>
     {
-        public UltraToolbar this[string key] => this.FirstOrDefault(t => t.Key == key);
+        public UltraToolbar this[string key] => this.FirstOrDefault(t => string.Equals(t.Key, key, StringComparison.OrdinalIgnoreCase));
         public bool Exists(string key) => this[key] != null;
     }
 

@@ -42,6 +42,15 @@ namespace Win32Api
             return value.Length;
         }
 
+        /// <summary>The same read into a buffer (the Declare form with a StringBuilder).</summary>
+        public static int GetPrivateProfileString(string lpApplicationName, string lpKeyName, string lpDefault, System.Text.StringBuilder lpReturnedString, int nSize, string lpFileName)
+        {
+            string value = null;
+            int n = GetPrivateProfileString(lpApplicationName, lpKeyName, lpDefault, ref value, nSize, lpFileName);
+            lpReturnedString.Clear().Append(value);
+            return n;
+        }
+
         /// <summary>Sets the key in the section; returns nonzero on success.</summary>
         public static int WritePrivateProfileString(string lpApplicationName, string lpKeyName, string lpString, string lpFileName)
         {
