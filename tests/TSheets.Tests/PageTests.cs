@@ -170,6 +170,36 @@ public class PageTests
     }
 
     [Fact]
+    public void QuickAddFilesTheEmailAsAnActivityOfItsSendersContact()
+    {
+        SiteTests.Users();
+        SiteTests.Exec("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Results_Activities", "DELETE FROM Lookup_ActivityTypes",
+            "INSERT INTO Results_Contacts (ContactID, FirstName, Email) VALUES (41, 'Ann', 'ann@lee.test')",
+            "INSERT INTO Lookup_ActivityTypes (Code, DefaultCompleted, DefaultPriority, DefaultDurationTotal, DefaultShowInCalendar) VALUES ('EMAIL_IN', 'Y', 'N', 0, 'N')");
+        var xml = "<XML><ANEMAIL><BODY>Please ship two.</BODY><SUBJECT>Order 12</SUBJECT><TIME>2026-12-01 10:30:00</TIME><FROM>ann@lee.test</FROM><DOWHAT>EmailInActivity</DOWHAT></ANEMAIL></XML>";
+        Assert.Contains("<AddToResultsResult>1</AddToResultsResult>", QuickAdd(Utility.xx_cryptHigh("JDOE"), Utility.xx_cryptHigh("SECRET"), xml, 0));
+        var rows = new CommonDBLayer.Arrayset();
+        Assert.True(SiteTests.Db().OpenArraySet("SELECT ContactID, ActivityType, Description, Notes, AssignedTo, Completed, StartTime FROM Results_Activities", ref rows));
+        Assert.Equal(41, System.Convert.ToInt32(rows["ContactID"].get_Value()));
+        Assert.Equal("EMAIL_IN|Order 12|Please ship two.|Jdoe|Y|10:30AM", string.Join("|", new[] { "ActivityType", "Description", "Notes", "AssignedTo", "Completed", "StartTime" }.Select(f => (string)rows[f].get_Value())));
+    }
+
+    [Fact]
+    public void QuickAddFilesTheCalendarItemAsAnActivityAtItsTime()
+    {
+        SiteTests.Users();
+        SiteTests.Exec("DELETE FROM Results_Contacts", "DELETE FROM Results_Activities", "DELETE FROM Lookup_ActivityTypes", "INSERT INTO Results_Contacts (ContactID, FirstName) VALUES (41, 'Ann')",
+            "INSERT INTO Lookup_ActivityTypes (Code, Description) VALUES ('MEETING', 'Meeting')");
+        var xml = "<XML><ACALAPPOINTMENT><SUBJECT>Site visit</SUBJECT><START>2026-12-03 14:00:00</START><CONTACTID>41</CONTACTID><ASSOCIATEID>0</ASSOCIATEID><BODY>Bring plans</BODY><LOCATION>York</LOCATION></ACALAPPOINTMENT></XML>";
+        Assert.Contains("<AddToResultsResult>1</AddToResultsResult>", QuickAdd(Utility.xx_cryptHigh("JDOE"), Utility.xx_cryptHigh("SECRET"), xml, 1));
+        var rows = new CommonDBLayer.Arrayset();
+        Assert.True(SiteTests.Db().OpenArraySet("SELECT ContactID, ActivityType, Description, Notes, StartDate, StartTime FROM Results_Activities", ref rows));
+        Assert.Equal(41, System.Convert.ToInt32(rows["ContactID"].get_Value()));
+        Assert.Equal(new DateTime(2026, 12, 3), System.Convert.ToDateTime(rows["StartDate"].get_Value()));
+        Assert.Equal("MEETING|Site visit|Location:  York\nBring plans|02:00PM", string.Join("|", new[] { "ActivityType", "Description", "Notes", "StartTime" }.Select(f => (string)rows[f].get_Value())));
+    }
+
+    [Fact]
     public void GeocodeAddressFindsAContactsAddress()
     {
         using (var geo = new Geocoding.StandIn.GeocodingServer(GeoPort))

@@ -290,7 +290,7 @@ Public Class clsImportExport
                 Case 18  'varchar(size)
                     strCleaned = CC(XMLString)
                     strCleaned = ResultsCommon.sqlEncode(strCleaned)
-                Case 9  'int
+                Case 7, 9  'smallint, int
                     strCleaned = NC(XMLString)
                 Case 14, 15  'double, currency
                     strCleaned = DC(XMLString)
@@ -399,7 +399,7 @@ Public Class clsImportExport
                                 If ResultsCommon.AddActivity(Sys, ResultsCommon.sqlEncode(DoWhat), 0, ResultsCommon.sqlEncode(Subject), _
                                                 ResultsCommon.sqlEncode(Username), ResultsCommon.sqlEncode(EmailTime), _
                                                 Contacts, ResultsCommon.sqlEncode(Subject), ResultsCommon.sqlEncode(Body), _
-                                                ActivityType, Associates, , , , 0, , 0, 0, 0, , False) = 0 Then
+                                                ActivityType, Associates, , , , 0, , 0, 0, 0, , False) > 0 Then
 
                                     Result += 1
 
@@ -504,6 +504,7 @@ Public Class clsImportExport
                         Case "START"
                             SWtemp.DefField("StartDateTime").Value = CleanXMLString(MsgXMLReader.ReadString, SWtemp.DefField("StartDateTime").FieldType)
                             SWtemp.DefField("StartDateTime").Changed = True
+                            SWtemp.DefField("StartDate").Value = SWtemp.DefField("StartDateTime").Value
 
                         Case "DURATION"
                             SWtemp.DefField("DurationTotal").Value = CleanXMLString(MsgXMLReader.ReadString, SWtemp.DefField("DurationTotal").FieldType)
@@ -604,11 +605,11 @@ Public Class clsImportExport
                                 SWValidInput(Sys, 57, True, "", SWtemp, True, "ADD")
 
                                 If bAddActivity Then
-                                    Result += ResultsCommon.AddActivity(Sys, SWtemp.DefField("ActivityType").Value, 0, _
+                                    Result += Sign(ResultsCommon.AddActivity(Sys, SWtemp.DefField("ActivityType").Value, 0, _
                                                 SWtemp.DefField("Description").Value, SWtemp.DefField("AssignedTo").Value, _
                                                 SWtemp.DefField("StartDateTime").Value, SWtemp.DefField("ContactID").Value, _
                                                 SWtemp.DefField("Description").Value, SWtemp.DefField("Notes").Value, _
-                                                0, SWtemp.DefField("AssociateID").Value)
+                                                0, SWtemp.DefField("AssociateID").Value))
                                 Else
                                     SWtemp.DefField("StartDate").Value = SOLROTIA_Date(SWtemp.DefField("StartDateTime"), "SHORT")
                                     SWtemp.DefField("StartDate").Changed = True
