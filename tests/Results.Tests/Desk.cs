@@ -22,7 +22,8 @@ static class Desk
     static bool qbi;
     public static MainForm Main;
 
-    public static MainForm Start()
+    // The startup steps up to where a passed licence check leaves the program (the integration tests start here).
+    public static void Begin()
     {
         Program.InitializationMessages = new List<InitializationMessage>();
         Program.ConfigurationDictionary = new Dictionary<string, FieldInfo>();
@@ -38,13 +39,18 @@ static class Desk
         qbi = true;
         var cfg = Program.Sys.Configuration;
         DatabaseHelper.init(cfg.SqlServer, cfg.SqlDatabase, cfg.SqlUsername, cfg.SqlPassword);
+        Program.license = (License)FormatterServices.GetUninitializedObject(typeof(License));
+    }
+
+    public static MainForm Start()
+    {
+        Begin();
         EventController.Init();
         // My.Application.Info names the entry assembly, Results.exe in the program (xunit's runner here).
         var app = typeof(Program).Assembly.GetType("Results.My.MyProject").GetProperty("Application", BindingFlags.NonPublic | BindingFlags.Static | BindingFlags.Public).GetValue(null);
         for (var t = app.GetType(); t != null; t = t.BaseType)
             foreach (var f in t.GetFields(BindingFlags.NonPublic | BindingFlags.Instance).Where(f => f.FieldType == typeof(Microsoft.VisualBasic.ApplicationServices.AssemblyInfo)))
                 f.SetValue(app, new Microsoft.VisualBasic.ApplicationServices.AssemblyInfo(typeof(Program).Assembly));
-        Program.license = (License)FormatterServices.GetUninitializedObject(typeof(License));
         Main = Program._mainForm = new MainForm();
         Sql("DELETE FROM SecUsers WHERE UserID = 'ADMIN'");
         Sql("INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field6, Field8, Field9, LoginAllowed, AllowExport, AllowMassUpdate, AllowCombineContacts, IncludeInLookupList) VALUES ('ADMIN', @f1, @f2, @f3, @f4, @f6, 'Y', @f9, 'Y', 'Y', 'Y', 'Y', 'Y')",
@@ -81,12 +87,16 @@ static class Desk
         {
             foreach (Form f in Application.OpenForms.Cast<Form>().ToList())
             {
-                if (!f.Modal || done.Contains(f)) continue;
-                Seen.Add(f.GetType().Name + ": " + f.Text + " | " + MsgText(f) + string.Join(" ", f.Controls.Cast<Control>().Select(c => c.Text)));
-                if (onModal != null && onModal(f)) continue;
-                done.Add(f);
-                var ok = f.Controls.OfType<Button>().FirstOrDefault(b => b.Text.Replace("&", "") == "OK" || b.Text.Replace("&", "") == "Yes");
-                if (ok != null) ok.PerformClick(); else f.Close();
+                if (!f.Modal) continue;
+                if (!done.Contains(f))
+                {
+                    Seen.Add(f.GetType().Name + ": " + f.Text + " | " + MsgText(f) + string.Join(" ", f.Controls.Cast<Control>().Select(c => c.Text)));
+                    if (onModal != null && onModal(f)) continue;
+                    done.Add(f);
+                    var ok = f.Controls.OfType<Button>().FirstOrDefault(b => b.Text.Replace("&", "") == "OK" || b.Text.Replace("&", "") == "Yes");
+                    if (ok != null) { ok.PerformClick(); continue; }
+                }
+                f.Close();   // again on each tick while it stays open, as a user would
             }
         };
         timer.Start();
@@ -99,5 +109,25 @@ static class Desk
     public static void CloseAll()
     {
         foreach (Form f in Application.OpenForms.Cast<Form>().ToList()) if (f != Main) { try { f.Close(); f.Dispose(); } catch { } }
+    }
+
+    // Answers each message box with the first of the given buttons that it shows, as the user would; the texts are kept.
+    public static Timer Answer(List<string> seen, params string[] buttons)
+    {
+        var timer = new Timer { Interval = 150 };
+        timer.Tick += (s, e) =>
+        {
+            foreach (Form f in Application.OpenForms)
+                foreach (var want in buttons)
+                    foreach (Control c in f.Controls)
+                        if (c is Button b && b.Text.Replace("&", "") == want)
+                        {
+                            // Mono's message box paints its text itself.
+                            seen?.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(f) as string ?? f.Text);
+                            b.PerformClick(); return;
+                        }
+        };
+        timer.Start();
+        return timer;
     }
 }

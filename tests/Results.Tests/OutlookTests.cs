@@ -11,7 +11,7 @@ public class OutlookTests
     [Fact]
     public void Contacts_are_exported_into_the_Results_Software_store_once_each_and_updated_again()
     {
-        Integration.Start();
+        Desk.Begin();
         Program.Security = new ResultsSecurity();
         DatabaseHelper.Command("DELETE FROM Lookup_ContactTypes WHERE Code = 'H22'", null);
         DatabaseHelper.Command("INSERT INTO Lookup_ContactTypes (Code, Description) VALUES ('H22', 'Helper')", null);
@@ -20,9 +20,9 @@ public class OutlookTests
             DatabaseHelper.Command("INSERT INTO Results_Contacts (ContactID, FirstName, LastName, MiddleName, Prefix, Suffix, DisplayName, JobTitle, CompanyName, AddressLine1, AddressLine2, City, State, ZipCode, Country, " +
                 "PhoneWork, PhoneWorkExt, PhoneHome, PhoneHomeExt, PhoneFax, PhoneFaxExt, PhoneMobile, PhoneMobileExt, WebSite, Notes, ContactType, Email, Private) VALUES " +
                 "(@id, 'Ann', @last, '', '', '', @last, 'CEO', 'Acme', '1 Main St', '', 'Leeds', 'WY', 'LS1', 'UK', '555-1000', '12', '', '', '', '', '', '', 'acme.example', '', 'H22', 'ann@acme.example', 'N')",
-                Integration.P("@id", id, "@last", "Smith" + id));
+                Desk.P("@id", id, "@last", "Smith" + id));
         var seen = new List<string>();
-        var t = Integration.Answer(seen, "OK");
+        var t = Desk.Answer(seen, "OK");
         var outlook = new OutlookHelper("Results Software");
         string from = "";
         int search = 0;

@@ -6,7 +6,7 @@ using Xunit;
 public class QuickBooksTests
 {
     // Mono runs a module's type initializer when a method that reads it is compiled; QBIGlobals' needs the started program.
-    public QuickBooksTests() { Integration.Start(); }
+    public QuickBooksTests() { Desk.Begin(); }
 
     [Fact]
     public void The_connection_check_reads_the_qbXML_versions_of_the_configured_company_file()

@@ -9,14 +9,14 @@ public class TSheetsTests
     [Fact]
     public void The_permission_slip_is_checked_with_the_current_TSheets_user()
     {
-        Integration.Start();
+        Desk.Begin();
         Program.Security = new ResultsSecurity();
         using (var api = new TSheets.StandIn.TSheetsServer(18221))
         {
             Program.Sys.Configuration.TSheetsBaseUri = api.BaseUri;
             api.List("current_user")[7] = JObject.Parse("{'id':7,'client_url':'acme','permissions':{'admin':true}}");
             DatabaseHelper.Command("DELETE FROM Results_SystemConfiguration", null);
-            DatabaseHelper.Command("INSERT INTO Results_SystemConfiguration (TSheetsClientID, TSheetsToken) VALUES (@c, @t)", Integration.P("@c", "client", "@t", SWUtilities.xx_cryptHigh("token-1")));
+            DatabaseHelper.Command("INSERT INTO Results_SystemConfiguration (TSheetsClientID, TSheetsToken) VALUES (@c, @t)", Desk.P("@c", "client", "@t", SWUtilities.xx_cryptHigh("token-1")));
             var ts = new clsTSheets();
             Assert.True(ts.isEnabled);
             string url = "";

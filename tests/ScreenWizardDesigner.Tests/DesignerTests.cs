@@ -241,6 +241,14 @@ public class DesignerTests
         try { show(); } finally { timer.Stop(); }
     }
 
+    // The child grid of screen 1 (TABS, COLUMNS) that has a column with this heading.
+    static DataGridView Grid(object ctl, string header)
+    {
+        var grids = (object[,])ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl);
+        return Enumerable.Range(0, grids.GetLength(0)).Select(i => grids[i, 13] as DataGridView)
+            .First(g => g != null && g.Columns.Cast<DataGridViewColumn>().Any(c => c.HeaderText == header));
+    }
+
     [Fact]
     public void AddsEditsAndDeletesATabOfAScreenDefinition()
     {
@@ -251,7 +259,7 @@ public class DesignerTests
         var form = Open(db, 1);
         var ctl = Ref(form);
         ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, new object[] { true, "952", false, true });
-        var grid = (DataGridView)((object[,])ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl))[0, 13];
+        var grid = Grid(ctl, "Caption");
         string[] Tabs() => grid.Rows.Cast<DataGridViewRow>().Where(r => !r.IsNewRow).Select(r => r.Cells[1].Value + "=" + r.Cells[2].Value).ToArray();
         string[] Stored() { var r = Rows(db, "SELECT TabID, TabDescription FROM RefTab WHERE Tab_LinkID = 952 ORDER BY TabID"); return r == null ? new string[0] : Enumerable.Range(0, r.GetLength(0)).Select(i => r[i, 0] + "=" + r[i, 1]).ToArray(); }
         Assert.Equal(new[] { "1=Main" }, Tabs());
@@ -271,6 +279,44 @@ public class DesignerTests
         grid.Rows[1].Selected = true;
         WhileChild(() => Menu("Delete"), child => { });
         Assert.Equal(new[] { "1=Main" }, Stored());
+        form.Dispose();
+    }
+
+    [Fact]
+    public void AddsEditsAndDeletesAListColumnOfAScreenDefinition()
+    {
+        var db = Connect();
+        foreach (var t in new[] { "RefParent", "RefColumn", "RefGrid" }) Exec(db, "DELETE FROM " + t + " WHERE Tab_LinkID = 953");
+        Exec(db, "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (953, 'RefTab', 'Listed')",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, CType, CSize) VALUES (953, 1, 95301, 'TabID', 'Tab', 'N', 800), (953, 2, 95302, 'TabDescription', 'Caption', 'C', 2000)",
+            "INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (953, 1, 1, 'Tab', 800, 'Y', 0)");
+        var form = Open(db, 1);
+        var ctl = Ref(form);
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, new object[] { true, "953", false, true });
+        var grid = Grid(ctl, "Heading");
+        string[] Stored() { var r = Rows(db, "SELECT Grid_Ref, Col_ID, SLabel FROM RefGrid WHERE Tab_LinkID = 953 ORDER BY Grid_Ref"); return r == null ? new string[0] : Enumerable.Range(0, r.GetLength(0)).Select(i => r[i, 0] + ":" + r[i, 1] + "=" + r[i, 2]).ToArray(); }
+        Assert.Equal(1, grid.Rows.Cast<DataGridViewRow>().Count(r => !r.IsNewRow));
+        ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, grid);
+        void Menu(string item) { ctl.GetType().GetMethod("GridAttr_" + item + "_Click", Any).Invoke(ctl, new object[] { null, EventArgs.Empty }); Application.DoEvents(); }
+
+        // the column is picked in its lookup over the fields (screen 4); the order comes from SWBeforeNew (max + 1)
+        WhileChild(() => Menu("Add"), child =>
+        {
+            var col = Field(child, "Col_ID");
+            col.GetType().GetProperty("Value").SetValue(col, 2, new object[] { false });
+            Set(child, "SLabel", "Caption"); Set(child, "CSize", 2000); Press(child, "cmdSave_Click");
+        });
+        Assert.Equal(new[] { "1:1=Tab", "2:2=Caption" }, Stored());
+
+        grid.CurrentCell = grid.Rows[1].Cells[1];
+        WhileChild(() => Menu("Open"), child => { Set(child, "SLabel", "Text"); Press(child, "cmdSave_Click"); });
+        Assert.Equal(new[] { "1:1=Tab", "2:2=Text" }, Stored());
+
+        grid.CurrentCell = grid.Rows[1].Cells[1];
+        grid.ClearSelection();
+        grid.Rows[1].Selected = true;
+        WhileChild(() => Menu("Delete"), child => { });
+        Assert.Equal(new[] { "1:1=Tab" }, Stored());
         form.Dispose();
     }
 }
