@@ -549,8 +549,8 @@ MyErrorHandlerFIS:
         On Error GoTo MyErrorHandlerLRS
         PayTypeResultsList = objResponseXML.GetElementsByTagName("CustomerCreditCardChargeRs")
         PayTypeResults = PayTypeResultsList.Item(0)
-        m_CCOutput.intStatusCode = PayTypeResults.Attributes.Item("statusCode").Value
-        m_CCOutput.strStatusMsg = PayTypeResults.Attributes.Item("statusMessage").Value
+        m_CCOutput.intStatusCode = PayTypeResults.Attributes("statusCode").Value
+        m_CCOutput.strStatusMsg = PayTypeResults.Attributes("statusMessage").Value
         On Error GoTo 0
 
         ' Detail fields are read only when the status code is 0; any other code keeps the previous

@@ -219,6 +219,8 @@ Public Class clsCommonDB
         ' A batch of two SELECTs, the first ending in ORDER BY, needs a separator (the DSN allows several statements).
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bORDER\s+BY\s+[\w.\[\], ]+?)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bFROM\s+\w+)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' so does one ending in FROM table
+        v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s[^()';]*\w)(?<!\b(UNION|ALL))\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in a plain WHERE
+        v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s+[\w.]+\s*=\s*'[^']*')\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in WHERE column = 'value'
         ' T-SQL's column alias "Name = CASE ... END" as the last item before FROM is "CASE ... END AS Name".
         v_strSQL = Regex.Replace(v_strSQL, ",\s*(\w+)\s*=\s*(case\b.*?\bend)\s+FROM\b", ", $2 AS $1 FROM", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         v_strSQL = Regex.Replace(v_strSQL, "\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
@@ -226,6 +228,7 @@ Public Class clsCommonDB
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*varchar\s*,\s*([\w.]+)\s*,\s*101\s*\)", "DATE_FORMAT($1, '%m/%d/%Y')", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d{4})/(\d\d)/(\d\d)( \d\d:\d\d:\d\d)?'\s*,\s*101\s*\)", "'$1-$2-$3$4'", RegexOptions.IgnoreCase)
+        v_strSQL = Regex.Replace(v_strSQL, "(?<==\s*)'(\d{1,2}/\d{1,2}/\d{4}( \d{1,2}:\d\d:\d\d( [AP]M)?)?)'", Function(m) "'" & Date.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture).ToString("yyyy-MM-dd HH:mm:ss") & "'") ' = 'm/d/yyyy [time]', a date as VB writes it
         ' MaxValue, a column of the screen definitions, is a reserved word in MariaDB: quoted outside literals.
         v_strSQL = Regex.Replace(v_strSQL, "(?<![\[\w'])MaxValue(?![\]\w'])", "[MaxValue]", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "^\s*SET NOCOUNT ON\s+(INSERT\b.*?)\s+SELECT @@IDENTITY As (\w+)\s*$", "$1 RETURNING $2", RegexOptions.IgnoreCase Or RegexOptions.Singleline)

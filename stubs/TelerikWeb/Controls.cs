@@ -367,6 +367,7 @@ namespace Telerik.Web.UI
         public string Text { get; } public string OldText { get; } public string Value { get; } public string OldValue { get; }
     }
     public delegate void RadComboBoxSelectedIndexChangedEventHandler(object sender, RadComboBoxSelectedIndexChangedEventArgs e);
+    [ValidationProperty("SelectedValue")]
     public class RadComboBox : RadListControlBase<RadComboBoxItem>
     {
         // A drop-down without an empty message shows its first item when none is selected.

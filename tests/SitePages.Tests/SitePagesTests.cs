@@ -236,12 +236,81 @@ public class SitePagesTests : IClassFixture<PagesSite>
     }
 
     [Fact]
+    public void ASalesOrderIsConvertedWhole()
+    {
+        DataCenterRows();
+        Sql("UPDATE Results_SalesOrders SET OpenSalesOrder = 'Y' WHERE SalesOrderID = 99012", "DELETE FROM Results_SalesOrdersDetail WHERE SalesOrderID = 99012",
+            "INSERT INTO Results_SalesOrdersDetail (SalesOrdersDetailID, SalesOrderID, ContactID, ProductCode, QtyOrdered, QtyInvoiced, UnitPrice, Taxable) VALUES (99012, 99012, 99001, 'SHINGLE', 4, 0, 3.5, 'N')");
+        var us = UserString("admin", "results");
+        var html = Get("ConvertSalesOrderToInvoice.aspx?SalesOrderID=99012", us);
+        Assert.Contains("Would you like to create a partial invoice from Sales Order ID 99012", html);
+        html = Post("ConvertSalesOrderToInvoice.aspx?SalesOrderID=99012&" + us, Form(html, "btnNo", "No"));
+        var id = Regex.Match(html, "Created Invoice ID (\\d+)");
+        Assert.True(id.Success, Regex.Match(html, "Error creating Invoice[^<]*").Value);
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            Assert.Equal(4.0, Convert.ToDouble(new OdbcCommand("SELECT SUM(QtyOrdered) FROM Results_OrdersDetail WHERE InvoiceID = " + id.Groups[1].Value, db).ExecuteScalar()));
+        }
+    }
+
+    [Fact]
     public void TheRecurrenceFormOpensOnTheActivitysDateAndTime()
     {
         DataCenterRows();
         var html = Get("Recurrence.aspx?ActivityID=99001", UserString("admin", "results"));
         Assert.Matches("name=\"ctl00\\$ContentPlaceHolder1\\$dtmStartDate\" value=\"2026-12-01\"", html);
         Assert.Matches("value=\"09:00:00\" name=\"ctl00\\$ContentPlaceHolder1\\$txtStartTime\"", html);
+    }
+
+    // Every field a browser posts back: hidden and text inputs, ticked boxes, each list's selected option.
+    static Dictionary<string, string> AllFields(string html, params string[] fields)
+    {
+        var form = Form(html);
+        foreach (Match m in Regex.Matches(html, "<input([^>]*)>"))
+        {
+            string a(string n) => WebUtility.HtmlDecode(Regex.Match(m.Groups[1].Value, n + "=\"([^\"]*)\"").Groups[1].Value);
+            if (a("name") != "" && (!Regex.IsMatch(a("type"), "^(submit|checkbox|radio)$") || m.Value.Contains("checked=\"checked\""))) form[a("name")] = a("type") == "checkbox" && a("value") == "" ? "on" : a("value");
+        }
+        foreach (Match m in Regex.Matches(html, "<select[^>]*name=\"([^\"]*)\"[^>]*>(.*?)</select>", RegexOptions.Singleline))
+        {
+            var o = Regex.Match(m.Groups[2].Value, "<option selected=\"selected\" value=\"([^\"]*)\"|<option value=\"([^\"]*)\"");
+            form[m.Groups[1].Value] = WebUtility.HtmlDecode(o.Groups[1].Value + o.Groups[2].Value);
+        }
+        for (int i = 0; i < fields.Length; i += 2) form[fields[i]] = fields[i + 1];
+        return form;
+    }
+
+    [Fact]
+    public void RecurrenceGenerateSavesTheDailyActivities()
+    {
+        DataCenterRows();
+        Sql("DELETE FROM Lookup_ActivityDurations", "INSERT INTO Lookup_ActivityDurations (TimeDuration, TimeDisplay) VALUES (30, '30 minutes'), (60, '1 hour')",
+            "UPDATE Results_Activities SET StartTime = '9:00 AM' WHERE ActivityID = 99001");
+        var us = UserString("admin", "results");
+        var html = Get("Recurrence.aspx?ActivityID=99001", us);
+        html = Post("Recurrence.aspx?ActivityID=99001&" + us, AllFields(html, "ctl00$ContentPlaceHolder1$DAILY", "optEveryDay", "ctl00$ContentPlaceHolder1$END", "optEndAfter",
+            "ctl00$ContentPlaceHolder1$intDailyDays", "2", "ctl00$ContentPlaceHolder1$intRangeOccurences", "3", "ctl00$ContentPlaceHolder1$btnGenerate", "Generate"));
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            var days = new OdbcCommand("SELECT GROUP_CONCAT(DAY(StartDate) ORDER BY StartDate) FROM Results_Activities WHERE RecurrenceID > 0 AND RecurrenceID = " +
+                "(SELECT RecurrenceID FROM Results_Activities WHERE ActivityID = 99001)", db).ExecuteScalar();
+            Assert.Equal("1,3,5", days.ToString());   // three activities, every second day
+        }
+    }
+
+    [Fact]
+    public void GeocodingCountsTheContactsByStatus()
+    {
+        Sql("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Lookup_GeocodeStatus", "DELETE FROM Results_SystemConfiguration",
+            "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('')",
+            "INSERT INTO Lookup_GeocodeStatus (GeocodeStatusID, Description) VALUES (2, 'ZERO_RESULTS')",
+            "INSERT INTO Results_Contacts (ContactID, DisplayName, GeocodeStatusID) VALUES (99001, 'Hall Church', 2), (99002, 'Vicarage', 1), (99003, 'School', 0)");
+        var html = Get("Geocoding.aspx", UserString("admin", "results"));
+        Sql("DELETE FROM Results_SystemConfiguration");
+        Assert.Matches(">Contacts<[^C]*>3<[^C]*>1<[^C]*>1<[^C]*>1<", html);   // total, geocoded, not geocoded, failed
+        Assert.Matches(">ZERO_RESULTS<[^Z]*>Hall Church<", html);            // the failed records
     }
 
     [Fact]

@@ -152,6 +152,16 @@ public class SitePages16Tests : IClassFixture<Site16>
     }
 
     [Fact]
+    public void RequestCustomFormShowsItsFormOnlyWhenItsSettingsNameKnownCodes()
+    {
+        Sql("DELETE FROM Lookup_ContactTypes", "DELETE FROM Lookup_ActivityTypes", "INSERT INTO SecUsers (UserID) VALUES ('ADMIN')",
+            "INSERT INTO Lookup_ContactTypes (Code) VALUES ('PROSPECT')", "INSERT INTO Lookup_ActivityTypes (Code) VALUES ('REQUEST')");
+        Assert.Contains("id=\"divValidSetup\"", Get("RequestCustomForm.aspx")); // App_Data/RequestCustom.xml's four names are all known
+        Sql("DELETE FROM Lookup_ActivityTypes");
+        Assert.Contains("Page was not properly setup.", Get("RequestCustomForm.aspx"));
+    }
+
+    [Fact]
     public void CRPreviewShowsTheReportWithItsOwnFilter()
     {
         Sql("DELETE FROM Results_Reports", "INSERT INTO Results_Reports (ReportName, ReportFilter) VALUES ('Contacts.rpt', '{Results_Contacts.State} = ''TX''')");

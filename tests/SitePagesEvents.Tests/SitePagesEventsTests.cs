@@ -15,6 +15,8 @@ public class EventsSite : IDisposable
 {
     public readonly string Url;
     readonly Process host;
+    // The card gateway stand-in (stubs/QBMS) with the merchant's login and ticket; web.config's QBMSUrl is pointed at it.
+    public readonly QBMS.StandIn.GatewayServer Gateway;
 
     public EventsSite()
     {
@@ -22,7 +24,10 @@ public class EventsSite : IDisposable
         var dir = Path.Combine(Path.GetTempPath(), "site-" + Guid.NewGuid().ToString("N"));
         var layout = Process.Start(new ProcessStartInfo("python3", $"\"{root}/web/layout\" \"{dir}\" --no-build") { UseShellExecute = false, WorkingDirectory = root, RedirectStandardOutput = true });
         layout.StandardOutput.ReadToEnd(); layout.WaitForExit();
-        var l = new TcpListener(IPAddress.Loopback, 0); l.Start(); int port = ((IPEndPoint)l.LocalEndpoint).Port; l.Stop();
+        var l = new TcpListener(IPAddress.Loopback, 0); var g = new TcpListener(IPAddress.Loopback, 0); l.Start(); g.Start();
+        int port = ((IPEndPoint)l.LocalEndpoint).Port, gport = ((IPEndPoint)g.LocalEndpoint).Port; l.Stop(); g.Stop();
+        File.WriteAllText($"{dir}/web.config", File.ReadAllText($"{dir}/web.config").Replace("127.0.0.1:2526", "127.0.0.1:" + gport));
+        Gateway = new QBMS.StandIn.GatewayServer(gport, "shop.example", "TKT-1");
         var psi = new ProcessStartInfo("mono", $"\"{dir}/bin/WebHost.exe\" \"{dir}\" {port}") { UseShellExecute = false, RedirectStandardOutput = true };
         psi.EnvironmentVariables["PATH"] = root + "/stubs:" + Environment.GetEnvironmentVariable("PATH");
         psi.EnvironmentVariables["MONO_IOMAP"] = "all"; // the pages' backslash paths (xml\DonationTree.xml)
@@ -31,7 +36,7 @@ public class EventsSite : IDisposable
         Url = $"http://127.0.0.1:{port}/";
     }
 
-    public void Dispose() { try { host.Kill(); } catch { } }
+    public void Dispose() { try { host.Kill(); } catch { } Gateway.Dispose(); }
 }
 
 public class SitePagesEventsTests : IClassFixture<EventsSite>
@@ -243,5 +248,27 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
         Assert.Contains("Invalid Expiration Date - it must be greater than the Effective Date.", Group("UpdateGroup", ",\"effectiveDate\":\"02/01/2026\",\"expirationDate\":\"01/01/2026\",\"remarks\":\"x\""));
         Assert.Contains("\"d\":true", Group("DeleteGroup", ""));
         Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Results_ContactCategories")));
+    }
+
+    [Fact]
+    public void EventsPaymentChargesTheDonationThroughTheGateway()
+    {
+        Sql("UPDATE Results_ERP_Settings SET QBMS_AppID = '1', QBMS_AppLogin = 'shop.example', QBMS_ConnectionTicket = 'TKT-1', QBMS_ProductionYN = 'N', CC_PaymentType = 'VISA'",
+            "DELETE FROM Lookup_PaymentTypes", "INSERT INTO Lookup_PaymentTypes (Code, Description, IsCreditCard) VALUES ('VISA', 'Visa', 'Y')", "DELETE FROM DORLEDEX_Payments");
+        var client = new HttpClient(new HttpClientHandler { AllowAutoRedirect = false, CookieContainer = new CookieContainer() });
+        PostBack("Events/Events_Contact.aspx", Guest("fay@example.org", "IL"), client);
+        // The donor's portal login (Donations_Start) marks the session as a donation.
+        PostBack("Donations/Donations_Start.aspx", new Dictionary<string, string> { ["txtUserName"] = "fay@example.org", ["txtPassword"] = "pw", ["cmdGo"] = "Login" }, client);
+        var html = client.GetStringAsync(site.Url + "Donations/Donations_Entry.aspx").Result;
+        var box = Regex.Match(html, "name=\"([^\"]+)\"[^>]*class=\"txtDonateAmt\"").Groups[1].Value;
+        PostBack("Donations/Donations_Entry.aspx", new Dictionary<string, string> { [box] = "25", ["cmdGoToPayment"] = "Proceed to Payment screen" }, client);
+        Dictionary<string, string> Card(string number) => new Dictionary<string, string> { ["cboCCType"] = "VISA", ["txtCCNumber"] = number, ["txtCVV"] = "767",
+            ["txtMonth"] = "03", ["txtYear"] = (DateTime.Today.Year + 2).ToString(), ["cmdGo"] = "Submit" };
+        var declined = PostBack("Events/Events_Payment.aspx", Card("4111111111111112"), client).Content.ReadAsStringAsync().Result;
+        Assert.Contains("Failed to process: Request was declined.", declined);
+        var approved = PostBack("Events/Events_Payment.aspx", Card("4111111111111111"), client);
+        Assert.EndsWith("/Donations/Donations_Completed.aspx", approved.Headers.Location.ToString());
+        Assert.Contains("Ann Lee 25.00", site.Gateway.Charges);
+        Assert.Equal("Status OK", Scalar("SELECT CCResultMessage FROM DORLEDEX_Payments WHERE PaymentTotalAmount = 25"));
     }
 }
