@@ -231,7 +231,7 @@ public class SitePages16Tests : IClassFixture<Site16>
         Sql("DELETE FROM RefParent WHERE Tab_LinkID = 901", "DELETE FROM RefColumn WHERE Tab_LinkID = 901",
             "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (901, 'Results_Contacts', 'Members')",
             "INSERT INTO RefColumn (Tab_LinkID, Col_ID, SLabel, Description, CType, Reference, QBField, CCombo, Tab, TabIndex) VALUES " +
-            "(901, 1, 'First', 'First Name', 'C', 'N', 'N', 'N', 1, 1), (901, 2, 'Notes', 'Notes', 'U', 'N', 'N', 'N', 1, 2), (901, 3, '', 'Home City', 'C', 'N', 'N', 'N', 1, 3)");
+            "(901, 1, 'First', 'First Name', 'C', 'N', 'N', 'N', 2, 1), (901, 2, 'Notes', 'Notes', 'U', 'N', 'N', 'N', 1, 2), (901, 3, '', 'Home City', 'C', 'N', 'N', 'N', 1, 3)");
         var us = LogIn();
         var fields = Get("SWDocumentFields.aspx?TableNumber=901&UserString=" + us);
         Assert.Contains("doSelect('\\nSW*901|1|0|0*-First (First Name)')", fields);
