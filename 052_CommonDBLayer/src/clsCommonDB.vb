@@ -223,6 +223,8 @@ Public Class clsCommonDB
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s+[\w.]+\s*=\s*'[^']*')\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in WHERE column = 'value'
         ' T-SQL's column alias "Name = CASE ... END" as the last item before FROM is "CASE ... END AS Name".
         v_strSQL = Regex.Replace(v_strSQL, ",\s*(\w+)\s*=\s*(case\b.*?\bend)\s+FROM\b", ", $2 AS $1 FROM", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        v_strSQL = Regex.Replace(v_strSQL, "\bSELECT\s+'(\w+)'\s*=\s*(case\b.*?\bend)\b", "SELECT $2 AS $1", RegexOptions.IgnoreCase Or RegexOptions.Singleline) ' so is "SELECT 'Name' = CASE ... END"
+        If Regex.IsMatch(v_strSQL, "\bUNION\s+ALL\b", RegexOptions.IgnoreCase) Then v_strSQL = Regex.Replace(v_strSQL, "''\s+AS\s+(\w+ID)\b", "0 AS $1", RegexOptions.IgnoreCase) ' T-SQL types a blank '' unioned with an ID column as 0
         v_strSQL = Regex.Replace(v_strSQL, "\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "\bAS\s+n?varchar\s*\)", "AS CHAR)", RegexOptions.IgnoreCase) ' CAST(x AS varchar)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)

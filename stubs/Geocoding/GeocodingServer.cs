@@ -1,6 +1,7 @@
 // Stand-in for the Google geocoding API (maps/api/geocode/json), the outside service behind 061's
 // ResultsCommon.GeocodeAddress. An HttpListener on 127.0.0.1 answers from a gazetteer of places (Add):
 // an address matches the place whose every word it contains (case ignored); no match is ZERO_RESULTS.
+// Started alone: Geocoding.StandIn.exe <port> [place lat lng]...
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -52,5 +53,13 @@ namespace Geocoding.StandIn
         }
 
         public void Dispose() => _listener.Close();
+
+        static void Main(string[] args)
+        {
+            var server = new GeocodingServer(int.Parse(args[0]));
+            for (int i = 1; i + 2 < args.Length; i += 3) server.Add(args[i], double.Parse(args[i + 1], CultureInfo.InvariantCulture), double.Parse(args[i + 2], CultureInfo.InvariantCulture));
+            Console.WriteLine("Serving " + server.Url);
+            Thread.Sleep(Timeout.Infinite);
+        }
     }
 }

@@ -228,7 +228,7 @@ namespace Telerik.Web.UI
             get { DateTime d; return DateTime.TryParseExact(Text, WireFormat, CultureInfo.InvariantCulture, DateTimeStyles.None, out d) || DateTime.TryParse(Text, out d) ? d : (DateTime?)null; }
             set { Text = value.HasValue ? value.Value.ToString(WireFormat, CultureInfo.InvariantCulture) : ""; }
         }
-        public object DbSelectedDate { get { return SelectedDate.HasValue ? (object)SelectedDate.Value : DBNull.Value; } set { SelectedDate = value == null || value == DBNull.Value ? (DateTime?)null : Convert.ToDateTime(value); } }
+        public object DbSelectedDate { get { return SelectedDate.HasValue ? (object)SelectedDate.Value : null; } set { SelectedDate = value == null || value == DBNull.Value ? (DateTime?)null : Convert.ToDateTime(value); } }
         public event EventHandler SelectedDateChanged;
         public bool LoadPostData(string key, NameValueCollection post) { string t = post[UniqueID]; if (t == null || t == Text) return false; Text = t; return true; }
         public void RaisePostDataChangedEvent() { SelectedDateChanged?.Invoke(this, EventArgs.Empty); }

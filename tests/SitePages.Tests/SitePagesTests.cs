@@ -1,3 +1,4 @@
+extern alias geo;
 using System;
 using System.Collections.Generic;
 using System.Data.Odbc;
@@ -7,6 +8,7 @@ using System.Net;
 using System.Net.Http;
 using System.Net.Sockets;
 using System.Text.RegularExpressions;
+using System.Threading;
 using Xunit;
 
 // The laid-out site (web/layout) on the IIS stand-in, against MariaDB. session.aspx stands for the portal login
@@ -17,6 +19,7 @@ public class PagesSite : IDisposable
     readonly Process host;
     readonly string dir;
     readonly SqlServerStandIn.TdsServer sql = new SqlServerStandIn.TdsServer(0); // the grid pages' SQL Server
+    public readonly geo::Geocoding.StandIn.GeocodingServer Geo;
 
     public PagesSite()
     {
@@ -26,8 +29,12 @@ public class PagesSite : IDisposable
         p.StandardOutput.ReadToEnd(); p.WaitForExit();
         var ini = Path.Combine(dir, "Results.INI");
         File.WriteAllText(ini, File.ReadAllText(ini).Replace("127.0.0.1,1433", "127.0.0.1," + sql.Port));
+        File.AppendAllText(ini, "\r\nCFG_RequestInfo_ConactAssignedTo_UserID=Admin\r\nCFG_RequestInfo_ContactType_Code=LEAD\r\nCFG_RequestInfo_ActivityAssignedTo_UserID=Admin\r\nCFG_RequestInfo_ActivityType_Code=CALL\r\n");   // the request form's settings
         File.WriteAllText(Path.Combine(dir, "session.aspx"), "<%@ Page Language=\"C#\" %><% Session[\"LoggedIn\"] = \"true\"; Session[\"TimeIn\"] = DateTime.Now; %>");
         var l = new TcpListener(IPAddress.Loopback, 0); l.Start(); int port = ((IPEndPoint)l.LocalEndpoint).Port; l.Stop();
+        l = new TcpListener(IPAddress.Loopback, 0); l.Start(); int geoPort = ((IPEndPoint)l.LocalEndpoint).Port; l.Stop();
+        Geo = new geo::Geocoding.StandIn.GeocodingServer(geoPort);   // the geocoding service, where the site's GeocodingUrl points
+        File.WriteAllText(Path.Combine(dir, "web.config"), File.ReadAllText(Path.Combine(dir, "web.config")).Replace("http://127.0.0.1:2527/maps/api/geocode/json", Geo.Url));
         Directory.CreateDirectory(Path.Combine(dir, "temp")); // ErrorLog's temp/WebErrorLog.log
         var photos = Directory.CreateDirectory(Path.Combine(dir, "attachments"));  // the documents page's folder, by the name it uses
         symlink(photos.FullName, dir + @"/C:\Projects\ResultsData\_Attachments\A202");
@@ -41,7 +48,7 @@ public class PagesSite : IDisposable
 
     [System.Runtime.InteropServices.DllImport("libc")] static extern int symlink(string target, string link);
 
-    public void Dispose() { sql.Dispose(); try { host.Kill(); host.WaitForExit(); Directory.Delete(dir, true); } catch { } }
+    public void Dispose() { sql.Dispose(); Geo.Dispose(); try { host.Kill(); host.WaitForExit(); Directory.Delete(dir, true); } catch { } }
 }
 
 public class SitePagesTests : IClassFixture<PagesSite>
@@ -255,6 +262,81 @@ public class SitePagesTests : IClassFixture<PagesSite>
     }
 
     [Fact]
+    public void ASalesOrderIsConvertedInPart()
+    {
+        DataCenterRows();
+        Sql("UPDATE Results_SalesOrders SET OpenSalesOrder = 'Y' WHERE SalesOrderID = 99012", "DELETE FROM Results_SalesOrdersDetail WHERE SalesOrderID = 99012",
+            "INSERT INTO Results_SalesOrdersDetail (SalesOrdersDetailID, SalesOrderID, ContactID, ProductCode, QtyOrdered, QtyInvoiced, UnitPrice, Taxable) VALUES (99012, 99012, 99001, 'SHINGLE', 4, 0, 3.5, 'N')");
+        var page = "ConvertSalesOrderToInvoice.aspx?SalesOrderID=99012&" + UserString("admin", "results");
+        var html = Post(page, Form(Get(page, ""), "btnPartial", "Partial"));
+        var qty = Regex.Match(html, "value=\"4\" name=\"(gridDetailItems[^\"]*ToInv)\"");   // the line's quantity left to invoice
+        Assert.True(qty.Success);
+        html = Post(page, AllFields(html, qty.Groups[1].Value, "3", "btnAdd", "Add Selected Products"));
+        var id = Regex.Match(html, "Created Invoice ID (\\d+)");
+        Assert.True(id.Success, Regex.Match(html, "Error creating Invoice[^<]*").Value);
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            Assert.Equal(3.0, Convert.ToDouble(new OdbcCommand("SELECT SUM(QtyOrdered) FROM Results_OrdersDetail WHERE InvoiceID = " + id.Groups[1].Value, db).ExecuteScalar()));
+            Assert.Equal(3.0, Convert.ToDouble(new OdbcCommand("SELECT QtyInvoiced FROM Results_SalesOrdersDetail WHERE SalesOrdersDetailID = 99012", db).ExecuteScalar()));
+        }
+    }
+
+    [Theory]
+    [InlineData("QuoteRapidAdd.aspx?QuoteID=99013", "RENVAREL_Quotes.aspx", "SELECT ProductCode FROM Results_QuotesDetail WHERE QuoteID = 99013")]
+    [InlineData("SalesOrderRapidAdd.aspx?SalesOrderID=99012", "RENVAREL_SalesOrders.aspx", "SELECT ProductCode FROM Results_SalesOrdersDetail WHERE SalesOrderID = 99012")]
+    public void RapidAddPutsTheTickedProductsOnTheOrder(string page, string list, string lines)
+    {
+        DataCenterRows();
+        Sql("DELETE FROM Results_QuotesDetail WHERE QuoteID = 99013", "DELETE FROM Results_SalesOrdersDetail WHERE SalesOrderID = 99012", "DELETE FROM Lookup_ProductCategories WHERE Code = 'ROOF'",
+            "INSERT INTO Lookup_ProductCategories (Code, Description) VALUES ('ROOF', 'Roofing')", "UPDATE Results_Products SET ProductCategory = 'ROOF' WHERE ProductCode = 'SHINGLE'");
+        var us = UserString("admin", "results");
+        Get(list, us);   // the data center the page returns to
+        var html = Get(page, us);
+        Assert.Contains(">Roof shingle<", html);
+        var done = http.PostAsync(site.Url + page + "&" + us, new FormUrlEncodedContent(Form(html, Regex.Match(html, "name=\"([^\"]*)\" type=\"checkbox\"").Groups[1].Value, "on", "btnAddAndExit", "Add and Exit"))).Result;
+        Assert.Contains(list, done.Headers.Location.OriginalString);
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            Assert.Equal("SHINGLE", new OdbcCommand(lines, db).ExecuteScalar());
+        }
+    }
+
+    [Fact]
+    public void WAMActivitiesListsThePendingActivitiesAndSortsByStart()
+    {
+        var today = DateTime.Now.ToString("yyyy-MM-dd");
+        Sql("DELETE FROM Results_Activities", "INSERT INTO Results_Activities (ActivityID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo, Completed) VALUES " +
+            $"(99003, 'Lock the hall', '{today}', '{today} 17:00', 60, 'N', 'ADMIN', 'N'), (99004, 'Open the hall', '{today}', '{today} 08:00', 60, 'N', 'ADMIN', 'N')");
+        var page = "WAMActivities.aspx?" + UserString("admin", "results");
+        var html = http.GetAsync(site.Url + page).Result.Content.ReadAsStringAsync().Result;
+        Assert.Matches("Open the hall(.|\n)*Lock the hall", html);                    // earliest start first
+        Assert.Contains("Results.aspx?TableNumber=57&amp;", html);                    // the Details link into the activity form
+        var start = Regex.Match(html, "__doPostBack\\(&#39;([^&]*)&#39;,&#39;&#39;\\)\"[^>]*>Start<").Groups[1].Value;
+        html = Post(page, AllFields(html, "__EVENTTARGET", start));
+        Assert.Matches("Lock the hall(.|\n)*Open the hall", html);
+    }
+
+    [Fact]
+    public void ActivityMassUpdateAssignsTheSelectedActivities()
+    {
+        Sql("UPDATE SecUsers SET AllowMassUpdate = 'Y' WHERE UserID = 'Admin'", "DELETE FROM Results_Activities WHERE ActivityID IN (99003, 99004)",
+            "INSERT INTO Results_Activities (ActivityID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo) VALUES " +
+            "(99003, 'Lock the hall', '2026-12-01', '2026-12-01 17:00', 60, 'N', 'JDOE'), (99004, 'Open the hall', '2026-12-01', '2026-12-01 08:00', 60, 'N', 'JDOE')");
+        var page = "ActivityMassUpdate.aspx?aid=99003,99004&" + UserString("admin", "results");
+        var html = Get(page, "");
+        Assert.Contains("2 Selected Activities", html);
+        html = Post(page, Form(html, "hfAssignedTo", "Admin", "btnUpdate", "Update All Selected Activities"));
+        Assert.Contains("Update completed successfully.", html);
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            Assert.Equal("Admin,Admin", new OdbcCommand("SELECT GROUP_CONCAT(AssignedTo) FROM Results_Activities WHERE ActivityID IN (99003, 99004)", db).ExecuteScalar());
+        }
+    }
+
+    [Fact]
     public void TheRecurrenceFormOpensOnTheActivitysDateAndTime()
     {
         DataCenterRows();
@@ -311,6 +393,75 @@ public class SitePagesTests : IClassFixture<PagesSite>
         Sql("DELETE FROM Results_SystemConfiguration");
         Assert.Matches(">Contacts<[^C]*>3<[^C]*>1<[^C]*>1<[^C]*>1<", html);   // total, geocoded, not geocoded, failed
         Assert.Matches(">ZERO_RESULTS<[^Z]*>Hall Church<", html);            // the failed records
+    }
+
+    [Fact]
+    public void GeocodingRunsTheBatchThroughTheService()
+    {
+        site.Geo.Add("Church St Springfield", 39.78, -89.65);
+        Sql("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Lookup_GeocodeStatus", "DELETE FROM Results_SystemConfiguration",
+            "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('')", "INSERT INTO Lookup_GeocodeStatus (GeocodeStatusID, Description) VALUES (2, 'ZERO_RESULTS')",
+            "INSERT INTO Results_Contacts (ContactID, DisplayName, AddressLine1, City, GeocodeStatusID) VALUES (99001, 'Hall Church', '1 Church St', 'Springfield', 0), (99002, 'Vicarage', '2 Mill Rd', 'Atlantis', 0)",
+            "INSERT INTO Results_ContactAssociates (AssociateID, ContactID, DisplayName, AddressLine1, City) VALUES (99017, 99001, 'Bob Verger', '3 Church St', 'Springfield')");
+        var page = "Geocoding.aspx?" + UserString("admin", "results");
+        var html = Post(page, AllFields(Get(page, ""), "ctl00$ContentPlaceHolder1$btnGeoprocess", "Geocoding Process"));
+        for (int i = 0; i < 120 && !html.Contains("Geocoding Completed."); i++)   // the page's timer, until the worker is done
+        {
+            Thread.Sleep(500);
+            html = Post(page, AllFields(html, "__EVENTTARGET", "ctl00$ContentPlaceHolder1$TimerKeepAlive"));
+        }
+        Sql("DELETE FROM Results_SystemConfiguration");
+        Assert.Contains("Geocoding Completed.", html);
+        Assert.Matches(">ZERO_RESULTS<[^Z]*>Vicarage<", html);
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            Assert.Equal("1,2", new OdbcCommand("SELECT GROUP_CONCAT(GeocodeStatusID ORDER BY ContactID) FROM Results_Contacts", db).ExecuteScalar());
+            Assert.Equal(-89.65, Convert.ToDouble(new OdbcCommand("SELECT Longitude FROM Results_ContactAssociates WHERE GeocodeStatusID = 1", db).ExecuteScalar()), 4);
+        }
+    }
+
+    [Fact]
+    public void GeocodingSavesTheAPIKeyOfferedForALargeBatch()
+    {
+        Sql("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Results_SystemConfiguration", "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('')",
+            "INSERT INTO Results_Contacts (ContactID, GeocodeStatusID) SELECT seq, 0 FROM seq_1_to_2501");   // over 2500 records to geocode
+        var page = "Geocoding.aspx?" + UserString("admin", "results");
+        Post(page, Form(Get(page, ""), "ctl00$ContentPlaceHolder1$txtAPIKey", "k1", "ctl00$ContentPlaceHolder1$btnAPIKey", "Save"));
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            var key = new OdbcCommand("SELECT GeocodingKey FROM Results_SystemConfiguration", db).ExecuteScalar();
+            new OdbcCommand("DELETE FROM Results_SystemConfiguration", db).ExecuteNonQuery();
+            new OdbcCommand("DELETE FROM Results_Contacts", db).ExecuteNonQuery();
+            Assert.Equal("k1", key);
+        }
+    }
+
+    [Fact]
+    public void RequestInfoFormGetsTheCountriesAndStates()
+    {
+        Sql("DELETE FROM Lookup_Countries", "DELETE FROM Lookup_States", "INSERT INTO Lookup_Countries (Code, Description) VALUES ('US', 'United States')",
+            "INSERT INTO Lookup_States (Code, Description) VALUES ('IL', 'Illinois')");
+        var reply = http.PostAsync(site.Url + "RequestInfoForm.aspx/GetFormData", new StringContent("{}", System.Text.Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result;
+        Assert.Matches("<GetFormData>\\s*<Code>US</Code>\\s*<Description>United States</Description>\\s*</GetFormData>\\s*<GetFormData1>\\s*<Code>IL</Code>", Regex.Unescape(reply));
+    }
+
+    [Fact]
+    public void RequestInfoFormSavesTheRequestAsALeadWithAnActivity()
+    {
+        Sql("DELETE FROM Results_Contacts WHERE LastName = 'Lark'", "DELETE FROM Lookup_ActivityTypes WHERE Code = 'CALL'",
+            "INSERT INTO Lookup_ActivityTypes (Code, Description, DefaultStartDateCode, DefaultStartDate, DefaultStartTimeCode, DefaultStartTime, DefaultDurationTotal, DefaultAllDayActivity) VALUES ('CALL', 'Phone call', 'T', '2026-12-15', 'T', '9:00 AM', 15, 'N')");
+        var json = "{\"firstName\":\"Ann\",\"lastName\":\"Lark\",\"city\":\"Springfield\",\"country\":\"unselected\",\"state\":\"unselected\",\"email\":\"ann@example.org\",\"remarks\":\"Please call\"";
+        foreach (var f in new[] { "companyName", "jobTitle", "addressLine1", "addressLine2", "zip", "workPhone", "workPhoneExt", "mobilePhone", "mobilePhoneExt", "website" }) json += ",\"" + f + "\":\"\"";
+        var reply = http.PostAsync(site.Url + "RequestInfoForm.aspx/SubmitInfo", new StringContent(json + "}", System.Text.Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result;
+        Assert.Contains("Thank you for your request.", reply);
+        using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
+        {
+            db.Open();
+            Assert.Equal("LEAD Admin Admin Please call", new OdbcCommand("SELECT CONCAT(c.ContactType, ' ', c.AssignedTo, ' ', a.AssignedTo, ' ', a.Notes) FROM Results_Contacts c " +
+                "JOIN Results_Activities a ON a.ContactID = c.ContactID WHERE c.LastName = 'Lark' AND a.Description = 'Website request for information'", db).ExecuteScalar());
+        }
     }
 
     [Fact]

@@ -1,4 +1,5 @@
 <%@ Page Language="VB" MasterPageFile="~/Results.master" AutoEventWireup="false" CodeFile="Reports.aspx.vb" Inherits="Reports" %>
+<%@ Register TagPrefix="datagridpager" TagName="datagridpager" Src="~/DataGridPager.ascx" %>
 
 <asp:Content ID="Content1" ContentPlaceHolderID="head" runat="Server">
 </asp:Content>

@@ -11,6 +11,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class requestinfoform_aspx
         Inherits Global.RequestInfoForm
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' Shared by all instances: the first constructor fills these, and every later request
