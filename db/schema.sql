@@ -406,3 +406,15 @@ ALTER TABLE Results_Activities ADD COLUMN IF NOT EXISTS BilledInvoiceID Int, ADD
 CREATE TABLE IF NOT EXISTS DORLEDEX_Payments LIKE Results_Payments;
 ALTER TABLE DORLEDEX_Payments ADD COLUMN IF NOT EXISTS DonorID Int, ADD COLUMN IF NOT EXISTS ReceiptID Int, ADD COLUMN IF NOT EXISTS PaymentTotalAmount Decimal(19,4), ADD COLUMN IF NOT EXISTS PaymentMethod VarChar(20);
 ALTER TABLE SeqNumbers ADD COLUMN IF NOT EXISTS DORLEDEX_Payments Int;
+-- 023_ASP (Donations_Completed): the donation's mail and audit settings, the fund splits and the payment's split rows.
+ALTER TABLE Results_SystemConfiguration ADD COLUMN IF NOT EXISTS CCDonate_SendNotificationEMailsTo VarChar(255), ADD COLUMN IF NOT EXISTS CCDonate_EMailSubject VarChar(255), ADD COLUMN IF NOT EXISTS CCDonate_EMailPreambleHTML Text, ADD COLUMN IF NOT EXISTS CCDonate_EMailPostscriptHTML Text, ADD COLUMN IF NOT EXISTS CCDonate_EMailFrom VarChar(255), ADD COLUMN IF NOT EXISTS Donate_LandingPageURL VarChar(255), ADD COLUMN IF NOT EXISTS Donate_AuditTextFile VarChar(255);
+CREATE TABLE IF NOT EXISTS DORLEDEX_SubTypesSplits (SplitType VarChar(50), SubType VarChar(50), SubTypeDescription VarChar(255), SubTypeDeactivated VarChar(1), SplitID VarChar(50), IndexNo Int, ProductCode VarChar(35), Percentage Decimal(19,4), ClassQBI_ListID VarChar(36));
+CREATE TABLE IF NOT EXISTS DORLEDEX_PaymentsDetail (PaymentDetailID Int PRIMARY KEY, PaymentID Int, ContactID Int, AssociateID Int, InvoiceID Int, PartyAckID Int, EntryLineNo Int, PaymentAmount Decimal(19,4), ProductCode VarChar(35), QBI_ClassListID VarChar(36), SplitID VarChar(50), SplitType VarChar(50), SubType VarChar(50), Percentage Decimal(19,4), BankListID VarChar(36), AddedBy VarChar(20), AddedOn DateTime, UpdatedBy VarChar(20), UpdatedOn DateTime);
+ALTER TABLE SeqNumbers ADD COLUMN IF NOT EXISTS DORLEDEX_PaymentsDetail Int;
+-- 032_ASP (InvPmt_Completed): the invoice payment's mail settings.
+ALTER TABLE Results_SystemConfiguration ADD COLUMN IF NOT EXISTS CCInvPmt_SendNotificationEMailsTo VarChar(255), ADD COLUMN IF NOT EXISTS CCInvPmt_EMailSubject VarChar(255), ADD COLUMN IF NOT EXISTS CCInvPmt_EMailPreambleHTML Text, ADD COLUMN IF NOT EXISTS CCInvPmt_EMailPostscriptHTML Text, ADD COLUMN IF NOT EXISTS CCInvPmt_EMailFrom VarChar(255);
+-- 018/020_ASP (Events_Products, Events_Review2, Events_Payment, Events_Completed): the products (tickets) offered for an event, the
+-- event's page images and payment class, and the user that Completed saves as (GetERPIniUserID).
+CREATE TABLE IF NOT EXISTS Results_ERP_Products (EventCode VarChar(50), ProductCode VarChar(35), DisplayOrder Int, OverrideRegularPrice Decimal(19,4), BuyX Int, GetYFree Int, MustPurchase VarChar(1), CanNotPurchase VarChar(1), DisplayNotesOrDescription VarChar(1));
+ALTER TABLE Results_ERP_Events ADD COLUMN IF NOT EXISTS ContactImageFileName VarChar(255), ADD COLUMN IF NOT EXISTS CheckOutImageFileName VarChar(255), ADD COLUMN IF NOT EXISTS PaymentClassCode VarChar(50);
+ALTER TABLE Results_ERP_Settings ADD COLUMN IF NOT EXISTS INISettingsUserID VarChar(50);

@@ -214,8 +214,8 @@ Partial Public Class InvPmt_Completed
         ' The category and class come from the invoice's first order row, so the invoice needs at
         ' least one order. The order update above has already run by this point, so a failure here
         ' leaves the balance reduced and the payment row unclassified.
-        strSQL = strSQL & "CategoryCode = " & Events_Utility.SQLString(Events_Utility.NullZ(objRSOrders.Tables(0).Rows(0)("CategoryCode"))) & ","
-        strSQL = strSQL & "ClassCode = " & Events_Utility.SQLString(Events_Utility.NullZ(objRSOrders.Tables(0).Rows(0)("ClassCode")))
+        strSQL = strSQL & "CategoryCode = " & Events_Utility.SQLString(Events_Utility.NullB(objRSOrders.Tables(0).Rows(0)("CategoryCode"))) & ","
+        strSQL = strSQL & "ClassCode = " & Events_Utility.SQLString(Events_Utility.NullB(objRSOrders.Tables(0).Rows(0)("ClassCode")))
         strSQL = strSQL & " Where PaymentID = " & v_intPaymentID
         sys.objCommonDB.ExecuteSQL(strSQL)
     End Function

@@ -2,7 +2,7 @@
 // calls, whose parameters go into the statement as literals): each login
 // opens the MariaDB DSN "Results" with the login's user and password, each batch runs there and its
 // rows come back as nvarchar columns. The catalogue view sys.databases reads MariaDB's schemata, IsNull(a, b) is IFNULL,
-// DateAdd is TIMESTAMPADD and CONVERT(varchar(max), x) is CAST(x AS CHAR).
+// DateAdd is TIMESTAMPADD, CONVERT(varchar(max), x) is CAST(x AS CHAR) and CONVERT(varchar, x, 101) is DATE_FORMAT(x, '%m/%d/%Y').
 using System;
 using System.Collections.Generic;
 using System.Data.Odbc;
@@ -207,6 +207,7 @@ namespace SqlServerStandIn
             sql = Regex.Replace(sql, @"\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase); // T-SQL's two-argument IsNull
             sql = Regex.Replace(sql, @"\bDateAdd\s*\(", "TIMESTAMPADD(", RegexOptions.IgnoreCase); // same arguments: unit, count, date
             sql = Regex.Replace(sql, @"\bCONVERT\s*\(\s*n?varchar\s*\(\s*max\s*\)\s*,\s*([^()]+?)\)", "CAST($1 AS CHAR)", RegexOptions.IgnoreCase);
+            sql = Regex.Replace(sql, @"\bCONVERT\s*\(\s*varchar\s*,\s*([\w.]+)\s*,\s*101\s*\)", "DATE_FORMAT($1, '%m/%d/%Y')", RegexOptions.IgnoreCase); // style 101: mm/dd/yyyy
             sql = Regex.Replace(sql, @"\bsys\.databases\b", "(SELECT SCHEMA_NAME AS name FROM information_schema.SCHEMATA) sysdatabases", RegexOptions.IgnoreCase);
             try
             {

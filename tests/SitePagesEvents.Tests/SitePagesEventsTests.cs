@@ -17,6 +17,11 @@ public class EventsSite : IDisposable
     readonly Process host;
     // The card gateway stand-in (stubs/QBMS) with the merchant's login and ticket; web.config's QBMSUrl is pointed at it.
     public readonly QBMS.StandIn.GatewayServer Gateway;
+    // The SMTP stand-in (stubs/Smtp) that web.config's mail settings are pointed at; each message lands in Mail as a .eml file.
+    public readonly string Mail, Dir;
+    readonly SmtpServer smtp;
+    // The TDS stand-in (stubs/SqlServer) for the info portal's grids (SqlClient); Results.INI's ODBCSQLServerName is pointed at it.
+    readonly SqlServerStandIn.TdsServer tds = new SqlServerStandIn.TdsServer(0);
 
     public EventsSite()
     {
@@ -25,9 +30,12 @@ public class EventsSite : IDisposable
         var layout = Process.Start(new ProcessStartInfo("python3", $"\"{root}/web/layout\" \"{dir}\" --no-build") { UseShellExecute = false, WorkingDirectory = root, RedirectStandardOutput = true });
         layout.StandardOutput.ReadToEnd(); layout.WaitForExit();
         var l = new TcpListener(IPAddress.Loopback, 0); var g = new TcpListener(IPAddress.Loopback, 0); l.Start(); g.Start();
-        int port = ((IPEndPoint)l.LocalEndpoint).Port, gport = ((IPEndPoint)g.LocalEndpoint).Port; l.Stop(); g.Stop();
-        File.WriteAllText($"{dir}/web.config", File.ReadAllText($"{dir}/web.config").Replace("127.0.0.1:2526", "127.0.0.1:" + gport));
+        var m = new TcpListener(IPAddress.Loopback, 0); m.Start();
+        int port = ((IPEndPoint)l.LocalEndpoint).Port, gport = ((IPEndPoint)g.LocalEndpoint).Port, mport = ((IPEndPoint)m.LocalEndpoint).Port; l.Stop(); g.Stop(); m.Stop();
+        File.WriteAllText($"{dir}/web.config", File.ReadAllText($"{dir}/web.config").Replace("127.0.0.1:2526", "127.0.0.1:" + gport).Replace("port=\"2525\"", $"port=\"{mport}\""));
         Gateway = new QBMS.StandIn.GatewayServer(gport, "shop.example", "TKT-1");
+        Dir = dir; Mail = dir + "/mail"; smtp = new SmtpServer(Mail, mport);
+        File.WriteAllText($"{dir}/Results.INI", File.ReadAllText($"{dir}/Results.INI").Replace("127.0.0.1,1433", "127.0.0.1," + tds.Port));
         var psi = new ProcessStartInfo("mono", $"\"{dir}/bin/WebHost.exe\" \"{dir}\" {port}") { UseShellExecute = false, RedirectStandardOutput = true };
         psi.EnvironmentVariables["PATH"] = root + "/stubs:" + Environment.GetEnvironmentVariable("PATH");
         psi.EnvironmentVariables["MONO_IOMAP"] = "all"; // the pages' backslash paths (xml\DonationTree.xml)
@@ -36,7 +44,7 @@ public class EventsSite : IDisposable
         Url = $"http://127.0.0.1:{port}/";
     }
 
-    public void Dispose() { try { host.Kill(); } catch { } Gateway.Dispose(); }
+    public void Dispose() { try { host.Kill(); } catch { } Gateway.Dispose(); smtp.Stop(); tds.Dispose(); }
 }
 
 public class SitePagesEventsTests : IClassFixture<EventsSite>
@@ -250,25 +258,189 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
         Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Results_ContactCategories")));
     }
 
-    [Fact]
-    public void EventsPaymentChargesTheDonationThroughTheGateway()
+    // A donor's way to the card payment: guest contact, portal login (marks the session as a donation), 25 in the first fund.
+    HttpClient Donor(string email)
     {
         Sql("UPDATE Results_ERP_Settings SET QBMS_AppID = '1', QBMS_AppLogin = 'shop.example', QBMS_ConnectionTicket = 'TKT-1', QBMS_ProductionYN = 'N', CC_PaymentType = 'VISA'",
             "DELETE FROM Lookup_PaymentTypes", "INSERT INTO Lookup_PaymentTypes (Code, Description, IsCreditCard) VALUES ('VISA', 'Visa', 'Y')", "DELETE FROM DORLEDEX_Payments");
         var client = new HttpClient(new HttpClientHandler { AllowAutoRedirect = false, CookieContainer = new CookieContainer() });
-        PostBack("Events/Events_Contact.aspx", Guest("fay@example.org", "IL"), client);
-        // The donor's portal login (Donations_Start) marks the session as a donation.
-        PostBack("Donations/Donations_Start.aspx", new Dictionary<string, string> { ["txtUserName"] = "fay@example.org", ["txtPassword"] = "pw", ["cmdGo"] = "Login" }, client);
+        PostBack("Events/Events_Contact.aspx", Guest(email, "IL"), client);
+        PostBack("Donations/Donations_Start.aspx", new Dictionary<string, string> { ["txtUserName"] = email, ["txtPassword"] = "pw", ["cmdGo"] = "Login" }, client);
         var html = client.GetStringAsync(site.Url + "Donations/Donations_Entry.aspx").Result;
         var box = Regex.Match(html, "name=\"([^\"]+)\"[^>]*class=\"txtDonateAmt\"").Groups[1].Value;
         PostBack("Donations/Donations_Entry.aspx", new Dictionary<string, string> { [box] = "25", ["cmdGoToPayment"] = "Proceed to Payment screen" }, client);
-        Dictionary<string, string> Card(string number) => new Dictionary<string, string> { ["cboCCType"] = "VISA", ["txtCCNumber"] = number, ["txtCVV"] = "767",
-            ["txtMonth"] = "03", ["txtYear"] = (DateTime.Today.Year + 2).ToString(), ["cmdGo"] = "Submit" };
+        return client;
+    }
+
+    static Dictionary<string, string> Card(string number) => new Dictionary<string, string> { ["cboCCType"] = "VISA", ["txtCCNumber"] = number, ["txtCVV"] = "767",
+        ["txtMonth"] = "03", ["txtYear"] = (DateTime.Today.Year + 2).ToString(), ["cmdGo"] = "Submit" };
+
+    [Fact]
+    public void EventsPaymentChargesTheDonationThroughTheGateway()
+    {
+        var client = Donor("fay@example.org");
         var declined = PostBack("Events/Events_Payment.aspx", Card("4111111111111112"), client).Content.ReadAsStringAsync().Result;
         Assert.Contains("Failed to process: Request was declined.", declined);
         var approved = PostBack("Events/Events_Payment.aspx", Card("4111111111111111"), client);
         Assert.EndsWith("/Donations/Donations_Completed.aspx", approved.Headers.Location.ToString());
         Assert.Contains("Ann Lee 25.00", site.Gateway.Charges);
         Assert.Equal("Status OK", Scalar("SELECT CCResultMessage FROM DORLEDEX_Payments WHERE PaymentTotalAmount = 25"));
+    }
+
+    [Fact]
+    public void DonationsCompletedSplitsTheGiftWritesTheAuditFileAndMailsDonorAndStaff()
+    {
+        var audit = site.Dir + "/temp/donations.txt";
+        Sql("DELETE FROM DORLEDEX_SubTypesSplits", "DELETE FROM DORLEDEX_PaymentsDetail", "DELETE FROM Lookup_Class",
+            "INSERT INTO DORLEDEX_SubTypesSplits (SplitID, SubType, SplitType, SubTypeDeactivated, ProductCode, Percentage, ClassQBI_ListID) VALUES ('GEN', 'G', 'F', 'N', 'GIFT', 60, 'C1'), ('GEN', 'G', 'F', 'N', 'GIFT', 40, 'C2')",
+            "INSERT INTO Lookup_Class (QBI_ListID, ClassCode, BankListID) VALUES ('C1', 'Building', 'B1')",
+            $"UPDATE Results_SystemConfiguration SET CCDonate_SendNotificationEMailsTo = 'staff@example.org', CCDonate_EMailFrom = 'gifts@example.org', CCDonate_EMailSubject = 'Thank you', Donate_LandingPageURL = '', Donate_AuditTextFile = '{audit}'");
+        foreach (var f in Directory.GetFiles(site.Mail)) File.Delete(f);
+        var client = Donor("gus@example.org");
+        PostBack("Events/Events_Payment.aspx", Card("4111111111111111"), client);
+        var page = client.GetStringAsync(site.Url + "Donations/Donations_Completed.aspx").Result;
+        Assert.Contains("Confirmation number: ", page);
+        Assert.Equal("1 15.0000 GIFT C1 B1; 1 10.0000 GIFT C2 ", Scalar("SELECT GROUP_CONCAT(CONCAT_WS(' ', EntryLineNo, PaymentAmount, ProductCode, QBI_ClassListID, IFNULL(BankListID, '')) ORDER BY Percentage DESC SEPARATOR '; ') FROM DORLEDEX_PaymentsDetail"));
+        Assert.Contains("of $ 25", File.ReadAllText(audit));
+        var mails = Directory.GetFiles(site.Mail);
+        Assert.Equal(2, mails.Length);
+        Assert.Contains(mails, f => File.ReadAllText(f).Contains("gus@example.org") && File.ReadAllText(f).Contains("Donate To | General Fund"));
+        Assert.Contains(mails, f => File.ReadAllText(f).Contains("staff@example.org"));
+    }
+
+    // A guest contact that logs in to the info portal (PortalEntry?id=info) with its portal login, the INI showing the given tab.
+    (HttpClient, string, string) InfoPortal(string email, string tab)
+    {
+        var ini = site.Dir + "/Results.INI";
+        File.WriteAllText(ini, Regex.Replace(File.ReadAllText(ini), @"INFO_TAB_SHOW_\w+=\w+\r?\n", "") + "\r\nINFO_TAB_SHOW_" + tab + "=True\r\n");
+        var client = new HttpClient(new HttpClientHandler { AllowAutoRedirect = false, CookieContainer = new CookieContainer() });
+        client.DefaultRequestHeaders.UserAgent.ParseAdd("Mozilla/5.0"); // PortalEntry reads the browser's agent
+        PostBack("Events/Events_Contact.aspx", Guest(email, "IL"), client);
+        var id = Scalar($"SELECT ContactID FROM Results_Contacts WHERE PortalLoginUserName = '{email}'").ToString();
+        Sql($"UPDATE Results_Contacts SET Private = 'N' WHERE ContactID = {id}"); // the portal's record restrictions show no private rows
+        var r = PostBack("PortalEntry.aspx?id=info&AcceptsCookies=true", new Dictionary<string, string> { ["TXTUSERID"] = email, ["TXTPASSWORD"] = "pw", ["CmdLogin"] = "Login" }, client);
+        Assert.Contains($"/Info/Info_{tab.Substring(0, 1) + tab.Substring(1).ToLower()}.aspx?UserString=", r.Headers.Location.ToString());
+        var loc = r.Headers.Location.OriginalString;
+        return (client, id, loc.Substring(loc.IndexOf('?')));
+    }
+
+    [Fact]
+    public void InfoInvoicesListsThePortalContactsInvoicesAndGoesOnToPayThem()
+    {
+        var (client, id, us) = InfoPortal("hal@example.org", "INVOICES");
+        Sql("DELETE FROM Lookup_InvoiceTerms", "INSERT INTO Lookup_InvoiceTerms (Code, Days) VALUES ('NET30', 30)",
+            $"INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, InvoiceAmount, BalanceDueAmount, Term) VALUES (601, {id}, '2026-11-01', 100, 40, 'NET30'), (602, 99, '2026-11-02', 5, 5, '')");
+        var html = client.GetStringAsync(site.Url + "Info/Info_Invoices.aspx" + us).Result;
+        var text = Regex.Replace(html, "<[^>]+>", " ");
+        Assert.Matches(@"601\s+11/0?1/2026[^\n]*?\s2026-12-01", text); // the due date: the invoice date and the NET30 term's 30 days
+        Assert.DoesNotContain("602", text);
+        var pay = Regex.Match(html, "name=\"([^\"]*cmdOpenInvoicePayment)\"").Groups[1].Value;
+        var r = PostBack("Info/Info_Invoices.aspx" + us, new Dictionary<string, string> { [pay] = "Pay Open Invoices" }, client);
+        Assert.Contains("/InvoicePmt/InvPmt_Invoices.aspx?UserString=", r.Headers.Location.ToString());
+    }
+
+    [Fact]
+    public void InvPmtCompletedAppliesTheCardPaymentToTheInvoiceAndMailsTheReceipt()
+    {
+        var (client, id, us) = InfoPortal("ida@example.org", "INVOICES");
+        Sql("UPDATE Results_ERP_Settings SET QBMS_AppID = '1', QBMS_AppLogin = 'shop.example', QBMS_ConnectionTicket = 'TKT-1', QBMS_ProductionYN = 'N', CC_PaymentType = 'VISA'",
+            "DELETE FROM Lookup_PaymentTypes", "INSERT INTO Lookup_PaymentTypes (Code, Description, IsCreditCard) VALUES ('VISA', 'Visa', 'Y')", "DELETE FROM Results_Payments",
+            "UPDATE Results_SystemConfiguration SET CCInvPmt_SendNotificationEMailsTo = 'billing@example.org', CCInvPmt_EMailSubject = 'Receipt'",
+            $"UPDATE Results_Contacts SET InvYTDPaid = 0, InvHTDPaid = 0, InvBalanceDue = 40 WHERE ContactID = {id}",
+            $"INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, InvoiceAmount, PaymentAmount, BalanceDueAmount, CategoryCode, ClassCode) VALUES (701, {id}, '2026-11-01', 100, 60, 40, 'SVC', 'EAST')",
+            "INSERT INTO Results_OrdersDetail (OrdersDetailID, InvoiceID, PrintSequence, Description) VALUES (9, 701, 1, 'Repairs')");
+        foreach (var f in Directory.GetFiles(site.Mail)) File.Delete(f);
+        var html = client.GetStringAsync(site.Url + "Info/Info_Invoices.aspx" + us).Result;
+        PostBack("Info/Info_Invoices.aspx" + us, new Dictionary<string, string> { [Regex.Match(html, "name=\"([^\"]*cmdOpenInvoicePayment)\"").Groups[1].Value] = "Pay Open Invoices" }, client);
+        html = client.GetStringAsync(site.Url + "InvoicePmt/InvPmt_Invoices.aspx" + us).Result;
+        var boxes = new Dictionary<string, string> { [Regex.Match(html, "name=\"([^\"]*cb1)\"").Groups[1].Value] = "on", [Regex.Match(html, "name=\"([^\"]*cbEMail)\"").Groups[1].Value] = "on", ["CmdGo"] = "Go" };
+        PostBack("InvoicePmt/InvPmt_Invoices.aspx" + us, boxes, client);
+        var r = PostBack("Events/Events_Payment.aspx", Card("4111111111111111"), client);
+        Assert.EndsWith("/InvoicePmt/InvPmt_Completed.aspx", r.Headers.Location.ToString());
+        var page = client.GetStringAsync(site.Url + "InvoicePmt/InvPmt_Completed.aspx").Result;
+        Assert.Contains("Confirmation number: ", page);
+        Assert.Equal("0.0000 100.0000", Scalar("SELECT CONCAT(BalanceDueAmount, ' ', PaymentAmount) FROM Results_Orders WHERE InvoiceID = 701"));
+        Assert.Equal("40.0000 SVC EAST", Scalar("SELECT CONCAT_WS(' ', PaymentAmount, CategoryCode, ClassCode) FROM Results_Payments WHERE InvoiceID = 701"));
+        Assert.Equal(0.0, Convert.ToDouble(Scalar($"SELECT InvBalanceDue FROM Results_Contacts WHERE ContactID = {id}")));
+        Assert.Equal(2, Directory.GetFiles(site.Mail).Length);
+    }
+
+    [Fact]
+    public void InfoActivitiesListsThePortalContactsActivities()
+    {
+        var (client, id, us) = InfoPortal("jo@example.org", "ACTIVITIES");
+        Sql("DELETE FROM Results_Activities", $"INSERT INTO Results_Activities (ActivityID, ContactID, ActivityType, Description, StartDateTime, StartDate, Private) VALUES (801, {id}, 'CALL', 'Called about the roof', '2026-11-03 10:00', '2026-11-03', 'N'), (802, 99, 'CALL', 'Not her call', '2026-11-03 11:00', NULL, 'N')");
+        var text = Regex.Replace(client.GetStringAsync(site.Url + "Info/Info_Activities.aspx" + us).Result, "<[^>]+>", " ");
+        Assert.Contains("Called about the roof", text);
+        Assert.DoesNotContain("Not her call", text);
+        // 041: the activity's view (the grid's Select), the portal contact's own activities only.
+        text = Regex.Replace(client.GetStringAsync(site.Url + "Info/Info_ActivityDetails.aspx" + us + "&id=801").Result, "<[^>]+>", " ");
+        Assert.Matches(@"11/03/2026[\s\S]*Called about the roof", text);
+    }
+
+    [Fact]
+    public void DonationsContactLoadsTheDonorAndHandsOverToPayment()
+    {
+        PostBack("Events/Events_Contact.aspx", Guest("kim@example.org", "IL"));
+        var client = new HttpClient(new HttpClientHandler { AllowAutoRedirect = false, CookieContainer = new CookieContainer() });
+        PostBack("Donations/Donations_Start.aspx", new Dictionary<string, string> { ["txtUserName"] = "kim@example.org", ["txtPassword"] = "pw", ["cmdGo"] = "Login" }, client);
+        var html = client.GetStringAsync(site.Url + "Donations/Donations_Contact.aspx").Result;
+        Assert.Matches("name=\"txtCity\"[^>]*value=\"Springfield\"|value=\"Springfield\"[^>]*name=\"txtCity\"", html);
+        var r = PostBack("Donations/Donations_Contact.aspx", new Dictionary<string, string> { ["txtAmount"] = "30", ["txtFirstName"] = "Kim", ["txtLastName"] = "Lee", ["cmdGo"] = "Continue" }, client);
+        Assert.EndsWith("/Events/Events_Payment.aspx", r.Headers.Location.ToString());
+        Assert.Contains("$30.00", client.GetStringAsync(site.Url + "Events/Events_Payment.aspx").Result);
+    }
+
+    [Fact]
+    public void DonationsTestShowsTheNewAccountForm()
+    {
+        var html = Get("Donations/Donations_Test.aspx").Content.ReadAsStringAsync().Result;
+        Assert.Contains("Create A New Account", html);
+        Assert.Contains(">Alabama</option>", html);
+    }
+
+    [Fact]
+    public void EventsRegistrationSellsATicketAppliesACodeAndCompletesTheOrder()
+    {
+        Sql("DELETE FROM Results_ERP_Products", "DELETE FROM Results_Products", "DELETE FROM Results_Payments",
+            "INSERT INTO Results_Products (ProductCode, ProductDescription, Price) VALUES ('TICKET', 'Banquet ticket', 40), ('DVD', 'Banquet DVD', 15)",
+            "INSERT INTO Results_ERP_Products (EventCode, ProductCode, DisplayOrder) VALUES ('BH2014', 'TICKET', 1), ('BH2014', 'DVD', 2)",
+            "UPDATE Results_ERP_Events SET PromoCodes = 'SPRING=25', SendNotificationEMailsTo = 'events@example.org', EMailSubject = 'Registered'",
+            "UPDATE Results_ERP_Settings SET QBMS_AppID = '1', QBMS_AppLogin = 'shop.example', QBMS_ConnectionTicket = 'TKT-1', QBMS_ProductionYN = 'N', CC_PaymentType = 'VISA'",
+            "DELETE FROM Lookup_PaymentTypes", "INSERT INTO Lookup_PaymentTypes (Code, Description, IsCreditCard) VALUES ('VISA', 'Visa', 'Y')");
+        var client = new HttpClient(new HttpClientHandler { AllowAutoRedirect = false, CookieContainer = new CookieContainer() });
+        client.GetAsync(site.Url + "Events/Events_Selection.aspx?EventID=BH2014").Wait();
+        PostBack("Events/Events_Who.aspx", new Dictionary<string, string> { ["txtTotalGuests"] = "1", ["radioWho"] = "rdNew", ["cmdGo"] = "Submit" }, client);
+        PostBack("Events/Events_Contact.aspx", Guest("lou@example.org", "IL"), client);
+        var html = client.GetStringAsync(site.Url + "Events/Events_Products.aspx").Result;
+        Assert.Matches(@"DVD</td><td[^>]*>Banquet DVD</td><td[^>]*>\$15\.00<", html);
+        var r = PostBack("Events/Events_Products.aspx", new Dictionary<string, string> { [Regex.Match(html, "name=\"([^\"]*cbox2)\"").Groups[1].Value] = "on", ["CmdGo"] = "Add to Cart & Continue" }, client);
+        Assert.EndsWith("/Events/Events_Review2.aspx", r.Headers.Location.ToString());
+        // The code SPRING takes 25% off the $15.00.
+        html = PostBack("Events/Events_Review2.aspx", new Dictionary<string, string> { ["txtPromoCode"] = "spring", ["cmdApply"] = "Apply" }, client).Content.ReadAsStringAsync().Result;
+        Assert.Contains("<s>$15.00</s><br />$11.25", html);
+        PostBack("Events/Events_Review2.aspx", new Dictionary<string, string> { ["txtPromoCode"] = "spring", ["CmdGo"] = "Continue to Payment form" }, client);
+        foreach (var f in Directory.GetFiles(site.Mail)) File.Delete(f);
+        var card = Card("4111111111111111"); card["txtFirstName"] = "Lou"; card["txtLastName"] = "Lee"; card["txtEMail"] = "lou@example.org";
+        Assert.EndsWith("/Events/Events_Completed.aspx", PostBack("Events/Events_Payment.aspx", card, client).Headers.Location.ToString());
+        Assert.Contains("Confirmation number: ", client.GetStringAsync(site.Url + "Events/Events_Completed.aspx").Result);
+        var id = Scalar("SELECT ContactID FROM Results_Contacts WHERE PortalLoginUserName = 'lou@example.org'");
+        Assert.Equal("11.2500 0.0000", Scalar($"SELECT CONCAT(InvoiceAmount, ' ', BalanceDueAmount) FROM Results_Orders WHERE ContactID = {id}"));
+        Assert.Equal("DVD 15.0000; SPRING -3.7500", Scalar($"SELECT GROUP_CONCAT(CONCAT(ProductCode, ' ', TotalPrice) ORDER BY PrintSequence SEPARATOR '; ') FROM Results_OrdersDetail WHERE ContactID = {id}"));
+        Assert.Equal("11.2500 Status OK", Scalar($"SELECT CONCAT(PaymentAmount, ' ', CCResultMessage) FROM Results_Payments WHERE ContactID = {id} AND InvoiceID > 0"));
+        Assert.Equal(2, Directory.GetFiles(site.Mail).Length); // staff and the registrant
+    }
+
+    [Fact]
+    public void EventsWhoAsksSeveralAttendeesToConfirmBeforeTheContactForm()
+    {
+        var client = new HttpClient(new HttpClientHandler { AllowAutoRedirect = false, CookieContainer = new CookieContainer() });
+        client.GetAsync(site.Url + "Events/Events_Selection.aspx?EventID=BH2014").Wait();
+        var who = new Dictionary<string, string> { ["txtTotalGuests"] = "3", ["radioWho"] = "rdNew", ["cmdGo"] = "Submit" };
+        var html = PostBack("Events/Events_Who.aspx", who, client).Content.ReadAsStringAsync().Result;
+        Assert.Contains("name=\"cmdGo2\"", html); // the several-attendees row, in place of the guest count
+        Assert.DoesNotContain("name=\"txtTotalGuests\"", html);
+        var r = PostBack("Events/Events_Who.aspx", new Dictionary<string, string> { ["cmdGo2"] = "Continue" }, client);
+        Assert.EndsWith("/Events/Events_Contact.aspx", r.Headers.Location.ToString());
     }
 }

@@ -10,6 +10,13 @@ Namespace ASP
 Public Class events_events_review2_aspx
     Inherits Global.Events_Events_Review2
 
+    ' The page's handlers are bound by Handles clauses (AutoEventWireup="false", as the part's other pages), not by name.
+    Protected Overrides ReadOnly Property SupportAutoEvents As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
     Private Shared __initialized As Boolean
     Private Shared __fileDependencies As Object
     Private Shared __PageInspector_SetTraceDataMethod As MethodInfo = __PageInspector_LoadHelper("SetTraceData")

@@ -5,6 +5,7 @@ Namespace ASP
 <Global.System.Runtime.CompilerServices.CompilerGlobalScopeAttribute()> _
 Public Class info_info_activitydetails_aspx
     Inherits Global.Info_Info_ActivityDetail
+    Implements System.Web.SessionState.IRequiresSessionState
 
     ''' <summary>
     ''' Returning False turns off wiring handlers by name, so a Page_Load in the base class runs
