@@ -418,3 +418,14 @@ ALTER TABLE Results_SystemConfiguration ADD COLUMN IF NOT EXISTS CCInvPmt_SendNo
 CREATE TABLE IF NOT EXISTS Results_ERP_Products (EventCode VarChar(50), ProductCode VarChar(35), DisplayOrder Int, OverrideRegularPrice Decimal(19,4), BuyX Int, GetYFree Int, MustPurchase VarChar(1), CanNotPurchase VarChar(1), DisplayNotesOrDescription VarChar(1));
 ALTER TABLE Results_ERP_Events ADD COLUMN IF NOT EXISTS ContactImageFileName VarChar(255), ADD COLUMN IF NOT EXISTS CheckOutImageFileName VarChar(255), ADD COLUMN IF NOT EXISTS PaymentClassCode VarChar(50);
 ALTER TABLE Results_ERP_Settings ADD COLUMN IF NOT EXISTS INISettingsUserID VarChar(50);
+
+-- 015_ASP / 016_ASP / 035_ASP (the mobile page methods): an activity's product lines (types as 034's results_activitiesproducts
+-- declares them), the quote statuses, project types, product locations and associate types the pages list, the e-mail subject
+-- and body that GetReports offers, and T-SQL's STR(number, length, decimals), which MariaDB lacks.
+CREATE TABLE IF NOT EXISTS Results_ActivitiesProducts (ActivitiesProductsID Int PRIMARY KEY, InvoiceID Int, ContactID Int, ActivityID Int, CategoryID Int, ClassCode VarChar(159), POVendorID Int, PurchaseOrderID Int, PurchaseOrderDetailID Int, POQtyOrdered Double, PORemarks VarChar(255), ProductCode VarChar(35), CategoryCode VarChar(85), PrintSequence SmallInt, OrderedDate DateTime, Description Text, UnitOfMeasure VarChar(5), TotalWeight Double, QTYOrdered Double, QTYShipped Double, QTYBackOrdered Double, DiscountRate Double, UnitPrice Decimal(19,4), CostAtPOS Decimal(19,4), TotalPrice Decimal(19,4), Taxable VarChar(1), VATCode VarChar(100), TaxAmount Decimal(19,4), SalesRep VarChar(20), Remarks VarChar(254), SyncAction VarChar(20), AddedBy VarChar(20), AddedOn DateTime, UpdatedBy VarChar(20), UpdatedOn DateTime);
+CREATE TABLE IF NOT EXISTS Lookup_QuoteStatus (Code VarChar(20) PRIMARY KEY, Description VarChar(100));
+CREATE TABLE IF NOT EXISTS Lookup_ProjectTypes (Code VarChar(20) PRIMARY KEY, Description VarChar(100));
+CREATE TABLE IF NOT EXISTS Lookup_ProductLocations (Code VarChar(20) PRIMARY KEY, Description VarChar(100));
+CREATE TABLE IF NOT EXISTS Lookup_ContactAssociateTypes (Code VarChar(20) PRIMARY KEY, Description VarChar(100));
+ALTER TABLE Results_SystemConfiguration ADD COLUMN IF NOT EXISTS ActivityEmailSubject VarChar(254), ADD COLUMN IF NOT EXISTS ActivityEmailBody Text, ADD COLUMN IF NOT EXISTS InvoiceEmailSubject VarChar(254), ADD COLUMN IF NOT EXISTS InvoiceEmailBody Text, ADD COLUMN IF NOT EXISTS QuoteEmailSubject VarChar(254), ADD COLUMN IF NOT EXISTS QuoteEmailBody Text;
+CREATE FUNCTION IF NOT EXISTS STR(n Double, len Int, decimals Int) RETURNS VarChar(255) DETERMINISTIC RETURN LPAD(REPLACE(FORMAT(n, decimals), ',', ''), len, ' ');

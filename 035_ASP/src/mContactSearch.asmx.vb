@@ -241,6 +241,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()> _
     Public Class mobile_mproject_aspx
         Inherits Global.Mobile_mProject
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
         Private Shared __stringResource As Object
@@ -258,7 +259,7 @@ Namespace ASP
             ' The shared string resource and file dependencies are loaded once per application
             ' domain, on first construction, and reused by later instances.
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                ' Mono finds no string resource in the DLL: '__stringResource = Me.ReadStringResource()
                 Dim dependencies As String() = New String() {"~/Mobile/mProject.aspx", "~/Mobile/mProject.aspx.vb"}
                 __fileDependencies = GetWrappedFileDependencies(dependencies)
                 __initialized = True

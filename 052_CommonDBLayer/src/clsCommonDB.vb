@@ -208,7 +208,7 @@ Public Class clsCommonDB
     ''' </summary>
     Private Function ODBCDialect(ByVal v_strSQL As String) As String
         Dim l_objMatch As Match
-        l_objMatch = Regex.Match(v_strSQL, "^\s*SELECT\s+(DISTINCT\s+)?TOP\s+(\d+)\s+", RegexOptions.IgnoreCase)
+        l_objMatch = Regex.Match(v_strSQL, "^\s*SELECT\s+(DISTINCT\s+)?TOP\s*\(?\s*(\d+)\s*\)?\s+", RegexOptions.IgnoreCase)
         If l_objMatch.Success Then
             v_strSQL = "SELECT " & l_objMatch.Groups(1).Value & v_strSQL.Substring(l_objMatch.Length).TrimEnd(" "c, ";"c) & " LIMIT " & l_objMatch.Groups(2).Value
         End If
@@ -221,6 +221,9 @@ Public Class clsCommonDB
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bFROM\s+\w+)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' so does one ending in FROM table
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s[^()';]*\w)(?<!\b(UNION|ALL))\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in a plain WHERE
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s+[\w.]+\s*=\s*'[^']*')\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in WHERE column = 'value'
+        v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s(?:(?!\bINSERT\b)[^;])*[)'])\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in a WHERE ending in a parenthesis or a string
+        ' T-SQL's "UPDATE alias SET ... FROM table alias JOIN ..." is MariaDB's "UPDATE table alias JOIN ... SET ...".
+        v_strSQL = Regex.Replace(v_strSQL, "^\s*UPDATE\s+(\w+)\s+SET\s+((?:(?!\bSELECT\b).)*?)\s+FROM\s+((?:(?!\bWHERE\b).)*\b\1\b(?:(?!\bWHERE\b).)*?)(\s+WHERE\b.*)?$", "UPDATE $3 SET $2$4", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         ' T-SQL's column alias "Name = CASE ... END" as the last item before FROM is "CASE ... END AS Name".
         v_strSQL = Regex.Replace(v_strSQL, ",\s*(\w+)\s*=\s*(case\b.*?\bend)\s+FROM\b", ", $2 AS $1 FROM", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         v_strSQL = Regex.Replace(v_strSQL, "\bSELECT\s+'(\w+)'\s*=\s*(case\b.*?\bend)\b", "SELECT $2 AS $1", RegexOptions.IgnoreCase Or RegexOptions.Singleline) ' so is "SELECT 'Name' = CASE ... END"
@@ -228,11 +231,12 @@ Public Class clsCommonDB
         v_strSQL = Regex.Replace(v_strSQL, "\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "\bAS\s+n?varchar\s*\)", "AS CHAR)", RegexOptions.IgnoreCase) ' CAST(x AS varchar)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)
-        v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*varchar\s*,\s*([\w.]+)\s*,\s*101\s*\)", "DATE_FORMAT($1, '%m/%d/%Y')", RegexOptions.IgnoreCase)
+        v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*varchar\s*(?:\(\d+\)\s*)?,\s*([\w.]+)\s*,\s*101\s*\)", "DATE_FORMAT($1, '%m/%d/%Y')", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d{4})/(\d\d)/(\d\d)( \d\d:\d\d:\d\d)?'\s*,\s*101\s*\)", "'$1-$2-$3$4'", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "(?<==\s*)'(\d{1,2}/\d{1,2}/\d{4}( \d{1,2}:\d\d:\d\d( [AP]M)?)?)'", Function(m) "'" & Date.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture).ToString("yyyy-MM-dd HH:mm:ss") & "'") ' = 'm/d/yyyy [time]', a date as VB writes it
         ' MaxValue, a column of the screen definitions, is a reserved word in MariaDB: quoted outside literals.
         v_strSQL = Regex.Replace(v_strSQL, "(?<![\[\w'])MaxValue(?![\]\w'])", "[MaxValue]", RegexOptions.IgnoreCase)
+        v_strSQL = Regex.Replace(v_strSQL, "(?<=(?:\bSET|,)\s*)\bLong(?=\s*=)", "[Long]", RegexOptions.IgnoreCase) ' so is Long, the contacts' longitude, in an UPDATE's SET list
         v_strSQL = Regex.Replace(v_strSQL, "^\s*SET NOCOUNT ON\s+(INSERT\b.*?)\s+SELECT @@IDENTITY As (\w+)\s*$", "$1 RETURNING $2", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         Return v_strSQL
     End Function

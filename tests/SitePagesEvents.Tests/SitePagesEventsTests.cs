@@ -57,6 +57,8 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
         this.site = site;
         Sql("DELETE FROM Results_ERP_Events", "DELETE FROM Results_ERP_Settings", "DELETE FROM Results_Contacts",
             "DELETE FROM Results_Orders", "DELETE FROM Results_OrdersDetail", "DELETE FROM Results_ContactCategories",
+            "DELETE FROM Results_Activities", "DELETE FROM Results_ActivitiesProducts", "DELETE FROM Results_Products", "DELETE FROM Results_Quotes",
+            "DELETE FROM Results_ContactAssociates", "DELETE FROM Results_Projects", "DELETE FROM Results_QuotesDetail", "DELETE FROM SecUsers WHERE UserID <> 'Admin'",
             "INSERT INTO Results_SystemConfiguration (InvPmt_PortalHomePageURL) SELECT '' FROM DUAL WHERE NOT EXISTS (SELECT * FROM Results_SystemConfiguration)",
             "INSERT INTO Results_ERP_Settings (CSSFileName, ImageFileName) VALUES ('', '')",
             "INSERT INTO Results_ERP_Events (EventCode, ShortDescription, EventStartDate, RegistrationOpens, RegistrationCloses, CSSFileName) " +
@@ -254,8 +256,235 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
         Assert.Contains("Group successfully updated.", Group("UpdateGroup", ",\"effectiveDate\":\"02/01/2026\",\"expirationDate\":\"12/31/2026\",\"remarks\":\"new\""));
         Assert.Equal("new 2026-12-31", Scalar("SELECT CONCAT(Remarks, ' ', DATE(ExpirationDate)) FROM Results_ContactCategories WHERE CategoryID = 5"));
         Assert.Contains("Invalid Expiration Date - it must be greater than the Effective Date.", Group("UpdateGroup", ",\"effectiveDate\":\"02/01/2026\",\"expirationDate\":\"01/01/2026\",\"remarks\":\"x\""));
+        // AddGroup takes a group code that is already in use.
+        string Add(string code) => Call(client, "Mobile/mGroupDetails.aspx/AddGroup", "{\"userString\":\"" + us + "\",\"contactID\":22,\"categoryCode\":\"" + code +
+            "\",\"effectiveDate\":\"02/01/2026\",\"expirationDate\":\"\",\"remarks\":\"added\"}");
+        var id = Regex.Match(Add("VIP"), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        Assert.Equal("VIP added", Scalar("SELECT CONCAT(CategoryCode, ' ', Remarks) FROM Results_ContactCategories WHERE ContactID = 22 AND CategoryID = " + id));
+        Assert.Contains("Invalid Group", Add("NOPE"));
         Assert.Contains("\"d\":true", Group("DeleteGroup", ""));
-        Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Results_ContactCategories")));
+        Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Results_ContactCategories WHERE CategoryID = 5")));
+    }
+
+    // Bo Stone, a contact with an activity (ID 7) that has a product line (ID 31) for the product DESK.
+    (HttpClient, string) MobileUserWithAnActivity()
+    {
+        Sql("INSERT INTO Results_Contacts (ContactID, FirstName, LastName, DisplayName, Private) VALUES (21, 'Bo', 'Stone', 'Stone, Bo', 'N')",
+            "INSERT INTO Results_Activities (ActivityID, ActivityType, Description, StartDate, StartDateTime, EndDateTime, AssignedTo, Private, ContactID, Completed) " +
+            "VALUES (7, 'CALL', 'Call Bo', '2026-03-01', '2026-03-01 09:00', '2026-03-01 10:00', 'ADMIN', 'N', 21, 'N')",
+            "INSERT INTO Results_Products (ProductCode, ProductDescription, ProductCategory, Price, Taxable, Weight) VALUES ('DESK', 'Oak Desk', 'FURN', 120, 'N', 0)",
+            "INSERT INTO Results_ActivitiesProducts (ActivitiesProductsID, ActivityID, ProductCode, Description, QTYOrdered, PrintSequence, UnitPrice) VALUES (31, 7, 'DESK', 'Oak Desk', 2, 1, 120)");
+        return MobileUser();
+    }
+
+    [Fact]
+    public void MobileActivityDetailsReadTheActivityItsContactAndProductsAndTheSearchFindsIt()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        var details = Call(client, "Mobile/mActivity.aspx/GetActivityDetails", "{\"userString\":\"" + us + "\",\"activityID\":\"7\",\"followupActivityID\":\"0\"}");
+        Assert.Contains("<ActivityID>7</ActivityID><ActivityType>CALL</ActivityType><Completed>N</Completed><StartDate>03/01/2026</StartDate>", details);
+        Assert.Contains("<DisplayName>Stone, Bo</DisplayName>", details);
+        Assert.Contains("<ActivitiesProductsID>31</ActivitiesProductsID><Description>Oak Desk</Description>", details);
+        var found = Call(client, "Mobile/mActivitySearch.aspx/GetActivitySearchResults", "{\"userString\":\"" + us + "\",\"activityID\":\"\",\"contactID\":\"21\",\"pendingOnly\":true," +
+            "\"includePrior\":true,\"invoicedOnly\":false,\"daySpan\":\"\",\"startDateAfter\":\"\",\"startDateBefore\":\"\",\"userName\":\"unselected\",\"activityType\":\"unselected\"," +
+            "\"description\":\"Call\",\"location\":\"\",\"status\":\"unselected\"}");
+        Assert.Contains("<NewDataSet Count=\"1\" MaxRecords=\"100\"><Activity><ActivityID>7</ActivityID>", found);
+    }
+
+    // An activity's fields as the mobile client posts them to AddActivity (with followupActivity) and UpdateActivity (with recurrenceID).
+    static string ActivityFields(string us, string contact, string description, bool completed, string last) => "{\"userString\":\"" + us + "\",\"isCompleted\":" +
+        (completed ? "true" : "false") + ",\"activityType\":\"CALL\",\"priority\":\"\",\"startDate\":\"03/02/2026\",\"startTime\":\"09:00 AM\",\"endDate\":\"03/02/2026\"," +
+        "\"endTime\":\"10:00 AM\",\"isAllDay\":false,\"description\":\"" + description + "\",\"location\":\"\",\"status\":\"\",\"assignedTo\":\"ADMIN\",\"isPrivate\":false," +
+        "\"notes\":\"\",\"internalNotes\":\"\",\"resolution\":\"\",\"contactLink\":\"" + contact + "\",\"associateLink\":\"\",\"projectLink\":\"\"," + last + "}";
+
+    [Fact]
+    public void MobileActivityAddAndUpdateSaveTheActivityForItsContact()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        var id = Regex.Match(Call(client, "Mobile/mActivity.aspx/AddActivity", ActivityFields(us, "21", "Visit", false, "\"followupActivity\":\"0\"")), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        Assert.Equal("Visit 2026-03-02 09:00:00", Scalar("SELECT CONCAT(Description, ' ', StartDateTime) FROM Results_Activities WHERE ContactID = 21 AND ActivityID = " + id));
+        Assert.Contains("Invalid Contact Link", Call(client, "Mobile/mActivity.aspx/AddActivity", ActivityFields(us, "999", "Visit", false, "\"followupActivity\":\"0\"")));
+        Assert.Contains("Activity successfully updated.", Call(client, "Mobile/mActivity.aspx/UpdateActivity",
+            ActivityFields(us, "21", "Visited", true, "\"activityID\":" + id + ",\"recurrenceID\":\"0\"")));
+        Assert.Equal("Visited Y", Scalar("SELECT CONCAT(Description, ' ', Completed) FROM Results_Activities WHERE ActivityID = " + id));
+    }
+
+    [Fact]
+    public void MobileActivityProductLinesAreAddedReadUpdatedAndDeleted()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        Assert.Contains("<ProductCode>DESK</ProductCode>", Call(client, "Mobile/mActivityProduct.aspx/GetActivityProductDetails", "{\"userString\":\"" + us + "\",\"activitiesProductsID\":31}"));
+        var line = Regex.Match(Call(client, "Mobile/mActivity.aspx/AddProductItem", "{\"userString\":\"" + us + "\",\"activityID\":7,\"contactID\":21,\"productCode\":\"DESK\"}"),
+            "\"d\":\"(\\d+)\"").Groups[1].Value;
+        Assert.Contains("Activity Product successfully updated.", Call(client, "Mobile/mActivityProduct.aspx/UpdateActivityProduct", "{\"userString\":\"" + us + "\",\"activitiesProductsID\":" + line +
+            ",\"sequence\":\"2\",\"description\":\"Oak Desk\",\"quantity\":\"3\",\"discount\":\"0\",\"unitMeasure\":\"\",\"unitPrice\":\"120\",\"taxable\":false,\"remarks\":\"r\"}"));
+        Assert.Equal("3 360.0000 r", Scalar("SELECT CONCAT(QTYOrdered, ' ', TotalPrice, ' ', Remarks) FROM Results_ActivitiesProducts WHERE ActivityID = 7 AND ActivitiesProductsID = " + line));
+        Assert.Contains("\"d\":true", Call(client, "Mobile/mActivityProduct.aspx/DeleteActivityProduct", "{\"userString\":\"" + us + "\",\"activitiesProductsID\":31}"));
+        Assert.Equal(1L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Results_ActivitiesProducts")));
+    }
+
+    [Fact]
+    public void MobileProductItemSearchFindsTheProductByEveryWordOfItsDescription()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        string Search(string words) => Call(client, "Mobile/mProductItemSearch.aspx/GetProductItemSearchResults",
+            "{\"userString\":\"" + us + "\",\"contactsOnly\":false,\"contactID\":0,\"code\":\"\",\"line\":\"\",\"description\":\"" + words + "\"}");
+        Assert.Contains("<Product><ProductCode>DESK</ProductCode><ProductCategory>FURN</ProductCategory>", Search("desk oak"));
+        Assert.Contains("<NoRecords>", Search("oak chair"));
+    }
+
+    [Fact]
+    public void MobileQuoteIsCreatedForAContactReadBackAndFound()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        var id = Regex.Match(Call(client, "Mobile/mQuote.aspx/CreateQuote", "{\"userString\":\"" + us + "\",\"contactID\":21}"), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        Assert.Contains("<QuoteID>" + id + "</QuoteID><ContactID>21</ContactID><DisplayName>Stone, Bo</DisplayName>",
+            Call(client, "Mobile/mQuote.aspx/GetQuoteDetails", "{\"userString\":\"" + us + "\",\"quoteID\":" + id + "}"));
+        Assert.Contains("<Quote><DisplayName>Stone, Bo</DisplayName><LastName>Stone</LastName><QuoteID>" + id + "</QuoteID>", Call(client, "Mobile/mQuoteSearch.aspx/GetQuoteSearchResults",
+            "{\"userString\":\"" + us + "\",\"quoteID\":\"\",\"contactID\":\"21\",\"afterDate\":\"\",\"beforeDate\":\"\",\"contactName\":\"\",\"shiptoName\":\"\"}"));
+        Assert.Contains("Invalid ContactID", Call(client, "Mobile/mQuote.aspx/CreateQuote", "{\"userString\":\"" + us + "\",\"contactID\":999}"));
+    }
+
+    [Fact]
+    public void MobileInvoiceIsCreatedForAContactReadBackAndFound()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        var id = Regex.Match(Call(client, "Mobile/mInvoice.aspx/CreateInvoice", "{\"userString\":\"" + us + "\",\"contactID\":21}"), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        Assert.Contains("<InvoiceID>" + id + "</InvoiceID><ContactID>21</ContactID><DisplayName>Stone, Bo</DisplayName>",
+            Call(client, "Mobile/mInvoice.aspx/GetInvoiceDetails", "{\"userString\":\"" + us + "\",\"invoiceID\":" + id + "}"));
+        Assert.Contains("<Invoice><DisplayName>Stone, Bo</DisplayName><LastName>Stone</LastName><InvoiceID>" + id + "</InvoiceID>", Call(client, "Mobile/mInvoiceSearch.aspx/GetInvoiceSearchResults",
+            "{\"userString\":\"" + us + "\",\"invoiceID\":\"\",\"contactID\":\"21\",\"afterDate\":\"\",\"beforeDate\":\"\",\"contactName\":\"\",\"billtoName\":\"\"}"));
+        Sql("DELETE FROM Lookup_InvoiceTerms WHERE Code = 'NET30'", "INSERT INTO Lookup_InvoiceTerms (Code, Description) VALUES ('NET30', 'Net 30')");
+        string Update(string terms) => Call(client, "Mobile/mInvoice.aspx/UpdateInvoice", "{\"userString\":\"" + us + "\",\"invoiceID\":" + id + ",\"invoiceDate\":\"03/05/2026\",\"terms\":\"" + terms +
+            "\",\"invoiceClass\":\"\",\"shipVia\":\"\",\"PO\":\"PO7\",\"FOB\":\"\",\"remarks\":\"\",\"notes\":\"\",\"salesRep\":\"Admin\",\"salesOpp\":\"\"}");
+        Assert.Contains("Terms cannot be blank!", Update(""));
+        Assert.Contains("Invoice successfully updated.", Update("NET30"));
+        Assert.Equal("NET30 PO7 2026-03-05", Scalar("SELECT CONCAT(Term, ' ', PurchaseOrder, ' ', DATE(InvoiceDate)) FROM Results_Orders WHERE InvoiceID = " + id));
+    }
+
+    [Fact]
+    public void MobileQuoteLinesAreAddedAndUpdatedAndTheQuoteIsConvertedToAnInvoice()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        var quote = Regex.Match(Call(client, "Mobile/mQuote.aspx/CreateQuote", "{\"userString\":\"" + us + "\",\"contactID\":21}"), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        Call(client, "Mobile/mQuote.aspx/AddProductItem", "{\"userString\":\"" + us + "\",\"quoteID\":" + quote + ",\"productCode\":\"DESK\"}");
+        var line = Scalar("SELECT QuotesDetailID FROM Results_QuotesDetail WHERE ProductCode = 'DESK' AND QuoteID = " + quote);
+        Assert.Contains("Quote Item successfully updated.", Call(client, "Mobile/mQuoteItem.aspx/UpdateQuoteItem", "{\"userString\":\"" + us + "\",\"quoteItemID\":" + line +
+            ",\"sequence\":\"1\",\"description\":\"Oak Desk\",\"quantity\":\"2\",\"discount\":\"0\",\"unitMeasure\":\"\",\"unitPrice\":\"120\",\"taxable\":false,\"remarks\":\"\"}"));
+        Assert.Contains("Quote successfully updated.", Call(client, "Mobile/mQuote.aspx/UpdateQuote", "{\"userString\":\"" + us + "\",\"quoteID\":" + quote + ",\"quoteDate\":\"03/05/2026\"," +
+            "\"status\":\"\",\"validFor\":\"30\",\"terms\":\"\",\"quoteClass\":\"\",\"shipVia\":\"\",\"PO\":\"PO9\",\"FOB\":\"\",\"remarks\":\"\",\"notes\":\"\",\"salesRep\":\"\",\"salesOpp\":\"\"}"));
+        Assert.Equal("PO9 240.0000", Scalar("SELECT CONCAT(PurchaseOrder, ' ', QuoteAmount) FROM Results_Quotes WHERE QuoteID = " + quote));
+        var invoice = Regex.Match(Call(client, "Mobile/mQuote.aspx/ConvertToInvoice", "{\"userString\":\"" + us + "\",\"quoteID\":" + quote + ",\"blnConvertSalesOppToProject\":false}"),
+            "\"d\":\"(\\d+)\"").Groups[1].Value;
+        Assert.Equal("21 DESK 2 240.0000", Scalar("SELECT CONCAT(o.ContactID, ' ', d.ProductCode, ' ', d.QTYOrdered, ' ', d.TotalPrice) FROM Results_Orders o JOIN Results_OrdersDetail d ON d.InvoiceID = o.InvoiceID WHERE o.InvoiceID = " + invoice));
+    }
+
+    [Fact]
+    public void MobileInvoiceLinesAreAddedReadUpdatedAndDeleted()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        var invoice = Regex.Match(Call(client, "Mobile/mInvoice.aspx/CreateInvoice", "{\"userString\":\"" + us + "\",\"contactID\":21}"), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        Call(client, "Mobile/mInvoice.aspx/AddProductItem", "{\"userString\":\"" + us + "\",\"invoiceID\":" + invoice + ",\"productCode\":\"DESK\"}");
+        var line = Scalar("SELECT OrdersDetailID FROM Results_OrdersDetail WHERE ProductCode = 'DESK' AND InvoiceID = " + invoice);
+        Assert.Contains("<Description>Oak Desk</Description>", Call(client, "Mobile/mInvoiceItem.aspx/GetInvoiceItemDetails", "{\"userString\":\"" + us + "\",\"invoiceItemID\":" + line + "}"));
+        Assert.Contains("Invoice Item successfully updated.", Call(client, "Mobile/mInvoiceItem.aspx/UpdateInvoiceItem", "{\"userString\":\"" + us + "\",\"invoiceItemID\":" + line +
+            ",\"sequence\":\"1\",\"description\":\"Oak Desk\",\"quantity\":\"2\",\"discount\":\"0\",\"unitMeasure\":\"\",\"unitPrice\":\"120\",\"taxable\":false,\"remarks\":\"\",\"classCode\":\"\",\"location\":\"\"}"));
+        Assert.Equal("2 240.0000", Scalar("SELECT CONCAT(QTYOrdered, ' ', TotalPrice) FROM Results_OrdersDetail WHERE OrdersDetailID = " + line));
+        Assert.Contains("\"d\":true", Call(client, "Mobile/mInvoiceItem.aspx/DeleteInvoiceItem", "{\"userString\":\"" + us + "\",\"invoiceItemID\":" + line + "}"));
+        Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Results_OrdersDetail WHERE InvoiceID = " + invoice)));
+    }
+
+    [Fact]
+    public void MobileAssociateAddSavesTheAssociateAndTheSearchFindsIt()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        var id = Regex.Match(Call(client, "Mobile/mAssociateAdd.aspx/AddAssociate", "{\"userString\":\"" + us + "\",\"contactID\":21,\"firstName\":\"Cy\",\"lastName\":\"Hill\"," +
+            "\"companyName\":\"\",\"title\":\"\",\"addressLine1\":\"\",\"addressLine2\":\"\",\"city\":\"\",\"state\":\"\",\"zip\":\"\",\"workPhone\":\"\",\"workPhoneExt\":\"\"," +
+            "\"mobilePhone\":\"\",\"mobilePhoneExt\":\"\",\"faxPhone\":\"\",\"faxPhoneExt\":\"\",\"homePhone\":\"\",\"homePhoneExt\":\"\",\"email\":\"\",\"email2\":\"\",\"remarks\":\"\",\"associateType\":\"\"}"),
+            "\"d\":\"(\\d+)\"").Groups[1].Value;
+        Assert.Equal(21, Convert.ToInt32(Scalar("SELECT ContactID FROM Results_ContactAssociates WHERE LastName = 'Hill' AND AssociateID = " + id)));
+        Assert.Contains("<Associate><AssociateID>" + id + "</AssociateID><LastName>Hill</LastName><FirstName>Cy</FirstName>", Call(client, "Mobile/mAssociateSearch.aspx/GetAssociateSearchResults",
+            "{\"userString\":\"" + us + "\",\"includePhonetic\":false,\"contactID\":21,\"firstName\":\"\",\"lastName\":\"Hill\"}"));
+        Assert.Matches("<AssociateID>" + id + "</AssociateID>\\s*<FirstName>Cy</FirstName>", Call(client, "Mobile/mAssociateDetails.aspx/GetAssociateDetails", "{\"userString\":\"" + us + "\",\"associateID\":\"" + id + "\"}"));
+        Assert.Contains("Associate successfully updated.", Call(client, "Mobile/mAssociateDetails.aspx/UpdateAssociate", "{\"userString\":\"" + us + "\",\"associateID\":\"" + id + "\",\"firstName\":\"Cy\"," +
+            "\"lastName\":\"Hills\",\"companyName\":\"\",\"title\":\"\",\"addressLine1\":\"\",\"addressLine2\":\"\",\"city\":\"Springfield\",\"state\":\"IL\",\"zip\":\"62701\",\"workPhone\":\"\"," +
+            "\"workPhoneExt\":\"\",\"mobilePhone\":\"\",\"mobilePhoneExt\":\"\",\"faxPhone\":\"\",\"faxPhoneExt\":\"\",\"homePhone\":\"\",\"homePhoneExt\":\"\",\"email\":\"\",\"email2\":\"\",\"remarks\":\"\",\"associateType\":\"\"}"));
+        Assert.Equal("Hills Springfield, IL 62701", Scalar("SELECT CONCAT(LastName, ' ', CityStateZip) FROM Results_ContactAssociates WHERE AssociateID = " + id));
+    }
+
+    [Fact]
+    public void MobileUsersSearchListsTheUsersShownInLookups()
+    {
+        var (client, us) = MobileUser();
+        Sql("INSERT INTO SecUsers (UserID, FullName, IncludeInLookupList) VALUES ('ANNL', 'Ann Lee', 'Y'), ('ANNB', 'Ann Bell', 'N')");
+        Assert.Contains("<NewDataSet Count=\"1\" MaxRecords=\"100\"><Users><USERID>ANNL</USERID><FullName>Ann Lee</FullName></Users></NewDataSet>",
+            Call(client, "Mobile/mUsersSearch.aspx/GetUsersSearchResults", "{\"userString\":\"" + us + "\",\"userID\":\"\",\"userName\":\"Ann\"}"));
+    }
+
+    [Fact]
+    public void MobileProjectDetailsReadTheProject()
+    {
+        var (client, us) = MobileUser();
+        Sql("INSERT INTO Results_Projects (Code, ProjectName, ContractAmount) VALUES ('P1', 'Roof', 1250.5)");
+        // The contract amount comes through T-SQL's STR(amount, 10, 3): right-aligned in 10 characters.
+        Assert.Matches("<Code>P1</Code>\\s*<ProjectName>Roof</ProjectName>\\s*<ContractAmount>  1250.500</ContractAmount>",
+            Call(client, "Mobile/mProject.aspx/GetProjectDetails", "{\"userString\":\"" + us + "\",\"code\":\"P1\"}"));
+    }
+
+    [Fact]
+    public void MobileSearchAreaFindsTheContactsOfATypeWithinTheDistance()
+    {
+        var (client, us) = MobileUser();
+        Sql("DELETE FROM Lookup_ContactTypes WHERE Code = 'CUST'", "INSERT INTO Lookup_ContactTypes (Code, Description) VALUES ('CUST', 'Customer')",
+            "INSERT INTO Results_Contacts (ContactID, FirstName, LastName, DisplayName, Private, ContactType, Latitude, Longitude, GeocodeStatusID) " +
+            "VALUES (21, 'Bo', 'Stone', 'Stone, Bo', 'N', 'CUST', 39.78, -89.65, 1), (22, 'Cy', 'Far', 'Far, Cy', 'N', 'CUST', 41.88, -87.63, 1)");
+        Assert.Matches("<Code>CUST</Code>\\s*<Description>Customer</Description>", Call(client, "Mobile/mSearchArea.aspx/GetObjectTypes", "{\"userString\":\"" + us + "\",\"findObject\":\"contact\"}"));
+        var found = Call(client, "Mobile/mSearchArea.aspx/GetSearchResults", "{\"userString\":\"" + us + "\",\"userLatitude\":39.79,\"userLongitude\":-89.64,\"distance\":10," +
+            "\"findObject\":\"contact\",\"objectType\":\"CUST\"}");
+        Assert.Contains("<NewDataSet Count=\"1\" MaxRecords=\"100\"><Contacts><ContactID>21</ContactID>", found);
+        Assert.Contains("<Distance>0.87</Distance>", found);
+    }
+
+    [Fact]
+    public void MobileHomeShowsTheMenusForTheLoggedInUser()
+    {
+        var (client, us) = MobileUser();
+        var page = client.GetStringAsync(site.Url + "Mobile/mHome.aspx?UserString=" + us).Result;
+        Assert.Contains("My To-Do List (Admin)", page);
+        Assert.Contains("href=\"mContactAdd.aspx?UserString=" + us + "\">Add Contact</a>", page);
+    }
+
+    [Fact]
+    public void MobileContactDetailsAssignTheContactsSalesRepAndUser()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        Assert.Contains("\"d\":\"21\"", Call(client, "Mobile/mContactDetails.aspx/SetSalesRep", "{\"userString\":\"" + us + "\",\"contactID\":21,\"salesRepID\":\"ANNL\"}"));
+        Assert.Contains("\"d\":\"21\"", Call(client, "Mobile/mContactDetails.aspx/SetAssignedTo", "{\"userString\":\"" + us + "\",\"contactID\":21,\"salesRepID\":\"ADMIN\"}"));
+        Assert.Equal("ANNL ADMIN", Scalar("SELECT CONCAT(ContactSalesRep, ' ', AssignedTo) FROM Results_Contacts WHERE ContactID = 21"));
+    }
+
+    [Fact]
+    public void MobileContactDetailsUpdateTheContact()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        Assert.Contains("Contact successfully updated.", Call(client, "Mobile/mContactDetails.aspx/UpdateContact", "{\"userString\":\"" + us + "\",\"contactID\":\"21\",\"firstName\":\"Bo\"," +
+            "\"lastName\":\"Stone\",\"companyName\":\"\",\"title\":\"\",\"addressLine1\":\"2 Oak\",\"addressLine2\":\"\",\"city\":\"Springfield\",\"state\":\"IL\",\"zip\":\"62701\"," +
+            "\"workPhone\":\"\",\"workPhoneExt\":\"\",\"mobilePhone\":\"\",\"mobilePhoneExt\":\"\",\"faxPhone\":\"\",\"faxPhoneExt\":\"\",\"homePhone\":\"\",\"homePhoneExt\":\"\"," +
+            "\"email\":\"\",\"email2\":\"\",\"remarks\":\"\",\"contactType\":\"\",\"notes\":\"\",\"assignedTo\":\"\",\"salesRep\":\"\"}"));
+        Assert.Equal("2 Oak Springfield, IL 62701", Scalar("SELECT CONCAT(AddressLine1, ' ', CityStateZip) FROM Results_Contacts WHERE ContactID = 21"));
+    }
+
+    [Fact]
+    public void MobileActivityReportsListTheShownReportsAndTheMailDefaults()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        Sql("UPDATE Results_Contacts SET Email = 'bo@example.org' WHERE ContactID = 21", "UPDATE Results_SystemConfiguration SET ActivityEmailSubject = 'Your service order'",
+            "UPDATE SecUsers SET EmailAddress = 'admin@example.org' WHERE UserID = 'Admin'", "DELETE FROM Results_Reports",
+            "INSERT INTO Results_Reports (ReportID, ReportName, ReportModule, HideReportFromList) VALUES (1, 'SO.rpt', 'SERVICE-ORDERS', NULL), (2, 'Hidden.rpt', 'SERVICE-ORDERS', 'Y')");
+        var reports = Call(client, "Mobile/mActivity.aspx/GetReports", "{\"userString\":\"" + us + "\",\"activityID\":7}");
+        Assert.Contains("<Reports><ReportID>1</ReportID><ReportName>SO.rpt</ReportName></Reports>", reports);
+        Assert.DoesNotContain("Hidden.rpt", reports);
+        Assert.Contains("<EmailSubject>Your service order</EmailSubject></Reports1><Reports2><EmailTo>bo@example.org</EmailTo></Reports2><Reports3><EmailFrom>admin@example.org</EmailFrom>", reports);
     }
 
     // A donor's way to the card payment: guest contact, portal login (marks the session as a donation), 25 in the first fund.
