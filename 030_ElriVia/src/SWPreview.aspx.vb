@@ -135,8 +135,8 @@ Public Class SWPreview
         Dim MergeText As String
         Dim RecordSet As New Arrayset
         SWDocumentsCode.LoadMergeFields(Sys, Sys.objRefCommonDB, Val(m_lngTableNumber), RecordSet, True, Nothing)
-        If CC(Session.Item("LettersWhereClause")).Length > 0 Then
-            MergeText = SWDocumentsCode.MergeDocument(Sys, m_lngTableNumber, RecordSet, Session.Item("LettersWhereClause"), MailMerge.GetDocumentText(m_lngLetterID), "", 0, "", "", "", "", "", False, "")
+        If CC(XSession("LettersWhereClause")).Length > 0 Then
+            MergeText = SWDocumentsCode.MergeDocument(Sys, m_lngTableNumber, RecordSet, XSession("LettersWhereClause"), MailMerge.GetDocumentText(m_lngLetterID), "", 0, "", "", "", "", "", False, "")
 
             GetText = "<html>"
             GetText = GetText & "<head>"

@@ -116,6 +116,8 @@ class ListenerWorkerRequest : SimpleWorkerRequest
     public override string GetHttpVerbName() { return verb; }
     public override string GetRemoteAddress() { return remote; }
     public override string GetLocalAddress() { return "127.0.0.1"; }
+    // IIS's APPL_PHYSICAL_PATH: the site folder (061 ErrorLog writes temp/WebErrorLog.log under it).
+    public override string GetServerVariable(string name) { return name == "APPL_PHYSICAL_PATH" ? HttpRuntime.AppDomainAppPath.TrimEnd('/') + "/" : base.GetServerVariable(name); }
     public override int GetLocalPort() { return port; }
     public override string GetKnownRequestHeader(int index) { return Header(GetKnownRequestHeaderName(index)); }
     public override string GetUnknownRequestHeader(string name) { return Header(name); }

@@ -107,6 +107,7 @@ namespace devBiz.Net.Mail
         public void Connect() => Run(() =>
         {
             var host = HostOf(Host, out var port, Port > 0 ? Port : 110);
+            if (_client.IsConnected) _client.Disconnect(true); // a new try (another authentication mode) starts afresh
             _client.Connect(host, port, SecureSocketOptions.None);
             _client.Authenticate(Username ?? "", Password ?? "");
         });

@@ -176,5 +176,64 @@ public class SiteTests
         Assert.DoesNotContain("Supplies Inc", contacts);
         Assert.Contains("<PushNewContactsResult>-1</PushNewContactsResult>", Soap("PushNewContacts", "<UserName>JDOE</UserName><UserPW>WRONG</UserPW><iType>2</iType>" + xml));
         Assert.Contains("<PushNewContactsResult>0</PushNewContactsResult>", Soap("PushNewContacts", "<UserName>JDOE</UserName><UserPW>SECRET</UserPW><iType>2</iType>" + xml));
+        // The user's activities, as pulled by an outside program.
+        var pulled = Soap("PullResultsActivities", "<UserName>JDOE</UserName><UserPW>SECRET</UserPW><iType>2</iType>");
+        Assert.Contains("<Description>Called back</Description>", pulled);
+        Assert.Contains("<ActivityType>CALL</ActivityType>", pulled);
+    }
+
+    [Fact]
+    public void RapidCompleteMarksAPendingActivityCompleted()
+    {
+        var user = LoggedIn();
+        Exec(CallType.Concat(new[] { "INSERT INTO Results_Activities (ActivityID, Description, ActivityType, AssignedTo, Completed, BillableActivity) VALUES (701, 'Call back', 'CALL', 'JDoe', 'N', 'N')" }).ToArray());
+        var html = Get("RapidComplete.aspx", user + "&ActivityID=701&Completed=Y&Billable=N");
+        Assert.Contains("The status of Activity ID 701 has <br> been changed to Completed.", html);
+        var ds = new System.Data.DataSet();
+        Assert.True(Db().OpenDataSet("SELECT Completed FROM Results_Activities WHERE ActivityID = 701", ref ds, "a"));
+        Assert.Equal("Y", ds.Tables[0].Rows[0][0]);
+    }
+
+    [Fact]
+    public void ViewEmailShowsAMessageFromTheUsersPop3MailboxAndTellsAWrongPassword()
+    {
+        var user = LoggedIn();
+        var box = Path.Combine(Dir, "mailbox");
+        Directory.CreateDirectory(box);
+        File.WriteAllText(Path.Combine(box, "1.eml"), "From: Ann Lee <ann@lee.example>\r\nTo: jdoe@results.example\r\nCc: bob@lee.example\r\nSubject: Order 42\r\n" +
+            "Date: Tue, 1 Dec 2026 10:00:00 +0000\r\n\r\nPlease ship order 42.\r\n");
+        var pop = new Pop3Server(box, 0, "jdoe", "mailpw");
+        try
+        {
+            string view(string pw)
+            {
+                Exec($"UPDATE SecUsers SET EmailServer = '127.0.0.1:{pop.Port}', EmailType = 'POP3', EmailUser = '{Utility.xx_crypt("jdoe")}', EmailPassword = '{Utility.xx_crypt(pw)}'");
+                return HttpUtility.HtmlDecode(Get("ViewEmail.aspx", user + "&MsgID=1"));
+            }
+            var html = view("mailpw");
+            Assert.Contains("ann@lee.example", html);
+            Assert.Contains("bob@lee.example", html);
+            Assert.Contains("Order 42", html);
+            Assert.Contains("Please ship order 42.", html);
+            Assert.Contains("Message not found: Unable to connect to POP3 mail server", view("wrong"));
+        }
+        finally { pop.Stop(); }
+    }
+
+    [Fact]
+    public void SWPreviewMergesTheLetterWithTheFilteredRecord()
+    {
+        var user = LoggedIn();
+        string c(string v) => Utility.xx_crypt(v);
+        Exec("DELETE FROM SecAccess", "DELETE FROM SecGroupUsers", "DELETE FROM swletters", "DELETE FROM Results_Contacts", "DELETE FROM RefParent WHERE Tab_LinkID = 64", "DELETE FROM RefColumn WHERE Tab_LinkID = 64",
+            $"INSERT INTO SecGroupUsers (Field1, Field2) VALUES ('{c("3")}', '{c("7")}')",
+            $"INSERT INTO SecAccess (Field1, Field2, Field3) VALUES ('{c("361")}', '{c("3")}', '{c("N")}')",   // the mail merge node
+            "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (64, 'Results_Contacts', 'Contacts')",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, CName, SLabel, Description, CType, Reference, QBField) VALUES (64, 5, 'DisplayName', 'Display Name', 'Display Name', 'S', 'N', 'N')",
+            "INSERT INTO swletters (letterid, tab_linkid, document) VALUES (1, 64, 'Dear <span>SW*64|5|0|0*</span>, thank you.')",
+            "INSERT INTO Results_Contacts (ContactID, DisplayName) VALUES (5, 'First Bank'), (6, 'Supplies Inc')");
+        var html = Get("SWPreview.aspx", user + "&LetterID=1&TableNumber=64&Action=PRINT&XS1=" + HttpUtility.UrlEncode("LettersWhereClause--Results_Contacts.ContactID=5"));
+        Assert.Contains("Dear First Bank, thank you.", html);
+        Assert.DoesNotContain("Supplies Inc", html);
     }
 }

@@ -975,6 +975,7 @@ Public Class clsImportExport
 
         Dim dsData As DataSet = Nothing
 
+        dsData = New clsWebServicesData().GetActivities(Sys)
         Return dsData
     End Function
 

@@ -190,6 +190,33 @@ Namespace ValroRixImportExport
 
         End Function
 
+        ' The signed-in user's activities, as the table "Activities" that PullResultsActivities returns.
+        Friend Function GetActivities(ByVal Sys As clsSystem) As System.Data.DataSet
+
+            Dim cmd As SqlCommand
+            Dim conn As SqlConnection
+            Dim dataAdpts As SqlDataAdapter
+            Dim ds As New DataSet
+
+            conn = New SqlConnection()
+            conn.ConnectionString = BuildConnectionString(Sys)
+
+            cmd = New SqlCommand
+            cmd.Connection = conn
+            cmd.Connection.Open()
+            cmd.CommandText = "usp_GetActivities"
+            cmd.CommandType = CommandType.StoredProcedure
+            cmd.Parameters.AddWithValue("@pstrAssignedTo", Sys.objSecurity.UserID)
+
+            dataAdpts = New Data.SqlClient.SqlDataAdapter(cmd)
+            dataAdpts.Fill(ds, "Activities")
+
+            GetActivities = ds
+            cmd.Connection.Close()
+            cmd.Dispose()
+
+        End Function
+
         Private Function BuildConnectionString(ByRef Sys As clsSystem) As String
             Dim iPos As Integer
             Dim iServerPos As Integer
