@@ -45,10 +45,6 @@ Module BelnoRen
 
     Private frmCurrentForm As Form
 
-    Private Declare Function GetParent Lib "user32" (ByVal hWnd As Integer) As Integer
-    Private Declare Function GetActiveWindow Lib "user32" () As Integer
-    Private Declare Function GetWindowText Lib "user32" Alias "GetWindowTextA" (ByVal hwnd As Integer, ByVal lpString As String, ByVal cch As Integer) As Integer
-    Private Declare Function GetWindowTextLength Lib "user32" Alias "GetWindowTextLengthA" (ByVal hwnd As Integer) As Integer
     Private SVHeirarchy As String = "Results A"
 
     ''' <summary>
@@ -139,7 +135,7 @@ Module BelnoRen
             On Error Resume Next
             ' Errors are suppressed so that a missing SDK is reported below as SDKError instead of
             ' being raised.
-            _EltaBexResults = CType(Activator.CreateInstance(Type.GetTypeFromProgID("BelnoRen.Client.SDK")), Interop.SVault.Client.SDK.IBelnoRenClientSDK)
+            _EltaBexResults = CType(Activator.CreateInstance(TypeFromProgId("BelnoRen.Client.SDK")), Interop.SVault.Client.SDK.IBelnoRenClientSDK)
             On Error GoTo 0
             If _EltaBexResults Is Nothing Then
                 MsgBox("Could not create an instance of BelnoRen -- make sure it is installed properly")
@@ -202,8 +198,8 @@ Module BelnoRen
 
         strQBCustomerFileID = GetUniqueResultsCustomerFileString()
 
-        EltaBexUtils = CType(Activator.CreateInstance(Type.GetTypeFromProgID("BelnoRen.Client.Utils")), Interop.SVault.Client.SDK.Utils.IBelnoRenClientUtils)
-        _EltaBexQB = CType(Activator.CreateInstance(Type.GetTypeFromProgID("BelnoRen.Client.SDK")), Interop.SVault.Client.SDK.IBelnoRenClientSDK)
+        EltaBexUtils = CType(Activator.CreateInstance(TypeFromProgId("BelnoRen.Client.Utils")), Interop.SVault.Client.SDK.Utils.IBelnoRenClientUtils)
+        _EltaBexQB = CType(Activator.CreateInstance(TypeFromProgId("BelnoRen.Client.SDK")), Interop.SVault.Client.SDK.IBelnoRenClientSDK)
         _EltaBexQB.Unlock("Results")
 
         If _EltaBexQB.ConnectionState <> 0 Then
@@ -933,7 +929,7 @@ NotEndBelnoRenError:
 
         If MsgBox(strWhen & " Doing belnoren test with end -- do sv stuff?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             On Error GoTo SmartExitErr
-            SI2 = CType(Activator.CreateInstance(Type.GetTypeFromProgID("BelnoRen.Client.SDK")), Interop.SVault.Client.SDK.IBelnoRenClientSDK)
+            SI2 = CType(Activator.CreateInstance(TypeFromProgId("BelnoRen.Client.SDK")), Interop.SVault.Client.SDK.IBelnoRenClientSDK)
             SI2.Unlock("Results")
             On Error GoTo 0
         End If

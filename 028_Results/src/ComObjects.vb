@@ -4,6 +4,14 @@
 ''' </summary>
 Friend Module ComObjects
     Friend Function CreateObject(ByVal ProgId As String, Optional ByVal ServerName As String = "") As Object
+        Dim found As Type = TypeFromProgId(ProgId)
+        If found Is Nothing Then Throw New Exception("Cannot create ActiveX component.")
+        Err.Clear() ' a made object leaves no error behind, as COM's CreateObject (callers read Err.Number)
+        Return Activator.CreateInstance(found)
+    End Function
+
+    ''' <summary>Type.GetTypeFromProgID, which Mono lacks: the class of ProgId, or Nothing.</summary>
+    Friend Function TypeFromProgId(ByVal ProgId As String) As Type
         Dim found As Type = FindProgId(ProgId, AppDomain.CurrentDomain.GetAssemblies())
         If found Is Nothing Then
             Dim loaded = AppDomain.CurrentDomain.GetAssemblies().Select(Function(a) a.GetName().Name).ToList()
@@ -16,9 +24,7 @@ Friend Module ComObjects
                 End If
             Next
         End If
-        If found Is Nothing Then Throw New Exception("Cannot create ActiveX component.")
-        Err.Clear() ' a made object leaves no error behind, as COM's CreateObject (callers read Err.Number)
-        Return Activator.CreateInstance(found)
+        Return found
     End Function
 
     Private Function FindProgId(ByVal ProgId As String, ByVal assemblies As IEnumerable(Of Reflection.Assembly)) As Type

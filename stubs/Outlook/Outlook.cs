@@ -24,7 +24,9 @@ namespace Microsoft.Office.Interop.Outlook
     {
         private Explorer explorer;
         internal Inspector active;
-        public Application() { Session = new NameSpace(this); }
+        private static NameSpace running;
+        // Outlook runs once: each Application made (CreateObject) reaches the one running profile's store.
+        public Application() { Session = running ?? (running = new NameSpace(this)); }
         public NameSpace Session { get; }
         public Inspectors Inspectors { get; } = new Inspectors();
         public NameSpace GetNamespace(string Type) => Session;
@@ -54,6 +56,8 @@ namespace Microsoft.Office.Interop.Outlook
         public string Type => "MAPI";
         public Folders Folders { get; } = new Folders();
         public object MAPIOBJECT => this;
+        /// <summary>The one profile is always open.</summary>
+        public void Logon(object Profile = null, object Password = null, object ShowDialog = null, object NewSession = null) { }
         public MAPIFolder GetDefaultFolder(OlDefaultFolders FolderType) => defaults[FolderType];
         /// <summary>Opens a personal folders file as one more store, named after the file.</summary>
         public void AddStore(object Store) => Folders.list.Add(new Folder(Application, Path.GetFileNameWithoutExtension(Convert.ToString(Store)), this, OlItemType.olMailItem, Guid.NewGuid().ToString("N").ToUpper()));
@@ -258,6 +262,8 @@ namespace Microsoft.Office.Interop.Outlook
             if (i == null) Application.Inspectors.Open(i = new Inspector(this));
             Application.active = i;
         }
+        public void Delete() => ((MAPIFolder)Parent).Items.list.Remove(this);
+        public object Move(MAPIFolder DestFldr) { Delete(); Parent = DestFldr; DestFldr.Items.list.Add(this); return this; }
         public void Close(int SaveMode) => Application.Inspectors.list.FirstOrDefault(x => x.CurrentItem == this)?.Close(SaveMode);
         /// <summary>olMSG writes an Outlook message file (MsgKit); olTXT the subject and body as text.</summary>
         public void SaveAs(string Path, object Type = null)
