@@ -245,6 +245,9 @@ ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS EmailAddress VarChar(100);
 ALTER TABLE Results_SystemConfiguration ADD COLUMN IF NOT EXISTS SMTPServer VarChar(254), ADD COLUMN IF NOT EXISTS SMTPFrom VarChar(254), ADD COLUMN IF NOT EXISTS SMTPPassword VarChar(250), ADD COLUMN IF NOT EXISTS SMTPUserID VarChar(50);
 -- 056_ASP (TimeBilling): an activity's billing (types as 034's results_activities declares them).
 ALTER TABLE Results_Activities ADD COLUMN IF NOT EXISTS BillableActivity VarChar(1), ADD COLUMN IF NOT EXISTS BilledInvoiceID Int, ADD COLUMN IF NOT EXISTS CategoryCode VarChar(85), ADD COLUMN IF NOT EXISTS ProductCode VarChar(35), ADD COLUMN IF NOT EXISTS BillQuantity Double, ADD COLUMN IF NOT EXISTS OverrideProductPrice VarChar(1), ADD COLUMN IF NOT EXISTS BillUnitPrice Decimal(19,4), ADD COLUMN IF NOT EXISTS ProductsCount SmallInt;
+-- 056_ASP (AutoEvent): an event's activity steps, each added to the contact through 061 AddActivity (types as 034's results_events/results_eventsdetail).
+CREATE TABLE IF NOT EXISTS Results_Events (EventID Int NOT NULL PRIMARY KEY, EventName VarChar(100));
+CREATE TABLE IF NOT EXISTS Results_EventsDetail (EventsDetailID Int NOT NULL PRIMARY KEY, EventID Int, EventsDetailType VarChar(20), ActivityType VarChar(20), PrintSequence Int, DaysFromTrigger Int, DefaultPriority VarChar(1), DefaultDescription VarChar(254), DefaultAssignedTo VarChar(50), DefaultNotes Text);
 -- 002_ASP (ActivitySummary through 061 clsWAM.LoadData), 056_ASP (AttachAssociate's grid, ActivityImageViewer's documents).
 ALTER TABLE Results_Activities ADD COLUMN IF NOT EXISTS StartDateTime DateTime, ADD COLUMN IF NOT EXISTS EndDateTime DateTime;
 ALTER TABLE Results_ContactAssociates ADD COLUMN IF NOT EXISTS JobTitle VarChar(100), ADD COLUMN IF NOT EXISTS Remarks VarChar(254), ADD COLUMN IF NOT EXISTS LastName VarChar(30), ADD COLUMN IF NOT EXISTS FirstName VarChar(30), ADD COLUMN IF NOT EXISTS CompanyName VarChar(100);

@@ -10,6 +10,7 @@ Imports CommonSystem
 ''' -----------------------------------------------------------------------------
 Partial Class RequestCustomForm
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
 #Region " Web Form Designer Generated Code "
 

@@ -122,6 +122,26 @@ public class SitePages16Tests : IClassFixture<Site16>
     }
 
     [Fact]
+    public void InvoiceRapidAddAddsTheTickedProductsAsInvoiceLines()
+    {
+        Sql("DELETE FROM Results_Orders", "DELETE FROM Results_OrdersDetail", "DELETE FROM Results_Products", "DELETE FROM Lookup_ProductCategories",
+            "INSERT INTO Results_Orders (InvoiceID, ContactID, TaxRate, DiscountRate, SalesRep, PaymentAmount) VALUES (100, 5, 10, 0, 'BOB', 0)",
+            "INSERT INTO Lookup_ProductCategories (Code, Description) VALUES ('SVC', 'Services'), ('HW', 'Hardware')",
+            "INSERT INTO Results_Products (ProductCode, ProductDescription, ProductCategory, ContactID, Price, Taxable, TrackQtyOnHand, QtyOnHand, SoldQtyToDate) VALUES " +
+            "('CABLE', 'Cable', 'HW', 0, 5, 'Y', 'Y', 10, 0), ('SETUP', 'Setup', 'SVC', 5, 50, 'N', 'N', 0, 0), ('OTHER', 'Theirs', 'SVC', 6, 1, 'N', 'N', 0, 0)");
+        var us = LogIn();
+        Get("TimeBilling.aspx?ContactID=5&InvoiceID=100&UserString=" + us); // the page it was opened from
+        var page = "InvoiceRapidAdd.aspx?InvoiceID=100&UserString=" + us;
+        var html = Get(page);
+        Assert.Contains(">Setup</a>", html);
+        Assert.DoesNotContain("Theirs", html);
+        var added = Post(page, html, new Dictionary<string, string> { [Regex.Match(html, "name=\"(\\w+)\" type=\"checkbox\" /><a[^>]*>Cable<").Groups[1].Value] = "on", ["btnAddAndExit"] = "Add and Exit" });
+        Assert.Contains("TimeBilling.aspx?ContactID=5", added.Headers.Location.OriginalString);
+        Assert.Equal("CABLE 10 1 5.0000 0.5000 BOB", Sql("SELECT CONCAT_WS(' ', ProductCode, PrintSequence, QtyOrdered, TotalPrice, TaxAmount, SalesRep) FROM Results_OrdersDetail WHERE InvoiceID = 100"));
+        Assert.Equal("9 5.5000", Sql("SELECT CONCAT_WS(' ', p.QtyOnHand, o.InvoiceAmount) FROM Results_Products p, Results_Orders o WHERE p.ProductCode = 'CABLE'"));
+    }
+
+    [Fact]
     public void FindAChurchListsTheStatesAndTheChurchesOfAState()
     {
         Sql("DELETE FROM Lookup_States", "INSERT INTO Lookup_States (Code, Description) VALUES ('TX', 'Texas'), ('OH', 'Ohio')",
@@ -155,8 +175,15 @@ public class SitePages16Tests : IClassFixture<Site16>
     public void RequestCustomFormShowsItsFormOnlyWhenItsSettingsNameKnownCodes()
     {
         Sql("DELETE FROM Lookup_ContactTypes", "DELETE FROM Lookup_ActivityTypes", "INSERT INTO SecUsers (UserID) VALUES ('ADMIN')",
-            "INSERT INTO Lookup_ContactTypes (Code) VALUES ('PROSPECT')", "INSERT INTO Lookup_ActivityTypes (Code) VALUES ('REQUEST')");
-        Assert.Contains("id=\"divValidSetup\"", Get("RequestCustomForm.aspx")); // App_Data/RequestCustom.xml's four names are all known
+            "INSERT INTO Lookup_ContactTypes (Code) VALUES ('PROSPECT')", "INSERT INTO Lookup_ActivityTypes (Code, DefaultStartDateCode, DefaultStartTimeCode) VALUES ('REQUEST', 'T', 'T')"); // the request's activity starts now
+        var html = Get("RequestCustomForm.aspx");
+        Assert.Contains("id=\"divValidSetup\"", html); // App_Data/RequestCustom.xml's four names are all known
+        string N(string id) => Regex.Match(html, "name=\"([^\"]*" + id + ")\"").Groups[1].Value;
+        html = Post("RequestCustomForm.aspx", html, new Dictionary<string, string> { [N("rtbFirstName")] = "Ann", [N("rtbLastName")] = "Lee", [N("rtbEmail")] = "ann@example.com",
+            [N("rtbPhone")] = "555-0100", [N("rtbJobCity")] = "Austin", [N("rtbHeightToSecond")] = "12", [N("rbSubmit")] = "Submit" }).Content.ReadAsStringAsync().Result;
+        Assert.Contains("Thank you. Your request has been received.", html);
+        Assert.Equal("Lee|Ann|PROSPECT|Austin, |12", Sql("SELECT CONCAT_WS('|', LastName, FirstName, ContactType, AddressLine3, User01) FROM Results_Contacts"));
+        Assert.Equal("REQUEST ADMIN", Sql("SELECT CONCAT_WS(' ', a.ActivityType, a.AssignedTo) FROM Results_Activities a, Results_Contacts c WHERE a.ContactID = c.ContactID"));
         Sql("DELETE FROM Lookup_ActivityTypes");
         Assert.Contains("Page was not properly setup.", Get("RequestCustomForm.aspx"));
     }
@@ -252,16 +279,33 @@ public class SitePages16Tests : IClassFixture<Site16>
         "(23, 6, 'Y', 'Y', 'CONSULT', 1, 60, CURDATE(), NOW(), NOW(), '10:00AM', 'Other contact', 'BOB', 'CALL')");
 
     [Fact]
-    public void TimeBillingListsTheContactsBillableActivities()
+    public void TimeBillingListsTheContactsBillableActivitiesAndAddsTheTickedOnesToTheInvoice()
     {
         AddActivities();
-        var page = "TimeBilling.aspx?ContactID=5&InvoiceID=0&UserString=" + LogIn();
+        Sql("DELETE FROM Results_Orders", "DELETE FROM Results_OrdersDetail", "DELETE FROM Results_Products", "INSERT INTO Results_Orders (InvoiceID, ContactID, PaymentAmount) VALUES (100, 5, 20)",
+            "INSERT INTO Results_Products (ProductCode, Price, Cost, Taxable, TrackQtyOnHand, QtyUnbilled, SoldQtyToDate) VALUES ('CONSULT', 80, 30, 'Y', 'N', 5, 0)");
+        var page = "TimeBilling.aspx?ContactID=5&InvoiceID=100&TaxRate=10&UserString=" + LogIn();
         var html = Get(page);
         var today = Regex.Match(html, "value=\"([^\"]*)\"[^>]*name=\"txtbTBStartDate\"").Groups[1].Value;
         html = Post(page, html, new Dictionary<string, string> { ["txtbTBStartDate"] = today, ["txtbTBEndDate"] = today, ["chkbCompletedOnly"] = "on", ["btnLoadGrid"] = "Load" }).Content.ReadAsStringAsync().Result;
         Assert.Matches("CONSULT\\s*</td><td align=\"right\">\\s*1.50\\s*</td>(.|\\n)*Site visit", html);
         Assert.DoesNotContain("Not billable", html);
         Assert.DoesNotContain("Other contact", html);
+        Post(page, html, new Dictionary<string, string> { [Regex.Match(html, "name=\"([^\"]*chkbAddtoInvoice)\"").Groups[1].Value] = "on", ["btnLoadtoInvoice"] = "Add Selected Activities To Invoice" });
+        Assert.Equal("21 10 1.5 120.0000 12.0000 JDoe", Sql("SELECT CONCAT_WS(' ', ActivityID, PrintSequence, QtyOrdered, TotalPrice, TaxAmount, SalesRep) FROM Results_OrdersDetail WHERE InvoiceID = 100"));
+        Assert.Equal("100 3.5", Sql("SELECT CONCAT_WS(' ', a.BilledInvoiceID, p.QtyUnbilled) FROM Results_Activities a, Results_Products p WHERE a.ActivityID = 21"));
+        Assert.Equal("132.0000 112.0000", Sql("SELECT CONCAT_WS(' ', InvoiceAmount, BalanceDueAmount) FROM Results_Orders WHERE InvoiceID = 100"));
+    }
+
+    [Fact]
+    public void AutoEventAddsTheEventsActivitiesToTheContact()
+    {
+        Sql("DELETE FROM Results_Activities", "DELETE FROM Results_Events", "DELETE FROM Results_EventsDetail", "INSERT INTO Results_Events (EventID, EventName) VALUES (1, 'Onboarding')",
+            "INSERT INTO Results_EventsDetail (EventsDetailID, EventID, ActivityType, PrintSequence, DaysFromTrigger) VALUES (4, 1, 'CALL', 10, 3), (5, 1, 'VISIT', 20, 7)");
+        var page = "AutoEvent.aspx?ContactID=5&CategoryCode=NEW&UserString=" + LogIn();
+        var html = Post(page, Get(page), new Dictionary<string, string> { ["ddlEvents"] = "1", ["btnTrigger"] = "Trigger Process" }).Content.ReadAsStringAsync().Result;
+        Assert.Contains("Auto Event Onboarding has been created!", html);
+        Assert.Equal("CALL 4 3,VISIT 5 7", Sql("SELECT GROUP_CONCAT(CONCAT_WS(' ', ActivityType, EventsDetailID, DATEDIFF(StartDate, CURDATE())) ORDER BY EventsDetailID) FROM Results_Activities WHERE ContactID = 5 AND EventID = 1 AND CategoryCode = 'NEW'"));
     }
 
     [Fact]
