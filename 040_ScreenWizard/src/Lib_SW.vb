@@ -1585,7 +1585,7 @@ InvalidTableName:
 
     End Sub
 
-    Public Sub SWJustBeforeDelete(ByVal lngTableNumber As Long, ByVal strFieldKey As Object, ByVal strKey As String, ByVal bolOK2Delete As Boolean, ByVal v_lngParentTableNumber As Long)
+    Public Sub SWJustBeforeDelete(ByVal lngTableNumber As Long, ByVal strFieldKey As Object, ByVal strKey As String, ByRef bolOK2Delete As Boolean, ByVal v_lngParentTableNumber As Long)
 
         Dim recParams As Arrayset = Nothing
         Dim strSQL As String

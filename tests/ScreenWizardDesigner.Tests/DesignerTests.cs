@@ -197,6 +197,37 @@ public class DesignerTests
     }
 
     [Fact]
+    public void EditsAFieldAndDeletesItOnlyWhenNoComboUsesIt()
+    {
+        var db = Connect();
+        foreach (var t in new[] { "RefParent", "RefColumn", "RefGrid", "RefCombo", "RefUDFCombo" }) Exec(db, "DELETE FROM " + t + " WHERE Tab_LinkID IN (956, 957)");
+        Exec(db, "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (956, 'RefTab', 'Tabs'), (957, 'SWOrders', 'Orders')",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, CType, CSize) VALUES (956, 1, 95601, 'TabID', 'Tab', 'N', 800), (956, 2, 95602, 'TabDescription', 'Caption', 'C', 2000)",
+            "INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display) VALUES (956, 1, 1, 'Tab', 800, 'Y')",
+            "INSERT INTO RefUDFCombo (Tab_LinkID, Col_ID, Code, Description) VALUES (956, 2, 'M', 'Main')",
+            "INSERT INTO RefCombo (Tab_LinkID, Col_ID, Combo_Ref, Combo_Tab_LinkID, Combo_Col_ID) VALUES (957, 1, 1, 956, 2)");
+        var form = Open(db, 4);
+        var ctl = Ref(form);
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, new object[] { true, "95602", false, true });
+        var messages = Messages("Yes");
+        Set(ctl, "SLabel", "Title");
+        Press(ctl, "cmdSave_Click");
+        Assert.Empty(messages);
+        Assert.Equal("Title", Rows(db, "SELECT SLabel FROM RefColumn WHERE Column_Ref = 95602")[0, 0]);
+
+        // a combo box of screen 957 shows the field: Lib_SW.DeleteReference refuses
+        Press(ctl, "cmdDelete_Click");
+        Assert.Contains(messages, m => m.StartsWith("Unable to Delete!") && m.Contains("SWOrders"));
+        Assert.NotNull(Rows(db, "SELECT CName FROM RefColumn WHERE Column_Ref = 95602"));
+
+        Exec(db, "DELETE FROM RefCombo WHERE Tab_LinkID = 957");
+        Press(ctl, "cmdDelete_Click");
+        Assert.Equal(new object[] { "TabID" }, Rows(db, "SELECT CName FROM RefColumn WHERE Tab_LinkID = 956").Cast<object>().ToArray());
+        Assert.Null(Rows(db, "SELECT Code FROM RefUDFCombo WHERE Tab_LinkID = 956"));
+        form.Dispose();
+    }
+
+    [Fact]
     public void PreviewsADefinedScreen()
     {
         var db = Connect();
@@ -317,6 +348,81 @@ public class DesignerTests
         grid.Rows[1].Selected = true;
         WhileChild(() => Menu("Delete"), child => { });
         Assert.Equal(new[] { "1:1=Tab" }, Stored());
+        form.Dispose();
+    }
+
+    [Fact]
+    public void AddsEditsAndDeletesAUdfColumnOfAScreenDefinition()
+    {
+        var db = Connect();
+        foreach (var t in new[] { "RefParent", "RefColumn" }) Exec(db, "DELETE FROM " + t + " WHERE Tab_LinkID = 954");
+        Exec(db, "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (954, 'RefTab', 'With UDFs')",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, LabelText, CType, CSize, UDFTabs, UDFField) VALUES (954, 1, 95401, 'TabID', 'Tab', NULL, 'N', 800, 0, NULL), (954, 2, 95402, 'MoreTabs', 'More', 'Extra|Other', 'T', 3000, 2, 'Y')");
+        var form = Open(db, 1);
+        var ctl = Ref(form);
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, new object[] { true, "954", false, true });
+        var grid = Grid(ctl, "UDF Label");
+        string[] Stored() { var r = Rows(db, "SELECT Col_ID, CName, LabelText FROM RefColumn WHERE Tab_LinkID = 954 AND UDFField = 'Y' ORDER BY Col_ID"); return r == null ? new string[0] : Enumerable.Range(0, r.GetLength(0)).Select(i => r[i, 0] + ":" + r[i, 1] + "=" + r[i, 2]).ToArray(); }
+        Assert.Equal(1, grid.Rows.Cast<DataGridViewRow>().Count(r => !r.IsNewRow));
+        ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, grid);
+        void Menu(string item) { ctl.GetType().GetMethod("GridAttr_" + item + "_Click", Any).Invoke(ctl, new object[] { null, EventArgs.Empty }); Application.DoEvents(); }
+
+        WhileChild(() => Menu("Add"), child =>
+        {
+            foreach (var (name, value) in new[] { ("Col_ID", "3"), ("CName", "Notes"), ("LabelText", "Notes"), ("CType", "C"), ("CSize", "2000"), ("CHeight", "285") })
+                Set(child, name, value);
+            Press(child, "cmdSave_Click");
+        });
+        Assert.Equal(new[] { "2:MoreTabs=Extra|Other", "3:Notes=Notes" }, Stored());
+
+        grid.CurrentCell = grid.Rows[1].Cells[1];
+        WhileChild(() => Menu("Open"), child => { Set(child, "LabelText", "Remarks"); Press(child, "cmdSave_Click"); });
+        Assert.Equal(new[] { "2:MoreTabs=Extra|Other", "3:Notes=Remarks" }, Stored());
+
+        grid.CurrentCell = grid.Rows[1].Cells[1];
+        grid.ClearSelection();
+        grid.Rows[1].Selected = true;
+        WhileChild(() => Menu("Delete"), child => { });
+        Assert.Equal(new[] { "2:MoreTabs=Extra|Other" }, Stored());
+        form.Dispose();
+    }
+
+    [Fact]
+    public void AddsEditsAndDeletesAGridOfAScreenDefinition()
+    {
+        var db = Connect();
+        foreach (var t in new[] { "RefParent", "RefGrids", "RefGridsLink", "RefGridsFields" }) Exec(db, "DELETE FROM " + t + " WHERE Tab_LinkID = 955");
+        Exec(db, "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (955, 'RefParent', 'With grids')",
+            "INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab) VALUES (955, 1, 2, 'NOTES', 1)",
+            "INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (955, 1, 1, 2)",
+            "INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize) VALUES (955, 1, 1, 3, 'Tab', 800)");
+        var form = Open(db, 1);
+        var ctl = Ref(form);
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, new object[] { true, "955", false, true });
+        var grid = Grid(ctl, "Child Screen");
+        string[] Stored() { var r = Rows(db, "SELECT Grid_ID, Grid_Name, Child_Tab_LinkID FROM RefGrids WHERE Tab_LinkID = 955 ORDER BY Grid_ID"); return r == null ? new string[0] : Enumerable.Range(0, r.GetLength(0)).Select(i => r[i, 0] + "=" + r[i, 1] + ">" + r[i, 2]).ToArray(); }
+        Assert.Equal(1, grid.Rows.Cast<DataGridViewRow>().Count(r => !r.IsNewRow));
+        ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, grid);
+        void Menu(string item) { ctl.GetType().GetMethod("GridAttr_" + item + "_Click", Any).Invoke(ctl, new object[] { null, EventArgs.Empty }); Application.DoEvents(); }
+
+        WhileChild(() => Menu("Add"), child =>
+        {
+            foreach (var (name, value) in new[] { ("Grid_ID", "2"), ("Grid_Name", "ITEMS"), ("Child_Tab_LinkID", "5"), ("GridTab", "1") }) Set(child, name, value);
+            Press(child, "cmdSave_Click");
+        });
+        Assert.Equal(new[] { "1=NOTES>2", "2=ITEMS>5" }, Stored());
+
+        grid.CurrentCell = grid.Rows[1].Cells[1];
+        WhileChild(() => Menu("Open"), child => { Set(child, "Grid_Name", "LINES"); Press(child, "cmdSave_Click"); });
+        Assert.Equal(new[] { "1=NOTES>2", "2=LINES>5" }, Stored());
+
+        // deleting grid 1 also removes its links and fields (Lib_SW.SWJustBeforeDelete, found by the RowID key)
+        grid.CurrentCell = grid.Rows[0].Cells[1];
+        grid.ClearSelection();
+        grid.Rows[0].Selected = true;
+        WhileChild(() => Menu("Delete"), child => { });
+        Assert.Equal(new[] { "2=LINES>5" }, Stored());
+        Assert.Null(Rows(db, "SELECT Grid_ID FROM RefGridsLink WHERE Tab_LinkID = 955 UNION SELECT Grid_ID FROM RefGridsFields WHERE Tab_LinkID = 955"));
         form.Dispose();
     }
 }
