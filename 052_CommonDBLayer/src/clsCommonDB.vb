@@ -773,6 +773,13 @@ OpenConnection_ErrorHandler:
                                 l_objDataSet = New DataSet
                                 ' Mono's ODBC FillSchema (its key-info query) crashes the MariaDB driver: the columns come from the data call.
                                 l_objDataSet.Tables.Add(l_objDataTable.Clone())
+                                ' Text lengths come from the driver's column descriptions (no key info asked).
+                                Using l_odbcReader As Odbc.OdbcDataReader = l_odbcCommand.ExecuteReader(CommandBehavior.SchemaOnly)
+                                    For Each l_objDatarow In l_odbcReader.GetSchemaTable().Rows
+                                        l_objDataColumn = l_objDataSet.Tables(0).Columns(CInt(l_objDatarow("ColumnOrdinal")))
+                                        If l_objDataColumn.DataType Is GetType(String) Then l_objDataColumn.MaxLength = Math.Min(CLng(l_objDatarow("ColumnSize")), Integer.MaxValue)
+                                    Next
+                                End Using
                                 If Err.Number <> 0 Then GoTo OpenSQL_ErrorHandler
                                 On Error GoTo 0
                                 l_objDataTable = l_objDataSet.Tables(0)

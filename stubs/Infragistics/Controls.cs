@@ -388,7 +388,25 @@ namespace Infragistics.Win.UltraWinDock
         public void FlyIn() => FlyIn(false);
         public void FlyIn(bool animate) => FlyoutPane = null;
         public void BeginUpdate() { }
-        public void EndUpdate() { }
+        // Lays the areas' control panes out on the host: an area without a size fills, the others dock at their side
+        // (several panes of an area share a tab control).
+        public void EndUpdate()
+        {
+            if (HostControl == null) return;
+            foreach (var area in DockAreas.Where(a => placed.Add(a)))
+            {
+                var panes = Flatten(area).OfType<DockableControlPane>().Where(p => p.Control != null).ToList();
+                Control box = panes.Count == 1 ? panes[0].Control : new TabControl();
+                if (box is TabControl tabs && panes.Count != 1)
+                    foreach (var p in panes) { var page = new TabPage(p.Text); p.Control.Dock = DockStyle.Fill; page.Controls.Add(p.Control); tabs.TabPages.Add(page); }
+                HostControl.Controls.Add(box);
+                if (area.Size.IsEmpty) { box.Dock = DockStyle.Fill; box.BringToFront(); continue; }
+                box.Dock = area.DockedLocation == DockedLocation.DockedLeft ? DockStyle.Left : area.DockedLocation == DockedLocation.DockedRight ? DockStyle.Right : area.DockedLocation == DockedLocation.DockedTop ? DockStyle.Top : DockStyle.Bottom;
+                if (box.Dock == DockStyle.Left || box.Dock == DockStyle.Right) box.Width = area.Size.Width; else box.Height = area.Size.Height;
+                box.SendToBack();
+            }
+        }
+        private readonly HashSet<DockAreaPane> placed = new HashSet<DockAreaPane>();
         public void BeginInit() { }
         public void EndInit() { foreach (var p in ControlPanes) if (p.Control != null) p.Control.Visible = !p.Closed; }
         public void ResumeLayout() { }

@@ -817,7 +817,8 @@ namespace Infragistics.Win.UltraWinGrid
             View.SelectionMode = o.CellClickAction == CellClickAction.CellSelect || o.CellClickAction == CellClickAction.Edit || o.CellClickAction == CellClickAction.EditAndSelectText ? DataGridViewSelectionMode.CellSelect : DataGridViewSelectionMode.FullRowSelect;
             View.AllowUserToAddRows = o.AllowAddNew != AllowAddNew.Default && o.AllowAddNew != AllowAddNew.No;
             View.AllowUserToDeleteRows = o.AllowDelete == DefaultableBoolean.True;
-            if (DisplayLayout.AutoFitStyle != AutoFitStyle.None) View.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill;
+            // (WinForms refuses Fill while a column is frozen; the columns then keep their widths.)
+            if (DisplayLayout.AutoFitStyle != AutoFitStyle.None && !View.Columns.Cast<DataGridViewColumn>().Any(x => x.Frozen)) View.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill;
             foreach (var c in DisplayLayout.Bands[0].Columns) if (c.Column != null)
             {
                 if (c.CellActivation != Activation.AllowEdit) c.Column.ReadOnly = true;

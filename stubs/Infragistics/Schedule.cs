@@ -267,8 +267,29 @@ namespace Infragistics.Win.UltraWinSchedule
         public string ReminderUnitsMember { get; set; }
         public Control BindingContextControl { get; set; }
         public void SetDataBinding(object ds, string member) { DataSource = ds; DataMember = member; }
-        public void Refresh() { }
-        public void RefreshData() { }
+        public void Refresh() => RefreshData();
+        // Makes the calendar's appointments from the bound list's items, read through the member names.
+        public void RefreshData()
+        {
+            if (Info == null) return;
+            foreach (var a in bound) Info.Appointments.Remove(a);
+            bound.Clear();
+            if (!(DataSource is System.Collections.IEnumerable items)) return;
+            foreach (var item in items)
+            {
+                var props = TypeDescriptor.GetProperties(item);
+                object Get(string member) => string.IsNullOrEmpty(member) ? null : props[member]?.GetValue(item);
+                var a = new Appointment(Convert.ToDateTime(Get(StartDateTimeMember)), Convert.ToDateTime(Get(EndDateTimeMember)))
+                {
+                    Subject = Convert.ToString(Get(SubjectMember)), Description = Convert.ToString(Get(DescriptionMember)), Location = Convert.ToString(Get(LocationMember)),
+                    OwnerKey = Convert.ToString(Get(OwnerKeyMember)), DataKey = Get(DataKeyMember), AllDayEvent = Get(AllDayEventMember) is bool b && b
+                };
+                bound.Add(a);
+                Info.Appointments.Add(a);
+            }
+        }
+        private readonly List<Appointment> bound = new List<Appointment>();
+        internal UltraCalendarInfo Info;
         public BindingContext BindingContext { get; set; }
     }
     public class OwnersDataBinding
@@ -289,7 +310,7 @@ namespace Infragistics.Win.UltraWinSchedule
     {
         private readonly Dictionary<DateTime, Day> days = new Dictionary<DateTime, Day>();
         private Day active;
-        public UltraCalendarInfo() { Appointments = new AppointmentsCollection { Info = this }; SelectedDateRanges = new SelectedDateRanges { Info = this }; AlternateSelectedDateRanges = new SelectedDateRanges { Info = this }; }
+        public UltraCalendarInfo() { Appointments = new AppointmentsCollection { Info = this }; DataBindingsForAppointments = new AppointmentsDataBinding { Info = this }; SelectedDateRanges = new SelectedDateRanges { Info = this }; AlternateSelectedDateRanges = new SelectedDateRanges { Info = this }; }
         public UltraCalendarInfo(IContainer c) : this() { c?.Add(this); }
         public AppointmentsCollection Appointments { get; }
         public OwnersCollection Owners { get; } = new OwnersCollection();
@@ -297,7 +318,7 @@ namespace Infragistics.Win.UltraWinSchedule
         public SelectedDateRanges AlternateSelectedDateRanges { get; }
         public SelectedAppointmentsCollection SelectedAppointments { get; } = new SelectedAppointmentsCollection();
         public DaysOfWeekCollection DaysOfWeek { get; } = new DaysOfWeekCollection();
-        public AppointmentsDataBinding DataBindingsForAppointments { get; } = new AppointmentsDataBinding();
+        public AppointmentsDataBinding DataBindingsForAppointments { get; }
         public OwnersDataBinding DataBindingsForOwners { get; } = new OwnersDataBinding();
         public Day ActiveDay { get => active ?? (active = GetDay(DateTime.Today, true)); set { if (value != null && active != null && value.Date == active.Date) return; active = value; AfterActiveDayChanged?.Invoke(this, new AfterActiveDayChangedEventArgs(value)); Changed(); } }
         public System.DayOfWeek FirstDayOfWeek { get; set; } = System.DayOfWeek.Sunday;

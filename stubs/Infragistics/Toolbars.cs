@@ -181,7 +181,8 @@ namespace Infragistics.Win.UltraWinToolbars
         public ToolBase Add(ToolBase t) { if (manager != null) t.Manager = manager; list.Add(t); return t; }
         public void AddRange(ToolBase[] tools) { foreach (var t in tools) Add(t); }
         // Adds an instance of a manager tool (by key) to a toolbar or menu.
-        public ToolBase AddTool(string key) { var t = manager?.Tools.Find(key) ?? new ButtonTool(key); list.Add(t); return t; }
+        public ToolBase AddTool(string key) { var t = manager?.Tools.Find(key) ?? new ButtonTool(key); list.Add(t); Toolbar?.Added(t); return t; }
+        internal UltraToolbar Toolbar;
         public void Remove(ToolBase t) { list.Remove(t); foreach (var i in t.Items) i.Owner?.Items.Remove(i); }
         public void Remove(string key) { var t = Find(key); if (t != null) Remove(t); }
         public void Clear() => list.Clear();
@@ -209,7 +210,10 @@ namespace Infragistics.Win.UltraWinToolbars
     public class UltraToolbar
     {
         internal ToolStrip Strip;
-        public UltraToolbar(string key) { Key = key; NonInheritedTools = new ToolsCollection(null); }
+        public UltraToolbar(string key) { Key = key; NonInheritedTools = new ToolsCollection(null) { Toolbar = this }; }
+        internal UltraToolbarsManager Manager;
+        // A tool added once the strip is built shows at its end.
+        internal void Added(ToolBase t) { if (Strip != null && Manager != null) Strip.Items.Add(Manager.Instance(t).CreateItem()); }
         public string Key { get; }
         public string Text { get; set; }
         public int DockedColumn { get; set; }
@@ -343,7 +347,7 @@ namespace Infragistics.Win.UltraWinToolbars
             }
             foreach (var tb in Toolbars)
             {
-                tb.Strip?.Dispose();
+                tb.Strip?.Dispose(); tb.Manager = this;
                 tb.Strip = tb.IsMainMenuBar ? new MenuStrip() : new ToolStrip();
                 tb.Strip.Dock = tb.DockedPosition == DockedPosition.Bottom ? DockStyle.Bottom : tb.DockedPosition == DockedPosition.Left ? DockStyle.Left : tb.DockedPosition == DockedPosition.Right ? DockStyle.Right : DockStyle.Top;
                 foreach (var t in tb.NonInheritedTools)
@@ -364,7 +368,7 @@ namespace Infragistics.Win.UltraWinToolbars
             if (side == DockedPosition.Top || side == DockedPosition.Bottom) area.Height = strips.Sum(x => x.Height);
             else area.Width = strips.Sum(x => x.Width);
         }
-        private ToolBase Instance(ToolBase t) { var m = Tools.Find(t.Key) ?? t; m.Manager = this; if (t != m) m.InstanceProps.IsFirstInGroup = t.InstanceProps.IsFirstInGroup; return m; }
+        internal ToolBase Instance(ToolBase t) { var m = Tools.Find(t.Key) ?? t; m.Manager = this; if (t != m) m.InstanceProps.IsFirstInGroup = t.InstanceProps.IsFirstInGroup; return m; }
         public void SetContextMenuUltra(Control control, string popupKey)
         {
             if (control == null) return;

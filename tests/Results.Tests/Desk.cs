@@ -108,7 +108,8 @@ static class Desk
 
     public static void CloseAll()
     {
-        foreach (Form f in Application.OpenForms.Cast<Form>().ToList()) if (f != Main) { try { f.Close(); f.Dispose(); } catch { } }
+        // (Earlier tests' main forms stay: closing one asks whether to exit.)
+        foreach (Form f in Application.OpenForms.Cast<Form>().ToList()) if (!(f is MainForm)) { try { f.Close(); f.Dispose(); } catch { } }
     }
 
     // Answers each message box with the first of the given buttons that it shows, as the user would; the texts are kept.

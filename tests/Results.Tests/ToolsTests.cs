@@ -28,4 +28,35 @@ public class ToolsTests
         Assert.NotNull(seen);
         Assert.Equal(Program.G_con_intTableContacts, seen.TableNumber);
     }
+
+    [Fact]
+    public void Configuration_options_keep_the_users_choice_in_their_settings_and_the_shared_ones_in_the_ini()
+    {
+        Desk.Start();
+        var ini = Program.Sys.INIPath;
+        Program.Sys.INIPath = System.IO.Path.GetTempFileName();   // OK rewrites the whole INI file
+        Program.Sys.Configuration.PreviewNewScreens = "Y";
+        try
+        {
+            var seen = false;
+            Desk.Menu("Configuration Options...", f =>
+            {
+                if (!(f is ConfigOptionsForm c) || seen) return false;
+                if (new System.Diagnostics.StackTrace().GetFrames().Any(x => x.GetMethod().Name == "OnLoad")) return true;   // still loading
+                seen = true;
+                c.chkPreviewNewScreens.Checked = false;
+                c.cmdOK.PerformClick();
+                return true;
+            });
+            Assert.True(seen);
+            Assert.Equal("N", Program.Sys.Configuration.PreviewNewScreens);
+            var user = (string)LorraTia.Results.Framework.DatabaseHelper.Read("SELECT UserConfiguration FROM SecUsers WHERE UserID = 'ADMIN'", null)[0]["UserConfiguration"];
+            Assert.Contains("CFG_PREVIEWNEWSCREENS=N\r\n", user);
+            var shared = System.IO.File.ReadAllText(Program.Sys.INIPath);
+            Assert.StartsWith("[GENERAL]", shared);
+            Assert.Contains("SQLSERVERDB=results", shared);
+            Assert.DoesNotContain("CFG_PREVIEWNEWSCREENS", shared);
+        }
+        finally { System.IO.File.Delete(Program.Sys.INIPath); Program.Sys.INIPath = ini; }
+    }
 }
