@@ -87,7 +87,7 @@ static class Desk
         {
             foreach (Form f in Application.OpenForms.Cast<Form>().ToList())
             {
-                if (!f.Modal) continue;
+                if (!f.Modal || !(bool)typeof(Form).GetField("shown_raised", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(f)) continue;   // not while it still loads
                 if (!done.Contains(f))
                 {
                     Seen.Add(f.GetType().Name + ": " + f.Text + " | " + MsgText(f) + string.Join(" ", f.Controls.Cast<Control>().Select(c => c.Text)));
