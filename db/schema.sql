@@ -461,3 +461,12 @@ CREATE TABLE IF NOT EXISTS Lookup_ProductLocations (Code VarChar(20) PRIMARY KEY
 CREATE TABLE IF NOT EXISTS Lookup_ContactAssociateTypes (Code VarChar(20) PRIMARY KEY, Description VarChar(100));
 ALTER TABLE Results_SystemConfiguration ADD COLUMN IF NOT EXISTS ActivityEmailSubject VarChar(254), ADD COLUMN IF NOT EXISTS ActivityEmailBody Text, ADD COLUMN IF NOT EXISTS InvoiceEmailSubject VarChar(254), ADD COLUMN IF NOT EXISTS InvoiceEmailBody Text, ADD COLUMN IF NOT EXISTS QuoteEmailSubject VarChar(254), ADD COLUMN IF NOT EXISTS QuoteEmailBody Text;
 CREATE FUNCTION IF NOT EXISTS STR(n Double, len Int, decimals Int) RETURNS VarChar(255) DETERMINISTIC RETURN LPAD(REPLACE(FORMAT(n, decimals), ',', ''), len, ' ');
+
+-- 028_Results DORLEDEX split editor (DORLEDEX_SplitEditor: the split types, and each sub-type's split rows with their class and missionary flag).
+CREATE TABLE IF NOT EXISTS DORLEDEX_Types (SplitType VarChar(50) PRIMARY KEY, TypeDescription VarChar(255), TypeDeactivated VarChar(1), UpdatedOn DateTime, UpdatedBy VarChar(20));
+ALTER TABLE DORLEDEX_SubTypesSplits ADD COLUMN IF NOT EXISTS ClassFENSARO_ListID VarChar(36), ADD COLUMN IF NOT EXISTS IsSplitForMissionary VarChar(1), ADD COLUMN IF NOT EXISTS UpdatedOn DateTime, ADD COLUMN IF NOT EXISTS UpdatedBy VarChar(20);
+ALTER TABLE Lookup_Class ADD COLUMN IF NOT EXISTS FENSARO_ListID VarChar(36);
+
+-- 028_Results timesheet (TimesheetForm's start: the user's project resources and default wage type; types as 034's mapping classes).
+CREATE TABLE IF NOT EXISTS Results_ProjectResources (ProjectResourcesID Int NOT NULL PRIMARY KEY, CategoryCode VarChar(85), AssignedTo VarChar(20), ProductCode VarChar(35), QBI_WageType VarChar(31), ActivityType VarChar(50), StartDate DateTime, EndDate DateTime, Remarks VarChar(254), AddedBy VarChar(20), AddedOn DateTime, UpdatedBy VarChar(20), UpdatedOn DateTime, SyncAction VarChar(20));
+ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS QBI_WageType VarChar(31);

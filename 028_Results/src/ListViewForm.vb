@@ -73,8 +73,8 @@ Partial Public Class ListViewForm
     Private m_TSheetsIDCol As Integer
     Private m_TSheetsDeptCol As Integer
     ''' <summary>
-    ''' This starts at 0 until it is assigned.
+    ''' Rows sent to TSheets in one request (the batch arrays hold rows 1 to 50, as TSExportUsersEdit's).
     ''' </summary>
-    Private m_TSheetsMaxBatch As Integer
+    Private m_TSheetsMaxBatch As Integer = 50
 
 End Class

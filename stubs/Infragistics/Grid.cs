@@ -531,7 +531,8 @@ namespace Infragistics.Win.UltraWinGrid
                 var c = Cell; if (c == null) return;
                 var grid = row.Grid;
                 if (grid != null) { var e = new BeforeCellUpdateEventArgs(this, value); grid.OnBeforeCellUpdate(e); if (e.Cancel) return; }
-                c.Value = value ?? DBNull.Value;
+                if (grid != null) grid.codeSetsValue = true;
+                try { c.Value = value ?? DBNull.Value; } finally { if (grid != null) grid.codeSetsValue = false; }
                 grid?.OnAfterCellUpdate(new CellEventArgs(this));
             }
         }
@@ -753,7 +754,8 @@ namespace Infragistics.Win.UltraWinGrid
             View.CellDoubleClick += (s, e) => { if (e.RowIndex >= 0) { var r = Rows.Wrap(View.Rows[e.RowIndex]); OnDoubleClickRow(new DoubleClickRowEventArgs(r)); if (e.ColumnIndex >= 0) OnDoubleClickCell(new DoubleClickCellEventArgs(r.Cells[View.Columns[e.ColumnIndex].Name])); } };
             View.CellClick += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0) OnClickCell(new ClickCellEventArgs(Rows.Wrap(View.Rows[e.RowIndex]).Cells[View.Columns[e.ColumnIndex].Name])); };
             View.CellContentClick += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && View.Columns[e.ColumnIndex] is DataGridViewButtonColumn) OnClickCellButton(new CellEventArgs(Rows.Wrap(View.Rows[e.RowIndex]).Cells[View.Columns[e.ColumnIndex].Name])); };
-            View.CellValueChanged += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0) OnCellChange(new CellEventArgs(Rows.Wrap(View.Rows[e.RowIndex]).Cells[View.Columns[e.ColumnIndex].Name])); };
+            // CellChange is the user's edit; a value the code sets raises none.
+            View.CellValueChanged += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && !codeSetsValue) OnCellChange(new CellEventArgs(Rows.Wrap(View.Rows[e.RowIndex]).Cells[View.Columns[e.ColumnIndex].Name])); };
             View.CellEndEdit += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0) { var c = Rows.Wrap(View.Rows[e.RowIndex]).Cells[View.Columns[e.ColumnIndex].Name]; OnAfterCellUpdate(new CellEventArgs(c)); OnAfterExitEditMode(EventArgs.Empty); } };
             View.CellBeginEdit += (s, e) => { var a = new CancelEventArgs(); OnBeforeEnterEditMode(a); e.Cancel = a.Cancel; if (!a.Cancel) OnAfterEnterEditMode(EventArgs.Empty); };
             View.RowValidated += (s, e) => { if (e.RowIndex >= 0 && e.RowIndex < View.RowCount) OnAfterRowUpdate(new RowEventArgs(Rows.Wrap(View.Rows[e.RowIndex]))); };
@@ -923,6 +925,7 @@ namespace Infragistics.Win.UltraWinGrid
         protected virtual void OnClickCell(ClickCellEventArgs e) => ClickCell?.Invoke(this, e);
         protected virtual void OnClickCellButton(CellEventArgs e) => ClickCellButton?.Invoke(this, e);
         protected virtual void OnCellChange(CellEventArgs e) => CellChange?.Invoke(this, e);
+        internal bool codeSetsValue;
         internal protected virtual void OnAfterCellUpdate(CellEventArgs e) => AfterCellUpdate?.Invoke(this, e);
         internal protected virtual void OnBeforeCellUpdate(BeforeCellUpdateEventArgs e) => BeforeCellUpdate?.Invoke(this, e);
         protected virtual void OnBeforeEnterEditMode(CancelEventArgs e) => BeforeEnterEditMode?.Invoke(this, e);
@@ -977,7 +980,8 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraCombo()
         {
             Controls.Remove(View); Controls.Add(box); Height = box.PreferredHeight;
-            box.SelectedIndexChanged += (s, e) => { OnRowSelected(new RowSelectedEventArgs(SelectedRow)); OnValueChanged(EventArgs.Empty); };
+            // A list-only combo's text changes with its selection (Mono's ComboBox leaves TextChanged out there).
+            box.SelectedIndexChanged += (s, e) => { if (box.DropDownStyle == ComboBoxStyle.DropDownList) OnTextChanged(e); OnRowSelected(new RowSelectedEventArgs(SelectedRow)); OnValueChanged(EventArgs.Empty); };
             box.TextChanged += (s, e) => OnTextChanged(e);
             box.DropDown += (s, e) => RaiseAfterDropDown();
             box.DropDownClosed += (s, e) => RaiseAfterCloseUp();

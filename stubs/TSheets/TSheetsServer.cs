@@ -86,7 +86,7 @@ namespace TSheets.StandIn
                 {
                     if (ctx.Request.HttpMethod == "PUT")
                     {
-                        if (!list.TryGetValue((int)item["id"], out row)) { answered[n.ToString()] = new JObject(new JProperty("_status_code", 404), new JProperty("_status_message", "Not Found"), new JProperty("_status_extra", "")); continue; }
+                        if (!list.TryGetValue((int)item["id"], out row)) { answered[n.ToString()] = new JObject(new JProperty("_status_code", 417), new JProperty("_status_message", "Expectation Failed"), new JProperty("_status_extra", "Not found")); continue; }
                         row.Merge(item);
                     }
                     else
@@ -97,7 +97,7 @@ namespace TSheets.StandIn
                     }
                 }
                 var answer = (JObject)row.DeepClone();
-                answer["_status_code"] = ctx.Request.HttpMethod == "PUT" ? 200 : 201;
+                answer["_status_code"] = 200;   // an add answers 200 Created, as the callers check
                 answer["_status_message"] = ctx.Request.HttpMethod == "PUT" ? "OK" : "Created";
                 answered[n.ToString()] = answer;
             }
