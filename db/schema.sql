@@ -470,3 +470,6 @@ ALTER TABLE Lookup_Class ADD COLUMN IF NOT EXISTS FENSARO_ListID VarChar(36);
 -- 028_Results timesheet (TimesheetForm's start: the user's project resources and default wage type; types as 034's mapping classes).
 CREATE TABLE IF NOT EXISTS Results_ProjectResources (ProjectResourcesID Int NOT NULL PRIMARY KEY, CategoryCode VarChar(85), AssignedTo VarChar(20), ProductCode VarChar(35), QBI_WageType VarChar(31), ActivityType VarChar(50), StartDate DateTime, EndDate DateTime, Remarks VarChar(254), AddedBy VarChar(20), AddedOn DateTime, UpdatedBy VarChar(20), UpdatedOn DateTime, SyncAction VarChar(20));
 ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS QBI_WageType VarChar(31);
+-- 035 FileUploadHandler and mQuoteResource: T-SQL's GETDATE(), which MariaDB lacks, and a quote's resources (the users booked for it).
+CREATE FUNCTION IF NOT EXISTS GETDATE() RETURNS DateTime NOT DETERMINISTIC RETURN NOW();
+CREATE TABLE IF NOT EXISTS Results_QuoteResources (QuoteResourceID Int AUTO_INCREMENT PRIMARY KEY, QuoteID Int, UserID VarChar(50), Effective DateTime, Expire DateTime, Remarks VarChar(254), AddedBy VarChar(50), AddedOn DateTime, UpdatedBy VarChar(50), UpdatedOn DateTime);

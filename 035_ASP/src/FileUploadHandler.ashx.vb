@@ -108,7 +108,7 @@ Public Class FileUploadHandler
                     Dim lngID as integer = 0
                     lngID = NewSeqID(objSystem.objCommonDB, "Results_Documents", "DocumentID", "SeqNumbers", "Results_Documents", True)
 
-                    LocationPhysical = String.Concat(strModule, ModuleID, "/", fileName )
+                    LocationPhysical = String.Concat(strModule, CStr(ModuleID), "/", fileName )
 
                     strSQL.Append("INSERT INTO Results_Documents")
                     select case strModule

@@ -222,6 +222,7 @@ Public Class clsCommonDB
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s[^()';]*\w)(?<!\b(UNION|ALL))\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in a plain WHERE
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s+[\w.]+\s*=\s*'[^']*')\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in WHERE column = 'value'
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s(?:(?!\bINSERT\b)[^;])*[)'])\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in a WHERE ending in a parenthesis or a string
+        v_strSQL = Regex.Replace(v_strSQL, "\)\s+(?=UPDATE\s)", "); ", RegexOptions.IgnoreCase) ' and an UPDATE after an INSERT's VALUES (...)
         ' T-SQL's "UPDATE alias SET ... FROM table alias JOIN ..." is MariaDB's "UPDATE table alias JOIN ... SET ...".
         v_strSQL = Regex.Replace(v_strSQL, "^\s*UPDATE\s+(\w+)\s+SET\s+((?:(?!\bSELECT\b).)*?)\s+FROM\s+((?:(?!\bWHERE\b).)*\b\1\b(?:(?!\bWHERE\b).)*?)(\s+WHERE\b.*)?$", "UPDATE $3 SET $2$4", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         ' T-SQL's column alias "Name = CASE ... END" as the last item before FROM is "CASE ... END AS Name".
@@ -233,7 +234,7 @@ Public Class clsCommonDB
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*varchar\s*(?:\(\d+\)\s*)?,\s*([\w.]+)\s*,\s*101\s*\)", "DATE_FORMAT($1, '%m/%d/%Y')", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d{4})/(\d\d)/(\d\d)( \d\d:\d\d:\d\d)?'\s*,\s*101\s*\)", "'$1-$2-$3$4'", RegexOptions.IgnoreCase)
-        v_strSQL = Regex.Replace(v_strSQL, "(?<==\s*)'(\d{1,2}/\d{1,2}/\d{4}( \d{1,2}:\d\d:\d\d( [AP]M)?)?)'", Function(m) "'" & Date.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture).ToString("yyyy-MM-dd HH:mm:ss") & "'") ' = 'm/d/yyyy [time]', a date as VB writes it
+        v_strSQL = Regex.Replace(v_strSQL, "(?<=(?:=|\bVALUES\s*\(.*[(,])\s*)'(\d{1,2}/\d{1,2}/\d{4}( \d{1,2}:\d\d:\d\d( [AP]M)?)?)'", Function(m) "'" & Date.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture).ToString("yyyy-MM-dd HH:mm:ss") & "'", RegexOptions.IgnoreCase) ' = 'm/d/yyyy [time]', a date as VB writes it, also as a value in VALUES (...)
         ' MaxValue, a column of the screen definitions, is a reserved word in MariaDB: quoted outside literals.
         v_strSQL = Regex.Replace(v_strSQL, "(?<![\[\w'])MaxValue(?![\]\w'])", "[MaxValue]", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "(?<=(?:\bSET|,)\s*)\bLong(?=\s*=)", "[Long]", RegexOptions.IgnoreCase) ' so is Long, the contacts' longitude, in an UPDATE's SET list

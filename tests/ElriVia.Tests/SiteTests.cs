@@ -54,7 +54,7 @@ public class SiteTests
 
     static string Get(string page, string query) => Encoding.UTF8.GetString(Send("GET", page, query, new byte[0]).Body);
 
-    static string Attr(string tag, string name) => Regex.Match(tag, "\\b" + name + "=\"([^\"]*)\"").Groups[1].Value;
+    internal static string Attr(string tag, string name) => Regex.Match(tag, "\\b" + name + "=\"([^\"]*)\"").Groups[1].Value;
 
     // Posts the page's form back as a browser does: its hidden and text inputs, each list's selected (else first) option, and the given fields.
     static string Post(string page, string query, string html, params string[] fields)
@@ -143,6 +143,26 @@ public class SiteTests
         Assert.Equal(DateTime.Today, Convert.ToDateTime(ds.Tables[0].Rows[0][1]).Date);
     }
 
+    [Fact]
+    public void TimesheetsEditedRowSavesTheHoursTypedIntoItsDays()
+    {
+        var user = LoggedIn();
+        var today = DateTime.Today.ToString("yyyy-MM-dd");
+        Exec(CallType.Concat(new[] { "INSERT INTO Results_Activities (ActivityID, Description, StartDate, ActivityType, ContactID, CategoryCode, ProductCode, DurationTotal, AssignedTo, Completed) VALUES " +
+            $"(601, 'Call the bank', '{today}', 'CALL', 5, 'PRJ1', 'P1', 90, 'JDoe', 'Y')" }).ToArray());
+        var html = Post("Timesheet.aspx", user, Get("Timesheet.aspx", user), "btnInitialize", "Load");
+        string link(string text) => Regex.Matches(html, "__doPostBack\\(&#39;([^&]*)&#39;,&#39;&#39;\\)\">" + text + "<").Cast<Match>().Last().Groups[1].Value;
+        html = Post("Timesheet.aspx", user, html, "__EVENTTARGET", link("Edit"));      // the project's row
+        var day = Regex.Match(html, "name=\"([^\"]*\\$edtxtbDay" + (int)DateTime.Today.DayOfWeek + ")\"").Groups[1].Value;
+        html = Post("Timesheet.aspx", user, html, day, "2", "__EVENTTARGET", link("Save"));
+        Assert.Contains("Activities added:", html);
+        var ds = new System.Data.DataSet();
+        Assert.True(Db().OpenDataSet("SELECT DurationTotal, StartDate, CategoryCode FROM Results_Activities WHERE ActivityID <> 601 AND AssignedTo = 'JDoe'", ref ds, "a"));
+        Assert.Equal(120.0, Convert.ToDouble(ds.Tables[0].Rows[0][0]));
+        Assert.Equal(DateTime.Today, Convert.ToDateTime(ds.Tables[0].Rows[0][1]).Date);
+        Assert.Equal("PRJ1", ds.Tables[0].Rows[0][2]);
+    }
+
     static string Soap(string method, string args)
     {
         var soap = "<?xml version=\"1.0\" encoding=\"utf-8\"?><soap:Envelope xmlns:soap=\"http://schemas.xmlsoap.org/soap/envelope/\"><soap:Body>" +
@@ -220,8 +240,8 @@ public class SiteTests
         finally { pop.Stop(); }
     }
 
-    [Fact]
-    public void SWPreviewMergesTheLetterWithTheFilteredRecord()
+    // Letter 1 on contacts: "Dear <DisplayName>, thank you.", with the contacts 5 (row 15) and 6; the user may mail merge.
+    static string Letter()
     {
         var user = LoggedIn();
         string c(string v) => Utility.xx_crypt(v);
@@ -231,8 +251,86 @@ public class SiteTests
             "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (64, 'Results_Contacts', 'Contacts')",
             "INSERT INTO RefColumn (Tab_LinkID, Col_ID, CName, SLabel, Description, CType, Reference, QBField) VALUES (64, 5, 'DisplayName', 'Display Name', 'Display Name', 'S', 'N', 'N')",
             "INSERT INTO swletters (letterid, tab_linkid, document) VALUES (1, 64, 'Dear <span>SW*64|5|0|0*</span>, thank you.')",
-            "INSERT INTO Results_Contacts (ContactID, DisplayName) VALUES (5, 'First Bank'), (6, 'Supplies Inc')");
-        var html = Get("SWPreview.aspx", user + "&LetterID=1&TableNumber=64&Action=PRINT&XS1=" + HttpUtility.UrlEncode("LettersWhereClause--Results_Contacts.ContactID=5"));
+            "INSERT INTO Results_Contacts (RowID, ContactID, DisplayName) VALUES (15, 5, 'First Bank'), (16, 6, 'Supplies Inc')");
+        return user + "&LetterID=1&TableNumber=64&Action=PRINT&XS1=" + HttpUtility.UrlEncode("LettersWhereClause--Results_Contacts.ContactID=5");
+    }
+
+    [Fact]
+    public void SWPreviewMergesTheLetterWithTheFilteredRecord()
+    {
+        var html = Get("SWPreview.aspx", Letter());
+        Assert.Contains("Dear First Bank, thank you.", html);
+        Assert.DoesNotContain("Supplies Inc", html);
+    }
+
+    [Fact]
+    public void SWPreviewsPrintLogsTheLetterAsAnActivityOfTheRecordsContactAndReturnsToTheLetters()
+    {
+        var query = Letter() + "&SysRowID=15";
+        string c(string v) => Utility.xx_crypt(v);
+        Exec(CallType.Select(q => q.Replace("'CALL', 'Phone call'", "'DOC_LTR_OUT', 'Letter sent'")).Concat(new[] { "DELETE FROM SecNodes",
+            $"INSERT INTO SecNodes (Field1, Field3) VALUES ('{c("120")}', '{c("&Add an Appointment")}')",   // the node that adding a letter's activity asks for
+            $"INSERT INTO SecAccess (Field1, Field2, Field3) VALUES ('{c("120")}', '{c("3")}', '{c("N")}')" }).ToArray());
+        var html = Post("SWPreview.aspx", query, Get("SWPreview.aspx", query), "cbAddActivity", "on", "print", "Print");
+        Assert.Matches("href=\"[^\"]*/SWLetters.aspx\\?TableNumber=64&SysRowID=15&UserString=[A-Z0-9]+&Return=Y\"", html);   // back to the letters
+        var ds = new System.Data.DataSet();
+        Assert.True(Db().OpenDataSet("SELECT ActivityType, Notes FROM Results_Activities WHERE ContactID = 5", ref ds, "a"));
+        Assert.Equal("DOC_LTR_OUT", ds.Tables[0].Rows[0][0]);
+        Assert.Contains("Dear First Bank, thank you.", ds.Tables[0].Rows[0][1].ToString());   // the merged letter
+    }
+}
+
+// The laid-out site (web/layout), for 030's pages that the *_ASP parts' pages open.
+public class LaidOutSiteTests
+{
+    static readonly string Dir = Path.Combine(Path.GetTempPath(), "elrivia-site-" + Guid.NewGuid().ToString("N"));
+
+    static readonly Lazy<AppHost> Site = new Lazy<AppHost>(() =>
+    {
+        var root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."));
+        Environment.SetEnvironmentVariable("PATH", root + "/stubs:" + Environment.GetEnvironmentVariable("PATH"));
+        var p = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("python3", $"\"{root}/web/layout\" \"{Dir}\" --no-build") { UseShellExecute = false, RedirectStandardOutput = true });
+        p.StandardOutput.ReadToEnd(); p.WaitForExit();
+        File.WriteAllText(Path.Combine(Dir, "session.aspx"), "<%@ Page Language=\"C#\" %><% Session[\"LoggedIn\"] = \"true\"; Session[\"TimeIn\"] = DateTime.Now; %>");
+        return (AppHost)System.Web.Hosting.ApplicationHost.CreateApplicationHost(typeof(AppHost), "/", Dir);
+    });
+
+    string cookie = "";
+
+    HostResponse Send(string verb, string page, string query, string body = "")
+    {
+        var b = Encoding.UTF8.GetBytes(body);
+        var r = Site.Value.Process(verb, page, query, new[] { "Cookie", cookie, "Content-Type", "application/x-www-form-urlencoded", "Content-Length", b.Length.ToString() }, b, "127.0.0.1");
+        for (int i = 0; i < r.Headers.Length; i += 2)
+            if (r.Headers[i] == "Set-Cookie" && r.Headers[i + 1].StartsWith("ASP.NET_SessionId")) cookie = r.Headers[i + 1].Split(';')[0];
+        return r;
+    }
+
+    [Fact]
+    public void TheLettersGridsPrintOpensThePreviewMergedWithTheFilteredRecord()
+    {
+        var db = new clsCommonDBLayer { ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork, ODBCDSName = "Results", ODBCUserID = "results", ODBCPassword = "results" };
+        foreach (var s in new[] { "DELETE FROM SecUsers", "DELETE FROM swletters", "DELETE FROM Results_Contacts", "DELETE FROM RefParent WHERE Tab_LinkID = 27", "DELETE FROM RefColumn WHERE Tab_LinkID = 27",
+            "DELETE FROM RefProperties", "INSERT INTO RefProperties (Flags, RedForRequired) VALUES ('DPS', 'N')",   // the letters list reads DPSCode only under this flag
+            "INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " +
+            "VALUES ('Admin', '26', '4277868287', '4277868287', '4245545055', '55', '59466062536160', 'Y', '26', 'Y', 1, 0, '')",   // ADMIN, password RESULTS
+            "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (27, 'Results_Contacts', 'Contacts')",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, CName, SLabel, Description, CType, Reference, QBField) VALUES (27, 5, 'DisplayName', 'Display Name', 'Display Name', 'S', 'N', 'N')",
+            "INSERT INTO swletters (letterid, tab_linkid, lettername, letterfilename, private, template, document) VALUES (1, 27, 'Thanks', '', 0, 0, 'Dear <span>SW*27|5|0|0*</span>, thank you.')",
+            "INSERT INTO Results_Contacts (ContactID, DisplayName) VALUES (5, 'First Bank'), (6, 'Supplies Inc')" })
+            Assert.True(db.ExecuteSQL(s), s);
+        Send("GET", "session.aspx", "");
+        // The contacts grid's mail merge opens the letters with its filter as an XSession parameter.
+        var query = "TableNumber=64&UserString=" + HttpUtility.UrlEncode(Utility.xx_crypt3("ADMIN:RESULTS:" + DateTime.Now.ToString("yyyyMMddHHmm"))) +
+            "&XS1=" + HttpUtility.UrlEncode("LettersWhereClause--Results_Contacts.ContactID=5");
+        var html = Encoding.UTF8.GetString(Send("GET", "SWLetters.aspx", query).Body);
+        var print = Regex.Match(html, "name=\"([^\"]*ibPrint)\"").Groups[1].Value;
+        Assert.NotEqual("", print);
+        var form = Regex.Matches(html, "<input type=\"hidden\"[^>]*>").Cast<Match>()   // the view state and the XSession fields
+            .Select(m => SiteTests.Attr(m.Value, "name") + "=" + HttpUtility.UrlEncode(HttpUtility.HtmlDecode(SiteTests.Attr(m.Value, "value"))));
+        var r = Send("POST", "SWLetters.aspx", query, string.Join("&", form) + "&" + print + ".x=3&" + print + ".y=3");
+        var to = r.Headers.Select((h, i) => h == "Location" ? r.Headers[i + 1] : null).First(h => h != null);
+        html = Encoding.UTF8.GetString(Send("GET", "SWPreview.aspx", to.Substring(to.IndexOf('?') + 1)).Body);
         Assert.Contains("Dear First Bank, thank you.", html);
         Assert.DoesNotContain("Supplies Inc", html);
     }

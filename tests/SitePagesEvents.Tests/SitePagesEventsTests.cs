@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Data.Odbc;
 using System.Diagnostics;
 using System.IO;
+using System.Linq;
 using System.Net;
 using System.Net.Http;
 using System.Net.Sockets;
@@ -35,10 +36,12 @@ public class EventsSite : IDisposable
         File.WriteAllText($"{dir}/web.config", File.ReadAllText($"{dir}/web.config").Replace("127.0.0.1:2526", "127.0.0.1:" + gport).Replace("port=\"2525\"", $"port=\"{mport}\""));
         Gateway = new QBMS.StandIn.GatewayServer(gport, "shop.example", "TKT-1");
         Dir = dir; Mail = dir + "/mail"; smtp = new SmtpServer(Mail, mport);
-        File.WriteAllText($"{dir}/Results.INI", File.ReadAllText($"{dir}/Results.INI").Replace("127.0.0.1,1433", "127.0.0.1," + tds.Port));
+        File.WriteAllText($"{dir}/Results.INI", File.ReadAllText($"{dir}/Results.INI").Replace("127.0.0.1,1433", "127.0.0.1," + tds.Port) + $"\r\nDIR_REPORTS={dir}/reports/\r\nDIR_ATTACHMENTS={dir}/att/\r\n");
+        Directory.CreateDirectory(dir + "/reports"); File.WriteAllText(dir + "/reports/Form.rpt", ""); // the mobile pages' report forms (the Crystal stand-in)
         var psi = new ProcessStartInfo("mono", $"\"{dir}/bin/WebHost.exe\" \"{dir}\" {port}") { UseShellExecute = false, RedirectStandardOutput = true };
         psi.EnvironmentVariables["PATH"] = root + "/stubs:" + Environment.GetEnvironmentVariable("PATH");
         psi.EnvironmentVariables["MONO_IOMAP"] = "all"; // the pages' backslash paths (xml\DonationTree.xml)
+        psi.EnvironmentVariables["BELNOREN_VAULT"] = dir + "/vault"; // the document vault stand-in's folder
         host = Process.Start(psi);
         host.StandardOutput.ReadLine(); // "Serving ..."
         Url = $"http://127.0.0.1:{port}/";
@@ -377,6 +380,9 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
         var invoice = Regex.Match(Call(client, "Mobile/mQuote.aspx/ConvertToInvoice", "{\"userString\":\"" + us + "\",\"quoteID\":" + quote + ",\"blnConvertSalesOppToProject\":false}"),
             "\"d\":\"(\\d+)\"").Groups[1].Value;
         Assert.Equal("21 DESK 2 240.0000", Scalar("SELECT CONCAT(o.ContactID, ' ', d.ProductCode, ' ', d.QTYOrdered, ' ', d.TotalPrice) FROM Results_Orders o JOIN Results_OrdersDetail d ON d.InvoiceID = o.InvoiceID WHERE o.InvoiceID = " + invoice));
+        Assert.Contains("<Description>Oak Desk</Description>", Call(client, "Mobile/mQuoteItem.aspx/GetQuoteItemDetails", "{\"userString\":\"" + us + "\",\"quoteItemID\":" + line + "}"));
+        Assert.Contains("\"d\":true", Call(client, "Mobile/mQuoteItem.aspx/DeleteQuoteItem", "{\"userString\":\"" + us + "\",\"quoteItemID\":" + line + "}"));
+        Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Results_QuotesDetail WHERE QuoteID = " + quote)));
     }
 
     [Fact]
@@ -485,6 +491,143 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
         Assert.Contains("<Reports><ReportID>1</ReportID><ReportName>SO.rpt</ReportName></Reports>", reports);
         Assert.DoesNotContain("Hidden.rpt", reports);
         Assert.Contains("<EmailSubject>Your service order</EmailSubject></Reports1><Reports2><EmailTo>bo@example.org</EmailTo></Reports2><Reports3><EmailFrom>admin@example.org</EmailFrom>", reports);
+    }
+
+    [Fact]
+    public void MobileInvoiceQuoteAndActivityFormsAreMailedAndPrinted()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        var invoice = Regex.Match(Call(client, "Mobile/mInvoice.aspx/CreateInvoice", "{\"userString\":\"" + us + "\",\"contactID\":21}"), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        var quote = Regex.Match(Call(client, "Mobile/mQuote.aspx/CreateQuote", "{\"userString\":\"" + us + "\",\"contactID\":21}"), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        string Print(string method, string id, string report = "Form.rpt") => Call(client, method, "{\"userString\":\"" + us + "\"," + id + ",\"reportName\":\"" + report + "\"}");
+        Assert.Contains("/_Attachments/I" + invoice + "/Invoice_" + invoice + ".pdf", Print("Mobile/mInvoice.aspx/PrintInvoice", "\"invoiceID\":" + invoice));
+        Assert.Contains("/_Attachments/Q" + quote + "/Quote_" + quote + ".pdf", Print("Mobile/mQuote.aspx/PrintQuote", "\"quoteID\":" + quote));
+        Assert.Contains("/_Attachments/A7/Activity_7.pdf", Print("Mobile/mActivity.aspx/PrintReport", "\"activityID\":7"));
+        Assert.True(File.Exists(site.Dir + "/att/A7/Activity_7.pdf"));
+        Assert.Contains("Failed To Get Report For Print.  Report file not found", Print("Mobile/mActivity.aspx/PrintReport", "\"activityID\":7", "None.rpt"));
+        foreach (var f in Directory.GetFiles(site.Mail)) File.Delete(f);
+        string Send(string method, string id) => Call(client, method, "{\"userString\":\"" + us + "\"," + id + ",\"reportName\":\"Form.rpt\",\"emailFrom\":\"admin%40example.org\"," +
+            "\"emailTo\":\"bo%40example.org\",\"emailSubject\":\"Your+form\",\"emailBody\":\"Attached\"}");
+        Assert.Contains("Email Sent", Send("Mobile/mInvoice.aspx/EmailInvoice", "\"invoiceID\":" + invoice));
+        Assert.Contains("Email Sent", Send("Mobile/mQuote.aspx/EmailQuote", "\"quoteID\":" + quote));
+        Assert.Contains(Directory.GetFiles(site.Mail), f => File.ReadAllText(f).Contains("Invoice_" + invoice + ".pdf") && File.ReadAllText(f).Contains("To: bo@example.org"));
+        Assert.Contains(Directory.GetFiles(site.Mail), f => File.ReadAllText(f).Contains("Quote_" + quote + ".pdf") && File.ReadAllText(f).Contains("Subject: Your form"));
+    }
+
+    [Fact]
+    public void MobileActivityIsMovedToAnotherContactAndRepAndListedAmongTheRelatedAndVendorActivities()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        Sql("INSERT INTO Results_Contacts (ContactID, FirstName, LastName, DisplayName, Private) VALUES (22, 'Cy', 'Hill', 'Hill, Cy', 'N')",
+            "INSERT INTO SecUsers (UserID, FullName, EmployeeContactID) VALUES ('ANNL', 'Ann Lee', 21)", "UPDATE SecUsers SET EmployeeContactID = 21 WHERE UserID = 'Admin'");
+        Assert.Contains("\"d\":\"7\"", Call(client, "Mobile/mActivity.aspx/SetContact", "{\"userString\":\"" + us + "\",\"activityID\":7,\"contactID\":22}"));
+        Assert.Contains("\"d\":\"7\"", Call(client, "Mobile/mActivity.aspx/SetSalesRep", "{\"userString\":\"" + us + "\",\"activityID\":7,\"salesRepID\":\"ANNL\"}"));
+        Assert.Equal("22 ANNL", Scalar("SELECT CONCAT(ContactID, ' ', AssignedTo) FROM Results_Activities WHERE ActivityID = 7"));
+        Assert.Contains("<Task><ActivityID>7</ActivityID>", Call(client, "Mobile/mActivity.aspx/GetRelatedActivities",
+            "{\"userString\":\"" + us + "\",\"associateID\":\"\",\"contactID\":\"22\",\"projectID\":\"\",\"pendingOnly\":true}"));
+        // The vendor's activities: those assigned to any user of the logged-in user's employee contact (Ann Lee's, here).
+        Assert.Contains("<Task><ActivityID>7</ActivityID>", Call(client, "Mobile/mActivity.aspx/GetVendorActivities", "{\"userString\":\"" + us + "\",\"pendingOnly\":false}"));
+        Sql("UPDATE SecUsers SET EmployeeContactID = 23 WHERE UserID = 'ANNL'");
+        Assert.Contains("Count=\"0\"", Call(client, "Mobile/mActivity.aspx/GetVendorActivities", "{\"userString\":\"" + us + "\",\"pendingOnly\":false}"));
+    }
+
+    [Fact]
+    public void MobileActivityDocumentsAreListedWithTheirWebPathsAndDeleted()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        var file = site.Dir + "/att/A7/plan.pdf";
+        Directory.CreateDirectory(site.Dir + "/att/A7"); File.WriteAllText(file, "plan");
+        Sql("DELETE FROM Results_Documents", "INSERT INTO Results_Documents (DocumentID, ActivityID, DocumentType, Description, Location, LocationType, Private) " +
+            $"VALUES (61, 7, 'PDF', 'Plan', '{file}', 'D', 'N'), (62, 7, 'SIGNATURE', 'Signed', 'x', 'D', 'N')");
+        var docs = Call(client, "Mobile/mActivity.aspx/GetDocuments", "{\"userString\":\"" + us + "\",\"activityID\":7}");
+        Assert.Matches("<DocumentID>61</DocumentID>[\\s\\S]*<FilePath>http://127.0.0.1:\\d+/+_Attachments/A7/plan.pdf</FilePath>", docs);
+        Assert.DoesNotContain("Signed", docs);
+        Assert.Contains("\"d\":true", Call(client, "Mobile/mActivity.aspx/DeleteActivityDocument", "{\"userString\":\"" + us + "\",\"documentID\":61}"));
+        Assert.False(File.Exists(file));
+        Assert.Equal(1L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Results_Documents")));
+    }
+
+    [Fact]
+    public void MobileConfirmationDialogsAreServed()
+    {
+        Assert.Contains("Are you sure you want to delete this item?", Get("Mobile/mDeleteConfirm.aspx").Content.ReadAsStringAsync().Result);
+        Assert.Contains("Edit all members of this recurrence?", Get("Mobile/mActivityRecurrenceConfirm.aspx").Content.ReadAsStringAsync().Result);
+    }
+
+    // A file as the mobile client uploads it to a record (module and ID) of contact 21.
+    MultipartFormDataContent Upload(string us, string module, string name) => new MultipartFormDataContent { { new StringContent(us), "UserString" },
+        { new StringContent(module), "strModule" }, { new StringContent("7"), "moduleID" }, { new StringContent(""), "categoryCode" }, { new StringContent("21"), "contactID" },
+        { new StringContent("Plan"), "uploadDescription" }, { new ByteArrayContent(Encoding.ASCII.GetBytes("hello")), "file", name } };
+
+    [Fact]
+    public void MobileVaultDocumentsAreUploadedListedDownloadedAndDeleted()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        Directory.CreateDirectory(site.Dir + "/vault/nodes/app/Results A/F1"); // the Results company F1 in the vault
+        Sql("UPDATE Results_SystemConfiguration SET BelnoRenID = 'F1', BelnoRenQBFileID = 'Q1', BelnoRenRestEMail = 'a@b.example', BelnoRenRestPin = '1234'");
+        try
+        {
+            var uploaded = client.PostAsync(site.Url + "Mobile/SVDocUploadHandler.ashx", Upload(us, "Activity", "plan.txt")).Result.Content.ReadAsStringAsync().Result;
+            Assert.Contains("\"Name\":\"plan.txt\",\"Description\":\"Plan\"", uploaded);
+            var uri = "/nodes/app/Results A/F1/Activities/7/plan.txt";
+            string Docs() => Call(client, "Mobile/mSVDocument.aspx/GetSVDocs", "{\"userString\":\"" + us + "\",\"strModule\":\"Activity\",\"moduleID\":7}");
+            Assert.Contains("<DavUri>" + uri + "</DavUri>", Docs());
+            var file = client.GetAsync(site.Url + "Mobile/mSVDocument.aspx?UserString=" + us + "&fileName=plan.txt&downloadUri=" + Uri.EscapeDataString(uri)).Result;
+            Assert.Equal("attachment; filename=plan.txt", file.Content.Headers.GetValues("Content-Disposition").Single());
+            Assert.StartsWith("hello", file.Content.ReadAsStringAsync().Result);
+            Assert.Contains("\"d\":true", Call(client, "Mobile/mSVDocument.aspx/DeleteDocument", "{\"userString\":\"" + us + "\",\"davUri\":\"" + uri + "\"}"));
+            Assert.DoesNotContain("plan.txt", Docs());
+        }
+        finally { Sql("UPDATE Results_SystemConfiguration SET BelnoRenID = NULL, BelnoRenRestPin = NULL"); }
+    }
+
+    [Fact]
+    public void MobileFileUploadSavesTheAttachmentAndItsDocumentRow()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        Sql("DELETE FROM Results_Documents");
+        var answer = client.PostAsync(site.Url + "Mobile/FileUploadHandler.ashx", Upload(us, "A", "note.txt")).Result.Content.ReadAsStringAsync().Result;
+        Assert.Contains("\"Location\":\"A7/note.txt\"", answer);
+        Assert.Equal("hello", File.ReadAllText(site.Dir + "/att/A7/note.txt"));
+        Assert.Equal("A7/note.txt Plan 7 21 ADMIN", Scalar("SELECT CONCAT_WS(' ', d.Location, d.Description, d.ActivityID, d.ContactID, a.UpdatedBy) FROM Results_Documents d JOIN Results_Activities a ON a.ActivityID = d.ActivityID"));
+    }
+
+    [Fact]
+    public void MobileQuoteResourcesAreSavedReadListedAndDeleted()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        Sql("DELETE FROM Results_QuoteResources", "INSERT INTO SecUsers (UserID, FullName) VALUES ('ANNL', 'Ann Lee')");
+        var quote = Regex.Match(Call(client, "Mobile/mQuote.aspx/CreateQuote", "{\"userString\":\"" + us + "\",\"contactID\":21}"), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        string Save(string id, string name, string effective, string expire) => Call(client, "Mobile/mQuoteResource.aspx/SaveQuoteResource", "{\"userString\":\"" + us + "\",\"quoteID\":" + quote +
+            ",\"quoteResourceID\":" + id + ",\"resourceName\":\"" + name + "\",\"effective\":\"" + effective + "\",\"expire\":\"" + expire + "\",\"remarks\":\"crew\"}");
+        Assert.Contains("\"d\":\"True\"", Save("0", "ANNL", "03/01/2026", "03/05/2026"));
+        var id = Scalar("SELECT QuoteResourceID FROM Results_QuoteResources WHERE QuoteID = " + quote).ToString();
+        Assert.Equal("ANNL 2026-03-01 2026-03-05 ADMIN", Scalar("SELECT CONCAT_WS(' ', UserID, DATE(Effective), DATE(Expire), AddedBy) FROM Results_QuoteResources WHERE QuoteResourceID = " + id));
+        Assert.Contains("Invalid Expire - it must be greater than Effective", Save(id, "ANNL", "03/05/2026", "03/01/2026"));
+        Assert.Contains("Invalid Name", Save(id, "NOBODY", "", ""));
+        Assert.Contains("\"d\":\"True\"", Save(id, "ANNL", "03/02/2026", ""));
+        Assert.Matches("<ResourceName>ANNL</ResourceName>\\s*<Effective>03/02/2026</Effective>\\s*<Expire>03/05/2026</Expire>",
+            Call(client, "Mobile/mQuoteResource.aspx/GetQuoteResource", "{\"userString\":\"" + us + "\",\"quoteResourceID\":" + id + "}"));
+        Assert.Contains("<QuoteResourceID>" + id + "</QuoteResourceID>", Call(client, "Mobile/mQuote.aspx/GetResources", "{\"userString\":\"" + us + "\",\"quoteID\":" + quote + "}"));
+        Assert.Contains("Deleted", Call(client, "Mobile/mQuoteResource.aspx/DeleteQuoteResource", "{\"userString\":\"" + us + "\",\"quoteResourceID\":" + id + "}"));
+        Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Results_QuoteResources")));
+    }
+
+    [Fact]
+    public void MobileInvoiceAndQuoteTakeTheirBillToShipToAndSalesRep()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        var invoice = Regex.Match(Call(client, "Mobile/mInvoice.aspx/CreateInvoice", "{\"userString\":\"" + us + "\",\"contactID\":21}"), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        var quote = Regex.Match(Call(client, "Mobile/mQuote.aspx/CreateQuote", "{\"userString\":\"" + us + "\",\"contactID\":21}"), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        foreach (var (page, key, id) in new[] { ("mInvoice", "invoiceID", invoice), ("mQuote", "quoteID", quote) })
+        {
+            string Set(string method, string arg) => Call(client, "Mobile/" + page + ".aspx/" + method, "{\"userString\":\"" + us + "\",\"" + key + "\":" + id + "," + arg + "}");
+            Assert.Contains("\"d\":\"" + id + "\"", Set("SetBillTo", "\"associateID\":44"));
+            Assert.Contains("\"d\":\"" + id + "\"", Set("SetShipTo", "\"associateID\":45"));
+            Assert.Contains("\"d\":\"" + id + "\"", Set("SetSalesRep", "\"salesRepID\":\"ANNL\""));
+        }
+        Assert.Equal("44 45 ANNL", Scalar("SELECT CONCAT_WS(' ', BillToAssociateID, ShipToAssociateID, SalesRep) FROM Results_Orders WHERE InvoiceID = " + invoice));
+        Assert.Equal("44 45 ANNL", Scalar("SELECT CONCAT_WS(' ', BillToAssociateID, ShipToAssociateID, SalesRep) FROM Results_Quotes WHERE QuoteID = " + quote));
     }
 
     // A donor's way to the card payment: guest contact, portal login (marks the session as a donation), 25 in the first fund.
