@@ -23,7 +23,7 @@ Public Class clsWAM
             strWCAdj = ""
         Else
             strWCAdj = Replace(WhereClause.Trim, "`", "'")
-            strWCAdj = IIf(Right(strWCAdj, 4) = " AND", strWCAdj.Substring(0, strWCAdj.Length - 4), strWCAdj)
+            strWCAdj = If(Right(strWCAdj, 4) = " AND", strWCAdj.Substring(0, strWCAdj.Length - 4), strWCAdj)
         End If
 
         'CHECK TABLE FOR ROW WITH CONTACT INFO

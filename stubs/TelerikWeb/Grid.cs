@@ -237,7 +237,7 @@ namespace Telerik.Web.UI
     public class GridEditableItem : GridItem
     {
         public GridEditableItem(GridTableView owner, int index, GridItemType type) : base(owner, index, type) { }
-        public TableCell this[string uniqueName] { get { return Cells[OwnerTableView.RenderColumns.IndexOf(OwnerTableView.Columns.FindByUniqueName(uniqueName))]; } }
+        public TableCell this[string uniqueName] { get { var c = OwnerTableView.Columns.FindByUniqueName(uniqueName); return Cells[this is GridEditFormInsertItem ? OwnerTableView.Columns.IndexOf(c) : OwnerTableView.RenderColumns.IndexOf(c)]; } }
         public TableCell this[GridColumn column] { get { return this[column.UniqueName]; } }
     }
     public class GridDataItem : GridEditableItem
@@ -245,7 +245,7 @@ namespace Telerik.Web.UI
         public GridDataItem(GridTableView owner, int index, GridItemType type) : base(owner, index, type) { }
         public object GetDataKeyValue(string keyName) { return OwnerTableView.DataKeyValue(ItemIndex, keyName); }
     }
-    public class GridEditFormInsertItem : GridEditableItem { public GridEditFormInsertItem(GridTableView owner) : base(owner, -1, GridItemType.EditItem) { } }
+    public class GridEditFormInsertItem : GridEditableItem { public GridEditFormInsertItem(GridTableView owner) : base(owner, -1, GridItemType.EditItem) { } public override bool Edit { get { return true; } set { } } }
     public class GridCommandItem : GridItem { public GridCommandItem(GridTableView owner) : base(owner, -1, GridItemType.CommandItem) { } }
     public class GridItemCollection : List<GridItem> { }
     public class GridDataItemCollection : List<GridDataItem> { }
@@ -356,7 +356,7 @@ namespace Telerik.Web.UI
             var lists = new[] { EditIndexes, SelectedIndexes, ExpandedIndexes }; var parts = ((string)p.Second).Split(';');
             for (int i = 0; i < 3; i++) { lists[i].Clear(); lists[i].AddRange(parts[i].Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries).Select(int.Parse)); }
         }
-        public bool IsItemInserted { get; set; }
+        public bool IsItemInserted { get { return (bool?)ViewState["Ins"] ?? false; } set { ViewState["Ins"] = value; } }
         internal string this[string filterOf] { get { return (string)ViewState["F:" + filterOf]; } set { ViewState["F:" + filterOf] = value; } }
 
         public GridDataItemCollection Items { get; } = new GridDataItemCollection();
@@ -419,9 +419,10 @@ namespace Telerik.Web.UI
             if (CurrentPageIndex >= PageCount) CurrentPageIndex = PageCount - 1;
             int first = AllowPaging ? CurrentPageIndex * PageSize : 0, count = AllowPaging ? Math.Min(PageSize, filtered.Count - first) : filtered.Count;
 
-            if (CommandItemTemplate != null && (CommandItemDisplay == GridCommandItemDisplay.Top || CommandItemDisplay == GridCommandItemDisplay.TopAndBottom))
+            if (CommandItemDisplay == GridCommandItemDisplay.Top || CommandItemDisplay == GridCommandItemDisplay.TopAndBottom)
                 AddCommandItem();
             var header = AddItem(new GridItem(this, -1, GridItemType.Header), null);
+            if (IsItemInserted) AddInsertItem();
             header.ApplyStyle(HeaderStyle);
             foreach (var c in RenderColumns)
             {
@@ -478,7 +479,7 @@ namespace Telerik.Web.UI
                 none.Cells.Add(new TableCell { ColumnSpan = Math.Max(1, RenderColumns.Count), Text = HttpUtility.HtmlEncode(NoMasterRecordsText) });
             }
             if (AllowPaging && (PageCount > 1 || PagerStyle.AlwaysVisible)) AddPager();
-            if (CommandItemTemplate != null && (CommandItemDisplay == GridCommandItemDisplay.Bottom || CommandItemDisplay == GridCommandItemDisplay.TopAndBottom))
+            if (CommandItemDisplay == GridCommandItemDisplay.Bottom || CommandItemDisplay == GridCommandItemDisplay.TopAndBottom)
                 AddCommandItem();
         }
 
@@ -486,7 +487,20 @@ namespace Telerik.Web.UI
         {
             var ci = new GridCommandItem(this);
             var cell = new TableCell { ColumnSpan = Math.Max(1, RenderColumns.Count) }; ci.Cells.Add(cell);
-            AddItem(ci, () => CommandItemTemplate.InstantiateIn(cell));
+            AddItem(ci, () => { if (CommandItemTemplate != null) CommandItemTemplate.InstantiateIn(cell); else cell.Controls.Add(new LinkButton { Text = "Add new record", CommandName = "InitInsert", CausesValidation = false }); });
+        }
+
+        // The insert form: each column's cell (hidden columns too) with a template column's EditItemTemplate, then Insert and Cancel.
+        void AddInsertItem()
+        {
+            var item = new GridEditFormInsertItem(this);
+            AddItem(item, () =>
+            {
+                foreach (var c in Columns) { var cell = new TableCell(); item.Cells.Add(cell); (c as GridTemplateColumn)?.EditItemTemplate?.InstantiateIn(cell); }
+                var buttons = new TableCell(); item.Cells.Add(buttons);
+                buttons.Controls.Add(new LinkButton { Text = "Insert", CommandName = "PerformInsert" });
+                buttons.Controls.Add(new LinkButton { Text = "Cancel", CommandName = "Cancel", CausesValidation = false });
+            });
         }
 
         void AddPager()
@@ -510,7 +524,7 @@ namespace Telerik.Web.UI
             AllItems.Add(item);
             item.ID = item.ItemIndex >= 0 ? "r" + item.ItemIndex : item.ItemType.ToString() + AllItems.Count(i => i.ItemType == item.ItemType);
             Controls.Add(item);
-            bool template = item.ItemType == GridItemType.CommandItem; // its controls are there when ItemCreated runs
+            bool template = item.ItemType == GridItemType.CommandItem || item is GridEditFormInsertItem; // its controls are there when ItemCreated runs
             if (fill != null && template) fill();
             OwnerGrid?.OnItemCreated(new GridItemEventArgs(item));
             if (fill != null && !template) fill();

@@ -159,7 +159,7 @@ namespace Telerik.Web.UI
     public class RadToolBarItemCollection : List<RadToolBarItem> { public RadToolBarItem FindItemByText(string text) { return this.FirstOrDefault(i => i.Text == text); } public RadToolBarItem FindItemByValue(string value) { return this.FirstOrDefault(i => i.Value == value); } }
     public class RadToolBarEventArgs : EventArgs { public RadToolBarEventArgs(RadToolBarItem item) { Item = item; } public RadToolBarItem Item { get; } }
     public delegate void RadToolBarEventHandler(object sender, RadToolBarEventArgs e);
-    // Each button posts back "<item>" or "<drop down>:<button>"; ButtonClick then names the button.
+    // Each button posts back "<item>" or "<drop down>:<button>"; ButtonClick then names the button, and its command bubbles up.
     [ParseChildren(true), PersistChildren(false)]
     public class RadToolBar : RadWebControl, IPostBackEventHandler
     {
@@ -176,6 +176,7 @@ namespace Telerik.Web.UI
             if (a.Length > 1) item = ((RadToolBarDropDown)item).Buttons[a[1]];
             if (item.CheckOnClick) item.Checked = !item.Checked;
             ButtonClick?.Invoke(this, new RadToolBarEventArgs(item));
+            if (!string.IsNullOrEmpty(item.CommandName)) RaiseBubbleEvent(this, new CommandEventArgs(item.CommandName, item.CommandArgument)); // e.g. to a grid's ItemCommand
         }
         string Button(RadToolBarItem item, string arg)
         {

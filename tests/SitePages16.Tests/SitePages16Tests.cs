@@ -36,6 +36,7 @@ public class Site16 : IDisposable
         var psi = new ProcessStartInfo("mono", $"\"{dir}/bin/WebHost.exe\" \"{dir}\" {port}") { UseShellExecute = false, RedirectStandardOutput = true };
         psi.EnvironmentVariables["PATH"] = root + "/stubs:" + Environment.GetEnvironmentVariable("PATH");
         psi.EnvironmentVariables["MONO_IOMAP"] = "all";
+        psi.EnvironmentVariables["BELNOREN_VAULT"] = dir + "/vault";
         host = Process.Start(psi);
         host.StandardOutput.ReadLine();
         Url = $"http://127.0.0.1:{port}/"; Dir = dir;
@@ -73,13 +74,13 @@ public class SitePages16Tests : IClassFixture<Site16>
 
     HttpResponseMessage Post(string page, string html, Dictionary<string, string> fields)
     {
-        foreach (Match m in Regex.Matches(html, "name=\"(__[A-Z]+)\"[^>]*value=\"([^\"]*)\"")) fields[m.Groups[1].Value] = m.Groups[2].Value;
+        foreach (Match m in Regex.Matches(html, "name=\"(__[A-Z]+)\"[^>]*value=\"([^\"]*)\"")) if (!fields.ContainsKey(m.Groups[1].Value)) fields[m.Groups[1].Value] = m.Groups[2].Value;
         return http.PostAsync(site.Url + page, new FormUrlEncodedContent(fields)).Result;
     }
 
-    string LogIn()
+    string LogIn(string user = "jdoe", string password = "secret")
     {
-        var r = http.PostAsync(site.Url + "Results.aspx?Activity=LOGIN", new FormUrlEncodedContent(new Dictionary<string, string> { ["TXTUSERID"] = "jdoe", ["TXTPASSWORD"] = "secret" })).Result;
+        var r = http.PostAsync(site.Url + "Results.aspx?Activity=LOGIN", new FormUrlEncodedContent(new Dictionary<string, string> { ["TXTUSERID"] = user, ["TXTPASSWORD"] = password })).Result;
         return HttpUtility.UrlEncode(HttpUtility.ParseQueryString(r.Headers.Location.Query)["UserString"]);
     }
 
@@ -222,6 +223,45 @@ public class SitePages16Tests : IClassFixture<Site16>
     }
 
     [Fact]
+    public void TheExpensesVaultButtonOpensTheRecordsVaultToListUploadAndDownload()
+    {
+        Sql("DELETE FROM Results_SystemConfiguration", "DELETE FROM Results_Expenses WHERE ExpenseID = 99015",
+            "INSERT INTO Results_SystemConfiguration (BelnoRenID, BelnoRenQBFileID, BelnoRenRestEMail, BelnoRenRestPin) VALUES ('F2', 'Q1', 'a@b.example', '1234')",
+            "INSERT INTO Results_Expenses (ExpenseID, ContactID, ExpenseDate, ExpenseDescription) VALUES (99015, 6, '2026-12-01', 'Taxi to the hall')",
+            "INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, Private) VALUES (6, 'Hall Church', 'Hall', 'N')",
+            $"INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " +
+            $"VALUES ('Admin', '{Utility.xx_crypt("1")}', '{Utility.xx_crypt("Ann")}', '{Utility.xx_crypt("Admin")}', '{Utility.xx_crypt("ADMIN")}', '{Utility.xx_crypt("N")}', '{Utility.xx_crypt("RESULTS")}', 'Y', '{Utility.xx_crypt("1")}', 'Y', 1, 0, '')");
+        var folder = Path.Combine(site.Dir, "vault/nodes/app/Results A/F2/Expenses/99015");
+        if (Directory.Exists(folder)) Directory.Delete(folder, true);
+        Directory.CreateDirectory(folder);
+        File.WriteAllText(Path.Combine(folder, "receipt.txt"), "paid");
+        var us = LogIn("admin", "results"); // the expenses list needs right 460
+        var page = "RENVAREL_Expenses.aspx?UserString=" + us;
+        var html = Get(page);
+        var bar = Regex.Match(html, "__doPostBack\\(&#39;([^&]*rtbSV)&#39;,&#39;(\\d+:\\d+)&#39;\\)").Groups;
+        var grid = Regex.Match(html, "id=\"[^\"]*_sel\" name=\"([^\"]+)\"").Groups[1].Value;
+        html = Post(page, html, new Dictionary<string, string> { ["__EVENTTARGET"] = bar[1].Value, ["__EVENTARGUMENT"] = bar[2].Value, [grid] = "0" }).Content.ReadAsStringAsync().Result;
+        Assert.Contains("window.open('./BelnoRen/SV_View2.aspx?UserString=", html);
+        page = "BelnoRen/SV_View2.aspx?UserString=" + us;
+        html = Get(page);
+        Assert.Contains("Expense ID number 99015, Taxi to the hall", html);
+        Assert.Contains("receipt.txt", html);
+        var open = Regex.Match(html, "name=\"([^\"]+\\$r0\\$[^\"]+)\"[^>]*openfile").Groups[1].Value;
+        // The file's bytes come first (under Mono the page's render after the download adds an error text, see the report).
+        Assert.StartsWith("paid", Post(page, html, new Dictionary<string, string> { [open + ".x"] = "1", [open + ".y"] = "1" }).Content.ReadAsStringAsync().Result);
+        string Target(string h, string text) => Regex.Match(h, "\\((?:'|&#39;|&quot;)([^&'\"]+)[^>]*>" + text + "</a>").Groups[1].Value;
+        html = Post(page, html, new Dictionary<string, string> { ["__EVENTTARGET"] = Target(html, "Add new record") }).Content.ReadAsStringAsync().Result;
+        var form = new MultipartFormDataContent();
+        foreach (Match m in Regex.Matches(html, "name=\"(__[A-Z]+)\"[^>]*value=\"([^\"]*)\"")) if (m.Groups[1].Value != "__EVENTTARGET") form.Add(new StringContent(m.Groups[2].Value), m.Groups[1].Value);
+        form.Add(new StringContent(Target(html, "Insert")), "__EVENTTARGET");
+        form.Add(new StringContent("note"), Regex.Match(html, "name=\"([^\"]+txbName)\"").Groups[1].Value);
+        form.Add(new StringContent("Cab receipt"), Regex.Match(html, "name=\"([^\"]+txbDescription)\"").Groups[1].Value);
+        form.Add(new ByteArrayContent(Encoding.ASCII.GetBytes("hello")), Regex.Match(html, "type=\"file\"[^>]*name=\"([^\"]+)\"").Groups[1].Value, "n.txt");
+        Assert.Contains("note.txt", http.PostAsync(site.Url + page, form).Result.Content.ReadAsStringAsync().Result);
+        Assert.Equal("hello|Cab receipt", File.ReadAllText(Path.Combine(folder, "note.txt")) + "|" + File.ReadAllText(Path.Combine(folder, "note.txt.desc")));
+    }
+
+    [Fact]
     public void AttachmentsUploadsTheFileToTheAttachmentsFolder()
     {
         var page = "Attachments.aspx?UserString=" + LogIn();
@@ -317,6 +357,9 @@ public class SitePages16Tests : IClassFixture<Site16>
         Assert.Contains("Not billable", html);
         Assert.Contains("id=\"dgWAMActivities_ctl01_hlDetails_0\" class=\"aspNetDisabled\"", html); // JDOE lacks right 210: the grid is disabled
         Assert.DoesNotContain("Other contact", html);
+        html = Get("ActivitySummary.aspx?UserString=" + LogIn()); // no clause: every activity
+        Assert.Contains("Site visit", html);
+        Assert.Contains("Other contact", html);
     }
 
     [Fact]
