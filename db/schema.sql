@@ -473,3 +473,7 @@ ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS QBI_WageType VarChar(31);
 -- 035 FileUploadHandler and mQuoteResource: T-SQL's GETDATE(), which MariaDB lacks, and a quote's resources (the users booked for it).
 CREATE FUNCTION IF NOT EXISTS GETDATE() RETURNS DateTime NOT DETERMINISTIC RETURN NOW();
 CREATE TABLE IF NOT EXISTS Results_QuoteResources (QuoteResourceID Int AUTO_INCREMENT PRIMARY KEY, QuoteID Int, UserID VarChar(50), Effective DateTime, Expire DateTime, Remarks VarChar(254), AddedBy VarChar(50), AddedOn DateTime, UpdatedBy VarChar(50), UpdatedOn DateTime);
+-- 028_Results billing (MassRenewalForm: the invoice a renewal billed).
+ALTER TABLE Results_ContactCategories ADD COLUMN IF NOT EXISTS BilledInvoiceID Int;
+-- (TimeBillingForm through SWResults.SetActivityProductFromActivityType: the assignee's default product.)
+ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS TSDefaultProductCode VarChar(30);

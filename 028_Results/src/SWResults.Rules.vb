@@ -604,7 +604,7 @@ Partial Module SWResults
         End If
         'End for HTD
         ' Set Client Year
-        If Program.Sys.DB_Type = ResultsSystem.DB_TYPE_TYPE.DBSqlServer Then
+        If Program.Sys.DB_Type = ResultsSystem.DB_TYPE_TYPE.DBAccess Then
             Str_year = "Year(Now)"
         Else
             Str_year = "Year({fn Now()})"

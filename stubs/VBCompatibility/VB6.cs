@@ -47,7 +47,7 @@ namespace Microsoft.VisualBasic.Compatibility.VB6
             var s = style == null ? "" : Convert.ToString(style);
             if (expression == null || expression is DBNull) return "";
             bool dateStyle = s.Length > 0 && s.IndexOfAny("#0@<>!".ToCharArray()) < 0 && s.IndexOfAny("yYmMdDhHnNsS".ToCharArray()) >= 0
-                && !s.Contains(" Date") && !s.Contains(" Time") && !s.StartsWith("General", StringComparison.OrdinalIgnoreCase);
+                && s.IndexOf(" Date", StringComparison.OrdinalIgnoreCase) < 0 && s.IndexOf(" Time", StringComparison.OrdinalIgnoreCase) < 0 && !s.StartsWith("General", StringComparison.OrdinalIgnoreCase);
             if (dateStyle && !(expression is DateTime) && expression is string str && Information.IsDate(str)) expression = DateTime.Parse(str);
             if (dateStyle && expression is DateTime d) return d.ToString(DateTokens(s));
             return Strings.Format(expression, s);
