@@ -227,7 +227,7 @@ namespace Infragistics.Win.UltraWinTree
         public Override Override { get; } = new Override();
         public new UltraTreeNodesCollection Nodes => new UltraTreeNodesCollection(base.Nodes);
         public new UltraTreeNode Parent => base.Parent as UltraTreeNode;
-        public UltraTreeColumnSet ColumnSet => Override.ColumnSet ?? (TreeView as UltraTree)?.ColumnSettings.RootColumnSet;
+        public UltraTreeColumnSet ColumnSet => Override.ColumnSet ?? (TreeView is UltraTree t ? t.NodeLevelOverrides[Level].ColumnSet ?? t.ColumnSettings.RootColumnSet : null);
         public object DataKey { get; set; }
         public bool Selected { get => TreeView?.SelectedNode == this; set { if (value && TreeView != null) TreeView.SelectedNode = this; } }
         public bool Visible { get; set; } = true;
@@ -272,6 +272,7 @@ namespace Infragistics.Win.UltraWinTree
         public Appearance Appearance { get; set; } = new Appearance();
         public UltraTreeNode ActiveNode { get => SelectedNode as UltraTreeNode; set => SelectedNode = value; }
         public bool UseAppStyling { get; set; }
+        public new UIElementBorderStyle BorderStyle { get; set; }
         public List<TreeKeyActionMapping> KeyActionMappings { get; } = new List<TreeKeyActionMapping>();
         public void BeginInit() { }
         public void EndInit() { }
