@@ -208,6 +208,7 @@ Public Class clsCommonDB
     ''' </summary>
     Private Function ODBCDialect(ByVal v_strSQL As String) As String
         Dim l_objMatch As Match
+        If Regex.IsMatch(v_strSQL, "\bUNION\s+(ALL\s+)?SELECT\s+TOP\b", RegexOptions.IgnoreCase) Then v_strSQL = Regex.Replace(v_strSQL, "\bSELECT\s+(DISTINCT\s+)?TOP\s*\(?\s*(\d+)\s*\)?\s+((?:(?!\bUNION\b|\bORDER\s+BY\b).)*?)\s*(?=\bUNION\b|\bORDER\s+BY\b|$)", "(SELECT $1$3 LIMIT $2) ", RegexOptions.IgnoreCase Or RegexOptions.Singleline) ' TOP n in each part of a UNION limits that part
         l_objMatch = Regex.Match(v_strSQL, "^\s*SELECT\s+(DISTINCT\s+)?TOP\s*\(?\s*(\d+)\s*\)?\s+", RegexOptions.IgnoreCase)
         If l_objMatch.Success Then
             v_strSQL = "SELECT " & l_objMatch.Groups(1).Value & v_strSQL.Substring(l_objMatch.Length).TrimEnd(" "c, ";"c) & " LIMIT " & l_objMatch.Groups(2).Value
@@ -221,7 +222,7 @@ Public Class clsCommonDB
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bFROM\s+\w+)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' so does one ending in FROM table
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s[^()';]*\w)(?<!\b(UNION|ALL))\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in a plain WHERE
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s+[\w.]+\s*=\s*'[^']*')\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in WHERE column = 'value'
-        v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s(?:(?!\bINSERT\b)[^;])*[)'])\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in a WHERE ending in a parenthesis or a string
+        v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE[\s(](?:(?!\bINSERT\b)[^;])*[)'])\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in a WHERE ending in a parenthesis or a string
         v_strSQL = Regex.Replace(v_strSQL, "\)\s+(?=UPDATE\s)", "); ", RegexOptions.IgnoreCase) ' and an UPDATE after an INSERT's VALUES (...)
         ' T-SQL's "UPDATE alias SET ... FROM table alias JOIN ..." is MariaDB's "UPDATE table alias JOIN ... SET ...".
         v_strSQL = Regex.Replace(v_strSQL, "^\s*UPDATE\s+(\w+)\s+SET\s+((?:(?!\bSELECT\b).)*?)\s+FROM\s+((?:(?!\bWHERE\b).)*\b\1\b(?:(?!\bWHERE\b).)*?)(\s+WHERE\b.*)?$", "UPDATE $3 SET $2$4", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
@@ -234,6 +235,7 @@ Public Class clsCommonDB
         v_strSQL = Regex.Replace(v_strSQL, "\bcast\s*\(\s*'(TRUE|FALSE)'\s+as\s+bit\s*\)", Function(m) If(m.Groups(1).Value.ToUpper() = "TRUE", "1", "0"), RegexOptions.IgnoreCase) ' cast('TRUE' as bit)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*varchar\s*(?:\(\d+\)\s*)?,\s*([\w.]+)\s*,\s*101\s*\)", "DATE_FORMAT($1, '%m/%d/%Y')", RegexOptions.IgnoreCase)
+        v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*varchar\s*(?:\(\d+\)\s*)?,\s*('[^']*')\s*,\s*101\s*\)", "$1", RegexOptions.IgnoreCase) ' of a quoted text, the text itself
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d{4})/(\d\d)/(\d\d)( \d\d:\d\d:\d\d)?'\s*,\s*101\s*\)", "'$1-$2-$3$4'", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "(?<=(?:=|\bVALUES\s*\(.*[(,])\s*)'(\d{1,2}/\d{1,2}/\d{4}( \d{1,2}:\d\d:\d\d( [AP]M)?)?)'", Function(m) "'" & Date.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture).ToString("yyyy-MM-dd HH:mm:ss") & "'", RegexOptions.IgnoreCase) ' = 'm/d/yyyy [time]', a date as VB writes it, also as a value in VALUES (...)
         ' MaxValue, a column of the screen definitions, is a reserved word in MariaDB: quoted outside literals.

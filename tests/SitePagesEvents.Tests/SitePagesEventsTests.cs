@@ -327,6 +327,16 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
     }
 
     [Fact]
+    public void MobileActivityUpdateProductsSetsTheLinesQuantitiesAndListsThem()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        string Update(string products) => Call(client, "Mobile/mActivity.aspx/UpdateProducts", "{\"userString\":\"" + us + "\",\"activityID\":7,\"products\":\"" + products + "\"}");
+        Assert.Matches("<ActivitiesProductsID>31</ActivitiesProductsID>[\\s\\S]*<QTYOrdered>5</QTYOrdered>", Update("ID:31;QTY:5"));
+        Assert.Equal("5 600.0000", Scalar("SELECT CONCAT(QTYOrdered, ' ', TotalPrice) FROM Results_ActivitiesProducts WHERE ActivitiesProductsID = 31"));
+        Assert.Contains("Invalid Product Quantity - it must be a numeric value.", Update("ID:31;QTY:many"));
+    }
+
+    [Fact]
     public void MobileProductItemSearchFindsTheProductByEveryWordOfItsDescription()
     {
         var (client, us) = MobileUserWithAnActivity();
@@ -346,6 +356,16 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
         Assert.Contains("<Quote><DisplayName>Stone, Bo</DisplayName><LastName>Stone</LastName><QuoteID>" + id + "</QuoteID>", Call(client, "Mobile/mQuoteSearch.aspx/GetQuoteSearchResults",
             "{\"userString\":\"" + us + "\",\"quoteID\":\"\",\"contactID\":\"21\",\"afterDate\":\"\",\"beforeDate\":\"\",\"contactName\":\"\",\"shiptoName\":\"\"}"));
         Assert.Contains("Invalid ContactID", Call(client, "Mobile/mQuote.aspx/CreateQuote", "{\"userString\":\"" + us + "\",\"contactID\":999}"));
+    }
+
+    [Fact]
+    public void MobileQuoteIsCreatedFromAnActivityForItsContact()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        Sql("UPDATE Results_Activities SET CategoryCode = 'VIP' WHERE ActivityID = 7", "INSERT INTO Results_Activities (ActivityID, ActivityType, ContactID, Completed) VALUES (8, 'CALL', 0, 'N')");
+        var id = Regex.Match(Call(client, "Mobile/mQuote.aspx/CreateQuoteFromActivity", "{\"userString\":\"" + us + "\",\"activityID\":7}"), "\"d\":\"(\\d+)\"").Groups[1].Value;
+        Assert.Equal("21 VIP", Scalar("SELECT CONCAT(ContactID, ' ', CategoryCode) FROM Results_Quotes WHERE QuoteID = " + id));
+        Assert.Contains("Invalid ContactID", Call(client, "Mobile/mQuote.aspx/CreateQuoteFromActivity", "{\"userString\":\"" + us + "\",\"activityID\":8}"));
     }
 
     [Fact]
@@ -545,6 +565,31 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
         Assert.Contains("\"d\":true", Call(client, "Mobile/mActivity.aspx/DeleteActivityDocument", "{\"userString\":\"" + us + "\",\"documentID\":61}"));
         Assert.False(File.Exists(file));
         Assert.Equal(1L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Results_Documents")));
+    }
+
+    [Fact]
+    public void MobileActivityTimerStartsAndStopsWithItsDuration()
+    {
+        var (client, us) = MobileUserWithAnActivity();
+        Sql("UPDATE Results_Activities SET DurationTotal = 30, TimerHasRun = 0 WHERE ActivityID = 7");
+        Call(client, "Mobile/mActivity.aspx/StartTime", "{\"userString\":\"" + us + "\",\"activityID\":7,\"startDateTime\":\"2026-03-02 08:00\",\"accuracy\":\"0\",\"latitude\":\"0\",\"longitude\":\"0\",\"altitude\":\"0\"}");
+        Assert.Equal("2026-03-02 08:00:00 2026-03-02 08:30:00 1 1", Scalar("SELECT CONCAT(StartDateTime, ' ', EndDateTime, ' ', ActivityProgress, ' ', TimerHasRun) FROM Results_Activities WHERE ActivityID = 7"));
+        Sql("UPDATE Results_Activities SET TimerStart = StartDateTime WHERE ActivityID = 7"); // the timer ran from the start
+        Call(client, "Mobile/mActivity.aspx/StopTime", "{\"userString\":\"" + us + "\",\"activityID\":7,\"endDateTime\":\"2026-03-02 09:15\",\"accuracy\":\"0\",\"latitude\":\"0\",\"longitude\":\"0\",\"altitude\":\"0\"}");
+        Assert.Equal("2026-03-02 09:15:00 2 1 15 75", Scalar("SELECT CONCAT(EndDateTime, ' ', ActivityProgress, ' ', DurationHours, ' ', DurationMinutes, ' ', DurationTotal) FROM Results_Activities WHERE ActivityID = 7"));
+    }
+
+    [Fact]
+    public void MobileActivityAvailableFindsTheUnassignedActivitiesOfNearbyContactsAndAssociates()
+    {
+        var (client, us) = MobileUserWithAnActivity(); // activity 7 is assigned, so it isn't available
+        Sql("UPDATE Results_Contacts SET Latitude = 39.78, Longitude = -89.65, GeocodeStatusID = 1 WHERE ContactID = 21",
+            "INSERT INTO Results_ContactAssociates (AssociateID, ContactID, DisplayName, Latitude, Longitude, GeocodeStatusID) VALUES (41, 21, 'Depot', 39.8, -89.6, 1)",
+            "INSERT INTO Results_Activities (ActivityID, ActivityType, Description, StartDateTime, AssignedTo, ContactID, AssociateID, Completed) " +
+            "VALUES (8, 'CALL', 'Open call', '2026-03-02 09:00', '', 21, NULL, 'N'), (9, 'CALL', 'Depot call', '2026-03-03 09:00', NULL, 21, 41, 'N')");
+        var found = Call(client, "Mobile/mActivityAvailable.aspx/GetActivityAvailableResults", "{\"userString\":\"" + us + "\",\"userLatitude\":39.79,\"userLongitude\":-89.64,\"distance\":10,\"activityType\":\"unselected\",\"activityStartDate\":\"\"}");
+        Assert.Matches("Count=\"2\"[\\s\\S]*<ActivityID>8</ActivityID>[\\s\\S]*<ActivityID>9</ActivityID>", found);
+        Assert.DoesNotContain("<ActivityID>7</ActivityID>", found);
     }
 
     [Fact]
