@@ -57,7 +57,7 @@ public class ExchangeTests
             Assert.Contains(Desk.Seen, s => s.Contains("A total of  " + count + " Record(s) are ready to be exported."));
             var lines = File.ReadAllLines(file);
             Assert.Equal(count + 1, lines.Length);
-            Assert.StartsWith("RowID,ContactID,", lines[0]);
+            Assert.StartsWith("RowID,ContactID,", lines[0], StringComparison.OrdinalIgnoreCase);   // (the framework API, once started, keys the table as contactid)
             Assert.Contains(lines, l => l.Contains(",9921,") && l.Contains("Export, Eve") && l.Contains("Lyon"));
             Assert.Contains(Desk.Seen, s => s.Contains("Export Complete."));
         }
