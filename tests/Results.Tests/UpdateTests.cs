@@ -9,6 +9,10 @@ public class UpdateTests
     [Fact]
     public void A_newer_release_on_the_update_endpoint_is_offered_and_a_critical_one_marked()
     {
+        // Mono's System.Web, once an earlier test has used it, stands its web configuration in for the test host's app config
+        // (where OverrideEndpoint is): the host's is put back.
+        typeof(System.Configuration.ConfigurationManager).GetField("configSystem", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Static)
+            .SetValue(null, System.Activator.CreateInstance(typeof(System.Configuration.ConfigurationManager).Assembly.GetType("System.Configuration.ClientConfigurationSystem"), true));
         var folder = Path.Combine(Path.GetTempPath(), "h22-updates");
         if (File.Exists(Path.Combine(folder, "latest.json"))) File.Delete(Path.Combine(folder, "latest.json"));
         // Refused connection: no endpoint answers, so no update is offered.
