@@ -337,7 +337,7 @@ Public Class AppointmentItem
                     End If
 
                 Case 1
-                    LoadActivityRecord("CHANGE_RECURRENCE_PRIORITY", appointmentID, priority, "", Nothing, 0, "", "", 0, 0, "", "", "", 0, "", 0, 0, 0, "", "", "", 0, "", "", "", "", -9999, "", "", 0, "", "")
+                    LoadActivityRecord("CHANGE_RECURRENCE_PRIORITY", RecurrenceID, priority, "", Nothing, 0, "", "", 0, 0, "", "", "", 0, "", 0, 0, 0, "", "", "", 0, "", "", "", "", -9999, "", "", 0, "", "")
 
             End Select
         End If

@@ -282,8 +282,11 @@ namespace Infragistics.Win.UltraWinSchedule
                 var a = new Appointment(Convert.ToDateTime(Get(StartDateTimeMember)), Convert.ToDateTime(Get(EndDateTimeMember)))
                 {
                     Subject = Convert.ToString(Get(SubjectMember)), Description = Convert.ToString(Get(DescriptionMember)), Location = Convert.ToString(Get(LocationMember)),
-                    OwnerKey = Convert.ToString(Get(OwnerKeyMember)), DataKey = Get(DataKeyMember), AllDayEvent = Get(AllDayEventMember) is bool b && b
+                    OwnerKey = Convert.ToString(Get(OwnerKeyMember)), DataKey = Get(DataKeyMember), AllDayEvent = Get(AllDayEventMember) is bool b && b, BindingListObject = item
                 };
+                a.Reminder.Enabled = Get(ReminderEnabledMember) is bool r && r;
+                if (Get(ReminderIntervalMember) is object n) a.Reminder.DisplayInterval = Convert.ToInt32(n);
+                if (Get(ReminderUnitsMember) is object u) a.Reminder.DisplayIntervalUnits = (DisplayIntervalUnits)Convert.ToInt32(u);
                 bound.Add(a);
                 Info.Appointments.Add(a);
             }
@@ -302,7 +305,18 @@ namespace Infragistics.Win.UltraWinSchedule
         public string DataKeyMember { get; set; }
         public Control BindingContextControl { get; set; }
         public BindingContext BindingContext { get; set; }
-        public void RefreshData() { }
+        // Makes the calendar's owners from the bound list's items, read through the member names.
+        public void RefreshData()
+        {
+            if (Info == null || !(DataSource is IEnumerable items)) return;
+            foreach (var item in items)
+            {
+                var props = TypeDescriptor.GetProperties(item);
+                object Get(string member) => string.IsNullOrEmpty(member) ? null : props[member]?.GetValue(item);
+                Info.Owners.Add(new Owner(Convert.ToString(Get(KeyMember)), Convert.ToString(Get(NameMember))) { Visible = !(Get(VisibleMember) is bool v) || v, DataKey = Get(DataKeyMember), BindingListObject = item });
+            }
+        }
+        internal UltraCalendarInfo Info;
         public void SetDataBinding(object ds, string member) { DataSource = ds; DataMember = member; }
     }
 
@@ -310,7 +324,7 @@ namespace Infragistics.Win.UltraWinSchedule
     {
         private readonly Dictionary<DateTime, Day> days = new Dictionary<DateTime, Day>();
         private Day active;
-        public UltraCalendarInfo() { Appointments = new AppointmentsCollection { Info = this }; DataBindingsForAppointments = new AppointmentsDataBinding { Info = this }; SelectedDateRanges = new SelectedDateRanges { Info = this }; AlternateSelectedDateRanges = new SelectedDateRanges { Info = this }; }
+        public UltraCalendarInfo() { Appointments = new AppointmentsCollection { Info = this }; DataBindingsForAppointments = new AppointmentsDataBinding { Info = this }; DataBindingsForOwners = new OwnersDataBinding { Info = this }; SelectedDateRanges = new SelectedDateRanges { Info = this }; AlternateSelectedDateRanges = new SelectedDateRanges { Info = this }; }
         public UltraCalendarInfo(IContainer c) : this() { c?.Add(this); }
         public AppointmentsCollection Appointments { get; }
         public OwnersCollection Owners { get; } = new OwnersCollection();
@@ -319,7 +333,7 @@ namespace Infragistics.Win.UltraWinSchedule
         public SelectedAppointmentsCollection SelectedAppointments { get; } = new SelectedAppointmentsCollection();
         public DaysOfWeekCollection DaysOfWeek { get; } = new DaysOfWeekCollection();
         public AppointmentsDataBinding DataBindingsForAppointments { get; }
-        public OwnersDataBinding DataBindingsForOwners { get; } = new OwnersDataBinding();
+        public OwnersDataBinding DataBindingsForOwners { get; }
         public Day ActiveDay { get => active ?? (active = GetDay(DateTime.Today, true)); set { if (value != null && active != null && value.Date == active.Date) return; active = value; AfterActiveDayChanged?.Invoke(this, new AfterActiveDayChangedEventArgs(value)); Changed(); } }
         public System.DayOfWeek FirstDayOfWeek { get; set; } = System.DayOfWeek.Sunday;
         public System.DayOfWeek FirstDayOfWeekResolved => FirstDayOfWeek;
