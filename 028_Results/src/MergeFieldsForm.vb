@@ -155,8 +155,9 @@ Friend Class MergeFieldsForm
 
 		MergeFieldsTable = MakeFieldsTable()
 		' Load depends on Owner being a LettersForm and on TableNumber being set before the form
-		' is shown.
-		oWordProcessor = TryCast(Me.Owner, LettersForm)
+		' is shown. A letters form shown as a tab is an MDI child, and ShowDialog hands ownership
+		' to its MDI parent, so the parent's active tab is taken then.
+		oWordProcessor = TryCast(If(Me.Owner IsNot Nothing AndAlso Me.Owner.IsMdiContainer, Me.Owner.ActiveMdiChild, Me.Owner), LettersForm)
 		FieldsArray = New CommonDBLayer.Arrayset
 		Call oWordProcessor.LoadMergeFields(TableNumber, FieldsArray, False, MergeFieldsTable)
 		For Each DR In MergeFieldsTable.Rows
