@@ -477,3 +477,5 @@ CREATE TABLE IF NOT EXISTS Results_QuoteResources (QuoteResourceID Int AUTO_INCR
 ALTER TABLE Results_ContactCategories ADD COLUMN IF NOT EXISTS BilledInvoiceID Int;
 -- (TimeBillingForm through SWResults.SetActivityProductFromActivityType: the assignee's default product.)
 ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS TSDefaultProductCode VarChar(30);
+-- 028_Results QuickBooks customer export (QBIExportCustomersVendorsForm: the sales reps matched to QuickBooks).
+ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS QBI_QBSalesRepListID VarChar(36);

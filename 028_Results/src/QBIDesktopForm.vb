@@ -1,5 +1,6 @@
 ' QBIDesktopForm: the accounting link's hub (held nowhere; written from its callers). It shows the
-' last-run date of each menu job (UpdateMenuButtonDates, keyed by g_intDoingWhat) and the recalc
+' last-run date of each menu job (UpdateMenuButtonDates, keyed by g_intDoingWhat), starts the export of
+' customers and of products (QBIMain.QBIExportCustVend and QBIExportProducts, menu jobs 10 and 11) and holds the recalc
 ' panel that RecalcAnInvoice drives: a transaction's totals from its detail lines, then its contact's.
 Imports LorraTia.Results.Framework
 
@@ -13,6 +14,8 @@ Public Class QBIDesktopForm
     Public WithEvents cmdUpdateInv As New Button With {.Text = "Update Invoice"}
     Public WithEvents cmdUpdateContact As New Button With {.Text = "Update Contact"}
     Public WithEvents cmdAllInvoiceFix As New Button With {.Text = "Fix All Invoices"}
+    Public WithEvents cmdExportCustVend As New Button With {.Text = "Export Customers, Vendors and Employees", .AutoSize = True}
+    Public WithEvents cmdExportProducts As New Button With {.Text = "Export Products", .AutoSize = True}
     Public lstMenuDates As New ListBox With {.Dock = DockStyle.Fill}
     ' Header table, detail table, key and amount column of each transaction type.
     Private Shared ReadOnly s_Types As String(,) = {
@@ -31,7 +34,7 @@ Public Class QBIDesktopForm
         Next
         cboTransType.SelectedIndex = 0
         pnl.Controls.AddRange(New Control() {cboTransType, New Label With {.Text = "ID", .AutoSize = True}, txtInvoiceID,
-            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix})
+            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts})
         Controls.Add(lstMenuDates)
         Controls.Add(pnl)
         For i = 1 To 23
@@ -93,6 +96,16 @@ Public Class QBIDesktopForm
         Dim ytdPaid = Val(SWUtilities.CharacterCheck(DatabaseHelper.ReadScalar("SELECT SUM(PaymentAmount) FROM Results_Payments WHERE ContactID = @cid AND YEAR(PaymentDate) = @y", p)))
         DatabaseHelper.Command("UPDATE Results_Contacts SET InvYTDBilled = @yb, InvYTDPaid = @yp, InvHTDBilled = @hb, InvHTDPaid = @hp, InvBalanceDue = @bal WHERE ContactID = @cid",
             New Dictionary(Of String, Object) From {{"@yb", ytdBilled}, {"@yp", ytdPaid}, {"@hb", billed}, {"@hp", paid}, {"@bal", billed - paid}, {"@cid", p("@cid")}})
+    End Sub
+
+    ''' <summary>Menu job 10: the export of contacts to the accounting program's customer, vendor and employee lists.</summary>
+    Public Sub cmdExportCustVend_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExportCustVend.Click
+        QBIMain.QBIExportCustVend()
+    End Sub
+
+    ''' <summary>Menu job 11: the export of products to the accounting program's item list.</summary>
+    Public Sub cmdExportProducts_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExportProducts.Click
+        QBIMain.QBIExportProducts()
     End Sub
 
     ''' <summary>Recalculates every invoice and its contact.</summary>

@@ -1,6 +1,8 @@
 // Stand-in for the QuickBooks qbXML request processor (QBXMLRP2Lib). QuickBooks is a host program, so this is a plain
 // stand-in: it opens no company file and answers qbXML requests from the records it holds. An ...AddRq stores the
-// record (with a new ListID/TxnID) and a ...QueryRq returns the stored records of that type.
+// record (with a new ListID/TxnID), a ...ModRq changes the stored record of that ListID/TxnID when its EditSequence is
+// current, and a ...QueryRq returns the stored records of that type (those of a given FullName/ListID when one is asked).
+// List names are unique across the name lists, as in QuickBooks (an add of a name in use is refused with 3100).
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -40,31 +42,69 @@ namespace QBXMLRP2Lib
             var msgs = XDocument.Parse(inputRequest).Descendants("QBXMLMsgsRq").FirstOrDefault();
             foreach (var rq in msgs?.Elements() ?? Enumerable.Empty<XElement>())
             {
-                var name = rq.Name.LocalName; if (!name.EndsWith("Rq")) continue;
-                var kind = name.Substring(0, name.Length - 2);
+                var rqName = rq.Name.LocalName; if (!rqName.EndsWith("Rq")) continue;
+                var kind = rqName.Substring(0, rqName.Length - 2);
                 var r = new XElement(kind + "Rs", new XAttribute("requestID", (string)rq.Attribute("requestID") ?? "0"));
-                if (kind.EndsWith("Add"))
+                if (kind.EndsWith("Add") || kind.EndsWith("Mod"))
                 {
                     var type = kind.Substring(0, kind.Length - 3);
                     var data = rq.Element(kind) ?? new XElement(kind);
-                    var ret = new XElement(type + "Ret", new XElement(type.Contains("Invoice") || type.Contains("Order") || type.Contains("Payment") || type.Contains("Bill") || type.Contains("Check") || type.Contains("Receipt") || type.Contains("Estimate") ? "TxnID" : "ListID", Guid.NewGuid().ToString("N").Substring(0, 16)),
-                        new XElement("TimeCreated", DateTime.Now.ToString("s")), new XElement("EditSequence", "1"), data.Elements());
+                    var txn = type.Contains("Invoice") || type.Contains("Order") || type.Contains("Payment") || type.Contains("Bill") || type.Contains("Check") || type.Contains("Receipt") || type.Contains("Estimate");
+                    var idTag = txn ? "TxnID" : "ListID";
                     if (!held.TryGetValue(type, out var list)) held[type] = list = new List<XElement>();
-                    list.Add(ret); r.Add(Status(0, "Status OK"), ret);
+                    var name = (string)data.Element("Name");
+                    var sameName = txn || name == null ? null : held.Where(h => Names.Contains(h.Key)).SelectMany(h => h.Value).FirstOrDefault(x => string.Equals((string)x.Element("Name"), name, StringComparison.OrdinalIgnoreCase));
+                    if (kind.EndsWith("Add"))
+                    {
+                        if (sameName != null) { r.Add(Status(3100, "The name \"" + name + "\" of the list element is already in use.")); rs.Add(MoveStatus(r)); continue; }
+                        var ret = new XElement(type + "Ret", new XElement(idTag, (++next).ToString("X8") + "-" + Stamp()),
+                            new XElement("TimeCreated", DateTime.Now.ToString("s")), new XElement("TimeModified", DateTime.Now.ToString("s")), new XElement("EditSequence", Stamp()));
+                        if (name != null) ret.Add(new XElement("Name", name), new XElement("FullName", name));
+                        if (name != null && data.Element("IsActive") == null) ret.Add(new XElement("IsActive", "true"));
+                        ret.Add(data.Elements().Where(e => e.Name != "Name"));
+                        list.Add(ret); r.Add(Status(0, "Status OK"), ret);
+                    }
+                    else
+                    {
+                        var id = (string)data.Element(idTag);
+                        var ret = list.FirstOrDefault(x => (string)x.Element(idTag) == id);
+                        if (ret == null) r.Add(Status(3000, "The given object ID \"" + id + "\" in the field \"list id\" is invalid."));
+                        else if ((string)data.Element("EditSequence") != (string)ret.Element("EditSequence")) r.Add(Status(3200, "The provided edit sequence \"" + (string)data.Element("EditSequence") + "\" is out-of-date. "));
+                        else if (sameName != null && sameName != ret) r.Add(Status(3100, "The name \"" + name + "\" of the list element is already in use."));
+                        else
+                        {
+                            foreach (var e in data.Elements().Where(e => e.Name != idTag && e.Name != "EditSequence"))
+                            {
+                                ret.Element(e.Name)?.Remove();
+                                ret.Add(e);
+                                if (e.Name == "Name") ret.Element("FullName").Value = e.Value;
+                            }
+                            ret.Element("TimeModified").Value = DateTime.Now.ToString("s");
+                            ret.Element("EditSequence").Value = Stamp();
+                            r.Add(Status(0, "Status OK"), ret);
+                        }
+                    }
                 }
                 else if (kind.EndsWith("Query"))
                 {
                     var type = kind.Substring(0, kind.Length - 5);
+                    var names = rq.Elements("FullName").Select(e => e.Value).Concat(rq.Elements("ListID").Select(e => e.Value)).ToList();
+                    var found = held.TryGetValue(type, out var list) ? list.Where(x => names.Count == 0 || names.Contains((string)x.Element("FullName")) || names.Contains((string)x.Element("ListID"))).ToList() : new List<XElement>();
                     if (type == "Host") r.Add(Status(0, "Status OK"), new XElement("HostRet", new XElement("ProductName", "QuickBooks stand-in"), new XElement("SupportedQBXMLVersion", "2.0"), new XElement("SupportedQBXMLVersion", "13.0"), new XElement("QBFileMode", "MultiUser")));
-                    else if (held.TryGetValue(type, out var list) && list.Count > 0) r.Add(Status(0, "Status OK"), list);
+                    else if (found.Count > 0) r.Add(Status(0, "Status OK"), found);
                     else r.Add(Status(1, "A query request did not find a matching object in QuickBooks"));
                 }
                 else r.Add(Status(0, "Status OK"));
                 rs.Add(MoveStatus(r));
             }
-            return new XDeclaration("1.0", null, null) + "\n" + new XElement("QBXML", rs);
+            // Each line ends in a line feed, the last one too, as QuickBooks writes it.
+            return new XDeclaration("1.0", null, null) + "\n" + new XElement("QBXML", rs) + "\n";
         }
-        private static XElement Status(int code, string msg) => new XElement("_status", new XAttribute("statusCode", code), new XAttribute("statusSeverity", code == 0 ? "Info" : "Warn"), new XAttribute("statusMessage", msg));
+        // The name lists share one name space in QuickBooks.
+        private static readonly string[] Names = { "Customer", "Vendor", "Employee", "OtherName" };
+        private static int next;
+        private static string Stamp() => (DateTime.UtcNow.Ticks / 10000000 - 62135596800L + next).ToString();
+        private static XElement Status(int code, string msg) => new XElement("_status", new XAttribute("statusCode", code), new XAttribute("statusSeverity", code == 0 ? "Info" : code == 1 ? "Info" : code < 3000 ? "Warn" : "Error"), new XAttribute("statusMessage", msg));
         private static XElement MoveStatus(XElement r) { var s = r.Element("_status"); s.Remove(); foreach (var a in s.Attributes()) r.Add(new XAttribute(a)); return r; }
     }
 }
