@@ -461,6 +461,8 @@ CREATE TABLE IF NOT EXISTS Lookup_ProductLocations (Code VarChar(20) PRIMARY KEY
 CREATE TABLE IF NOT EXISTS Lookup_ContactAssociateTypes (Code VarChar(20) PRIMARY KEY, Description VarChar(100));
 ALTER TABLE Results_SystemConfiguration ADD COLUMN IF NOT EXISTS ActivityEmailSubject VarChar(254), ADD COLUMN IF NOT EXISTS ActivityEmailBody Text, ADD COLUMN IF NOT EXISTS InvoiceEmailSubject VarChar(254), ADD COLUMN IF NOT EXISTS InvoiceEmailBody Text, ADD COLUMN IF NOT EXISTS QuoteEmailSubject VarChar(254), ADD COLUMN IF NOT EXISTS QuoteEmailBody Text;
 CREATE FUNCTION IF NOT EXISTS STR(n Double, len Int, decimals Int) RETURNS VarChar(255) DETERMINISTIC RETURN LPAD(REPLACE(FORMAT(n, decimals), ',', ''), len, ' ');
+-- 061 clsTSheets (the mobile activity timer): the TSheets custom fields a new timesheet carries (types as 034's lookup_tsheetscustomfields).
+CREATE TABLE IF NOT EXISTS Lookup_TSheetsCustomFields (Name VarChar(50) NOT NULL, Customfield_id Int NOT NULL, Short_code VarChar(50) NOT NULL, Active Bit NOT NULL, Last_modified DateTime NOT NULL, Created DateTime NOT NULL, LastImport DateTime NOT NULL);
 
 -- 028_Results DORLEDEX split editor (DORLEDEX_SplitEditor: the split types, and each sub-type's split rows with their class and missionary flag).
 CREATE TABLE IF NOT EXISTS DORLEDEX_Types (SplitType VarChar(50) PRIMARY KEY, TypeDescription VarChar(255), TypeDeactivated VarChar(1), UpdatedOn DateTime, UpdatedBy VarChar(20));

@@ -68,7 +68,7 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
             "VALUES ('BH2014', 'Spring Banquet', '2030-03-01', '2000-01-01', '2099-12-31', '')");
     }
 
-    static void Sql(params string[] commands)
+    internal static void Sql(params string[] commands)
     {
         using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results"))
         {
@@ -77,7 +77,7 @@ public class SitePagesEventsTests : IClassFixture<EventsSite>
         }
     }
 
-    static object Scalar(string sql)
+    internal static object Scalar(string sql)
     {
         using (var db = new OdbcConnection("DSN=Results;UID=results;PWD=results")) { db.Open(); return new OdbcCommand(sql, db).ExecuteScalar(); }
     }
