@@ -513,6 +513,11 @@ Partial Public Class BaseGridControl
 
     End Sub
 
+    ' A caption alone (the invoices' ContactType) makes a text column.
+    Public Sub SetColumn(fieldName As String, headerText As String)
+        SetColumn(fieldName, headerText, ColumnType.Text)
+    End Sub
+
     Public Sub SetColumn(fieldName As String, headerText As String, columnType As ColumnType, Optional [readOnly] As Boolean = True)
 
         SetColumn(fieldName, headerText, columnType, -1, True, False, HAlign.Default, False)

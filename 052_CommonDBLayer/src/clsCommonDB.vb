@@ -231,6 +231,7 @@ Public Class clsCommonDB
         v_strSQL = Regex.Replace(v_strSQL, "\bSELECT\s+'(\w+)'\s*=\s*(case\b.*?\bend)\b", "SELECT $2 AS $1", RegexOptions.IgnoreCase Or RegexOptions.Singleline) ' so is "SELECT 'Name' = CASE ... END"
         If Regex.IsMatch(v_strSQL, "\bUNION\s+ALL\b", RegexOptions.IgnoreCase) Then v_strSQL = Regex.Replace(v_strSQL, "''\s+AS\s+(\w+ID)\b", "0 AS $1", RegexOptions.IgnoreCase) ' T-SQL types a blank '' unioned with an ID column as 0
         v_strSQL = Regex.Replace(v_strSQL, "\bIsNull\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
+        v_strSQL = Regex.Replace(v_strSQL, "\bDateAdd\s*\(\s*(day|month|year)\s*,\s*([^,()]+?)\s*,\s*([^,()]+?)\s*\)", "DATE_ADD($3, INTERVAL $2 $1)", RegexOptions.IgnoreCase) ' DateAdd(day, n, date)
         v_strSQL = Regex.Replace(v_strSQL, "\bAS\s+n?varchar\s*\)", "AS CHAR)", RegexOptions.IgnoreCase) ' CAST(x AS varchar)
         v_strSQL = Regex.Replace(v_strSQL, "\bcast\s*\(\s*'(TRUE|FALSE)'\s+as\s+bit\s*\)", Function(m) If(m.Groups(1).Value.ToUpper() = "TRUE", "1", "0"), RegexOptions.IgnoreCase) ' cast('TRUE' as bit)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d\d)/(\d\d)/(\d{4})( \d\d:\d\d:\d\d)?(:\d+)?'\s*,\s*101\s*\)", "'$3-$1-$2$4'", RegexOptions.IgnoreCase)

@@ -328,7 +328,7 @@ namespace Infragistics.Win.UltraWinDock
         public DockablePaneSettings Settings { get; } = new DockablePaneSettings();
         public void Close() { Closed = true; }
         public void Show() { Closed = false; }
-        public void Activate() { Closed = false; }
+        public void Activate() { Closed = false; if (this is DockableControlPane c && c.Control?.Parent is TabPage page && page.Parent is TabControl tabs) tabs.SelectedTab = page; }   // brings its tab to the front
         public void Unpin() { Pinned = false; }
         public void Pin() { Pinned = true; }
     }
@@ -393,6 +393,7 @@ namespace Infragistics.Win.UltraWinDock
         // (several panes of an area share a tab control).
         public void EndUpdate()
         {
+            foreach (var p in ControlPanes) p.Manager = this;   // a pane's manager is the one that holds it
             if (HostControl == null) return;
             foreach (var area in DockAreas.Where(a => placed.Add(a)))
             {

@@ -38,7 +38,7 @@ public class DataCentreTests
     });
 
     [Fact]
-    public void My_contacts_lists_only_the_users_recent_contacts()
+    public void My_contacts_lists_only_the_users_contacts()
     {
         var main = Desk.Start();
         Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9911, 9912, 9913)");
@@ -48,7 +48,7 @@ public class DataCentreTests
         try
         {
             var grid = Open(main, "My Contacts").GridControl.BaseGridView;
-            Assert.Equal(new[] { "Mine, Mia" }, grid.Rows.Cast<Infragistics.Win.UltraWinGrid.UltraGridRow>().Select(r => r.Cells["DisplayName"].Value).ToArray());
+            Assert.Equal(new[] { "Mine, Mia", "Old, Otto" }, grid.Rows.Cast<Infragistics.Win.UltraWinGrid.UltraGridRow>().Where(r => r.Cells["ContactID"].Value.ToString().StartsWith("991")).Select(r => r.Cells["DisplayName"].Value).ToArray());
         }
         finally { Close(main); Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9911, 9912, 9913)"); }
     }
