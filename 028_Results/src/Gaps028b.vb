@@ -137,17 +137,71 @@ Partial Public Class DORLEDEX_Remittance
 End Class
 
 Partial Public Class CombineContactsForm
-    ''' <summary>The contacts being combined, side by side in ug1.</summary>
+    ' The contact fields offered for the merge, a row each. The fields FixData works out (soundex keys,
+    ' phone list, city line) are blanked by the update (m_strBlankFields) and recalculated after it.
+    Private Const c_strFields As String = "DisplayName,FullName,Prefix,FirstName,MiddleName,LastName,Suffix,Salutation,JobTitle,CompanyName," &
+        "AddressLine1,AddressLine2,AddressLine3,City,State,ZipCode,Country,PhoneWork,PhoneWorkExt,PhoneHome,PhoneHomeExt,PhoneFax,PhoneFaxExt," &
+        "PhoneMobile,PhoneMobileExt,PhonePager,PhonePagerExt,PhoneOther,PhoneOtherExt,Email,Email2,IMAddress,WebSite,MailingCode,ContactType," &
+        "ContactSource,Territory,AssignedTo,ContactSalesRep,Event01Date,Event02Date,Event03Date,Event04Date,Remarks,Notes"
+
+    ''' <summary>The contacts side by side in ug1: column 0 names the row, then a check and a text column a contact.
+    ''' Row 0 holds the "From ID" headers (its check picks the destination), row 1 the associate type of a contact
+    ''' kept as an associate, the other rows a field each.</summary>
     Private Sub LoadGrid()
+        Dim V As Object = Nothing, colDefs As Object = New ArrayList, assocDefs As Object = New ArrayList, none As Object = Nothing
         Dim tbl As New DataTable("Contacts")
-        For Each id In m_intContacts
-            Dim rows = DatabaseHelper.Read("SELECT * FROM Results_Contacts WHERE ContactID = @id", New Dictionary(Of String, Object) From {{"@id", CInt(id)}})
-            For Each r In rows
-                For Each k In r.Keys
-                    If Not tbl.Columns.Contains(k) Then tbl.Columns.Add(k, GetType(Object))
-                Next
-                tbl.Rows.Add(r.Keys.Select(Function(k) If(r(k), DBNull.Value)).ToArray())
+        Dim I, J, K As Int32
+        CommonDB.OpenSQL("SELECT * FROM Results_ContactAssociates WHERE 1 = 0", none, assocDefs)
+        CommonDB.OpenSQL("SELECT ContactID," & c_strFields & " FROM Results_Contacts WHERE 1 = 0", V, colDefs)
+        tbl.Columns.Add("Field", GetType(String))
+        For J = 0 To m_CountOfContacts - 1
+            tbl.Columns.Add("Check" & J, GetType(Boolean))
+            tbl.Columns.Add("ID" & J, GetType(String))
+        Next
+        m_intCols = tbl.Columns.Count
+        tbl.Rows.Add(tbl.NewRow())
+        tbl.Rows.Add(tbl.NewRow())
+        tbl.Rows(1)(0) = "Associate Type"
+        m_strFields(1) = "AssociateType" : m_intMaxLength(1) = 20
+        m_strTables = "A" : m_strAllowEdits = "Y" : m_strConcatenate = "N"
+        For I = 1 To UBound(colDefs, 1)
+            tbl.Rows.Add(tbl.NewRow())
+            m_strFields(I + 1) = colDefs(I, 0)
+            tbl.Rows(I + 1)(0) = colDefs(I, 0)
+            Select Case CInt(colDefs(I, 1))
+                Case TypeCode.DateTime : m_intMaxLength(I + 1) = -2
+                Case TypeCode.String : m_intMaxLength(I + 1) = Math.Max(CInt(colDefs(I, 2)), 1)
+                Case Else : m_intMaxLength(I + 1) = -1
+            End Select
+            m_strTables &= "C"
+            For K = 0 To UBound(assocDefs, 1)
+                If StrComp(assocDefs(K, 0), colDefs(I, 0), CompareMethod.Text) = 0 Then Mid(m_strTables, I + 1, 1) = "B"
             Next
+            m_strAllowEdits &= IIf(m_intMaxLength(I + 1) > 0, "Y", "N")
+            m_strConcatenate &= IIf(InStr(",Remarks,Notes,", "," & colDefs(I, 0) & ",", CompareMethod.Text) > 0, "Y", "N")
+        Next
+        For J = 0 To m_CountOfContacts - 1
+            tbl.Rows(0)(2 * J + 2) = "From " & m_intContacts(J)
+            For I = 0 To tbl.Rows.Count - 1
+                tbl.Rows(I)(2 * J + 1) = False
+            Next
+            For Each r In DatabaseHelper.Read("SELECT " & c_strFields & " FROM Results_Contacts WHERE ContactID = @id", New Dictionary(Of String, Object) From {{"@id", CInt(m_intContacts(J))}})
+                For I = 1 To UBound(colDefs, 1)
+                    If r(colDefs(I, 0)) IsNot Nothing AndAlso Not IsDBNull(r(colDefs(I, 0))) Then tbl.Rows(I + 1)(2 * J + 2) = Trim(CStr(r(colDefs(I, 0))))
+                Next
+            Next
+        Next
+        m_strBlankFields = "SoundExFirstName = NULL, SoundExLastName = NULL, SoundExCompanyName = NULL, AllPhoneNumbers = NULL, CityStateZip = NULL"
+        ' The tables whose rows move to the destination contact, and those that also name the associate.
+        m_strTablesWithID(0, 0) = 0 : m_strAssocTblsWithID(0, 0) = 0
+        For Each t In Split("Results_Activities,Results_ActivitiesProducts,Results_ContactAssociates,Results_ContactCategories,Results_Documents,Results_Expenses," &
+                "Results_Orders,Results_OrdersDetail,Results_Payments,Results_Projects,Results_PurchaseOrders,Results_Quotes,Results_SalesOrders", ",")
+            I = Val(m_strTablesWithID(0, 0)) + 1
+            m_strTablesWithID(0, 0) = I : m_strTablesWithID(I, 1) = t : m_strTablesWithID(I, 2) = "ContactID"
+        Next
+        For Each t In Split("Results_Activities,Results_Documents,Results_Payments,Results_Projects", ",")
+            I = Val(m_strAssocTblsWithID(0, 0)) + 1
+            m_strAssocTblsWithID(0, 0) = I : m_strAssocTblsWithID(I, 1) = t : m_strAssocTblsWithID(I, 2) = "AssociateID"
         Next
         ug1.DataSource = tbl
     End Sub

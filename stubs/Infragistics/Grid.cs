@@ -379,7 +379,12 @@ namespace Infragistics.Win.UltraWinGrid
         }
         internal bool sortDesc;
         private CheckState headerChecked;
-        public CheckState GetHeaderCheckedState(RowsCollection rows) => headerChecked;
+        // The header box follows the column's cells, as with the real grid's default synchronization.
+        public CheckState GetHeaderCheckedState(RowsCollection rows)
+        {
+            var v = rows.GetAllNonGroupByRows().Select(r => r.Cells[this].Value is bool b && b).ToList();
+            return !v.Contains(true) ? headerChecked : v.Contains(false) ? CheckState.Indeterminate : CheckState.Checked;
+        }
         public int CalculateAutoResizeWidth(PerformAutoSizeType type, bool includeHeader) => Column == null ? Width : Column.GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, true);
         public bool Selected { get => Column?.Selected ?? false; set { if (Column != null) Column.Selected = value; } }
         public override string ToString() => Key;
