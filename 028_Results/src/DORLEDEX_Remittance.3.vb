@@ -324,7 +324,7 @@ PROC_ERR:
                     Else
                     End If
                     SplitIDSelected(ug2.Rows(l_intRow).Cells(ContribTypeCol).Value, ug2.Rows(l_intRow).Cells(ContribSubTypeCol).Value, False)
-                    IncDecNoEvents(1, "FCE")
+                    IncDecNoEvents(-1, "FCE")
                 End If
             Else
                 ' With several subtypes or none, a subtype already in the cell that the new list

@@ -75,9 +75,9 @@ Partial Module SWResults
         On Error GoTo Err_Trap
     Dim v_strSQL As String
 
-        v_strSQL = "Update " & v_strTable & " set UpdatedBy = " & SQLString(Security.ProperUserID) & ", UpdatedOn = " & SQLDate(Nothing, Now, Now)
+        v_strSQL = "Update " & v_strTable & " set UpdatedBy = " & SQLString(Security.ProperUserID) & ", UpdatedOn = " & SQLDate(Program.Sys.DB_Type, Now, Now)
         If v_blnAddedInfoAlso Then
-            v_strSQL = v_strSQL & ", AddedBy = " & SQLString(Security.ProperUserID) & ", AddedOn = " & SQLDate(Nothing, Now, Now)
+            v_strSQL = v_strSQL & ", AddedBy = " & SQLString(Security.ProperUserID) & ", AddedOn = " & SQLDate(Program.Sys.DB_Type, Now, Now)
         End If
         ' Only one of the two IDs may be supplied. If both or neither are given, no update runs.
         If v_strRecID = "" And v_intRecID <> 0 Then

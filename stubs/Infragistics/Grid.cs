@@ -754,7 +754,7 @@ namespace Infragistics.Win.UltraWinGrid
             Controls.Add(View);
             View.DataBindingComplete += (s, e) => OnBound();
             View.CellFormatting += (s, e) => { };
-            View.CurrentCellChanged += (s, e) => { OnAfterRowActivate(EventArgs.Empty); OnAfterCellActivate(EventArgs.Empty); };
+            View.CurrentCellChanged += (s, e) => { OnAfterRowActivate(EventArgs.Empty); if (View.CurrentCell != null) OnAfterCellActivate(EventArgs.Empty); };   // a cell is activated, not the grid left without one
             View.SelectionChanged += (s, e) => OnAfterSelectChange(new AfterSelectChangeEventArgs(typeof(UltraGridRow)));
             View.CellDoubleClick += (s, e) => { if (e.RowIndex >= 0) { var r = Rows.Wrap(View.Rows[e.RowIndex]); OnDoubleClickRow(new DoubleClickRowEventArgs(r)); if (e.ColumnIndex >= 0) OnDoubleClickCell(new DoubleClickCellEventArgs(r.Cells[View.Columns[e.ColumnIndex].Name])); } };
             View.CellClick += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0) OnClickCell(new ClickCellEventArgs(Rows.Wrap(View.Rows[e.RowIndex]).Cells[View.Columns[e.ColumnIndex].Name])); };
