@@ -81,7 +81,9 @@ namespace CrystalDecisions.Windows.Forms
     public class CrystalReportViewer : Panel
     {
         public object ReportSource { get; set; }
-        public string SelectionFormula { get; set; }
+        private string selectionFormula;
+        // The selection formula of the report the viewer shows.
+        public string SelectionFormula { get => ReportSource is CrystalReports.Engine.ReportDocument d ? d.RecordSelectionFormula : selectionFormula; set { if (ReportSource is CrystalReports.Engine.ReportDocument d) d.RecordSelectionFormula = value; else selectionFormula = value; } }
         public int ActiveViewIndex { get; set; }
         public bool ShowCloseButton { get; set; }
         public ToolPanelViewType ToolPanelView { get; set; }
@@ -93,7 +95,14 @@ namespace CrystalDecisions.Windows.Forms
         public bool ShowExportButton { get; set; }
         public bool EnableDrillDown { get; set; }
         public void PrintReport() { }
-        public void ExportReport() { }
+        // The export button: the user picks the file and its format, and the report is exported there.
+        public void ExportReport()
+        {
+            if (!(ReportSource is CrystalReports.Engine.ReportDocument d)) return;
+            using (var dlg = new SaveFileDialog { Title = "Export Report", Filter = "Adobe Acrobat (*.pdf)|*.pdf|Microsoft Excel (*.xls)|*.xls|Microsoft Word (*.doc)|*.doc|Rich Text Format (*.rtf)|*.rtf|Character-separated values (*.csv)|*.csv" })
+                if (dlg.ShowDialog(FindForm()) == DialogResult.OK)
+                    d.ExportToDisk(new[] { Shared.ExportFormatType.PortableDocFormat, Shared.ExportFormatType.Excel, Shared.ExportFormatType.WordForWindows, Shared.ExportFormatType.RichText, Shared.ExportFormatType.CharacterSeparatedValues }[dlg.FilterIndex - 1], dlg.FileName);
+        }
         public void Zoom(int percent) { }
         public event PageMouseEventHandler DoubleClickPage;
     }

@@ -58,7 +58,7 @@ namespace Microsoft.Office.Interop.Excel
     public class Workbooks : List<Workbook>
     {
         private readonly Application app; internal Workbooks(Application a) { app = a; }
-        public Workbook Add(object template = null) { var w = new Workbook(app); Add(w); app.ActiveWorkbook = w; return w; }
+        public Workbook Add(object template = null) { var w = new Workbook(app); base.Add(w); app.ActiveWorkbook = w; return w; }
         public Workbook Open(string fileName, object updateLinks = null, object readOnly = null)
         {
             if (!File.Exists(fileName)) throw new COMException("'" + fileName + "' could not be found.");
@@ -98,7 +98,10 @@ namespace Microsoft.Office.Interop.Excel
         public Range ActiveCell => Selection as Range ?? Cells;
         public object Selection { get; internal set; }
         public Chart ActiveChart { get; internal set; }
-        public bool Visible { get; set; }
+        // The instances shown to the user (Visible), as the desktop holds them open; the last is on top.
+        public static readonly List<Application> Shown = new List<Application>();
+        private bool visible;
+        public bool Visible { get => visible; set { visible = value; if (value && !Shown.Contains(this)) Shown.Add(this); } }
         public bool DisplayAlerts { get; set; } = true;
         public bool UserControl { get; set; }
         public void Quit() { Workbooks.Clear(); }

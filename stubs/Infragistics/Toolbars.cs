@@ -63,7 +63,9 @@ namespace Infragistics.Win.UltraWinToolbars
         internal UltraToolbarsManager Manager;
         protected ToolBase(string key) { Key = key; SharedPropsInternal = new SharedProps { Tool = this }; }
         public string Key { get; set; }
-        public SharedProps SharedProps => SharedPropsInternal;
+        // A toolbar's instance of a tool shares its root tool's (the manager's tool of that key) shared properties.
+        internal ToolBase Root;
+        public SharedProps SharedProps => Root?.SharedPropsInternal ?? SharedPropsInternal;
         public SharedProps SharedPropsInternal { get; }
         public InstanceProps InstanceProps { get; } = new InstanceProps();
         public object Tag { get => SharedProps.Tag; set => SharedProps.Tag = value; }
@@ -353,7 +355,8 @@ namespace Infragistics.Win.UltraWinToolbars
                 foreach (var t in tb.NonInheritedTools)
                 {
                     if (t.InstanceProps.IsFirstInGroup && tb.Strip.Items.Count > 0) tb.Strip.Items.Add(new ToolStripSeparator());
-                    tb.Strip.Items.Add(Instance(t).CreateItem());
+                    var root = Instance(t); if (root != t) t.Root = root;
+                    tb.Strip.Items.Add(root.CreateItem());
                 }
                 tb.Strip.Visible = tb.Visible; Place(host, tb.Strip, tb.DockedPosition);
             }

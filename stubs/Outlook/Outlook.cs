@@ -216,6 +216,22 @@ namespace Microsoft.Office.Interop.Outlook
         public IEnumerator GetEnumerator() => list.GetEnumerator();
     }
 
+    public class Attachment { public string FileName { get; internal set; } public string PathName { get; internal set; } }
+    /// <summary>The files attached to an item; a file that isn't there can't be attached.</summary>
+    public class Attachments : IEnumerable
+    {
+        private readonly List<Attachment> list = new List<Attachment>();
+        public int Count => list.Count;
+        public Attachment this[object Index] => list[Convert.ToInt32(Index) - 1];
+        public Attachment Add(object Source, object Type = null, object Position = null, object DisplayName = null)
+        {
+            var path = Convert.ToString(Source);
+            if (!File.Exists(path)) throw new COMException("Cannot find this file. Verify the path and file name are correct.");
+            var a = new Attachment { FileName = Path.GetFileName(path), PathName = path }; list.Add(a); return a;
+        }
+        public IEnumerator GetEnumerator() => list.GetEnumerator();
+    }
+
     public class UserProperty { internal UserProperties owner; public string Name { get; internal set; } public object Value { get => owner.values[Name]; set => owner.values[Name] = value; } }
     public class UserProperties
     {
@@ -251,6 +267,7 @@ namespace Microsoft.Office.Interop.Outlook
         public Recipients Recipients { get; } = new Recipients();
         public Links Links { get; } = new Links();
         public UserProperties UserProperties { get; } = new UserProperties();
+        public Attachments Attachments { get; } = new Attachments();
         public void Save()
         {
             if (EntryID == "") { EntryID = Guid.NewGuid().ToString("N").ToUpper(); ((MAPIFolder)Parent).Items.list.Add(this); }

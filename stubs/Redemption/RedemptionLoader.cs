@@ -59,6 +59,7 @@ namespace Redemption
         public string SenderEmailAddress => mail.SenderEmailAddress;
         public RDOAddressEntry Sender => mail.SenderEmailAddress != "" ? new RDOAddressEntry(mail.SenderName, mail.SenderEmailAddress) : null;
         public RDORecipients Recipients { get; }
+        public Attachments Attachments => mail.Attachments;
         /// <summary>MAPI properties by tag.</summary>
         public RDOFields Fields { get; } = new RDOFields();
         /// <summary>The tag of a named property: its id in the high word (no type).</summary>
