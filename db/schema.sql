@@ -483,3 +483,5 @@ ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS TSDefaultProductCode VarChar(30);
 ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS QBI_QBSalesRepListID VarChar(36);
 -- 028_Results graphs (GraphForm): the saved graph definitions, as 034's lookup_graphcombos declares them.
 CREATE TABLE IF NOT EXISTS Lookup_GraphCombos (ID Int PRIMARY KEY, DataCenter VarChar(50), SeriesName VarChar(254), SeriesField VarChar(254), XAxisName VarChar(254), XAxisField VarChar(254), YAxisName VarChar(254), YAxisField VarChar(254), Calculation VarChar(254), Title VarChar(254), SortOrder Int, SyncAction VarChar(20));
+-- 028_Results QuickBooks payment export (QBIExportPaymentsForm: each payment type's QuickBooks payment method).
+ALTER TABLE Lookup_PaymentTypes ADD COLUMN IF NOT EXISTS QBI_QBTypeListID VarChar(36);

@@ -87,14 +87,22 @@ End Module
 
 Partial Module QBIMain
     ' The QuickBooks request builders: the request field layout is held nowhere, so these leave the
-    ' request as the caller built it.
+    ' request as the caller built it (SetPaymentParams fills the slots of the XML folder's PaymentAddMod.txt).
     Public Sub InvoiceExport(ByRef lvwA As ListView, ByVal v_intCount As Integer)
     End Sub
     Public Sub SalesOrderExport(ByRef lvwA As ListView, ByVal v_strWhat As String)
     End Sub
     Public Sub ReceiptItems(ByVal v_tblA As DataTable, ByVal v_lngID As Integer)
     End Sub
+    ''' <summary>Fills the payment's request slots from its grid row (lvwARow), by the columns' headings: 1 the QB customer,
+    ''' 2 the date, 3 the amount, 4 the reference, 5 the QB payment method and 6 the QB invoice it pays.</summary>
     Public Sub SetPaymentParams(ByRef lvwA As ListView, ByVal v_intOutCnt As Integer, ByRef r_strParam(,) As String, ByVal v_blnLinkToJob As Boolean)
+        Dim strCols() As String = {"", "QB CustID", "Pay date", "Amount", "Ref No", "QB PayTypeID", "QB Inv TxnID"}
+        For i = 1 To 6
+            For Each c As ColumnHeader In lvwA.Columns
+                If c.Text = strCols(i) Then r_strParam(i, v_intOutCnt) = Trim(lvwA.Items(lvwARow).SubItems(c.Index).Text)
+            Next
+        Next
     End Sub
     Public Sub AddPaymentCreditCardInfo(ByRef r_strParam(,) As String, ByVal v_intOutCnt As Integer, ByVal v_lngPaymentID As Integer)
     End Sub

@@ -1,7 +1,7 @@
 ' QBIDesktopForm: the accounting link's hub (held nowhere; written from its callers). It shows the
 ' last-run date of each menu job (UpdateMenuButtonDates, keyed by g_intDoingWhat), starts the export of
-' customers and of products (QBIMain.QBIExportCustVend and QBIExportProducts, menu jobs 10 and 11) and holds the recalc
-' panel that RecalcAnInvoice drives: a transaction's totals from its detail lines, then its contact's.
+' customers, products and payments (QBIMain.QBIExportCustVend, QBIExportProducts and QBIExportPayments, menu jobs 10, 11
+' and 13) and holds the recalc panel that RecalcAnInvoice drives: a transaction's totals from its detail lines, then its contact's.
 Imports LorraTia.Results.Framework
 
 Public Class QBIDesktopForm
@@ -16,6 +16,7 @@ Public Class QBIDesktopForm
     Public WithEvents cmdAllInvoiceFix As New Button With {.Text = "Fix All Invoices"}
     Public WithEvents cmdExportCustVend As New Button With {.Text = "Export Customers, Vendors and Employees", .AutoSize = True}
     Public WithEvents cmdExportProducts As New Button With {.Text = "Export Products", .AutoSize = True}
+    Public WithEvents cmdExportPayments As New Button With {.Text = "Export Payments", .AutoSize = True}
     Public lstMenuDates As New ListBox With {.Dock = DockStyle.Fill}
     ' Header table, detail table, key and amount column of each transaction type.
     Private Shared ReadOnly s_Types As String(,) = {
@@ -34,7 +35,7 @@ Public Class QBIDesktopForm
         Next
         cboTransType.SelectedIndex = 0
         pnl.Controls.AddRange(New Control() {cboTransType, New Label With {.Text = "ID", .AutoSize = True}, txtInvoiceID,
-            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts})
+            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts, cmdExportPayments})
         Controls.Add(lstMenuDates)
         Controls.Add(pnl)
         For i = 1 To 23
@@ -106,6 +107,11 @@ Public Class QBIDesktopForm
     ''' <summary>Menu job 11: the export of products to the accounting program's item list.</summary>
     Public Sub cmdExportProducts_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExportProducts.Click
         QBIMain.QBIExportProducts()
+    End Sub
+
+    ''' <summary>Menu job 13: the export of payments to the accounting program's received payments.</summary>
+    Public Sub cmdExportPayments_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExportPayments.Click
+        QBIMain.QBIExportPayments()
     End Sub
 
     ''' <summary>Recalculates every invoice and its contact.</summary>

@@ -2,7 +2,9 @@
 // stand-in: it opens no company file and answers qbXML requests from the records it holds. An ...AddRq stores the
 // record (with a new ListID/TxnID), a ...ModRq changes the stored record of that ListID/TxnID when its EditSequence is
 // current, and a ...QueryRq returns the stored records of that type (those of a given FullName/ListID when one is asked).
-// List names are unique across the name lists, as in QuickBooks (an add of a name in use is refused with 3100).
+// List names are unique across the name lists, and item names across the item kinds, as in QuickBooks (an add of a name
+// in use is refused with 3100), and a reference by ListID must name a held record (3140). An inventory adjustment sets the
+// quantity on hand of its items.
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -49,11 +51,16 @@ namespace QBXMLRP2Lib
                 {
                     var type = kind.Substring(0, kind.Length - 3);
                     var data = rq.Element(kind) ?? new XElement(kind);
-                    var txn = type.Contains("Invoice") || type.Contains("Order") || type.Contains("Payment") || type.Contains("Bill") || type.Contains("Check") || type.Contains("Receipt") || type.Contains("Estimate");
+                    var txn = type.Contains("Invoice") || type.Contains("Order") || type.Contains("Payment") && type != "PaymentMethod" || type.Contains("Bill") || type.Contains("Check") || type.Contains("Receipt") || type.Contains("Estimate") || type.Contains("Adjustment");
                     var idTag = txn ? "TxnID" : "ListID";
                     if (!held.TryGetValue(type, out var list)) held[type] = list = new List<XElement>();
                     var name = (string)data.Element("Name");
-                    var sameName = txn || name == null ? null : held.Where(h => Names.Contains(h.Key)).SelectMany(h => h.Value).FirstOrDefault(x => string.Equals((string)x.Element("Name"), name, StringComparison.OrdinalIgnoreCase));
+                    var sameName = txn || name == null ? null : held.Where(h => Space(h.Key) == Space(type)).SelectMany(h => h.Value).FirstOrDefault(x => string.Equals((string)x.Element("Name"), name, StringComparison.OrdinalIgnoreCase));
+                    // A reference by ListID must name a record QuickBooks holds (3140).
+                    var badRef = data.Descendants().FirstOrDefault(e => e.Name.LocalName.EndsWith("Ref") && e.Element("ListID") != null && !held.Values.SelectMany(v => v).Any(x => (string)x.Element("ListID") == (string)e.Element("ListID")));
+                    if (badRef != null) { r.Add(Status(3140, "There is an invalid reference to QuickBooks " + badRef.Name.LocalName.Replace("Ref", "") + " \"" + (string)badRef.Element("ListID") + "\" in the " + type + ".")); rs.Add(MoveStatus(r)); continue; }
+                    // Applied-to and line blocks come back as ...Ret.
+                    foreach (var e in data.Elements().Where(e => e.Name.LocalName.StartsWith("AppliedToTxn") || e.Name.LocalName.Contains("Line"))) e.Name = System.Text.RegularExpressions.Regex.Replace(e.Name.LocalName, "(Add|Mod)$", "Ret");
                     if (kind.EndsWith("Add"))
                     {
                         if (sameName != null) { r.Add(Status(3100, "The name \"" + name + "\" of the list element is already in use.")); rs.Add(MoveStatus(r)); continue; }
@@ -63,6 +70,13 @@ namespace QBXMLRP2Lib
                         if (name != null && data.Element("IsActive") == null) ret.Add(new XElement("IsActive", "true"));
                         ret.Add(data.Elements().Where(e => e.Name != "Name"));
                         list.Add(ret); r.Add(Status(0, "Status OK"), ret);
+                        // An inventory adjustment sets the new quantity on hand of the items it names.
+                        foreach (var l in data.Elements("InventoryAdjustmentLineRet"))
+                        {
+                            var item = held.Where(h => h.Key.StartsWith("Item")).SelectMany(h => h.Value).FirstOrDefault(x => (string)x.Element("ListID") == (string)l.Element("ItemRef")?.Element("ListID"));
+                            var qty = l.Element("QuantityAdjustment")?.Element("NewQuantity");
+                            if (item != null && qty != null) { item.Element("QuantityOnHand")?.Remove(); item.Add(new XElement("QuantityOnHand", qty.Value)); }
+                        }
                     }
                     else
                     {
@@ -89,7 +103,7 @@ namespace QBXMLRP2Lib
                 {
                     var type = kind.Substring(0, kind.Length - 5);
                     var names = rq.Elements("FullName").Select(e => e.Value).Concat(rq.Elements("ListID").Select(e => e.Value)).ToList();
-                    var found = held.TryGetValue(type, out var list) ? list.Where(x => names.Count == 0 || names.Contains((string)x.Element("FullName")) || names.Contains((string)x.Element("ListID"))).ToList() : new List<XElement>();
+                    var found = held.Where(h => h.Key == type || type == "Item" && h.Key.StartsWith("Item")).SelectMany(h => h.Value).Where(x => names.Count == 0 || names.Contains((string)x.Element("FullName")) || names.Contains((string)x.Element("ListID"))).ToList();
                     if (type == "Host") r.Add(Status(0, "Status OK"), new XElement("HostRet", new XElement("ProductName", "QuickBooks stand-in"), new XElement("SupportedQBXMLVersion", "2.0"), new XElement("SupportedQBXMLVersion", "13.0"), new XElement("QBFileMode", "MultiUser")));
                     else if (found.Count > 0) r.Add(Status(0, "Status OK"), found);
                     else r.Add(Status(1, "A query request did not find a matching object in QuickBooks"));
@@ -102,6 +116,8 @@ namespace QBXMLRP2Lib
         }
         // The name lists share one name space in QuickBooks.
         private static readonly string[] Names = { "Customer", "Vendor", "Employee", "OtherName" };
+        // The item kinds share one name space too (an ItemQuery returns every kind).
+        private static string Space(string type) => Names.Contains(type) ? "Name" : type.StartsWith("Item") ? "Item" : type;
         private static int next;
         private static string Stamp() => (DateTime.UtcNow.Ticks / 10000000 - 62135596800L + next).ToString();
         private static XElement Status(int code, string msg) => new XElement("_status", new XAttribute("statusCode", code), new XAttribute("statusSeverity", code == 0 ? "Info" : code == 1 ? "Info" : code < 3000 ? "Warn" : "Error"), new XAttribute("statusMessage", msg));
