@@ -87,11 +87,9 @@ End Module
 
 Partial Module QBIMain
     ' The QuickBooks request builders: the request field layout is held nowhere, so these leave the
-    ' request as the caller built it (SetPaymentParams fills the slots of the XML folder's PaymentAddMod.txt).
-    Public Sub InvoiceExport(ByRef lvwA As ListView, ByVal v_intCount As Integer)
-    End Sub
-    Public Sub SalesOrderExport(ByRef lvwA As ListView, ByVal v_strWhat As String)
-    End Sub
+    ' request as the caller built it (SetPaymentParams fills the slots of the XML folder's PaymentAddMod.txt;
+    ' the invoice, sales order and quote exports' builders are their forms' own InvoiceExport and SalesOrderExport,
+    ' Catalog.Form.Invoice.2.vb and QBIExportSalesOrdersForm.2.vb).
     Public Sub ReceiptItems(ByVal v_tblA As DataTable, ByVal v_lngID As Integer)
     End Sub
     ''' <summary>Fills the payment's request slots from its grid row (lvwARow), by the columns' headings: 1 the QB customer,

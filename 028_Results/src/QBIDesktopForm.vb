@@ -1,7 +1,8 @@
 ' QBIDesktopForm: the accounting link's hub (held nowhere; written from its callers). It shows the
 ' last-run date of each menu job (UpdateMenuButtonDates, keyed by g_intDoingWhat), starts the export of
-' customers, products and payments (QBIMain.QBIExportCustVend, QBIExportProducts and QBIExportPayments, menu jobs 10, 11
-' and 13) and holds the recalc panel that RecalcAnInvoice drives: a transaction's totals from its detail lines, then its contact's.
+' customers, products, invoices, payments, sales orders and quotes (QBIMain.QBIExportCustVend, QBIExportProducts,
+' QBIExportInvoices, QBIExportPayments, QBIExportSalesOrders and QBIExportQuotes, menu jobs 10 to 13, 19 and 20)
+' and holds the recalc panel that RecalcAnInvoice drives: a transaction's totals from its detail lines, then its contact's.
 Imports LorraTia.Results.Framework
 
 Public Class QBIDesktopForm
@@ -17,6 +18,9 @@ Public Class QBIDesktopForm
     Public WithEvents cmdExportCustVend As New Button With {.Text = "Export Customers, Vendors and Employees", .AutoSize = True}
     Public WithEvents cmdExportProducts As New Button With {.Text = "Export Products", .AutoSize = True}
     Public WithEvents cmdExportPayments As New Button With {.Text = "Export Payments", .AutoSize = True}
+    Public WithEvents cmdExportInvoices As New Button With {.Text = "Export Invoices", .AutoSize = True}
+    Public WithEvents cmdExportSalesOrders As New Button With {.Text = "Export Sales Orders", .AutoSize = True}
+    Public WithEvents cmdExportQuotes As New Button With {.Text = "Export Quotes", .AutoSize = True}
     Public lstMenuDates As New ListBox With {.Dock = DockStyle.Fill}
     ' Header table, detail table, key and amount column of each transaction type.
     Private Shared ReadOnly s_Types As String(,) = {
@@ -35,7 +39,7 @@ Public Class QBIDesktopForm
         Next
         cboTransType.SelectedIndex = 0
         pnl.Controls.AddRange(New Control() {cboTransType, New Label With {.Text = "ID", .AutoSize = True}, txtInvoiceID,
-            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts, cmdExportPayments})
+            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts, cmdExportPayments, cmdExportInvoices, cmdExportSalesOrders, cmdExportQuotes})
         Controls.Add(lstMenuDates)
         Controls.Add(pnl)
         For i = 1 To 23
@@ -112,6 +116,21 @@ Public Class QBIDesktopForm
     ''' <summary>Menu job 13: the export of payments to the accounting program's received payments.</summary>
     Public Sub cmdExportPayments_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExportPayments.Click
         QBIMain.QBIExportPayments()
+    End Sub
+
+    ''' <summary>Menu job 12: the export of invoices and credit memos to the accounting program.</summary>
+    Public Sub cmdExportInvoices_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExportInvoices.Click
+        QBIMain.QBIExportInvoices()
+    End Sub
+
+    ''' <summary>Menu job 19: the export of sales orders to the accounting program.</summary>
+    Public Sub cmdExportSalesOrders_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExportSalesOrders.Click
+        QBIMain.QBIExportSalesOrders()
+    End Sub
+
+    ''' <summary>Menu job 20: the export of quotes to the accounting program's estimates.</summary>
+    Public Sub cmdExportQuotes_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExportQuotes.Click
+        QBIMain.QBIExportQuotes()
     End Sub
 
     ''' <summary>Recalculates every invoice and its contact.</summary>

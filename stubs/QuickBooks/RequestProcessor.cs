@@ -4,7 +4,7 @@
 // current, and a ...QueryRq returns the stored records of that type (those of a given FullName/ListID when one is asked).
 // List names are unique across the name lists, and item names across the item kinds, as in QuickBooks (an add of a name
 // in use is refused with 3100), and a reference by ListID must name a held record (3140). An inventory adjustment sets the
-// quantity on hand of its items.
+// quantity on hand of its items. A transaction's added lines get TxnLineIDs, and the transaction its RefNumber and total.
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -61,6 +61,11 @@ namespace QBXMLRP2Lib
                     if (badRef != null) { r.Add(Status(3140, "There is an invalid reference to QuickBooks " + badRef.Name.LocalName.Replace("Ref", "") + " \"" + (string)badRef.Element("ListID") + "\" in the " + type + ".")); rs.Add(MoveStatus(r)); continue; }
                     // Applied-to and line blocks come back as ...Ret.
                     foreach (var e in data.Elements().Where(e => e.Name.LocalName.StartsWith("AppliedToTxn") || e.Name.LocalName.Contains("Line"))) e.Name = System.Text.RegularExpressions.Regex.Replace(e.Name.LocalName, "(Add|Mod)$", "Ret");
+                    // A transaction's new lines get their TxnLineIDs; it gets a RefNumber when none is given, and its total.
+                    var lines = txn && kind.EndsWith("Add") ? data.Elements().Where(e => e.Name.LocalName.EndsWith("LineRet")).ToList() : new List<XElement>();
+                    foreach (var l in lines) l.AddFirst(new XElement("TxnLineID", (++next).ToString("X") + "-" + Stamp()));
+                    if (lines.Count > 0 && data.Element("RefNumber") == null) lines[0].AddBeforeSelf(new XElement("RefNumber", next));
+                    if (lines.Count > 0) lines[0].AddBeforeSelf(new XElement("TotalAmount", lines.Sum(l => (decimal?)l.Element("Amount") ?? 0).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture)));
                     if (kind.EndsWith("Add"))
                     {
                         if (sameName != null) { r.Add(Status(3100, "The name \"" + name + "\" of the list element is already in use.")); rs.Add(MoveStatus(r)); continue; }
