@@ -60,7 +60,8 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 
         /// <summary>
         /// Called per received chunk. done marks the end of one response and last marks the final
-        /// response. Completion is flagged before the final chunk is appended and queued.
+        /// response. Completion is flagged after the final chunk is appended and queued, so the
+        /// parser never finishes without the last response.
         /// </summary>
         private static void Callback(byte[] buffer, int length, bool done, bool last)
         {
@@ -74,6 +75,23 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
                 Progress = _currentXML.Length,
                 Max = length
             });
+
+            // Decodes the whole buffer, not just length bytes, and a multi-byte character split
+            // across chunks would be decoded wrongly.
+            _currentXML += Encoding.UTF8.GetString(buffer);
+
+            if (done)
+            {
+                // add to sequence
+                _toLoad.Enqueue(_currentXML);
+                _pipe.Add(_currentXML);
+
+                // clear and prepare for next
+                _currentXML = "";
+
+                // alert the parser that data is available
+                _dataAvailable.Set();
+;            }
 
             // finished task opening flag and set call counter.
             if (last & done)
@@ -92,23 +110,6 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
                     _dataAvailable.Set();
                 }
             }
-
-            // Decodes the whole buffer, not just length bytes, and a multi-byte character split
-            // across chunks would be decoded wrongly.
-            _currentXML += Encoding.UTF8.GetString(buffer);
-
-            if (done)
-            {
-                // add to sequence
-                _toLoad.Enqueue(_currentXML);
-                _pipe.Add(_currentXML);
-
-                // clear and prepare for next
-                _currentXML = "";
-
-                // alert the parser that data is available
-                _dataAvailable.Set();
-;            }
         }
 
         /// <summary>

@@ -467,6 +467,8 @@ Public Class ConfigurationParameters
 
     ' The TSheets API address (rest.tsheets.com when empty), e.g. the stand-in on this machine.
     <INI("TSHEETS_BASEURI")> Public TSheetsBaseUri As String = ""
+    ' The Constant Contact API address, e.g. the stand-in on this machine.
+    <INI("CC_BASEURI")> Public CCBaseUri As String = "https://api.constantcontact.com"
 
     ''' <summary>
     ''' The body is empty, but the field initializers run as part of this constructor. Every new

@@ -105,8 +105,9 @@ Module ConstContact
             'You can use HTML or Text for email type.
             'When set to HTML, Capital HTML is safer
             'For text, lowercase is recommended.
-            m_strCCExportData = m_strCCExportData & strEMail & ",HTML," & strCoName & "," & strWork & "," & strCellular & "," & strInvCount & ","
-            m_strCCExportData = m_strCCExportData & strName & "," & StrCity & "," & strFirstName & "," & strLastName & vbLf
+            ' One field for each column of the header line below, in its order.
+            m_strCCExportData = m_strCCExportData & strEMail & ",HTML," & strFirstName & "," & strLastName & "," & strCoName & ","
+            m_strCCExportData = m_strCCExportData & strCustom1 & "," & strInvCount & "," & strWork & "," & strCellular & vbLf
             m_intCCExportCount = m_intCCExportCount + 1
         End If
         ' A batch goes out when it holds m_intCCMaxContactsPerBatch contacts, or when called with
@@ -129,7 +130,7 @@ Module ConstContact
                 ' Prepare web request... 
                 Dim myHttpWebRequest As System.Net.HttpWebRequest
                 Dim myWebRequest As System.Net.WebRequest
-                Dim myUri As New System.Uri(strURL)
+                Dim myUri As New System.Uri(Replace(strURL, "https://api.constantcontact.com", Program.Sys.Configuration.CCBaseUri))
                 ' WebRequest.Create to initialize the WebRequest with a URI. 
                 myWebRequest = System.Net.WebRequest.Create(myUri)
                 ' Set method type 
@@ -729,6 +730,7 @@ ErrorHandler:
         'This is to avoid this dropped connection error:
         '"The underlying connection was closed: An unexpected error occurred on a send."
         Dim noReturnOriginalProtocol As System.Net.SecurityProtocolType = System.Net.ServicePointManager.SecurityProtocol
+        address = New Uri(Replace(address.OriginalString, "https://api.constantcontact.com", Program.Sys.Configuration.CCBaseUri))
         ' SecurityProtocol is a process-wide setting. OR-ing in the TLS 1.2 flag keeps every
         ' protocol that was already enabled. The change stays in force for all later web requests
         ' made by this process, not just this one.

@@ -391,7 +391,10 @@ LeaveFast:
         s(46, l_intCnt) = QBIExportCustomersVendorsForm.FixExportPhoneExt(s(l_intOffset + 2, l_intCnt), s(l_intOffset + 3, l_intCnt))
         s(47, l_intCnt) = QBIExportCustomersVendorsForm.FixExportPhoneExt(s(l_intOffset + 4, l_intCnt), s(l_intOffset + 5, l_intCnt))
 
-        CC_ExportAContact(s, v_intListID)
+        ' CC_ExportAContact takes the name, e-mail, work and home phones in slots 1 to 4, the first and last names in 45 and 46.
+        Dim c(50, 1) As String
+        c(1, 1) = s(3, 1) : c(2, 1) = s(4, 1) : c(3, 1) = s(45, 1) : c(4, 1) = s(46, 1) : c(45, 1) = s(5, 1) : c(46, 1) = s(6, 1)
+        CC_ExportAContact(c, v_intListID)
 
         Exit Sub
 ShowErr:

@@ -46,6 +46,8 @@ Public Class FrameworkLogin
             Exit Sub
         End Try
         If Not Program.DisableLicensing AndAlso Not LicensingClient.ValidateLicense(user.userName) Then Exit Sub
+        ' The start's framework login, which in FENMEDOR mode also signs its integration in (subscriptions, "login" event).
+        ResultsAPIController.LoginAPI(Trim(txtUserID.Text), txtPassword.Text)
         Program.Security = New ResultsSecurity With {
             .UserID = UCase(user.userName),
             .ProperUserID = user.userName,

@@ -1024,8 +1024,9 @@ Public Class RecurringAppointmentsSetup
             End If
         End If
 
-        ' The form is disposed here, so Show builds a new one before showing the dialog again.
-        temp.Dispose()
+        ' The form is closed, which ends its dialog and enables the screen under it again, and then
+        ' disposed, so Show builds a new one before showing the dialog again.
+        temp.Close() : temp.Dispose()
     End Sub
 
     Public Sub RecurringAppointmentsSetupForm_RemoveButtonClicked() Handles _setupForm.RemoveButtonClicked

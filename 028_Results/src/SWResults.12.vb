@@ -499,7 +499,7 @@ Partial Module SWResults
             ' This replaces the value set in the Contacts branch. Defaults reach the form only in
             ' add mode and only when at least one exists, so JSON fields passed outside add mode
             ' are dropped.
-            .NewDefaults = If(newDefaults.Count > 0 And isAddMode, newDefaults, Nothing)
+            .NewDefaults = If(newDefaults.Count > 0 And isAddMode, newDefaults, New TorviLin.DefFields)
             ' Captions set in the Select carry over to NewCaption only in add mode.
             If isAddMode AndAlso .Text <> "" Then .NewCaption = .Text
             ' Init must run after every property above is set, because the form reads them during

@@ -270,6 +270,8 @@ Partial Public Class ctlReference
         If Not SetupControls() Then Exit Function
 
         If Not SetupGrid() Then Exit Function
+        ' Mono lists a ListView's selected rows only once its window exists, and a form-only screen never shows its grid.
+        If bolFormOnly Then grdReference.Handle.ToString()
 
         ' The initial load only runs when neither a quick nor an advanced search opens at
         ' start-up, because those searches fill the grid themselves.

@@ -951,8 +951,11 @@ namespace Infragistics.Win.UltraWinGrid
     // describes the columns of the drop-down.
     public class UltraDropDownBase : UltraGridBase
     {
-        public string DisplayMember { get; set; } = "";
-        public string ValueMember { get; set; } = "";
+        private string display = "", valueMember = "";
+        // Members named after the rows were bound take effect at once.
+        public string DisplayMember { get => display; set { if (display != value) { display = value; MembersChanged(); } } }
+        public string ValueMember { get => valueMember; set { if (valueMember != value) { valueMember = value; MembersChanged(); } } }
+        protected virtual void MembersChanged() { }
         public int DropDownWidth { get; set; }
         public event DropDownEventHandler AfterCloseUp, AfterDropDown;
         public event CancelEventHandler BeforeDropDown;
@@ -1000,6 +1003,7 @@ namespace Infragistics.Win.UltraWinGrid
             View.DataBindingComplete += (s, e) => Fill();
             View.Visible = false; Controls.Add(View);
         }
+        protected override void MembersChanged() { if (Rows.Count > 0) Fill(); }
         private void Fill()
         {
             var items = Rows.Select(r => new ComboItem(r, DisplayMember, ValueMember)).ToArray();

@@ -147,8 +147,14 @@ namespace Infragistics.Win.UltraWinToolbars
     }
     public class PopupMenuTool : ToolBase
     {
-        public PopupMenuTool(string key) : base(key) { Tools = new ToolsCollection(null); }
-        public ToolsCollection Tools { get; }
+        private readonly ToolsCollection tools;
+        private PopupMenuTool root;
+        public PopupMenuTool(string key) : base(key) { tools = new ToolsCollection(null) { Popup = this }; }
+        // A toolbar's instance of a menu shares the menu's tools with the manager's tool of its key (joined when the strip is built).
+        public ToolsCollection Tools => root?.Tools ?? tools;
+        internal void Share(PopupMenuTool r) { foreach (var t in tools) if (!r.tools.Exists(t.Key)) r.tools.Add(t); root = r; }
+        // A tool added after the drop-down was built joins it (the data centre grids add their Add/Open entries that way).
+        internal void Added(ToolBase t) { foreach (var d in Items.OfType<ToolStripDropDownButton>()) { var tool = Manager?.Tools.Find(t.Key) ?? t; tool.Manager = Manager; d.DropDownItems.Add(tool.CreateItem()); } }
         public DropDownArrowStyle DropDownArrowStyle { get; set; }
         public PopupMenuSettings Settings { get; } = new PopupMenuSettings();
         internal override ToolStripItem CreateItem()
@@ -183,8 +189,9 @@ namespace Infragistics.Win.UltraWinToolbars
         public ToolBase Add(ToolBase t) { if (manager != null) t.Manager = manager; list.Add(t); return t; }
         public void AddRange(ToolBase[] tools) { foreach (var t in tools) Add(t); }
         // Adds an instance of a manager tool (by key) to a toolbar or menu.
-        public ToolBase AddTool(string key) { var t = manager?.Tools.Find(key) ?? new ButtonTool(key); list.Add(t); Toolbar?.Added(t); return t; }
+        public ToolBase AddTool(string key) { var t = manager?.Tools.Find(key) ?? new ButtonTool(key); list.Add(t); Toolbar?.Added(t); Popup?.Added(t); return t; }
         internal UltraToolbar Toolbar;
+        internal PopupMenuTool Popup;
         public void Remove(ToolBase t) { list.Remove(t); foreach (var i in t.Items) i.Owner?.Items.Remove(i); }
         public void Remove(string key) { var t = Find(key); if (t != null) Remove(t); }
         public void Clear() => list.Clear();
@@ -371,7 +378,7 @@ namespace Infragistics.Win.UltraWinToolbars
             if (side == DockedPosition.Top || side == DockedPosition.Bottom) area.Height = strips.Sum(x => x.Height);
             else area.Width = strips.Sum(x => x.Width);
         }
-        internal ToolBase Instance(ToolBase t) { var m = Tools.Find(t.Key) ?? t; m.Manager = this; if (t != m) m.InstanceProps.IsFirstInGroup = t.InstanceProps.IsFirstInGroup; return m; }
+        internal ToolBase Instance(ToolBase t) { var m = Tools.Find(t.Key) ?? t; m.Manager = this; if (t != m && t is PopupMenuTool pi && m is PopupMenuTool pm) pi.Share(pm); if (t != m) m.InstanceProps.IsFirstInGroup = t.InstanceProps.IsFirstInGroup; return m; }
         public void SetContextMenuUltra(Control control, string popupKey)
         {
             if (control == null) return;

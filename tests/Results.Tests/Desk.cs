@@ -20,6 +20,8 @@ static class Desk
     }
 
     static bool qbi;
+    // Start switches (such as "fenmedor"), handed to the program's own switch handling where ParseArguments does.
+    public static string[] Switches = { };
     public static MainForm Main;
 
     // The startup steps up to where a passed licence check leaves the program (the integration tests start here).
@@ -29,6 +31,7 @@ static class Desk
         Program.ConfigurationDictionary = new Dictionary<string, FieldInfo>();
         Program.DefaultConfigurationValues();
         Program.DefaultGeneralGlobals();
+        foreach (var s in Switches) typeof(Program).GetMethod("ProcessFlagArgument", BindingFlags.NonPublic | BindingFlags.Static).Invoke(null, new object[] { s });
         Program.SetCriticalVariables();
         Program.Sys.INIPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Results.ini");
         Program.LoadINIParameters();

@@ -55,6 +55,8 @@ public class DesignerTests
     {
         var form = new frmRefModal { intDBType = 2, objCommonDB = db, objRefCommonDB = db, TableNumber = table };
         form.Init();
+        // One retrieval holds every field row: db/ also seeds the desktop program's record screens (past the default 200).
+        Ref(form).GetType().GetField("MaxRows").SetValue(Ref(form), 1000L);
         form.Show();
         Application.DoEvents();
         return form;
