@@ -1,7 +1,7 @@
 ' QBIDesktopForm: the accounting link's hub (held nowhere; written from its callers). It shows the
 ' last-run date of each menu job (UpdateMenuButtonDates, keyed by g_intDoingWhat), starts the export of
-' customers, products, invoices, payments, sales orders and quotes (QBIMain.QBIExportCustVend, QBIExportProducts,
-' QBIExportInvoices, QBIExportPayments, QBIExportSalesOrders and QBIExportQuotes, menu jobs 10 to 13, 19 and 20)
+' customers, products, invoices, payments, sales orders, quotes and purchase orders (QBIMain.QBIExportCustVend, QBIExportProducts,
+' QBIExportInvoices, QBIExportPayments, QBIExportSalesOrders, QBIExportQuotes and QBIExportPurchaseOrders, menu jobs 10 to 13, 19 to 21), opens the compare form (QBICompareForm)
 ' and holds the recalc panel that RecalcAnInvoice drives: a transaction's totals from its detail lines, then its contact's.
 Imports LorraTia.Results.Framework
 
@@ -21,6 +21,8 @@ Public Class QBIDesktopForm
     Public WithEvents cmdExportInvoices As New Button With {.Text = "Export Invoices", .AutoSize = True}
     Public WithEvents cmdExportSalesOrders As New Button With {.Text = "Export Sales Orders", .AutoSize = True}
     Public WithEvents cmdExportQuotes As New Button With {.Text = "Export Quotes", .AutoSize = True}
+    Public WithEvents cmdExportPOs As New Button With {.Text = "Export Purchase Orders", .AutoSize = True}
+    Public WithEvents cmdCompare As New Button With {.Text = "Compare", .AutoSize = True}
     Public lstMenuDates As New ListBox With {.Dock = DockStyle.Fill}
     ' Header table, detail table, key and amount column of each transaction type.
     Private Shared ReadOnly s_Types As String(,) = {
@@ -39,7 +41,7 @@ Public Class QBIDesktopForm
         Next
         cboTransType.SelectedIndex = 0
         pnl.Controls.AddRange(New Control() {cboTransType, New Label With {.Text = "ID", .AutoSize = True}, txtInvoiceID,
-            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts, cmdExportPayments, cmdExportInvoices, cmdExportSalesOrders, cmdExportQuotes})
+            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts, cmdExportPayments, cmdExportInvoices, cmdExportSalesOrders, cmdExportQuotes, cmdExportPOs, cmdCompare})
         Controls.Add(lstMenuDates)
         Controls.Add(pnl)
         For i = 1 To 23
@@ -131,6 +133,18 @@ Public Class QBIDesktopForm
     ''' <summary>Menu job 20: the export of quotes to the accounting program's estimates.</summary>
     Public Sub cmdExportQuotes_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExportQuotes.Click
         QBIMain.QBIExportQuotes()
+    End Sub
+
+    ''' <summary>Menu job 21: the export of purchase orders to the accounting program.</summary>
+    Public Sub cmdExportPOs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExportPOs.Click
+        QBIMain.QBIExportPurchaseOrders()
+    End Sub
+
+    ''' <summary>The comparison of QuickBooks' lists with Results' records (QBICompareForm: report and QBI_Match).</summary>
+    Public Sub cmdCompare_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCompare.Click
+        Using f As New QBICompareForm()
+            f.ShowDialog()
+        End Using
     End Sub
 
     ''' <summary>Recalculates every invoice and its contact.</summary>

@@ -1,7 +1,7 @@
 // Stand-in for the QuickBooks qbXML request processor (QBXMLRP2Lib). QuickBooks is a host program, so this is a plain
 // stand-in: it opens no company file and answers qbXML requests from the records it holds. An ...AddRq stores the
 // record (with a new ListID/TxnID), a ...ModRq changes the stored record of that ListID/TxnID when its EditSequence is
-// current, and a ...QueryRq returns the stored records of that type (those of a given FullName/ListID when one is asked).
+// current, and a ...QueryRq returns the stored records of that type (those of a given FullName/ListID, or of a name range, when asked).
 // List names are unique across the name lists, and item names across the item kinds, as in QuickBooks (an add of a name
 // in use is refused with 3100), and a reference by ListID must name a held record (3140). An inventory adjustment sets the
 // quantity on hand of its items. A transaction's added lines get TxnLineIDs, and the transaction its RefNumber and total.
@@ -51,7 +51,7 @@ namespace QBXMLRP2Lib
                 {
                     var type = kind.Substring(0, kind.Length - 3);
                     var data = rq.Element(kind) ?? new XElement(kind);
-                    var txn = type.Contains("Invoice") || type.Contains("Order") || type.Contains("Payment") && type != "PaymentMethod" || type.Contains("Bill") || type.Contains("Check") || type.Contains("Receipt") || type.Contains("Estimate") || type.Contains("Adjustment");
+                    var txn = type.Contains("Invoice") || type.Contains("Order") || type.Contains("Payment") && type != "PaymentMethod" || type.Contains("Bill") || type.Contains("Check") || type.Contains("Receipt") || type.Contains("Estimate") || type.Contains("Memo") || type.Contains("Adjustment");
                     var idTag = txn ? "TxnID" : "ListID";
                     if (!held.TryGetValue(type, out var list)) held[type] = list = new List<XElement>();
                     var name = (string)data.Element("Name");
@@ -109,6 +109,9 @@ namespace QBXMLRP2Lib
                     var type = kind.Substring(0, kind.Length - 5);
                     var names = rq.Elements("FullName").Select(e => e.Value).Concat(rq.Elements("ListID").Select(e => e.Value)).ToList();
                     var found = held.Where(h => h.Key == type || type == "Item" && h.Key.StartsWith("Item")).SelectMany(h => h.Value).Where(x => names.Count == 0 || names.Contains((string)x.Element("FullName")) || names.Contains((string)x.Element("ListID"))).ToList();
+                    // A name range gives the records from FromName on, in name order, at most MaxReturned of them.
+                    var from = (string)rq.Element("NameRangeFilter")?.Element("FromName");
+                    if (from != null) found = found.Where(x => string.Compare((string)x.Element("FullName"), from, StringComparison.OrdinalIgnoreCase) >= 0).OrderBy(x => (string)x.Element("FullName"), StringComparer.OrdinalIgnoreCase).Take((int?)rq.Element("MaxReturned") ?? int.MaxValue).ToList();
                     if (type == "Host") r.Add(Status(0, "Status OK"), new XElement("HostRet", new XElement("ProductName", "QuickBooks stand-in"), new XElement("SupportedQBXMLVersion", "2.0"), new XElement("SupportedQBXMLVersion", "13.0"), new XElement("QBFileMode", "MultiUser")));
                     else if (found.Count > 0) r.Add(Status(0, "Status OK"), found);
                     else r.Add(Status(1, "A query request did not find a matching object in QuickBooks"));
