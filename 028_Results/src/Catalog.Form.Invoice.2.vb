@@ -5,7 +5,7 @@ Partial Friend Class QBIExportInvoicesForm
     ''' query does), the header slots 41-48 and 57 from the grid (SetInvoiceAddModParams).</summary>
     Public Sub InvoiceExport(ByRef lvwA As System.Windows.Forms.ListView, ByVal v_strWhat As String)
         Dim l_blnRepToClass As Boolean = Val(QBIIni.GetIniParam("[QBI]", "QBI_RepToClass", CStr(0))) <> 0
-        Dim l_intRow, l_intLine, l_intCol, l_intSlot As Integer
+        Dim l_intRow, l_intLine As Integer
         Dim l_vntLines As Object = Nothing
         Dim l_vntCols As Object = Nothing
         Dim l_vntInvoiceID As Object = Nothing
@@ -22,11 +22,7 @@ Partial Friend Class QBIExportInvoicesForm
                     Dim l_strParam(90, UBound(l_vntLines, 1) + 2) As String
                     l_strParam(0, 0) = CStr(UBound(l_vntLines, 1) + 1)
                     For l_intLine = 1 To UBound(l_vntLines, 1) + 1
-                        For l_intCol = 0 To UBound(l_vntLines, 2)
-                            l_intSlot = CInt(Val(Mid(CStr(l_vntCols(l_intCol, 0)), 2)))
-                            If l_intSlot = 0 Then l_intSlot = l_intCol + 1
-                            l_strParam(l_intSlot, l_intLine) = NullB(l_vntLines(l_intLine - 1, l_intCol))
-                        Next l_intCol
+                        SetSlotsFromLine(l_strParam, l_intLine, l_vntLines, l_vntCols)
                         Call SetInvoiceAddModParams(lvwA, CShort(l_intLine), l_vntInvoiceID, l_strParam, l_blnRepToClass)
                     Next l_intLine
                     Call ExportASetAndSaveResultsInv(l_strParam, CShort(UBound(l_vntLines, 1) + 1))

@@ -36,4 +36,17 @@ Partial Module QBIGlobals
         Return False
     End Function
 
+    ''' <summary>
+    ''' Fills request line v_intLine's slots from row v_intLine - 1 of an export query's lines: a column named
+    ''' "S12" fills slot 12, any other its column number (the invoice and sales order exports).
+    ''' </summary>
+    Public Sub SetSlotsFromLine(ByVal r_strParam(,) As String, ByVal v_intLine As Integer, ByVal v_vntLines As Object, ByVal v_vntCols As Object)
+        Dim l_intCol, l_intSlot As Integer
+        For l_intCol = 0 To UBound(v_vntLines, 2)
+            l_intSlot = CInt(Val(Mid(CStr(v_vntCols(l_intCol, 0)), 2)))
+            If l_intSlot = 0 Then l_intSlot = l_intCol + 1
+            r_strParam(l_intSlot, v_intLine) = NullB(v_vntLines(v_intLine - 1, l_intCol))
+        Next l_intCol
+    End Sub
+
 End Module

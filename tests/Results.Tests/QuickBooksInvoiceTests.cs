@@ -1,19 +1,13 @@
 using System;
-using System.IO;
 using System.Linq;
-using System.Reflection;
-using System.Windows.Forms;
 using LorraTia.Results.Framework;
 using Results;
 using Xunit;
+using static Qbi;
 
 // QuickBooks integration (QBI): the invoice export, against the qbXML request processor stand-in.
 public class QuickBooksInvoiceTests
 {
-    static object Get(object o, string name) => o.GetType().GetProperty(name, BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance).GetValue(o);
-    static System.Xml.Linq.XDocument Qb(string rq) => System.Xml.Linq.XDocument.Parse(new QBXMLRP2Lib.RequestProcessor2Class().ProcessRequest("",
-        "<?xml version=\"1.0\"?><?qbxml version=\"13.0\"?><QBXML><QBXMLMsgsRq onError=\"stopOnError\">" + rq + "</QBXMLMsgsRq></QBXML>"));
-
     // The last answer QuickBooks gave (read only after the start: the module's initializer needs it).
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
     static string Response() => QBIGlobals.g_strXmlResponse;
@@ -21,14 +15,8 @@ public class QuickBooksInvoiceTests
     [Fact]
     public void Invoices_are_exported_with_their_lines_and_one_for_a_customer_QuickBooks_no_longer_holds_is_refused()
     {
-        Desk.Start();
-        var company = Path.Combine(Path.GetTempPath(), "h22i-company.qbw");
-        File.WriteAllText(company, "");
-        QBIIni.WriteIniParam("[QBI]", "QBI_QBDataFile", company);
-        QBIIni.WriteIniParam("[QBI]", "QBI_LastInvoiceExportDate", DateTime.Today.AddDays(-1).ToString("MM/dd/yyyy"));
-        QBIXML.SetQBIMainVariables();
+        Company("h22i", "QBI_LastInvoiceExportDate", DateTime.Today.AddDays(-1).ToString("MM/dd/yyyy"));
         // QuickBooks holds the customer and the two items.
-        string Id(string rq) => Qb(rq).Descendants("ListID").First().Value;
         var tag = "H22I" + Guid.NewGuid().ToString("N").Substring(0, 6);
         var cust = Id("<CustomerAddRq><CustomerAdd><Name>Eve Ely " + tag + "</Name></CustomerAdd></CustomerAddRq>");
         var itemA = Id("<ItemServiceAddRq><ItemServiceAdd><Name>" + tag + "A</Name></ItemServiceAdd></ItemServiceAddRq>");
@@ -43,28 +31,9 @@ public class QuickBooksInvoiceTests
         Desk.Sql("INSERT INTO Results_OrdersDetail (OrdersDetailID, InvoiceID, PrintSequence, ProductCode, Description, QtyShipped, TotalPrice, DiscountRate) VALUES " +
             "(22301, 22301, 1, @a, 'Setup day', 1, 100, 0), (22302, 22301, 2, @b, 'Support hours', 2, 50, 0), (22303, 22302, 1, @b, 'Support hour', 1, 30, 0)", "@a", tag + "A", "@b", tag + "B");
 
-        bool seen = false;
         var hub = new QBIDesktopForm();
-        Desk.Run(() => hub.cmdExportInvoices_Click(hub.cmdExportInvoices, EventArgs.Empty), f =>
-        {
-            if (f.GetType().Name != "QBIExportInvoicesForm") return false;
-            if (seen) return true;
-            seen = true;
-            f.BeginInvoke((Action)(() =>
-            {
-                try
-                {
-                    Desk.Call(f, "cmdLoadInvoices_Click", Get(f, "cmdLoadInvoices_0"), EventArgs.Empty);
-                    foreach (ListViewItem r in ((ListView)Get(f, "lvwPick")).Items)   // only this test's invoices
-                        r.Checked = r.SubItems[1].Text == "22301" || r.SubItems[1].Text == "22302";
-                    Desk.Call(f, "cmdProcess_Click", Get(f, "cmdProcess"), EventArgs.Empty);
-                }
-                catch (Exception e) { Desk.Seen.Add(e.ToString()); }
-                finally { f.Close(); }
-            }));
-            return true;
-        });
-        Assert.True(seen, string.Join("; ", Desk.Seen));
+        Run(() => hub.cmdExportInvoices_Click(hub.cmdExportInvoices, EventArgs.Empty), "QBIExportInvoicesForm",
+            f => Export(f, "cmdLoadInvoices", r => r.SubItems[1].Text == "22301" || r.SubItems[1].Text == "22302"));   // only this test's invoices
 
         // Eve's invoice is added with its two lines, and gets its transaction ID, number and line IDs;
         // Finn's is refused, as QuickBooks no longer holds his customer, and stays unexported.
@@ -76,10 +45,8 @@ public class QuickBooksInvoiceTests
         Assert.Equal(DateTime.Today.ToString("yyyy-MM-dd"), inv.Element("TxnDate").Value.Substring(0, 10));
         Assert.Equal("150.00", inv.Element("TotalAmount").Value);
         var lines = inv.Elements("InvoiceLineRet").ToList();
-        Assert.Equal(new[] { itemA, itemB }, lines.Select(l => l.Element("ItemRef").Element("ListID").Value));
+        Lines(lines, new[] { itemA, itemB }, "SELECT QBI_TxnLineID FROM Results_OrdersDetail WHERE InvoiceID = 22301 ORDER BY PrintSequence");
         Assert.Equal("Support hours", lines[1].Element("Desc").Value);
-        var lineIDs = DatabaseHelper.Read("SELECT QBI_TxnLineID FROM Results_OrdersDetail WHERE InvoiceID = 22301 ORDER BY PrintSequence", null);
-        Assert.Equal(lines.Select(l => l.Element("TxnLineID").Value), lineIDs.Select(r => (string)r["QBI_TxnLineID"]));
         Assert.Contains("statusCode=\"3140\"", Response());
         Assert.Contains("8000FFFE-1", Response());
         Assert.Equal("", Convert.ToString(rows[1]["QBI_TxnID"]));

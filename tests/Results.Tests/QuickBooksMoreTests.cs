@@ -1,65 +1,35 @@
 using System;
-using System.IO;
 using System.Linq;
-using System.Reflection;
 using System.Windows.Forms;
 using LorraTia.Results.Framework;
 using Results;
 using Xunit;
+using static Qbi;
 
 // QuickBooks integration (QBI): the further exports, against the qbXML request processor stand-in.
 public class QuickBooksMoreTests
 {
-    static object Get(object o, string name) => o.GetType().GetProperty(name, BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance).GetValue(o);
-    static System.Xml.Linq.XDocument Qb(string rq) => System.Xml.Linq.XDocument.Parse(new QBXMLRP2Lib.RequestProcessor2Class().ProcessRequest("",
-        "<?xml version=\"1.0\"?><?qbxml version=\"13.0\"?><QBXML><QBXMLMsgsRq onError=\"stopOnError\">" + rq + "</QBXMLMsgsRq></QBXML>"));
-
     [Fact]
     public void Inventory_items_are_exported_an_item_already_in_QuickBooks_is_linked_and_quantities_are_adjusted()
     {
-        Desk.Start();
-        var company = Path.Combine(Path.GetTempPath(), "h22r-company.qbw");
-        File.WriteAllText(company, "");
-        QBIIni.WriteIniParam("[QBI]", "QBI_QBDataFile", company);
-        QBIIni.WriteIniParam("[QBI]", "QBI_LastProductExportDate", "1980/01/01");
-        QBIIni.WriteIniParam("[QBI]", "QBI_InventoryIncomeAcct", "Sales");
-        QBIIni.WriteIniParam("[QBI]", "QBI_InventoryExpenseAcct", "Cost of Goods Sold");
-        QBIIni.WriteIniParam("[QBI]", "QBI_InventoryAssetAcct", "Inventory Asset");
-        QBIIni.WriteIniParam("[QBI]", "QBI_QuanitytAdjustmentAcct", "Inventory Adjustments");
-        QBIXML.SetQBIMainVariables();
+        Company("h22r", "QBI_LastProductExportDate", "1980/01/01", "QBI_InventoryIncomeAcct", "Sales", "QBI_InventoryExpenseAcct", "Cost of Goods Sold",
+            "QBI_InventoryAssetAcct", "Inventory Asset", "QBI_QuanitytAdjustmentAcct", "Inventory Adjustments");
         var tag = "H22R" + Guid.NewGuid().ToString("N").Substring(0, 6);
         Desk.Sql("DELETE FROM Results_Products WHERE ProductCode LIKE 'H22R%'");
         Desk.Sql("INSERT INTO Results_Products (ProductCode, ProductDescription, Price, Cost, QtyOnHand, QBProductType, Discontinued, UpdatedOn) VALUES " +
             "(@a, 'Widget', 9.5, 4, 7, 'Inventory', 'N', @now), (@b, 'Gadget', 20, 11, 3, 'Inventory', 'N', @now)", "@a", tag + "A", "@b", tag + "B", "@now", DateTime.Now);
         // The gadget is already an item in QuickBooks, entered there by hand.
-        var bID = Qb("<ItemInventoryAddRq><ItemInventoryAdd><Name>" + tag + "B</Name></ItemInventoryAdd></ItemInventoryAddRq>").Descendants("ListID").Single().Value;
+        var bID = Id("<ItemInventoryAddRq><ItemInventoryAdd><Name>" + tag + "B</Name></ItemInventoryAdd></ItemInventoryAddRq>");
 
-        bool seen = false;
         var hub = new QBIDesktopForm();
-        Desk.Run(() => hub.cmdExportProducts_Click(hub.cmdExportProducts, EventArgs.Empty), f =>
+        Run(() => hub.cmdExportProducts_Click(hub.cmdExportProducts, EventArgs.Empty), "QBIExportProductsForm", f =>
         {
-            if (f.GetType().Name != "QBIExportProductsForm") return false;
-            if (seen) return true;
-            seen = true;
-            f.BeginInvoke((Action)(() =>
+            foreach (var step in new[] { "cmdProcess", "cmdQtyAdjust" })
             {
-                try
-                {
-                    foreach (var step in new[] { "cmdProcess_Click", "cmdQtyAdjust_Click" })
-                    {
-                        Desk.Call(f, "cmdLoadProducts_Click", Get(f, "cmdLoadProducts_0"), EventArgs.Empty);
-                        foreach (ListViewItem r in ((ListView)Get(f, "lvwPick")).Items)   // only this test's products
-                            r.Checked = r.SubItems[1].Text.StartsWith(tag);
-                        Desk.Call(f, step, Get(f, step == "cmdProcess_Click" ? "cmdProcess" : "cmdQtyAdjust"), EventArgs.Empty);
-                        Desk.Sql("UPDATE Results_Products SET QtyOnHand = 12 WHERE ProductCode = @a", "@a", tag + "A");
-                    }
-                }
-                catch (Exception e) { Desk.Seen.Add(e.ToString()); }
-                finally { f.Close(); }
-            }));
-            return true;
+                Export(f, "cmdLoadProducts", r => r.SubItems[1].Text.StartsWith(tag), step);   // only this test's products
+                Desk.Sql("UPDATE Results_Products SET QtyOnHand = 12 WHERE ProductCode = @a", "@a", tag + "A");
+            }
         });
-        Assert.True(seen, string.Join("; ", Desk.Seen));
 
         // The widget is added as an inventory item; the gadget's add is refused (the name is in use), so the export
         // links the product to the item QuickBooks holds and sends its details as a change of it.
@@ -80,18 +50,12 @@ public class QuickBooksMoreTests
     [Fact]
     public void Payments_are_exported_to_their_invoices_and_one_for_a_customer_QuickBooks_no_longer_holds_is_refused()
     {
-        Desk.Start();
-        var company = Path.Combine(Path.GetTempPath(), "h22r-company.qbw");
-        File.WriteAllText(company, "");
-        QBIIni.WriteIniParam("[QBI]", "QBI_QBDataFile", company);
-        QBIIni.WriteIniParam("[QBI]", "QBI_LastPaymentExportDate", "1980/01/01");
-        QBIXML.SetQBIMainVariables();
+        Company("h22r", "QBI_LastPaymentExportDate", "1980/01/01");
         // QuickBooks holds the receivables account, the payment method, the customer and the invoice.
-        string Id(string rq, string tag) => Qb(rq).Descendants(tag).First().Value;
         var tag = Guid.NewGuid().ToString("N").Substring(0, 6);
-        QBIIni.WriteIniParam("[QBI]", "QBI_ARAccountListID", Id("<AccountAddRq><AccountAdd><Name>AR " + tag + "</Name><AccountType>AccountsReceivable</AccountType></AccountAdd></AccountAddRq>", "ListID"));
-        var method = Id("<PaymentMethodAddRq><PaymentMethodAdd><Name>Cheque " + tag + "</Name></PaymentMethodAdd></PaymentMethodAddRq>", "ListID");
-        var cust = Id("<CustomerAddRq><CustomerAdd><Name>Carl Cole " + tag + "</Name></CustomerAdd></CustomerAddRq>", "ListID");
+        QBIIni.WriteIniParam("[QBI]", "QBI_ARAccountListID", Id("<AccountAddRq><AccountAdd><Name>AR " + tag + "</Name><AccountType>AccountsReceivable</AccountType></AccountAdd></AccountAddRq>"));
+        var method = Id("<PaymentMethodAddRq><PaymentMethodAdd><Name>Cheque " + tag + "</Name></PaymentMethodAdd></PaymentMethodAddRq>");
+        var cust = Id("<CustomerAddRq><CustomerAdd><Name>Carl Cole " + tag + "</Name></CustomerAdd></CustomerAddRq>");
         var inv = Id("<InvoiceAddRq><InvoiceAdd><CustomerRef><ListID>" + cust + "</ListID></CustomerRef></InvoiceAdd></InvoiceAddRq>", "TxnID");
         Desk.Sql("DELETE FROM Lookup_PaymentTypes WHERE Code = 'H22RCHK'");
         Desk.Sql("INSERT INTO Lookup_PaymentTypes (Code, Description, QBI_QBTypeListID) VALUES ('H22RCHK', 'Cheque', @m)", "@m", method);
@@ -103,29 +67,10 @@ public class QuickBooksMoreTests
         Desk.Sql("INSERT INTO Results_Payments (PaymentID, ContactID, InvoiceID, PaymentAmount, PaymentDate, PaymentType, PaymentReference, UpdatedOn) VALUES " +
             "(22201, 22201, 22201, 25, @d, 'H22RCHK', '1001', @now), (22202, 22202, NULL, 40, @d, 'H22RCHK', '1002', @now)", "@d", DateTime.Today, "@now", DateTime.Now);
 
-        bool seen = false;
         var hub = new QBIDesktopForm();
-        Desk.Run(() => hub.cmdExportPayments_Click(hub.cmdExportPayments, EventArgs.Empty), f =>
-        {
-            if (f.GetType().Name != "QBIExportPaymentsForm") return false;
-            if (seen) return true;
-            seen = true;
-            f.BeginInvoke((Action)(() =>
-            {
-                try
-                {
-                    Desk.Call(f, "cmdLoadPayments_Click", Get(f, "cmdLoadPayments_0"), EventArgs.Empty);
-                    foreach (ListViewItem r in ((ListView)Get(f, "lvwPick")).Items)   // only this test's payments
-                        r.Checked = r.SubItems[2].Text == "22201" || r.SubItems[2].Text == "22202";
-                    Desk.Call(f, "cmdProcess_Click", Get(f, "cmdProcess"), EventArgs.Empty);
-                }
-                catch (Exception e) { Desk.Seen.Add(e.ToString()); }
-                finally { f.Close(); }
-            }));
-            return true;
-        });
-        Assert.True(seen, string.Join("; ", Desk.Seen));
-        Assert.Equal(DateTime.Now.ToString("yyyy/MM/dd"), QBIIni.GetIniParam("[QBI]", "QBI_MenuDate13"));
+        Run(() => hub.cmdExportPayments_Click(hub.cmdExportPayments, EventArgs.Empty), "QBIExportPaymentsForm",
+            f => Export(f, "cmdLoadPayments", r => r.SubItems[2].Text == "22201" || r.SubItems[2].Text == "22202"));   // only this test's payments
+        Dated(13);
 
         // Carl's payment is received against his invoice; Dora's is refused, as QuickBooks no longer holds her customer.
         var rows = DatabaseHelper.Read("SELECT PaymentID, QBI_TxnID, QBI_DetailLineID FROM Results_Payments WHERE PaymentID IN (22201, 22202) ORDER BY PaymentID", null);

@@ -1,30 +1,20 @@
 using System;
 using System.IO;
 using System.Linq;
-using System.Reflection;
 using System.Windows.Forms;
 using LorraTia.Results.Framework;
 using Results;
 using Xunit;
+using static Qbi;
 
 // QuickBooks integration (QBI): the purchase order export and the invoice export's credit memo pass, the compare of QuickBooks' vendors, against the qbXML request processor stand-in.
 public class QuickBooksPurchaseTests
 {
-    static object Get(object o, string name) => o.GetType().GetProperty(name, BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance).GetValue(o);
-    static System.Xml.Linq.XDocument Qb(string rq) => System.Xml.Linq.XDocument.Parse(new QBXMLRP2Lib.RequestProcessor2Class().ProcessRequest("",
-        "<?xml version=\"1.0\"?><?qbxml version=\"13.0\"?><QBXML><QBXMLMsgsRq onError=\"stopOnError\">" + rq + "</QBXMLMsgsRq></QBXML>"));
-
     [Fact]
     public void Purchase_orders_are_exported_to_their_vendor_with_their_lines()
     {
-        Desk.Start();
-        var company = Path.Combine(Path.GetTempPath(), "h22k-company.qbw");
-        File.WriteAllText(company, "");
-        QBIIni.WriteIniParam("[QBI]", "QBI_QBDataFile", company);
-        QBIIni.WriteIniParam("[QBI]", "QBI_LastPurchaseOrderExportDate", DateTime.Today.AddDays(-1).ToString("MM/dd/yyyy"));
-        QBIXML.SetQBIMainVariables();
+        Company("h22k", "QBI_LastPurchaseOrderExportDate", DateTime.Today.AddDays(-1).ToString("MM/dd/yyyy"));
         // QuickBooks holds the vendor and the two items.
-        string Id(string rq) => Qb(rq).Descendants("ListID").First().Value;
         var tag = "H22K" + Guid.NewGuid().ToString("N").Substring(0, 6);
         var vend = Id("<VendorAddRq><VendorAdd><Name>Vic Vale " + tag + "</Name></VendorAdd></VendorAddRq>");
         var itemA = Id("<ItemServiceAddRq><ItemServiceAdd><Name>" + tag + "A</Name></ItemServiceAdd></ItemServiceAddRq>");
@@ -39,28 +29,9 @@ public class QuickBooksPurchaseTests
         Desk.Sql("INSERT INTO Results_PurchaseOrdersDetail (PurchaseOrdersDetailID, PurchaseOrderID, PrintSequence, ProductCode, Description, QtyOrdered, TotalPrice, DiscountRate) VALUES " +
             "(22401, 22401, 1, @a, 'Paper boxes', 3, 60, 0), (22402, 22401, 2, @b, 'Toner', 1, 30, 0)", "@a", tag + "A", "@b", tag + "B");
 
-        bool seen = false;
         var hub = new QBIDesktopForm();
-        Desk.Run(() => hub.cmdExportPOs_Click(hub.cmdExportPOs, EventArgs.Empty), f =>
-        {
-            if (f.GetType().Name != "QBIExportSalesOrdersForm") return false;
-            if (seen) return true;
-            seen = true;
-            f.BeginInvoke((Action)(() =>
-            {
-                try
-                {
-                    Desk.Call(f, "cmdLoadSalesOrders_Click", Get(f, "cmdLoadSalesOrders_0"), EventArgs.Empty);
-                    foreach (ListViewItem r in ((ListView)Get(f, "lvwPick")).Items)   // only this test's order
-                        r.Checked = r.SubItems[1].Text == "22401";
-                    Desk.Call(f, "cmdProcess_Click", Get(f, "cmdProcess"), EventArgs.Empty);
-                }
-                catch (Exception e) { Desk.Seen.Add(e.ToString()); }
-                finally { f.Close(); }
-            }));
-            return true;
-        });
-        Assert.True(seen, string.Join("; ", Desk.Seen));
+        Run(() => hub.cmdExportPOs_Click(hub.cmdExportPOs, EventArgs.Empty), "QBIExportSalesOrdersForm",
+            f => Export(f, "cmdLoadSalesOrders", r => r.SubItems[1].Text == "22401"));   // only this test's order
 
         // The order is added to QuickBooks for the vendor with its two lines; Results gets its transaction ID, number and line IDs.
         var row = DatabaseHelper.Read("SELECT QBI_TxnID, QBI_QBOrderNo FROM Results_PurchaseOrders WHERE PurchaseOrderID = 22401", null)[0];
@@ -68,21 +39,12 @@ public class QuickBooksPurchaseTests
         Assert.Equal(vend, po.Element("VendorRef").Element("ListID").Value);
         Assert.Equal("22401", row["QBI_QBOrderNo"]);
         Assert.Equal("90.00", po.Element("TotalAmount").Value);
-        var lines = po.Elements("PurchaseOrderLineRet").ToList();
-        Assert.Equal(new[] { itemA, itemB }, lines.Select(l => l.Element("ItemRef").Element("ListID").Value));
-        var lineIDs = DatabaseHelper.Read("SELECT QBI_TxnLineID FROM Results_PurchaseOrdersDetail WHERE PurchaseOrderID = 22401 ORDER BY PrintSequence", null);
-        Assert.Equal(lines.Select(l => l.Element("TxnLineID").Value), lineIDs.Select(r => (string)r["QBI_TxnLineID"]));
+        Lines(po.Elements("PurchaseOrderLineRet").ToList(), new[] { itemA, itemB }, "SELECT QBI_TxnLineID FROM Results_PurchaseOrdersDetail WHERE PurchaseOrderID = 22401 ORDER BY PrintSequence");
     }
     [Fact]
     public void A_negative_invoice_is_exported_as_a_credit_memo_in_the_second_pass()
     {
-        Desk.Start();
-        var company = Path.Combine(Path.GetTempPath(), "h22k-company.qbw");
-        File.WriteAllText(company, "");
-        QBIIni.WriteIniParam("[QBI]", "QBI_QBDataFile", company);
-        QBIIni.WriteIniParam("[QBI]", "QBI_LastInvoiceExportDate", DateTime.Today.AddDays(-1).ToString("MM/dd/yyyy"));
-        QBIXML.SetQBIMainVariables();
-        string Id(string rq) => Qb(rq).Descendants("ListID").First().Value;
+        Company("h22k", "QBI_LastInvoiceExportDate", DateTime.Today.AddDays(-1).ToString("MM/dd/yyyy"));
         var tag = "H22K" + Guid.NewGuid().ToString("N").Substring(0, 6);
         var cust = Id("<CustomerAddRq><CustomerAdd><Name>Cora Cole " + tag + "</Name></CustomerAdd></CustomerAddRq>");
         var item = Id("<ItemServiceAddRq><ItemServiceAdd><Name>" + tag + "C</Name></ItemServiceAdd></ItemServiceAddRq>");
@@ -95,28 +57,9 @@ public class QuickBooksPurchaseTests
         Desk.Sql("DELETE FROM Results_OrdersDetail WHERE InvoiceID = 22411");
         Desk.Sql("INSERT INTO Results_OrdersDetail (OrdersDetailID, InvoiceID, PrintSequence, ProductCode, Description, QtyShipped, TotalPrice, DiscountRate) VALUES (22411, 22411, 1, @c, 'Returned', -2, -40, 0)", "@c", tag + "C");
 
-        bool seen = false;
         var hub = new QBIDesktopForm();
-        Desk.Run(() => hub.cmdExportInvoices_Click(hub.cmdExportInvoices, EventArgs.Empty), f =>
-        {
-            if (f.GetType().Name != "QBIExportInvoicesForm") return false;
-            if (seen) return true;
-            seen = true;
-            f.BeginInvoke((Action)(() =>
-            {
-                try
-                {
-                    Desk.Call(f, "cmdLoadInvoices_Click", Get(f, "cmdLoadInvoices_0"), EventArgs.Empty);
-                    foreach (ListViewItem r in ((ListView)Get(f, "lvwPick")).Items)
-                        r.Checked = r.SubItems[1].Text == "22411";
-                    Desk.Call(f, "cmdProcess_Click", Get(f, "cmdProcess"), EventArgs.Empty);
-                }
-                catch (Exception e) { Desk.Seen.Add(e.ToString()); }
-                finally { f.Close(); }
-            }));
-            return true;
-        });
-        Assert.True(seen, string.Join("; ", Desk.Seen));
+        Run(() => hub.cmdExportInvoices_Click(hub.cmdExportInvoices, EventArgs.Empty), "QBIExportInvoicesForm",
+            f => Export(f, "cmdLoadInvoices", r => r.SubItems[1].Text == "22411"));
 
         // QuickBooks holds a credit memo (not an invoice) for the customer, its line at the credited amount; Results gets its ID.
         var txn = (string)DatabaseHelper.Read("SELECT QBI_TxnID FROM Results_Orders WHERE InvoiceID = 22411", null)[0]["QBI_TxnID"];
@@ -129,12 +72,7 @@ public class QuickBooksPurchaseTests
     [Fact]
     public void The_vendor_compare_reports_a_renamed_and_an_unlinked_vendor_and_marks_the_contact()
     {
-        Desk.Start();
-        var company = Path.Combine(Path.GetTempPath(), "h22k-company.qbw");
-        File.WriteAllText(company, "");
-        QBIIni.WriteIniParam("[QBI]", "QBI_QBDataFile", company);
-        QBIXML.SetQBIMainVariables();
-        string Id(string rq) => Qb(rq).Descendants("ListID").First().Value;
+        Company("h22k");
         var tag = "H22K" + Guid.NewGuid().ToString("N").Substring(0, 6);
         var vera = Id("<VendorAddRq><VendorAdd><Name>Vera Vane " + tag + "</Name></VendorAdd></VendorAddRq>");
         Id("<VendorAddRq><VendorAdd><Name>Walt Wynn " + tag + "</Name></VendorAdd></VendorAddRq>");
@@ -143,27 +81,13 @@ public class QuickBooksPurchaseTests
         Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (22421, 22422)");
         Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, QBI_ListID, ContactType) VALUES (22421, 'Vera Vane', @v, 'H22KVEND'), (22422, 'Xena Xu', NULL, 'H22KVEND')", "@v", vera);
 
-        bool seen = false;
         var hub = new QBIDesktopForm();
-        Desk.Run(() => hub.cmdCompare_Click(hub.cmdCompare, EventArgs.Empty), f =>
+        Run(() => hub.cmdCompare_Click(hub.cmdCompare, EventArgs.Empty), "QBICompareForm", f =>
         {
-            if (f.GetType().Name != "QBICompareForm") return false;
-            if (seen) return true;
-            seen = true;
-            f.BeginInvoke((Action)(() =>
-            {
-                try
-                {
-                    foreach (var c in new[] { "chkCompCust", "chkCompVend", "chkCompEmpl", "chkCompProd", "chkCompInv", "chkCompPay", "chkCompProj", "chkCompProj2", "chkCompPO", "chkActVendBill" })
-                        ((CheckBox)Get(f, c)).Checked = c == "chkCompVend";
-                    Desk.Call(f, "cmdGo_ClickEvent", Get(f, "cmdGo"), EventArgs.Empty);
-                }
-                catch (Exception e) { Desk.Seen.Add(e.ToString()); }
-                finally { f.Close(); }
-            }));
-            return true;
+            foreach (var c in new[] { "chkCompCust", "chkCompVend", "chkCompEmpl", "chkCompProd", "chkCompInv", "chkCompPay", "chkCompProj", "chkCompProj2", "chkCompPO", "chkActVendBill" })
+                ((CheckBox)Get(f, c)).Checked = c == "chkCompVend";
+            Desk.Call(f, "cmdGo_ClickEvent", Get(f, "cmdGo"), EventArgs.Empty);
         });
-        Assert.True(seen, string.Join("; ", Desk.Seen));
 
         // Every page of vendors is read by name range: Vera's contact is marked with QuickBooks' other name, both are reported, and so is the vendor contact QuickBooks does not hold.
         Assert.Equal("QB Name is Vera Vane " + tag, ((string)DatabaseHelper.Read("SELECT QBI_Match FROM Results_Contacts WHERE ContactID = 22421", null)[0]["QBI_Match"]).Trim());
