@@ -632,3 +632,44 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (72, 12, 72012, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 4100, 1800, 1, 12, 'N', 'N', 'N', 'N', 'N', NULL, NULL, 'Y'),
 (72, 13, 72013, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 285, 4100, 3500, 1, 13, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (72, 2, 1, 'User ID', 1500, 'Y', 0), (72, 9, 2, 'Full Name', 2500, 'Y', 0);
+-- 028_Results payment record screen: screen 161 (G_con_intTablePayments; the Contacts data centre's Add > Payment and the Payments
+-- data centre), over Results_Payments keyed by PaymentID (SeqNumbers.Results_Payments), with the fields that SWBeforeNew
+-- (BeforeNewPayments), RecalcPayments, ValidatePayments and SavePayments read; the Str_/Lng_/Dbl_ values are hidden labels.
+DELETE FROM RefParent WHERE Tab_LinkID = 161;
+DELETE FROM RefColumn WHERE Tab_LinkID = 161;
+DELETE FROM RefTab WHERE Tab_LinkID = 161;
+DELETE FROM RefGrid WHERE Tab_LinkID = 161;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 161;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (161, 'Results_Payments', 'Payments', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (161, -1, 'N', 'PaymentID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (161, 1, 'Payment');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName, CIntDigits, CDecDigits) VALUES
+(161, 1, 16101, 'PaymentID', 'Payment ID', 'Payment ID', 'S', 1500, 285, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'N', 'A', 'SeqNumbers', 'Results_Payments',NULL,NULL),
+(161, 2, 16102, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1500, 285, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 3, 16103, 'InvoiceID', 'Invoice #', 'Invoice #', 'N', 1500, 285, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 4, 16104, 'ProductCode', 'Product', 'Product', 'C', 3000, 285, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 5, 16105, 'CategoryCode', 'Project', 'Project', 'C', 3000, 285, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 6, 16106, 'PaymentDate', 'Date', 'Date', 'D', 1500, 285, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 7, 16107, 'PaymentAmount', 'Amount', 'Amount', 'N', 1500, 285, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,10,4),
+(161, 8, 16108, 'PaymentReference', 'Reference', 'Reference', 'C', 3000, 285, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 9, 16109, 'IsUnapplied', 'Unapplied', 'Unapplied', 'B', 1500, 285, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 10, 16110, 'CCAuthorization', 'Authorization', 'Authorization', 'C', 3000, 285, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 11, 16111, 'QBI_TxnID', 'QB Txn', 'QB Txn', 'C', 3000, 285, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 12, 16112, 'QBI_ImportBy', 'QB Imported By', 'QB Imported By', 'C', 3000, 285, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 13, 16113, 'QBI_ImportOn', 'QB Imported On', 'QB Imported On', 'D', 1500, 285, 4900, 1800, 1, 13, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 14, 16114, 'QBI_ExportBy', 'QB Exported By', 'QB Exported By', 'C', 3000, 285, 5300, 1800, 1, 14, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 15, 16115, 'QBI_ExportOn', 'QB Exported On', 'QB Exported On', 'D', 1500, 285, 5700, 1800, 1, 15, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 16, 16116, 'Lbl_Contact_Info', '', '', 'L', 4000, 285, 100, 5000, 1, 16, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 17, 16117, 'Lbl_Invoice_Info', '', '', 'L', 4000, 285, 500, 5000, 1, 17, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 18, 16118, 'Lbl_Project_Info', '', '', 'L', 4000, 285, 900, 5000, 1, 18, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 19, 16119, 'LBl_QBI_INFO', '', '', 'L', 4000, 285, 1300, 5000, 1, 19, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 20, 16120, 'Lbl_Product_Info', '', '', 'L', 4000, 285, 1700, 5000, 1, 20, 'N', 'Y', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 21, 16121, 'Str_TrackQty', '', '', 'L', 4000, 285, 2100, 5000, 1, 21, 'N', 'N', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 22, 16122, 'Lng_OldContactID', '', '', 'L', 4000, 285, 2500, 5000, 1, 22, 'N', 'N', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 23, 16123, 'lng_OldInvoiceID', '', '', 'L', 4000, 285, 2900, 5000, 1, 23, 'N', 'N', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 24, 16124, 'Str_OldProductCode', '', '', 'L', 4000, 285, 3300, 5000, 1, 24, 'N', 'N', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 25, 16125, 'Dbl_oldPaymentAmount', '', '', 'L', 4000, 285, 3700, 5000, 1, 25, 'N', 'N', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 26, 16126, 'Dbl_QtyOnHand', '', '', 'L', 4000, 285, 4100, 5000, 1, 26, 'N', 'N', 'Y', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 27, 16127, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 4500, 5000, 1, 27, 'N', 'Y', 'N', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
+(161, 28, 16128, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 3000, 285, 4900, 5000, 1, 28, 'N', 'Y', 'N', 'N', 'N',NULL,NULL,NULL,NULL,NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (161, 1, 1, 'Payment ID', 1000, 'Y', 0), (161, 6, 2, 'Date', 1500, 'Y', 0), (161, 7, 3, 'Amount', 1500, 'Y', 0);
