@@ -673,3 +673,51 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (161, 27, 16127, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 4500, 5000, 1, 27, 'N', 'Y', 'N', 'N', 'N',NULL,NULL,NULL,NULL,NULL),
 (161, 28, 16128, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 3000, 285, 4900, 5000, 1, 28, 'N', 'Y', 'N', 'N', 'N',NULL,NULL,NULL,NULL,NULL);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (161, 1, 1, 'Payment ID', 1000, 'Y', 0), (161, 6, 2, 'Date', 1500, 'Y', 0), (161, 7, 3, 'Amount', 1500, 'Y', 0);
+-- 028_Results project, sales opportunity and service order screens (added for a contact from the Contacts data centre's Add menu):
+-- screen 76 (projects) and 89 (sales opportunities) over Results_Projects keyed by the typed Code, as SWJustBeforeDelete reads it,
+-- with the fields that SWBeforeNew (BeforeNewProjectORSalesOpp), SetLookups, SWLoadAfterInit (the 16-page TABSUBMISSION, job
+-- costs, user fields) and SWValidInput read; 89 takes 76's fields. Screen 91 (service orders) takes the activity screen 30's.
+DELETE FROM RefParent WHERE Tab_LinkID IN (76, 89, 91);
+DELETE FROM RefColumn WHERE Tab_LinkID IN (76, 89, 91);
+DELETE FROM RefTab WHERE Tab_LinkID IN (76, 89, 91);
+DELETE FROM RefGrid WHERE Tab_LinkID IN (76, 89, 91);
+DELETE FROM RefDBSpecific WHERE Tab_LinkID IN (76, 89, 91);
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (76, 'Results_Projects', 'Projects', 'N'), (89, 'Results_Projects', 'Sales Opportunities', 'N'), (91, 'Results_Activities', 'Service Orders', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (76, -1, 'C', 'Code'), (89, -1, 'C', 'Code'), (91, -1, 'N', 'ActivityID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (76, 1, 'Project'), (89, 1, 'Sales Opportunity'), (91, 1, 'Service Order');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, LabelText, UDFTabs) VALUES
+(76, 1, 7601, 'Code', 'Code', 'Code', 'C', 2000, 285, 100, 1800, 1, 1, 'N', 'Y', 'Y', 'Y', 'N', 'A', NULL, NULL),
+(76, 2, 7602, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1000, 285, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 3, 7603, 'AssociateID', 'Associate ID', 'Associate ID', 'N', 1000, 285, 500, 4000, 1, 3, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 4, 7604, 'ProjectName', 'Name', 'Name', 'C', 3000, 285, 900, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 5, 7605, 'AssignedTo', 'Assigned To', 'Assigned To', 'C', 1500, 285, 1300, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 6, 7606, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 1500, 285, 1300, 4000, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 7, 7607, 'ProjectSource', 'Source', 'Source', 'C', 1500, 285, 1700, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 8, 7608, 'ProjectType', 'Type', 'Type', 'C', 1500, 285, 1700, 4000, 1, 8, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 9, 7609, 'ProjectStatus', 'Status', 'Status', 'C', 1500, 285, 2100, 1800, 1, 9, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 10, 7610, 'ProjectStage', 'Stage', 'Stage', 'C', 1500, 285, 2100, 4000, 1, 10, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 11, 7611, 'ProjectStarted', 'Started', 'Started', 'D', 1500, 285, 2500, 1800, 1, 11, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 12, 7612, 'PercentComplete', '% Complete', '% Complete', 'N', 800, 285, 2500, 4000, 1, 12, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 13, 7613, 'IsOpportunity', 'Opportunity', 'Opportunity', 'C', 400, 285, 2900, 1800, 1, 13, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL),
+(76, 14, 7614, 'Opp_Created', 'Created', 'Created', 'D', 1500, 285, 2900, 4000, 1, 14, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 15, 7615, 'OPP_PROBABILITY', '% Probability', '% Probability', 'N', 800, 285, 3300, 1800, 1, 15, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 16, 7616, 'ContractAmount', 'Contract', 'Contract', 'N', 1200, 285, 3300, 4000, 1, 16, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 17, 7617, 'CostMaterials', 'Materials', 'Materials', 'N', 1200, 285, 3700, 1800, 1, 17, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 18, 7618, 'CostLabor', 'Labor', 'Labor', 'N', 1200, 285, 3700, 4000, 1, 18, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 19, 7619, 'CostOther', 'Other', 'Other', 'N', 1200, 285, 4100, 1800, 1, 19, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 20, 7620, 'CostTotal', 'Total Cost', 'Total Cost', 'N', 1200, 285, 4100, 4000, 1, 20, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 21, 7621, 'UserField01', 'User 1', 'User 1', 'D', 1500, 285, 4500, 1800, 1, 21, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 22, 7622, 'UserField02', 'User 2', 'User 2', 'D', 1500, 285, 4500, 4000, 1, 22, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 23, 7623, 'UserField03', 'User 3', 'User 3', 'D', 1500, 285, 4900, 1800, 1, 23, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 24, 7624, 'UserField04', 'User 4', 'User 4', 'D', 1500, 285, 4900, 4000, 1, 24, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 25, 7625, 'UserField05', 'User 5', 'User 5', 'N', 1200, 285, 5300, 1800, 1, 25, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 26, 7626, 'UserField06', 'User 6', 'User 6', 'N', 1200, 285, 5300, 4000, 1, 26, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 27, 7627, 'UserField07', 'User 7', 'User 7', 'N', 1200, 285, 5700, 1800, 1, 27, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 28, 7628, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 6100, 1800, 1, 28, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL),
+(76, 29, 7629, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 285, 6100, 4000, 1, 29, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL),
+(76, 30, 7630, 'TABSUBMISSION', 'Details', 'Details', 'T', 6000, 800, 6500, 1800, 1, 30, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Details', 16);
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, LabelText, UDFTabs)
+SELECT 89, Col_ID, Column_Ref + 1300, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, LabelText, UDFTabs FROM RefColumn WHERE Tab_LinkID = 76;
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName, LabelText, UDFTabs, InclTime)
+SELECT 91, Col_ID, Column_Ref + 61000, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName, LabelText, UDFTabs, InclTime FROM RefColumn WHERE Tab_LinkID = 30;
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (76, 1, 1, 'Code', 2000, 'Y', 0), (76, 4, 2, 'Name', 3000, 'Y', 0), (89, 1, 1, 'Code', 2000, 'Y', 0), (89, 4, 2, 'Name', 3000, 'Y', 0), (91, 1, 1, 'Activity ID', 1000, 'Y', 0), (91, 3, 2, 'Description', 3000, 'Y', 0);

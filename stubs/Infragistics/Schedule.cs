@@ -550,7 +550,7 @@ namespace Infragistics.Win.UltraWinSchedule
     public class UltraCalendarCombo : DateTimePicker, ISupportInitialize
     {
         public DateButtonsCollection DateButtons { get; } = new DateButtonsCollection();
-        public new string Format { get => CustomFormat; set { base.Format = DateTimePickerFormat.Custom; CustomFormat = value; } }
+        public new string Format { get => CustomFormat; set { base.Format = DateTimePickerFormat.Custom; CustomFormat = value?.Length == 1 ? System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.GetAllDateTimePatterns(value[0])[0] : value; } }   // a one-letter format is .NET's standard one ("d": the short date)
         public new object Value { get => Checked || !ShowCheckBox ? (object)base.Value : null; set { if (value == null || value == DBNull.Value || Convert.ToString(value) == "") { ShowCheckBox = true; Checked = false; } else { base.Value = Convert.ToDateTime(value); Checked = true; } } }
         public override string Text { get => Value == null ? "" : base.Text; set { if (string.IsNullOrEmpty(value)) Value = null; else base.Text = value; } }   // no date: no text
         public int NonAutoSizeHeight { get; set; }
