@@ -5,53 +5,13 @@ using System.Reflection;
 using System.Windows.Forms;
 using Results;
 using Xunit;
+using static RecordScreenTests;
+using static ProjectScreenTests;
 
 // The order-side Screen Wizard record screens (so far the payment) opened from the Contacts data centre's
 // grid menus, driven through the screen's own Save handler as a click would, as RecordScreenTests does.
 public class OrderScreenTests
 {
-    const BindingFlags Any = BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance | BindingFlags.Static;
-
-    static void Press(object ctl, string handler) => ctl.GetType().GetMethod(handler, Any).Invoke(ctl, new object[] { null, EventArgs.Empty });
-
-    static void Set(object ctl, string name, object value)
-    {
-        var props = (object[,])ctl.GetType().GetField("arrFieldProp", Any).GetValue(ctl);
-        var c = (Control)props[Enumerable.Range(0, props.GetLength(0)).First(i => string.Equals(Convert.ToString(props[i, 0]), name, StringComparison.OrdinalIgnoreCase)), 44];
-        var v = c.GetType().GetProperties().FirstOrDefault(p => p.Name == "Value" && (p.PropertyType == typeof(double) || p.PropertyType == typeof(DateTime)));
-        if (v != null) v.SetValue(c, Convert.ChangeType(value, v.PropertyType)); else c.Text = Convert.ToString(value);
-    }
-
-    static IEnumerable<Control> All(Control c) => new[] { c }.Concat(c.Controls.Cast<Control>().SelectMany(All));
-
-    // Selects the contact in "My Contacts" and clicks the grid's Add > entry; the steps run on the screen it opens, which is then closed.
-    static void AddForContact(MainForm main, int contactId, string entry, Action<TorviLin.ctlReference> steps)
-    {
-        Desk.Sql("UPDATE SecUsers SET UserConfiguration = 'CFG_PREVIEWNEWSCREENS=N\r\n' WHERE UserID = 'ADMIN'");
-        Program.Sys.ReadPersonalConfiguration();
-        // the contacts count that startup takes (Invoices, Payments and Quotes are refused while it is 0)
-        Program.Sys.CountContactRecords = Convert.ToInt32(LorraTia.Results.Framework.DatabaseHelper.Read("SELECT COUNT(*) AS N FROM Results_Contacts", null)[0]["N"]);
-        var dc = DataCentreTests.Open(main, "My Contacts");
-        var grid = dc.GridControl.BaseGridView;
-        grid.ActiveRow = grid.Rows.Cast<Infragistics.Win.UltraWinGrid.UltraGridRow>().Single(r => r.Cells["ContactID"].Value.ToString() == contactId.ToString());
-        Desk.Seen.Clear();
-        var handled = new HashSet<Form>();
-        Desk.Run(() =>
-        {
-            var drop = All(dc.GridControl).OfType<ToolStrip>().SelectMany(t => t.Items.OfType<ToolStripDropDownItem>()).First(i => i.Text == "Add");
-            drop.ShowDropDown();
-            drop.DropDownItems.Cast<ToolStripItem>().First(i => i.Text == entry).PerformClick();
-            drop.HideDropDown();
-        }, f =>
-        {
-            if (handled.Contains(f)) return true;
-            if (!(f is SWMainForm sw)) return false;
-            handled.Add(f);
-            sw.BeginInvoke(new Action(() => { try { steps(sw.ctlSWRefMain); } catch (Exception ex) { Desk.Seen.Add(ex.ToString()); } finally { sw.Close(); } }));
-            return true;
-        });
-    }
-
     static object[] Row(string sql) => LorraTia.Results.Framework.DatabaseHelper.Read(sql, null).Single().Values.ToArray();
 
     [Fact]

@@ -10,12 +10,12 @@ using Xunit;
 // centre's Open and Add menus open, driven through the screen's own Save/Add/Delete handlers as a click would.
 public class RecordScreenTests
 {
-    const BindingFlags Any = BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance | BindingFlags.Static;
+    internal const BindingFlags Any = BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance | BindingFlags.Static;
 
-    static void Press(object ctl, string handler) => ctl.GetType().GetMethod(handler, Any).Invoke(ctl, new object[] { null, EventArgs.Empty });
+    internal static void Press(object ctl, string handler) => ctl.GetType().GetMethod(handler, Any).Invoke(ctl, new object[] { null, EventArgs.Empty });
 
     // A field's control (column 44 of the screen's field array, column 0 its name); number and date boxes take a Value, the others their Text.
-    static void Set(object ctl, string name, object value)
+    internal static void Set(object ctl, string name, object value)
     {
         var props = (object[,])ctl.GetType().GetField("arrFieldProp", Any).GetValue(ctl);
         var c = (Control)props[Enumerable.Range(0, props.GetLength(0)).First(i => string.Equals(Convert.ToString(props[i, 0]), name, StringComparison.OrdinalIgnoreCase)), 44];
@@ -23,7 +23,7 @@ public class RecordScreenTests
         if (v != null) v.SetValue(c, Convert.ChangeType(value, v.PropertyType)); else c.Text = Convert.ToString(value);
     }
 
-    static IEnumerable<Control> All(Control c) => new[] { c }.Concat(c.Controls.Cast<Control>().SelectMany(All));
+    internal static IEnumerable<Control> All(Control c) => new[] { c }.Concat(c.Controls.Cast<Control>().SelectMany(All));
 
     // Clicks an entry of a data centre grid's drop-down menu (Open, Add).
     static Action Menu(RENVAREL dc, string menu, string entry) => () =>
