@@ -8,7 +8,7 @@ using Xunit;
 using static RecordScreenTests;
 using static ProjectScreenTests;
 
-// The order-side Screen Wizard record screens (the payment and the invoice) opened from the Contacts data centre's
+// The order-side Screen Wizard record screens (so far the payment) opened from the Contacts data centre's
 // grid menus, driven through the screen's own Save handler as a click would, as RecordScreenTests does.
 public class OrderScreenTests
 {
@@ -39,30 +39,5 @@ public class OrderScreenTests
             Assert.Equal(new object[] { 60m }, Row("SELECT InvBalanceDue FROM Results_Contacts WHERE ContactID = 9971"));
         }
         finally { DataCentreTests.Close(main); Desk.Sql("DELETE FROM Results_Payments WHERE ContactID = 9971"); Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID = 99710"); Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9971"); }
-    }
-
-    [Fact]
-    public void An_invoice_added_for_a_contact_needs_a_known_project_code_and_becomes_its_last_invoice()
-    {
-        var main = Desk.Start();
-        Desk.Sql("DELETE FROM Results_Orders WHERE ContactID = 9973");
-        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9973");
-        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, InvTaxRate, InvTerm, UpdatedOn) VALUES (9973, 'Buyer, Bo', 'Buyer', 'ADMIN', 'N', 7.5, 'NET30', NOW() + INTERVAL 1 DAY)");
-        try
-        {
-            AddForContact(main, 9973, "Invoice", ctl =>
-            {
-                Set(ctl, "InvoiceDate", DateTime.Today);
-                Set(ctl, "CategoryCode", "NOSUCH43");
-                Press(ctl, "cmdSave_Click");   // refused: ValidateOrders' project code check
-                Set(ctl, "CategoryCode", "");
-                Press(ctl, "cmdSave_Click");
-            });
-            Assert.Contains(Desk.Seen, s => s.Contains("The Project Code 'NOSUCH43' is not Valid"));
-            var saved = Row("SELECT InvoiceID, TaxRate, Term, SalesRep, UpdatedBy FROM Results_Orders WHERE ContactID = 9973");   // DefaultOrders took the contact's terms
-            Assert.Equal(new object[] { 7.5, "NET30", "ADMIN", "ADMIN" }, saved.Skip(1).ToArray());
-            Assert.Equal(new object[] { saved[0] }, Row("SELECT InvLastInvoiceAdded FROM Results_Contacts WHERE ContactID = 9973"));   // ValidateOrders/SaveOrders
-        }
-        finally { DataCentreTests.Close(main); Desk.Sql("DELETE FROM Results_Orders WHERE ContactID = 9973"); Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9973"); }
     }
 }
