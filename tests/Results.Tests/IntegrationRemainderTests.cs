@@ -29,7 +29,7 @@ public class IntegrationRemainderTests
         // Contribution line: SR customer, type (its one sub-type fills sub-type, split ID, product, percent, class), party acknowledged, amount.
         Desk.Run(() => { row.Cells[1].Value = "22012"; row.Cells[3].Value = "H22R"; row.Cells[5].Value = "22011"; f.ug2.ActiveCell = row.Cells[9]; row.Cells[9].Value = "200"; });
         Assert.Equal("H22R1", row.Cells[2].Value);
-        Func<string> save = () => { Desk.Seen.Clear(); Desk.Run(() => Desk.Call(f, "cmdSave_Click", null, EventArgs.Empty), m => { System.IO.File.AppendAllText("/tmp/h22/seen.txt", Desk.MsgText(m) + "\n"); return false; }); return string.Join(" / ", Desk.Seen); };
+        Func<string> save = () => { Desk.Seen.Clear(); Desk.Run(() => Desk.Call(f, "cmdSave_Click", null, EventArgs.Empty)); return string.Join(" / ", Desk.Seen); };
         Assert.Contains("$50.00 left to distrbute", save());
         Assert.Equal(pays, Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT COUNT(*) FROM DORLEDEX_Payments WHERE DonorID = 22011", null)));
 
