@@ -721,3 +721,111 @@ SELECT 89, Col_ID, Column_Ref + 1300, CName, SLabel, Description, CType, CSize, 
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName, LabelText, UDFTabs, InclTime)
 SELECT 91, Col_ID, Column_Ref + 61000, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName, LabelText, UDFTabs, InclTime FROM RefColumn WHERE Tab_LinkID = 30;
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (76, 1, 1, 'Code', 2000, 'Y', 0), (76, 4, 2, 'Name', 3000, 'Y', 0), (89, 1, 1, 'Code', 2000, 'Y', 0), (89, 4, 2, 'Name', 3000, 'Y', 0), (91, 1, 1, 'Activity ID', 1000, 'Y', 0), (91, 3, 2, 'Description', 3000, 'Y', 0);
+-- 028_Results invoice record screen: screens 43 and 45 (43: the Contacts data centre's Add > Invoice), over Results_Orders keyed by InvoiceID
+-- (SeqNumbers.Results_Orders), with the fields, labels, buttons and child grids (PAYMENTS as a hidden field) that BeforeNewOrders,
+-- DefaultOrders, RecalcOrders, ValidateOrders and SaveOrders read; types as 034's results_orders/results_contacts. Its ORDERSDETAIL
+-- grid adds and opens the lines (screen 45 over Results_OrdersDetail keyed by OrdersDetailID, SeqNumbers.Results_OrdersDetails)
+-- with the fields DefaultOrdersDetail, RecalcOrdersDetail, ValidateOrdersDetail and SaveOrdersDetail read (Dbl_/Str_: working values).
+ALTER TABLE Results_Orders ADD COLUMN IF NOT EXISTS CategoryCode VarChar(85), ADD COLUMN IF NOT EXISTS ClassCode VarChar(159), ADD COLUMN IF NOT EXISTS SalesRep VarChar(20), ADD COLUMN IF NOT EXISTS Term VarChar(20), ADD COLUMN IF NOT EXISTS ShipVia VarChar(20), ADD COLUMN IF NOT EXISTS PurchaseOrder VarChar(30), ADD COLUMN IF NOT EXISTS ShipTrackingNumber VarChar(254), ADD COLUMN IF NOT EXISTS DiscountRate Double, ADD COLUMN IF NOT EXISTS BillToAssociateID Int, ADD COLUMN IF NOT EXISTS ShipToAssociateID Int, ADD COLUMN IF NOT EXISTS BillToContactID Int, ADD COLUMN IF NOT EXISTS LinkedContactID Int, ADD COLUMN IF NOT EXISTS ConvertedFromQuoteID Int, ADD COLUMN IF NOT EXISTS ConvertedFromSalesOrderID Int, ADD COLUMN IF NOT EXISTS QBI_TxnID VarChar(36), ADD COLUMN IF NOT EXISTS QBI_QBInvoiceNO VarChar(25), ADD COLUMN IF NOT EXISTS QBI_ImportBy VarChar(20), ADD COLUMN IF NOT EXISTS QBI_ImportOn DateTime, ADD COLUMN IF NOT EXISTS QBI_ExportBy VarChar(20), ADD COLUMN IF NOT EXISTS QBI_ExportOn DateTime, ADD COLUMN IF NOT EXISTS UpdatedOn DateTime, ADD COLUMN IF NOT EXISTS UpdatedBy VarChar(20);
+ALTER TABLE Results_Contacts ADD COLUMN IF NOT EXISTS InvFormID Int, ADD COLUMN IF NOT EXISTS InvBillToAssociateID Int, ADD COLUMN IF NOT EXISTS InvShipToAssociateID Int, ADD COLUMN IF NOT EXISTS InvLastInvoiceAdded Int;
+ALTER TABLE SeqNumbers ADD COLUMN IF NOT EXISTS Results_Orders Int;
+DELETE FROM RefParent WHERE Tab_LinkID IN (43, 45);
+DELETE FROM RefColumn WHERE Tab_LinkID IN (43, 45);
+DELETE FROM RefTab WHERE Tab_LinkID IN (43, 45);
+DELETE FROM RefGrid WHERE Tab_LinkID IN (43, 45);
+DELETE FROM RefDBSpecific WHERE Tab_LinkID IN (43, 45);
+DELETE FROM RefGrids WHERE Tab_LinkID = 43;
+DELETE FROM RefGridsLink WHERE Tab_LinkID = 43;
+DELETE FROM RefGridsFields WHERE Tab_LinkID = 43;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (43, 'Results_Orders', 'Invoices', 'N'), (45, 'Results_OrdersDetail', 'Invoice Lines', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (43, -1, 'N', 'InvoiceID'), (45, -1, 'N', 'OrdersDetailID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (43, 1, 'Invoice'), (45, 1, 'Line');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName) VALUES
+(43, 1, 4301, 'InvoiceID', 'Invoice #', 'Invoice #', 'S', 1500, 285, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'N', 'A', 'SeqNumbers', 'Results_Orders'),
+(43, 2, 4302, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1500, 285, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 3, 4303, 'InvoiceDate', 'Date', 'Date', 'D', 1500, 285, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 4, 4304, 'CategoryCode', 'Project', 'Project', 'C', 3000, 285, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 5, 4305, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 3000, 285, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 6, 4306, 'Term', 'Term', 'Term', 'C', 3000, 285, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 7, 4307, 'ShipVia', 'Ship Via', 'Ship Via', 'C', 3000, 285, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 8, 4308, 'PurchaseOrder', 'P.O.', 'P.O.', 'C', 3000, 285, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 9, 4309, 'ShipTrackingNumber', 'Tracking #', 'Tracking #', 'C', 3000, 285, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 10, 4310, 'TaxRate', 'Tax Rate', 'Tax Rate', 'N', 1500, 285, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 11, 4311, 'DiscountRate', 'Discount', 'Discount', 'N', 1500, 285, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 12, 4312, 'BillToAssociateID', 'Bill To', 'Bill To', 'N', 1500, 285, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 13, 4313, 'ShipToAssociateID', 'Ship To', 'Ship To', 'N', 1500, 285, 4900, 1800, 1, 13, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 14, 4314, 'BillToContactID', 'Bill To Contact', 'Bill To Contact', 'N', 1500, 285, 5300, 1800, 1, 14, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 15, 4315, 'LinkedContactID', 'Linked Contact', 'Linked Contact', 'N', 1500, 285, 5700, 1800, 1, 15, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 16, 4316, 'ConvertedFromQuoteID', 'Quote #', 'Quote #', 'N', 1500, 285, 6100, 1800, 1, 16, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 17, 4317, 'ConvertedFromSalesOrderID', 'S.O. #', 'S.O. #', 'N', 1500, 285, 6500, 1800, 1, 17, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 18, 4318, 'InvoiceAmount', 'Amount', 'Amount', 'N', 1500, 285, 6900, 1800, 1, 18, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 19, 4319, 'TaxableAmount', 'Taxable', 'Taxable', 'N', 1500, 285, 7300, 1800, 1, 19, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 20, 4320, 'TaxAmount', 'Tax', 'Tax', 'N', 1500, 285, 7700, 1800, 1, 20, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 21, 4321, 'PaymentAmount', 'Paid', 'Paid', 'N', 1500, 285, 8100, 1800, 1, 21, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 22, 4322, 'BalanceDueAmount', 'Balance Due', 'Balance Due', 'N', 1500, 285, 8500, 1800, 1, 22, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 23, 4323, 'QBI_TxnID', 'QB Txn', 'QB Txn', 'C', 3000, 285, 100, 5000, 1, 23, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 24, 4324, 'QBI_QBInvoiceNO', 'QB Inv #', 'QB Inv #', 'C', 3000, 285, 500, 5000, 1, 24, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 25, 4325, 'QBI_ImportBy', 'QB Imported By', 'QB Imported By', 'C', 3000, 285, 900, 5000, 1, 25, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 26, 4326, 'QBI_ImportOn', 'QB Imported On', 'QB Imported On', 'D', 1500, 285, 1300, 5000, 1, 26, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 27, 4327, 'QBI_ExportBy', 'QB Exported By', 'QB Exported By', 'C', 3000, 285, 1700, 5000, 1, 27, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 28, 4328, 'QBI_ExportOn', 'QB Exported On', 'QB Exported On', 'D', 1500, 285, 2100, 5000, 1, 28, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 29, 4329, 'Lbl_Contact_Info', '', '', 'L', 4000, 285, 2500, 5000, 1, 29, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 30, 4330, 'Lbl_BillTo_Info', '', '', 'L', 4000, 285, 2900, 5000, 1, 30, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 31, 4331, 'Lbl_ShipTo_Info', '', '', 'L', 4000, 285, 3300, 5000, 1, 31, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 32, 4332, 'LBL_CONVERTEDFROM', '', '', 'L', 4000, 285, 3700, 5000, 1, 32, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 33, 4333, 'LBL_QBI_INFO', '', '', 'L', 4000, 285, 4100, 5000, 1, 33, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 34, 4334, 'txtTotalWeight', '', '', 'L', 4000, 285, 4500, 5000, 1, 34, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 36, 4336, 'PAYMENTS', '', '', 'L', 4000, 285, 5300, 5000, 1, 36, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 37, 4337, 'CMD_FIND_CONTACT', 'Find', 'Find', 'U', 1500, 285, 5700, 5000, 1, 37, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 38, 4338, 'CMD_ADD_CONTACT', 'Add', 'Add', 'U', 1500, 285, 6100, 5000, 1, 38, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 39, 4339, 'CMD_EMailIt', 'E-Mail', 'E-Mail', 'U', 1500, 285, 6500, 5000, 1, 39, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 40, 4340, 'CMD_PrintIt', 'Print', 'Print', 'U', 1500, 285, 6900, 5000, 1, 40, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 41, 4341, 'CMD_LINK_Contact', 'Link', 'Link', 'U', 1500, 285, 7300, 5000, 1, 41, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 42, 4342, 'CMD_LINK_ContactBillTo', 'Bill To', 'Bill To', 'U', 1500, 285, 7700, 5000, 1, 42, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(43, 43, 4343, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 8100, 5000, 1, 43, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(43, 44, 4344, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 3000, 285, 8500, 5000, 1, 44, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(43, 45, 4345, 'ClassCode', 'Class', 'Class', 'C', 3000, 285, 8900, 5000, 1, 45, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (43, 1, 1, 'Invoice #', 1000, 'Y', 0), (43, 3, 2, 'Date', 1500, 'Y', 0), (43, 18, 3, 'Amount', 1500, 'Y', 0);
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName) VALUES
+(45, 1, 4501, 'OrdersDetailID', 'Line #', 'Line #', 'S', 1500, 285, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'N', 'A', 'SeqNumbers', 'Results_OrdersDetails'),
+(45, 2, 4502, 'InvoiceID', 'Invoice #', 'Invoice #', 'N', 1500, 285, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 3, 4503, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1500, 285, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 4, 4504, 'ActivityID', 'Activity ID', 'Activity ID', 'N', 1500, 285, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 5, 4505, 'ProductCode', 'Product', 'Product', 'C', 3000, 285, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 6, 4506, 'Description', 'Description', 'Description', 'C', 3000, 285, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 7, 4507, 'PrintSequence', 'Sequence', 'Sequence', 'N', 1500, 285, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 8, 4508, 'OrderedDate', 'Ordered', 'Ordered', 'D', 1500, 285, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 9, 4509, 'UnitOfMeasure', 'Unit', 'Unit', 'C', 1500, 285, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 10, 4510, 'QtyOrdered', 'Ordered Qty', 'Ordered Qty', 'N', 1500, 285, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 11, 4511, 'QtyShipped', 'Shipped Qty', 'Shipped Qty', 'N', 1500, 285, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 12, 4512, 'QtyBackOrdered', 'Back Ordered', 'Back Ordered', 'N', 1500, 285, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 13, 4513, 'DiscountRate', 'Discount', 'Discount', 'N', 1500, 285, 4900, 1800, 1, 13, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 14, 4514, 'UnitPrice', 'Unit Price', 'Unit Price', 'N', 1500, 285, 5300, 1800, 1, 14, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 15, 4515, 'CostAtPOS', 'Cost', 'Cost', 'N', 1500, 285, 5700, 1800, 1, 15, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 16, 4516, 'TotalPrice', 'Total', 'Total', 'N', 1500, 285, 6100, 1800, 1, 16, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 17, 4517, 'Taxable', 'Taxable', 'Taxable', 'B', 1500, 285, 6500, 1800, 1, 17, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 18, 4518, 'TaxAmount', 'Tax', 'Tax', 'N', 1500, 285, 6900, 1800, 1, 18, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 19, 4519, 'TotalWeight', 'Weight', 'Weight', 'N', 1500, 285, 7300, 1800, 1, 19, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 20, 4520, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 3000, 285, 7700, 1800, 1, 20, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 21, 4521, 'ClassCode', 'Class', 'Class', 'C', 3000, 285, 100, 5800, 1, 21, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 22, 4522, 'ProductLocation', 'Location', 'Location', 'C', 3000, 285, 500, 5800, 1, 22, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 23, 4523, 'FromSalesOrdersDetailID', 'S.O. Line', 'S.O. Line', 'N', 1500, 285, 900, 5800, 1, 23, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 24, 4524, 'QBI_MATCH', 'QB Match', 'QB Match', 'C', 3000, 285, 1300, 5800, 1, 24, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 25, 4525, 'QBI_TXNLINEID', 'QB Line', 'QB Line', 'C', 3000, 285, 1700, 5800, 1, 25, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 26, 4526, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 2100, 5800, 1, 26, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(45, 27, 4527, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 3000, 285, 2500, 5800, 1, 27, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(45, 28, 4528, 'Dbl_QtyOnHand', '', '', 'L', 1500, 285, 2900, 5800, 1, 28, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 29, 4529, 'Dbl_ProductPrice', '', '', 'L', 1500, 285, 3300, 5800, 1, 29, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 30, 4530, 'Str_TrackQty', '', '', 'L', 1500, 285, 3700, 5800, 1, 30, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 31, 4531, 'Str_DescChgd', '', '', 'L', 1500, 285, 4100, 5800, 1, 31, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 32, 4532, 'Str_OldTaxable', '', '', 'L', 1500, 285, 4500, 5800, 1, 32, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 33, 4533, 'Dbl_Weight', '', '', 'L', 1500, 285, 4900, 5800, 1, 33, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 34, 4534, 'Dbl_OldTotalPrice', '', '', 'L', 1500, 285, 5300, 5800, 1, 34, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 35, 4535, 'Dbl_OldTaxAmount', '', '', 'L', 1500, 285, 5700, 5800, 1, 35, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 36, 4536, 'Dbl_OldQtyOrdered', '', '', 'L', 1500, 285, 6100, 5800, 1, 36, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 37, 4537, 'Dbl_Cost', '', '', 'L', 1500, 285, 6500, 5800, 1, 37, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(45, 38, 4538, 'VATCode', 'VAT Code', 'VAT Code', 'C', 1500, 285, 6900, 5800, 1, 38, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (45, 1, 1, 'Line #', 1000, 'Y', 0), (45, 5, 2, 'Product', 2000, 'Y', 0), (45, 16, 3, 'Total', 1500, 'Y', 0);
+INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab) VALUES (43, 1, 45, 'ORDERSDETAIL', 1, 9300, 100, 1500, 9000, 0, 0);
+INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (43, 1, 1, 2);
+INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize, Sort) VALUES (43, 1, 1, 7, 'Seq', 800, 'A'), (43, 1, 2, 5, 'Product', 2000, NULL), (43, 1, 3, 10, 'Qty', 1000, NULL), (43, 1, 4, 16, 'Total', 1500, NULL);
