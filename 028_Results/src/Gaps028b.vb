@@ -110,7 +110,19 @@ Partial Module QBIMain
     Public Function SetReceiptPaymentParams(ByRef r_strParam(,) As String, ByVal v_dtRemit As DataTable, ByVal v_intRow As Integer) As Boolean
         Return False
     End Function
+    ' Fills the match array, a row per line of XML\FieldMatch<table>.Txt (split by MatchLineIntoArray; a line starting
+    ' with a blank is a comment). Without a match file (v_tblA given) each column of v_tblA is matched to itself.
     Public Sub ReadMatchFile(ByRef r_strFieldMatch(,) As String, ByVal v_strTable As String, ByVal v_tblA As Object)
+        Dim intRow As Short = 0
+        If v_tblA IsNot Nothing Then
+            For Each c As DataColumn In v_tblA.Columns
+                intRow += 1 : r_strFieldMatch(intRow, 1) = c.ColumnName : r_strFieldMatch(intRow, 2) = c.ColumnName : r_strFieldMatch(intRow, 3) = "222"
+            Next
+            Exit Sub
+        End If
+        For Each strLine As String In IO.File.ReadAllLines(g_strThisPath & "XML\FieldMatch" & v_strTable & ".Txt")
+            If Left(strLine, 1) > " " Then intRow += 1 : MatchLineIntoArray(r_strFieldMatch, intRow, strLine)
+        Next
     End Sub
     Public Sub SolreRioFix()
     End Sub

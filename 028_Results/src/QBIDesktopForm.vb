@@ -1,7 +1,8 @@
 ' QBIDesktopForm: the accounting link's hub (held nowhere; written from its callers). It shows the
 ' last-run date of each menu job (UpdateMenuButtonDates, keyed by g_intDoingWhat), starts the export of
 ' customers, products, invoices, payments, sales orders, quotes and purchase orders (QBIMain.QBIExportCustVend, QBIExportProducts,
-' QBIExportInvoices, QBIExportPayments, QBIExportSalesOrders, QBIExportQuotes and QBIExportPurchaseOrders, menu jobs 10 to 13, 19 to 21), opens the compare form (QBICompareForm)
+' QBIExportInvoices, QBIExportPayments, QBIExportSalesOrders, QBIExportQuotes and QBIExportPurchaseOrders, menu jobs 10 to 13, 19 to 21), the import of customers,
+' products and estimates (QbiImportCustomers, QbiImportProdOrInvOrX, QbiImportEstimates, menu jobs 1, 4 and 8), opens the compare form (QBICompareForm)
 ' and holds the recalc panel that RecalcAnInvoice drives: a transaction's totals from its detail lines, then its contact's.
 Imports LorraTia.Results.Framework
 
@@ -22,6 +23,9 @@ Public Class QBIDesktopForm
     Public WithEvents cmdExportSalesOrders As New Button With {.Text = "Export Sales Orders", .AutoSize = True}
     Public WithEvents cmdExportQuotes As New Button With {.Text = "Export Quotes", .AutoSize = True}
     Public WithEvents cmdExportPOs As New Button With {.Text = "Export Purchase Orders", .AutoSize = True}
+    Public WithEvents cmdImportCustomers As New Button With {.Text = "Import Customers", .AutoSize = True}
+    Public WithEvents cmdImportProducts As New Button With {.Text = "Import Products", .AutoSize = True}
+    Public WithEvents cmdImportEstimates As New Button With {.Text = "Import Estimates", .AutoSize = True}
     Public WithEvents cmdCompare As New Button With {.Text = "Compare", .AutoSize = True}
     Public lstMenuDates As New ListBox With {.Dock = DockStyle.Fill}
     ' Header table, detail table, key and amount column of each transaction type.
@@ -41,7 +45,7 @@ Public Class QBIDesktopForm
         Next
         cboTransType.SelectedIndex = 0
         pnl.Controls.AddRange(New Control() {cboTransType, New Label With {.Text = "ID", .AutoSize = True}, txtInvoiceID,
-            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts, cmdExportPayments, cmdExportInvoices, cmdExportSalesOrders, cmdExportQuotes, cmdExportPOs, cmdCompare})
+            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts, cmdExportPayments, cmdExportInvoices, cmdExportSalesOrders, cmdExportQuotes, cmdExportPOs, cmdImportCustomers, cmdImportProducts, cmdImportEstimates, cmdCompare})
         Controls.Add(lstMenuDates)
         Controls.Add(pnl)
         For i = 1 To 23
@@ -138,6 +142,21 @@ Public Class QBIDesktopForm
     ''' <summary>Menu job 21: the export of purchase orders to the accounting program.</summary>
     Public Sub cmdExportPOs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExportPOs.Click
         QBIMain.QBIExportPurchaseOrders()
+    End Sub
+
+    ''' <summary>Menu job 1: the import of the accounting program's customers (and jobs) as contacts.</summary>
+    Public Sub cmdImportCustomers_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdImportCustomers.Click
+        QBIMain.QbiImportCustomers()
+    End Sub
+
+    ''' <summary>Menu job 4: the import of the accounting program's items as products.</summary>
+    Public Sub cmdImportProducts_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdImportProducts.Click
+        QBIMain.QbiImportProdOrInvOrX("Item")
+    End Sub
+
+    ''' <summary>Menu job 8: the import of the accounting program's estimates as quotes.</summary>
+    Public Sub cmdImportEstimates_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdImportEstimates.Click
+        QBIMain.QbiImportEstimates()
     End Sub
 
     ''' <summary>The comparison of QuickBooks' lists with Results' records (QBICompareForm: report and QBI_Match).</summary>

@@ -18,7 +18,7 @@ Module QBITaxes
         ' Element (7,1) of the request filters carries the XML version with one decimal, e.g. "13"
         ' becomes "13.0".
         strSQLFilters(7, 1) = Format(Val(g_strMaxXMLVersion), "#.0")
-        LoadFileIntoRequest(g_strThisPath & "xml\TaxQry.Txt", strSQLFilters)
+        LoadFileIntoRequest(g_strThisPath & "XML\TaxQry.Txt", strSQLFilters)
         ProcessXmlRequest()
         ParseXMLQuery3(g_tblTaxItems, "", False)
 

@@ -1,7 +1,8 @@
 // Stand-in for the QuickBooks qbXML request processor (QBXMLRP2Lib). QuickBooks is a host program, so this is a plain
 // stand-in: it opens no company file and answers qbXML requests from the records it holds. An ...AddRq stores the
 // record (with a new ListID/TxnID), a ...ModRq changes the stored record of that ListID/TxnID when its EditSequence is
-// current, and a ...QueryRq returns the stored records of that type (those of a given FullName/ListID, or of a name range, when asked).
+// current, and a ...QueryRq returns the stored records of that type (those of a given FullName/ListID, or of a name range, active status or
+// modified date, when asked; with an iterator, MaxReturned at a time).
 // List names are unique across the name lists, and item names across the item kinds, as in QuickBooks (an add of a name
 // in use is refused with 3100), and a reference by ListID must name a held record (3140). An inventory adjustment sets the
 // quantity on hand of its items. A transaction's added lines get TxnLineIDs, and the transaction its RefNumber and total.
@@ -112,6 +113,20 @@ namespace QBXMLRP2Lib
                     // A name range gives the records from FromName on, in name order, at most MaxReturned of them.
                     var from = (string)rq.Element("NameRangeFilter")?.Element("FromName");
                     if (from != null) found = found.Where(x => string.Compare((string)x.Element("FullName"), from, StringComparison.OrdinalIgnoreCase) >= 0).OrderBy(x => (string)x.Element("FullName"), StringComparer.OrdinalIgnoreCase).Take((int?)rq.Element("MaxReturned") ?? int.MaxValue).ToList();
+                    var active = (string)rq.Element("ActiveStatus");
+                    if (active == "ActiveOnly" || active == "InactiveOnly") found = found.Where(x => ((string)x.Element("IsActive") == "false") == (active == "InactiveOnly")).ToList();
+                    var since = (string)rq.Descendants("FromModifiedDate").FirstOrDefault();
+                    if (since != null) found = found.Where(x => string.CompareOrdinal((string)x.Element("TimeModified"), since) >= 0).ToList();
+                    // An iterator hands the records out MaxReturned at a time; the rest wait under its ID for the next Continue.
+                    var it = (string)rq.Attribute("iterator");
+                    if (it != null)
+                    {
+                        var itID = it == "Start" ? Guid.NewGuid().ToString("B") : (string)rq.Attribute("iteratorID");
+                        if (it != "Start" && !iterators.TryGetValue(itID, out found)) { r.Add(Status(3170, "The iterator \"" + itID + "\" is not valid.")); rs.Add(MoveStatus(r)); continue; }
+                        var max = (int?)rq.Element("MaxReturned") ?? found.Count;
+                        iterators[itID] = found.Skip(max).ToList(); found = found.Take(max).ToList();
+                        r.Add(new XAttribute("iteratorRemainingCount", iterators[itID].Count), new XAttribute("iteratorID", itID));
+                    }
                     if (type == "Host") r.Add(Status(0, "Status OK"), new XElement("HostRet", new XElement("ProductName", "QuickBooks stand-in"), new XElement("SupportedQBXMLVersion", "2.0"), new XElement("SupportedQBXMLVersion", "13.0"), new XElement("QBFileMode", "MultiUser")));
                     else if (found.Count > 0) r.Add(Status(0, "Status OK"), found);
                     else r.Add(Status(1, "A query request did not find a matching object in QuickBooks"));
@@ -127,6 +142,7 @@ namespace QBXMLRP2Lib
         // The item kinds share one name space too (an ItemQuery returns every kind).
         private static string Space(string type) => Names.Contains(type) ? "Name" : type.StartsWith("Item") ? "Item" : type;
         private static int next;
+        private static readonly Dictionary<string, List<XElement>> iterators = new Dictionary<string, List<XElement>>();
         private static string Stamp() => (DateTime.UtcNow.Ticks / 10000000 - 62135596800L + next).ToString();
         private static XElement Status(int code, string msg) => new XElement("_status", new XAttribute("statusCode", code), new XAttribute("statusSeverity", code == 0 ? "Info" : code == 1 ? "Info" : code < 3000 ? "Warn" : "Error"), new XAttribute("statusMessage", msg));
         private static XElement MoveStatus(XElement r) { var s = r.Element("_status"); s.Remove(); foreach (var a in s.Attributes()) r.Add(new XAttribute(a)); return r; }
