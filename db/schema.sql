@@ -829,3 +829,155 @@ INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_
 INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab) VALUES (43, 1, 45, 'ORDERSDETAIL', 1, 9300, 100, 1500, 9000, 0, 0);
 INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (43, 1, 1, 2);
 INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize, Sort) VALUES (43, 1, 1, 7, 'Seq', 800, 'A'), (43, 1, 2, 5, 'Product', 2000, NULL), (43, 1, 3, 10, 'Qty', 1000, NULL), (43, 1, 4, 16, 'Total', 1500, NULL);
+-- 028_Results quote record screen: screens 95 and 97
+-- Screen 95 (G_con_intTableQuotes; the Contacts data centre's Add > Quote and the Quotes data centre), over Results_Quotes keyed by
+-- QuoteID (SeqNumbers.Results_Quotes), with the fields, labels and buttons that SetLookups, BeforeNewQuote, SWLoadAfterInit,
+-- RecalcQuotes and ValidateQuotes read; the quote date defaults to the day (CDefVal DATE), as RecalcQuotes counts ValidThru from it.
+DELETE FROM RefParent WHERE Tab_LinkID = 95;
+DELETE FROM RefColumn WHERE Tab_LinkID = 95;
+DELETE FROM RefTab WHERE Tab_LinkID = 95;
+DELETE FROM RefGrid WHERE Tab_LinkID = 95;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 95;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (95, 'Results_Quotes', 'Quotes', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (95, -1, 'N', 'QuoteID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (95, 1, 'Quote');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName) VALUES
+(95, 1, 9501, 'QuoteID', 'Quote #', 'Quote #', 'S', 1500, 285, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'N', 'A', 'SeqNumbers', 'Results_Quotes'),
+(95, 2, 9502, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1500, 285, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 3, 9503, 'QuoteDate', 'Date', 'Date', 'D', 1500, 285, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 4, 9504, 'CategoryCode', 'Project', 'Project', 'C', 3000, 285, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 5, 9505, 'ClassCode', 'Class', 'Class', 'C', 3000, 285, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 6, 9506, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 3000, 285, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 7, 9507, 'Term', 'Term', 'Term', 'C', 3000, 285, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 8, 9508, 'PurchaseOrder', 'P.O.', 'P.O.', 'C', 3000, 285, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 9, 9509, 'ValidFor', 'Valid For', 'Valid For', 'N', 1500, 285, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 10, 9510, 'ValidThru', 'Valid Thru', 'Valid Thru', 'D', 1500, 285, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 11, 9511, 'TaxRate', 'Tax Rate', 'Tax Rate', 'N', 1500, 285, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 12, 9512, 'DiscountRate', 'Discount', 'Discount', 'N', 1500, 285, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 13, 9513, 'BillToAssociateID', 'Bill To', 'Bill To', 'N', 1500, 285, 4900, 1800, 1, 13, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 14, 9514, 'ShipToAssociateID', 'Ship To', 'Ship To', 'N', 1500, 285, 5300, 1800, 1, 14, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 15, 9515, 'QuoteAmount', 'Amount', 'Amount', 'N', 1500, 285, 5700, 1800, 1, 15, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 16, 9516, 'TaxableAmount', 'Taxable', 'Taxable', 'N', 1500, 285, 6100, 1800, 1, 16, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 17, 9517, 'TaxAmount', 'Tax', 'Tax', 'N', 1500, 285, 6500, 1800, 1, 17, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 18, 9518, 'PaymentAmount', 'Deposit', 'Deposit', 'N', 1500, 285, 6900, 1800, 1, 18, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 19, 9519, 'ConvertedToInvoiceID', 'Invoice #', 'Invoice #', 'N', 1500, 285, 7300, 1800, 1, 19, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL),
+(95, 20, 9520, 'ConvertedToInvoiceOn', 'Converted On', 'Converted On', 'D', 1500, 285, 7700, 1800, 1, 20, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL),
+(95, 21, 9521, 'ConvertedToInvoiceBy', 'Converted By', 'Converted By', 'C', 3000, 285, 8100, 1800, 1, 21, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL),
+(95, 22, 9522, 'QBI_TxnID', 'QB Txn', 'QB Txn', 'C', 3000, 285, 100, 5000, 1, 22, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 23, 9523, 'QBI_QBEstimateNo', 'QB Estimate #', 'QB Estimate #', 'C', 3000, 285, 500, 5000, 1, 23, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 24, 9524, 'QBI_ImportBy', 'QB Imported By', 'QB Imported By', 'C', 3000, 285, 900, 5000, 1, 24, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 25, 9525, 'QBI_ImportOn', 'QB Imported On', 'QB Imported On', 'D', 1500, 285, 1300, 5000, 1, 25, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 26, 9526, 'QBI_ExportBy', 'QB Exported By', 'QB Exported By', 'C', 3000, 285, 1700, 5000, 1, 26, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 27, 9527, 'QBI_ExportOn', 'QB Exported On', 'QB Exported On', 'D', 1500, 285, 2100, 5000, 1, 27, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 28, 9528, 'QBI_Match', 'QB Match', 'QB Match', 'C', 3000, 285, 2500, 5000, 1, 28, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL),
+(95, 29, 9529, 'Lbl_Contact_Info', '', '', 'L', 4000, 285, 2900, 5000, 1, 29, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 30, 9530, 'Lbl_BillTo_Info', '', '', 'L', 4000, 285, 3300, 5000, 1, 30, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 31, 9531, 'Lbl_ShipTo_Info', '', '', 'L', 4000, 285, 3700, 5000, 1, 31, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 32, 9532, 'LBL_CONVERTEDTOINVOICE', '', '', 'L', 4000, 285, 4100, 5000, 1, 32, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 33, 9533, 'CMD_LINK_ContactBillTo', 'Bill To', 'Bill To', 'U', 1500, 285, 4500, 5000, 1, 33, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 34, 9534, 'CMD_TNS_BID_IMPORT', 'Bid Import', 'Bid Import', 'U', 1500, 285, 4900, 5000, 1, 34, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 35, 9535, 'CMD_CONVERT2SALESORDER', 'To Sales Order', 'To Sales Order', 'U', 1500, 285, 5300, 5000, 1, 35, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 36, 9536, 'CMD_CONVERT2INVOICE', 'To Invoice', 'To Invoice', 'U', 1500, 285, 5700, 5000, 1, 36, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(95, 37, 9537, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 6100, 5000, 1, 37, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(95, 38, 9538, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 3000, 285, 6500, 5000, 1, 38, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL);
+UPDATE RefColumn SET CDefVal = 'DATE' WHERE Tab_LinkID = 95 AND CName = 'QuoteDate';
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (95, 1, 1, 'Quote #', 1000, 'Y', 0), (95, 3, 2, 'Date', 1500, 'Y', 0), (95, 15, 3, 'Amount', 1500, 'Y', 0);
+-- Screen 97, a quote's line (the QUOTESDETAIL child grid of screen 95, linked by QuoteID), over Results_QuotesDetail keyed by
+-- QuotesDetailID (SeqNumbers.Results_QuotesDetail), with the fields that SetLookups, DefaultQuotesDetail, SWLoadAfterInit,
+-- RecalcQuotesDetail, ValidateQuotesDetail and SaveQuotesDetail read; the Dbl_/Str_ values and chkMyProducts are hidden labels.
+DELETE FROM RefParent WHERE Tab_LinkID = 97;
+DELETE FROM RefColumn WHERE Tab_LinkID = 97;
+DELETE FROM RefTab WHERE Tab_LinkID = 97;
+DELETE FROM RefGrid WHERE Tab_LinkID = 97;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 97;
+DELETE FROM RefGrids WHERE Tab_LinkID = 95;
+DELETE FROM RefGridsLink WHERE Tab_LinkID = 95;
+DELETE FROM RefGridsFields WHERE Tab_LinkID = 95;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (97, 'Results_QuotesDetail', 'Quote Lines', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (97, -1, 'N', 'QuotesDetailID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (97, 1, 'Quote Line');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName) VALUES
+(97, 1, 9701, 'QuotesDetailID', 'Line #', 'Line #', 'S', 1500, 285, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'N', 'A', 'SeqNumbers', 'Results_QuotesDetail'),
+(97, 2, 9702, 'QuoteID', 'Quote #', 'Quote #', 'N', 1500, 285, 500, 1800, 1, 2, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(97, 3, 9703, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1500, 285, 900, 1800, 1, 3, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(97, 4, 9704, 'ProductCode', 'Product', 'Product', 'C', 3000, 285, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 5, 9705, 'Description', 'Description', 'Description', 'C', 4000, 285, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 6, 9706, 'QtyOrdered', 'Quantity', 'Quantity', 'N', 1500, 285, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 7, 9707, 'UnitPrice', 'Unit Price', 'Unit Price', 'N', 1500, 285, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 8, 9708, 'DiscountRate', 'Discount', 'Discount', 'N', 1500, 285, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 9, 9709, 'TotalPrice', 'Total', 'Total', 'N', 1500, 285, 3300, 1800, 1, 9, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(97, 10, 9710, 'Taxable', 'Taxable', 'Taxable', 'B', 1500, 285, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 11, 9711, 'VATCode', 'VAT Code', 'VAT Code', 'C', 1500, 285, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 12, 9712, 'TaxAmount', 'Tax', 'Tax', 'N', 1500, 285, 4500, 1800, 1, 12, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(97, 13, 9713, 'CostAtPOS', 'Cost', 'Cost', 'N', 1500, 285, 4900, 1800, 1, 13, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 14, 9714, 'UnitOfMeasure', 'Unit', 'Unit', 'C', 1500, 285, 5300, 1800, 1, 14, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 15, 9715, 'TotalWeight', 'Weight', 'Weight', 'N', 1500, 285, 5700, 1800, 1, 15, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 16, 9716, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 3000, 285, 6100, 1800, 1, 16, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 17, 9717, 'OrderedDate', 'Date', 'Date', 'D', 1500, 285, 6500, 1800, 1, 17, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 18, 9718, 'CategoryCode', 'Project', 'Project', 'C', 3000, 285, 6900, 1800, 1, 18, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 19, 9719, 'ClassCode', 'Class', 'Class', 'C', 3000, 285, 7300, 1800, 1, 19, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 20, 9720, 'PrintSequence', 'Sequence', 'Sequence', 'N', 1500, 285, 7700, 1800, 1, 20, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 21, 9721, 'Dbl_OldQtyOrdered', '', '', 'L', 2000, 285, 100, 5000, 1, 21, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 22, 9722, 'Dbl_OldTotalPrice', '', '', 'L', 2000, 285, 500, 5000, 1, 22, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 23, 9723, 'Str_OldTaxable', '', '', 'L', 2000, 285, 900, 5000, 1, 23, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 24, 9724, 'Dbl_OldTaxAmount', '', '', 'L', 2000, 285, 1300, 5000, 1, 24, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 25, 9725, 'Str_DescChgd', '', '', 'L', 2000, 285, 1700, 5000, 1, 25, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 26, 9726, 'Dbl_ProductPrice', '', '', 'L', 2000, 285, 2100, 5000, 1, 26, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 27, 9727, 'Dbl_Cost', '', '', 'L', 2000, 285, 2500, 5000, 1, 27, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 28, 9728, 'Dbl_Weight', '', '', 'L', 2000, 285, 2900, 5000, 1, 28, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 29, 9729, 'Dbl_QtyOnHand', '', '', 'L', 2000, 285, 3300, 5000, 1, 29, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 30, 9730, 'Str_TrackQty', '', '', 'L', 2000, 285, 3700, 5000, 1, 30, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 31, 9731, 'chkMyProducts', '', '', 'L', 2000, 285, 4100, 5000, 1, 31, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(97, 32, 9732, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 4500, 5000, 1, 32, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(97, 33, 9733, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 3000, 285, 4900, 5000, 1, 33, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (97, 1, 1, 'Line #', 1000, 'Y', 0), (97, 4, 2, 'Product', 1500, 'Y', 0), (97, 9, 3, 'Total', 1500, 'Y', 0);
+INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab) VALUES (95, 1, 97, 'QUOTESDETAIL', 1, 8600, 100, 1500, 8000, 0, 0);
+INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (95, 1, 1, 2);
+INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize, Sort) VALUES (95, 1, 1, 20, 'Sequence', 800, 'A'), (95, 1, 2, 4, 'Product', 1500, NULL), (95, 1, 3, 6, 'Quantity', 800, NULL), (95, 1, 4, 9, 'Total', 1200, NULL);
+-- 028_Results purchase order record screen: screens 126 and 125 (126 opened from the Purchase Orders data centre's grid,
+-- PurchaseOrdersRENVAREL.OpenRecord), over Results_PurchaseOrders keyed by PurchaseOrderID (SeqNumbers.Results_PurchaseOrders),
+-- with the fields, labels and buttons that SetLookups, BeforeNewPurchaseOrders, DefaultPurchaseOrders, RecalcPurchaseOrders and
+-- ValidatePurchaseOrders read (txtTotalWeight: RecalcPurchaseOrders' sum of the lines' weights).
+DELETE FROM RefParent WHERE Tab_LinkID = 126;
+DELETE FROM RefColumn WHERE Tab_LinkID = 126;
+DELETE FROM RefTab WHERE Tab_LinkID = 126;
+DELETE FROM RefGrid WHERE Tab_LinkID = 126;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 126;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (126, 'Results_PurchaseOrders', 'Purchase Orders', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (126, -1, 'N', 'PurchaseOrderID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (126, 1, 'Purchase Order');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName, CIntDigits, CDecDigits) VALUES
+(126, 1, 12601, 'PurchaseOrderID', 'PO #', 'PO #', 'S', 1500, 285, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'N', 'A', 'SeqNumbers', 'Results_PurchaseOrders', NULL, NULL),
+(126, 2, 12602, 'ContactID', 'Vendor ID', 'Vendor ID', 'N', 1500, 285, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 3, 12603, 'OrderDate', 'Order Date', 'Order Date', 'D', 1500, 285, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 4, 12604, 'DueDate', 'Due', 'Due', 'D', 1500, 285, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 5, 12605, 'ExpectedDate', 'Expected', 'Expected', 'D', 1500, 285, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 6, 12606, 'CategoryCode', 'Project', 'Project', 'C', 3000, 285, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 7, 12607, 'ClassCode', 'Class', 'Class', 'C', 3000, 285, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 8, 12608, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 3000, 285, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 9, 12609, 'Term', 'Term', 'Term', 'C', 3000, 285, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 10, 12610, 'ShipVia', 'Ship Via', 'Ship Via', 'C', 3000, 285, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 11, 12611, 'TaxRate', 'Tax Rate', 'Tax Rate', 'N', 1500, 285, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 5, 2),
+(126, 12, 12612, 'DiscountRate', 'Discount', 'Discount', 'N', 1500, 285, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 5, 2),
+(126, 13, 12613, 'LinkedContactID', 'Bill To', 'Bill To', 'N', 1500, 285, 4900, 1800, 1, 13, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 14, 12614, 'ShipToAssociateID', 'Ship To', 'Ship To', 'N', 1500, 285, 5300, 1800, 1, 14, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 15, 12615, 'TotalAmount', 'Amount', 'Amount', 'N', 1500, 285, 5700, 1800, 1, 15, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(126, 16, 12616, 'TaxableAmount', 'Taxable', 'Taxable', 'N', 1500, 285, 6100, 1800, 1, 16, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(126, 17, 12617, 'TaxAmount', 'Tax', 'Tax', 'N', 1500, 285, 6500, 1800, 1, 17, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(126, 18, 12618, 'PaymentAmount', 'Paid', 'Paid', 'N', 1500, 285, 6900, 1800, 1, 18, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(126, 19, 12619, 'BalanceDueAmount', 'Balance', 'Balance', 'N', 1500, 285, 7300, 1800, 1, 19, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(126, 20, 12620, 'QBI_TxnID', 'QB Txn', 'QB Txn', 'C', 3000, 285, 100, 5000, 1, 20, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 21, 12621, 'QBI_QBOrderNo', 'QB PO #', 'QB PO #', 'C', 3000, 285, 500, 5000, 1, 21, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 22, 12622, 'QBI_ImportBy', 'QB Imported By', 'QB Imported By', 'C', 3000, 285, 900, 5000, 1, 22, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 23, 12623, 'QBI_ImportOn', 'QB Imported On', 'QB Imported On', 'D', 1500, 285, 1300, 5000, 1, 23, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 24, 12624, 'QBI_ExportBy', 'QB Exported By', 'QB Exported By', 'C', 3000, 285, 1700, 5000, 1, 24, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 25, 12625, 'QBI_ExportOn', 'QB Exported On', 'QB Exported On', 'D', 1500, 285, 2100, 5000, 1, 25, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 26, 12626, 'Lbl_Contact_Info', '', '', 'L', 4000, 285, 2500, 5000, 1, 26, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 27, 12627, 'Lbl_BillTo_Info', '', '', 'L', 4000, 285, 2900, 5000, 1, 27, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 28, 12628, 'Lbl_ShipTo_Info', '', '', 'L', 4000, 285, 3300, 5000, 1, 28, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 29, 12629, 'txtTotalWeight', 'Weight', 'Weight', 'L', 1500, 285, 3700, 5000, 1, 29, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 30, 12630, 'CMD_FIND_CONTACT', 'Find', 'Find', 'U', 1500, 285, 4100, 5000, 1, 30, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 31, 12631, 'CMD_ADD_CONTACT', 'Add', 'Add', 'U', 1500, 285, 4500, 5000, 1, 31, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 32, 12632, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 4900, 5000, 1, 32, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(126, 33, 12633, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 3000, 285, 5300, 5000, 1, 33, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (126, 1, 1, 'PO #', 1000, 'Y', 0), (126, 3, 2, 'Order Date', 1500, 'Y', 0), (126, 15, 3, 'Amount', 1500, 'Y', 0);

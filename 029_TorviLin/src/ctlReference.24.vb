@@ -179,7 +179,7 @@ Partial Public Class ctlReference
                 .Name = "flexGrid" & intLenTemp
                 .Font = CreateFont("Microsoft Sans Serif", 8.25, False, False, False)
                 '
-                tpgGrid = tabReference.TabPages(arrGrids(intUDFLoop, 7) - 1)
+                tpgGrid = tabReference.TabPages(CInt(arrGrids(intUDFLoop, 7)) - 1)
                 ' The grid and its buttons all go on page GridTab - 1.
                 tpgGrid.Controls.Add(flxThisGrid)
                 .Visible = True
@@ -213,7 +213,7 @@ Partial Public Class ctlReference
                 '
                 txtNew = New Button()
                 txtNew.UseVisualStyleBackColor = True
-                tabReference.TabPages(arrGrids(intUDFLoop, 7) - 1).Controls.Add(txtNew)
+                tabReference.TabPages(CInt(arrGrids(intUDFLoop, 7)) - 1).Controls.Add(txtNew)
                 ' Add is shown unless the grid is view-only or HideAdd is "Y".
                 txtNew.Visible = (CC(arrGridProp(intLenTemp, 0)) <> "Y" And arrGridProp(intLenTemp, 5) <> "Y")
                 txtNew.AutoSize = False
@@ -243,7 +243,7 @@ Partial Public Class ctlReference
                 '
                 txtReplicate = New Button()
                 txtReplicate.UseVisualStyleBackColor = True
-                tabReference.TabPages(arrGrids(intUDFLoop, 7) - 1).Controls.Add(txtReplicate)
+                tabReference.TabPages(CInt(arrGrids(intUDFLoop, 7)) - 1).Controls.Add(txtReplicate)
                 ' Copy is also hidden whenever Add is hidden.
                 txtReplicate.Visible = (CC(arrGridProp(intLenTemp, 0)) <> "Y" And arrGridProp(intLenTemp, 6) <> "Y" And arrGridProp(intLenTemp, 5) <> "Y")
                 txtReplicate.AutoSize = False
@@ -268,7 +268,7 @@ Partial Public Class ctlReference
                 '
                 txtOpen = New Button()
                 txtOpen.UseVisualStyleBackColor = True
-                tabReference.TabPages(arrGrids(intUDFLoop, 7) - 1).Controls.Add(txtOpen)
+                tabReference.TabPages(CInt(arrGrids(intUDFLoop, 7)) - 1).Controls.Add(txtOpen)
                 ' Open depends only on view-only.
                 txtOpen.Visible = (CC(arrGridProp(intLenTemp, 0)) <> "Y")
                 txtOpen.AutoSize = False
@@ -293,7 +293,7 @@ Partial Public Class ctlReference
                 '
                 txtDelete = New Button()
                 txtDelete.UseVisualStyleBackColor = True
-                tabReference.TabPages(arrGrids(intUDFLoop, 7) - 1).Controls.Add(txtDelete)
+                tabReference.TabPages(CInt(arrGrids(intUDFLoop, 7)) - 1).Controls.Add(txtDelete)
                 txtDelete.Visible = (CC(arrGridProp(intLenTemp, 0)) <> "Y" And arrGridProp(intLenTemp, 7) <> "Y")
                 txtDelete.AutoSize = False
                 txtDelete.Height = Twips2Pixel(345)
@@ -317,7 +317,7 @@ Partial Public Class ctlReference
                 '
                 txtPrint = New Button()
                 txtPrint.UseVisualStyleBackColor = True
-                tabReference.TabPages(arrGrids(intUDFLoop, 7) - 1).Controls.Add(txtPrint)
+                tabReference.TabPages(CInt(arrGrids(intUDFLoop, 7)) - 1).Controls.Add(txtPrint)
                 txtPrint.Visible = (CC(arrGridProp(intLenTemp, 0)) <> "Y" And arrGridProp(intLenTemp, 8) <> "Y")
                 txtPrint.AutoSize = False
                 txtPrint.Height = Twips2Pixel(345)
