@@ -981,3 +981,95 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (126, 32, 12632, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 4900, 5000, 1, 32, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
 (126, 33, 12633, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 3000, 285, 5300, 5000, 1, 33, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (126, 1, 1, 'PO #', 1000, 'Y', 0), (126, 3, 2, 'Order Date', 1500, 'Y', 0), (126, 15, 3, 'Amount', 1500, 'Y', 0);
+-- 028_Results sales order record screen: screens 124 and 123. Screen 124 (the Contacts data centre's Add > Sales Order, AddEditRecord
+-- "Sales Orders"), over Results_SalesOrders keyed by SalesOrderID (SeqNumbers.Results_SalesOrders), with the fields, labels and
+-- buttons that SWLoadAfterInit, BeforeNewSalesOrders, DefaultSalesOrders, RecalcSalesOrders and ValidateSalesOrders read.
+DELETE FROM RefParent WHERE Tab_LinkID = 124;
+DELETE FROM RefColumn WHERE Tab_LinkID = 124;
+DELETE FROM RefTab WHERE Tab_LinkID = 124;
+DELETE FROM RefGrid WHERE Tab_LinkID = 124;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 124;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (124, 'Results_SalesOrders', 'Sales Orders', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (124, -1, 'N', 'SalesOrderID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (124, 1, 'Sales Order');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName, CIntDigits, CDecDigits) VALUES
+(124, 1, 12401, 'SalesOrderID', 'Order #', 'Order #', 'S', 1500, 285, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'N', 'A', 'SeqNumbers', 'Results_SalesOrders', NULL, NULL),
+(124, 2, 12402, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1500, 285, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 3, 12403, 'OrderDate', 'Order Date', 'Order Date', 'D', 1500, 285, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 4, 12404, 'CategoryCode', 'Project', 'Project', 'C', 3000, 285, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 5, 12405, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 3000, 285, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 6, 12406, 'Term', 'Term', 'Term', 'C', 3000, 285, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 7, 12407, 'PurchaseOrder', 'P.O.', 'P.O.', 'C', 3000, 285, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 8, 12408, 'TaxRate', 'Tax Rate', 'Tax Rate', 'N', 1500, 285, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 3, 4),
+(124, 9, 12409, 'DiscountRate', 'Discount', 'Discount', 'N', 1500, 285, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 3, 4),
+(124, 10, 12410, 'BillToAssociateID', 'Bill To', 'Bill To', 'N', 1500, 285, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 11, 12411, 'ShipToAssociateID', 'Ship To', 'Ship To', 'N', 1500, 285, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 12, 12412, 'LinkedContactID', 'Linked Contact', 'Linked Contact', 'N', 1500, 285, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 13, 12413, 'TotalAmount', 'Total', 'Total', 'N', 1500, 285, 4900, 1800, 1, 13, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(124, 14, 12414, 'TaxableAmount', 'Taxable', 'Taxable', 'N', 1500, 285, 5300, 1800, 1, 14, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(124, 15, 12415, 'TaxAmount', 'Tax', 'Tax', 'N', 1500, 285, 5700, 1800, 1, 15, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(124, 16, 12416, 'Lbl_Contact_Info', '', '', 'L', 4000, 285, 100, 5000, 1, 16, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 17, 12417, 'Lbl_BillTo_Info', '', '', 'L', 4000, 285, 500, 5000, 1, 17, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 18, 12418, 'Lbl_ShipTo_Info', '', '', 'L', 4000, 285, 900, 5000, 1, 18, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 19, 12419, 'CMD_LINK_Contact', 'Link', 'Link', 'U', 1500, 285, 1300, 5000, 1, 19, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 20, 12420, 'CMD_LINK_ContactBillTo', 'Bill To', 'Bill To', 'U', 1500, 285, 1700, 5000, 1, 20, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 21, 12421, 'CMD_CONVERTORDER2INVOICE', 'To Invoice', 'To Invoice', 'U', 1500, 285, 2100, 5000, 1, 21, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 22, 12422, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 2500, 5000, 1, 22, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(124, 23, 12423, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 3000, 285, 2900, 5000, 1, 23, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (124, 1, 1, 'Order #', 1000, 'Y', 0), (124, 3, 2, 'Order Date', 1500, 'Y', 0), (124, 13, 3, 'Total', 1500, 'Y', 0);
+-- Screen 123, a sales order's line (Results_SalesOrdersDetail keyed by SalesOrdersDetailID, SeqNumbers.Results_SalesOrdersDetails), added
+-- through screen 124's child grid SALESORDERSDETAIL (RefGrids, linked by SalesOrderID), with the fields that DefaultSalesOrdersDetail,
+-- RecalcSalesOrdersDetail, ValidateSalesOrdersDetail and SaveSalesOrdersDetail read; the Dbl_/Str_ values are hidden labels.
+DELETE FROM RefParent WHERE Tab_LinkID = 123;
+DELETE FROM RefColumn WHERE Tab_LinkID = 123;
+DELETE FROM RefTab WHERE Tab_LinkID = 123;
+DELETE FROM RefGrid WHERE Tab_LinkID = 123;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 123;
+DELETE FROM RefGrids WHERE Tab_LinkID = 124;
+DELETE FROM RefGridsLink WHERE Tab_LinkID = 124;
+DELETE FROM RefGridsFields WHERE Tab_LinkID = 124;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (123, 'Results_SalesOrdersDetail', 'Sales Order Lines', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (123, -1, 'N', 'SalesOrdersDetailID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (123, 1, 'Line');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName, CIntDigits, CDecDigits) VALUES
+(123, 1, 12301, 'SalesOrdersDetailID', 'Line #', 'Line #', 'S', 1500, 285, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'N', 'A', 'SeqNumbers', 'Results_SalesOrdersDetails', NULL, NULL),
+(123, 2, 12302, 'SalesOrderID', 'Order #', 'Order #', 'N', 1500, 285, 500, 1800, 1, 2, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 3, 12303, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1500, 285, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 4, 12304, 'OrderedDate', 'Date', 'Date', 'D', 1500, 285, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 5, 12305, 'CategoryCode', 'Project', 'Project', 'C', 3000, 285, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 6, 12306, 'ClassCode', 'Class', 'Class', 'C', 3000, 285, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 7, 12307, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 3000, 285, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 8, 12308, 'ProductCode', 'Product', 'Product', 'C', 3000, 285, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 9, 12309, 'Description', 'Description', 'Description', 'C', 4000, 285, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 10, 12310, 'UnitOfMeasure', 'Unit', 'Unit', 'C', 1000, 285, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 11, 12311, 'QtyOrdered', 'Ordered', 'Ordered', 'N', 1500, 285, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(123, 12, 12312, 'QtyShipped', 'Shipped', 'Shipped', 'N', 1500, 285, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(123, 13, 12313, 'QtyBackOrdered', 'Back Ordered', 'Back Ordered', 'N', 1500, 285, 4900, 1800, 1, 13, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(123, 14, 12314, 'QtyInvoiced', 'Invoiced', 'Invoiced', 'N', 1500, 285, 5300, 1800, 1, 14, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(123, 15, 12315, 'UnitPrice', 'Unit Price', 'Unit Price', 'N', 1500, 285, 5700, 1800, 1, 15, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(123, 16, 12316, 'DiscountRate', 'Discount', 'Discount', 'N', 1500, 285, 6100, 1800, 1, 16, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 3, 4),
+(123, 17, 12317, 'TotalPrice', 'Total', 'Total', 'N', 1500, 285, 6500, 1800, 1, 17, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(123, 18, 12318, 'Taxable', 'Taxable', 'Taxable', 'B', 1500, 285, 6900, 1800, 1, 18, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 19, 12319, 'VATCode', 'VAT', 'VAT', 'C', 1500, 285, 7300, 1800, 1, 19, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 20, 12320, 'TaxAmount', 'Tax', 'Tax', 'N', 1500, 285, 7700, 1800, 1, 20, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(123, 21, 12321, 'CostAtPos', 'Cost', 'Cost', 'N', 1500, 285, 8100, 1800, 1, 21, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(123, 22, 12322, 'TotalWeight', 'Weight', 'Weight', 'N', 1500, 285, 8500, 1800, 1, 22, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(123, 23, 12323, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 100, 6500, 1, 23, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 24, 12324, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 3000, 285, 500, 6500, 1, 24, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 25, 12325, 'Dbl_QtyOnHand', '', '', 'L', 1500, 285, 900, 6500, 1, 25, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 26, 12326, 'Dbl_OldQtyOrdered', '', '', 'L', 1500, 285, 1300, 6500, 1, 26, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 27, 12327, 'Dbl_OldTotalPrice', '', '', 'L', 1500, 285, 1700, 6500, 1, 27, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 28, 12328, 'Str_OldTaxable', '', '', 'L', 1500, 285, 2100, 6500, 1, 28, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 29, 12329, 'Dbl_OldTaxAmount', '', '', 'L', 1500, 285, 2500, 6500, 1, 29, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 30, 12330, 'Str_DescChgd', '', '', 'L', 1500, 285, 2900, 6500, 1, 30, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 31, 12331, 'Dbl_Weight', '', '', 'L', 1500, 285, 3300, 6500, 1, 31, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 32, 12332, 'Str_TrackQty', '', '', 'L', 1500, 285, 3700, 6500, 1, 32, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 33, 12333, 'Dbl_Cost', '', '', 'L', 1500, 285, 4100, 6500, 1, 33, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 34, 12334, 'Dbl_ProductPrice', '', '', 'L', 1500, 285, 4500, 6500, 1, 34, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 35, 12335, 'str_Remarks', '', '', 'L', 1500, 285, 4900, 6500, 1, 35, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 36, 12336, 'chkMyProducts', '', '', 'L', 1500, 285, 5300, 6500, 1, 36, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(123, 37, 12337, 'PrintSequence', 'Sequence', 'Sequence', 'N', 1000, 285, 5700, 6500, 1, 37, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (123, 1, 1, 'Line #', 1000, 'Y', 0), (123, 9, 2, 'Description', 3000, 'Y', 0), (123, 17, 3, 'Total', 1500, 'Y', 0);
+INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab) VALUES (124, 1, 123, 'SALESORDERSDETAIL', 1, 6200, 100, 1800, 8000, 0, 0);
+INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (124, 1, 1, 2);
+INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize, Sort) VALUES (124, 1, 1, 9, 'Description', 3000, 'A'), (124, 1, 2, 11, 'Ordered', 1000, NULL), (124, 1, 3, 17, 'Total', 1500, NULL);
