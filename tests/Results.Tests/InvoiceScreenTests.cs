@@ -4,6 +4,7 @@ using System.Windows.Forms;
 using Results;
 using Xunit;
 using static RecordScreenTests;
+using static ProjectScreenTests;
 
 // The invoice record screen (43) that the Contacts data centre's Add > Invoice opens for the selected contact, and its line
 // screen (45) that its ORDERSDETAIL grid's Add opens, driven through the screens' own handlers as in RecordScreenTests.
@@ -28,35 +29,6 @@ public class InvoiceScreenTests
         Set(ctl, name, text);
     }
 
-    // As ProjectScreenTests.AddForContact, and the line screen (a modal frmRefModal) that the header's steps open gets the line steps.
-    static void AddInvoice(MainForm main, int contactId, Action<TorviLin.ctlReference> header, Action<TorviLin.ctlReference> line = null)
-    {
-        Desk.Sql("UPDATE SecUsers SET UserConfiguration = 'CFG_PREVIEWNEWSCREENS=N\r\n' WHERE UserID = 'ADMIN'");
-        Program.Sys.ReadPersonalConfiguration();
-        Program.Sys.CountContactRecords = Convert.ToInt32(Row("SELECT COUNT(*) FROM Results_Contacts")[0]);   // as startup counts them
-        var dc = DataCentreTests.Open(main, "My Contacts");
-        var grid = dc.GridControl.BaseGridView;
-        grid.ActiveRow = grid.Rows.Cast<Infragistics.Win.UltraWinGrid.UltraGridRow>().Single(r => r.Cells["ContactID"].Value.ToString() == contactId.ToString());
-        Desk.Seen.Clear();
-        var handled = new System.Collections.Generic.HashSet<Form>();
-        Desk.Run(() =>
-        {
-            var drop = All(dc.GridControl).OfType<ToolStrip>().SelectMany(t => t.Items.OfType<ToolStripDropDownItem>()).First(i => i.Text == "Add");
-            drop.ShowDropDown();
-            drop.DropDownItems.Cast<ToolStripItem>().First(i => i.Text == "Invoice").PerformClick();
-            drop.HideDropDown();
-        }, f =>
-        {
-            if (handled.Contains(f)) return true;
-            var ctl = f is SWMainForm sw ? sw.ctlSWRefMain : f is TorviLin.frmRefModal m && line != null ? (TorviLin.ctlReference)m.GetType().GetProperty("ctlReference1", Any | System.Reflection.BindingFlags.IgnoreCase).GetValue(m) : null;
-            if (ctl == null) return false;
-            handled.Add(f);
-            var steps = f is SWMainForm ? header : line;
-            f.BeginInvoke(new Action(() => { try { steps(ctl); } catch (Exception ex) { Desk.Seen.Add(ex.ToString()); } finally { f.Close(); } }));
-            return true;
-        });
-    }
-
     [Fact]
     public void An_invoice_added_for_a_contact_needs_a_known_project_code_and_becomes_its_last_invoice()
     {
@@ -69,7 +41,7 @@ public class InvoiceScreenTests
         try
         {
             object refused = null;
-            AddInvoice(main, 94301, ctl =>
+            AddForContact(main, 94301, "Invoice", ctl =>
             {
                 Set(ctl, "InvoiceDate", DateTime.Today);
                 Type(ctl, "CategoryCode", "NOSUCH43");
@@ -105,7 +77,7 @@ public class InvoiceScreenTests
         Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, ContactType, AssignedTo, Private, InvTaxRate, UpdatedOn) VALUES (94501, 'Lines, Lou', 'Lines', 'CUST4501', 'ADMIN', 'N', 10, NOW() + INTERVAL 1 DAY)");
         try
         {
-            AddInvoice(main, 94501, ctl =>
+            AddForContact(main, 94501, "Invoice", ctl =>
             {
                 Set(ctl, "InvoiceDate", DateTime.Today);
                 Press(ctl, "cmdSave_Click");

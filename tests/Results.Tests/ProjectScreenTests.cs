@@ -11,8 +11,9 @@ using static RecordScreenTests;
 // opens for the selected contact, driven through the screen's own Save handler as in RecordScreenTests.
 public class ProjectScreenTests
 {
-    // Selects the contact in "My Contacts" and clicks the Add menu's entry; the steps run on the screen it opens, which is then closed.
-    internal static void AddForContact(MainForm main, int contactId, string entry, Action<TorviLin.ctlReference> steps)
+    // Selects the contact in "My Contacts" and clicks the Add menu's entry; the steps run on the screen it opens, which is then closed
+    // (and `line`, where given, on each line screen, a frmRefModal, that the steps open through the screen's child grid).
+    internal static void AddForContact(MainForm main, int contactId, string entry, Action<TorviLin.ctlReference> steps, Action<TorviLin.ctlReference> line = null)
     {
         Desk.Sql("UPDATE SecUsers SET UserConfiguration = 'CFG_PREVIEWNEWSCREENS=N\r\n' WHERE UserID = 'ADMIN'");
         Program.Sys.ReadPersonalConfiguration();
@@ -32,9 +33,11 @@ public class ProjectScreenTests
         }, f =>
         {
             if (handled.Contains(f)) return true;
-            if (!(f is SWMainForm sw)) return false;
+            var todo = f is SWMainForm ? steps : f is TorviLin.frmRefModal ? line : null;
+            if (todo == null) return false;
             handled.Add(f);
-            sw.BeginInvoke(new Action(() => { try { steps(sw.ctlSWRefMain); } catch (Exception ex) { Desk.Seen.Add(ex.ToString()); } finally { sw.Close(); } }));
+            var ctl = (TorviLin.ctlReference)(f is SWMainForm sw ? sw.ctlSWRefMain : f.GetType().GetProperty("ctlReference1", Any | System.Reflection.BindingFlags.IgnoreCase).GetValue(f));
+            f.BeginInvoke(new Action(() => { try { todo(ctl); } catch (Exception ex) { Desk.Seen.Add(ex.ToString()); } finally { f.Close(); } }));
             return true;
         });
     }

@@ -1,5 +1,4 @@
 using System;
-using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
 using Results;
@@ -38,36 +37,6 @@ public class QuoteScreenTests
         finally { DataCentreTests.Close(main); Desk.Sql("DELETE FROM Results_Quotes WHERE ContactID = 95951"); Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 95951"); }
     }
 
-    // As ProjectScreenTests.AddForContact's Add > Quote; the line screen that the quote's QUOTESDETAIL grid's Add opens
-    // (frmRefModal on screen 97) is handed to `line` in turn.
-    static void AddQuote(MainForm main, int contactId, Action<TorviLin.ctlReference> quote, Action<TorviLin.ctlReference> line)
-    {
-        Desk.Sql("UPDATE SecUsers SET UserConfiguration = 'CFG_PREVIEWNEWSCREENS=N\r\n' WHERE UserID = 'ADMIN'");
-        Program.Sys.ReadPersonalConfiguration();
-        Program.Sys.CountContactRecords = Convert.ToInt32(LorraTia.Results.Framework.DatabaseHelper.Read("SELECT COUNT(*) AS N FROM Results_Contacts", null)[0]["N"]);
-        var dc = DataCentreTests.Open(main, "My Contacts");
-        var grid = dc.GridControl.BaseGridView;
-        grid.ActiveRow = grid.Rows.Cast<Infragistics.Win.UltraWinGrid.UltraGridRow>().Single(r => r.Cells["ContactID"].Value.ToString() == contactId.ToString());
-        Desk.Seen.Clear();
-        var handled = new HashSet<Form>();
-        Desk.Run(() =>
-        {
-            var drop = All(dc.GridControl).OfType<ToolStrip>().SelectMany(t => t.Items.OfType<ToolStripDropDownItem>()).First(i => i.Text == "Add");
-            drop.ShowDropDown();
-            drop.DropDownItems.Cast<ToolStripItem>().First(i => i.Text == "Quote").PerformClick();
-            drop.HideDropDown();
-        }, f =>
-        {
-            if (handled.Contains(f)) return true;
-            var steps = f is SWMainForm ? quote : f is TorviLin.frmRefModal ? line : null;
-            if (steps == null) return false;
-            handled.Add(f);
-            var ctl = (TorviLin.ctlReference)(f is SWMainForm sw ? sw.ctlSWRefMain : f.GetType().GetProperty("ctlReference1", Any).GetValue(f));
-            f.BeginInvoke(new Action(() => { try { steps(ctl); } catch (Exception ex) { Desk.Seen.Add(ex.ToString()); } finally { f.Close(); } }));
-            return true;
-        });
-    }
-
     // Leaving a field (the next field's GotFocus validates and recalculates the one left).
     static void Leave(object ctl, string name) => ctl.GetType().GetMethod("ValidCol", Any).Invoke(ctl, new object[] { name, 7, false, 0, null, false });
 
@@ -83,7 +52,7 @@ public class QuoteScreenTests
         Desk.Sql("INSERT INTO Results_Products (ProductCode, ProductDescription, Price, Cost, Taxable, UnitOfMeasure, ContactID) VALUES ('H21Q97', 'Widget box', 12.5, 4, 'Y', 'EA', 0)");
         try
         {
-            AddQuote(main, 95952, ctl =>
+            AddForContact(main, 95952, "Quote", ctl =>
             {
                 Press(ctl, "cmdSave_Click");
                 var props = (object[,])ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl);

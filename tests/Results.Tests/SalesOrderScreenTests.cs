@@ -1,5 +1,4 @@
 using System;
-using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
 using Results;
@@ -57,54 +56,19 @@ public class SalesOrderScreenTests
         Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, InvTaxRate, InvTerm, UpdatedOn) VALUES (12402, 'Liner, Lou', 'Liner', 'ADMIN', 'N', 8, 'NET15', NOW() + INTERVAL 1 DAY)");
         try
         {
-            // as ProjectScreenTests.AddForContact, with the line screen that the order's grid opens handled too
-            Desk.Sql("UPDATE SecUsers SET UserConfiguration = 'CFG_PREVIEWNEWSCREENS=N\r\n' WHERE UserID = 'ADMIN'");
-            Program.Sys.ReadPersonalConfiguration();
-            var dc = DataCentreTests.Open(main, "My Contacts");
-            var rows = dc.GridControl.BaseGridView;
-            rows.ActiveRow = rows.Rows.Cast<Infragistics.Win.UltraWinGrid.UltraGridRow>().Single(r => r.Cells["ContactID"].Value.ToString() == "12402");
-            Desk.Seen.Clear();
-            var handled = new HashSet<Form>();
-            Desk.Run(() =>
+            AddForContact(main, 12402, "Sales Order", ctl =>
             {
-                var drop = All(dc.GridControl).OfType<ToolStrip>().SelectMany(t => t.Items.OfType<ToolStripDropDownItem>()).First(i => i.Text == "Add");
-                drop.ShowDropDown();
-                drop.DropDownItems.Cast<ToolStripItem>().First(i => i.Text == "Sales Order").PerformClick();
-                drop.HideDropDown();
-            }, f =>
+                Set(ctl, "OrderDate", DateTime.Today);
+                Press(ctl, "cmdSave_Click");
+                var grid = (object[,])ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl);
+                Call(ctl, "GridNew_Click", grid[0, 14], EventArgs.Empty);   // the child grid's New button
+            }, line =>
             {
-                if (handled.Contains(f)) return true;
-                if (f is SWMainForm sw)
-                    sw.BeginInvoke(new Action(() =>
-                    {
-                        try
-                        {
-                            Set(sw.ctlSWRefMain, "OrderDate", DateTime.Today);
-                            Press(sw.ctlSWRefMain, "cmdSave_Click");
-                            var grid = (object[,])sw.ctlSWRefMain.GetType().GetField("arrGridProp", Any).GetValue(sw.ctlSWRefMain);
-                            Call(sw.ctlSWRefMain, "GridNew_Click", grid[0, 14], EventArgs.Empty);   // the child grid's New button
-                        }
-                        catch (Exception ex) { Desk.Seen.Add(ex.ToString()); }
-                        finally { sw.Close(); }
-                    }));
-                else if (f is TorviLin.frmRefModal m)
-                    m.BeginInvoke(new Action(() =>
-                    {
-                        try
-                        {
-                            var line = (TorviLin.ctlReference)m.GetType().GetProperty("ctlReference1", Any).GetValue(m);
-                            Set(line, "Description", "Widget");
-                            Type(line, "Taxable", true);
-                            Type(line, "UnitPrice", 12.5);
-                            Type(line, "QtyOrdered", 2);
-                            Press(line, "cmdSave_Click");
-                        }
-                        catch (Exception ex) { Desk.Seen.Add(ex.ToString()); }
-                        finally { m.Close(); }
-                    }));
-                else return false;
-                handled.Add(f);
-                return true;
+                Set(line, "Description", "Widget");
+                Type(line, "Taxable", true);
+                Type(line, "UnitPrice", 12.5);
+                Type(line, "QtyOrdered", 2);
+                Press(line, "cmdSave_Click");
             });
             var order = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT SalesOrderID, TaxableAmount, TaxAmount, TotalAmount FROM Results_SalesOrders WHERE ContactID = 12402", null);
             Assert.Equal(new object[] { 25m, 2m, 27m }, Assert.Single(order).Values.Skip(1).ToArray());   // SaveSalesOrdersDetail
