@@ -2,7 +2,7 @@
 ' last-run date of each menu job (UpdateMenuButtonDates, keyed by g_intDoingWhat), starts the export of
 ' customers, products, invoices, payments, sales orders, quotes and purchase orders (QBIMain.QBIExportCustVend, QBIExportProducts,
 ' QBIExportInvoices, QBIExportPayments, QBIExportSalesOrders, QBIExportQuotes and QBIExportPurchaseOrders, menu jobs 10 to 13, 19 to 21), the import of customers,
-' products and estimates (QbiImportCustomers, QbiImportProdOrInvOrX, QbiImportEstimates, menu jobs 1, 4 and 8), opens the compare form (QBICompareForm)
+' products, invoices and estimates (QbiImportCustomers, QbiImportProdOrInvOrX, QbiImportEstimates, menu jobs 1, 4, 5 and 8), opens the compare form (QBICompareForm)
 ' and holds the recalc panel that RecalcAnInvoice drives: a transaction's totals from its detail lines, then its contact's.
 Imports LorraTia.Results.Framework
 
@@ -26,6 +26,7 @@ Public Class QBIDesktopForm
     Public WithEvents cmdImportCustomers As New Button With {.Text = "Import Customers", .AutoSize = True}
     Public WithEvents cmdImportProducts As New Button With {.Text = "Import Products", .AutoSize = True}
     Public WithEvents cmdImportEstimates As New Button With {.Text = "Import Estimates", .AutoSize = True}
+    Public WithEvents cmdImportInvoices As New Button With {.Text = "Import Invoices", .AutoSize = True}
     Public WithEvents cmdCompare As New Button With {.Text = "Compare", .AutoSize = True}
     Public lstMenuDates As New ListBox With {.Dock = DockStyle.Fill}
     ' Header table, detail table, key and amount column of each transaction type.
@@ -45,7 +46,7 @@ Public Class QBIDesktopForm
         Next
         cboTransType.SelectedIndex = 0
         pnl.Controls.AddRange(New Control() {cboTransType, New Label With {.Text = "ID", .AutoSize = True}, txtInvoiceID,
-            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts, cmdExportPayments, cmdExportInvoices, cmdExportSalesOrders, cmdExportQuotes, cmdExportPOs, cmdImportCustomers, cmdImportProducts, cmdImportEstimates, cmdCompare})
+            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts, cmdExportPayments, cmdExportInvoices, cmdExportSalesOrders, cmdExportQuotes, cmdExportPOs, cmdImportCustomers, cmdImportProducts, cmdImportInvoices, cmdImportEstimates, cmdCompare})
         Controls.Add(lstMenuDates)
         Controls.Add(pnl)
         For i = 1 To 23
@@ -57,9 +58,10 @@ Public Class QBIDesktopForm
         Return v_intMenu & ": " & QBIIni.GetIniParam("[QBI]", "QBI_MenuDate" & v_intMenu, "")
     End Function
 
-    ''' <summary>Stamps today as the last run of menu job v_intMenu and shows it.</summary>
+    ''' <summary>Shows menu job v_intMenu's last-run date, today's where it is the job that ran.</summary>
     Public Sub UpdateMenuButtonDates(ByVal v_intMenu As Integer)
-        QBIIni.WriteIniParam("[QBI]", "QBI_MenuDate" & v_intMenu, Format(Now, "yyyy/MM/dd"), "")
+        ' Callers refresh every button after a job; only the job that ran (g_intDoingWhat) is dated.
+        If v_intMenu = g_intDoingWhat Then QBIIni.WriteIniParam("[QBI]", "QBI_MenuDate" & v_intMenu, Format(Now, "yyyy/MM/dd"), "")
         If v_intMenu >= 1 AndAlso v_intMenu <= lstMenuDates.Items.Count Then lstMenuDates.Items(v_intMenu - 1) = MenuDateText(v_intMenu)
     End Sub
 
@@ -152,6 +154,11 @@ Public Class QBIDesktopForm
     ''' <summary>Menu job 4: the import of the accounting program's items as products.</summary>
     Public Sub cmdImportProducts_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdImportProducts.Click
         QBIMain.QbiImportProdOrInvOrX("Item")
+    End Sub
+
+    ''' <summary>Menu job 5: the import of the accounting program's invoices and sales receipts.</summary>
+    Public Sub cmdImportInvoices_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdImportInvoices.Click
+        QBIMain.QbiImportProdOrInvOrX("Invoice")
     End Sub
 
     ''' <summary>Menu job 8: the import of the accounting program's estimates as quotes.</summary>

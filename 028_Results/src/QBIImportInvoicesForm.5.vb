@@ -49,7 +49,7 @@ Partial Friend Class QBIImportInvoicesForm
 
 120:    If r_intRow = r_intHdrRow Then
 122:        Select Case Program.g_intAccountingProgram
-                Case eAccountingProgram.QBIIF
+                Case eAccountingProgram.QBDesktop, eAccountingProgram.QBIIF
                     strContactListIDHdr = GetDTValue(r_tblA, IIf(r_strImportWhat = "Check", "Entity", "") & "Ref><ListID>", r_intRow)
                     strContactHdr = GetDTValue(r_tblA, IIf(r_strImportWhat = "Check", "Entity", "") & "Ref><FullName>", r_intRow)
 

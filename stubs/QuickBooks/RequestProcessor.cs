@@ -2,7 +2,7 @@
 // stand-in: it opens no company file and answers qbXML requests from the records it holds. An ...AddRq stores the
 // record (with a new ListID/TxnID), a ...ModRq changes the stored record of that ListID/TxnID when its EditSequence is
 // current, and a ...QueryRq returns the stored records of that type (those of a given FullName/ListID, or of a name range, active status or
-// modified date, when asked; with an iterator, MaxReturned at a time).
+// modified date or entity, when asked; with an iterator, MaxReturned at a time).
 // List names are unique across the name lists, and item names across the item kinds, as in QuickBooks (an add of a name
 // in use is refused with 3100), and a reference by ListID must name a held record (3140). An inventory adjustment sets the
 // quantity on hand of its items. A transaction's added lines get TxnLineIDs, and the transaction its RefNumber and total.
@@ -66,7 +66,10 @@ namespace QBXMLRP2Lib
                     var lines = txn && kind.EndsWith("Add") ? data.Elements().Where(e => e.Name.LocalName.EndsWith("LineRet")).ToList() : new List<XElement>();
                     foreach (var l in lines) l.AddFirst(new XElement("TxnLineID", (++next).ToString("X") + "-" + Stamp()));
                     if (lines.Count > 0 && data.Element("RefNumber") == null) lines[0].AddBeforeSelf(new XElement("RefNumber", next));
-                    if (lines.Count > 0) lines[0].AddBeforeSelf(new XElement("TotalAmount", lines.Sum(l => (decimal?)l.Element("Amount") ?? 0).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture)));
+                    var total = lines.Sum(l => (decimal?)l.Element("Amount") ?? 0).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture);
+                    if (lines.Count > 0) lines[0].AddBeforeSelf(new XElement("TotalAmount", total));
+                    // An invoice also gives its subtotal and, as nothing is paid yet, its balance.
+                    if (lines.Count > 0 && type == "Invoice") lines[0].AddBeforeSelf(new XElement("Subtotal", total), new XElement("BalanceRemaining", total));
                     if (kind.EndsWith("Add"))
                     {
                         if (sameName != null) { r.Add(Status(3100, "The name \"" + name + "\" of the list element is already in use.")); rs.Add(MoveStatus(r)); continue; }
@@ -117,6 +120,9 @@ namespace QBXMLRP2Lib
                     if (active == "ActiveOnly" || active == "InactiveOnly") found = found.Where(x => ((string)x.Element("IsActive") == "false") == (active == "InactiveOnly")).ToList();
                     var since = (string)rq.Descendants("FromModifiedDate").FirstOrDefault();
                     if (since != null) found = found.Where(x => string.CompareOrdinal((string)x.Element("TimeModified"), since) >= 0).ToList();
+                    // An entity filter keeps the transactions of that customer (vendor, payee).
+                    var entity = (string)rq.Element("EntityFilter")?.Element("ListID");
+                    if (entity != null) found = found.Where(x => x.Elements().Any(e => e.Name.LocalName.EndsWith("Ref") && (string)e.Element("ListID") == entity)).ToList();
                     // An iterator hands the records out MaxReturned at a time; the rest wait under its ID for the next Continue.
                     var it = (string)rq.Attribute("iterator");
                     if (it != null)
