@@ -1073,3 +1073,56 @@ INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_
 INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab) VALUES (124, 1, 123, 'SALESORDERSDETAIL', 1, 6200, 100, 1800, 8000, 0, 0);
 INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (124, 1, 1, 2);
 INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize, Sort) VALUES (124, 1, 1, 9, 'Description', 3000, 'A'), (124, 1, 2, 11, 'Ordered', 1000, NULL), (124, 1, 3, 17, 'Total', 1500, NULL);
+-- 028_Results purchase order line screen: screen 125, a purchase order's line (Results_PurchaseOrdersDetail keyed by PurchaseOrdersDetailID,
+-- SeqNumbers.Results_PurchaseOrdersDetails), added through screen 126's child grid PURCHASEORDERSDETAIL (RefGrids, linked by PurchaseOrderID),
+-- with the fields that DefaultPurchaseOrdersDetail, RecalcPurchaseOrdersDetail, ValidatePurchaseOrdersDetail and SavePurchaseOrdersDetail
+-- read; the Dbl_/Str_ values are hidden labels.
+DELETE FROM RefParent WHERE Tab_LinkID = 125;
+DELETE FROM RefColumn WHERE Tab_LinkID = 125;
+DELETE FROM RefTab WHERE Tab_LinkID = 125;
+DELETE FROM RefGrid WHERE Tab_LinkID = 125;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 125;
+DELETE FROM RefGrids WHERE Tab_LinkID = 126;
+DELETE FROM RefGridsLink WHERE Tab_LinkID = 126;
+DELETE FROM RefGridsFields WHERE Tab_LinkID = 126;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (125, 'Results_PurchaseOrdersDetail', 'Purchase Order Lines', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (125, -1, 'N', 'PurchaseOrdersDetailID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (125, 1, 'Line');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName, CIntDigits, CDecDigits) VALUES
+(125, 1, 12501, 'PurchaseOrdersDetailID', 'Line #', 'Line #', 'S', 1500, 285, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'N', 'A', 'SeqNumbers', 'Results_PurchaseOrdersDetails', NULL, NULL),
+(125, 2, 12502, 'PurchaseOrderID', 'PO #', 'PO #', 'N', 1500, 285, 500, 1800, 1, 2, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 3, 12503, 'ContactID', 'Vendor ID', 'Vendor ID', 'N', 1500, 285, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 4, 12504, 'OrderedDate', 'Date', 'Date', 'D', 1500, 285, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 5, 12505, 'CategoryCode', 'Project', 'Project', 'C', 3000, 285, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 6, 12506, 'ClassCode', 'Class', 'Class', 'C', 3000, 285, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 7, 12507, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 3000, 285, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 8, 12508, 'ProductCode', 'Product', 'Product', 'C', 3000, 285, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 9, 12509, 'Description', 'Description', 'Description', 'C', 4000, 285, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 10, 12510, 'UnitOfMeasure', 'Unit', 'Unit', 'C', 1000, 285, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 11, 12511, 'QtyOrdered', 'Ordered', 'Ordered', 'N', 1500, 285, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(125, 12, 12512, 'QtyReceived', 'Received', 'Received', 'N', 1500, 285, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(125, 13, 12513, 'UnitPrice', 'Unit Price', 'Unit Price', 'N', 1500, 285, 4900, 1800, 1, 13, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(125, 14, 12514, 'DiscountRate', 'Discount', 'Discount', 'N', 1500, 285, 5300, 1800, 1, 14, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 3, 4),
+(125, 15, 12515, 'TotalPrice', 'Total', 'Total', 'N', 1500, 285, 5700, 1800, 1, 15, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(125, 16, 12516, 'Taxable', 'Taxable', 'Taxable', 'B', 1500, 285, 6100, 1800, 1, 16, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 17, 12517, 'VATCode', 'VAT', 'VAT', 'C', 1500, 285, 6500, 1800, 1, 17, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 18, 12518, 'TaxAmount', 'Tax', 'Tax', 'N', 1500, 285, 6900, 1800, 1, 18, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(125, 19, 12519, 'TotalWeight', 'Weight', 'Weight', 'N', 1500, 285, 7300, 1800, 1, 19, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 4),
+(125, 20, 12520, 'PrintSequence', 'Sequence', 'Sequence', 'N', 1000, 285, 7700, 1800, 1, 20, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 21, 12521, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 100, 6500, 1, 21, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 22, 12522, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 3000, 285, 500, 6500, 1, 22, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 23, 12523, 'Dbl_QtyOnHand', '', '', 'L', 1500, 285, 900, 6500, 1, 23, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 24, 12524, 'Dbl_OldQtyOrdered', '', '', 'L', 1500, 285, 1300, 6500, 1, 24, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 25, 12525, 'Dbl_OldTotalPrice', '', '', 'L', 1500, 285, 1700, 6500, 1, 25, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 26, 12526, 'Str_OldTaxable', '', '', 'L', 1500, 285, 2100, 6500, 1, 26, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 27, 12527, 'Dbl_OldTaxAmount', '', '', 'L', 1500, 285, 2500, 6500, 1, 27, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 28, 12528, 'Str_DescChgd', '', '', 'L', 1500, 285, 2900, 6500, 1, 28, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 29, 12529, 'Dbl_Weight', '', '', 'L', 1500, 285, 3300, 6500, 1, 29, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 30, 12530, 'Str_TrackQty', '', '', 'L', 1500, 285, 3700, 6500, 1, 30, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 31, 12531, 'Dbl_Cost', '', '', 'L', 1500, 285, 4100, 6500, 1, 31, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 32, 12532, 'Dbl_ProductPrice', '', '', 'L', 1500, 285, 4500, 6500, 1, 32, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(125, 33, 12533, 'str_Remarks', '', '', 'L', 1500, 285, 4900, 6500, 1, 33, 'N', 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (125, 1, 1, 'Line #', 1000, 'Y', 0), (125, 9, 2, 'Description', 3000, 'Y', 0), (125, 15, 3, 'Total', 1500, 'Y', 0);
+INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab) VALUES (126, 1, 125, 'PURCHASEORDERSDETAIL', 1, 7800, 100, 1800, 8000, 0, 0);
+INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (126, 1, 1, 2);
+INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize, Sort) VALUES (126, 1, 1, 9, 'Description', 3000, 'A'), (126, 1, 2, 11, 'Ordered', 1000, NULL), (126, 1, 3, 15, 'Total', 1500, NULL);

@@ -176,7 +176,7 @@ Partial Friend Class QBICompareForm
         Call DoRecursivePaymentValidation(dtmPayStart.Value, dtmPayEnd.Value, "Payment", r_intOutBuf)
 
         ' Get Results Payments that do not have corresponding QB records
-        Call GetMissingPayments(objPyt, dtmInvStart, dtmInvEnd)
+        Call GetMissingPayments(objPyt, dtmInvStart.Value, dtmInvEnd.Value)
         If IsArray(objPyt) Then
             PrintLine(r_intOutBuf, "")
             PrintLine(r_intOutBuf, "***================================================***")

@@ -2,7 +2,7 @@
 // stand-in: it opens no company file and answers qbXML requests from the records it holds. An ...AddRq stores the
 // record (with a new ListID/TxnID), a ...ModRq changes the stored record of that ListID/TxnID when its EditSequence is
 // current, and a ...QueryRq returns the stored records of that type (those of a given FullName/ListID, or of a name range, active status or
-// modified date or entity, when asked; with an iterator, MaxReturned at a time).
+// modified date range or entity, when asked; with an iterator, MaxReturned at a time).
 // List names are unique across the name lists, and item names across the item kinds, as in QuickBooks (an add of a name
 // in use is refused with 3100), and a reference by ListID must name a held record (3140). An inventory adjustment sets the
 // quantity on hand of its items. A transaction's added lines get TxnLineIDs, and the transaction its RefNumber and total.
@@ -62,6 +62,13 @@ namespace QBXMLRP2Lib
                     if (badRef != null) { r.Add(Status(3140, "There is an invalid reference to QuickBooks " + badRef.Name.LocalName.Replace("Ref", "") + " \"" + (string)badRef.Element("ListID") + "\" in the " + type + ".")); rs.Add(MoveStatus(r)); continue; }
                     // Applied-to and line blocks come back as ...Ret.
                     foreach (var e in data.Elements().Where(e => e.Name.LocalName.StartsWith("AppliedToTxn") || e.Name.LocalName.Contains("Line"))) e.Name = System.Text.RegularExpressions.Regex.Replace(e.Name.LocalName, "(Add|Mod)$", "Ret");
+                    // An applied-to block gives the type and number of the transaction it names, and the amount applied.
+                    foreach (var a in data.Elements("AppliedToTxnRet"))
+                    {
+                        var t = held.SelectMany(h => h.Value.Select(x => new { h.Key, x })).FirstOrDefault(p => (string)p.x.Element("TxnID") == (string)a.Element("TxnID"));
+                        if (t != null) a.Add(new XElement("TxnType", t.Key), new XElement("RefNumber", (string)t.x.Element("RefNumber")));
+                        a.Add(new XElement("Amount", (string)a.Element("PaymentAmount")));
+                    }
                     // A transaction's new lines get their TxnLineIDs; it gets a RefNumber when none is given, and its total.
                     var lines = txn && kind.EndsWith("Add") ? data.Elements().Where(e => e.Name.LocalName.EndsWith("LineRet")).ToList() : new List<XElement>();
                     foreach (var l in lines) l.AddFirst(new XElement("TxnLineID", (++next).ToString("X") + "-" + Stamp()));
@@ -115,7 +122,8 @@ namespace QBXMLRP2Lib
                     var found = held.Where(h => h.Key == type || type == "Item" && h.Key.StartsWith("Item")).SelectMany(h => h.Value).Where(x => names.Count == 0 || names.Contains((string)x.Element("FullName")) || names.Contains((string)x.Element("ListID"))).ToList();
                     // A name range gives the records from FromName on, in name order, at most MaxReturned of them.
                     var from = (string)rq.Element("NameRangeFilter")?.Element("FromName");
-                    if (from != null) found = found.Where(x => string.Compare((string)x.Element("FullName"), from, StringComparison.OrdinalIgnoreCase) >= 0).OrderBy(x => (string)x.Element("FullName"), StringComparer.OrdinalIgnoreCase).Take((int?)rq.Element("MaxReturned") ?? int.MaxValue).ToList();
+                    // An item query gives the records of each item kind together, as QuickBooks does.
+                    if (from != null) found = found.Where(x => string.Compare((string)x.Element("FullName"), from, StringComparison.OrdinalIgnoreCase) >= 0).OrderBy(x => (string)x.Element("FullName"), StringComparer.OrdinalIgnoreCase).Take((int?)rq.Element("MaxReturned") ?? int.MaxValue).OrderBy(x => x.Name.LocalName).ToList();
                     var active = (string)rq.Element("ActiveStatus");
                     if (active == "ActiveOnly" || active == "InactiveOnly") found = found.Where(x => ((string)x.Element("IsActive") == "false") == (active == "InactiveOnly")).ToList();
                     var since = (string)rq.Descendants("FromModifiedDate").FirstOrDefault();
@@ -123,6 +131,8 @@ namespace QBXMLRP2Lib
                     // An entity filter keeps the transactions of that customer (vendor, payee).
                     var entity = (string)rq.Element("EntityFilter")?.Element("ListID");
                     if (entity != null) found = found.Where(x => x.Elements().Any(e => e.Name.LocalName.EndsWith("Ref") && (string)e.Element("ListID") == entity)).ToList();
+                    var until = (string)rq.Descendants("ToModifiedDate").FirstOrDefault();
+                    if (until != null) found = found.Where(x => string.CompareOrdinal(((string)x.Element("TimeModified")).Substring(0, until.Length), until) <= 0).ToList();
                     // An iterator hands the records out MaxReturned at a time; the rest wait under its ID for the next Continue.
                     var it = (string)rq.Attribute("iterator");
                     if (it != null)
