@@ -2,7 +2,7 @@
 ' last-run date of each menu job (UpdateMenuButtonDates, keyed by g_intDoingWhat), starts the export of
 ' customers, products, invoices, payments, sales orders, quotes and purchase orders (QBIMain.QBIExportCustVend, QBIExportProducts,
 ' QBIExportInvoices, QBIExportPayments, QBIExportSalesOrders, QBIExportQuotes and QBIExportPurchaseOrders, menu jobs 10 to 13, 19 to 21), the import of customers,
-' products, invoices and estimates (QbiImportCustomers, QbiImportProdOrInvOrX, QbiImportEstimates, menu jobs 1, 4, 5 and 8), opens the compare form (QBICompareForm)
+' products, invoices and estimates (QbiImportCustomers, QbiImportProdOrInvOrX, QbiImportEstimates, menu jobs 1, 4, 5 and 8) and of project costs (menu job 22), opens the compare form (QBICompareForm)
 ' and holds the recalc panel that RecalcAnInvoice drives: a transaction's totals from its detail lines, then its contact's.
 Imports LorraTia.Results.Framework
 
@@ -27,6 +27,7 @@ Public Class QBIDesktopForm
     Public WithEvents cmdImportProducts As New Button With {.Text = "Import Products", .AutoSize = True}
     Public WithEvents cmdImportEstimates As New Button With {.Text = "Import Estimates", .AutoSize = True}
     Public WithEvents cmdImportInvoices As New Button With {.Text = "Import Invoices", .AutoSize = True}
+    Public WithEvents cmdImportProjectCosts As New Button With {.Text = "Import Project Costs", .AutoSize = True}
     Public WithEvents cmdCompare As New Button With {.Text = "Compare", .AutoSize = True}
     Public lstMenuDates As New ListBox With {.Dock = DockStyle.Fill}
     ' Header table, detail table, key and amount column of each transaction type.
@@ -46,7 +47,7 @@ Public Class QBIDesktopForm
         Next
         cboTransType.SelectedIndex = 0
         pnl.Controls.AddRange(New Control() {cboTransType, New Label With {.Text = "ID", .AutoSize = True}, txtInvoiceID,
-            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts, cmdExportPayments, cmdExportInvoices, cmdExportSalesOrders, cmdExportQuotes, cmdExportPOs, cmdImportCustomers, cmdImportProducts, cmdImportInvoices, cmdImportEstimates, cmdCompare})
+            New Label With {.Text = "Contact", .AutoSize = True}, txtContactID, cmdRecalcGo, cmdUpdateInv, cmdUpdateContact, cmdAllInvoiceFix, cmdExportCustVend, cmdExportProducts, cmdExportPayments, cmdExportInvoices, cmdExportSalesOrders, cmdExportQuotes, cmdExportPOs, cmdImportCustomers, cmdImportProducts, cmdImportInvoices, cmdImportEstimates, cmdImportProjectCosts, cmdCompare})
         Controls.Add(lstMenuDates)
         Controls.Add(pnl)
         For i = 1 To 23
@@ -164,6 +165,11 @@ Public Class QBIDesktopForm
     ''' <summary>Menu job 8: the import of the accounting program's estimates as quotes.</summary>
     Public Sub cmdImportEstimates_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdImportEstimates.Click
         QBIMain.QbiImportEstimates()
+    End Sub
+
+    ''' <summary>Menu job 22: the import of the costs and income of the accounting program's jobs into their projects.</summary>
+    Public Sub cmdImportProjectCosts_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdImportProjectCosts.Click
+        QBIMain.QbiImportProdOrInvOrX("ProjCost")
     End Sub
 
     ''' <summary>The comparison of QuickBooks' lists with Results' records (QBICompareForm: report and QBI_Match).</summary>

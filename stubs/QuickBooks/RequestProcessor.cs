@@ -6,6 +6,7 @@
 // List names are unique across the name lists, and item names across the item kinds, as in QuickBooks (an add of a name
 // in use is refused with 3100), and a reference by ListID must name a held record (3140). An inventory adjustment sets the
 // quantity on hand of its items. A transaction's added lines get TxnLineIDs, and the transaction its RefNumber and total.
+// A job's (sub-customer's) full name carries its parent's. The profit and loss by job report is built from the transactions held.
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -82,7 +83,9 @@ namespace QBXMLRP2Lib
                         if (sameName != null) { r.Add(Status(3100, "The name \"" + name + "\" of the list element is already in use.")); rs.Add(MoveStatus(r)); continue; }
                         var ret = new XElement(type + "Ret", new XElement(idTag, (++next).ToString("X8") + "-" + Stamp()),
                             new XElement("TimeCreated", DateTime.Now.ToString("s")), new XElement("TimeModified", DateTime.Now.ToString("s")), new XElement("EditSequence", Stamp()));
-                        if (name != null) ret.Add(new XElement("Name", name), new XElement("FullName", name));
+                        // A job's full name is its parent's full name, a colon and its own name.
+                        var parent = type != "Customer" || data.Element("ParentRef") == null ? null : list.FirstOrDefault(x => (string)x.Element("ListID") == (string)data.Element("ParentRef").Element("ListID") || (string)x.Element("FullName") == (string)data.Element("ParentRef").Element("FullName"));
+                        if (name != null) ret.Add(new XElement("Name", name), new XElement("FullName", parent == null ? name : (string)parent.Element("FullName") + ":" + name));
                         if (name != null && data.Element("IsActive") == null) ret.Add(new XElement("IsActive", "true"));
                         ret.Add(data.Elements().Where(e => e.Name != "Name"));
                         list.Add(ret); r.Add(Status(0, "Status OK"), ret);
@@ -115,6 +118,7 @@ namespace QBXMLRP2Lib
                         }
                     }
                 }
+                else if (kind == "GeneralSummaryReportQuery" && (string)rq.Element("GeneralSummaryReportType") == "ProfitAndLossByJob") r.Add(Status(0, "Status OK"), JobReport(rq));
                 else if (kind.EndsWith("Query"))
                 {
                     var type = kind.Substring(0, kind.Length - 5);
@@ -152,6 +156,67 @@ namespace QBXMLRP2Lib
             }
             // Each line ends in a line feed, the last one too, as QuickBooks writes it.
             return new XDeclaration("1.0", null, null) + "\n" + new XElement("QBXML", rs) + "\n";
+        }
+        // The profit and loss by job report: one column per customer:job, as the report's reader takes them (a job's column
+        // titled by its name over its parent's, then its parent's own "X - Other" and its "Total X" columns; a customer without
+        // jobs titled in the second row only; then TOTAL), and one row per income or cost account with each column's amount.
+        // Income is from invoice and sales receipt lines (the item's income account), costs from the lines of bills, checks
+        // and card charges that name a customer:job (the line's account or the item's expense account). A modified-date range
+        // keeps the transactions modified in it, an entity filter the jobs named.
+        private static XElement JobReport(XElement rq)
+        {
+            string Acct(XElement x, params string[] refs) => refs.Select(n => (string)x?.Descendants(n).FirstOrDefault()?.Element("FullName")).FirstOrDefault(a => a != null);
+            XElement Held(string kind, XElement rf) => rf == null ? null : held.Where(h => h.Key.StartsWith(kind)).SelectMany(h => h.Value).FirstOrDefault(x => (string)x.Element("ListID") == (string)rf.Element("ListID"));
+            string Job(XElement rf) => rf == null ? null : (string)Held("Customer", rf)?.Element("FullName") ?? (string)rf.Element("FullName");
+            var from = (string)rq.Descendants("FromReportModifiedDate").FirstOrDefault();
+            var to = (string)rq.Descendants("ToReportModifiedDate").FirstOrDefault();
+            var only = rq.Descendants("ReportEntityFilter").Elements("FullName").Select(e => e.Value).ToList();
+            var amounts = new List<(bool income, string acct, string job, decimal amt)>();
+            foreach (var t in held.Where(h => new[] { "Invoice", "SalesReceipt", "Bill", "Check", "CreditCardCharge" }.Contains(h.Key)).SelectMany(h => h.Value.Select(x => (h.Key, x))))
+            {
+                var tm = (string)t.x.Element("TimeModified");
+                if (from != null && string.CompareOrdinal(tm, from) < 0 || to != null && string.CompareOrdinal(tm.Substring(0, to.Length), to) > 0) continue;
+                var income = t.Key == "Invoice" || t.Key == "SalesReceipt";
+                foreach (var l in t.x.Elements().Where(e => e.Name.LocalName.EndsWith("LineRet")))
+                {
+                    var job = Job(income ? t.x.Element("CustomerRef") : l.Element("CustomerRef"));
+                    if (job == null || only.Count > 0 && !only.Contains(job)) continue;
+                    var item = Held("Item", l.Element("ItemRef"));
+                    var acct = income ? Acct(item, "IncomeAccountRef", "AccountRef") ?? "Uncategorized Income" : Acct(l, "AccountRef") ?? Acct(item, "ExpenseAccountRef", "COGSAccountRef", "AccountRef") ?? "Uncategorized Expenses";
+                    amounts.Add((income, acct, job, (decimal?)l.Element("Amount") ?? 0));
+                }
+            }
+            // The columns: each customer's jobs, depth first in name order, then its own and its total column.
+            var cols = new List<(string t1, string t2, Func<string, bool> of)>();
+            var jobs = amounts.Select(a => a.job).Distinct().ToList();
+            void Cols(string full, string parent)
+            {
+                var name = full.Substring(full.LastIndexOf(':') + 1);
+                var kids = jobs.SelectMany(j => j.StartsWith(full + ":") ? new[] { full + ":" + j.Substring(full.Length + 1).Split(':')[0] } : new string[0]).Distinct().OrderBy(j => j, StringComparer.OrdinalIgnoreCase).ToList();
+                if (kids.Count == 0) { cols.Add((parent == null ? null : name, parent ?? name, j => j == full)); return; }
+                foreach (var k in kids) Cols(k, name);
+                if (jobs.Contains(full)) cols.Add((name + " - Other", name, j => j == full));
+                cols.Add((parent == null ? null : "Total " + name, parent ?? "Total " + name, j => j == full || j.StartsWith(full + ":")));
+            }
+            foreach (var top in jobs.Select(j => j.Split(':')[0]).Distinct().OrderBy(j => j, StringComparer.OrdinalIgnoreCase)) Cols(top, null);
+            cols.Add((null, "TOTAL", j => true));
+            var ret = new XElement("ReportRet", new XElement("ReportTitle", "Profit & Loss by Job"), new XElement("NumColumns", cols.Count + 1),
+                new XElement("ColDesc", new XAttribute("colID", 1), new XElement("ColTitle", new XAttribute("titleRow", 1)), new XElement("ColTitle", new XAttribute("titleRow", 2)), new XElement("ColType", "Label")),
+                cols.Select((c, i) => new XElement("ColDesc", new XAttribute("colID", i + 2), new XElement("ColTitle", new XAttribute("titleRow", 1), c.t1 == null ? null : new XAttribute("value", c.t1)),
+                    new XElement("ColTitle", new XAttribute("titleRow", 2), new XAttribute("value", c.t2)), new XElement("ColType", "Amount"))));
+            var data = new XElement("ReportData"); int row = 0;
+            IEnumerable<XElement> Values(string label, Func<(bool income, string acct, string job, decimal amt), bool> which) => new[] { new XElement("ColData", new XAttribute("colID", 1), new XAttribute("value", label)) }
+                .Concat(cols.Select((c, i) => new XElement("ColData", new XAttribute("colID", i + 2), new XAttribute("value", amounts.Where(a => which(a) && c.of(a.job)).Sum(a => a.amt).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture)))));
+            foreach (var income in new[] { true, false })
+            {
+                var section = income ? "Income" : "Expense";
+                data.Add(new XElement("TextRow", new XAttribute("rowNumber", ++row), new XAttribute("value", section)));
+                foreach (var acct in amounts.Where(a => a.income == income).Select(a => a.acct).Distinct().OrderBy(a => a))
+                    data.Add(new XElement("DataRow", new XAttribute("rowNumber", ++row), new XElement("RowData", new XAttribute("rowType", "account"), new XAttribute("value", acct)), Values(acct, a => a.income == income && a.acct == acct)));
+                data.Add(new XElement("TotalRow", new XAttribute("rowNumber", ++row), Values("Total " + section, a => a.income == income)));
+            }
+            ret.Add(data);
+            return ret;
         }
         // The name lists share one name space in QuickBooks.
         private static readonly string[] Names = { "Customer", "Vendor", "Employee", "OtherName" };
