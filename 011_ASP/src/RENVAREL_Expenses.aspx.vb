@@ -1,7 +1,6 @@
 Imports Telerik.Web.UI
 Imports System.Web.UI
 Imports System.Data.SqlClient
-Imports Configuration = System.Configuration
 
 Partial Public Class RENVAREL_Expenses
     Inherits XForm

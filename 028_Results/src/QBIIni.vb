@@ -1,4 +1,3 @@
-Imports Results.QBIOptimization
 Imports System.IO
 Imports System.Text
 Imports CommonDBLayer

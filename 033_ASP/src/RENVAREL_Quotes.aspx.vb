@@ -1,4 +1,3 @@
-Imports System.Web
 Imports System.Web.SessionState
 Imports System.Xml.XPath
 Imports System.Web.UI
@@ -7,7 +6,6 @@ Imports System.Web.Caching
 Imports System.Data.SqlClient
 
 Imports Telerik.Web.UI
-Imports Globalization = System.Globalization
 
 
 Partial Public Class RENVAREL_Quotes

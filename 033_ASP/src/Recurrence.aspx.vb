@@ -3,7 +3,6 @@ Imports CommonDBLayer
 Imports CommonSystem
 Imports System.Configuration
 Imports System.Globalization
-Imports FirstDayOfWeek = Microsoft.VisualBasic.FirstDayOfWeek
 
 Partial Class Recurrence
     Inherits XForm

@@ -7,7 +7,6 @@ Imports System.Data.SqlDbType
 Imports System.Data.Odbc
 Imports System.Data.OleDb
 Imports System.Data.OleDb.OleDbConnection
-Imports System.Text.RegularExpressions
 
 Public Class clsCommonDB
 
