@@ -824,6 +824,7 @@ ErrorHandler:
         MyDoEvents()
 
         sr2 = ReadResponseStream(sr1)
+        myHttpWebResponse.Close()
         Return sr2
 
 ' Failures end here. m_strLastError receives the description and Nothing is returned.

@@ -293,7 +293,7 @@ Public Class Exporter
             End If
             If TargetType = "Comma" Then
                 line += temp & ""
-                If i < _sourceFieldList.Count - 1 Then line += ","
+                If _sourceFieldLengthList.Cast(Of Integer)().Skip(i + 1).Any(Function(n) n > 0) Then line += ","
             End If
             If TargetType = "Tab" Then
                 line += temp & vbTab
@@ -321,7 +321,7 @@ Public Class Exporter
             End If
             If TargetType = "Comma" Then
                 line += temp & ""
-                If i < _sourceFieldList.Count - 1 Then line += ","
+                If _sourceFieldLengthList.Cast(Of Integer)().Skip(i + 1).Any(Function(n) n > 0) Then line += ","
             End If
             If TargetType = "Tab" Then
                 line += temp & vbTab

@@ -9,11 +9,6 @@ Module QBIIni
     ''' </summary>
     Private no As Boolean
 
-    Declare Unicode Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringW" (
-     ByVal lpApplicationName As String,
-     ByVal lpKeyName As String,
-     ByVal lpString As String,
-     ByVal lpFileName As String) As Integer
 
 
 

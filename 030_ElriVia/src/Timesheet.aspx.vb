@@ -682,7 +682,7 @@ Public Class Timesheet
                                     Exit For
                                 End Try
 
-                                If (Utility.DC(txtbDay.Text) > 0) And (intResult = 0) Then
+                                If (Utility.DC(txtbDay.Text) > 0) And (intResult >= 0) Then
                                     intResult = ResultsCommon.AddActivity(Sys, ResultsCommon.sqlEncode(txtbActivityType.Text), 0, "", strUser, Utility.CC(ResultsCommon.sqlEncode(strDate)), CLng(Utility.NC(txtbContactID.Text)), ResultsCommon.sqlEncode(txtbDescription.Text), "", 64, 0, "", Utility.CC(ResultsCommon.sqlEncode(txtbProjectCode.Text)), "", 0, "", 0, 0, CDec(Utility.DC(txtbDay.Text)), "Y")
                                 End If
                                 If intResult < 0 Then
