@@ -2,7 +2,8 @@
 // calls, whose parameters go into the statement as literals): each login
 // opens the MariaDB DSN "Results" with the login's user and password, each batch runs there and its
 // rows come back as nvarchar columns. The catalogue view sys.databases reads MariaDB's schemata, IsNull(a, b) is IFNULL,
-// DateAdd is TIMESTAMPADD, CONVERT(varchar(max), x) is CAST(x AS CHAR) and CONVERT(varchar, x, 101) is DATE_FORMAT(x, '%m/%d/%Y').
+// DateAdd is TIMESTAMPADD, CONVERT(varchar(max), x) is CAST(x AS CHAR) and CONVERT(varchar, x, 101) is DATE_FORMAT(x, '%m/%d/%Y');
+// a 'mm/dd/yyyy' date literal is 'yyyy-mm-dd', and string literals joined with + are CONCAT.
 using System;
 using System.Collections.Generic;
 using System.Data.Odbc;
@@ -208,6 +209,9 @@ namespace SqlServerStandIn
             sql = Regex.Replace(sql, @"\bDateAdd\s*\(", "TIMESTAMPADD(", RegexOptions.IgnoreCase); // same arguments: unit, count, date
             sql = Regex.Replace(sql, @"\bCONVERT\s*\(\s*n?varchar\s*\(\s*max\s*\)\s*,\s*([^()]+?)\)", "CAST($1 AS CHAR)", RegexOptions.IgnoreCase);
             sql = Regex.Replace(sql, @"\bCONVERT\s*\(\s*varchar\s*,\s*([\w.]+)\s*,\s*101\s*\)", "DATE_FORMAT($1, '%m/%d/%Y')", RegexOptions.IgnoreCase); // style 101: mm/dd/yyyy
+            sql = Regex.Replace(sql, @"'(\d{1,2})/(\d{1,2})/(\d{4})'", "'$3-$1-$2'"); // a date as VB prints it (mm/dd/yyyy)
+            for (string was = null; was != sql; )   // + joins strings on SQL Server: 'a' + 'b' + 'c' is CONCAT(CONCAT('a', 'b'), 'c')
+                sql = Regex.Replace(was = sql, @"((?:CONCAT\()*'(?:[^']|'')*'(?:, '(?:[^']|'')*'\))*)\s*\+\s*('(?:[^']|'')*')", "CONCAT($1, $2)");
             sql = Regex.Replace(sql, @"\bsys\.databases\b", "(SELECT SCHEMA_NAME AS name FROM information_schema.SCHEMATA) sysdatabases", RegexOptions.IgnoreCase);
             try
             {
