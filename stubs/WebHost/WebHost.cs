@@ -44,6 +44,7 @@ public static class WebHostProgram
                 string name = result.Headers[i], value = result.Headers[i + 1];
                 if (name.Equals("Content-Length", StringComparison.OrdinalIgnoreCase) || name.Equals("Transfer-Encoding", StringComparison.OrdinalIgnoreCase)) continue;
                 if (name.Equals("Content-Type", StringComparison.OrdinalIgnoreCase)) ctx.Response.ContentType = value;
+                else if (name.Equals("Set-Cookie", StringComparison.OrdinalIgnoreCase)) ctx.Response.AppendHeader(name, value);   // each cookie its own line (AddHeader keeps only the last)
                 else ctx.Response.AddHeader(name, value);
             }
             ctx.Response.ContentLength64 = result.Body.Length;
