@@ -135,7 +135,8 @@ class ListenerWorkerRequest : SimpleWorkerRequest
     public override void SendStatus(int statusCode, string statusDescription) { status = statusCode; }
     public override void SendKnownResponseHeader(int index, string value) { responseHeaders.Add(GetKnownResponseHeaderName(index)); responseHeaders.Add(value); }
     public override void SendUnknownResponseHeader(string name, string value) { responseHeaders.Add(name); responseHeaders.Add(value); }
-    public override void SendResponseFromMemory(byte[] data, int length) { output.Write(data, 0, length); }
+    // As IIS, nothing more is sent once a page sets Response.SuppressContent (Mono's runtime still hands unbuffered output on).
+    public override void SendResponseFromMemory(byte[] data, int length) { if (HttpContext.Current == null || !HttpContext.Current.Response.SuppressContent) output.Write(data, 0, length); }
     public override void SendResponseFromFile(string filename, long offset, long length)
     {
         using (var f = File.OpenRead(filename))
