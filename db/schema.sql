@@ -200,7 +200,7 @@ ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS EmailUser VarChar(100), ADD COLUMN
 -- 056_ASP / 031_ASP (the web site's login, web/layout): the per-user session row that SecurityHTML.InitializeVariable
 -- writes at login, and a user to log in with from the start command: ADMIN, password RESULTS (Field values in their xx_crypt form).
 CREATE TABLE IF NOT EXISTS SessionVariables (UserID VarChar(50) PRIMARY KEY, ContactID Int, projectType VarChar(50), QBRedirect VarChar(255), returnUrl VarChar(255), SystemRowID Int, TableNumber Int, QtyOrdered Double, QtyShipped Double, TotalPrice Double, TaxAmount Double);
-INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) VALUES ('Admin', '26', '4277868287', '4277868287', '4245545055', '55', '59466062536160', 'Y', '26', 'Y', 1, 0, '');
+INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration, IncludeInLookupList, FullName) VALUES ('Admin', '26', '4277868287', '4277868287', '4245545055', '55', '59466062536160', 'Y', '26', 'Y', 1, 0, '', 'Y', 'Admin Admin');
 INSERT INTO SecGroups (Field1, Field2) VALUES ('26', '4277868287829293917493889192');
 
 -- 022_LorraTiaResultsFramework, 034_LorraTiaResultsBusinessLogic, 014_LorraTiaResultsFrameworkIntegrat:
@@ -1126,3 +1126,9 @@ INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_
 INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab) VALUES (126, 1, 125, 'PURCHASEORDERSDETAIL', 1, 7800, 100, 1800, 8000, 0, 0);
 INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (126, 1, 1, 2);
 INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize, Sort) VALUES (126, 1, 1, 9, 'Description', 3000, 'A'), (126, 1, 2, 11, 'Ordered', 1000, NULL), (126, 1, 3, 15, 'Total', 1500, NULL);
+
+-- The one system configuration row that the desktop's Configuration screen and the site's pages update and read,
+-- and a contact's Private flag as the desktop's contact rules set it ('N' unless marked private), so the contacts restriction
+-- NOT Private = 'Y' keeps one added without it.
+INSERT INTO Results_SystemConfiguration () VALUES ();
+ALTER TABLE Results_Contacts ALTER COLUMN Private SET DEFAULT 'N';
