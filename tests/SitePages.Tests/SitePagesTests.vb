@@ -1,0 +1,460 @@
+Imports System.Data.Odbc
+Imports System.IO
+Imports System.Net
+Imports System.Net.Http
+Imports System.Net.Sockets
+Imports System.Text.RegularExpressions
+Imports System.Threading
+Imports Xunit
+
+' The laid-out site (web/layout) on the IIS stand-in, against MariaDB. session.aspx stands for the portal login
+' (002 PortalEntry), which starts the session the pages check: LoggedIn and TimeIn.
+Public Class PagesSite
+    Implements IDisposable
+
+    Public ReadOnly Url As String
+    ReadOnly host As Process
+    ReadOnly dir As String
+    ReadOnly sql As New SqlServerStandIn.TdsServer(0) ' the grid pages' SQL Server
+    Public ReadOnly Geo As Geocoding.StandIn.GeocodingServer
+
+    Public Sub New()
+        Dim root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."))
+        dir = Path.Combine(Path.GetTempPath(), "site-" & Guid.NewGuid().ToString("N"))
+        Dim p = Process.Start(New ProcessStartInfo("python3", $"""{root}/web/layout"" ""{dir}"" --no-build") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        p.StandardOutput.ReadToEnd() : p.WaitForExit()
+        Dim ini = Path.Combine(dir, "Results.INI")
+        File.WriteAllText(ini, File.ReadAllText(ini).Replace("127.0.0.1,1433", "127.0.0.1," & sql.Port))
+        File.AppendAllText(ini, vbCrLf & "CFG_RequestInfo_ConactAssignedTo_UserID=Admin" & vbCrLf & "CFG_RequestInfo_ContactType_Code=LEAD" & vbCrLf & "CFG_RequestInfo_ActivityAssignedTo_UserID=Admin" & vbCrLf & "CFG_RequestInfo_ActivityType_Code=CALL" & vbCrLf)   ' the request form's settings
+        File.WriteAllText(Path.Combine(dir, "session.aspx"), "<%@ Page Language=""C#"" %><% Session[""LoggedIn""] = ""true""; Session[""TimeIn""] = DateTime.Now; %>")
+        Dim l = New TcpListener(IPAddress.Loopback, 0) : l.Start() : Dim port As Integer = DirectCast(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
+        l = New TcpListener(IPAddress.Loopback, 0) : l.Start() : Dim geoPort As Integer = DirectCast(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
+        Geo = New Geocoding.StandIn.GeocodingServer(geoPort)   ' the geocoding service, where the site's GeocodingUrl points
+        File.WriteAllText(Path.Combine(dir, "web.config"), File.ReadAllText(Path.Combine(dir, "web.config")).Replace("http://127.0.0.1:2527/maps/api/geocode/json", Geo.Url))
+        Directory.CreateDirectory(Path.Combine(dir, "temp")) ' ErrorLog's temp/WebErrorLog.log
+        Dim photos = Directory.CreateDirectory(Path.Combine(dir, "attachments"))  ' the documents page's folder, by the name it uses
+        symlink(photos.FullName, dir & "/C:\Projects\ResultsData\_Attachments\A202")
+        File.WriteAllBytes(Path.Combine(photos.FullName, "roof.png"), Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mP8z8BQDwAEhQGAhKmMIQAAAABJRU5ErkJggg=="))
+        Dim psi = New ProcessStartInfo("mono", $"""{dir}/bin/WebHost.exe"" ""{dir}"" {port}") With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = dir}
+        psi.EnvironmentVariables("PATH") = root & "/stubs:" & Environment.GetEnvironmentVariable("PATH")
+        host = Process.Start(psi)
+        host.StandardOutput.ReadLine()
+        Url = $"http://127.0.0.1:{port}/"
+    End Sub
+
+    <System.Runtime.InteropServices.DllImport("libc")>
+    Private Shared Function symlink(target As String, link As String) As Integer
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        sql.Dispose() : Geo.Dispose()
+        Try
+            host.Kill() : host.WaitForExit() : Directory.Delete(dir, True)
+        Catch
+        End Try
+    End Sub
+End Class
+
+Public Class SitePagesTests
+    Implements IClassFixture(Of PagesSite)
+
+    ReadOnly site As PagesSite
+    ReadOnly http As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .UseCookies = True}) With {.Timeout = TimeSpan.FromMinutes(3)}
+
+    Public Sub New(site As PagesSite)
+        Me.site = site
+        ' JDOE (password SECRET), a user with no access rows: every node is refused. ADMIN (password RESULTS) passes every node.
+        Dim c = Function(s As String) Utility.xx_crypt(s)
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            For Each sql As String In {"DELETE FROM SecUsers WHERE UserID IN ('JDoe', 'Admin')",
+                "INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " &
+                "VALUES ('Admin', '26', '4277868287', '4277868287', '4245545055', '55', '59466062536160', 'Y', '26', 'Y', 1, 0, '')",
+                $"INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " &
+                $"VALUES ('JDoe', '{c("8")}', '{c("Jane")}', '{c("Doe")}', '{c("JDOE")}', '{c("N")}', '{c("SECRET")}', 'Y', '{c("3")}', 'Y', 1, 0, '')"}
+                Call New OdbcCommand(sql, db).ExecuteNonQuery()
+            Next
+        End Using
+    End Sub
+
+    Private Function UserString(Optional user As String = "jdoe", Optional password As String = "secret") As String
+        Dim login = http.PostAsync(site.Url & "Results.aspx?Activity=LOGIN", New FormUrlEncodedContent(New Dictionary(Of String, String) From {{"TXTUSERID", user}, {"TXTPASSWORD", password}})).Result
+        http.GetAsync(site.Url & "session.aspx").Result.EnsureSuccessStatusCode()
+        Return Regex.Match(login.Headers.Location.OriginalString, "UserString=[A-Z0-9]+").Value
+    End Function
+
+    Private Shared Sub Sql(ParamArray commands As String())
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            For Each sql As String In commands : Call New OdbcCommand(sql, db).ExecuteNonQuery() : Next
+        End Using
+    End Sub
+
+    Private Function [Get](page As String, us As String) As String
+        Return http.GetAsync(site.Url & page & If(page.Contains("?"), "&", "?") & us).Result.Content.ReadAsStringAsync().Result
+    End Function
+
+    Private Shared Function Form(html As String, ParamArray fields As String()) As Dictionary(Of String, String)
+        Dim fieldValues = New Dictionary(Of String, String)()   ' (named form in C#: VB would take it for the function)
+        For Each m As Match In Regex.Matches(html, "<input type=""hidden"" name=""(__[A-Z]+)"" id=""[^""]*"" value=""([^""]*)""")
+            fieldValues(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value)
+        Next
+        For i As Integer = 0 To fields.Length - 1 Step 2 : fieldValues(fields(i)) = fields(i + 1) : Next
+        Return fieldValues
+    End Function
+
+    Private Function Post(page As String, form As Dictionary(Of String, String)) As String
+        Return http.PostAsync(site.Url & page, New FormUrlEncodedContent(form)).Result.Content.ReadAsStringAsync().Result
+    End Function
+
+    <Fact>
+    Public Sub NamedSearchIsChosenAppliedAndCleared()
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Call New OdbcCommand("DELETE FROM QBProperties WHERE ScreenNum = 109", db).ExecuteNonQuery()
+            Call New OdbcCommand("INSERT INTO QBProperties (ScreenNum, QueryID, QueryType, QBTemp) VALUES (109, 'Open quotes', 'S', 0)", db).ExecuteNonQuery()
+        End Using
+        Dim page = "NamedSearch.aspx?TableNumber=109&" & UserString("admin", "results")
+        Dim html = http.GetAsync(site.Url & page).Result.Content.ReadAsStringAsync().Result
+        Dim id = Regex.Match(html, "<option value=""(\d+)"">Open quotes</option>").Groups(1).Value
+        Assert.NotEqual("", id)
+        html = Post(page, Form(html, "__EVENTTARGET", "ddlNamedSearch", "ddlNamedSearch", id))
+        html = Post(page, Form(html, "ddlNamedSearch", id, "btnApply", "Apply Filter"))
+        Assert.Matches("window.opener.parent.location.href=""[^""]*Results.aspx\?TableNumber=109&UserString=[A-Z0-9]+[^""]*&Activity=SEARCH", html)
+        html = Post(page, Form(html, "ddlNamedSearch", id, "btnClear", "Clear Filter"))
+        Assert.Matches("window.opener.parent.location.href=""[^""]*Results.aspx\?TableNumber=109&UserString=[A-Z0-9]+(&WHERECLAUSE=[^&""]*)?""", html)
+    End Sub
+
+    <Fact>
+    Public Sub TheSalesOppsGridListsOpportunitiesFromTheDatabase()
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            For Each sql As String In {"DELETE FROM Results_Projects WHERE Code IN ('OPP1', 'PRJ1')", "DELETE FROM Results_Contacts WHERE ContactID = 99001",
+                "INSERT INTO Results_Contacts (ContactID, DisplayName) VALUES (99001, 'Hall Church')",
+                "INSERT INTO Results_Projects (Code, ProjectName, ContactID, IsOpportunity) VALUES ('OPP1', 'Roof for the hall', 99001, 'Y'), ('PRJ1', 'Plain project', 99001, 'N')"}
+                Call New OdbcCommand(sql, db).ExecuteNonQuery()
+            Next
+        End Using
+        Dim html = http.GetAsync(site.Url & "RENVAREL_SalesOpps.aspx?" & UserString("admin", "results")).Result.Content.ReadAsStringAsync().Result
+        Assert.Matches("data-key-Code=""OPP1""(.|" & vbLf & ")*>Hall Church<(.|" & vbLf & ")*>Roof for the hall<", html)
+        Assert.DoesNotContain("Plain project", html)
+    End Sub
+
+    <Fact>
+    Public Sub TheRibbonRoutesToADataCenter()
+        Dim us = UserString("admin", "results")
+        Dim html = http.GetAsync(site.Url & "Unauthorized.aspx?" & us).Result.Content.ReadAsStringAsync().Result
+        Dim click = Regex.Match(WebUtility.HtmlDecode(html), "_value:'mylinks.contacts'.*?__doPostBack\('([^']*)','([^']*)'\)")
+        Assert.True(click.Success)
+        Dim routed = http.PostAsync(site.Url & "Unauthorized.aspx?" & us, New FormUrlEncodedContent(Form(html, "__EVENTTARGET", click.Groups(1).Value, "__EVENTARGUMENT", click.Groups(2).Value))).Result
+        Assert.Equal(HttpStatusCode.Found, routed.StatusCode)
+        Assert.Matches("^/RENVAREL_Contacts.aspx\?UserString=[A-Z0-9]+&viewmode=my$", routed.Headers.Location.OriginalString)
+    End Sub
+
+    <Fact>
+    Public Sub ARefusedUserIsSentToUnauthorizedWhichReturnsHome()
+        Dim us = UserString()
+        Dim refused = http.GetAsync(site.Url & "RENVAREL_SalesOpps.aspx?" & us).Result
+        Assert.Equal(HttpStatusCode.Found, refused.StatusCode)
+        Assert.StartsWith("/Unauthorized.aspx?UserString=", refused.Headers.Location.OriginalString)   ' with a user string made anew
+
+        Dim page = http.GetAsync(site.Url & "Unauthorized.aspx?" & us).Result
+        Dim html = page.Content.ReadAsStringAsync().Result
+        Assert.Equal(HttpStatusCode.OK, page.StatusCode)
+        Assert.Contains("You do not have Access Rights", html)
+        Assert.Contains(">JDOE<", html)          ' lblUser
+        Assert.Contains("Contacts", html)        ' the master page's ribbon
+
+        Dim back = http.PostAsync(site.Url & "Unauthorized.aspx?" & us, New FormUrlEncodedContent(Form(html, "ctl00$ContentPlaceHolder1$Button1", "Return"))).Result
+        Assert.Equal(HttpStatusCode.Found, back.StatusCode)
+        Assert.Matches("ResultsHome.aspx\?UserString=[A-Z0-9]+$", back.Headers.Location.OriginalString)
+    End Sub
+
+    ' A contact (not private) with one row in each data center's table.
+    Private Shared Sub DataCenterRows()
+        Sql("DELETE FROM Results_Contacts WHERE ContactID = 99001", "DELETE FROM Results_Orders WHERE InvoiceID = 99011",
+        "DELETE FROM Results_SalesOrders WHERE SalesOrderID = 99012", "DELETE FROM Results_Quotes WHERE QuoteID = 99013", "DELETE FROM Results_Payments WHERE PaymentID = 99014",
+        "DELETE FROM Results_Expenses WHERE ExpenseID = 99015", "DELETE FROM Results_Activities WHERE ActivityID = 99001", "DELETE FROM Results_ContactAssociates WHERE AssociateID = 99017",
+        "DELETE FROM Results_Products WHERE ProductCode = 'SHINGLE'", "DELETE FROM Results_Projects WHERE Code = 'PRJ9'",
+        "INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, Private) VALUES (99001, 'Hall Church', 'Hall', 'N')",
+        "INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate) VALUES (99011, 99001, '2026-12-01')",
+        "INSERT INTO Results_SalesOrders (SalesOrderID, ContactID, OrderDate) VALUES (99012, 99001, '2026-12-01')",
+        "INSERT INTO Results_Quotes (QuoteID, ContactID, QuoteDate) VALUES (99013, 99001, '2026-12-01')",
+        "INSERT INTO Results_Payments (PaymentID, ContactID, PaymentDate, PaymentAmount) VALUES (99014, 99001, '2026-12-01', 12.5)",
+        "INSERT INTO Results_Expenses (ExpenseID, ContactID, ExpenseDate, ExpenseDescription) VALUES (99015, 99001, '2026-12-01', 'Taxi to the hall')",
+        "INSERT INTO Results_Activities (ActivityID, ContactID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo) VALUES (99001, 99001, 'Visit the hall', '2026-12-01', '2026-12-01 09:00', 60, 'N', 'ADMIN')",
+        "INSERT INTO Results_ContactAssociates (AssociateID, ContactID, DisplayName) VALUES (99017, 99001, 'Bob Verger')",
+        "INSERT INTO Results_Products (ProductCode, ProductDescription, Price) VALUES ('SHINGLE', 'Roof shingle', 3.5)",
+        "INSERT INTO Results_Projects (Code, ProjectName, ContactID, IsOpportunity) VALUES ('PRJ9', 'New hall roof', 99001, 'N')")
+    End Sub
+
+    <Theory>
+    <InlineData("RENVAREL_Invoices.aspx", ">99011<", ">Hall Church<")>
+    <InlineData("RENVAREL_SalesOrders.aspx", ">99012<", ">Hall Church<")>
+    <InlineData("RENVAREL_Quotes.aspx", ">99013<", ">Hall Church<")>
+    <InlineData("RENVAREL_Payments.aspx", ">99014<", ">Hall Church<")>
+    <InlineData("RENVAREL_Expenses.aspx", ">Taxi to the hall<", ">Hall Church<")>
+    <InlineData("RENVAREL_Activities.aspx", ">Visit the hall<", ">Hall Church<")>
+    <InlineData("RENVAREL_Contacts.aspx", ">Hall Church<", ">Hall<")>
+    <InlineData("RENVAREL_ContactAssociates.aspx", ">Bob Verger<", ">Hall Church<")>
+    <InlineData("RENVAREL_Projects.aspx", ">New hall roof<", ">Hall Church<")>
+    <InlineData("RENVAREL_Products.aspx", ">SHINGLE<", ">Roof shingle<")>
+    Public Sub ADataCenterListsItsRows(page As String, row As String, contact As String)
+        DataCenterRows()
+        Dim html = [Get](page, UserString("admin", "results"))
+        Assert.Contains(row, html)
+        Assert.Contains(contact, html)
+    End Sub
+
+    <Fact>
+    Public Sub TheDocumentsPageListsTheAttachedFilesAndZipsThem()
+        Dim us = UserString("admin", "results")
+        Dim html = [Get]("RENVAREL_Documents.aspx", us)
+        Assert.Contains("roof.png", html)
+        Dim zip = http.PostAsync(site.Url & "RENVAREL_Documents.aspx?" & us, New FormUrlEncodedContent(Form(html, "ctl00$ContentPlaceHolder1$Button2", "Download all images"))).Result.Content.ReadAsByteArrayAsync().Result
+        Assert.Equal("PK", System.Text.Encoding.ASCII.GetString(zip, 0, 2))
+        Assert.Contains("roof.png", System.Text.Encoding.ASCII.GetString(zip))
+    End Sub
+
+    <Fact>
+    Public Sub NotifyStaffListsTheUsersKnownToTSheets()
+        Sql("UPDATE SecUsers SET TSheetsID = 7, FullName = 'Admin User', EmailAddress = 'admin@localhost' WHERE UserID = 'Admin'", "UPDATE SecUsers SET TSheetsID = NULL WHERE UserID = 'JDoe'")
+        Dim html = [Get]("NotifyStaff.aspx", UserString("admin", "results"))
+        Assert.Matches(">7<(.|" & vbLf & ")*>Admin User<(.|" & vbLf & ")*>admin@localhost<", html)
+        Assert.DoesNotContain(">Jane", html)
+    End Sub
+
+    <Fact>
+    Public Sub AQuoteIsConvertedToAnInvoice()
+        DataCenterRows()
+        Dim us = UserString("admin", "results")
+        Dim html = [Get]("ConvertToInvoice.aspx?QuoteID=99013", us)
+        Assert.Contains("Do you want to Convert this Quote to an Invoice?", html)
+        html = Post("ConvertToInvoice.aspx?QuoteID=99013&" & us, Form(html, "hfConvertSalesOpp", "false", "btnConvert", "Convert"))
+        Dim id = Regex.Match(html, "Created Invoice ID (\d+)")
+        Assert.True(id.Success, Regex.Match(html, "Error creating Invoice[^<]*").Value)
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal(99001, Convert.ToInt32(New OdbcCommand("SELECT ContactID FROM Results_Orders WHERE InvoiceID = " & id.Groups(1).Value, db).ExecuteScalar()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASalesOrderIsConvertedWhole()
+        DataCenterRows()
+        Sql("UPDATE Results_SalesOrders SET OpenSalesOrder = 'Y' WHERE SalesOrderID = 99012", "DELETE FROM Results_SalesOrdersDetail WHERE SalesOrderID = 99012",
+            "INSERT INTO Results_SalesOrdersDetail (SalesOrdersDetailID, SalesOrderID, ContactID, ProductCode, QtyOrdered, QtyInvoiced, UnitPrice, Taxable) VALUES (99012, 99012, 99001, 'SHINGLE', 4, 0, 3.5, 'N')")
+        Dim us = UserString("admin", "results")
+        Dim html = [Get]("ConvertSalesOrderToInvoice.aspx?SalesOrderID=99012", us)
+        Assert.Contains("Would you like to create a partial invoice from Sales Order ID 99012", html)
+        html = Post("ConvertSalesOrderToInvoice.aspx?SalesOrderID=99012&" & us, Form(html, "btnNo", "No"))
+        Dim id = Regex.Match(html, "Created Invoice ID (\d+)")
+        Assert.True(id.Success, Regex.Match(html, "Error creating Invoice[^<]*").Value)
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal(4.0, Convert.ToDouble(New OdbcCommand("SELECT SUM(QtyOrdered) FROM Results_OrdersDetail WHERE InvoiceID = " & id.Groups(1).Value, db).ExecuteScalar()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASalesOrderIsConvertedInPart()
+        DataCenterRows()
+        Sql("UPDATE Results_SalesOrders SET OpenSalesOrder = 'Y' WHERE SalesOrderID = 99012", "DELETE FROM Results_SalesOrdersDetail WHERE SalesOrderID = 99012",
+            "INSERT INTO Results_SalesOrdersDetail (SalesOrdersDetailID, SalesOrderID, ContactID, ProductCode, QtyOrdered, QtyInvoiced, UnitPrice, Taxable) VALUES (99012, 99012, 99001, 'SHINGLE', 4, 0, 3.5, 'N')")
+        Dim page = "ConvertSalesOrderToInvoice.aspx?SalesOrderID=99012&" & UserString("admin", "results")
+        Dim html = Post(page, Form([Get](page, ""), "btnPartial", "Partial"))
+        Dim qty = Regex.Match(html, "value=""4"" name=""(gridDetailItems[^""]*ToInv)""")   ' the line's quantity left to invoice
+        Assert.True(qty.Success)
+        html = Post(page, AllFields(html, qty.Groups(1).Value, "3", "btnAdd", "Add Selected Products"))
+        Dim id = Regex.Match(html, "Created Invoice ID (\d+)")
+        Assert.True(id.Success, Regex.Match(html, "Error creating Invoice[^<]*").Value)
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal(3.0, Convert.ToDouble(New OdbcCommand("SELECT SUM(QtyOrdered) FROM Results_OrdersDetail WHERE InvoiceID = " & id.Groups(1).Value, db).ExecuteScalar()))
+            Assert.Equal(3.0, Convert.ToDouble(New OdbcCommand("SELECT QtyInvoiced FROM Results_SalesOrdersDetail WHERE SalesOrdersDetailID = 99012", db).ExecuteScalar()))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("QuoteRapidAdd.aspx?QuoteID=99013", "RENVAREL_Quotes.aspx", "SELECT ProductCode FROM Results_QuotesDetail WHERE QuoteID = 99013")>
+    <InlineData("SalesOrderRapidAdd.aspx?SalesOrderID=99012", "RENVAREL_SalesOrders.aspx", "SELECT ProductCode FROM Results_SalesOrdersDetail WHERE SalesOrderID = 99012")>
+    Public Sub RapidAddPutsTheTickedProductsOnTheOrder(page As String, list As String, lines As String)
+        DataCenterRows()
+        Sql("DELETE FROM Results_QuotesDetail WHERE QuoteID = 99013", "DELETE FROM Results_SalesOrdersDetail WHERE SalesOrderID = 99012", "DELETE FROM Lookup_ProductCategories WHERE Code = 'ROOF'",
+            "INSERT INTO Lookup_ProductCategories (Code, Description) VALUES ('ROOF', 'Roofing')", "UPDATE Results_Products SET ProductCategory = 'ROOF' WHERE ProductCode = 'SHINGLE'")
+        Dim us = UserString("admin", "results")
+        [Get](list, us)   ' the data center the page returns to
+        Dim html = [Get](page, us)
+        Assert.Contains(">Roof shingle<", html)
+        Dim done = http.PostAsync(site.Url & page & "&" & us, New FormUrlEncodedContent(Form(html, Regex.Match(html, "name=""([^""]*)"" type=""checkbox""").Groups(1).Value, "on", "btnAddAndExit", "Add and Exit"))).Result
+        Assert.Contains(list, done.Headers.Location.OriginalString)
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("SHINGLE", New OdbcCommand(lines, db).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WAMActivitiesListsThePendingActivitiesAndSortsByStart()
+        Dim today = DateTime.Now.ToString("yyyy-MM-dd")
+        Sql("DELETE FROM Results_Activities", "INSERT INTO Results_Activities (ActivityID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo, Completed) VALUES " &
+            $"(99003, 'Lock the hall', '{today}', '{today} 17:00', 60, 'N', 'ADMIN', 'N'), (99004, 'Open the hall', '{today}', '{today} 08:00', 60, 'N', 'ADMIN', 'N')")
+        Dim page = "WAMActivities.aspx?" & UserString("admin", "results")
+        Dim html = http.GetAsync(site.Url & page).Result.Content.ReadAsStringAsync().Result
+        Assert.Matches("Open the hall(.|" & vbLf & ")*Lock the hall", html)                    ' earliest start first
+        Assert.Contains("Results.aspx?TableNumber=57&amp;", html)                    ' the Details link into the activity form
+        Dim start = Regex.Match(html, "__doPostBack\(&#39;([^&]*)&#39;,&#39;&#39;\)""[^>]*>Start<").Groups(1).Value
+        html = Post(page, AllFields(html, "__EVENTTARGET", start))
+        Assert.Matches("Lock the hall(.|" & vbLf & ")*Open the hall", html)
+    End Sub
+
+    <Fact>
+    Public Sub ActivityMassUpdateAssignsTheSelectedActivities()
+        Sql("UPDATE SecUsers SET AllowMassUpdate = 'Y' WHERE UserID = 'Admin'", "DELETE FROM Results_Activities WHERE ActivityID IN (99003, 99004)",
+            "INSERT INTO Results_Activities (ActivityID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo) VALUES " &
+            "(99003, 'Lock the hall', '2026-12-01', '2026-12-01 17:00', 60, 'N', 'JDOE'), (99004, 'Open the hall', '2026-12-01', '2026-12-01 08:00', 60, 'N', 'JDOE')")
+        Dim page = "ActivityMassUpdate.aspx?aid=99003,99004&" & UserString("admin", "results")
+        Dim html = [Get](page, "")
+        Assert.Contains("2 Selected Activities", html)
+        html = Post(page, Form(html, "hfAssignedTo", "Admin", "btnUpdate", "Update All Selected Activities"))
+        Assert.Contains("Update completed successfully.", html)
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("Admin,Admin", New OdbcCommand("SELECT GROUP_CONCAT(AssignedTo) FROM Results_Activities WHERE ActivityID IN (99003, 99004)", db).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheRecurrenceFormOpensOnTheActivitysDateAndTime()
+        DataCenterRows()
+        Dim html = [Get]("Recurrence.aspx?ActivityID=99001", UserString("admin", "results"))
+        Assert.Matches("name=""ctl00\$ContentPlaceHolder1\$dtmStartDate"" value=""2026-12-01""", html)
+        Assert.Matches("value=""09:00:00"" name=""ctl00\$ContentPlaceHolder1\$txtStartTime""", html)
+    End Sub
+
+    ' Every field a browser posts back: hidden and text inputs, ticked boxes, each list's selected option.
+    Private Shared Function AllFields(html As String, ParamArray fields As String()) As Dictionary(Of String, String)
+        Dim fieldValues = Form(html)   ' (named form in C#: VB would take the function Form for it)
+        For Each m As Match In Regex.Matches(html, "<input([^>]*)>")
+            Dim a = Function(n As String) WebUtility.HtmlDecode(Regex.Match(m.Groups(1).Value, n & "=""([^""]*)""").Groups(1).Value)
+            If a("name") <> "" AndAlso (Not Regex.IsMatch(a("type"), "^(submit|checkbox|radio)$") OrElse m.Value.Contains("checked=""checked""")) Then fieldValues(a("name")) = If(a("type") = "checkbox" AndAlso a("value") = "", "on", a("value"))
+        Next
+        For Each m As Match In Regex.Matches(html, "<select[^>]*name=""([^""]*)""[^>]*>(.*?)</select>", RegexOptions.Singleline)
+            Dim o = Regex.Match(m.Groups(2).Value, "<option selected=""selected"" value=""([^""]*)""|<option value=""([^""]*)""")
+            fieldValues(m.Groups(1).Value) = WebUtility.HtmlDecode(o.Groups(1).Value & o.Groups(2).Value)
+        Next
+        For i As Integer = 0 To fields.Length - 1 Step 2 : fieldValues(fields(i)) = fields(i + 1) : Next
+        Return fieldValues
+    End Function
+
+    <Fact>
+    Public Sub RecurrenceGenerateSavesTheDailyActivities()
+        DataCenterRows()
+        Sql("DELETE FROM Lookup_ActivityDurations", "INSERT INTO Lookup_ActivityDurations (TimeDuration, TimeDisplay) VALUES (30, '30 minutes'), (60, '1 hour')",
+            "UPDATE Results_Activities SET StartTime = '9:00 AM' WHERE ActivityID = 99001")
+        Dim us = UserString("admin", "results")
+        Dim html = [Get]("Recurrence.aspx?ActivityID=99001", us)
+        html = Post("Recurrence.aspx?ActivityID=99001&" & us, AllFields(html, "ctl00$ContentPlaceHolder1$DAILY", "optEveryDay", "ctl00$ContentPlaceHolder1$END", "optEndAfter",
+            "ctl00$ContentPlaceHolder1$intDailyDays", "2", "ctl00$ContentPlaceHolder1$intRangeOccurences", "3", "ctl00$ContentPlaceHolder1$btnGenerate", "Generate"))
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Dim days = New OdbcCommand("SELECT GROUP_CONCAT(DAY(StartDate) ORDER BY StartDate) FROM Results_Activities WHERE RecurrenceID > 0 AND RecurrenceID = " &
+                "(SELECT RecurrenceID FROM Results_Activities WHERE ActivityID = 99001)", db).ExecuteScalar()
+            Assert.Equal("1,3,5", days.ToString())   ' three activities, every second day
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GeocodingCountsTheContactsByStatus()
+        Sql("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Lookup_GeocodeStatus", "DELETE FROM Results_SystemConfiguration",
+            "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('')",
+            "INSERT INTO Lookup_GeocodeStatus (GeocodeStatusID, Description) VALUES (2, 'ZERO_RESULTS')",
+            "INSERT INTO Results_Contacts (ContactID, DisplayName, GeocodeStatusID) VALUES (99001, 'Hall Church', 2), (99002, 'Vicarage', 1), (99003, 'School', 0)")
+        Dim html = [Get]("Geocoding.aspx", UserString("admin", "results"))
+        Sql("DELETE FROM Results_SystemConfiguration")
+        Assert.Matches(">Contacts<[^C]*>3<[^C]*>1<[^C]*>1<[^C]*>1<", html)   ' total, geocoded, not geocoded, failed
+        Assert.Matches(">ZERO_RESULTS<[^Z]*>Hall Church<", html)            ' the failed records
+    End Sub
+
+    <Fact>
+    Public Sub GeocodingRunsTheBatchThroughTheService()
+        site.Geo.Add("Church St Springfield", 39.78, -89.65)
+        Sql("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Lookup_GeocodeStatus", "DELETE FROM Results_SystemConfiguration",
+            "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('')", "INSERT INTO Lookup_GeocodeStatus (GeocodeStatusID, Description) VALUES (2, 'ZERO_RESULTS')",
+            "INSERT INTO Results_Contacts (ContactID, DisplayName, AddressLine1, City, GeocodeStatusID) VALUES (99001, 'Hall Church', '1 Church St', 'Springfield', 0), (99002, 'Vicarage', '2 Mill Rd', 'Atlantis', 0)",
+            "INSERT INTO Results_ContactAssociates (AssociateID, ContactID, DisplayName, AddressLine1, City) VALUES (99017, 99001, 'Bob Verger', '3 Church St', 'Springfield')")
+        Dim page = "Geocoding.aspx?" & UserString("admin", "results")
+        Dim html = Post(page, AllFields([Get](page, ""), "ctl00$ContentPlaceHolder1$btnGeoprocess", "Geocoding Process"))
+        Dim i As Integer = 0
+        Do While i < 120 AndAlso Not html.Contains("Geocoding Completed.")   ' the page's timer, until the worker is done
+            Thread.Sleep(500)
+            html = Post(page, AllFields(html, "__EVENTTARGET", "ctl00$ContentPlaceHolder1$TimerKeepAlive"))
+            i += 1
+        Loop
+        Sql("DELETE FROM Results_SystemConfiguration")
+        Assert.Contains("Geocoding Completed.", html)
+        Assert.Matches(">ZERO_RESULTS<[^Z]*>Vicarage<", html)
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("1,2", New OdbcCommand("SELECT GROUP_CONCAT(GeocodeStatusID ORDER BY ContactID) FROM Results_Contacts", db).ExecuteScalar())
+            Assert.Equal(-89.65, Convert.ToDouble(New OdbcCommand("SELECT Longitude FROM Results_ContactAssociates WHERE GeocodeStatusID = 1", db).ExecuteScalar()), 4)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GeocodingSavesTheAPIKeyOfferedForALargeBatch()
+        Sql("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Results_SystemConfiguration", "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('')",
+            "INSERT INTO Results_Contacts (ContactID, GeocodeStatusID) SELECT seq, 0 FROM seq_1_to_2501")   ' over 2500 records to geocode
+        Dim page = "Geocoding.aspx?" & UserString("admin", "results")
+        Post(page, Form([Get](page, ""), "ctl00$ContentPlaceHolder1$txtAPIKey", "k1", "ctl00$ContentPlaceHolder1$btnAPIKey", "Save"))
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Dim key = New OdbcCommand("SELECT GeocodingKey FROM Results_SystemConfiguration", db).ExecuteScalar()
+            Call New OdbcCommand("DELETE FROM Results_SystemConfiguration", db).ExecuteNonQuery()
+            Call New OdbcCommand("DELETE FROM Results_Contacts", db).ExecuteNonQuery()
+            Assert.Equal("k1", key)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RequestInfoFormGetsTheCountriesAndStates()
+        Sql("DELETE FROM Lookup_Countries", "DELETE FROM Lookup_States", "INSERT INTO Lookup_Countries (Code, Description) VALUES ('US', 'United States')",
+            "INSERT INTO Lookup_States (Code, Description) VALUES ('IL', 'Illinois')")
+        Dim reply = http.PostAsync(site.Url & "RequestInfoForm.aspx/GetFormData", New StringContent("{}", System.Text.Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result
+        Assert.Matches("<GetFormData>\s*<Code>US</Code>\s*<Description>United States</Description>\s*</GetFormData>\s*<GetFormData1>\s*<Code>IL</Code>", Regex.Unescape(reply))
+    End Sub
+
+    <Fact>
+    Public Sub RequestInfoFormSavesTheRequestAsALeadWithAnActivity()
+        Sql("DELETE FROM Results_Contacts WHERE LastName = 'Lark'", "DELETE FROM Lookup_ActivityTypes WHERE Code = 'CALL'",
+            "INSERT INTO Lookup_ActivityTypes (Code, Description, DefaultStartDateCode, DefaultStartDate, DefaultStartTimeCode, DefaultStartTime, DefaultDurationTotal, DefaultAllDayActivity) VALUES ('CALL', 'Phone call', 'T', '2026-12-15', 'T', '9:00 AM', 15, 'N')")
+        Dim json = "{""firstName"":""Ann"",""lastName"":""Lark"",""city"":""Springfield"",""country"":""unselected"",""state"":""unselected"",""email"":""ann@example.org"",""remarks"":""Please call"""
+        For Each f As String In {"companyName", "jobTitle", "addressLine1", "addressLine2", "zip", "workPhone", "workPhoneExt", "mobilePhone", "mobilePhoneExt", "website"} : json &= ",""" & f & """:""""" : Next
+        Dim reply = http.PostAsync(site.Url & "RequestInfoForm.aspx/SubmitInfo", New StringContent(json & "}", System.Text.Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result
+        Assert.Contains("Thank you for your request.", reply)
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("LEAD Admin Admin Please call", New OdbcCommand("SELECT CONCAT(c.ContactType, ' ', c.AssignedTo, ' ', a.AssignedTo, ' ', a.Notes) FROM Results_Contacts c " &
+                "JOIN Results_Activities a ON a.ContactID = c.ContactID WHERE c.LastName = 'Lark' AND a.Description = 'Website request for information'", db).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheHomePageListsTheUsersDataCenterSearches()
+        Sql("DELETE FROM Results_HomePages WHERE HomePageID = 99001", "DELETE FROM Lookup_DataCenters WHERE DataCenterID = 99",
+            "INSERT INTO Lookup_DataCenters (DataCenterID, DCName, DCScreenNumber, DCSortOrder, DCMainTable, DCUniqueField) VALUES (99, 'Quotes', 109, 1, 'Results_Quotes', 'QuoteID')",
+            "INSERT INTO Results_HomePages (HomePageID, HPDataCenterID, HPSearchDescr, HPAssignedTo, HPNamedSearchID, HPSequence) VALUES (99001, 99, 'Quotes due this week', '<All Users>', 0, 1)")
+        Dim html = [Get]("ResultsHome.aspx", UserString("admin", "results"))
+        Assert.Contains("Named Search does not exist for &#39;Quotes due this week&#39;.", html)
+    End Sub
+
+    <Fact>
+    Public Sub TheCalendarShowsTheOwnersActivitiesOfToday()
+        Dim today = DateTime.Now.ToString("yyyy-MM-dd")
+        Sql("UPDATE SecUsers SET IncludeInLookupList = 'Y', FullName = 'Admin User' WHERE UserID = 'Admin'", "DELETE FROM Results_Activities WHERE ActivityID = 99002",
+            $"INSERT INTO Results_Activities (ActivityID, Description, StartDate, StartDateTime, EndDate, EndDateTime, DurationTotal, AllDayActivity, AssignedTo, ShowInCalendar) VALUES (99002, 'Choir practice', '{today}', '{today} 09:00', '{today}', '{today} 10:00', 60, 'N', 'ADMIN', 'Y')")
+        Dim html = [Get]("Calendar2.aspx", UserString("admin", "results"))
+        Assert.Contains("Admin User", html)       ' the owners list
+        Assert.Contains("Choir practice", html)
+    End Sub
+End Class
