@@ -1,0 +1,205 @@
+Imports System.Collections.Specialized
+Imports System.IO
+Imports System.Web
+Imports CommonDBLayer
+Imports CommonSystem
+Imports ScreenWizard
+Imports Xunit
+
+' The web half of 040: a defined screen rendered as HTML and the web query builder, against the
+' MariaDB DSN `Results` (db/setup). The page that hosts clsScreenWizard is a small late-bound stand-in.
+Public Class WebTests
+    Public Class Bag
+        Inherits Hashtable
+        Public ReadOnly Property Value As Hashtable
+            Get
+                Return Me
+            End Get
+        End Property
+    End Class
+
+    Public Class Page
+        Public ReadOnly Property Params As NameValueCollection = New NameValueCollection()
+        Public ReadOnly Property Request As Page
+            Get
+                Return Me
+            End Get
+        End Property
+        Public ReadOnly Property QueryString As NameValueCollection
+            Get
+                Return Params
+            End Get
+        End Property
+        Public ReadOnly Property Form As NameValueCollection
+            Get
+                Return Params
+            End Get
+        End Property
+        Public ReadOnly Property RawUrl As String
+            Get
+                Return "/SW.aspx?" & Params.ToString()
+            End Get
+        End Property
+        Default Public ReadOnly Property Item(key As String) As String
+            Get
+                Return Params(key)
+            End Get
+        End Property
+        Public ReadOnly Property Session As Bag = New Bag()
+        Public ReadOnly Property XSession As Bag
+            Get
+                Return Session
+            End Get
+        End Property
+        Public ReadOnly Property Server As Page
+            Get
+                Return Me
+            End Get
+        End Property
+        Public Function URLEncode(s As String) As String
+            Return HttpUtility.UrlEncode(s)
+        End Function
+        Public Function MapPath(s As String) As String
+            Return s
+        End Function
+        Public Function XFormsParameters() As String
+            Return ""
+        End Function
+        Public ReadOnly Property Out As StringWriter = New StringWriter()
+        Public ReadOnly Property Response As Page
+            Get
+                Return Me
+            End Get
+        End Property
+        Public Sub Write(s As String)
+            Out.Write(s)
+        End Sub
+        Public Sub Clear()
+            Out.GetStringBuilder().Clear()
+        End Sub
+    End Class
+
+    Private Shared Function Db() As clsCommonDBLayer
+        Dim newDb = New clsCommonDBLayer()
+        newDb.ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork
+        newDb.ODBCDSName = "Results" : newDb.ODBCUserID = "results" : newDb.ODBCPassword = "results"
+        newDb.DefNullString = "" : newDb.DefNullNumeric = 0
+        Return newDb
+    End Function
+
+    Private Shared Sub Exec(db As clsCommonDBLayer, ParamArray sql As String())
+        For Each s In sql : Assert.True(db.ExecuteSQL(s), s) : Next
+    End Sub
+
+    Private Shared Function Rows(db As clsCommonDBLayer, sql As String) As Object(,)
+        Dim data As Object = Nothing, defs As Object = Nothing
+        Assert.True(db.OpenSQL(sql, data, defs, False), sql)
+        Return DirectCast(data, Object(,))
+    End Function
+
+    Private Shared Function Sys(page As Page) As clsSystem
+        Dim db = WebTests.Db()
+        Dim newSys = New clsSystem With {.WebParent = page, .SWServerName = "/", .SWServerPath = Path.GetTempPath(), .RemoteAddr = "127.0.0.1", .INIFile = Path.GetTempFileName()}
+        newSys.LoadConfiguration()
+        newSys.DBType = clsSystem.DBTypeType.DBSqlServer
+        newSys.objCommonDB = db : newSys.objSWCommonDB = db : newSys.objRefCommonDB = db
+        newSys.objSecurity = New clsSecurity With {.objCommonDB = db, .UserID = "ADMIN", .ProperUserID = "ADMIN", .RowID = 1}
+        Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "Temp"))
+        Return newSys
+    End Function
+
+    ' Screen 900 over the table SWPeople: a name, a status combo of fixed values (RefUDFCombo) on tab 1, notes on tab 2.
+    Private Shared Sub DefineScreen(db As clsCommonDBLayer)
+        Exec(db, "DROP TABLE IF EXISTS SWPeople", "CREATE TABLE SWPeople (RowID Int PRIMARY KEY, PName VarChar(50), Status VarChar(10), Notes VarChar(255))",
+            "INSERT INTO SWPeople VALUES (1, 'Ada', 'A', 'first'), (2, 'Bob', 'I', 'second')",
+            "DELETE FROM RefParent WHERE Tab_LinkID = 900", "DELETE FROM RefColumn WHERE Tab_LinkID = 900", "DELETE FROM RefTab WHERE Tab_LinkID = 900",
+            "DELETE FROM RefGrid WHERE Tab_LinkID = 900", "DELETE FROM RefUDFCombo WHERE Tab_LinkID = 900", "DELETE FROM RefDBSpecific WHERE Tab_LinkID = 900",
+            "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, UseTabTitles) VALUES (900, 'SWPeople', 'People', 'Y')",
+            "INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (900, -1, 'N', 'RowID')",
+            "INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (900, 1, 'General'), (900, 2, 'More')",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, CType, CSize, CTop, CLeft, Tab, Reference, Visible, Enabled, CCombo) VALUES " &
+            "(900, 2, 2, 'PName', 'Name', 'C', 2000, 200, 100, 1, 'N', 'Y', 'Y', 'N')," &
+            "(900, 3, 3, 'Status', 'Status', 'C', 1500, 300, 100, 1, 'N', 'Y', 'Y', 'Y'), (900, 4, 4, 'Notes', 'Notes', 'C', 3000, 100, 100, 2, 'N', 'Y', 'Y', 'N')",
+            "UPDATE RefColumn SET Description = SLabel WHERE Tab_LinkID = 900",
+            "INSERT INTO RefUDFCombo (Tab_LinkID, Col_ID, Code, Description, SortOrder) VALUES (900, 3, 'A', 'Active', 1), (900, 3, 'I', 'Inactive', 2)",
+            "INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (900, 2, 1, 'Name', 2000, 'Y', 0), (900, 3, 2, 'Status', 1500, 'Y', 0)")
+    End Sub
+
+    <Fact>
+    Public Sub RendersADefinedScreenForARecord()
+        Dim page = New Page()
+        Dim sys = WebTests.Sys(page)
+        DefineScreen(sys.objCommonDB)
+        page.Params("TableNumber") = "900"
+        page.Params("SysRowID") = "2"
+        Dim action As String = "", activity As String = "", rowId As String = "2", detail As String = ""
+        Dim html = New clsScreenWizard().GetHTML(sys, 2, action, activity, rowId, False, False, False, detail, 900)
+        Assert.Contains("Bob", html)
+        Assert.Contains("second", html)
+        Assert.Contains("Inactive", html)
+        Assert.Contains("General", html)
+    End Sub
+
+    Private Shared Sub QueryBuilder(sys As clsSystem, page As Page, ParamArray pairs As String())
+        page.Params.Clear() : page.Out.GetStringBuilder().Clear()
+        page.Params("TABLENUMBER") = "900"
+        For i = 0 To pairs.Length - 1 Step 2 : page.Params(pairs(i)) = pairs(i + 1) : Next
+        Call New clsScreenWizard().SWQueryBuilder(sys, 2, False)
+    End Sub
+
+    <Fact>
+    Public Sub QueryBuilderBuildsSavesAndRunsAQuery()
+        Dim page = New Page()
+        Dim sys = WebTests.Sys(page)
+        DefineScreen(sys.objCommonDB)
+        Exec(sys.objCommonDB, "DELETE FROM QBProperties", "DELETE FROM QBSelect", "DELETE FROM QBWhere")
+        QueryBuilder(sys, page, "ACTTYPE", "SAVEHEADER", "TXTQUERYID", "People list")
+        Dim rows = WebTests.Rows(sys.objCommonDB, "SELECT RowID, QBTemp FROM QBProperties WHERE QueryID = 'People list'")
+        Dim id = Convert.ToString(rows(0, 0))
+        Assert.Equal(0, Convert.ToInt32(rows(0, 1)))
+
+        QueryBuilder(sys, page, "QUERYID", id, "ACTTYPE", "SAVETREE", "SAVETYPE", "SELECT", "SW1", "Y", "SW2", "Y")
+        rows = WebTests.Rows(sys.objCommonDB, "SELECT Title FROM QBSelect WHERE QBProperties_RowID = " & id & " ORDER BY FieldOrder")
+        Assert.Equal(New Object() {"Name (Name)", "Notes (Notes)"}, rows.Cast(Of Object)().ToArray())
+
+        QueryBuilder(sys, page, "QUERYID", id, "ACTTYPE", "RUN")
+        Dim frames = page.Out.ToString()
+        Dim detail = System.Text.RegularExpressions.Regex.Match(frames, "DT[^""'&]*\.htm").Value
+        Dim result = File.ReadAllText(Path.Combine(Path.GetTempPath(), "Temp", detail))
+        Assert.Contains("2 Rows Retrieved", result)
+        Assert.Contains("Bob", result)
+        Assert.Contains("second", result)
+    End Sub
+
+    <Fact>
+    Public Sub SearchOnTheMainGridPicksTheRecord()
+        Dim page = New Page()
+        Dim sys = WebTests.Sys(page)
+        DefineScreen(sys.objCommonDB)
+        page.Params("SEARCH0") = "Bo"
+        Dim action As String = "", activity As String = "SEARCH", rowId As String = "", detail As String = ""
+        Dim html = New clsScreenWizard().GetHTML(sys, 2, action, activity, rowId, False, False, False, detail, 900)
+        Assert.Contains("second", html)
+        Assert.DoesNotContain("first", html)
+    End Sub
+
+    <Fact>
+    Public Sub QueryBuilderFilterKeepsItsValueAndNarrowsTheRun()
+        Dim page = New Page()
+        Dim sys = WebTests.Sys(page)
+        DefineScreen(sys.objCommonDB)
+        Exec(sys.objCommonDB, "DELETE FROM QBProperties", "DELETE FROM QBSelect", "DELETE FROM QBWhere")
+        QueryBuilder(sys, page, "ACTTYPE", "SAVEHEADER", "TXTQUERYID", "Bob only")
+        Dim id = Convert.ToString(Rows(sys.objCommonDB, "SELECT RowID FROM QBProperties WHERE QueryID = 'Bob only'")(0, 0))
+        QueryBuilder(sys, page, "QUERYID", id, "ACTTYPE", "SAVETREE", "SAVETYPE", "SELECT", "SW1", "Y")
+        QueryBuilder(sys, page, "QUERYID", id, "ACTTYPE", "SAVETREE", "SAVETYPE", "WHERE", "SW1", "Y")
+        QueryBuilder(sys, page, "QUERYID", id, "ACTTYPE", "SAVEWHERE", "ROWID", "1", "OPERATION", "=", "FIELDVALUE", "Bob")
+        Assert.Equal("Bob", Rows(sys.objCommonDB, "SELECT StringValue FROM QBWhere WHERE QBProperties_RowID = " & id)(0, 0))
+
+        QueryBuilder(sys, page, "QUERYID", id, "ACTTYPE", "RUN")
+        Dim detail = System.Text.RegularExpressions.Regex.Match(page.Out.ToString(), "DT[^""'&]*\.htm").Value
+        Dim result = File.ReadAllText(Path.Combine(Path.GetTempPath(), "Temp", detail))
+        Assert.Contains("1 Rows Retrieved", result)
+        Assert.DoesNotContain("Ada", result)
+    End Sub
+End Class
