@@ -1,0 +1,450 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports CommonDBLayer
+Imports ScreenWizard
+Imports Xunit
+
+' The Screen Wizard designer (040, SWMain.Main) against the MariaDB DSN `Results` (db/setup), which also holds
+' the designer's own screens (its SWRef store, seeded by the 040 section of db/schema.sql). Forms run under xvfb;
+' the toolbar and field handlers of the hosted ctlReference are called as a click would.
+Public Class DesignerTests
+    Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+    Private Shared ReadOnly Main As Type = GetType(frmRefModal).Assembly.GetType("ScreenWizard.SWMain")
+
+    Private Shared Function Db() As clsCommonDBLayer
+        Dim newDb = New clsCommonDBLayer()
+        newDb.ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork
+        newDb.ODBCDSName = "Results" : newDb.ODBCUserID = "results" : newDb.ODBCPassword = "results"
+        newDb.DefNullString = "" : newDb.DefNullNumeric = 0 : newDb.DefNullBoolean = False
+        Return newDb
+    End Function
+
+    Private Shared Sub Exec(db As clsCommonDBLayer, ParamArray sql As String())
+        For Each s In sql : Assert.True(db.ExecuteSQL(s), s) : Next
+    End Sub
+
+    Private Shared Function Rows(db As clsCommonDBLayer, sql As String) As Object(,)
+        Dim data As Object = Nothing, defs As Object = Nothing
+        Assert.True(db.OpenSQL(sql, data, defs, False), sql)
+        Return DirectCast(data, Object(,))
+    End Function
+
+    ' The connections SWMain.Main sets up for an ODBC data source (one database for data, definitions and
+    ' SWRef), with the designer's screens as db/schema.sql seeds them.
+    Private Shared Function Connect() As clsCommonDBLayer
+        Dim db = DesignerTests.Db()
+        For Each f In {"objCommonDB", "objRefCommonDB", "objSWRefCommonDB"} : Main.GetField(f).SetValue(Nothing, db) : Next
+        Main.GetField("intDBType").SetValue(Nothing, 2)
+        Main.GetField("intRefDBType", Any).SetValue(Nothing, 2)
+        Dim schema = File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../db/schema.sql"))
+        Exec(db, schema.SkipWhile(Function(l) Not l.StartsWith("-- 040_ScreenWizard: the designer's own screens")).Skip(1) _
+            .TakeWhile(Function(l) Not l.StartsWith("-- 0")).Where(Function(l) l.Length > 0 AndAlso Not l.StartsWith("--")).ToArray())
+        Return db
+    End Function
+
+    Private Shared Function Open(db As clsCommonDBLayer, table As Long) As frmRefModal
+        Dim form = New frmRefModal With {.intDBType = 2, .objCommonDB = db, .objRefCommonDB = db, .TableNumber = table}
+        form.Init()
+        ' One retrieval holds every field row: db/ also seeds the desktop program's record screens (past the default 200).
+        Ref(form).GetType().GetField("MaxRows").SetValue(Ref(form), 1000L)
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    Private Shared Function Ref(form As frmRefModal) As Object
+        Return GetType(frmRefModal).GetProperty("CtlReference1", Any).GetValue(form)
+    End Function
+
+    Private Shared Sub Press(ctl As Object, handler As String)
+        ctl.GetType().GetMethod(handler, Any).Invoke(ctl, New Object() {Nothing, EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Props(ctl As Object) As Object(,)
+        Return DirectCast(ctl.GetType().GetField("arrFieldProp", Any).GetValue(ctl), Object(,))
+    End Function
+
+    ' The row of a field in the screen's field array (column 0 its name, column 44 its control).
+    Private Shared Function Row(ctl As Object, name As String) As Integer
+        Return Enumerable.Range(0, Props(ctl).GetLength(0)).First(Function(i) String.Equals(Convert.ToString(Props(ctl)(i, 0)), name, StringComparison.OrdinalIgnoreCase))
+    End Function
+
+    Private Shared Function Field(ctl As Object, name As String) As Control
+        Return DirectCast(Props(ctl)(Row(ctl, name), 44), Control)
+    End Function
+
+    ' Types into a field: number boxes take a Value, the others their Text.
+    Private Shared Sub [Set](ctl As Object, name As String, value As Object)
+        Dim c = Field(ctl, name)
+        Dim v = c.GetType().GetProperties().FirstOrDefault(Function(p) p.Name = "Value" AndAlso p.PropertyType Is GetType(Double))
+        If v IsNot Nothing Then v.SetValue(c, Convert.ToDouble(value)) Else c.Text = Convert.ToString(value)
+    End Sub
+
+    Private Shared Function Texts(c As Control) As String
+        Return c.Text & "|" & String.Join("|", c.Controls.Cast(Of Control)().Select(AddressOf Texts))
+    End Function
+
+    Private Shared Function All(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) (New Control() {x}).Concat(All(x)))
+    End Function
+
+    Private Shared watcher As Timer
+
+    ' From now on, each message box the program shows is answered with `button` (or closed) and its text kept.
+    Private Shared Function Messages(Optional button As String = Nothing) As List(Of String)
+        Dim seen = New List(Of String)()
+        watcher?.Dispose()
+        watcher = New Timer With {.Interval = 200}
+        Dim timer = watcher
+        AddHandler timer.Tick,
+            Sub(s, e)
+                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(open) open.GetType().Name = "MessageBoxForm").ToArray()
+                    seen.Add(Convert.ToString(f.GetType().GetField("msgbox_text", Any).GetValue(f)))
+                    Dim b = All(f).OfType(Of Button)().FirstOrDefault(Function(x) String.Equals(x.Text.Replace("&", ""), button))
+                    If b IsNot Nothing Then b.PerformClick() Else f.Close()
+                Next
+            End Sub
+        timer.Start()
+        Return seen
+    End Function
+
+    <Fact>
+    Public Sub ChoosesAnOdbcDataSource()
+        Dim form = New frmAccessType()
+        form.Show()
+        Application.DoEvents()
+        For Each pair As (name As String, text As String) In {("txtDataSourceName", "Results"), ("txtUserID", "results"), ("txtPassword", "results")}
+            DirectCast(GetType(frmAccessType).GetProperty(pair.name, Any).GetValue(form), Control).Text = pair.text
+        Next
+        Press(form, "cmdContinue_Click")
+        Assert.True(form.OK2Continue)
+        Assert.Equal(New String() {"", "Results", "results"}, New String() {form.strMSAccessDBName, form.strODBCDSName, form.strODBCUserID})
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub CreatesTheDefinitionStructure()
+        Dim db = Connect()
+        Dim check = Main.GetMethod("CheckStructure", Any)
+        Exec(db, "DROP TABLE IF EXISTS RefFieldLookup", "CREATE TABLE RefFieldLookup (Tab_LinkID Int)")
+        check.Invoke(Nothing, New Object() {"", ""})
+        Assert.Null(Rows(db, "SELECT Tab_LinkID, Col_ID FROM RefFieldLookup"))
+        Exec(db, "DROP TABLE RefFieldLookup")
+        check.Invoke(Nothing, New Object() {"", ""})
+        Assert.Null(Rows(db, "SELECT Tab_LinkID, Col_ID FROM RefFieldLookup"))
+    End Sub
+
+    <Fact>
+    Public Sub OpensTheReferenceScreen()
+        Dim form = Open(Connect(), 1)
+        Assert.Equal("Screen Definitions", form.Text)
+        Assert.Contains("Table Name", Texts(form))
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AddsEditsAndDeletesAScreenDefinition()
+        Dim db = Connect()
+        Exec(db, "DELETE FROM RefParent WHERE User_Reference LIKE 'Designer test%'")
+        Dim form = Open(db, 1)
+        Dim ctl = Ref(form)
+        Press(ctl, "cmdAdd_ButtonClick")
+        [Set](ctl, "TableName", "RefTab")
+        [Set](ctl, "User_Reference", "Designer test")
+        Press(ctl, "cmdSave_Click")
+        Dim rows = DesignerTests.Rows(db, "SELECT Tab_LinkID, TableName FROM RefParent WHERE User_Reference = 'Designer test'")
+        Assert.Equal("RefTab", rows(0, 1))
+        Dim id = Convert.ToInt64(rows(0, 0))
+        Assert.True(id > 1000)
+
+        [Set](ctl, "User_Reference", "Designer test 2")
+        Press(ctl, "cmdSave_Click")
+        Assert.Equal("Designer test 2", DesignerTests.Rows(db, "SELECT User_Reference FROM RefParent WHERE Tab_LinkID = " & id)(0, 0))
+
+        Exec(db, "INSERT INTO RefColumn (Tab_LinkID, Col_ID, CName) VALUES (" & id & ", 1, 'TabID')", "INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (" & id & ", 1, 'Main')")
+        Messages("Yes")
+        Press(ctl, "cmdDelete_Click")
+        For Each t In {"RefParent", "RefColumn", "RefTab"}
+            Assert.Null(DesignerTests.Rows(db, "SELECT Tab_LinkID FROM " & t & " WHERE Tab_LinkID = " & id))
+        Next
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AddsAFieldToAScreenDefinitionOnlyWithASize()
+        Dim db = Connect()
+        Exec(db, "DELETE FROM RefParent WHERE Tab_LinkID = 950", "DELETE FROM RefColumn WHERE Tab_LinkID = 950",
+            "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (950, 'RefTab', 'Tabs')")
+        Dim form = Open(db, 4)
+        Dim ctl = Ref(form)
+        Press(ctl, "cmdAdd_ButtonClick")
+        For Each pair As (name As String, value As String) In {("Tab_LinkID", "950"), ("Col_ID", "1"), ("CName", "TabDescription"), ("SLabel", "Tab"), ("CType", "C")}
+            [Set](ctl, pair.name, pair.value)
+        Next
+        Dim messages = DesignerTests.Messages()
+        Press(ctl, "cmdSave_Click")
+        Assert.Equal(New String() {"Field Size Required!"}, messages)
+        Assert.Null(DesignerTests.Rows(db, "SELECT CName FROM RefColumn WHERE Tab_LinkID = 950"))
+
+        [Set](ctl, "CSize", "1500")
+        Press(ctl, "cmdSave_Click")
+        Dim rows = DesignerTests.Rows(db, "SELECT CName, SLabel, CType, CSize FROM RefColumn WHERE Tab_LinkID = 950")
+        Assert.Equal(New Object() {"TabDescription", "Tab", "C", 1500}, New Object() {rows(0, 0), rows(0, 1), rows(0, 2), Convert.ToInt32(rows(0, 3))})
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub EditsAFieldAndDeletesItOnlyWhenNoComboUsesIt()
+        Dim db = Connect()
+        For Each t In {"RefParent", "RefColumn", "RefGrid", "RefCombo", "RefUDFCombo"} : Exec(db, "DELETE FROM " & t & " WHERE Tab_LinkID IN (956, 957)") : Next
+        Exec(db, "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (956, 'RefTab', 'Tabs'), (957, 'SWOrders', 'Orders')",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, CType, CSize) VALUES (956, 1, 95601, 'TabID', 'Tab', 'N', 800), (956, 2, 95602, 'TabDescription', 'Caption', 'C', 2000)",
+            "INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display) VALUES (956, 1, 1, 'Tab', 800, 'Y')",
+            "INSERT INTO RefUDFCombo (Tab_LinkID, Col_ID, Code, Description) VALUES (956, 2, 'M', 'Main')",
+            "INSERT INTO RefCombo (Tab_LinkID, Col_ID, Combo_Ref, Combo_Tab_LinkID, Combo_Col_ID) VALUES (957, 1, 1, 956, 2)")
+        Dim form = Open(db, 4)
+        Dim ctl = Ref(form)
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "95602", False, True})
+        Dim messages = DesignerTests.Messages("Yes")
+        [Set](ctl, "SLabel", "Title")
+        Press(ctl, "cmdSave_Click")
+        Assert.Empty(messages)
+        Assert.Equal("Title", Rows(db, "SELECT SLabel FROM RefColumn WHERE Column_Ref = 95602")(0, 0))
+
+        ' a combo box of screen 957 shows the field: Lib_SW.DeleteReference refuses
+        Press(ctl, "cmdDelete_Click")
+        Assert.Contains(messages, Function(m) m.StartsWith("Unable to Delete!") AndAlso m.Contains("SWOrders"))
+        Assert.NotNull(Rows(db, "SELECT CName FROM RefColumn WHERE Column_Ref = 95602"))
+
+        Exec(db, "DELETE FROM RefCombo WHERE Tab_LinkID = 957")
+        Press(ctl, "cmdDelete_Click")
+        Assert.Equal(New Object() {"TabID"}, Rows(db, "SELECT CName FROM RefColumn WHERE Tab_LinkID = 956").Cast(Of Object)().ToArray())
+        Assert.Null(Rows(db, "SELECT Code FROM RefUDFCombo WHERE Tab_LinkID = 956"))
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PreviewsADefinedScreen()
+        Dim db = Connect()
+        For Each t In {"RefParent", "RefColumn", "RefTab", "RefDBSpecific", "RefGrid"} : Exec(db, "DELETE FROM " & t & " WHERE Tab_LinkID = 951") : Next
+        Exec(db, "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (951, 'RefTab', 'Tab list')",
+            "INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (951, -1, 'N', 'TabID')",
+            "INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (951, 1, 'Main')",
+            "INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (951, 1, 1, 'Caption', 2000, 'Y', 0)",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, CType, CSize, CHeight, CTop, CLeft, Tab, Reference, Visible, Enabled, CReq) VALUES (951, 1, 1, 'TabDescription', 'Tab caption', 'C', 2000, 285, 100, 1800, 1, 'N', 'Y', 'Y', 'N')")
+        Dim form = Open(db, 1)
+        Dim ctl = Ref(form)
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "951", False, True})
+        Dim preview As String = Nothing
+        Dim timer = New Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub(s, e)
+                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) TypeOf x Is frmRefPreview)
+                If f IsNot Nothing Then timer.Stop() : preview = Texts(f) : f.Dispose()
+            End Sub
+        timer.Start()
+        ctl.GetType().GetMethod("SW_Click", Any).Invoke(ctl, New Object() {Row(ctl, "CMDPREVIEW")})
+        Assert.Contains("Tab list", preview)
+        Assert.Contains("Tab caption", preview)
+        form.Dispose()
+    End Sub
+
+    ' Runs show(); the child screen that the grid menu opens (a modal frmRefModal) gets onOpen, then closes.
+    ' Message boxes are answered Yes (or OK).
+    Private Shared Sub WhileChild(show As Action, onOpen As Action(Of Object))
+        Dim timer = New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub(s, e)
+                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(open) open.Modal AndAlso open.Visible).ToArray()
+                    If f.GetType().Name = "MessageBoxForm" Then All(f).OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = "Yes" OrElse x.Text = "OK").PerformClick() : Continue For
+                    onOpen(f.GetType().GetProperty("ctlReference1", Any Or BindingFlags.IgnoreCase).GetValue(f))
+                    f.Close()
+                Next
+            End Sub
+        timer.Start()
+        Try
+            show()
+        Finally
+            timer.Stop()
+        End Try
+    End Sub
+
+    ' The child grid of screen 1 (TABS, COLUMNS) that has a column with this heading.
+    Private Shared Function Grid(ctl As Object, header As String) As DataGridView
+        Dim grids = DirectCast(ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl), Object(,))
+        Return Enumerable.Range(0, grids.GetLength(0)).Select(Function(i) TryCast(grids(i, 13), DataGridView)) _
+            .First(Function(g) g IsNot Nothing AndAlso g.Columns.Cast(Of DataGridViewColumn)().Any(Function(c) c.HeaderText = header))
+    End Function
+
+    <Fact>
+    Public Sub AddsEditsAndDeletesATabOfAScreenDefinition()
+        Dim db = Connect()
+        Exec(db, "DELETE FROM RefParent WHERE Tab_LinkID = 952", "DELETE FROM RefTab WHERE Tab_LinkID = 952",
+            "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (952, 'RefTab', 'Tabbed')",
+            "INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (952, 1, 'Main')")
+        Dim form = Open(db, 1)
+        Dim ctl = Ref(form)
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "952", False, True})
+        Dim grid = DesignerTests.Grid(ctl, "Caption")
+        Dim Tabs = Function() grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Concat(r.Cells(1).Value, "=", r.Cells(2).Value)).ToArray()
+        Dim Stored = Function()
+                         Dim r = Rows(db, "SELECT TabID, TabDescription FROM RefTab WHERE Tab_LinkID = 952 ORDER BY TabID") : Return If(r Is Nothing, New String() {}, Enumerable.Range(0, r.GetLength(0)).Select(Function(i) String.Concat(r(i, 0), "=", r(i, 1))).ToArray())
+                     End Function
+        Assert.Equal(New String() {"1=Main"}, Tabs())
+        ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, grid)
+        Dim Menu = Sub(item As String)
+                       ctl.GetType().GetMethod("GridAttr_" & item & "_Click", Any).Invoke(ctl, New Object() {Nothing, EventArgs.Empty}) : Application.DoEvents()
+                   End Sub
+
+        WhileChild(Sub() Menu("Add"), Sub(child)
+                                          [Set](child, "TabID", 2) : [Set](child, "TabDescription", "Notes") : Press(child, "cmdSave_Click")
+                                      End Sub)
+        Assert.Equal(New String() {"1=Main", "2=Notes"}, Stored())
+        Assert.Equal(New String() {"1=Main", "2=Notes"}, Tabs())
+
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        WhileChild(Sub() Menu("Open"), Sub(child)
+                                           [Set](child, "TabDescription", "Remarks") : Press(child, "cmdSave_Click")
+                                       End Sub)
+        Assert.Equal(New String() {"1=Main", "2=Remarks"}, Stored())
+
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        grid.ClearSelection()
+        grid.Rows(1).Selected = True
+        WhileChild(Sub() Menu("Delete"), Sub(child)
+                                         End Sub)
+        Assert.Equal(New String() {"1=Main"}, Stored())
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AddsEditsAndDeletesAListColumnOfAScreenDefinition()
+        Dim db = Connect()
+        For Each t In {"RefParent", "RefColumn", "RefGrid"} : Exec(db, "DELETE FROM " & t & " WHERE Tab_LinkID = 953") : Next
+        Exec(db, "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (953, 'RefTab', 'Listed')",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, CType, CSize) VALUES (953, 1, 95301, 'TabID', 'Tab', 'N', 800), (953, 2, 95302, 'TabDescription', 'Caption', 'C', 2000)",
+            "INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (953, 1, 1, 'Tab', 800, 'Y', 0)")
+        Dim form = Open(db, 1)
+        Dim ctl = Ref(form)
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "953", False, True})
+        Dim grid = DesignerTests.Grid(ctl, "Heading")
+        Dim Stored = Function()
+                         Dim r = Rows(db, "SELECT Grid_Ref, Col_ID, SLabel FROM RefGrid WHERE Tab_LinkID = 953 ORDER BY Grid_Ref") : Return If(r Is Nothing, New String() {}, Enumerable.Range(0, r.GetLength(0)).Select(Function(i) String.Concat(r(i, 0), ":", r(i, 1), "=", r(i, 2))).ToArray())
+                     End Function
+        Assert.Equal(1, grid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+        ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, grid)
+        Dim Menu = Sub(item As String)
+                       ctl.GetType().GetMethod("GridAttr_" & item & "_Click", Any).Invoke(ctl, New Object() {Nothing, EventArgs.Empty}) : Application.DoEvents()
+                   End Sub
+
+        ' the column is picked in its lookup over the fields (screen 4); the order comes from SWBeforeNew (max + 1)
+        WhileChild(Sub() Menu("Add"), Sub(child)
+                                          Dim col = Field(child, "Col_ID")
+                                          col.GetType().GetProperty("Value").SetValue(col, 2, New Object() {False})
+                                          [Set](child, "SLabel", "Caption") : [Set](child, "CSize", 2000) : Press(child, "cmdSave_Click")
+                                      End Sub)
+        Assert.Equal(New String() {"1:1=Tab", "2:2=Caption"}, Stored())
+
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        WhileChild(Sub() Menu("Open"), Sub(child)
+                                           [Set](child, "SLabel", "Text") : Press(child, "cmdSave_Click")
+                                       End Sub)
+        Assert.Equal(New String() {"1:1=Tab", "2:2=Text"}, Stored())
+
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        grid.ClearSelection()
+        grid.Rows(1).Selected = True
+        WhileChild(Sub() Menu("Delete"), Sub(child)
+                                         End Sub)
+        Assert.Equal(New String() {"1:1=Tab"}, Stored())
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AddsEditsAndDeletesAUdfColumnOfAScreenDefinition()
+        Dim db = Connect()
+        For Each t In {"RefParent", "RefColumn"} : Exec(db, "DELETE FROM " & t & " WHERE Tab_LinkID = 954") : Next
+        Exec(db, "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (954, 'RefTab', 'With UDFs')",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, LabelText, CType, CSize, UDFTabs, UDFField) VALUES (954, 1, 95401, 'TabID', 'Tab', NULL, 'N', 800, 0, NULL), (954, 2, 95402, 'MoreTabs', 'More', 'Extra|Other', 'T', 3000, 2, 'Y')")
+        Dim form = Open(db, 1)
+        Dim ctl = Ref(form)
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "954", False, True})
+        Dim grid = DesignerTests.Grid(ctl, "UDF Label")
+        Dim Stored = Function()
+                         Dim r = Rows(db, "SELECT Col_ID, CName, LabelText FROM RefColumn WHERE Tab_LinkID = 954 AND UDFField = 'Y' ORDER BY Col_ID") : Return If(r Is Nothing, New String() {}, Enumerable.Range(0, r.GetLength(0)).Select(Function(i) String.Concat(r(i, 0), ":", r(i, 1), "=", r(i, 2))).ToArray())
+                     End Function
+        Assert.Equal(1, grid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+        ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, grid)
+        Dim Menu = Sub(item As String)
+                       ctl.GetType().GetMethod("GridAttr_" & item & "_Click", Any).Invoke(ctl, New Object() {Nothing, EventArgs.Empty}) : Application.DoEvents()
+                   End Sub
+
+        WhileChild(Sub() Menu("Add"), Sub(child)
+                                          For Each pair As (name As String, value As String) In {("Col_ID", "3"), ("CName", "Notes"), ("LabelText", "Notes"), ("CType", "C"), ("CSize", "2000"), ("CHeight", "285")}
+                                              [Set](child, pair.name, pair.value)
+                                          Next
+                                          Press(child, "cmdSave_Click")
+                                      End Sub)
+        Assert.Equal(New String() {"2:MoreTabs=Extra|Other", "3:Notes=Notes"}, Stored())
+
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        WhileChild(Sub() Menu("Open"), Sub(child)
+                                           [Set](child, "LabelText", "Remarks") : Press(child, "cmdSave_Click")
+                                       End Sub)
+        Assert.Equal(New String() {"2:MoreTabs=Extra|Other", "3:Notes=Remarks"}, Stored())
+
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        grid.ClearSelection()
+        grid.Rows(1).Selected = True
+        WhileChild(Sub() Menu("Delete"), Sub(child)
+                                         End Sub)
+        Assert.Equal(New String() {"2:MoreTabs=Extra|Other"}, Stored())
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AddsEditsAndDeletesAGridOfAScreenDefinition()
+        Dim db = Connect()
+        For Each t In {"RefParent", "RefGrids", "RefGridsLink", "RefGridsFields"} : Exec(db, "DELETE FROM " & t & " WHERE Tab_LinkID = 955") : Next
+        Exec(db, "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (955, 'RefParent', 'With grids')",
+            "INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab) VALUES (955, 1, 2, 'NOTES', 1)",
+            "INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (955, 1, 1, 2)",
+            "INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize) VALUES (955, 1, 1, 3, 'Tab', 800)")
+        Dim form = Open(db, 1)
+        Dim ctl = Ref(form)
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "955", False, True})
+        Dim grid = DesignerTests.Grid(ctl, "Child Screen")
+        Dim Stored = Function()
+                         Dim r = Rows(db, "SELECT Grid_ID, Grid_Name, Child_Tab_LinkID FROM RefGrids WHERE Tab_LinkID = 955 ORDER BY Grid_ID") : Return If(r Is Nothing, New String() {}, Enumerable.Range(0, r.GetLength(0)).Select(Function(i) String.Concat(r(i, 0), "=", r(i, 1), ">", r(i, 2))).ToArray())
+                     End Function
+        Assert.Equal(1, grid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+        ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, grid)
+        Dim Menu = Sub(item As String)
+                       ctl.GetType().GetMethod("GridAttr_" & item & "_Click", Any).Invoke(ctl, New Object() {Nothing, EventArgs.Empty}) : Application.DoEvents()
+                   End Sub
+
+        WhileChild(Sub() Menu("Add"), Sub(child)
+                                          For Each pair As (name As String, value As String) In {("Grid_ID", "2"), ("Grid_Name", "ITEMS"), ("Child_Tab_LinkID", "5"), ("GridTab", "1")} : [Set](child, pair.name, pair.value) : Next
+                                          Press(child, "cmdSave_Click")
+                                      End Sub)
+        Assert.Equal(New String() {"1=NOTES>2", "2=ITEMS>5"}, Stored())
+
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        WhileChild(Sub() Menu("Open"), Sub(child)
+                                           [Set](child, "Grid_Name", "LINES") : Press(child, "cmdSave_Click")
+                                       End Sub)
+        Assert.Equal(New String() {"1=NOTES>2", "2=LINES>5"}, Stored())
+
+        ' deleting grid 1 also removes its links and fields (Lib_SW.SWJustBeforeDelete, found by the RowID key)
+        grid.CurrentCell = grid.Rows(0).Cells(1)
+        grid.ClearSelection()
+        grid.Rows(0).Selected = True
+        WhileChild(Sub() Menu("Delete"), Sub(child)
+                                         End Sub)
+        Assert.Equal(New String() {"2=LINES>5"}, Stored())
+        Assert.Null(Rows(db, "SELECT Grid_ID FROM RefGridsLink WHERE Tab_LinkID = 955 UNION SELECT Grid_ID FROM RefGridsFields WHERE Tab_LinkID = 955"))
+        form.Dispose()
+    End Sub
+End Class
