@@ -25,7 +25,6 @@ Public Class PagesSite
         p.StandardOutput.ReadToEnd() : p.WaitForExit()
         Dim ini = Path.Combine(dir, "Results.INI")
         File.WriteAllText(ini, File.ReadAllText(ini).Replace("127.0.0.1,1433", "127.0.0.1," & sql.Port))
-        File.AppendAllText(ini, vbCrLf & "CFG_RequestInfo_ConactAssignedTo_UserID=Admin" & vbCrLf & "CFG_RequestInfo_ContactType_Code=LEAD" & vbCrLf & "CFG_RequestInfo_ActivityAssignedTo_UserID=Admin" & vbCrLf & "CFG_RequestInfo_ActivityType_Code=CALL" & vbCrLf)   ' the request form's settings
         File.WriteAllText(Path.Combine(dir, "session.aspx"), "<%@ Page Language=""C#"" %><% Session[""LoggedIn""] = ""true""; Session[""TimeIn""] = DateTime.Now; %>")
         Dim l = New TcpListener(IPAddress.Loopback, 0) : l.Start() : Dim port As Integer = DirectCast(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
         l = New TcpListener(IPAddress.Loopback, 0) : l.Start() : Dim geoPort As Integer = DirectCast(l.LocalEndpoint, IPEndPoint).Port : l.Stop()

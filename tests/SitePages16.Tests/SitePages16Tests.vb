@@ -21,8 +21,8 @@ Public Class Site16
         Dim dir = Path.Combine(Path.GetTempPath(), "site-" & Guid.NewGuid().ToString("N"))
         Dim p = Process.Start(New ProcessStartInfo("python3", $"""{root}/web/layout"" ""{dir}"" --no-build") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         p.StandardOutput.ReadToEnd() : p.WaitForExit()
-        ' The site's settings the portal jobs read: the Info portal's Activities tab, the LanvoDor portal's login.
-        File.AppendAllText(Path.Combine(dir, "Results.INI"), vbLf & "INFO_TAB_SHOW_ACTIVITIES=True" & vbLf & "PORTAL_LOGIN_LanvoDor_ID=lv" & vbLf & "PORTAL_LOGIN_LanvoDor_Password=lvpw" & vbLf & "DIR_REPORTS=" & dir & "/reports/" & vbLf & "DIR_ATTACHMENTS=" & dir & "/att/" & vbLf & "DIR_EMAILOUT=" & dir & "/out/" & vbLf)
+        ' The LanvoDor portal's login (the other settings the pages read ship in the site's Results.INI).
+        File.AppendAllText(Path.Combine(dir, "Results.INI"), vbLf & "PORTAL_LOGIN_LanvoDor_ID=lv" & vbLf & "PORTAL_LOGIN_LanvoDor_Password=lvpw" & vbLf)
         Dim ini = Path.Combine(dir, "Results.INI")
         File.WriteAllText(ini, File.ReadAllText(ini).Replace("127.0.0.1,1433", "127.0.0.1," & sql.Port))
         Directory.CreateDirectory(Path.Combine(dir, "att"))
