@@ -1,0 +1,115 @@
+Imports System.Diagnostics
+Imports System.Windows.Forms
+Imports LorraTia.Results.Framework
+Imports QuickBaseStandIn
+Imports Results
+Imports Xunit
+
+' The program started with its -fenmedor switch (its framework API then carries the FENMEDOR integration),
+' behind the licence check as Desk starts it; the settings form opened from the ribbon as the user opens it,
+' against the QuickBase stand-in that QuickBaseClient's address setting points at.
+Public Class FenmedorSettingsTests
+    Const User As String = "sync@example.com", Password As String = "qb-secret"
+    Private Shared main As MainForm
+    Private Shared quickBase As QuickBaseServer
+
+    Private Shared Sub Start()
+        If main IsNot Nothing Then Return
+        Environment.SetEnvironmentVariable("QuickBaseURL", "http://127.0.0.1:18091/db/")
+        quickBase = If(quickBase, New QuickBaseServer(Environment.GetEnvironmentVariable("QuickBaseURL"), User, Password))
+        Desk.Switches = New String() {"fenmedor"}
+        main = Desk.Start()
+        Dim ok As Boolean = False
+        Desk.Run(
+            Sub()
+                ResultsAPIController.InitializeAPI()
+                ok = ResultsAPIController._apiInitialized.WaitOne(30000) AndAlso ResultsAPIController.LoginAPI("ADMIN", "PW")
+                main.Show()
+            End Sub)
+        Assert.True(ok AndAlso Program.isIntuitFENMEDOR, String.Join("; ", Desk.Seen))
+    End Sub
+
+    Private Shared Sub Account(user As String, password As String, enabled As Boolean)
+        Desk.Sql("UPDATE results_fenmedor_configuration SET fenmedor_master_username = @u, fenmedor_master_password = @p, integration_enabled = @e, refresh_on_login = 0, refresh_interval = 240, orphan_notifications = 0, current_sync_owner = '', last_updated = @d",
+            "@u", user, "@p", LorraTia.Results.BusinessLogic.ResultsDesktopAuthProvider.r4w_crypt(password), "@e", enabled, "@d", System.DateTime.Now.AddDays(-30))
+    End Sub
+
+    ' Opens FENMEDOR Master Settings from the ribbon; each tick hands the form to step until it returns true (then it is closed).
+    Private Shared Function Settings([step] As Func(Of FENMEDORSettingsForm, Boolean)) As List(Of String)
+        Desk.Seen.Clear()
+        Dim tab = main.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of MenuStrip)()).Single().Items.OfType(Of ToolStripMenuItem)().Single(Function(t) t.Text = "Sales & Marketing")
+        Dim item = tab.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "FENMEDOR Master Settings")
+        Assert.True(item.Available)
+        Dim clock = Stopwatch.StartNew()
+        Dim shown As FENMEDORSettingsForm = Nothing
+        Desk.Run(Sub() item.PerformClick(),
+            Function(f)
+                Dim s = TryCast(f, FENMEDORSettingsForm)
+                If s Is Nothing Then Return False
+                shown = s
+                Return Not [step](s) AndAlso clock.Elapsed.TotalSeconds < 60
+            End Function)
+        ' Mono keeps the message boxes the form showed as its owned forms; disposed here, not by the finalizer at unload.
+        For Each box In If(shown?.OwnedForms, New Form() {}) : box.Dispose() : Next
+        shown?.Dispose()
+        Return Desk.Seen.ToList()
+    End Function
+
+    <Fact>
+    Public Sub Check_credentials_saves_the_account_only_when_quickbase_accepts_it()
+        Start()
+        Account("", "", False)
+        Dim [step] As Integer = 0
+        Dim refused As Object = Nothing
+        Dim seen = Settings(
+            Function(f)
+                If [step] = 0 Then
+                    f.TextBoxUsername.Text = User : f.TextBoxPassword.Text = "wrong" : f.NumberRefreshInterval.Value = 60 : f.ButtonCheckCredentials.PerformClick() : [step] = 1
+                ElseIf [step] = 1 AndAlso Desk.Seen.Any(Function(s) s.Contains("incorrect")) Then
+                    refused = DatabaseHelper.ReadScalar("SELECT fenmedor_master_username FROM results_fenmedor_configuration", Nothing)
+                    f.TextBoxPassword.Text = Password : f.ButtonCheckCredentials.PerformClick() : [step] = 2
+                End If
+                Return [step] = 2 AndAlso Desk.Seen.Any(Function(s) s.Contains("All changes have been saved."))
+            End Function)
+        Assert.True(seen.Any(Function(s) s.Contains("The username and/or password that you entered are incorrect.")) AndAlso seen.Any(Function(s) s.Contains("Login Succeeded")), String.Join("; ", seen))
+        Assert.Equal(Of Object)("", refused)
+        Dim row = DatabaseHelper.Read("SELECT fenmedor_master_username, fenmedor_master_password, integration_enabled, refresh_interval FROM results_fenmedor_configuration").Single()
+        Assert.Equal(Of Object)(User, row("fenmedor_master_username"))
+        Assert.Equal(Password, LorraTia.Results.BusinessLogic.ResultsDesktopAuthProvider.r4w_uncrypt(DirectCast(row("fenmedor_master_password"), String)))
+        Assert.Equal(Of Object)(True, row("integration_enabled"))
+        Assert.Equal(Of Object)(60, row("refresh_interval"))
+    End Sub
+
+    <Fact>
+    Public Sub Sync_now_imports_the_sales_and_licences_and_links_them_to_contacts()
+        Start()
+        Account(User, Password, True)
+        Desk.Sql("DELETE FROM results_fenmedor_productsordereddetail")
+        Desk.Sql("DELETE FROM results_fenmedor_productsordered")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 22091")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, IRPCAN, CompanyName) VALUES (22091, 220901, 'Fenwick Tools')")
+        quickBase.Tables.Clear()
+        quickBase.AddRecord("PRODUCTION_SALES_DB_ID", System.DateTime.Now.AddDays(-1), ("order_number", "SO-2291"), ("end_user_can", "220901"), ("company_name", "Fenwick Tools"))
+        quickBase.AddRecord("PRODUCTION_ORDERS_DB_ID", System.DateTime.Now.AddDays(-1), ("order_number", "SO-2291"), ("license_number", "LIC-2291"))
+        Dim [step] As Integer = 0
+        Dim seen = Settings(
+            Function(f)
+                ' The user confirms the account (which saves it and signs the integration in), then clicks Sync Now.
+                If [step] = 0 Then
+                    f.ButtonCheckCredentials.PerformClick() : [step] = 1
+                ElseIf [step] = 1 AndAlso Desk.Seen.Any(Function(s) s.Contains("All changes have been saved.")) AndAlso f.ButtonSyncNow.Enabled Then
+                    f.ButtonSyncNow.PerformClick() : [step] = 2
+                    ' The finished sync shows its own time (the account's last sync was 30 days ago).
+                ElseIf [step] = 2 AndAlso (f.LabelLastSynch.Text.StartsWith("Last Synchronization: Today") OrElse f.LabelLastSynch.Text.StartsWith("Last Synchronization: Yesterday")) Then
+                    [step] = 3 : Return True
+                End If
+                Return False
+            End Function)
+        Assert.True([step] = 3, String.Join("; ", seen))
+        Dim sale = DatabaseHelper.Read("SELECT originalordernumber, contactid, commited FROM results_fenmedor_productsordered").Single()
+        Assert.Equal(Of Object)("SO-2291", sale("originalordernumber"))
+        Assert.Equal(Of Object)(22091, sale("contactid"))
+        Assert.Equal(Of Object)(True, sale("commited"))
+        Assert.Equal(Of Object)("LIC-2291", DatabaseHelper.ReadScalar("SELECT licensenumber FROM results_fenmedor_productsordereddetail", Nothing))
+    End Sub
+End Class
