@@ -1,0 +1,39 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Results
+Imports Xunit
+Imports RecordScreenTests
+Imports ProjectScreenTests
+
+' The order-side Screen Wizard record screens (so far the payment) opened from the Contacts data centre's
+' grid menus, driven through the screen's own Save handler as a click would, as RecordScreenTests does.
+Public Class OrderScreenTests
+    Private Shared Function Row(sql As String) As Object()
+        Return LorraTia.Results.Framework.DatabaseHelper.Read(sql, Nothing).Single().Values.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub A_payment_added_for_a_contact_needs_an_invoice_and_pays_it_down()
+        Dim main = Desk.Start()
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9971")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, UpdatedOn) VALUES (9971, 'Payer, Pat', 'Payer', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
+        Desk.Sql("DELETE FROM Results_Payments WHERE ContactID = 9971")
+        Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID = 99710")
+        Desk.Sql("INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, InvoiceAmount, PaymentAmount, BalanceDueAmount) VALUES (99710, 9971, CURDATE(), 100, 0, 100)")
+        Try
+            AddForContact(main, 9971, "Payment", Sub(ctl)
+                [Set](ctl, "PaymentDate", DateTime.Today)
+                [Set](ctl, "PaymentAmount", 40.004)
+                Press(ctl, "cmdSave_Click")   ' refused: neither an invoice nor a product
+                [Set](ctl, "InvoiceID", 99710)
+                Press(ctl, "cmdSave_Click")
+            End Sub)
+            Assert.Contains(Desk.Seen, Function(s) s.Contains("The Invoice # or a Product Code must be specified"))
+            Assert.Equal(New Object() {99710, 40D, "ADMIN"}, Row("SELECT InvoiceID, PaymentAmount, UpdatedBy FROM Results_Payments WHERE ContactID = 9971"))
+            Assert.Equal(New Object() {40D, 60D}, Row("SELECT PaymentAmount, BalanceDueAmount FROM Results_Orders WHERE InvoiceID = 99710"))   ' SavePayments
+            Assert.Equal(New Object() {60D}, Row("SELECT InvBalanceDue FROM Results_Contacts WHERE ContactID = 9971"))
+        Finally
+            DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Results_Payments WHERE ContactID = 9971") : Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID = 99710") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9971")
+        End Try
+    End Sub
+End Class

@@ -1,0 +1,98 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Results
+Imports Xunit
+Imports RecordScreenTests
+
+' The project (76), sales opportunity (89) and service order (91) record screens that the Contacts data centre's Add menu
+' opens for the selected contact, driven through the screen's own Save handler as in RecordScreenTests.
+Public Class ProjectScreenTests
+    ' Selects the contact in "My Contacts" and clicks the Add menu's entry; the steps run on the screen it opens, which is then closed
+    ' (and `line`, where given, on each line screen, a frmRefModal, that the steps open through the screen's child grid).
+    Friend Shared Sub AddForContact(main As MainForm, contactId As Integer, entry As String, steps As Action(Of TorviLin.ctlReference), Optional line As Action(Of TorviLin.ctlReference) = Nothing)
+        Desk.Sql("UPDATE SecUsers SET UserConfiguration = 'CFG_PREVIEWNEWSCREENS=N" & vbCrLf & "' WHERE UserID = 'ADMIN'")
+        Program.Sys.ReadPersonalConfiguration()
+        ' the contacts count that startup takes (Invoices, Payments and Quotes are refused while it is 0)
+        Program.Sys.CountContactRecords = Convert.ToInt32(LorraTia.Results.Framework.DatabaseHelper.Read("SELECT COUNT(*) AS N FROM Results_Contacts", Nothing)(0)("N"))
+        Dim dc = DataCentreTests.Open(main, "My Contacts")
+        Dim grid = dc.GridControl.BaseGridView
+        grid.ActiveRow = grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) r.Cells("ContactID").Value.ToString() = contactId.ToString())
+        Desk.Seen.Clear()
+        Dim handled = New HashSet(Of Form)()
+        Desk.Run(Sub()
+            Dim drop = All(dc.GridControl).OfType(Of ToolStrip)().SelectMany(Function(t) t.Items.OfType(Of ToolStripDropDownItem)()).First(Function(i) i.Text = "Add")
+            drop.ShowDropDown()
+            drop.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = entry).PerformClick()
+            drop.HideDropDown()
+        End Sub, Function(f)
+            If handled.Contains(f) Then Return True
+            Dim todo = If(TypeOf f Is SWMainForm, steps, If(TypeOf f Is TorviLin.frmRefModal, line, Nothing))
+            If todo Is Nothing Then Return False
+            handled.Add(f)
+            Dim ctl = DirectCast(If(TypeOf f Is SWMainForm, DirectCast(f, SWMainForm).ctlSWRefMain, f.GetType().GetProperty("ctlReference1", Any Or System.Reflection.BindingFlags.IgnoreCase).GetValue(f)), TorviLin.ctlReference)
+            f.BeginInvoke(New Action(Sub()
+                Try : todo(ctl) : Catch ex As Exception : Desk.Seen.Add(ex.ToString()) : Finally : f.Close() : End Try
+            End Sub))
+            Return True
+        End Function)
+    End Sub
+
+    Private Shared Function Row(sql As String) As Object()
+        Return Assert.Single(LorraTia.Results.Framework.DatabaseHelper.Read(sql, Nothing)).Values.ToArray()
+    End Function
+
+    Private Shared Sub WithContact(id As Integer, cleanup As String, body As Action(Of MainForm))
+        Dim main = Desk.Start()
+        Desk.Sql(cleanup) : Desk.Sql($"DELETE FROM Results_Contacts WHERE ContactID = {id}")
+        Desk.Sql($"INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, UpdatedOn) VALUES ({id}, 'Client, Cy', 'Client', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
+        Try
+            body(main)
+        Finally
+            DataCentreTests.Close(main) : Desk.Sql(cleanup) : Desk.Sql($"DELETE FROM Results_Contacts WHERE ContactID = {id}")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_project_added_for_a_contact_needs_its_percent_complete_within_0_to_100()
+        WithContact(9971, "DELETE FROM Results_Projects WHERE ContactID = 9971 OR Code = 'H21PRJ'", Sub(main)
+            AddForContact(main, 9971, "Project", Sub(ctl)
+                [Set](ctl, "Code", "H21PRJ")
+                [Set](ctl, "ProjectName", "Roof")
+                [Set](ctl, "PercentComplete", 150)
+                Press(ctl, "cmdSave_Click")   ' refused
+                [Set](ctl, "PercentComplete", 40)
+                Press(ctl, "cmdSave_Click")
+            End Sub)
+            Assert.Contains(Desk.Seen, Function(s) s.Contains("Percent Complete should be between 0% and 100%!"))
+            Assert.Equal(New Object() {"H21PRJ", "Roof", 40.0, "N", "ADMIN"}, Row("SELECT Code, ProjectName, PercentComplete, IsOpportunity, UpdatedBy FROM Results_Projects WHERE ContactID = 9971"))
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A_sales_opportunity_added_for_a_contact_needs_its_probability_within_0_to_100()
+        WithContact(9972, "DELETE FROM Results_Projects WHERE ContactID = 9972 OR Code = 'H21OPP'", Sub(main)
+            AddForContact(main, 9972, "Sales Opportunity", Sub(ctl)
+                [Set](ctl, "Code", "H21OPP")
+                [Set](ctl, "OPP_PROBABILITY", 120)
+                Press(ctl, "cmdSave_Click")   ' refused
+                [Set](ctl, "OPP_PROBABILITY", 75)
+                Press(ctl, "cmdSave_Click")
+            End Sub)
+            Assert.Contains(Desk.Seen, Function(s) s.Contains("Percent Probability should be between 0% and 100%!"))
+            Assert.Equal(New Object() {"H21OPP", 75.0, "Y", "ADMIN"}, Row("SELECT Code, OPP_PROBABILITY, IsOpportunity, UpdatedBy FROM Results_Projects WHERE ContactID = 9972"))
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A_service_order_added_for_a_contact_needs_a_description()
+        WithContact(9973, "DELETE FROM Results_Activities WHERE ContactID = 9973", Sub(main)
+            AddForContact(main, 9973, "Service Order", Sub(ctl)
+                Press(ctl, "cmdSave_Click")   ' no description
+                [Set](ctl, "Description", "Fix boiler")
+                Press(ctl, "cmdSave_Click")
+            End Sub)
+            Assert.Contains(Desk.Seen, Function(s) s.Contains("Please enter a description."))
+            Assert.Equal(New Object() {"Fix boiler", "ADMIN"}, Row("SELECT Description, UpdatedBy FROM Results_Activities WHERE ContactID = 9973"))
+        End Sub)
+    End Sub
+End Class

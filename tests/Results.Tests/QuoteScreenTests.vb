@@ -1,0 +1,74 @@
+Imports System.Windows.Forms
+Imports Results
+Imports Xunit
+Imports RecordScreenTests
+Imports ProjectScreenTests
+
+' The quote record screen (95) that the Contacts data centre's Add > Quote opens for the selected contact, and a quote line
+' (screen 97) added through its QUOTESDETAIL grid, driven through the screens' own handlers with SWResults' quote rules.
+Public Class QuoteScreenTests
+    Private Shared Function Row(sql As String) As Object()
+        Return Assert.Single(LorraTia.Results.Framework.DatabaseHelper.Read(sql, Nothing)).Values.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub A_quote_added_for_a_contact_needs_a_known_project_code_and_takes_the_contacts_terms()
+        Dim main = Desk.Start()
+        Desk.Sql("DELETE FROM Results_Quotes WHERE ContactID = 95951")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 95951")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, InvTaxRate, InvTerm, ContactSalesRep, UpdatedOn) VALUES (95951, 'Quoted, Quinn', 'Quoted', 'ADMIN', 'N', 8.25, 'NET15', 'ADMIN', NOW() + INTERVAL 1 DAY)")
+        Try
+            AddForContact(main, 95951, "Quote", Sub(ctl)
+                [Set](ctl, "QuoteDate", New DateTime(2026, 3, 2))
+                [Set](ctl, "ValidFor", 10)
+                [Set](ctl, "CategoryCode", "NOSUCH95")
+                Press(ctl, "cmdSave_Click")   ' refused: ValidateQuotes' project code check
+                [Set](ctl, "CategoryCode", "")
+                Press(ctl, "cmdSave_Click")
+            End Sub)
+            Assert.Contains(Desk.Seen, Function(s) s.Contains("The Project Code 'NOSUCH95' is not Valid"))
+            Assert.Equal(New Object() {8.25, "NET15", "ADMIN", New DateTime(2026, 3, 12), "ADMIN"},
+                Row("SELECT TaxRate, Term, SalesRep, ValidThru, UpdatedBy FROM Results_Quotes WHERE ContactID = 95951"))
+        Finally
+            DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Results_Quotes WHERE ContactID = 95951") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 95951")
+        End Try
+    End Sub
+
+    ' Leaving a field (the next field's GotFocus validates and recalculates the one left).
+    Private Shared Sub Leave(ctl As Object, name As String)
+        ctl.GetType().GetMethod("ValidCol", Any).Invoke(ctl, New Object() {name, 7, False, 0, Nothing, False})
+    End Sub
+
+    <Fact>
+    Public Sub A_line_added_to_a_saved_quote_is_priced_from_its_product_and_totals_the_quote()
+        Dim main = Desk.Start()
+        Desk.Sql("DELETE FROM Results_QuotesDetail WHERE ContactID = 95952")
+        Desk.Sql("DELETE FROM Results_Quotes WHERE ContactID = 95952")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 95952")
+        Desk.Sql("DELETE FROM Results_Products WHERE ProductCode = 'H21Q97'")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, InvTaxRate, InvDiscountRate, InvTerm, ContactSalesRep, UpdatedOn) VALUES (95952, 'Lined, Lou', 'Lined', 'ADMIN', 'N', 8, 0, 'NET30', 'ADMIN', NOW() + INTERVAL 1 DAY)")
+        Desk.Sql("INSERT INTO Results_Products (ProductCode, ProductDescription, Price, Cost, Taxable, UnitOfMeasure, ContactID) VALUES ('H21Q97', 'Widget box', 12.5, 4, 'Y', 'EA', 0)")
+        Try
+            AddForContact(main, 95952, "Quote", Sub(ctl)
+                Press(ctl, "cmdSave_Click")
+                Dim props = DirectCast(ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl), Object(,))
+                ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, props(0, 13))   ' the QUOTESDETAIL grid
+                Press(ctl, "GridAttr_Add_Click")
+            End Sub, Sub(line)
+                [Set](line, "ProductCode", "H21Q97")
+                Leave(line, "PRODUCTCODE")
+                [Set](line, "QtyOrdered", 3)
+                Leave(line, "QTYORDERED")
+                Press(line, "cmdSave_Click")
+            End Sub)
+            Dim quote = Row("SELECT QuoteID, QuoteAmount, TaxableAmount, TaxAmount FROM Results_Quotes WHERE ContactID = 95952")
+            Assert.Equal(New Object() {quote(0), "H21Q97", "Widget box", 3.0, 12.5D, 37.5D, 3D, "Y", "ADMIN"},
+                Row("SELECT QuoteID, ProductCode, Description, QtyOrdered, UnitPrice, TotalPrice, TaxAmount, Taxable, SalesRep FROM Results_QuotesDetail WHERE ContactID = 95952"))
+            Assert.Equal(New Object() {40.5D, 37.5D, 3D}, quote.Skip(1).ToArray())   ' SaveQuotesDetail
+        Finally
+            DataCentreTests.Close(main)
+            For Each t In New String() {"Results_QuotesDetail", "Results_Quotes", "Results_Contacts"} : Desk.Sql($"DELETE FROM {t} WHERE ContactID = 95952") : Next
+            Desk.Sql("DELETE FROM Results_Products WHERE ProductCode = 'H21Q97'")
+        End Try
+    End Sub
+End Class

@@ -1,0 +1,74 @@
+Imports System.Windows.Forms
+Imports Results
+Imports Xunit
+Imports RecordScreenTests
+Imports ProjectScreenTests
+
+' The sales order record screen (124) that the Contacts data centre's Add > Sales Order opens for the selected contact,
+' driven through the screen's own Save handler as in RecordScreenTests, and a line added through its child grid (screen 123);
+' contacts 12401 and 12402 are these tests' own.
+Public Class SalesOrderScreenTests
+    <Fact>
+    Public Sub A_sales_order_added_for_a_contact_needs_its_order_date_and_takes_the_contacts_terms()
+        Dim main = Desk.Start()
+        Desk.Sql("DELETE FROM Results_SalesOrders WHERE ContactID = 12401")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 12401")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, InvTaxRate, InvTerm, UpdatedOn) VALUES (12401, 'Orderer, Olga', 'Orderer', 'ADMIN', 'N', 8.25, 'NET15', NOW() + INTERVAL 1 DAY)")
+        Try
+            AddForContact(main, 12401, "Sales Order", Sub(ctl)
+                Press(ctl, "cmdSave_Click")   ' refused: no order date yet
+                [Set](ctl, "OrderDate", DateTime.Today)
+                Press(ctl, "cmdSave_Click")
+            End Sub)
+            Assert.Contains(Desk.Seen, Function(s) s.Contains("Required Field: Order Date"))
+            Dim rows = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT SalesOrderID, TaxRate, Term, SalesRep, UpdatedBy FROM Results_SalesOrders WHERE ContactID = 12401", Nothing)
+            Assert.Equal(New Object() {8.25, "NET15", "ADMIN", "ADMIN"}, Assert.Single(rows).Values.Skip(1).ToArray())   ' DefaultSalesOrders took the contact's terms
+            Assert.Equal(rows(0)("SalesOrderID"), LorraTia.Results.Framework.DatabaseHelper.Read("SELECT Results_SalesOrders FROM SeqNumbers", Nothing)(0).Values.First())   ' ValidateSalesOrders numbered it
+        Finally
+            DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Results_SalesOrders WHERE ContactID = 12401") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 12401")
+        End Try
+    End Sub
+
+    Private Shared Function [Call](o As Object, method As String, ParamArray args As Object()) As Object
+        Return o.GetType().GetMethod(method, Any).Invoke(o, args)
+    End Function
+
+    ' The user enters a field (the field left is checked and recalculated, as SW_GotFocus does), types a value and a key.
+    Private Shared Sub [Type](ctl As TorviLin.ctlReference, name As String, value As Object)
+        Dim props = DirectCast(ctl.GetType().GetField("arrFieldProp", Any).GetValue(ctl), Object(,))
+        Dim row = Enumerable.Range(0, props.GetLength(0)).First(Function(i) String.Equals(Convert.ToString(props(i, 0)), name, StringComparison.OrdinalIgnoreCase))
+        [Call](ctl, "SW_GotFocus", row)
+        Dim box = TryCast(props(row, 44), CheckBox)
+        If box IsNot Nothing Then box.Checked = DirectCast(value, Boolean) Else [Set](ctl, name, value)
+        [Call](ctl, "SW_KeyDown", row, New KeyEventArgs(Keys.D1))
+    End Sub
+
+    <Fact>
+    Public Sub A_line_added_through_the_orders_grid_is_taxed_at_the_orders_rate_and_totals_the_order()
+        Dim main = Desk.Start()
+        Desk.Sql("DELETE FROM Results_SalesOrdersDetail WHERE ContactID = 12402")
+        Desk.Sql("DELETE FROM Results_SalesOrders WHERE ContactID = 12402")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 12402")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, InvTaxRate, InvTerm, UpdatedOn) VALUES (12402, 'Liner, Lou', 'Liner', 'ADMIN', 'N', 8, 'NET15', NOW() + INTERVAL 1 DAY)")
+        Try
+            AddForContact(main, 12402, "Sales Order", Sub(ctl)
+                [Set](ctl, "OrderDate", DateTime.Today)
+                Press(ctl, "cmdSave_Click")
+                Dim grid = DirectCast(ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl), Object(,))
+                [Call](ctl, "GridNew_Click", grid(0, 14), EventArgs.Empty)   ' the child grid's New button
+            End Sub, Sub(line)
+                [Set](line, "Description", "Widget")
+                [Type](line, "Taxable", True)
+                [Type](line, "UnitPrice", 12.5)
+                [Type](line, "QtyOrdered", 2)
+                Press(line, "cmdSave_Click")
+            End Sub)
+            Dim order = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT SalesOrderID, TaxableAmount, TaxAmount, TotalAmount FROM Results_SalesOrders WHERE ContactID = 12402", Nothing)
+            Assert.Equal(New Object() {25D, 2D, 27D}, Assert.Single(order).Values.Skip(1).ToArray())   ' SaveSalesOrdersDetail
+            Dim lines = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT SalesOrderID, QtyShipped, TotalPrice, TaxAmount, SalesRep FROM Results_SalesOrdersDetail WHERE ContactID = 12402", Nothing)
+            Assert.Equal(New Object() {order(0)("SalesOrderID"), 2.0, 25D, 2D, "ADMIN"}, Assert.Single(lines).Values.ToArray())   ' DefaultSalesOrdersDetail, RecalcSalesOrdersDetail
+        Finally
+            DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Results_SalesOrdersDetail WHERE ContactID = 12402") : Desk.Sql("DELETE FROM Results_SalesOrders WHERE ContactID = 12402") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 12402")
+        End Try
+    End Sub
+End Class
