@@ -1,0 +1,52 @@
+Imports LorraTia.Results.Framework
+Imports Results
+Imports Xunit
+
+' Constant Contact export (ConstantContactForm's export of a Results group to a list of its name) against the
+' Constant Contact stand-in, pointed at by INI CC_BASEURI; behind the licence check (Desk.Begin).
+Public Class ConstantContactTests
+    <Fact>
+    Public Sub A_groups_contacts_replace_the_list_of_its_name_and_a_refused_login_creates_no_list()
+        Desk.Begin()
+        Program.Security = New ResultsSecurity()
+        Desk.Sql("DELETE FROM Lookup_ContactCategoryCodes WHERE Code = 'H22C'")
+        Desk.Sql("INSERT INTO Lookup_ContactCategoryCodes (Code, Description, ConstContCampaign, AddedBy, AddedOn, UpdatedBy, UpdatedOn) VALUES ('H22C', 'Spring mailing', 'Spring News', 'ADMIN', NOW(), 'ADMIN', NOW())")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (22031, 22032)")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, FirstName, LastName, EMail, PhoneWork) VALUES " &
+            "(22031, 'Ann Lee', 'Ann', 'Lee', 'ann@example.com', '555-0101'), (22032, 'Bo Kim', 'Bo', 'Kim', 'bo@example.com', '555-0102')")
+        Desk.Sql("DELETE FROM Results_ContactCategories WHERE CategoryCode = 'H22C' OR CategoryID IN (22031, 22032)")
+        Desk.Sql("INSERT INTO Results_ContactCategories (CategoryID, ContactID, AssociateID, CategoryCode) VALUES (22031, 22031, 0, 'H22C'), (22032, 22032, 0, 'H22C')")
+        Using cc = New ConstantContact.StandIn.ConstantContactServer(18227, "h22c", "pw")
+            ' The code reads each answer to its end and never closes it: .NET then frees the connection, Mono only when the answer is collected.
+            System.Net.ServicePointManager.FindServicePoint(New Uri(cc.BaseUri)).ConnectionLimit = 20
+            Dim cfg = Program.Sys.Configuration
+            cfg.CCBaseUri = cc.BaseUri : cfg.CCUserName = "h22c" : cfg.CCPassword = SWUtilities.xx_cryptHigh("pw")
+            cc.AddList("Autumn News") : cc.AddList("Winter News")
+            Dim old = cc.AddList("Spring News")   ' on the lists feed's second page
+            cc.Lists(old).Members.Add("gone@example.com")
+
+            ' The user picks the group and opens its names tab, then exports.
+            Dim f = New ConstantContactForm()
+            Desk.Run(Sub() f.Show())
+            Desk.Run(Sub() f.cboList.Value = "H22C")
+            Desk.Run(Sub() f.tbcListMgmt.SelectedIndex = 1)
+            Assert.Equal(2, f.lvwResList.Items.Count)
+            Dim export As Func(Of String) = Function()
+                                                Desk.Seen.Clear() : Desk.Run(Sub() Desk.Call(f, "cmdExpListToCC_Click", Nothing, EventArgs.Empty)) : Return String.Join(" / ", Desk.Seen)
+                                            End Function
+            Assert.Contains("'Spring News' already exists", export())
+            Assert.False(cc.Lists.ContainsKey(old))
+            Dim list = cc.Lists.Single(Function(l) l.Value.Name = "Spring News")
+            Assert.Equal({"ann@example.com", "bo@example.com"}, list.Value.Members.OrderBy(Function(m) m))
+            Assert.Equal("Ann", cc.Contacts("ann@example.com")("First Name"))
+
+            ' A refused login: no list is found, and none is created.
+            cfg.CCPassword = SWUtilities.xx_cryptHigh("wrong")
+            Dim seen = export()
+            Assert.Contains("will be automatically created", seen)
+            Assert.Contains("not able to connect to your Constant Contact account", seen)
+            Assert.Equal(3, cc.Lists.Count)
+            f.Close() : f.Dispose()
+        End Using
+    End Sub
+End Class
