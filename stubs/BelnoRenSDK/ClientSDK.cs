@@ -104,7 +104,9 @@ namespace Interop.SVault.Client.SDK
         {
             var docs = Directory.CreateDirectory(Path.Combine(dir, "docs")).FullName;
             var list = new ListBox { Dock = DockStyle.Fill }; list.Items.AddRange(Directory.GetFiles(docs).Select(Path.GetFileName).ToArray());
-            list.DoubleClick += (s, e) => { if (list.SelectedItem != null) Process.Start(Path.Combine(docs, (string)list.SelectedItem)); };
+            var notes = ContextState.GetNotes();   // the record's notes are in the vault beside its documents
+            for (int i = 0; i < notes.Count; i++) list.Items.Add("Note: " + notes.TryGetByOrdinal(i).Name);
+            list.DoubleClick += (s, e) => { if (list.SelectedItem != null && File.Exists(Path.Combine(docs, (string)list.SelectedItem))) Process.Start(Path.Combine(docs, (string)list.SelectedItem)); };
             using (var f = new Form { Text = "Documents", Width = 400, Height = 300 }) { f.Controls.Add(list); f.ShowDialog(); }
         }
         public void ViewNote()

@@ -56,6 +56,13 @@ Public Class IntegrationJobsTests
         Dim notes = Results.BelnoRen.GetNotes("Home", "")
         Assert.Equal(1, notes.Count)
         Assert.Equal("Call back Monday", notes.TryGetByOrdinal(0).Name)
+        ' The vault's View lists the record's documents and the note.
+        Dim listed As String() = Nothing
+        Desk.Menu("ViewBelnoRenDocs", Function(f)
+                                          If f.Text = "Documents" Then listed = f.Controls.OfType(Of System.Windows.Forms.ListBox)().Single().Items.Cast(Of String)().ToArray()
+                                          Return False
+                                      End Function)
+        Assert.Equal({"Note: Call back Monday"}, listed)
         Assert.Equal(40, DirectCast(DatabaseHelper.ReadScalar("SELECT BelnoRenID FROM Results_SystemConfiguration", Nothing), String).Length)
     End Sub
 
