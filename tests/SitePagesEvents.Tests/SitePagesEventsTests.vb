@@ -32,7 +32,7 @@ Public Class EventsSite
         File.WriteAllText($"{dir}/web.config", File.ReadAllText($"{dir}/web.config").Replace("127.0.0.1:2526", "127.0.0.1:" & gport).Replace("port=""2525""", $"port=""{mport}"""))
         Gateway = New QBMS.StandIn.GatewayServer(gport, "shop.example", "TKT-1")
         Me.Dir = dir : Mail = dir & "/mail" : smtp = New SmtpServer(Mail, mport)
-        File.WriteAllText($"{dir}/Results.INI", File.ReadAllText($"{dir}/Results.INI").Replace("127.0.0.1,1433", "127.0.0.1," & tds.Port) & $"{vbCrLf}DIR_REPORTS={dir}/reports/{vbCrLf}DIR_ATTACHMENTS={dir}/att/{vbCrLf}")
+        File.WriteAllText($"{dir}/Results.INI", File.ReadAllText($"{dir}/Results.INI").Replace("127.0.0.1,1433", "127.0.0.1," & tds.Port))
         Directory.CreateDirectory(dir & "/reports") : File.WriteAllText(dir & "/reports/Form.rpt", "") ' the mobile pages' report forms (the Crystal stand-in)
         Dim psi = New ProcessStartInfo("mono", $"""{dir}/bin/WebHost.exe"" ""{dir}"" {port}") With {.UseShellExecute = False, .RedirectStandardOutput = True}
         psi.EnvironmentVariables("PATH") = root & "/stubs:" & Environment.GetEnvironmentVariable("PATH")
@@ -582,7 +582,7 @@ Public Class SitePagesEventsTests
             Assert.Contains("<DavUri>" & uri & "</DavUri>", Docs())
             Dim file = client.GetAsync(site.Url & "Mobile/mSVDocument.aspx?UserString=" & us & "&fileName=plan.txt&downloadUri=" & System.Uri.EscapeDataString(uri)).Result
             Assert.Equal("attachment; filename=plan.txt", file.Content.Headers.GetValues("Content-Disposition").Single())
-            Assert.StartsWith("hello", file.Content.ReadAsStringAsync().Result)
+            Assert.Equal("hello", file.Content.ReadAsStringAsync().Result)   ' the file alone, no page markup after it
             Assert.Contains("""d"":true", [Call](client, "Mobile/mSVDocument.aspx/DeleteDocument", "{""userString"":""" & us & """,""davUri"":""" & uri & """}"))
             Assert.DoesNotContain("plan.txt", Docs())
         Finally
