@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Data.SqlClient;
 using System.IO;
 using System.IO.Compression;
 using System.Linq;
@@ -62,7 +63,7 @@ public class LorraTiaTests
         timer.Start();
         try
         {
-            typeof(AdvancedInstallForm).GetMethod("ButtonContinue_Click", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { form, EventArgs.Empty });
+            Click(form, "ButtonContinue");
             // The SQL check answers from its own thread.
             for (int i = 0; i < 500 && shown.Count == 0; i++) { Application.DoEvents(); System.Threading.Thread.Sleep(10); }
         }
@@ -70,26 +71,34 @@ public class LorraTiaTests
         return shown;
     }
 
-    // Runs Program.Main: fills the form once it shows, clicks Install, and closes each message box.
-    static List<string> RunInstaller(string program, string data, int port)
+    static void Click(Form form, string button)
+    {
+        typeof(AdvancedInstallForm).GetMethod(button + "_Click", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { form, EventArgs.Empty });
+    }
+
+    // Runs Program.Main: fills the form once it shows, clicks Install (after Create with a database
+    // name to create, once its message shows), and closes each message box (answering Yes where asked).
+    static List<string> RunInstaller(string program, string data, int port, string create = null)
     {
         var shown = new List<string>();
         var text = typeof(MessageBox).GetNestedType("MessageBoxForm", BindingFlags.NonPublic).GetField("msgbox_text", BindingFlags.Instance | BindingFlags.NonPublic);
-        bool filled = false;
+        AdvancedInstallForm form = null;
         EventHandler idle = (s, e) =>
         {
             foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Visible).ToList())
             {
-                if (f is AdvancedInstallForm && !filled)
+                if (f is AdvancedInstallForm && form == null)
                 {
-                    filled = true;
-                    Fill((AdvancedInstallForm)f, program, data, port);
-                    typeof(AdvancedInstallForm).GetMethod("ButtonContinue_Click", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(f, new object[] { f, EventArgs.Empty });
+                    form = Fill((AdvancedInstallForm)f, program, data, port);
+                    if (create != null) Find<TextBox>(form, "TextBoxSQLDatabase").Text = create;
+                    Click(form, create == null ? "ButtonContinue" : "ButtonCreateDatabase");
                 }
                 else if (!(f is AdvancedInstallForm))
                 {
                     shown.Add((string)text.GetValue(f));
-                    f.Close();
+                    var yes = f.Controls.OfType<Button>().FirstOrDefault(b => b.Text == "Yes");
+                    if (yes != null) yes.PerformClick(); else f.Close();
+                    if (create != null && shown.Count == 1) Click(form, "ButtonContinue");
                 }
             }
         };
@@ -131,6 +140,32 @@ public class LorraTiaTests
         Assert.True(File.Exists(Path.Combine(data, "results.ini")));
     }
 
+    static object Query(int port, string database, string sql)
+    {
+        using (var db = new SqlConnection("Server=127.0.0.1," + port + ";Database=" + database + ";User ID=results;Password=results"))
+        {
+            db.Open();
+            return new SqlCommand(sql, db).ExecuteScalar();
+        }
+    }
+
+    // Create makes a new database with the schema's tables (reached by name at login); Install then lays out
+    // the desktop program with a results.ini naming that database (encrypted, as the form starts).
+    [Fact]
+    public void CreateMakesTheDatabaseThatTheInstallPointsAt()
+    {
+        string root = Folder(), program = Path.Combine(root, "Results"), data = Path.Combine(root, "Data");
+        using (var sql = new SqlServerStandIn.TdsServer(0))
+            try
+            {
+                Assert.Equal(new[] { "The database was created.", "Results was installed." }, RunInstaller(program, data, sql.Port, "resultsnew"));
+                Assert.Equal("0", Query(sql.Port, "resultsnew", "SELECT COUNT(*) FROM Results_Contacts"));
+            }
+            finally { Query(sql.Port, "", "DROP DATABASE IF EXISTS resultsnew"); }
+        Assert.True(File.Exists(Path.Combine(program, "Results.exe")));
+        Assert.Contains("SQLSERVERDB=91789294859392877896", File.ReadAllLines(Path.Combine(data, "results.ini")));
+    }
+
     [Fact]
     public void ProgressAndErrorsReachTheCallbacks()
     {
@@ -147,7 +182,7 @@ public class LorraTiaTests
         progress = 0;
         install.Install(Payload(), () => progress++, (e, fatal) => errors.Add(e));
         Assert.Empty(errors);
-        Assert.Equal(Directory.GetFiles(program).Length, progress);
+        Assert.Equal(Directory.GetFiles(program, "*", SearchOption.AllDirectories).Length - 1, progress); // each program file, not uninstall.exe
     }
 
     [Fact]
