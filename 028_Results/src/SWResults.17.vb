@@ -65,7 +65,7 @@ Partial Module SWResults
 
         ' Tables not listed here receive only the AddedOn/Addedby stamp below.
         Select Case v_lngTableNumber
-            Case Program.G_con_intTableContacts, 130, 127
+            Case Program.G_con_intTableContacts, 130, 127, 1027
                 ' Defaults for the contact screen wizard.
                 '-- for data replication
                 If v_blnReplicate Then

@@ -31,7 +31,7 @@ Partial Module SWResults
 
         Select Case v_lngTableNumber
 
-            Case G_con_intTableContacts, G_con_intTableContactAssociates, 130, 127
+            Case G_con_intTableContacts, G_con_intTableContactAssociates, 130, 127, 1027
 
                 r_blnValid = ValidateContacts(r_objSW, v_blnCheckAll, v_strColumnName, v_strActivity, v_lngTableNumber)
 
@@ -239,7 +239,7 @@ Partial Module SWResults
         ' Private correction and the update stamp happen only on a full check that ended valid.
         ' Single-field checks and failed saves leave them untouched.
         If r_blnValid AndAlso v_blnCheckAll Then
-            If v_lngTableNumber = G_con_intTableContacts Or v_lngTableNumber = 130 Or v_lngTableNumber = 127 Or v_lngTableNumber = G_con_intTableActivities Or v_lngTableNumber = 90 Or v_lngTableNumber = G_con_intTableActivityServices Then
+            If v_lngTableNumber = G_con_intTableContacts Or v_lngTableNumber = 130 Or v_lngTableNumber = 127 Or v_lngTableNumber = 1027 Or v_lngTableNumber = G_con_intTableActivities Or v_lngTableNumber = 90 Or v_lngTableNumber = G_con_intTableActivityServices Then
                 ' This does not fail validation. Private is switched back to "N", the user is
                 ' told, and the save goes on.
                 If Len(Trim(r_objSW.Fields("assignedto").Value)) = 0 And r_objSW.Fields("Private").Value = "Y" Then
