@@ -1,10 +1,12 @@
 Imports System.Reflection
 Imports System.Windows.Forms
+Imports Infragistics.Win.UltraWinGrid
 Imports LorraTia.Results.Framework
 Imports Results
 Imports Xunit
 
-' The contacts' record screen and field dictionary: "Add a Contact" on the default contact screen (1027).
+' The contacts' record screen and field dictionary: "Add a Contact" on the default contact screen (1027), the letters'
+' merge fields of the contacts table (27).
 Public Class ContactJobsTests
     Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
@@ -52,6 +54,43 @@ Public Class ContactJobsTests
             Assert.Equal(New Object() {"Solberg, Ingrid", "ADMIN"}, row.Values.ToArray())
         Finally
             DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Results_Contacts WHERE City = 'Harstad'")
+        End Try
+    End Sub
+    Private Shared Sub Click(c As Control, caption As String)
+        Dim all As Func(Of Control, IEnumerable(Of Control)) = Nothing
+        all = Function(x) (New Control() {x}).Concat(x.Controls.Cast(Of Control)().SelectMany(all))
+        all(c).OfType(Of ToolStrip)().SelectMany(Function(t) t.Items.Cast(Of ToolStripItem)()).First(Function(i) i.Text.Replace("&&", "&") = caption).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub A_letter_merged_for_two_contacts_greets_each_by_first_name()
+        Dim main = Desk.Start()
+        Dim t = Program.G_con_intTableContacts
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9971, 9972)")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, FirstName, AssignedTo, Private, UpdatedOn) VALUES " &
+            "(9971, 'Berg, Sigrid', 'Berg', 'Sigrid', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY), (9972, 'Dahl, Petter', 'Dahl', 'Petter', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
+        Desk.Sql("DELETE FROM SWLetters WHERE LetterID = 9971")
+        Desk.Sql("INSERT INTO SWLetters (LetterID, Tab_LinkID, LetterName, CreatedDate, LastModifiedDate, Template, Private, Owner, Document) VALUES (9971, @t, 'Greeting', '2020-01-01', '2020-01-02', 0, 0, 'ADMIN', @d)",
+            "@t", t, "@d", "<P>Dear <INPUT TYPE='BUTTON' VALUE='{First Name}' TITLE=' SW*" & t & "|1|0|0*' NAME='f1'>,</P>")
+        Try
+            Dim grid = DataCentreTests.Open(main, "My Contacts").GridControl
+            For Each r In grid.BaseGridView.Rows.Cast(Of UltraGridRow)().Where(Function(x) {"9971", "9972"}.Contains(x.Cells("ContactID").Value.ToString()))
+                r.Cells("Checked").Value = True   ' both ticked
+            Next
+            Desk.Run(Sub() Click(grid, "Mail Merge"))
+            Dim letters = main.MdiChildren.OfType(Of LettersForm)().Single()
+            ' (the editor page is found beside the entry assembly: Results.exe in the program, none under the test runner)
+            Dim editor = DirectCast(GetType(LettersForm).GetField("_PinEditWinFormControl1", Any).GetValue(letters), Solberix.Components.Desktop.pinEdit.pinEditWinFormControl)
+            editor.EditorDirectory = AppDomain.CurrentDomain.BaseDirectory
+            editor.Initialize()
+            letters.BaseGridView.ActiveRow = letters.BaseGridView.Rows.Cast(Of UltraGridRow)().Single(Function(r) CStr(r.Cells("LetterID").Value) = "9971")
+            Desk.Run(Sub() Click(letters, "Merge & Print Selected"))   ' "print 2 documents?" answered Yes
+            Assert.Contains("Dear Sigrid,", editor.Text)
+            Assert.Contains("Dear Petter,", editor.Text)
+        Finally
+            DataCentreTests.Close(main)
+            Desk.Sql("DELETE FROM SWLetters WHERE LetterID = 9971") : Desk.Sql("DELETE FROM Results_Activities WHERE ContactID IN (9971, 9972)")
+            Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9971, 9972)")
         End Try
     End Sub
 End Class
