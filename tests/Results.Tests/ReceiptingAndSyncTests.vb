@@ -11,8 +11,7 @@ Public Class ReceiptingAndSyncTests
         Program.Security = New ResultsSecurity()
         Using api = New TSheets.StandIn.TSheetsServer(18224)
             Program.Sys.Configuration.TSheetsBaseUri = api.BaseUri
-            Desk.Sql("DELETE FROM Results_SystemConfiguration")
-            Desk.Sql("INSERT INTO Results_SystemConfiguration (TSheetsClientID, TSheetsToken) VALUES ('client', @t)", "@t", SWUtilities.xx_cryptHigh("token-1"))
+            Desk.Sql("UPDATE Results_SystemConfiguration SET TSheetsClientID = 'client', TSheetsToken = @t", "@t", SWUtilities.xx_cryptHigh("token-1"))
             Desk.Sql("DELETE FROM Lookup_ContactTypes WHERE Code = 'H22TS'")
             Desk.Sql("INSERT INTO Lookup_ContactTypes (Code, QBI_ListToUpdate) VALUES ('H22TS', 'C')")
             Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (22001, 22002, 22003)")
@@ -42,7 +41,7 @@ Public Class ReceiptingAndSyncTests
             Next
             Assert.NotEqual(77, Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT TSheetsID FROM Results_Contacts WHERE ContactID = 22003", Nothing)))
             form.Dispose()
-            Desk.Sql("DELETE FROM Results_SystemConfiguration")
+            Desk.Sql("UPDATE Results_SystemConfiguration SET TSheetsClientID = NULL, TSheetsToken = NULL")
         End Using
     End Sub
 
