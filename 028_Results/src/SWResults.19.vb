@@ -30,6 +30,9 @@ Partial Module SWResults
                 ' Stored in a module-wide field before SaveActivities runs. CInt throws if
                 ' ActivityID is DBNull.
                 G_lngCalendarActivityID = CInt(r_objSW.Fields("ActivityID").Value)
+                ' The activity takes its type's group (the service orders list shows the group 'Services'), as the web's save sets it.
+                DatabaseHelper.Command("UPDATE Results_Activities SET ActivityGroup = (SELECT ActivityGroup FROM Lookup_ActivityTypes WHERE Code = @type) WHERE ActivityID = @id",
+                    New Dictionary(Of String, Object) From {{"@type", r_objSW.Fields("ActivityType").Value}, {"@id", G_lngCalendarActivityID}})
                 SaveActivities(r_objSW, v_strActivity, CShort(v_lngTableNumber))
                 EventController.RaiseDataModified(New DataModifiedArgs("ScreenWizard", CStr(2)))
 

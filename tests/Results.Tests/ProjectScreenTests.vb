@@ -95,4 +95,19 @@ Public Class ProjectScreenTests
             Assert.Equal(New Object() {"Fix boiler", "ADMIN"}, Row("SELECT Description, UpdatedBy FROM Results_Activities WHERE ContactID = 9973"))
         End Sub)
     End Sub
+
+    <Fact>
+    Public Sub A_service_order_added_for_a_contact_shows_in_My_Service_Orders()
+        WithContact(9974, "DELETE FROM Results_Activities WHERE ContactID = 9974; DELETE FROM Lookup_ActivityTypes WHERE Code = 'H31SVC'", Sub(main)
+            Desk.Sql("INSERT INTO Lookup_ActivityTypes (Code, Description, ActivityGroup) VALUES ('H31SVC', 'Boiler service', 'Services')")
+            AddForContact(main, 9974, "Service Order", Sub(ctl)
+                [Set](ctl, "ActivityType", "H31SVC")
+                [Set](ctl, "Description", "Fix boiler")
+                [Set](ctl, "StartDate", Today.AddDays(1))
+                Press(ctl, "cmdSave_Click")
+            End Sub)
+            Dim grid = DataCentreTests.Open(main, "My Service Orders").GridControl.BaseGridView
+            Assert.Equal("Fix boiler", Assert.Single(grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)(), Function(r) r.Cells("ContactID").Value.ToString() = "9974").Cells("Description").Value)
+        End Sub)
+    End Sub
 End Class
