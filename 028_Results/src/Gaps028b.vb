@@ -1,6 +1,6 @@
 ' Members held nowhere in the first commit, written from their callers (issue 20). Where the callers
-' do not show what the routine must do (the QuickBooks request layouts, the congressional data source,
-' the web-only button handler) the plainest form is kept: it leaves the record and the request as they are.
+' do not show what the routine must do (the QuickBooks request layouts, the congressional data source)
+' the plainest form is kept: it leaves the record and the request as they are.
 Imports LorraTia.Results.Framework
 
 Partial Module SWResults
@@ -38,7 +38,34 @@ Partial Module SWResults
     Public Sub SaveDocuments(ByRef r_objSW As clsSW, ByVal v_strActivity As String)
     End Sub
 
+    ''' <summary>The record screens' buttons (those SWResults.22 enables and the others seeded on the screens), as 061's web
+    ''' SWButtonClick dispatches the site's: the links pick a contact, the quote's and the sales order's buttons convert them.</summary>
     Public Sub SWButtonClick(ByVal v_frmParent As Object, ByVal v_lngTableNumber As Integer, ByVal v_strColumnName As String, ByRef r_objSW As clsSW, ByVal v_lngHwnd As Integer)
+        Dim strSQL As String
+        Dim arsQuote As CommonDBLayer.Arrayset = Nothing
+        Select Case v_strColumnName
+            Case "CMD_LINK_CONTACT", "CMD_FIND_CONTACT", "CMD_VENDORID_SEARCH"
+                SelectLinkedRecord(v_lngTableNumber, r_objSW, 41, v_strColumnName, "Results_Contacts")
+            Case "CMD_LINK_CONTACTBILLTO"
+                SelectContactBillTo(r_objSW, v_lngTableNumber)
+            Case "CMD_CONVERT2INVOICE", "CMD_CONVERT2SALESORDER"
+                ' The conversions read the saved quote's row (the screen shows only some of its fields).
+                strSQL = "SELECT * FROM Results_Quotes WHERE QuoteID = " & Val(r_objSW.Fields("QuoteID").Value)
+                If Not Program.CommonDB.OpenArraySet(strSQL, arsQuote) OrElse arsQuote.IsEmptySet Then Exit Sub
+                If v_strColumnName = "CMD_CONVERT2SALESORDER" Then
+                    JavaScriptInterop.ConvertQuote2SalesOrder(arsQuote)
+                ElseIf JavaScriptInterop.ConvertQuote2Invoice(arsQuote) > 0 AndAlso Program.CommonDB.OpenArraySet(strSQL, arsQuote) Then
+                    ' The quote shows the invoice it became.
+                    For Each strField As String In {"ConvertedToInvoiceID", "ConvertedToInvoiceOn", "ConvertedToInvoiceBy"}
+                        r_objSW.Fields(strField).Value = arsQuote.Fields(strField).Value : r_objSW.Fields(strField).Changed = True
+                    Next
+                    RecalcQuotes(True, "", r_objSW, "EDIT", v_lngTableNumber)
+                End If
+            Case "CMD_CONVERT2PO"
+                ConvertQuote2PurchaseOrder(r_objSW, v_frmParent)
+            Case "CMD_CONVERTORDER2INVOICE"
+                ConvertSalesOrder2Invoice(r_objSW.Fields("SalesOrderID").Value, GetSalesOrderStatus(r_objSW.Fields("SalesOrderID").Value))
+        End Select
     End Sub
 
     Public Sub LoadCongressionalData(ByRef r_arsContact As CommonDBLayer.Arrayset, ByVal v_strWhich As String, ByVal v_blnSave As Boolean, ByVal v_blnShow As Boolean)

@@ -878,6 +878,18 @@ Public Class JavaScriptInterop
 
     Public Sub convertQuoteToInvoice(ByVal callback As IJavascriptCallback)
         withSW(Sub(r_objSW As FrameworkSW)
+                   ConvertQuote2Invoice(r_objSW)
+                   If (callback.CanExecute) Then
+                       callback.ExecuteAsync()
+                   End If
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Converts the quote to an invoice with its lines. r_objSW is this screen's quote or, from the record screens'
+    ''' To Invoice button (SWResults.SWButtonClick), the quote's row; returns the invoice's ID (0 when not converted).
+    ''' </summary>
+    Public Shared Function ConvertQuote2Invoice(ByVal r_objSW As Object) As Integer
                    Dim r_strSQL As String
                    Dim r_arrProperties As Arrayset = Nothing
                    Dim r_arrProperties2 As Arrayset = Nothing
@@ -997,14 +1009,23 @@ Public Class JavaScriptInterop
 
                        MsgBox("Invoice " & r_intCounter & " has been added!", vbExclamation, "Conversion to Invoice is Complete")
                    End If
+                   Return r_intCounter
+    End Function
+
+    Public Sub convertQuoteToSalesOrder(ByVal callback As IJavascriptCallback)
+        withSW(Sub(r_objSW As FrameworkSW)
+                   ConvertQuote2SalesOrder(r_objSW)
                    If (callback.CanExecute) Then
                        callback.ExecuteAsync()
                    End If
                End Sub)
     End Sub
 
-    Public Sub convertQuoteToSalesOrder(ByVal callback As IJavascriptCallback)
-        withSW(Sub(r_objSW As FrameworkSW)
+    ''' <summary>
+    ''' Converts the quote to a sales order with its lines. r_objSW is this screen's quote or, from the record screens'
+    ''' To Sales Order button (SWResults.SWButtonClick), the quote's row.
+    ''' </summary>
+    Public Shared Sub ConvertQuote2SalesOrder(ByVal r_objSW As Object)
                    Dim r_strSQL As String
                    Dim r_arrProperties As Arrayset = Nothing
                    Dim r_arrDetail As Arrayset = Nothing
@@ -1110,10 +1131,6 @@ Public Class JavaScriptInterop
 
                        MsgBox("Sales Order " & r_intCounter & " has been added!", vbExclamation, "Conversion is Complete")
                    End If
-                   If (callback.CanExecute) Then
-                       callback.ExecuteAsync()
-                   End If
-               End Sub)
     End Sub
 
     Public Sub convertQuoteToPurchaseOrder(ByVal callback As IJavascriptCallback)

@@ -71,4 +71,44 @@ Public Class QuoteScreenTests
             Desk.Sql("DELETE FROM Results_Products WHERE ProductCode = 'H21Q97'")
         End Try
     End Sub
+
+    ' A field's control on the screen (column 44 of its field array).
+    Private Shared Function Field(ctl As Object, name As String) As Control
+        Dim props = DirectCast(ctl.GetType().GetField("arrFieldProp", Any).GetValue(ctl), Object(,))
+        Return DirectCast(props(Enumerable.Range(0, props.GetLength(0)).First(Function(i) String.Equals(Convert.ToString(props(i, 0)), name, StringComparison.OrdinalIgnoreCase)), 44), Control)
+    End Function
+
+    <Fact>
+    Public Sub A_quote_of_two_lines_becomes_an_invoice_with_its_lines_and_total_and_shows_the_invoice_number()
+        Dim main = Desk.Start()
+        Dim Clean As Action = Sub()
+                                  For Each t In New String() {"Results_QuotesDetail", "Results_Quotes", "Results_OrdersDetail", "Results_Orders", "Results_Contacts"} : Desk.Sql($"DELETE FROM {t} WHERE ContactID = 95953") : Next
+                                  Desk.Sql("DELETE FROM Results_Products WHERE ProductCode LIKE 'H31Q%'")
+                              End Sub
+        Clean()
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, InvTaxRate, InvDiscountRate, UpdatedOn) VALUES (95953, 'Quoted, Quill', 'Quoted', 'ADMIN', 'N', 0, 0, NOW() + INTERVAL 1 DAY)")
+        Desk.Sql("INSERT INTO Results_Products (ProductCode, ProductDescription, Price, Taxable) VALUES ('H31QA', 'Setup', 50, 'N'), ('H31QB', 'Support', 30, 'N')")
+        Program.Sys.LIC_TypeCode = "PRO"   ' the edition that the To Invoice button asks for
+        Dim shown As String = Nothing
+        Try
+            AddForContact(main, 95953, "Quote", Sub(ctl)
+                Press(ctl, "cmdSave_Click")
+                Desk.Sql("INSERT INTO Results_QuotesDetail (QuotesDetailID, QuoteID, ContactID, PrintSequence, ProductCode, Description, QtyOrdered, UnitPrice, TotalPrice, TaxAmount, Taxable, DiscountRate) " &
+                    "SELECT 95953 + n, QuoteID, 95953, n, ELT(n, 'H31QA', 'H31QB'), ELT(n, 'Setup day', 'Support hour'), ELT(n, 2, 1), ELT(n, 50, 30), ELT(n, 100, 30), 0, 'N', 0 FROM Results_Quotes, (SELECT 1 AS n UNION SELECT 2) k WHERE ContactID = 95953")
+                Dim button = DirectCast(Field(ctl, "CMD_CONVERT2INVOICE"), Button)
+                Assert.True(button.Enabled)
+                button.PerformClick()   ' its question answered Yes
+                shown = Field(ctl, "LBL_CONVERTEDTOINVOICE").Text
+            End Sub)
+            Dim invoice = Row("SELECT InvoiceID, InvoiceAmount FROM Results_Orders WHERE ContactID = 95953")
+            Assert.Equal(130D, Convert.ToDecimal(invoice(1)))
+            Assert.Equal(New Object() {"H31QA", "Setup day", 2.0, 100D, "H31QB", "Support hour", 1.0, 30D},
+                LorraTia.Results.Framework.DatabaseHelper.Read("SELECT ProductCode, Description, QtyOrdered, TotalPrice FROM Results_OrdersDetail WHERE InvoiceID = " & invoice(0).ToString() & " ORDER BY PrintSequence", Nothing).SelectMany(Function(r) r.Values).ToArray())
+            Assert.Equal(Convert.ToInt32(invoice(0)), Convert.ToInt32(Row("SELECT ConvertedToInvoiceID FROM Results_Quotes WHERE ContactID = 95953")(0)))
+            Assert.StartsWith("Converted To Invoice # " & invoice(0).ToString(), shown)
+        Finally
+            Program.Sys.LIC_TypeCode = Nothing
+            DataCentreTests.Close(main) : Clean()
+        End Try
+    End Sub
 End Class
