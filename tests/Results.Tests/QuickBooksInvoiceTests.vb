@@ -50,4 +50,36 @@ Public Class QuickBooksInvoiceTests
         Assert.Equal("", Convert.ToString(rows(1)("QBI_TxnID")))
         Assert.DoesNotContain(Qb("<InvoiceQueryRq requestID=""1""></InvoiceQueryRq>").Descendants("Memo"), Function(m) m.Value.Contains("22302"))
     End Sub
+
+    ' A first export (no export date yet: the date it starts from) ticks "Activate inactive items" by itself, so the items
+    ' QuickBooks holds inactive are set active for the export and back (XML\qry_ProductSelectInactive).
+    <Fact>
+    Public Sub A_first_invoice_export_activates_the_inactive_items_and_runs_through()
+        Company("h31i", "QBI_LastInvoiceExportDate", "01/01/1980")
+        Dim tag = "H31I" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim cust = Id("<CustomerAddRq><CustomerAdd><Name>Gil Gray " & tag & "</Name></CustomerAdd></CustomerAddRq>")
+        Dim item = Id("<ItemServiceAddRq><ItemServiceAdd><Name>" & tag & "</Name><IsActive>false</IsActive></ItemServiceAdd></ItemServiceAddRq>")
+        Desk.Sql("DELETE FROM Results_Products WHERE ProductCode LIKE 'H31I%'")
+        Desk.Sql("INSERT INTO Results_Products (ProductCode, ProductDescription, Discontinued, QBI_ListID) VALUES (@a, 'Old kit', 'Y', @l)", "@a", tag, "@l", item)
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 31051")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, QBI_ListID) VALUES (31051, 'Gil Gray', @c)", "@c", cust)
+        Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID = 31051")
+        Desk.Sql("INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, InvoiceAmount, UpdatedOn) VALUES (31051, 31051, @d, 40, @now)", "@d", System.DateTime.Today, "@now", System.DateTime.Now)
+        Desk.Sql("DELETE FROM Results_OrdersDetail WHERE InvoiceID = 31051")
+        Desk.Sql("INSERT INTO Results_OrdersDetail (OrdersDetailID, InvoiceID, PrintSequence, ProductCode, Description, QtyShipped, TotalPrice, DiscountRate) VALUES (31051, 31051, 1, @a, 'Old kit', 1, 40, 0)", "@a", tag)
+        Desk.Seen.Clear()
+
+        Dim hub = New QBIDesktopForm()
+        Run(Sub() hub.cmdExportInvoices_Click(hub.cmdExportInvoices, EventArgs.Empty), "QBIExportInvoicesForm",
+            Sub(f)
+                Assert.True(DirectCast([Get](f, "chkProdActivation"), System.Windows.Forms.CheckBox).Checked)
+                Export(f, "cmdLoadInvoices", Function(r) r.SubItems(1).Text = "31051")
+            End Sub)
+
+        Assert.DoesNotContain(Desk.Seen, Function(s) s.Contains("find file") OrElse s.Contains("Exception") OrElse s.Contains("Object reference"))
+        Dim txn = Convert.ToString(DatabaseHelper.ReadScalar("SELECT QBI_TxnID FROM Results_Orders WHERE InvoiceID = 31051", Nothing))
+        Dim inv = Qb("<InvoiceQueryRq requestID=""1""></InvoiceQueryRq>").Descendants("InvoiceRet").Single(Function(i) i.Element("TxnID").Value = txn)
+        Assert.Equal(item, inv.Element("InvoiceLineRet").Element("ItemRef").Element("ListID").Value)
+        Assert.Equal("false", Qb("<ItemQueryRq requestID=""1""><ListID>" & item & "</ListID></ItemQueryRq>").Descendants("IsActive").Single().Value)
+    End Sub
 End Class
