@@ -17,8 +17,6 @@ Public Class ConstantContactTests
         Desk.Sql("DELETE FROM Results_ContactCategories WHERE CategoryCode = 'H22C' OR CategoryID IN (22031, 22032)")
         Desk.Sql("INSERT INTO Results_ContactCategories (CategoryID, ContactID, AssociateID, CategoryCode) VALUES (22031, 22031, 0, 'H22C'), (22032, 22032, 0, 'H22C')")
         Using cc = New ConstantContact.StandIn.ConstantContactServer(18227, "h22c", "pw")
-            ' The code reads each answer to its end and never closes it: .NET then frees the connection, Mono only when the answer is collected.
-            System.Net.ServicePointManager.FindServicePoint(New Uri(cc.BaseUri)).ConnectionLimit = 20
             Dim cfg = Program.Sys.Configuration
             cfg.CCBaseUri = cc.BaseUri : cfg.CCUserName = "h22c" : cfg.CCPassword = SWUtilities.xx_cryptHigh("pw")
             cc.AddList("Autumn News") : cc.AddList("Winter News")
@@ -46,6 +44,32 @@ Public Class ConstantContactTests
             Assert.Contains("will be automatically created", seen)
             Assert.Contains("not able to connect to your Constant Contact account", seen)
             Assert.Equal(3, cc.Lists.Count)
+            f.Close() : f.Dispose()
+        End Using
+    End Sub
+
+    ' More requests than the two connections a host gets: each answer is closed, so the later requests find one free.
+    <Fact>
+    Public Sub A_groups_members_with_e_mail_addresses_are_added_to_a_new_list()
+        Desk.Begin()
+        Program.Security = New ResultsSecurity()
+        Desk.Sql("DELETE FROM Lookup_ContactCategoryCodes WHERE Code = 'H31C'")
+        Desk.Sql("INSERT INTO Lookup_ContactCategoryCodes (Code, Description, ConstContCampaign, AddedBy, AddedOn, UpdatedBy, UpdatedOn) VALUES ('H31C', 'Summer mailing', 'Summer News', 'ADMIN', NOW(), 'ADMIN', NOW())")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (31101, 31102, 31103)")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, FirstName, LastName, EMail) VALUES " &
+            "(31101, 'Cy Day', 'Cy', 'Day', 'cy@example.com'), (31102, 'Di Eng', 'Di', 'Eng', 'di@example.com'), (31103, 'Ed Fox', 'Ed', 'Fox', '')")
+        Desk.Sql("DELETE FROM Results_ContactCategories WHERE CategoryCode = 'H31C' OR CategoryID IN (31101, 31102, 31103)")
+        Desk.Sql("INSERT INTO Results_ContactCategories (CategoryID, ContactID, AssociateID, CategoryCode) VALUES (31101, 31101, 0, 'H31C'), (31102, 31102, 0, 'H31C'), (31103, 31103, 0, 'H31C')")
+        Using cc = New ConstantContact.StandIn.ConstantContactServer(18233, "h31c", "pw")
+            Dim cfg = Program.Sys.Configuration
+            cfg.CCBaseUri = cc.BaseUri : cfg.CCUserName = "h31c" : cfg.CCPassword = SWUtilities.xx_cryptHigh("pw")
+            Dim f = New ConstantContactForm()
+            Desk.Run(Sub() f.Show())
+            Desk.Run(Sub() f.cboList.Value = "H31C")
+            Desk.Run(Sub() f.tbcListMgmt.SelectedIndex = 1)
+            Desk.Run(Sub() Desk.Call(f, "cmdExpListToCC_Click", Nothing, EventArgs.Empty))
+            Dim list = cc.Lists.Single(Function(l) l.Value.Name = "Summer News")
+            Assert.Equal({"cy@example.com", "di@example.com"}, list.Value.Members.OrderBy(Function(m) m))
             f.Close() : f.Dispose()
         End Using
     End Sub
