@@ -92,15 +92,11 @@ Public Class DataCentreSearchTests
     Public Sub Contacts_named_search_lists_the_contacts_that_meet_its_saved_condition()
         Dim t = Program.G_con_intTableContacts
         Dim main = StartWithContacts()
-        Desk.Sql("DELETE FROM RefParent WHERE Tab_LinkID = @t", "@t", t)
-        Desk.Sql("DELETE FROM RefColumn WHERE Tab_LinkID = @t", "@t", t)
         Desk.Sql("DELETE FROM QBProperties WHERE RowID = 9801")
         Desk.Sql("DELETE FROM QBWhere WHERE QBProperties_RowID = 9801")
-        Desk.Sql("INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (@t, 'Results_Contacts', 'Contacts')", "@t", t)
-        Desk.Sql("INSERT INTO RefColumn (Tab_LinkID, Col_ID, CName, SLabel, Description, CType, Reference, QBField, Visible, CCombo, Tab, TabIndex) VALUES (@t, 1, 'City', 'City', 'City', 'C', 'N', 'N', 'Y', 'N', 1, 1)", "@t", t)
         Desk.Sql("INSERT INTO QBProperties (RowID, ScreenNum, QueryID, QueryType, QBTemp) VALUES (9801, @t, 'In Lille h21g', 'S', 0)", "@t", t)
         Desk.Sql("INSERT INTO QBWhere (ScreenNum, QBProperties_RowID, QueryType, FieldOrder, Tab_LinkID, Col_ID, FieldType, FieldName, Operation, Operator, BeginGroup, EndGroup, StringValue) " &
-            "VALUES (@t, 9801, 'S', 1, @t, 1, 'C', 'City', '=', '', 0, 0, 'Lille h21g')", "@t", t)
+            "VALUES (@t, 9801, 'S', 1, @t, 7, 'C', 'City', '=', '', 0, 0, 'Lille h21g')", "@t", t)
         Try
             Dim dc = DataCentreTests.Open(main, "Advanced / Named Search...")
             ' (the advanced pane is brought up 50 ms after the form's start, from a worker thread: the user waits for it)
@@ -118,8 +114,6 @@ Public Class DataCentreSearchTests
             DataCentreTests.Close(main)
             Desk.Sql("DELETE FROM QBWhere WHERE QBProperties_RowID = 9801")
             Desk.Sql("DELETE FROM QBProperties WHERE RowID = 9801")
-            Desk.Sql("DELETE FROM RefColumn WHERE Tab_LinkID = @t", "@t", t)
-            Desk.Sql("DELETE FROM RefParent WHERE Tab_LinkID = @t", "@t", t)
             Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9801, 9802, 9803)")
         End Try
     End Sub

@@ -111,10 +111,6 @@ Public Class OfficeJobsTests
         Dim main = Desk.Start()
         Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9961")
         Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, FirstName, AssignedTo, Private, UpdatedOn) VALUES (9961, 'Merge, Lea', 'Merge', 'Lea', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
-        Desk.Sql("DELETE FROM RefParent WHERE Tab_LinkID = @t", "@t", Program.G_con_intTableContacts)
-        Desk.Sql("DELETE FROM RefColumn WHERE Tab_LinkID = @t", "@t", Program.G_con_intTableContacts)
-        Desk.Sql("INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (@t, 'Results_Contacts', 'Contacts')", "@t", Program.G_con_intTableContacts)
-        Desk.Sql("INSERT INTO RefColumn (Tab_LinkID, Col_ID, CName, SLabel, Description, CType, Reference, QBField, Visible, CCombo, Tab, TabIndex) VALUES (@t, 1, 'FirstName', 'First Name', 'First Name', 'C', 'N', 'N', 'Y', 'N', 1, 1)", "@t", Program.G_con_intTableContacts)
         Desk.Sql("DELETE FROM SWLetters WHERE LetterID = 9961")
         Desk.Sql("INSERT INTO SWLetters (LetterID, Tab_LinkID, LetterName, CreatedDate, LastModifiedDate, Template, Private, Owner, Document) VALUES (9961, @t, 'Greeting h21e', '2020-01-01', '2020-01-02', 0, 0, 'ADMIN', @d)",
             "@t", Program.G_con_intTableContacts, "@d", "<P>Dear <INPUT TYPE='BUTTON' VALUE='{First Name}' TITLE=' SW*" & Program.G_con_intTableContacts & "|1|0|0*' NAME='f1'>,</P>")
@@ -131,8 +127,6 @@ Public Class OfficeJobsTests
             DataCentreTests.Close(main)
             Desk.Sql("DELETE FROM SWLetters WHERE LetterID = 9961")
             Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9961")
-            Desk.Sql("DELETE FROM RefColumn WHERE Tab_LinkID = @t", "@t", Program.G_con_intTableContacts)
-            Desk.Sql("DELETE FROM RefParent WHERE Tab_LinkID = @t", "@t", Program.G_con_intTableContacts)
         End Try
     End Sub
 
@@ -142,10 +136,6 @@ Public Class OfficeJobsTests
         Dim table As Integer = Program.G_con_intTableContacts
         Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9962")
         Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, FirstName, AssignedTo, Private, UpdatedOn) VALUES (9962, 'Props, Pia', 'Props', 'Pia', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
-        Desk.Sql("DELETE FROM RefParent WHERE Tab_LinkID = @t", "@t", table)
-        Desk.Sql("DELETE FROM RefColumn WHERE Tab_LinkID = @t", "@t", table)
-        Desk.Sql("INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (@t, 'Results_Contacts', 'Contacts')", "@t", table)
-        Desk.Sql("INSERT INTO RefColumn (Tab_LinkID, Col_ID, CName, SLabel, Description, CType, Reference, QBField, Visible, CCombo, Tab, TabIndex) VALUES (@t, 1, 'FirstName', 'First Name', 'Given', 'C', 'N', 'N', 'Y', 'N', 1, 1)", "@t", table)
         Desk.Sql("DELETE FROM SWLetters WHERE LetterName = 'Welcome h21e'")
         Dim handled = New HashSet(Of Form)()
         Try
@@ -172,7 +162,7 @@ Public Class OfficeJobsTests
                                                                                                  Dim m = DirectCast(f, MergeFieldsForm)
                                                                                                  If handled.Add(f) Then
                                                                                                      m.BeginInvoke(New Action(Sub()
-                                                                                                                                  m.lstFields.SelectedIndex = m.lstFields.FindStringExact("First Name (Given)")
+                                                                                                                                  m.lstFields.SelectedIndex = m.lstFields.FindStringExact("First Name (First Name)")
                                                                                                                                   m.cmdOK.PerformClick()
                                                                                                                               End Sub))
                                                                                                  End If
@@ -181,14 +171,12 @@ Public Class OfficeJobsTests
             Desk.Run(Sub() Click(letters, "Save"))
             Dim row = DatabaseHelper.Read("SELECT Tab_LinkID, Owner, Document FROM SWLetters WHERE LetterName = 'Welcome h21e'", Nothing).Single()
             Assert.Equal(table & " ADMIN", $"{row("Tab_LinkID")} {row("Owner")}")
-            Assert.Contains("{First Name (Given)}", DirectCast(row("Document"), String))
+            Assert.Contains("{First Name (First Name)}", DirectCast(row("Document"), String))
             Assert.Contains("SW*" & table & "|1|0|0*", DirectCast(row("Document"), String))
         Finally
             DataCentreTests.Close(main)
             Desk.Sql("DELETE FROM SWLetters WHERE LetterName = 'Welcome h21e'")
             Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9962")
-            Desk.Sql("DELETE FROM RefColumn WHERE Tab_LinkID = @t", "@t", table)
-            Desk.Sql("DELETE FROM RefParent WHERE Tab_LinkID = @t", "@t", table)
         End Try
     End Sub
 End Class
