@@ -57,7 +57,9 @@ Partial Public Class NotifyStaff
 
                 For Each fui As Telerik.Web.UI.GridDataItem In Me.RadGrid1.SelectedItems
                     Try
-
+                        Dim intTSheetsIDs(2, 2) As Integer
+                        intTSheetsIDs(1, 1) = CInt(fui("TSheetsID").Text)
+                        TSheets.SendNotifications(strMessage, intTSheetsIDs, dtDateTime)
                     Catch ex As Exception
                         ' The <br/> puts each message on its own line in the error label.
                         strError = strError & ex.Message & "<br/>"

@@ -179,8 +179,8 @@ namespace Telerik.Web.UI
         internal override bool CanFilter { get { return false; } }
         public override void InitializeCell(TableCell cell, GridDataItem item)
         {
+            // A click on the box also reaches the row's select script: the grid's hidden field hands on the selection.
             var box = new CheckBox { ID = "Select", Checked = item.Selected, AutoPostBack = true };
-            box.CheckedChanged += (s, e) => item.Selected = ((CheckBox)s).Checked;
             cell.Controls.Add(box);
         }
     }

@@ -17,6 +17,7 @@ Public Class PagesSite
     ReadOnly dir As String
     ReadOnly sql As New SqlServerStandIn.TdsServer(0) ' the grid pages' SQL Server
     Public ReadOnly Geo As Geocoding.StandIn.GeocodingServer
+    Public ReadOnly TSheetsApi As TSheets.StandIn.TSheetsServer
 
     Public Sub New()
         Dim root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."))
@@ -30,6 +31,9 @@ Public Class PagesSite
         l = New TcpListener(IPAddress.Loopback, 0) : l.Start() : Dim geoPort As Integer = DirectCast(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
         Geo = New Geocoding.StandIn.GeocodingServer(geoPort)   ' the geocoding service, where the site's GeocodingUrl points
         File.WriteAllText(Path.Combine(dir, "web.config"), File.ReadAllText(Path.Combine(dir, "web.config")).Replace("http://127.0.0.1:2527/maps/api/geocode/json", Geo.Url))
+        l = New TcpListener(IPAddress.Loopback, 0) : l.Start() : Dim tsPort As Integer = DirectCast(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
+        TSheetsApi = New TSheets.StandIn.TSheetsServer(tsPort)
+        File.AppendAllText(ini, vbCrLf & "TSHEETS_BASEURI=" & TSheetsApi.BaseUri & vbCrLf)   ' the site's TSheets client, at the stand-in
         Directory.CreateDirectory(Path.Combine(dir, "temp")) ' ErrorLog's temp/WebErrorLog.log
         Dim photos = Directory.CreateDirectory(Path.Combine(dir, "attachments"))  ' the documents page's folder, by the name it uses
         symlink(photos.FullName, dir & "/C:\Projects\ResultsData\_Attachments\A202")
@@ -46,7 +50,7 @@ Public Class PagesSite
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        sql.Dispose() : Geo.Dispose()
+        sql.Dispose() : Geo.Dispose() : TSheetsApi.Dispose()
         Try
             host.Kill() : host.WaitForExit() : Directory.Delete(dir, True)
         Catch
@@ -221,6 +225,19 @@ Public Class SitePagesTests
         Dim html = [Get]("NotifyStaff.aspx", UserString("admin", "results"))
         Assert.Matches(">7<(.|" & vbLf & ")*>Admin User<(.|" & vbLf & ")*>admin@localhost<", html)
         Assert.DoesNotContain(">Jane", html)
+    End Sub
+
+    <Fact>
+    Public Sub NotifyStaffSendsTheMessageToTheSelectedUsers()
+        Sql("DELETE FROM Results_SystemConfiguration", $"INSERT INTO Results_SystemConfiguration (TSheetsClientID, TSheetsToken) VALUES ('{Utility.xx_cryptHigh("client")}', '{Utility.xx_cryptHigh("token-1")}')",
+            "UPDATE SecUsers SET TSheetsID = 7 WHERE UserID = 'Admin'", "UPDATE SecUsers SET TSheetsID = 8 WHERE UserID = 'JDoe'")
+        Dim page = "NotifyStaff.aspx?" & UserString("admin", "results")
+        Dim html = [Get](page, "")
+        Dim send = Function(rows As String) Post(page, AllFields(html, "ctl00$ContentPlaceHolder1$RadGrid1", rows, "ctl00$ContentPlaceHolder1$txtMessage", "Timesheets due", "ctl00$ContentPlaceHolder1$btnSend", "Send"))
+        Assert.Contains("No users were selected to notify.", send(""))
+        send("0,1")   ' the two rows clicked
+        Sql("DELETE FROM Results_SystemConfiguration")
+        Assert.Equal({"7 Timesheets due", "8 Timesheets due"}, site.TSheetsApi.List("notifications").Values.Select(Function(n) $"{n("user_id")} {n("message")}").OrderBy(Function(n) n))
     End Sub
 
     <Fact>
