@@ -381,6 +381,22 @@ Public Class SitePagesTests
     End Sub
 
     <Fact>
+    Public Sub RecurrenceGeneratesAWeeklySeriesPostedAsABrowserPostsIt()
+        DataCenterRows()
+        Sql("DELETE FROM Lookup_ActivityDurations", "INSERT INTO Lookup_ActivityDurations (TimeDuration, TimeDisplay) VALUES (30, '30 minutes'), (60, '1 hour')",
+            "UPDATE Results_Activities SET StartDate = '2026-12-07', StartDateTime = '2026-12-07 09:00', StartTime = '9:00 AM' WHERE ActivityID = 99001")
+        Dim page = "Recurrence.aspx?ActivityID=99001&" & UserString("admin", "results")
+        ' A Monday's activity. Only the radio groups with a ticked button are posted: Weekly is clicked, then End After 4 and Generate.
+        Dim html = Post(page, AllFields([Get](page, ""), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$optWeekly", "ctl00$ContentPlaceHolder1$PICK", "optWeekly"))
+        html = Post(page, AllFields(html, "ctl00$ContentPlaceHolder1$END", "optEndAfter", "ctl00$ContentPlaceHolder1$intRangeOccurences", "4", "ctl00$ContentPlaceHolder1$btnGenerate", "Generate"))
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("2026-12-07,2026-12-14,2026-12-21,2026-12-28", New OdbcCommand("SELECT GROUP_CONCAT(DATE(StartDate) ORDER BY StartDate) FROM Results_Activities WHERE RecurrenceID > 0 AND RecurrenceID = " &
+                "(SELECT RecurrenceID FROM Results_Activities WHERE ActivityID = 99001)", db).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GeocodingCountsTheContactsByStatus()
         Sql("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Lookup_GeocodeStatus", "DELETE FROM Results_SystemConfiguration",
             "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('')",
