@@ -434,6 +434,32 @@ Public Class SitePagesTests
     End Sub
 
     <Fact>
+    Public Sub GeocodingStartsFromThePagesButtonAndMarksTheUnknownAddress()
+        site.Geo.Add("Church St Springfield", 39.78, -89.65)
+        Sql("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Lookup_GeocodeStatus", "DELETE FROM Results_SystemConfiguration",
+            "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('')", "INSERT INTO Lookup_GeocodeStatus (GeocodeStatusID, Description) VALUES (2, 'ZERO_RESULTS')",
+            "INSERT INTO Results_Contacts (ContactID, DisplayName, AddressLine1, City, GeocodeStatusID) VALUES (99001, 'Hall Church', '1 Church St', 'Springfield', 0), (99002, 'Vicarage', '2 Mill Rd', 'Atlantis', 0)")
+        Dim page = "Geocoding.aspx?" & UserString("admin", "results")
+        Dim html = [Get](page, "")
+        Dim start = Regex.Match(html, "<input type=""submit"" name=""([^""]+)"" value=""Start Geocoding Process""")
+        Dim before = html.Substring(0, start.Index)
+        Assert.True(start.Success AndAlso Regex.Matches(before, "<script").Count = Regex.Matches(before, "</script>").Count)   ' a button a browser shows
+        html = Post(page, AllFields(html, start.Groups(1).Value, "Start Geocoding Process"))
+        Dim i As Integer = 0
+        Do While i < 120 AndAlso Not html.Contains("Geocoding Completed.")   ' the page's timer, until the worker is done
+            Thread.Sleep(500)
+            html = Post(page, AllFields(html, "__EVENTTARGET", "ctl00$ContentPlaceHolder1$TimerKeepAlive"))
+            i += 1
+        Loop
+        Sql("DELETE FROM Results_SystemConfiguration")
+        Assert.Matches(">ZERO_RESULTS<[^Z]*>Vicarage<", html)   ' not found
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("1 39.78 -89.65,2", New OdbcCommand("SELECT GROUP_CONCAT(CONCAT_WS(' ', GeocodeStatusID, ROUND(Latitude, 2), ROUND(Longitude, 2)) ORDER BY ContactID) FROM Results_Contacts", db).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GeocodingSavesTheAPIKeyOfferedForALargeBatch()
         Sql("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Results_SystemConfiguration", "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('')",
             "INSERT INTO Results_Contacts (ContactID, GeocodeStatusID) SELECT seq, 0 FROM seq_1_to_2501")   ' over 2500 records to geocode
