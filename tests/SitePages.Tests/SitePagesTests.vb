@@ -17,6 +17,7 @@ Public Class PagesSite
     ReadOnly dir As String
     ReadOnly sql As New SqlServerStandIn.TdsServer(0) ' the grid pages' SQL Server
     Public ReadOnly Geo As Geocoding.StandIn.GeocodingServer
+    Public ReadOnly TSheetsApi As TSheets.StandIn.TSheetsServer
 
     Public Sub New()
         Dim root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."))
@@ -30,6 +31,9 @@ Public Class PagesSite
         l = New TcpListener(IPAddress.Loopback, 0) : l.Start() : Dim geoPort As Integer = DirectCast(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
         Geo = New Geocoding.StandIn.GeocodingServer(geoPort)   ' the geocoding service, where the site's GeocodingUrl points
         File.WriteAllText(Path.Combine(dir, "web.config"), File.ReadAllText(Path.Combine(dir, "web.config")).Replace("http://127.0.0.1:2527/maps/api/geocode/json", Geo.Url))
+        l = New TcpListener(IPAddress.Loopback, 0) : l.Start() : Dim tsPort As Integer = DirectCast(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
+        TSheetsApi = New TSheets.StandIn.TSheetsServer(tsPort)
+        File.AppendAllText(ini, vbCrLf & "TSHEETS_BASEURI=" & TSheetsApi.BaseUri & vbCrLf)   ' the site's TSheets client, at the stand-in
         Directory.CreateDirectory(Path.Combine(dir, "temp")) ' ErrorLog's temp/WebErrorLog.log
         Dim photos = Directory.CreateDirectory(Path.Combine(dir, "attachments"))  ' the documents page's folder, by the name it uses
         symlink(photos.FullName, dir & "/C:\Projects\ResultsData\_Attachments\A202")
@@ -46,7 +50,7 @@ Public Class PagesSite
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        sql.Dispose() : Geo.Dispose()
+        sql.Dispose() : Geo.Dispose() : TSheetsApi.Dispose()
         Try
             host.Kill() : host.WaitForExit() : Directory.Delete(dir, True)
         Catch
@@ -224,6 +228,19 @@ Public Class SitePagesTests
     End Sub
 
     <Fact>
+    Public Sub NotifyStaffSendsTheMessageToTheSelectedUsers()
+        Sql("DELETE FROM Results_SystemConfiguration", $"INSERT INTO Results_SystemConfiguration (TSheetsClientID, TSheetsToken) VALUES ('{Utility.xx_cryptHigh("client")}', '{Utility.xx_cryptHigh("token-1")}')",
+            "UPDATE SecUsers SET TSheetsID = 7 WHERE UserID = 'Admin'", "UPDATE SecUsers SET TSheetsID = 8 WHERE UserID = 'JDoe'")
+        Dim page = "NotifyStaff.aspx?" & UserString("admin", "results")
+        Dim html = [Get](page, "")
+        Dim send = Function(rows As String) Post(page, AllFields(html, "ctl00$ContentPlaceHolder1$RadGrid1", rows, "ctl00$ContentPlaceHolder1$txtMessage", "Timesheets due", "ctl00$ContentPlaceHolder1$btnSend", "Send"))
+        Assert.Contains("No users were selected to notify.", send(""))
+        send("0,1")   ' the two rows clicked
+        Sql("DELETE FROM Results_SystemConfiguration")
+        Assert.Equal({"7 Timesheets due", "8 Timesheets due"}, site.TSheetsApi.List("notifications").Values.Select(Function(n) $"{n("user_id")} {n("message")}").OrderBy(Function(n) n))
+    End Sub
+
+    <Fact>
     Public Sub AQuoteIsConvertedToAnInvoice()
         DataCenterRows()
         Dim us = UserString("admin", "results")
@@ -364,6 +381,22 @@ Public Class SitePagesTests
     End Sub
 
     <Fact>
+    Public Sub RecurrenceGeneratesAWeeklySeriesPostedAsABrowserPostsIt()
+        DataCenterRows()
+        Sql("DELETE FROM Lookup_ActivityDurations", "INSERT INTO Lookup_ActivityDurations (TimeDuration, TimeDisplay) VALUES (30, '30 minutes'), (60, '1 hour')",
+            "UPDATE Results_Activities SET StartDate = '2026-12-07', StartDateTime = '2026-12-07 09:00', StartTime = '9:00 AM' WHERE ActivityID = 99001")
+        Dim page = "Recurrence.aspx?ActivityID=99001&" & UserString("admin", "results")
+        ' A Monday's activity. Only the radio groups with a ticked button are posted: Weekly is clicked, then End After 4 and Generate.
+        Dim html = Post(page, AllFields([Get](page, ""), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$optWeekly", "ctl00$ContentPlaceHolder1$PICK", "optWeekly"))
+        html = Post(page, AllFields(html, "ctl00$ContentPlaceHolder1$END", "optEndAfter", "ctl00$ContentPlaceHolder1$intRangeOccurences", "4", "ctl00$ContentPlaceHolder1$btnGenerate", "Generate"))
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("2026-12-07,2026-12-14,2026-12-21,2026-12-28", New OdbcCommand("SELECT GROUP_CONCAT(DATE(StartDate) ORDER BY StartDate) FROM Results_Activities WHERE RecurrenceID > 0 AND RecurrenceID = " &
+                "(SELECT RecurrenceID FROM Results_Activities WHERE ActivityID = 99001)", db).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GeocodingCountsTheContactsByStatus()
         Sql("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Lookup_GeocodeStatus", "DELETE FROM Results_SystemConfiguration",
             "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('')",
@@ -397,6 +430,32 @@ Public Class SitePagesTests
             db.Open()
             Assert.Equal("1,2", New OdbcCommand("SELECT GROUP_CONCAT(GeocodeStatusID ORDER BY ContactID) FROM Results_Contacts", db).ExecuteScalar())
             Assert.Equal(-89.65, Convert.ToDouble(New OdbcCommand("SELECT Longitude FROM Results_ContactAssociates WHERE GeocodeStatusID = 1", db).ExecuteScalar()), 4)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GeocodingStartsFromThePagesButtonAndMarksTheUnknownAddress()
+        site.Geo.Add("Church St Springfield", 39.78, -89.65)
+        Sql("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Lookup_GeocodeStatus", "DELETE FROM Results_SystemConfiguration",
+            "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('')", "INSERT INTO Lookup_GeocodeStatus (GeocodeStatusID, Description) VALUES (2, 'ZERO_RESULTS')",
+            "INSERT INTO Results_Contacts (ContactID, DisplayName, AddressLine1, City, GeocodeStatusID) VALUES (99001, 'Hall Church', '1 Church St', 'Springfield', 0), (99002, 'Vicarage', '2 Mill Rd', 'Atlantis', 0)")
+        Dim page = "Geocoding.aspx?" & UserString("admin", "results")
+        Dim html = [Get](page, "")
+        Dim start = Regex.Match(html, "<input type=""submit"" name=""([^""]+)"" value=""Start Geocoding Process""")
+        Dim before = html.Substring(0, start.Index)
+        Assert.True(start.Success AndAlso Regex.Matches(before, "<script").Count = Regex.Matches(before, "</script>").Count)   ' a button a browser shows
+        html = Post(page, AllFields(html, start.Groups(1).Value, "Start Geocoding Process"))
+        Dim i As Integer = 0
+        Do While i < 120 AndAlso Not html.Contains("Geocoding Completed.")   ' the page's timer, until the worker is done
+            Thread.Sleep(500)
+            html = Post(page, AllFields(html, "__EVENTTARGET", "ctl00$ContentPlaceHolder1$TimerKeepAlive"))
+            i += 1
+        Loop
+        Sql("DELETE FROM Results_SystemConfiguration")
+        Assert.Matches(">ZERO_RESULTS<[^Z]*>Vicarage<", html)   ' not found
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("1 39.78 -89.65,2", New OdbcCommand("SELECT GROUP_CONCAT(CONCAT_WS(' ', GeocodeStatusID, ROUND(Latitude, 2), ROUND(Longitude, 2)) ORDER BY ContactID) FROM Results_Contacts", db).ExecuteScalar())
         End Using
     End Sub
 
