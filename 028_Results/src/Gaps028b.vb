@@ -14,6 +14,13 @@ Partial Module SWResults
 
     Public Sub RecalcActivities(ByVal v_blnCheckAll As Boolean, ByVal v_strColumnName As String, ByRef r_objSW As clsSW, ByVal v_strActivity As String, ByVal v_lngTableNumber As Integer)
         If v_strActivity = "ADD" AndAlso v_strColumnName = "ACTIVITYTYPE" AndAlso Not v_blnCheckAll Then DefaultActivities(r_objSW, True, False, v_lngTableNumber)
+        ' StartDateTime/EndDateTime follow the date, time and duration fields (as 030's web version): the changed
+        ' field's, or all of them (from DurationTotal) on the full check of a record being added or edited.
+        If Not v_blnCheckAll Then
+            SynchDateTimeFlds(r_objSW, v_strColumnName)
+        ElseIf v_strActivity = "ADD" OrElse v_strActivity = "EDIT" Then
+            SynchDateTimeFlds(r_objSW, "DURATIONTOTAL")
+        End If
     End Sub
 
     Public Sub RecalcProjectTracking(ByVal v_blnCheckAll As Boolean, ByVal v_strColumnName As String, ByRef r_objSW As clsSW, ByVal v_strActivity As String, ByVal v_lngTableNumber As Integer)
