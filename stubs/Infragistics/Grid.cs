@@ -741,7 +741,10 @@ namespace Infragistics.Win.UltraWinGrid
 
     public class UltraGridBase : Control, ISupportInitialize
     {
-        internal readonly DataGridView View = new DataGridView
+        // The WinForms view, which leaves a cell whose column went from the bound table (the table rebuilt under the
+        // active cell) without the cell's leave event, as the grid does: Mono's would fail on that column.
+        internal class GridView : DataGridView { protected override void OnCellLeave(DataGridViewCellEventArgs e) { if (e.ColumnIndex >= 0) base.OnCellLeave(e); } }
+        internal readonly DataGridView View = new GridView
         {
             Dock = DockStyle.Fill, AllowUserToAddRows = false, AllowUserToDeleteRows = false, RowHeadersVisible = false,
             SelectionMode = DataGridViewSelectionMode.FullRowSelect, BackgroundColor = SystemColors.Window,
