@@ -1132,3 +1132,83 @@ INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabe
 -- NOT Private = 'Y' keeps one added without it.
 INSERT INTO Results_SystemConfiguration () VALUES ();
 ALTER TABLE Results_Contacts ALTER COLUMN Private SET DEFAULT 'N';
+
+-- 027_ASP's activities data centre (RENVAREL_Activities, web.config Activities=57) opens and adds an activity on Results.aspx?TableNumber=57
+-- (061 clsSWCustom.SWMainNew, the web Screen Wizard): screen 57 over Results_Activities keyed by ActivityID (a new ID from
+-- SeqNumbers.Results_Activities), with the fields that 061's activity rules (Lib_SW_Results: SWLoadAfterInit, SetLookups,
+-- ActivitiesValidInput, SWJustAfterSave) name, its buttons CMDLETTERS, CMDNOWStart and CMDNOWEnd, and RecurrenceID as SW121 (SWBeforeEdit's script).
+DELETE FROM RefParent WHERE Tab_LinkID = 57;
+DELETE FROM RefColumn WHERE Tab_LinkID = 57;
+DELETE FROM RefTab WHERE Tab_LinkID = 57;
+DELETE FROM RefGrid WHERE Tab_LinkID = 57;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 57;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (57, 'Results_Activities', 'Activities', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (57, -1, 'N', 'ActivityID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (57, 1, 'General');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp, SeqName, SeqFieldName, InclTime) VALUES
+(57, 1, 57001, 'ActivityID', 'Activity ID', 'Activity ID', 'S', 1000, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'A', 'SeqNumbers', 'Results_Activities', NULL),
+(57, 2, 57002, 'ActivityType', 'Type', 'Type', 'C', 2000, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 3, 57003, 'Description', 'Description', 'Description', 'C', 4000, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 4, 57004, 'AssignedTo', 'Assigned To', 'Assigned To', 'C', 2000, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 5, 57005, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1000, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 6, 57006, 'AssociateID', 'Associate ID', 'Associate ID', 'N', 1000, 1700, 4000, 1, 6, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 7, 57007, 'StartDate', 'Start Date', 'Start Date', 'D', 1500, 2100, 1800, 1, 7, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 8, 57008, 'StartTime', 'Start Time', 'Start Time', 'C', 1000, 2100, 4000, 1, 8, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 9, 57009, 'EndDate', 'End Date', 'End Date', 'D', 1500, 2500, 1800, 1, 9, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 10, 57010, 'EndTime', 'End Time', 'End Time', 'C', 1000, 2500, 4000, 1, 10, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 11, 57011, 'DurationDays', 'Days', 'Days', 'N', 600, 2900, 1800, 1, 11, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 12, 57012, 'DurationHours', 'Hours', 'Hours', 'N', 600, 2900, 3000, 1, 12, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 13, 57013, 'DurationMinutes', 'Minutes', 'Minutes', 'N', 600, 2900, 4200, 1, 13, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 14, 57014, 'DurationTotal', 'Duration', 'Duration', 'N', 800, 2900, 5400, 1, 14, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 15, 57015, 'AllDayActivity', 'All Day', 'All Day', 'B', 1200, 3300, 1800, 1, 15, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 16, 57016, 'Private', 'Private', 'Private', 'B', 1200, 3300, 3200, 1, 16, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 17, 57017, 'Completed', 'Completed', 'Completed', 'B', 1200, 3300, 4600, 1, 17, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 18, 57018, 'AlarmIsSet', 'Reminder', 'Reminder', 'B', 1200, 3700, 1800, 1, 18, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 19, 57019, 'ShowInCalendar', 'In Calendar', 'In Calendar', 'B', 1200, 3700, 3200, 1, 19, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 20, 57020, 'ShowInTaskPad', 'In Task Pad', 'In Task Pad', 'B', 1200, 3700, 4600, 1, 20, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 21, 57021, 'BillableActivity', 'Billable', 'Billable', 'B', 1200, 4100, 1800, 1, 21, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 22, 57022, 'ProductCode', 'Bill To', 'Bill To', 'C', 2000, 4100, 3200, 1, 22, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 23, 57023, 'BillQuantity', 'Hrs/Qty', 'Hrs/Qty', 'N', 800, 4100, 5400, 1, 23, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 24, 57024, 'Priority', 'Priority', 'Priority', 'C', 400, 4500, 1800, 1, 24, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 25, 57025, 'CategoryCode', 'Project', 'Project', 'C', 2000, 4500, 3200, 1, 25, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 26, 57026, 'DocumentID', 'Attachment', 'Attachment', 'N', 1000, 4900, 1800, 1, 26, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 27, 57027, 'BilledInvoiceID', 'Invoice ID', 'Invoice ID', 'N', 1000, 4900, 3200, 1, 27, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 28, 57028, 'LBL_INVOICE_INFO', '', '', 'L', 2000, 4900, 4600, 1, 28, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 29, 57029, 'ActivityGroup', 'Group', 'Group', 'C', 1500, 5300, 1800, 1, 29, 'N', 'N', 'N', 'N', NULL, NULL, NULL, NULL),
+(57, 30, 57030, 'IsEmail', 'E-mail', 'E-mail', 'C', 400, 5300, 3200, 1, 30, 'N', 'N', 'N', 'N', NULL, NULL, NULL, NULL),
+(57, 31, 57031, 'StartDateTime', 'Starts', 'Starts', 'D', 1500, 5700, 1800, 1, 31, 'N', 'N', 'N', 'N', NULL, NULL, NULL, 'Y'),
+(57, 32, 57032, 'EndDateTime', 'Ends', 'Ends', 'D', 1500, 5700, 4000, 1, 32, 'N', 'N', 'N', 'N', NULL, NULL, NULL, 'Y'),
+(57, 33, 57033, 'Notes', 'Notes', 'Notes', 'M', 6000, 6100, 1800, 1, 33, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 35, 57035, 'CMDLETTERS', 'Letters', 'Letters', 'U', 1200, 7300, 1800, 1, 35, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 36, 57036, 'CMDNOWStart', 'Now', 'Now', 'U', 600, 2100, 5400, 1, 36, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 37, 57037, 'CMDNOWEnd', 'Now', 'Now', 'U', 600, 2500, 5400, 1, 37, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 38, 57038, 'LBL_UserID', '', '', 'L', 1500, 7300, 4000, 1, 38, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(57, 39, 57039, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 7700, 1800, 1, 39, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
+(57, 40, 57040, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 7700, 4000, 1, 40, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(57, 41, 57041, 'Lbl_Contact_Info', '', '', 'L', 2000, 1700, 6200, 1, 41, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 42, 57042, 'Lbl_Associate_Info', '', '', 'L', 2000, 1700, 8400, 1, 42, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 43, 57043, 'Lbl_Attachment_Info', '', '', 'L', 2000, 4900, 6200, 1, 43, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 44, 57044, 'Lbl_Project_Info', '', '', 'L', 2000, 4500, 6200, 1, 44, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 45, 57045, 'LBL_PROCESS_INFO', '', '', 'L', 2000, 8100, 1800, 1, 45, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 46, 57046, 'LBLTOTALPRODUCTS', '', '', 'L', 2000, 8100, 4000, 1, 46, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 47, 57047, 'LBL_Recurrence', '', '', 'L', 2000, 5300, 6200, 1, 47, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 48, 57048, 'cmdMaster', 'Master', 'Master', 'U', 1200, 7300, 6200, 1, 48, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 49, 57049, 'cmd_recurring', 'Recurrence...', 'Recurrence...', 'U', 1200, 5300, 7400, 1, 49, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 50, 57050, 'CMDADDFOLLOWUP', 'Follow-Up', 'Follow-Up', 'U', 1200, 7300, 7400, 1, 50, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 51, 57051, 'CMDADDPRODUCT', 'Add Product', 'Add Product', 'U', 1200, 7300, 8600, 1, 51, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 52, 57052, 'CMD_MAP_CNTCT_ADDR', 'Map', 'Map', 'U', 1200, 1700, 9600, 1, 52, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 53, 57053, 'CMD_MAP_ASSOC_ADDR', 'Map', 'Map', 'U', 1200, 1700, 10800, 1, 53, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 54, 57054, 'Followup_ActivityID', 'Follow-Up Of', 'Follow-Up Of', 'N', 1200, 8500, 1800, 1, 54, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(57, 55, 57055, 'EventID', 'Process', 'Process', 'N', 1200, 8500, 3200, 1, 55, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(57, 56, 57056, 'EventsDetailID', 'Process Step', 'Process Step', 'N', 1200, 8500, 4600, 1, 56, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(57, 57, 57057, 'CategoryID', 'Category', 'Category', 'N', 1200, 8500, 6000, 1, 57, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(57, 58, 57058, 'ProductsCount', 'Products', 'Products', 'N', 1200, 8900, 1800, 1, 58, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(57, 59, 57059, 'ProductsTaxAmount', 'Products Tax', 'Products Tax', 'N', 1200, 8900, 3200, 1, 59, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(57, 60, 57060, 'ProductsTotalPrice', 'Products Total', 'Products Total', 'N', 1200, 8900, 4600, 1, 60, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(57, 61, 57061, 'BillUnitPrice', 'Unit Price', 'Unit Price', 'N', 1200, 4100, 6600, 1, 61, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 62, 57062, 'OverrideProductPrice', 'Override Price', 'Override Price', 'B', 1200, 4100, 7800, 1, 62, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 63, 57063, 'ShowLinkedInfo', 'Show Linked Info', 'Show Linked Info', 'B', 1200, 3700, 6000, 1, 63, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 64, 57064, 'CMD_NOTES_DATE', 'Date', 'Date', 'U', 1200, 6100, 7800, 1, 64, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(57, 121, 57121, 'RecurrenceID', 'Recurrence', 'Recurrence', 'N', 800, 5300, 4600, 1, 65, 'N', 'N', 'N', 'N', NULL, NULL, NULL, NULL);
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES (57, 34, 57034, 'TabGeneral', 'Details', 'Details', 'T', 6000, 800, 6900, 1800, 1, 34, 'N', 'Y', 'Y', 'N', 'General', 1, 1);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (57, 1, 1, 'Activity ID', 1000, 'Y', 0), (57, 3, 2, 'Description', 3000, 'Y', 0), (57, 7, 3, 'Start Date', 1500, 'Y', 0);

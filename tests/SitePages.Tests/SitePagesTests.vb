@@ -206,6 +206,28 @@ Public Class SitePagesTests
     End Sub
 
     <Fact>
+    Public Sub TheActivitiesDataCenterOpensAnActivityOnItsRecordScreenWhichSavesAnEdit()
+        DataCenterRows()
+        Dim page = "RENVAREL_Activities.aspx?" & UserString("admin", "results")
+        Dim html = [Get](page, "")
+        Dim open = Regex.Match(html, "name=""([^""]*\$OpenColumn)""").Groups(1).Value
+        Dim [to] = http.PostAsync(site.Url & page, New FormUrlEncodedContent(AllFields(html, open & ".x", "1", open & ".y", "1"))).Result.Headers.Location.OriginalString
+        Assert.Contains("Results.aspx?TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", [to])
+        html = [Get]([to].TrimStart("/"c), "")
+        Assert.Contains("Visit the hall", html)
+        Dim action = WebUtility.HtmlDecode(Regex.Match(html, "<form id=SWMain [^>]*action=""([^""]*)""").Groups(1).Value)
+        Dim record = New Dictionary(Of String, String) From {{"Tab", "1"}, {"UDFTab", "1"}, {"AutoPostBack", "N"}, {"AutoPostBackCol_ID", "0"}}   ' as the toolbar's onSave submits it
+        For Each m As Match In Regex.Matches(html, "<input type=""(?:hidden|text)""[^>]* name=""(SW\d+)""[^>]*value = ""([^""]*)""") : record(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value) : Next
+        For Each m As Match In Regex.Matches(html, "<select[^>]* name=""(SW\w+)""[^>]*>(?:(?!</select>).)*<option value=""([^""]*)"" selected", RegexOptions.Singleline) : record(m.Groups(1).Value) = m.Groups(2).Value : Next
+        record("SW3") = "Visit the hall roof"
+        http.PostAsync(action, New FormUrlEncodedContent(record)).Result.EnsureSuccessStatusCode()
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("Visit the hall roof 2026-12-01", New OdbcCommand("SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", db).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheDocumentsPageListsTheAttachedFilesAndZipsThem()
         Dim us = UserString("admin", "results")
         Dim html = [Get]("RENVAREL_Documents.aspx", us)
