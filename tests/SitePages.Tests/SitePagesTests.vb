@@ -66,9 +66,7 @@ Public Class SitePagesTests
         Dim c = Function(s As String) Utility.xx_crypt(s)
         Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
             db.Open()
-            For Each sql As String In {"DELETE FROM SecUsers WHERE UserID IN ('JDoe', 'Admin')",
-                "INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " &
-                "VALUES ('Admin', '26', '4277868287', '4277868287', '4245545055', '55', '59466062536160', 'Y', '26', 'Y', 1, 0, '')",
+            For Each sql As String In {"DELETE FROM SecUsers WHERE UserID = 'JDoe'",   ' ADMIN as db/schema.sql seeds it
                 $"INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " &
                 $"VALUES ('JDoe', '{c("8")}', '{c("Jane")}', '{c("Doe")}', '{c("JDOE")}', '{c("N")}', '{c("SECRET")}', 'Y', '{c("3")}', 'Y', 1, 0, '')"}
                 Call New OdbcCommand(sql, db).ExecuteNonQuery()
@@ -471,11 +469,12 @@ Public Class SitePagesTests
 
     <Fact>
     Public Sub TheCalendarShowsTheOwnersActivitiesOfToday()
-        Dim today = DateTime.Now.ToString("yyyy-MM-dd")
-        Sql("UPDATE SecUsers SET IncludeInLookupList = 'Y', FullName = 'Admin User' WHERE UserID = 'Admin'", "DELETE FROM Results_Activities WHERE ActivityID = 99002",
-            $"INSERT INTO Results_Activities (ActivityID, Description, StartDate, StartDateTime, EndDate, EndDateTime, DurationTotal, AllDayActivity, AssignedTo, ShowInCalendar) VALUES (99002, 'Choir practice', '{today}', '{today} 09:00', '{today}', '{today} 10:00', 60, 'N', 'ADMIN', 'Y')")
+        Dim today = DateTime.Now.ToString("yyyy-MM-dd"), lastYear = DateTime.Now.AddYears(-1).ToString("yyyy-MM-dd")
+        Sql("DELETE FROM Results_Activities WHERE ActivityID IN (99002, 99005)", "INSERT INTO Results_Activities (ActivityID, Description, StartDate, StartDateTime, EndDate, EndDateTime, DurationTotal, AllDayActivity, AssignedTo, ShowInCalendar) VALUES " &
+            $"(99002, 'Choir practice', '{today}', '{today} 09:00', '{today}', '{today} 10:00', 60, 'N', 'ADMIN', 'Y'), (99005, 'Harvest supper', '{lastYear}', '{lastYear} 09:00', '{lastYear}', '{lastYear} 10:00', 60, 'N', 'ADMIN', 'Y')")
         Dim html = [Get]("Calendar2.aspx", UserString("admin", "results"))
-        Assert.Contains("Admin User", html)       ' the owners list
+        Assert.Contains("Admin Admin", html)       ' the owners list: the seeded ADMIN
         Assert.Contains("Choir practice", html)
+        Assert.DoesNotContain("Harvest supper", html)
     End Sub
 End Class
