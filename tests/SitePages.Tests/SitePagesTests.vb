@@ -226,6 +226,29 @@ Public Class SitePagesTests
     End Sub
 
     <Fact>
+    Public Sub TheActivitiesTodayOnlyAndTheProjectsCodeSearchFilterTheirGrids()
+        DataCenterRows()   ' activity 99001 of 2026-12-01, project PRJ9
+        Dim today = DateTime.Now.ToString("yyyy-MM-dd")
+        Sql("DELETE FROM Results_Activities WHERE ActivityID IN (99003, 99004)", "DELETE FROM Results_Projects WHERE Code = 'PRJ2'",
+            "INSERT INTO Results_Activities (ActivityID, ContactID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo) VALUES " &
+            $"(99003, 99001, 'Lock the hall', '{today}', '{today} 17:00', 60, 'N', 'ADMIN'), (99004, 99001, 'Open the hall', '{today}', '{today} 08:00', 60, 'N', 'ADMIN')",
+            "INSERT INTO Results_Projects (Code, ProjectName, ContactID, IsOpportunity) VALUES ('PRJ2', 'Bell tower', 99001, 'N')")
+        Dim us = UserString("admin", "results")
+        Dim name = Function(h As String, id As String) Regex.Match(h, "name=""([^""]*" & id & ")""").Groups(1).Value
+        Dim html = [Get]("RENVAREL_Activities.aspx", us)
+        Dim fields = AllFields(html, name(html, "cmdSearchBasic"), "Apply")
+        fields.Remove(name(html, "ChkToday"))   ' "Include Activities before Today" unticked
+        html = Post("RENVAREL_Activities.aspx?" & us, fields)
+        Assert.Contains(">Lock the hall<", html)
+        Assert.Contains(">Open the hall<", html)
+        Assert.DoesNotContain(">Visit the hall<", html)
+        html = [Get]("RENVAREL_Projects.aspx", us)
+        html = Post("RENVAREL_Projects.aspx?" & us, AllFields(html, name(html, "txtProjCode"), "PRJ2", name(html, "cmdSearchBasic"), "Apply"))
+        Assert.Contains(">Bell tower<", html)
+        Assert.DoesNotContain(">New hall roof<", html)
+    End Sub
+
+    <Fact>
     Public Sub TheDocumentsPageListsTheAttachedFilesAndZipsThem()
         Dim us = UserString("admin", "results")
         Dim html = [Get]("RENVAREL_Documents.aspx", us)
