@@ -146,6 +146,18 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub TimesheetSavesTheHoursTypedIntoEachDayOfTheWeek()
+        Dim user = LoggedIn()
+        Exec(CallType)
+        Dim html = Post("Timesheet.aspx", user, [Get]("Timesheet.aspx", user), "btnInitialize", "Load")
+        Dim name = Function(id As String) Regex.Match(html, "name=""([^""]*\$" & id & ")""").Groups(1).Value
+        Post("Timesheet.aspx", user, html, name("ftrtxtbDay1"), "2", name("ftrtxtbDay2"), "3.5", name("ftrtxtbDay3"), "1", name("ftrtxtbActivityType"), "CALL", name("ftrbtnSave"), "Save")
+        Dim ds = New System.Data.DataSet()   ' Mon 2, Tue 3.5, Wed 1 hours (DAYOFWEEK: Sunday is 1)
+        Assert.True(Db().OpenDataSet("SELECT GROUP_CONCAT(CONCAT(DurationTotal / 60, '@', DAYOFWEEK(StartDate)) ORDER BY StartDate) FROM Results_Activities WHERE AssignedTo = 'JDoe'", ds, "a"))
+        Assert.Equal("2@2,3.5@3,1@4", ds.Tables(0).Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub TimesheetsEditedRowSavesTheHoursTypedIntoItsDays()
         Dim user = LoggedIn()
         Dim today = DateTime.Today.ToString("yyyy-MM-dd")
