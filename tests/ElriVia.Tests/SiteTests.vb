@@ -311,6 +311,22 @@ Public Class LaidOutSiteTests
     End Function
 
     <Fact>
+    Public Sub SWPreviewFillsTheContactsDisplayNameFromTheShippedMergeFields()
+        Dim db = New clsCommonDBLayer With {.ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork, .ODBCDSName = "Results", .ODBCUserID = "results", .ODBCPassword = "results"}
+        For Each s As String In {"DELETE FROM RefProperties", "DELETE FROM swletters", "DELETE FROM Results_Contacts", "DELETE FROM SecUsers",   ' table 64's RefParent/RefColumn rows as db/schema.sql ships them
+            "INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " &
+            "VALUES ('Admin', '26', '4277868287', '4277868287', '4245545055', '55', '59466062536160', 'Y', '26', 'Y', 1, 0, '')",   ' ADMIN, password RESULTS
+            "INSERT INTO swletters (letterid, tab_linkid, document) VALUES (1, 64, 'Dear <span>SW*64|5|0|0*</span>,')", "INSERT INTO Results_Contacts (ContactID, DisplayName) VALUES (5, 'First Bank'), (6, 'Supplies Inc')"}
+            Assert.True(db.ExecuteSQL(s), s)
+        Next
+        Send("GET", "session.aspx", "")
+        Dim html = Encoding.UTF8.GetString(Send("GET", "SWPreview.aspx", "LetterID=1&TableNumber=64&Action=PRINT&UserString=" & HttpUtility.UrlEncode(Utility.xx_crypt3("ADMIN:RESULTS:" & DateTime.Now.ToString("yyyyMMddHHmm"))) &
+            "&XS1=" & HttpUtility.UrlEncode("LettersWhereClause--Results_Contacts.ContactID IN (5, 6)")).Body)
+        Assert.Contains("Dear First Bank,", html)
+        Assert.Contains("Dear Supplies Inc,", html)
+    End Sub
+
+    <Fact>
     Public Sub TheLettersGridsPrintOpensThePreviewMergedWithTheFilteredRecord()
         Dim db = New clsCommonDBLayer With {.ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork, .ODBCDSName = "Results", .ODBCUserID = "results", .ODBCPassword = "results"}
         For Each s As String In {"DELETE FROM SecUsers", "DELETE FROM swletters", "DELETE FROM Results_Contacts", "DELETE FROM RefParent WHERE Tab_LinkID = 27", "DELETE FROM RefColumn WHERE Tab_LinkID = 27",
