@@ -206,6 +206,7 @@ Public Class SitePagesTests
     <Fact>
     Public Sub TheActivitiesDataCenterOpensAnActivityOnItsRecordScreenWhichSavesAnEdit()
         DataCenterRows()
+        Sql("DELETE FROM Results_Activities WHERE ActivityID <> 99001")   ' the grid's one row
         Dim page = "RENVAREL_Activities.aspx?" & UserString("admin", "results")
         Dim html = [Get](page, "")
         Dim open = Regex.Match(html, "name=""([^""]*\$OpenColumn)""").Groups(1).Value
