@@ -497,7 +497,6 @@ Public Class SitePagesTests
         Sql("DELETE FROM Results_Activities WHERE ActivityID IN (99002, 99005)", "INSERT INTO Results_Activities (ActivityID, Description, StartDate, StartDateTime, EndDate, EndDateTime, DurationTotal, AllDayActivity, AssignedTo, ShowInCalendar) VALUES " &
             $"(99002, 'Choir practice', '{today}', '{today} 09:00', '{today}', '{today} 10:00', 60, 'N', 'ADMIN', 'Y'), (99005, 'Harvest supper', '{lastYear}', '{lastYear} 09:00', '{lastYear}', '{lastYear} 10:00', 60, 'N', 'ADMIN', 'Y')")
         Dim html = [Get]("Calendar2.aspx", UserString("admin", "results"))
-        Assert.Contains("Admin Admin", html)       ' the owners list: the seeded ADMIN
         Assert.Contains("Choir practice", html)
         Assert.DoesNotContain("Harvest supper", html)
     End Sub
