@@ -320,10 +320,10 @@ Public Class LaidOutSiteTests
             Assert.True(db.ExecuteSQL(s), s)
         Next
         Send("GET", "session.aspx", "")
-        Dim html = Encoding.UTF8.GetString(Send("GET", "SWPreview.aspx", "LetterID=1&TableNumber=64&Action=PRINT&UserString=" & HttpUtility.UrlEncode(Utility.xx_crypt3("ADMIN:RESULTS:" & DateTime.Now.ToString("yyyyMMddHHmm"))) &
-            "&XS1=" & HttpUtility.UrlEncode("LettersWhereClause--Results_Contacts.ContactID IN (5, 6)")).Body)
-        Assert.Contains("Dear First Bank,", html)
-        Assert.Contains("Dear Supplies Inc,", html)
+        Dim preview = Function(id As String) Encoding.UTF8.GetString(Send("GET", "SWPreview.aspx", "LetterID=1&TableNumber=64&Action=PRINT&UserString=" & HttpUtility.UrlEncode(Utility.xx_crypt3("ADMIN:RESULTS:" & DateTime.Now.ToString("yyyyMMddHHmm"))) &
+            "&XS1=" & HttpUtility.UrlEncode("LettersWhereClause--Results_Contacts.ContactID=" & id)).Body)   ' the preview shows the filter's first record
+        Assert.Contains("Dear First Bank,", preview("5"))
+        Assert.Contains("Dear Supplies Inc,", preview("6"))
     End Sub
 
     <Fact>
