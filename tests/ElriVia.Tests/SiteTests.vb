@@ -146,6 +146,18 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub TimesheetSavesTheHoursTypedIntoEachDayOfTheWeek()
+        Dim user = LoggedIn()
+        Exec(CallType)
+        Dim html = Post("Timesheet.aspx", user, [Get]("Timesheet.aspx", user), "btnInitialize", "Load")
+        Dim name = Function(id As String) Regex.Match(html, "name=""([^""]*\$" & id & ")""").Groups(1).Value
+        Post("Timesheet.aspx", user, html, name("ftrtxtbDay1"), "2", name("ftrtxtbDay2"), "3.5", name("ftrtxtbDay3"), "1", name("ftrtxtbActivityType"), "CALL", name("ftrbtnSave"), "Save")
+        Dim ds = New System.Data.DataSet()   ' Mon 2, Tue 3.5, Wed 1 hours (DAYOFWEEK: Sunday is 1)
+        Assert.True(Db().OpenDataSet("SELECT GROUP_CONCAT(CONCAT(DurationTotal / 60, '@', DAYOFWEEK(StartDate)) ORDER BY StartDate) FROM Results_Activities WHERE AssignedTo = 'JDoe'", ds, "a"))
+        Assert.Equal("2@2,3.5@3,1@4", ds.Tables(0).Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub TimesheetsEditedRowSavesTheHoursTypedIntoItsDays()
         Dim user = LoggedIn()
         Dim today = DateTime.Today.ToString("yyyy-MM-dd")
@@ -297,6 +309,22 @@ Public Class LaidOutSiteTests
         Next
         Return r
     End Function
+
+    <Fact>
+    Public Sub SWPreviewFillsTheContactsDisplayNameFromTheShippedMergeFields()
+        Dim db = New clsCommonDBLayer With {.ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork, .ODBCDSName = "Results", .ODBCUserID = "results", .ODBCPassword = "results"}
+        For Each s As String In {"DELETE FROM RefProperties", "DELETE FROM swletters", "DELETE FROM Results_Contacts", "DELETE FROM SecUsers",   ' table 64's RefParent/RefColumn rows as db/schema.sql ships them
+            "INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " &
+            "VALUES ('Admin', '26', '4277868287', '4277868287', '4245545055', '55', '59466062536160', 'Y', '26', 'Y', 1, 0, '')",   ' ADMIN, password RESULTS
+            "INSERT INTO swletters (letterid, tab_linkid, document) VALUES (1, 64, 'Dear <span>SW*64|5|0|0*</span>,')", "INSERT INTO Results_Contacts (ContactID, DisplayName) VALUES (5, 'First Bank'), (6, 'Supplies Inc')"}
+            Assert.True(db.ExecuteSQL(s), s)
+        Next
+        Send("GET", "session.aspx", "")
+        Dim preview = Function(id As String) Encoding.UTF8.GetString(Send("GET", "SWPreview.aspx", "LetterID=1&TableNumber=64&Action=PRINT&UserString=" & HttpUtility.UrlEncode(Utility.xx_crypt3("ADMIN:RESULTS:" & DateTime.Now.ToString("yyyyMMddHHmm"))) &
+            "&XS1=" & HttpUtility.UrlEncode("LettersWhereClause--Results_Contacts.ContactID=" & id)).Body)   ' the preview shows the filter's first record
+        Assert.Contains("Dear First Bank,", preview("5"))
+        Assert.Contains("Dear Supplies Inc,", preview("6"))
+    End Sub
 
     <Fact>
     Public Sub TheLettersGridsPrintOpensThePreviewMergedWithTheFilteredRecord()

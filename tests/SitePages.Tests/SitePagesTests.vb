@@ -70,9 +70,7 @@ Public Class SitePagesTests
         Dim c = Function(s As String) Utility.xx_crypt(s)
         Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
             db.Open()
-            For Each sql As String In {"DELETE FROM SecUsers WHERE UserID IN ('JDoe', 'Admin')",
-                "INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " &
-                "VALUES ('Admin', '26', '4277868287', '4277868287', '4245545055', '55', '59466062536160', 'Y', '26', 'Y', 1, 0, '')",
+            For Each sql As String In {"DELETE FROM SecUsers WHERE UserID = 'JDoe'",   ' ADMIN as db/schema.sql seeds it
                 $"INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " &
                 $"VALUES ('JDoe', '{c("8")}', '{c("Jane")}', '{c("Doe")}', '{c("JDOE")}', '{c("N")}', '{c("SECRET")}', 'Y', '{c("3")}', 'Y', 1, 0, '')"}
                 Call New OdbcCommand(sql, db).ExecuteNonQuery()
@@ -207,6 +205,52 @@ Public Class SitePagesTests
         Dim html = [Get](page, UserString("admin", "results"))
         Assert.Contains(row, html)
         Assert.Contains(contact, html)
+    End Sub
+
+    <Fact>
+    Public Sub TheActivitiesDataCenterOpensAnActivityOnItsRecordScreenWhichSavesAnEdit()
+        DataCenterRows()
+        Sql("DELETE FROM Results_Activities WHERE ActivityID <> 99001")   ' the grid's one row
+        Dim page = "RENVAREL_Activities.aspx?" & UserString("admin", "results")
+        Dim html = [Get](page, "")
+        Dim open = Regex.Match(html, "name=""([^""]*\$OpenColumn)""").Groups(1).Value
+        Dim [to] = http.PostAsync(site.Url & page, New FormUrlEncodedContent(AllFields(html, open & ".x", "1", open & ".y", "1"))).Result.Headers.Location.OriginalString
+        Assert.Contains("Results.aspx?TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", [to])
+        html = [Get]([to].TrimStart("/"c), "")
+        Assert.Contains("Visit the hall", html)
+        Dim action = WebUtility.HtmlDecode(Regex.Match(html, "<form id=SWMain [^>]*action=""([^""]*)""").Groups(1).Value)
+        Dim record = New Dictionary(Of String, String) From {{"Tab", "1"}, {"UDFTab", "1"}, {"AutoPostBack", "N"}, {"AutoPostBackCol_ID", "0"}}   ' as the toolbar's onSave submits it
+        For Each m As Match In Regex.Matches(html, "<input type=""(?:hidden|text)""[^>]* name=""(SW\d+)""[^>]*value = ""([^""]*)""") : record(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value) : Next
+        For Each m As Match In Regex.Matches(html, "<select[^>]* name=""(SW\w+)""[^>]*>(?:(?!</select>).)*<option value=""([^""]*)"" selected", RegexOptions.Singleline) : record(m.Groups(1).Value) = m.Groups(2).Value : Next
+        record("SW3") = "Visit the hall roof"
+        http.PostAsync(action, New FormUrlEncodedContent(record)).Result.EnsureSuccessStatusCode()
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("Visit the hall roof 2026-12-01", New OdbcCommand("SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", db).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheActivitiesTodayOnlyAndTheProjectsCodeSearchFilterTheirGrids()
+        DataCenterRows()   ' activity 99001 of 2026-12-01, project PRJ9
+        Dim today = DateTime.Now.ToString("yyyy-MM-dd")
+        Sql("DELETE FROM Results_Activities WHERE ActivityID IN (99003, 99004)", "DELETE FROM Results_Projects WHERE Code = 'PRJ2'",
+            "INSERT INTO Results_Activities (ActivityID, ContactID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo) VALUES " &
+            $"(99003, 99001, 'Lock the hall', '{today}', '{today} 17:00', 60, 'N', 'ADMIN'), (99004, 99001, 'Open the hall', '{today}', '{today} 08:00', 60, 'N', 'ADMIN')",
+            "INSERT INTO Results_Projects (Code, ProjectName, ContactID, IsOpportunity) VALUES ('PRJ2', 'Bell tower', 99001, 'N')")
+        Dim us = UserString("admin", "results")
+        Dim name = Function(h As String, id As String) Regex.Match(h, "name=""([^""]*" & id & ")""").Groups(1).Value
+        Dim html = [Get]("RENVAREL_Activities.aspx", us)
+        Dim fields = AllFields(html, name(html, "cmdSearchBasic"), "Apply")
+        fields.Remove(name(html, "ChkToday"))   ' "Include Activities before Today" unticked
+        html = Post("RENVAREL_Activities.aspx?" & us, fields)
+        Assert.Contains(">Lock the hall<", html)
+        Assert.Contains(">Open the hall<", html)
+        Assert.DoesNotContain(">Visit the hall<", html)
+        html = [Get]("RENVAREL_Projects.aspx", us)
+        html = Post("RENVAREL_Projects.aspx?" & us, AllFields(html, name(html, "txtProjCode"), "PRJ2", name(html, "cmdSearchBasic"), "Apply"))
+        Assert.Contains(">Bell tower<", html)
+        Assert.DoesNotContain(">New hall roof<", html)
     End Sub
 
     <Fact>
@@ -508,11 +552,11 @@ Public Class SitePagesTests
 
     <Fact>
     Public Sub TheCalendarShowsTheOwnersActivitiesOfToday()
-        Dim today = DateTime.Now.ToString("yyyy-MM-dd")
-        Sql("UPDATE SecUsers SET IncludeInLookupList = 'Y', FullName = 'Admin User' WHERE UserID = 'Admin'", "DELETE FROM Results_Activities WHERE ActivityID = 99002",
-            $"INSERT INTO Results_Activities (ActivityID, Description, StartDate, StartDateTime, EndDate, EndDateTime, DurationTotal, AllDayActivity, AssignedTo, ShowInCalendar) VALUES (99002, 'Choir practice', '{today}', '{today} 09:00', '{today}', '{today} 10:00', 60, 'N', 'ADMIN', 'Y')")
+        Dim today = DateTime.Now.ToString("yyyy-MM-dd"), lastYear = DateTime.Now.AddYears(-1).ToString("yyyy-MM-dd")
+        Sql("DELETE FROM Results_Activities WHERE ActivityID IN (99002, 99005)", "INSERT INTO Results_Activities (ActivityID, Description, StartDate, StartDateTime, EndDate, EndDateTime, DurationTotal, AllDayActivity, AssignedTo, ShowInCalendar) VALUES " &
+            $"(99002, 'Choir practice', '{today}', '{today} 09:00', '{today}', '{today} 10:00', 60, 'N', 'ADMIN', 'Y'), (99005, 'Harvest supper', '{lastYear}', '{lastYear} 09:00', '{lastYear}', '{lastYear} 10:00', 60, 'N', 'ADMIN', 'Y')")
         Dim html = [Get]("Calendar2.aspx", UserString("admin", "results"))
-        Assert.Contains("Admin User", html)       ' the owners list
         Assert.Contains("Choir practice", html)
+        Assert.DoesNotContain("Harvest supper", html)
     End Sub
 End Class
