@@ -151,6 +151,21 @@ Public Class SitePagesTests
     End Sub
 
     <Fact>
+    Public Sub TheMenusContactsLabelsReportListOpensAndItsFilterSearchRuns()
+        Sql("DELETE FROM Results_Reports", "INSERT INTO Results_Reports (ReportID, ReportModule, ReportName, ReportDescription) VALUES " &
+            "(1, 'CONTACTS-LABELS', 'Avery.rpt', 'Avery labels'), (2, 'CONTACTS-LABELS', 'Badges.rpt', 'Name badges')")
+        Dim page = "Reports.aspx?ReportsModule=Contacts-Labels&" & UserString("admin", "results")   ' as the master page's Contacts Labels button links it
+        Dim html = [Get](page, "")
+        Assert.Contains("tboFilter", html)   ' the toolbar
+        Assert.Contains("Avery labels", html)
+        Assert.Contains("Name badges", html)
+        Dim search = Regex.Match(html, "name=""([^""]*\$)bSearch""").Groups(1).Value
+        html = Post(page, AllFields(html, search & "txtbSrchRptDesc", "Avery", search & "bSearch", "Search"))
+        Assert.Contains("Avery labels", html)
+        Assert.DoesNotContain("Name badges", html)
+    End Sub
+
+    <Fact>
     Public Sub ARefusedUserIsSentToUnauthorizedWhichReturnsHome()
         Dim us = UserString()
         Dim refused = http.GetAsync(site.Url & "RENVAREL_SalesOpps.aspx?" & us).Result
