@@ -166,6 +166,28 @@ Public Class SitePagesTests
     End Sub
 
     <Fact>
+    Public Sub TheContactsDataCentreAddsNewContactsAndRefusesOneWithoutALastName()
+        Sql("DELETE FROM Results_Contacts WHERE FirstName IN ('Ann', 'Bob', 'Nobody')")
+        Dim centre = "RENVAREL_Contacts.aspx?" & UserString("admin", "results")
+        For Each name As String() In {New String() {"Ann", "Lark"}, New String() {"Bob", "Wren"}, New String() {"Nobody", ""}}
+            Dim html = [Get](centre, "")
+            Dim add = http.PostAsync(site.Url & centre, New FormUrlEncodedContent(Form(html, "ctl00$ContentPlaceHolder1$RadGrid1$ctl00$CommandItem1$cmdNew", "Add a New Contact"))).Result.Headers.Location.OriginalString
+            html = [Get](add.TrimStart("/"c), "")
+            Dim fields = Form("")   ' the screen's fields as the browser posts them, with the names typed in
+            For Each m As Match In Regex.Matches(html, "<input [^>]*name=""([^""]+)""[^>]*?value\s*=\s*""?([^"" >]*)") : fields(m.Groups(1).Value) = m.Groups(2).Value : Next
+            fields("SW2") = name(0) : fields("SW3") = name(1)
+            http.PostAsync(WebUtility.HtmlDecode(Regex.Match(html, "<form id=SWMain [^>]*action=""([^""]*)""").Groups(1).Value), New FormUrlEncodedContent(fields)).Result.EnsureSuccessStatusCode()
+        Next
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("Ann,Bob", New OdbcCommand("SELECT GROUP_CONCAT(FirstName ORDER BY ContactID) FROM Results_Contacts WHERE FirstName IN ('Ann', 'Bob', 'Nobody') AND ContactID > 0 GROUP BY 'x' HAVING COUNT(DISTINCT ContactID) = 2", db).ExecuteScalar())
+        End Using
+        Dim list = [Get](centre, "")
+        Assert.Contains("Lark", list)
+        Assert.Contains("Wren", list)
+    End Sub
+
+    <Fact>
     Public Sub ARefusedUserIsSentToUnauthorizedWhichReturnsHome()
         Dim us = UserString()
         Dim refused = http.GetAsync(site.Url & "RENVAREL_SalesOpps.aspx?" & us).Result
