@@ -139,4 +139,33 @@ Public Class QuickAddTests
         Assert.Equal(New String() {"Quick-Add for the Web does not support calendar entries. | This functionality is slated for a future release."}, calendar)
         Assert.False(File.Exists(xml))
     End Sub
+    <Fact>
+    Public Sub ContactsArePostedToTheSitesWebServiceAndAdded()
+        ' The site laid out by web/layout on the IIS stand-in (stubs/WebHost), against MariaDB.
+        Dim root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."))
+        Dim site = Folder()
+        Process.Start(New ProcessStartInfo("python3", $"""{root}/web/layout"" ""{site}"" --no-build") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+        Dim probe = New TcpListener(IPAddress.Loopback, 0) : probe.Start() : Dim port As Integer = DirectCast(probe.LocalEndpoint, IPEndPoint).Port : probe.Stop()
+        Dim psi = New ProcessStartInfo("mono", $"""{site}/bin/WebHost.exe"" ""{site}"" {port}") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        psi.EnvironmentVariables("PATH") = root & "/stubs:" & Environment.GetEnvironmentVariable("PATH")
+        Dim host = Process.Start(psi)
+        Try
+            host.StandardOutput.ReadLine()
+            Dim dir As String = Folder(), xml As String = Nothing
+            Dim ini As String = Args(dir, xml)
+            xml = Path.Combine(dir, "ResultsQuickAdd_ADMIN.XML")
+            Dim contacts = "<XML>" & vbCrLf & Tag("WebService", $"http://127.0.0.1:{port}/ResultsQuickAdd.asmx") & Tag("DoWhat", "AddContact") & "<AContact>" & vbCrLf & Tag("FullName", "Ann Quayle") & Tag("FirstName", "Ann") & Tag("LastName", "Quayle") & Tag("CompanyName", "Acme") &
+                "</AContact>" & vbCrLf & "<AContact>" & vbCrLf & Tag("FullName", "Bob Quayle") & Tag("FirstName", "Bob") & Tag("LastName", "Quayle") & Tag("CompanyName", "Acme") & "</AContact>" & vbCrLf & "</XML>" & vbCrLf
+            File.WriteAllText(xml, contacts)
+            Assert.Equal("Invalid login credentials. Check the Quick-Add Configuration screen for valid Login User Name and Password.", Run("/USERID:admin", "/PW:wrong", "/", ini).Single().Split("|"c)(1).Trim())
+            File.WriteAllText(xml, contacts)
+            Assert.StartsWith("Successfully added 2 of 2 selected contacts to Results.", Run("/USERID:admin", "/PW:results", "/", ini).Single())
+        Finally
+            host.Kill()
+        End Try
+        Using db = New System.Data.Odbc.OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("Ann,Bob", New System.Data.Odbc.OdbcCommand("SELECT GROUP_CONCAT(FirstName ORDER BY FirstName) FROM Results_Contacts WHERE LastName = 'Quayle'", db).ExecuteScalar())
+        End Using
+    End Sub
 End Class
