@@ -105,6 +105,45 @@ Public Class SitePages16Tests
     End Sub
 
     <Fact>
+    Public Sub AReturningInfoPortalContactLogsInInANewSessionAndOpensItsInvoices()
+        Sql("INSERT INTO Results_Contacts (ContactID, FirstName, LastName, DisplayName, PortalLoginUserName, PortalLoginPassword) VALUES (5, 'Ann', 'Lee', 'Lee, Ann', 'ann', 'pw')",
+            "DELETE FROM Results_Orders", "INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, InvoiceAmount, BalanceDueAmount) VALUES (4711, 5, '2026-12-01', 80, 80), (4712, 6, '2026-12-01', 9, 9)")
+        Dim browser = New HttpClient(New HttpClientHandler With {.CookieContainer = New CookieContainer()})   ' a new browser session, following the redirects
+        browser.DefaultRequestHeaders.Add("User-Agent", "Mozilla/5.0")
+        Dim entry = browser.GetAsync(site.Url & "PortalEntry.aspx?id=info").Result   ' on through TestForCookies, back with AcceptsCookies=true
+        Dim html = entry.Content.ReadAsStringAsync().Result
+        Dim fields = New Dictionary(Of String, String) From {{"TXTUSERID", "ann"}, {"TXTPASSWORD", "pw"}, {"CmdLogin", "Login"}}
+        For Each m As Match In Regex.Matches(html, "name=""(__[A-Z]+)""[^>]*value=""([^""]*)""") : fields(m.Groups(1).Value) = m.Groups(2).Value : Next
+        Dim login = browser.PostAsync(entry.RequestMessage.RequestUri, New FormUrlEncodedContent(fields)).Result
+        Assert.DoesNotContain("Timed Out", login.Content.ReadAsStringAsync().Result)
+        Dim us = HttpUtility.ParseQueryString(login.RequestMessage.RequestUri.Query)("UserString")
+        html = browser.GetAsync(site.Url & "Info/Info_Invoices.aspx?UserString=" & HttpUtility.UrlEncode(us)).Result.Content.ReadAsStringAsync().Result
+        Assert.Contains(">4711<", html)
+        Assert.DoesNotContain(">4712<", html)
+    End Sub
+
+    <Fact>
+    Public Sub AContactAddedOnTheMobilePagesIsFoundByTheMobileSearch()
+        Dim us = HttpUtility.UrlDecode(LogIn())
+        Dim json = "{""userString"":""" & us & """,""firstName"":""Ann"",""lastName"":""Quill"""
+        For Each f As String In {"companyName", "title", "addressLine1", "addressLine2", "city", "state", "zip", "workPhone", "workPhoneExt", "mobilePhone", "mobilePhoneExt", "faxPhone", "faxPhoneExt", "homePhone", "homePhoneExt", "email", "email2", "remarks", "contactType"} : json &= ",""" & f & """:""""" : Next
+        Dim id = Regex.Match(PageMethod("Mobile/mContactAdd.aspx/AddContact", json & "}"), """d"":""(\d+)""").Groups(1).Value
+        Assert.NotEqual("", id)
+        Assert.Contains("<ContactID>" & id & "</ContactID><LastName>Quill</LastName>", PageMethod("Mobile/mContactSearch.aspx/GetContactSearchResults", "{""userString"":""" & us &
+            """,""contactID"":"""",""includePhonetic"":false,""firstName"":"""",""lastName"":""Quill"",""companyName"":"""",""contactType"":""unselected""}"))
+    End Sub
+
+    <Fact>
+    Public Sub TheCalendarOpensOnTodayInTheShippedTimeSlotsWithTodaysActivity()
+        Dim today = DateTime.Today.ToString("yyyy-MM-dd")
+        Sql("UPDATE SecUsers SET IncludeInLookupList = 'Y'", "DELETE FROM Results_Activities", "INSERT INTO Results_Activities (ActivityID, Description, StartDate, EndDate, StartTime, DurationTotal, AssignedTo, ShowInCalendar, Completed) VALUES " &
+            $"(501, 'Call the bank', '{today}', '{today}', '09:00 AM', 60, 'JDoe', 'Y', 'N')")
+        Dim html = [Get]("Calendar.aspx?UserString=" & LogIn())
+        Assert.Contains("Call the bank", html)
+        Assert.Contains("id=""IR6C0""", html)   ' 09:00, the 7th slot of CFG_CALDEFINCR=30 minutes from 06:00
+    End Sub
+
+    <Fact>
     Public Sub UpdateContactsFillsTheMissingSoundexCodes()
         Sql("INSERT INTO Results_Contacts (ContactID, FirstName, LastName, CompanyName, SoundExCompanyName) VALUES (6, 'Robert', 'Rupert', 'Acme', 'KEEP')")
         [Get]("UpdateContacts.aspx?UserString=" & LogIn())
