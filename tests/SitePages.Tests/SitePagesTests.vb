@@ -244,26 +244,28 @@ Public Class SitePagesTests
         Assert.Contains(contact, html)
     End Sub
 
-    <Fact>
-    Public Sub TheActivitiesDataCenterOpensAnActivityOnItsRecordScreenWhichSavesAnEdit()
+    ' Each data centre opens its grid's one row (the others deleted) on the record screen web.config names, which saves an edit.
+    <Theory>
+    <InlineData("RENVAREL_Activities.aspx", "DELETE FROM Results_Activities WHERE ActivityID <> 99001", "TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", "Visit the hall", "SW3", "Visit the hall roof", "SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", "Visit the hall roof 2026-12-01")>
+    Public Sub ADataCenterOpensARecordOnItsScreenWhichSavesAnEdit(page As String, others As String, screen As String, shown As String, field As String, value As String, check As String, expected As String)
         DataCenterRows()
-        Sql("DELETE FROM Results_Activities WHERE ActivityID <> 99001")   ' the grid's one row
-        Dim page = "RENVAREL_Activities.aspx?" & UserString("admin", "results")
+        Sql(others)
+        page &= "?" & UserString("admin", "results")
         Dim html = [Get](page, "")
         Dim open = Regex.Match(html, "name=""([^""]*\$OpenColumn)""").Groups(1).Value
         Dim [to] = http.PostAsync(site.Url & page, New FormUrlEncodedContent(AllFields(html, open & ".x", "1", open & ".y", "1"))).Result.Headers.Location.OriginalString
-        Assert.Contains("Results.aspx?TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", [to])
+        Assert.Contains("Results.aspx?" & screen, [to])
         html = [Get]([to].TrimStart("/"c), "")
-        Assert.Contains("Visit the hall", html)
+        Assert.Contains(shown, html)
         Dim action = WebUtility.HtmlDecode(Regex.Match(html, "<form id=SWMain [^>]*action=""([^""]*)""").Groups(1).Value)
         Dim record = New Dictionary(Of String, String) From {{"Tab", "1"}, {"UDFTab", "1"}, {"AutoPostBack", "N"}, {"AutoPostBackCol_ID", "0"}}   ' as the toolbar's onSave submits it
         For Each m As Match In Regex.Matches(html, "<input type=""(?:hidden|text)""[^>]* name=""(SW\d+)""[^>]*value = ""([^""]*)""") : record(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value) : Next
         For Each m As Match In Regex.Matches(html, "<select[^>]* name=""(SW\w+)""[^>]*>(?:(?!</select>).)*<option value=""([^""]*)"" selected", RegexOptions.Singleline) : record(m.Groups(1).Value) = m.Groups(2).Value : Next
-        record("SW3") = "Visit the hall roof"
+        record(field) = value
         http.PostAsync(action, New FormUrlEncodedContent(record)).Result.EnsureSuccessStatusCode()
         Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
             db.Open()
-            Assert.Equal("Visit the hall roof 2026-12-01", New OdbcCommand("SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", db).ExecuteScalar())
+            Assert.Equal(expected, New OdbcCommand(check, db).ExecuteScalar())
         End Using
     End Sub
 
