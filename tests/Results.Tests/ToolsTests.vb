@@ -29,6 +29,57 @@ Public Class ToolsTests
         Assert.Equal(Program.G_con_intTableContacts, seen.TableNumber)
     End Sub
 
+    ' Ad-Hoc Reports on contacts lists the fields of screen 27's dictionary (db/schema.sql): the user double-clicks Last
+    ' Name and City into the display, drops City on the filters and sets it to = a city, runs, and reads the result.
+    <Fact>
+    Public Sub Ad_hoc_report_on_contacts_lists_the_name_and_city_of_the_contacts_in_the_given_city()
+        Desk.Begin()
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9771, 9772, 9773)")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, City, AssignedTo, Private) VALUES " &
+            "(9771, 'Ames q7', 'Ames q7', 'Lille q7', 'ADMIN', 'N'), (9772, 'Bost q7', 'Bost q7', 'Lille q7', 'ADMIN', 'N'), (9773, 'Cole q7', 'Cole q7', 'Brest q7', 'ADMIN', 'N')")
+        Desk.Start()
+        Dim stage = 0, rows As String() = {}
+        Dim Find = Function(c As Control, name As String) c.Controls.Find(name, True)(0)
+        Try
+            Desk.Menu("Ad-Hoc Reports...",
+                Function(f)
+                    If TypeOf f Is QueryBuilderForm Then
+                        If stage > 0 Then Return stage < 3
+                        stage = 1
+                        ' (after the tick: the filter and result windows open modally from the builder)
+                        f.BeginInvoke(Sub()
+                            Try
+                                Dim tree = DirectCast(Find(f, "treeFields"), TreeView), where = DirectCast(Find(f, "flxWhere"), DataGridView)
+                                For Each label In {"Last Name", "City"}
+                                    tree.SelectedNode = tree.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = label)
+                                    Desk.Call(tree, "OnDoubleClick", EventArgs.Empty)
+                                Next
+                                Desk.Call(DirectCast(f, QueryBuilderForm).ctlQueryBuilder1, "Add2Where")   ' City dropped on the filters
+                                where.Rows(0).Selected = True
+                                Desk.Call(where, "OnDoubleClick", EventArgs.Empty)
+                                DirectCast(DirectCast(Find(f, "QBToolBar"), ToolStrip).Items("cmdRun"), ToolStripButton).PerformClick()
+                            Finally
+                                stage = 3
+                            End Try
+                        End Sub)
+                        Return True
+                    ElseIf f.GetType().Name = "frmFilterFields" AndAlso stage = 1 Then
+                        stage = 2
+                        DirectCast(Find(f, "cboOperation"), ComboBox).SelectedIndex = 0   ' =  Equal
+                        DirectCast(Find(f, "txtValue"), VBP_Controls.ctlTextBox).Text = "Lille q7"
+                        DirectCast(Find(f, "cmdOK"), Button).PerformClick()
+                        Return True
+                    ElseIf f.GetType().Name = "frmQuery" Then
+                        rows = DirectCast(Find(f, "flxQuery"), DataGridView).Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Concat(r.Cells(0).Value, "|", r.Cells(1).Value)).OrderBy(Function(r) r).ToArray()
+                    End If
+                    Return False
+                End Function)
+            Assert.Equal(New String() {"Ames q7|Lille q7", "Bost q7|Lille q7"}, rows)
+        Finally
+            Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9771, 9772, 9773)")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Configuration_options_keep_the_users_choice_in_their_settings_and_the_shared_ones_in_the_ini()
         Desk.Start()
