@@ -1237,3 +1237,48 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (57, 121, 57121, 'RecurrenceID', 'Recurrence', 'Recurrence', 'N', 800, 5300, 4600, 1, 65, 'N', 'N', 'N', 'N', NULL, NULL, NULL, NULL);
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES (57, 34, 57034, 'TabGeneral', 'Details', 'Details', 'T', 6000, 800, 6900, 1800, 1, 34, 'N', 'Y', 'Y', 'N', 'General', 1, 1);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (57, 1, 1, 'Activity ID', 1000, 'Y', 0), (57, 3, 2, 'Description', 3000, 'Y', 0), (57, 7, 3, 'Start Date', 1500, 'Y', 0);
+
+-- 033_ASP's quotes data centre (RENVAREL_Quotes, web.config Quotes=109) opens a quote on Results.aspx?TableNumber=109: screen 109
+-- over Results_Quotes keyed by QuoteID (a new ID from SeqNumbers.Results_Quotes), with the fields, labels, buttons and the tab
+-- TAB_ITEMS_PAYMENT that 061's quote rules (Lib_SW_Results: SWLoadAfterInit, SetLookups, SWButtonClick, ValidateQuotes, BeforeNewQuote,
+-- RecalcQuotes, SWJustAfterSave) name; the quote date defaults to the day (CDefVal DATE), as RecalcQuotes counts ValidThru from it.
+DELETE FROM RefParent WHERE Tab_LinkID = 109;
+DELETE FROM RefColumn WHERE Tab_LinkID = 109;
+DELETE FROM RefTab WHERE Tab_LinkID = 109;
+DELETE FROM RefGrid WHERE Tab_LinkID = 109;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 109;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (109, 'Results_Quotes', 'Quotes', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (109, -1, 'N', 'QuoteID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (109, 1, 'General');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp, SeqName, SeqFieldName) VALUES
+(109, 1, 109001, 'QuoteID', 'Quote #', 'Quote #', 'S', 1000, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'A', 'SeqNumbers', 'Results_Quotes'),
+(109, 2, 109002, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1000, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 3, 109003, 'QuoteDate', 'Date', 'Date', 'D', 1500, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 4, 109004, 'CategoryCode', 'Project', 'Project', 'C', 2000, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 5, 109005, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 2000, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 6, 109006, 'Term', 'Term', 'Term', 'C', 2000, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 7, 109007, 'ValidFor', 'Valid For', 'Valid For', 'N', 800, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 8, 109008, 'ValidThru', 'Valid Thru', 'Valid Thru', 'D', 1500, 2500, 4000, 1, 8, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 9, 109009, 'TaxRate', 'Tax Rate', 'Tax Rate', 'N', 800, 2900, 1800, 1, 9, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 10, 109010, 'DiscountRate', 'Discount', 'Discount', 'N', 800, 2900, 4000, 1, 10, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 11, 109011, 'BillToAssociateID', 'Bill To', 'Bill To', 'N', 1000, 3300, 1800, 1, 11, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 12, 109012, 'ShipToAssociateID', 'Ship To', 'Ship To', 'N', 1000, 3300, 4000, 1, 12, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 13, 109013, 'Lbl_BillTo_Info', '', '', 'L', 2000, 3700, 1800, 1, 13, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 14, 109014, 'Lbl_ShipTo_Info', '', '', 'L', 2000, 3700, 4000, 1, 14, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 15, 109015, 'ConvertedToInvoiceID', 'Invoice #', 'Invoice #', 'N', 1000, 4100, 1800, 1, 15, 'N', 'N', 'N', 'N', NULL, NULL, NULL),
+(109, 16, 109016, 'ConvertedToInvoiceOn', 'Converted On', 'Converted On', 'D', 1500, 4100, 4000, 1, 16, 'N', 'N', 'N', 'N', NULL, NULL, NULL),
+(109, 17, 109017, 'ConvertedToInvoiceBy', 'Converted By', 'Converted By', 'C', 1500, 4100, 6200, 1, 17, 'N', 'N', 'N', 'N', NULL, NULL, NULL),
+(109, 18, 109018, 'LBL_CONVERTEDTOINVOICE', '', '', 'L', 4000, 4500, 1800, 1, 18, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 19, 109019, 'CMD_EDIT_CONTACT', 'Contact', 'Contact', 'U', 1200, 500, 4000, 1, 19, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 20, 109020, 'CMD_EDIT_PROJECT', 'Project', 'Project', 'U', 1200, 1300, 4000, 1, 20, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 21, 109021, 'CMD_EDIT_ASSOCIATE', 'Associates', 'Associates', 'U', 1200, 3300, 6200, 1, 21, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 22, 109022, 'CMD_RAPID_ADD', 'Rapid Add', 'Rapid Add', 'U', 1200, 4900, 1800, 1, 22, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 23, 109023, 'CMD_REPORTS', 'Reports', 'Reports', 'U', 1200, 4900, 3200, 1, 23, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 24, 109024, 'CMD_PRINT_QUOTE', 'Print', 'Print', 'U', 1200, 4900, 4600, 1, 24, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 25, 109025, 'CMD_CONVERT2INVOICE', 'To Invoice', 'To Invoice', 'U', 1200, 5300, 1800, 1, 25, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 26, 109026, 'CMD_CONVERT2PO', 'To P.O.', 'To P.O.', 'U', 1200, 5300, 3200, 1, 26, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(109, 27, 109027, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 5700, 1800, 1, 27, 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(109, 28, 109028, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 5700, 4000, 1, 28, 'N', 'Y', 'N', 'N', NULL, NULL, NULL);
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES (109, 29, 109029, 'TAB_ITEMS_PAYMENT', 'Items', 'Items', 'T', 6000, 800, 6100, 1800, 1, 29, 'N', 'Y', 'Y', 'N', 'General', 1, 1);
+UPDATE RefColumn SET CDefVal = 'DATE' WHERE Tab_LinkID = 109 AND CName = 'QuoteDate';
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (109, 1, 1, 'Quote #', 1000, 'Y', 0), (109, 3, 2, 'Date', 1500, 'Y', 0), (109, 2, 3, 'Contact ID', 1000, 'Y', 0);

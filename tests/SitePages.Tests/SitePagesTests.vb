@@ -247,6 +247,7 @@ Public Class SitePagesTests
     ' Each data centre opens its grid's one row (the others deleted) on the record screen web.config names, which saves an edit.
     <Theory>
     <InlineData("RENVAREL_Activities.aspx", "DELETE FROM Results_Activities WHERE ActivityID <> 99001", "TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", "Visit the hall", "SW3", "Visit the hall roof", "SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", "Visit the hall roof 2026-12-01")>
+    <InlineData("RENVAREL_Quotes.aspx", "DELETE FROM Results_Quotes WHERE QuoteID <> 99013", "TableNumber=109&WhereClause=(Results_Quotes.QuoteID=99013)", "Valid For", "SW7", "10", "SELECT CONCAT(ValidFor, ' ', DATE(ValidThru)) FROM Results_Quotes WHERE QuoteID = 99013", "10 2026-12-11")>
     Public Sub ADataCenterOpensARecordOnItsScreenWhichSavesAnEdit(page As String, others As String, screen As String, shown As String, field As String, value As String, check As String, expected As String)
         DataCenterRows()
         Sql(others)
