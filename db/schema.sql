@@ -1282,3 +1282,18 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES (109, 29, 109029, 'TAB_ITEMS_PAYMENT', 'Items', 'Items', 'T', 6000, 800, 6100, 1800, 1, 29, 'N', 'Y', 'Y', 'N', 'General', 1, 1);
 UPDATE RefColumn SET CDefVal = 'DATE' WHERE Tab_LinkID = 109 AND CName = 'QuoteDate';
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (109, 1, 1, 'Quote #', 1000, 'Y', 0), (109, 3, 2, 'Date', 1500, 'Y', 0), (109, 2, 3, 'Contact ID', 1000, 'Y', 0);
+
+-- 019_ASP's service orders data centre (RENVAREL_ServiceOrders, web.config ServiceOrders=112) opens a service order (an activity of
+-- ActivityGroup 'Services') on Results.aspx?TableNumber=112: screen 112 over Results_Activities keyed by ActivityID takes screen 57's
+-- fields, as 061's activity rules (SWLoadAfterInit, SetLookups, SWButtonClick, ActivitiesValidInput, SWJustAfterSave) take 112 with 57.
+DELETE FROM RefParent WHERE Tab_LinkID = 112;
+DELETE FROM RefColumn WHERE Tab_LinkID = 112;
+DELETE FROM RefTab WHERE Tab_LinkID = 112;
+DELETE FROM RefGrid WHERE Tab_LinkID = 112;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 112;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (112, 'Results_Activities', 'Service Orders', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (112, -1, 'N', 'ActivityID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (112, 1, 'General');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp, SeqName, SeqFieldName, InclTime, LabelText, UDFTabs, UDFTabsPerRow)
+SELECT 112, Col_ID, Column_Ref + 55000, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp, SeqName, SeqFieldName, InclTime, LabelText, UDFTabs, UDFTabsPerRow FROM RefColumn WHERE Tab_LinkID = 57;
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (112, 1, 1, 'Activity ID', 1000, 'Y', 0), (112, 3, 2, 'Description', 3000, 'Y', 0), (112, 7, 3, 'Start Date', 1500, 'Y', 0);

@@ -213,7 +213,7 @@ Public Class SitePagesTests
         Sql("DELETE FROM Results_Contacts WHERE ContactID = 99001", "DELETE FROM Results_Orders WHERE InvoiceID = 99011",
         "DELETE FROM Results_SalesOrders WHERE SalesOrderID = 99012", "DELETE FROM Results_Quotes WHERE QuoteID = 99013", "DELETE FROM Results_Payments WHERE PaymentID = 99014",
         "DELETE FROM Results_Expenses WHERE ExpenseID = 99015", "DELETE FROM Results_Activities WHERE ActivityID = 99001", "DELETE FROM Results_ContactAssociates WHERE AssociateID = 99017",
-        "DELETE FROM Results_Products WHERE ProductCode = 'SHINGLE'", "DELETE FROM Results_Projects WHERE Code = 'PRJ9'",
+        "DELETE FROM Results_Products WHERE ProductCode = 'SHINGLE'", "DELETE FROM Results_Projects WHERE Code = 'PRJ9'", "DELETE FROM Results_Activities WHERE ActivityID = 99016",
         "INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, Private) VALUES (99001, 'Hall Church', 'Hall', 'N')",
         "INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate) VALUES (99011, 99001, '2026-12-01')",
         "INSERT INTO Results_SalesOrders (SalesOrderID, ContactID, OrderDate) VALUES (99012, 99001, '2026-12-01')",
@@ -223,7 +223,8 @@ Public Class SitePagesTests
         "INSERT INTO Results_Activities (ActivityID, ContactID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo) VALUES (99001, 99001, 'Visit the hall', '2026-12-01', '2026-12-01 09:00', 60, 'N', 'ADMIN')",
         "INSERT INTO Results_ContactAssociates (AssociateID, ContactID, DisplayName) VALUES (99017, 99001, 'Bob Verger')",
         "INSERT INTO Results_Products (ProductCode, ProductDescription, Price) VALUES ('SHINGLE', 'Roof shingle', 3.5)",
-        "INSERT INTO Results_Projects (Code, ProjectName, ContactID, IsOpportunity) VALUES ('PRJ9', 'New hall roof', 99001, 'N')")
+        "INSERT INTO Results_Projects (Code, ProjectName, ContactID, IsOpportunity) VALUES ('PRJ9', 'New hall roof', 99001, 'N')",
+        "INSERT INTO Results_Activities (ActivityID, ContactID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo, ActivityGroup) VALUES (99016, 99001, 'Service the organ', '2026-12-01', '2026-12-01 10:00', 60, 'N', 'ADMIN', 'Services')")
     End Sub
 
     <Theory>
@@ -248,6 +249,7 @@ Public Class SitePagesTests
     <Theory>
     <InlineData("RENVAREL_Activities.aspx", "DELETE FROM Results_Activities WHERE ActivityID <> 99001", "TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", "Visit the hall", "SW3", "Visit the hall roof", "SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", "Visit the hall roof 2026-12-01")>
     <InlineData("RENVAREL_Quotes.aspx", "DELETE FROM Results_Quotes WHERE QuoteID <> 99013", "TableNumber=109&WhereClause=(Results_Quotes.QuoteID=99013)", "Valid For", "SW7", "10", "SELECT CONCAT(ValidFor, ' ', DATE(ValidThru)) FROM Results_Quotes WHERE QuoteID = 99013", "10 2026-12-11")>
+    <InlineData("RENVAREL_ServiceOrders.aspx", "DELETE FROM Results_Activities WHERE ActivityID <> 99016", "TableNumber=112&WhereClause=(Results_Activities.ActivityID=99016)", "Service the organ", "SW3", "Service the organ pipes", "SELECT CONCAT(Description, ' ', ActivityGroup) FROM Results_Activities WHERE ActivityID = 99016", "Service the organ pipes Services")>
     Public Sub ADataCenterOpensARecordOnItsScreenWhichSavesAnEdit(page As String, others As String, screen As String, shown As String, field As String, value As String, check As String, expected As String)
         DataCenterRows()
         Sql(others)
