@@ -1237,3 +1237,55 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (57, 121, 57121, 'RecurrenceID', 'Recurrence', 'Recurrence', 'N', 800, 5300, 4600, 1, 65, 'N', 'N', 'N', 'N', NULL, NULL, NULL, NULL);
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES (57, 34, 57034, 'TabGeneral', 'Details', 'Details', 'T', 6000, 800, 6900, 1800, 1, 34, 'N', 'Y', 'Y', 'N', 'General', 1, 1);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (57, 1, 1, 'Activity ID', 1000, 'Y', 0), (57, 3, 2, 'Description', 3000, 'Y', 0), (57, 7, 3, 'Start Date', 1500, 'Y', 0);
+
+-- 021_ASP's invoices data centre (RENVAREL_Invoices, web.config Invoices=62) opens and adds an invoice on Results.aspx?TableNumber=62
+-- (061 clsSWCustom.SWMainNew): screen 62 over Results_Orders keyed by InvoiceID (a new ID from SeqNumbers.Results_Orders), with the
+-- fields that 061's invoice rules (Lib_SW_Results: SWLoadAfterInit, SetLookups, ValidateOrders, RecalcOrders, SWBeforeNew's OrdersNew
+-- and DefaultOrders, SWValidInput's UpdatedOn/UpdatedBy, SWJustAfterSave's SaveOrders and UpdateInvoiceDocuments) name, its tab TAB_ITEMS_PAYMENT and SWButtonClick's buttons.
+DELETE FROM RefParent WHERE Tab_LinkID = 62;
+DELETE FROM RefColumn WHERE Tab_LinkID = 62;
+DELETE FROM RefTab WHERE Tab_LinkID = 62;
+DELETE FROM RefGrid WHERE Tab_LinkID = 62;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 62;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (62, 'Results_Orders', 'Invoices', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (62, -1, 'N', 'InvoiceID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (62, 1, 'General');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp, SeqName, SeqFieldName, CIntDigits, CDecDigits) VALUES
+(62, 1, 62001, 'InvoiceID', 'Invoice #', 'Invoice #', 'S', 1000, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'A', 'SeqNumbers', 'Results_Orders', NULL, NULL),
+(62, 2, 62002, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1000, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 3, 62003, 'InvoiceDate', 'Date', 'Date', 'D', 1500, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 4, 62004, 'CategoryCode', 'Project', 'Project', 'C', 2000, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 5, 62005, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 2000, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 6, 62006, 'Term', 'Term', 'Term', 'C', 2000, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 7, 62007, 'ShipVia', 'Ship Via', 'Ship Via', 'C', 2000, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 8, 62008, 'PurchaseOrder', 'P.O.', 'P.O.', 'C', 2000, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 9, 62009, 'FOB', 'F.O.B.', 'F.O.B.', 'C', 2000, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 10, 62010, 'PrintedDate', 'Printed', 'Printed', 'D', 1500, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 11, 62011, 'Remarks', 'Remarks', 'Remarks', 'C', 4000, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 12, 62012, 'TaxRate', 'Tax Rate', 'Tax Rate', 'N', 1000, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, 10, 2),
+(62, 13, 62013, 'DiscountRate', 'Discount', 'Discount', 'N', 1000, 4900, 1800, 1, 13, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, 10, 2),
+(62, 14, 62014, 'BillToAssociateID', 'Bill To', 'Bill To', 'N', 1000, 5300, 1800, 1, 14, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 15, 62015, 'ShipToAssociateID', 'Ship To', 'Ship To', 'N', 1000, 5700, 1800, 1, 15, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 16, 62016, 'InvoiceAmount', 'Amount', 'Amount', 'N', 1200, 100, 6000, 1, 16, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(62, 17, 62017, 'TaxableAmount', 'Taxable', 'Taxable', 'N', 1200, 500, 6000, 1, 17, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(62, 18, 62018, 'TaxAmount', 'Tax', 'Tax', 'N', 1200, 900, 6000, 1, 18, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(62, 19, 62019, 'PaymentAmount', 'Paid', 'Paid', 'N', 1200, 1300, 6000, 1, 19, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(62, 20, 62020, 'BalanceDueAmount', 'Balance Due', 'Balance Due', 'N', 1200, 1700, 6000, 1, 20, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(62, 21, 62021, 'Lbl_BillTo_Info', '', '', 'L', 3000, 5300, 4000, 1, 21, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 22, 62022, 'Lbl_ShipTo_Info', '', '', 'L', 3000, 5700, 4000, 1, 22, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 23, 62023, 'txtTotalWeight', 'Weight', 'Weight', 'L', 1200, 2100, 6000, 1, 23, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 25, 62025, 'CMDCONTACT', 'Contact', 'Contact', 'U', 1200, 500, 4000, 1, 25, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 26, 62026, 'CMD_REPORTS', 'Reports', 'Reports', 'U', 1200, 8100, 1800, 1, 26, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 27, 62027, 'CMD_PRINT_INVOICE', 'Print', 'Print', 'U', 1200, 8100, 3000, 1, 27, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 28, 62028, 'CMDPROJECTS', 'Project', 'Project', 'U', 1200, 1300, 4000, 1, 28, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 29, 62029, 'CMDADDORDERSDETAIL', 'Add Line', 'Add Line', 'U', 1200, 8100, 4200, 1, 29, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 30, 62030, 'CMD_LOAD_BILLABLE_ACTIVITIES', 'Billable Activities', 'Billable Activities', 'U', 1200, 8100, 5400, 1, 30, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 31, 62031, 'CMD_RAPID_ADD', 'Rapid Add', 'Rapid Add', 'U', 1200, 8100, 6600, 1, 31, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 32, 62032, 'CMD_SIGNATURE', 'Signature', 'Signature', 'U', 1200, 8100, 7800, 1, 32, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 33, 62033, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 8500, 1800, 1, 33, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 34, 62034, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 8500, 4000, 1, 34, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 35, 62035, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 8900, 1800, 1, 35, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(62, 36, 62036, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 8900, 4000, 1, 36, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL);
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES (62, 24, 62024, 'TAB_ITEMS_PAYMENT', 'Items', 'Items', 'T', 6000, 800, 6900, 1800, 1, 24, 'N', 'Y', 'Y', 'N', 'Items', 1, 1);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (62, 1, 1, 'Invoice #', 1000, 'Y', 0), (62, 3, 2, 'Date', 1500, 'Y', 0), (62, 16, 3, 'Amount', 1500, 'Y', 0);
+

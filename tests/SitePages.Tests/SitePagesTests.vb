@@ -215,7 +215,7 @@ Public Class SitePagesTests
         "DELETE FROM Results_Expenses WHERE ExpenseID = 99015", "DELETE FROM Results_Activities WHERE ActivityID = 99001", "DELETE FROM Results_ContactAssociates WHERE AssociateID = 99017",
         "DELETE FROM Results_Products WHERE ProductCode = 'SHINGLE'", "DELETE FROM Results_Projects WHERE Code = 'PRJ9'",
         "INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, Private) VALUES (99001, 'Hall Church', 'Hall', 'N')",
-        "INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate) VALUES (99011, 99001, '2026-12-01')",
+        "INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, Term, SalesRep) VALUES (99011, 99001, '2026-12-01', 'Net 30', 'ADMIN')",
         "INSERT INTO Results_SalesOrders (SalesOrderID, ContactID, OrderDate) VALUES (99012, 99001, '2026-12-01')",
         "INSERT INTO Results_Quotes (QuoteID, ContactID, QuoteDate) VALUES (99013, 99001, '2026-12-01')",
         "INSERT INTO Results_Payments (PaymentID, ContactID, PaymentDate, PaymentAmount) VALUES (99014, 99001, '2026-12-01', 12.5)",
@@ -247,6 +247,7 @@ Public Class SitePagesTests
     ' Each data centre opens its grid's one row (the others deleted) on the record screen web.config names, which saves an edit.
     <Theory>
     <InlineData("RENVAREL_Activities.aspx", "DELETE FROM Results_Activities WHERE ActivityID <> 99001", "TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", "Visit the hall", "SW3", "Visit the hall roof", "SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", "Visit the hall roof 2026-12-01")>
+    <InlineData("RENVAREL_Invoices.aspx", "DELETE FROM Results_Orders WHERE InvoiceID <> 99011", "TableNumber=62&WhereClause=(Results_Orders.InvoiceID='99011')", "Net 30", "SW8", "PO 77", "SELECT CONCAT(PurchaseOrder, ' ', Term, ' ', DATE(InvoiceDate)) FROM Results_Orders WHERE InvoiceID = 99011", "PO 77 Net 30 2026-12-01")>
     Public Sub ADataCenterOpensARecordOnItsScreenWhichSavesAnEdit(page As String, others As String, screen As String, shown As String, field As String, value As String, check As String, expected As String)
         DataCenterRows()
         Sql(others)
