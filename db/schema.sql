@@ -1289,3 +1289,30 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES (62, 24, 62024, 'TAB_ITEMS_PAYMENT', 'Items', 'Items', 'T', 6000, 800, 6900, 1800, 1, 24, 'N', 'Y', 'Y', 'N', 'Items', 1, 1);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (62, 1, 1, 'Invoice #', 1000, 'Y', 0), (62, 3, 2, 'Date', 1500, 'Y', 0), (62, 16, 3, 'Amount', 1500, 'Y', 0);
 
+-- 013_ASP's products data centre (RENVAREL_Products, web.config ProductsPricing=60) opens and adds a product on Results.aspx?TableNumber=60:
+-- screen 60 over Results_Products keyed by the typed ProductCode, with the fields that 061's product rules (Lib_SW_Results: SWLoadAfterInit,
+-- SWValidInput (Cost, Price, UpdatedOn/UpdatedBy), SWReCalc, SWBeforeNew's BeforeNewProduct, SWJustAfterSave) name and SWButtonClick's buttons.
+DELETE FROM RefParent WHERE Tab_LinkID = 60;
+DELETE FROM RefColumn WHERE Tab_LinkID = 60;
+DELETE FROM RefTab WHERE Tab_LinkID = 60;
+DELETE FROM RefGrid WHERE Tab_LinkID = 60;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 60;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (60, 'Results_Products', 'Products', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (60, -1, 'C', 'ProductCode');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (60, 1, 'Product');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, CIntDigits, CDecDigits) VALUES
+(60, 1, 60001, 'ProductCode', 'Product Code', 'Product Code', 'C', 2000, 100, 1800, 1, 1, 'N', 'Y', 'Y', 'Y', 'N', 'A', NULL, NULL),
+(60, 2, 60002, 'ProductDescription', 'Description', 'Description', 'C', 4000, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(60, 3, 60003, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1000, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(60, 4, 60004, 'CategoryCode', 'Project', 'Project', 'C', 2000, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(60, 5, 60005, 'Cost', 'Cost', 'Cost', 'N', 1200, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N', NULL, 10, 2),
+(60, 6, 60006, 'Price', 'Price', 'Price', 'N', 1200, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL, 10, 2),
+(60, 7, 60007, 'Service', 'Service', 'Service', 'C', 400, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(60, 8, 60008, 'Lbl_Contact_Info', '', '', 'L', 3000, 900, 4000, 1, 8, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(60, 9, 60009, 'CMDCONTACT', 'Contact', 'Contact', 'U', 1200, 900, 7200, 1, 9, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(60, 10, 60010, 'CMD_REPORTS', 'Reports', 'Reports', 'U', 1200, 2900, 1800, 1, 10, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(60, 11, 60011, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 3300, 1800, 1, 11, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(60, 12, 60012, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 3300, 4000, 1, 12, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(60, 13, 60013, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 3700, 1800, 1, 13, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL),
+(60, 14, 60014, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 3700, 4000, 1, 14, 'N', 'Y', 'N', 'N', 'N', NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (60, 1, 1, 'Product Code', 1500, 'Y', 0), (60, 2, 2, 'Description', 3000, 'Y', 0), (60, 6, 3, 'Price', 1200, 'Y', 0);

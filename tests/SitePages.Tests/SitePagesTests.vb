@@ -248,6 +248,7 @@ Public Class SitePagesTests
     <Theory>
     <InlineData("RENVAREL_Activities.aspx", "DELETE FROM Results_Activities WHERE ActivityID <> 99001", "TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", "Visit the hall", "SW3", "Visit the hall roof", "SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", "Visit the hall roof 2026-12-01")>
     <InlineData("RENVAREL_Invoices.aspx", "DELETE FROM Results_Orders WHERE InvoiceID <> 99011", "TableNumber=62&WhereClause=(Results_Orders.InvoiceID='99011')", "Net 30", "SW8", "PO 77", "SELECT CONCAT(PurchaseOrder, ' ', Term, ' ', DATE(InvoiceDate)) FROM Results_Orders WHERE InvoiceID = 99011", "PO 77 Net 30 2026-12-01")>
+    <InlineData("RENVAREL_Products.aspx", "DELETE FROM Results_Products WHERE ProductCode <> 'SHINGLE'", "TableNumber=60&WhereClause=(Results_Products.ProductCode='SHINGLE')", "Roof shingle", "SW2", "Slate roof shingle", "SELECT CONCAT(ProductDescription, ' ', Price) FROM Results_Products WHERE ProductCode = 'SHINGLE'", "Slate roof shingle 3.5000")>
     Public Sub ADataCenterOpensARecordOnItsScreenWhichSavesAnEdit(page As String, others As String, screen As String, shown As String, field As String, value As String, check As String, expected As String)
         DataCenterRows()
         Sql(others)
