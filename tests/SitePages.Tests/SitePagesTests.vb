@@ -215,7 +215,7 @@ Public Class SitePagesTests
         "DELETE FROM Results_Expenses WHERE ExpenseID = 99015", "DELETE FROM Results_Activities WHERE ActivityID = 99001", "DELETE FROM Results_ContactAssociates WHERE AssociateID = 99017",
         "DELETE FROM Results_Products WHERE ProductCode = 'SHINGLE'", "DELETE FROM Results_Projects WHERE Code = 'PRJ9'", "DELETE FROM Results_Activities WHERE ActivityID = 99016",
         "INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, Private) VALUES (99001, 'Hall Church', 'Hall', 'N')",
-        "INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate) VALUES (99011, 99001, '2026-12-01')",
+        "INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, Term, SalesRep) VALUES (99011, 99001, '2026-12-01', 'Net 30', 'ADMIN')",
         "INSERT INTO Results_SalesOrders (SalesOrderID, ContactID, OrderDate) VALUES (99012, 99001, '2026-12-01')",
         "INSERT INTO Results_Quotes (QuoteID, ContactID, QuoteDate) VALUES (99013, 99001, '2026-12-01')",
         "INSERT INTO Results_Payments (PaymentID, ContactID, PaymentDate, PaymentAmount) VALUES (99014, 99001, '2026-12-01', 12.5)",
@@ -250,6 +250,8 @@ Public Class SitePagesTests
     <InlineData("RENVAREL_Activities.aspx", "DELETE FROM Results_Activities WHERE ActivityID <> 99001", "TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", "Visit the hall", "SW3", "Visit the hall roof", "SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", "Visit the hall roof 2026-12-01")>
     <InlineData("RENVAREL_Quotes.aspx", "DELETE FROM Results_Quotes WHERE QuoteID <> 99013", "TableNumber=109&WhereClause=(Results_Quotes.QuoteID=99013)", "Valid For", "SW7", "10", "SELECT CONCAT(ValidFor, ' ', DATE(ValidThru)) FROM Results_Quotes WHERE QuoteID = 99013", "10 2026-12-11")>
     <InlineData("RENVAREL_ServiceOrders.aspx", "DELETE FROM Results_Activities WHERE ActivityID <> 99016", "TableNumber=112&WhereClause=(Results_Activities.ActivityID=99016)", "Service the organ", "SW3", "Service the organ pipes", "SELECT CONCAT(Description, ' ', ActivityGroup) FROM Results_Activities WHERE ActivityID = 99016", "Service the organ pipes Services")>
+    <InlineData("RENVAREL_Invoices.aspx", "DELETE FROM Results_Orders WHERE InvoiceID <> 99011", "TableNumber=62&WhereClause=(Results_Orders.InvoiceID='99011')", "Net 30", "SW8", "PO 77", "SELECT CONCAT(PurchaseOrder, ' ', Term, ' ', DATE(InvoiceDate)) FROM Results_Orders WHERE InvoiceID = 99011", "PO 77 Net 30 2026-12-01")>
+    <InlineData("RENVAREL_Products.aspx", "DELETE FROM Results_Products WHERE ProductCode <> 'SHINGLE'", "TableNumber=60&WhereClause=(Results_Products.ProductCode='SHINGLE')", "Roof shingle", "SW2", "Slate roof shingle", "SELECT CONCAT(ProductDescription, ' ', Price) FROM Results_Products WHERE ProductCode = 'SHINGLE'", "Slate roof shingle 3.5000")>
     Public Sub ADataCenterOpensARecordOnItsScreenWhichSavesAnEdit(page As String, others As String, screen As String, shown As String, field As String, value As String, check As String, expected As String)
         DataCenterRows()
         Sql(others)
