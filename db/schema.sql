@@ -1237,3 +1237,73 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (57, 121, 57121, 'RecurrenceID', 'Recurrence', 'Recurrence', 'N', 800, 5300, 4600, 1, 65, 'N', 'N', 'N', 'N', NULL, NULL, NULL, NULL);
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES (57, 34, 57034, 'TabGeneral', 'Details', 'Details', 'T', 6000, 800, 6900, 1800, 1, 34, 'N', 'Y', 'Y', 'N', 'General', 1, 1);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (57, 1, 1, 'Activity ID', 1000, 'Y', 0), (57, 3, 2, 'Description', 3000, 'Y', 0), (57, 7, 3, 'Start Date', 1500, 'Y', 0);
+
+-- 019_ASP's projects data centre (RENVAREL_Projects, web.config Project=142) opens a project on Results.aspx?TableNumber=142
+-- (061 clsSWCustom.SWMainNew): screen 142 over Results_Projects keyed by the typed Code, with the fields that 061's project
+-- rules (Lib_SW_Results: SetLookups, SWValidInput with its UpdatedOn/UpdatedBy stamp, RecalcProjects, SWButtonClick) name,
+-- the labels and buttons they set (LoadAfterInitProjects hides twelve of them), and Notes as SW1188 (CMD_NOTES_TIME's script).
+DELETE FROM RefParent WHERE Tab_LinkID IN (142, 107);
+DELETE FROM RefColumn WHERE Tab_LinkID IN (142, 107);
+DELETE FROM RefTab WHERE Tab_LinkID IN (142, 107);
+DELETE FROM RefGrid WHERE Tab_LinkID IN (142, 107);
+DELETE FROM RefDBSpecific WHERE Tab_LinkID IN (142, 107);
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (142, 'Results_Projects', 'Projects', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (142, -1, 'C', 'Code');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (142, 1, 'Project');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp) VALUES
+(142, 1, 142001, 'Code', 'Code', 'Code', 'C', 2000, 100, 1800, 1, 1, 'N', 'Y', 'Y', 'N', 'A'),
+(142, 2, 142002, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1000, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', NULL),
+(142, 3, 142003, 'AssociateID', 'Associate ID', 'Associate ID', 'N', 1000, 500, 4000, 1, 3, 'N', 'Y', 'Y', 'N', NULL),
+(142, 4, 142004, 'ProjectName', 'Name', 'Name', 'C', 3000, 900, 1800, 1, 4, 'N', 'Y', 'Y', 'N', NULL),
+(142, 5, 142005, 'AssignedTo', 'Assigned To', 'Assigned To', 'C', 1500, 1300, 1800, 1, 5, 'N', 'Y', 'Y', 'N', NULL),
+(142, 6, 142006, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 1500, 1300, 4000, 1, 6, 'N', 'Y', 'Y', 'N', NULL),
+(142, 7, 142007, 'ProjectSource', 'Source', 'Source', 'C', 1500, 1700, 1800, 1, 7, 'N', 'Y', 'Y', 'N', NULL),
+(142, 8, 142008, 'ProjectType', 'Type', 'Type', 'C', 1500, 1700, 4000, 1, 8, 'N', 'Y', 'Y', 'N', NULL),
+(142, 9, 142009, 'ProjectStatus', 'Status', 'Status', 'C', 1500, 2100, 1800, 1, 9, 'N', 'Y', 'Y', 'N', NULL),
+(142, 10, 142010, 'ProjectStage', 'Stage', 'Stage', 'C', 1500, 2100, 4000, 1, 10, 'N', 'Y', 'Y', 'N', NULL),
+(142, 11, 142011, 'ProjectStarted', 'Started', 'Started', 'D', 1500, 2500, 1800, 1, 11, 'N', 'Y', 'Y', 'N', NULL),
+(142, 12, 142012, 'PercentComplete', '% Complete', '% Complete', 'N', 800, 2500, 4000, 1, 12, 'N', 'Y', 'Y', 'N', NULL),
+(142, 13, 142013, 'IsOpportunity', 'Opportunity', 'Opportunity', 'C', 400, 2900, 1800, 1, 13, 'N', 'N', 'N', 'N', NULL),
+(142, 14, 142014, 'ActualBilled', 'Billed', 'Billed', 'N', 1200, 2900, 4000, 1, 14, 'N', 'Y', 'N', 'N', NULL),
+(142, 15, 142015, 'ActualPayments', 'Payments', 'Payments', 'N', 1200, 3300, 1800, 1, 15, 'N', 'Y', 'N', 'N', NULL),
+(142, 16, 142016, 'ActualExpenses', 'Expenses', 'Expenses', 'N', 1200, 3300, 4000, 1, 16, 'N', 'Y', 'N', 'N', NULL),
+(142, 17, 142017, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 6100, 1800, 1, 17, 'N', 'Y', 'N', 'N', NULL),
+(142, 18, 142018, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 6100, 4000, 1, 18, 'N', 'Y', 'N', 'N', NULL),
+(142, 19, 142019, 'LBL_LINK_CLIENT', '', '', 'L', 2000, 500, 6200, 1, 19, 'N', 'Y', 'Y', 'N', NULL),
+(142, 20, 142020, 'LBL_LINK_ASSOCIATE', '', '', 'L', 2000, 900, 6200, 1, 20, 'N', 'Y', 'Y', 'N', NULL),
+(142, 21, 142021, 'LBL_TOTAL_HOURS', '', '', 'L', 3000, 3700, 1800, 1, 21, 'N', 'Y', 'Y', 'N', NULL),
+(142, 22, 142022, 'LBL_UserID', '', '', 'L', 1500, 6500, 1800, 1, 22, 'N', 'Y', 'N', 'N', NULL),
+(142, 23, 142023, 'CMD_OPEN_CONTACT', 'Contact', 'Contact', 'U', 1200, 500, 8400, 1, 23, 'N', 'Y', 'Y', 'N', NULL),
+(142, 24, 142024, 'CMD_OPEN_ASSOCIATE', 'Associate', 'Associate', 'U', 1200, 900, 8400, 1, 24, 'N', 'Y', 'Y', 'N', NULL),
+(142, 25, 142025, 'CMD_NOTES_DATE', 'Date', 'Date', 'U', 1200, 4100, 8400, 1, 25, 'N', 'Y', 'Y', 'N', NULL),
+(142, 26, 142026, 'CMD_NOTES_TIME', 'Time', 'Time', 'U', 1200, 4500, 8400, 1, 26, 'N', 'Y', 'Y', 'N', NULL),
+(142, 27, 142027, 'CMDEVENT', 'Process', 'Process', 'U', 1200, 6500, 6200, 1, 27, 'N', 'Y', 'Y', 'N', NULL),
+(142, 28, 142028, 'CMD_REPORTS', 'Reports', 'Reports', 'U', 1200, 6500, 8400, 1, 28, 'N', 'Y', 'Y', 'N', NULL),
+(142, 29, 142029, 'CMD_EDIT_CONTACT', 'Edit', 'Edit', 'U', 1200, 1300, 6200, 1, 29, 'N', 'Y', 'Y', 'N', NULL),
+(142, 30, 142030, 'CMD_ADD_CONTACT', 'Add', 'Add', 'U', 1200, 1300, 7400, 1, 30, 'N', 'Y', 'Y', 'N', NULL),
+(142, 31, 142031, 'CMD_EMAIL_CONTACT', 'E-mail', 'E-mail', 'U', 1200, 1300, 8600, 1, 31, 'N', 'Y', 'Y', 'N', NULL),
+(142, 32, 142032, 'CMD_MAP_CNTCT_ADDR', 'Map', 'Map', 'U', 1200, 1300, 9800, 1, 32, 'N', 'Y', 'Y', 'N', NULL),
+(142, 33, 142033, 'CMD_EDIT_ASSOCIATE', 'Edit', 'Edit', 'U', 1200, 1700, 6200, 1, 33, 'N', 'Y', 'Y', 'N', NULL),
+(142, 34, 142034, 'CMD_ADD_ASSOCIATE', 'Add', 'Add', 'U', 1200, 1700, 7400, 1, 34, 'N', 'Y', 'Y', 'N', NULL),
+(142, 35, 142035, 'CMD_EMAIL_ASSOCIATE', 'E-mail', 'E-mail', 'U', 1200, 1700, 8600, 1, 35, 'N', 'Y', 'Y', 'N', NULL),
+(142, 36, 142036, 'CMD_MAP_ASSOC_ADDR', 'Map', 'Map', 'U', 1200, 1700, 9800, 1, 36, 'N', 'Y', 'Y', 'N', NULL),
+(142, 37, 142037, 'CMD_SV_DOCS', 'Documents', 'Documents', 'U', 1200, 2100, 6200, 1, 37, 'N', 'Y', 'Y', 'N', NULL),
+(142, 38, 142038, 'CMD_SV_NOTES', 'Notes', 'Notes', 'U', 1200, 2100, 7400, 1, 38, 'N', 'Y', 'Y', 'N', NULL),
+(142, 39, 142039, 'CMD_LINK_ASSOCIATE', 'Link', 'Link', 'U', 1200, 2100, 8600, 1, 39, 'N', 'Y', 'Y', 'N', NULL),
+(142, 40, 142040, 'CMD_LINK_CONTACT', 'Link', 'Link', 'U', 1200, 2100, 9800, 1, 40, 'N', 'Y', 'Y', 'N', NULL),
+(142, 1188, 143188, 'Notes', 'Notes', 'Notes', 'M', 6000, 4100, 1800, 1, 41, 'N', 'Y', 'Y', 'N', NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (142, 1, 1, 'Code', 2000, 'Y', 0), (142, 4, 2, 'Name', 3000, 'Y', 0);
+-- 053_ASP's sales opportunities data centre (RENVAREL_SalesOpps, web.config SaleOpportunities=107) opens an opportunity on
+-- Results.aspx?TableNumber=107: screen 107 over Results_Projects keyed by Code, with 142's fields that 061's opportunity rules
+-- (SetLookups, SWValidInput, RecalcSalesOpp, SWButtonClick) share, and Opp_Created, OPP_PROBABILITY and the TABSUBMISSION tab
+-- (SWLoadAfterInit, BeforeNewProjectORSalesOpp) in the places of the project's ProjectStarted and actuals.
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (107, 'Results_Projects', 'Sales Opportunities', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (107, -1, 'C', 'Code');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (107, 1, 'Sales Opportunity');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp)
+SELECT 107, Col_ID, Column_Ref - 35000, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp FROM RefColumn WHERE Tab_LinkID = 142 AND Col_ID NOT IN (11, 14, 15, 16) AND Col_ID NOT BETWEEN 29 AND 40;
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES
+(107, 11, 107011, 'Opp_Created', 'Created', 'Created', 'D', 1500, 2500, 1800, 1, 11, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(107, 14, 107014, 'OPP_PROBABILITY', '% Probability', '% Probability', 'N', 800, 2900, 4000, 1, 14, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(107, 15, 107015, 'TABSUBMISSION', 'Details', 'Details', 'T', 6000, 7000, 1800, 1, 42, 'N', 'Y', 'Y', 'N', 'Details', 1, 1);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (107, 1, 1, 'Code', 2000, 'Y', 0), (107, 4, 2, 'Name', 3000, 'Y', 0);

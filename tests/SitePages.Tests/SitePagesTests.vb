@@ -213,7 +213,7 @@ Public Class SitePagesTests
         Sql("DELETE FROM Results_Contacts WHERE ContactID = 99001", "DELETE FROM Results_Orders WHERE InvoiceID = 99011",
         "DELETE FROM Results_SalesOrders WHERE SalesOrderID = 99012", "DELETE FROM Results_Quotes WHERE QuoteID = 99013", "DELETE FROM Results_Payments WHERE PaymentID = 99014",
         "DELETE FROM Results_Expenses WHERE ExpenseID = 99015", "DELETE FROM Results_Activities WHERE ActivityID = 99001", "DELETE FROM Results_ContactAssociates WHERE AssociateID = 99017",
-        "DELETE FROM Results_Products WHERE ProductCode = 'SHINGLE'", "DELETE FROM Results_Projects WHERE Code = 'PRJ9'",
+        "DELETE FROM Results_Products WHERE ProductCode = 'SHINGLE'", "DELETE FROM Results_Projects WHERE Code IN ('PRJ9', 'OPP9')",
         "INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, Private) VALUES (99001, 'Hall Church', 'Hall', 'N')",
         "INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate) VALUES (99011, 99001, '2026-12-01')",
         "INSERT INTO Results_SalesOrders (SalesOrderID, ContactID, OrderDate) VALUES (99012, 99001, '2026-12-01')",
@@ -223,7 +223,7 @@ Public Class SitePagesTests
         "INSERT INTO Results_Activities (ActivityID, ContactID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo) VALUES (99001, 99001, 'Visit the hall', '2026-12-01', '2026-12-01 09:00', 60, 'N', 'ADMIN')",
         "INSERT INTO Results_ContactAssociates (AssociateID, ContactID, DisplayName) VALUES (99017, 99001, 'Bob Verger')",
         "INSERT INTO Results_Products (ProductCode, ProductDescription, Price) VALUES ('SHINGLE', 'Roof shingle', 3.5)",
-        "INSERT INTO Results_Projects (Code, ProjectName, ContactID, IsOpportunity) VALUES ('PRJ9', 'New hall roof', 99001, 'N')")
+        "INSERT INTO Results_Projects (Code, ProjectName, ContactID, IsOpportunity) VALUES ('PRJ9', 'New hall roof', 99001, 'N'), ('OPP9', 'Heat the hall', 99001, 'Y')")
     End Sub
 
     <Theory>
@@ -247,6 +247,8 @@ Public Class SitePagesTests
     ' Each data centre opens its grid's one row (the others deleted) on the record screen web.config names, which saves an edit.
     <Theory>
     <InlineData("RENVAREL_Activities.aspx", "DELETE FROM Results_Activities WHERE ActivityID <> 99001", "TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", "Visit the hall", "SW3", "Visit the hall roof", "SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", "Visit the hall roof 2026-12-01")>
+    <InlineData("RENVAREL_Projects.aspx", "DELETE FROM Results_Projects WHERE Code <> 'PRJ9'", "TableNumber=142&WhereClause=(Results_Projects.Code='PRJ9')", "New hall roof", "SW4", "New hall roof tiles", "SELECT CONCAT(ProjectName, ' ', IsOpportunity) FROM Results_Projects WHERE Code = 'PRJ9'", "New hall roof tiles N")>
+    <InlineData("RENVAREL_SalesOpps.aspx", "DELETE FROM Results_Projects WHERE Code <> 'OPP9'", "TableNumber=107&WhereClause=(Results_Projects.Code='OPP9')", "Heat the hall", "SW4", "Heat the hall floor", "SELECT CONCAT(ProjectName, ' ', IsOpportunity) FROM Results_Projects WHERE Code = 'OPP9'", "Heat the hall floor Y")>
     Public Sub ADataCenterOpensARecordOnItsScreenWhichSavesAnEdit(page As String, others As String, screen As String, shown As String, field As String, value As String, check As String, expected As String)
         DataCenterRows()
         Sql(others)
