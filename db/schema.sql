@@ -1240,8 +1240,9 @@ INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_
 
 -- 019_ASP's projects data centre (RENVAREL_Projects, web.config Project=142) opens a project on Results.aspx?TableNumber=142
 -- (061 clsSWCustom.SWMainNew): screen 142 over Results_Projects keyed by the typed Code, with the fields that 061's project
--- rules (Lib_SW_Results: SetLookups, SWValidInput with its UpdatedOn/UpdatedBy stamp, RecalcProjects, SWButtonClick) name,
--- the labels and buttons they set (LoadAfterInitProjects hides twelve of them), and Notes as SW1188 (CMD_NOTES_TIME's script).
+-- rules (Lib_SW_Results: SetLookups, SWValidInput with its UpdatedOn/UpdatedBy stamp, RecalcProjects, SWButtonClick, SWBeforeNew
+-- with its AddedOn/AddedBy stamp and BeforeNewProjectORSalesOpp) name, the labels and buttons they set (LoadAfterInitProjects
+-- hides twelve of them), and Notes as SW1188 (CMD_NOTES_TIME's script).
 DELETE FROM RefParent WHERE Tab_LinkID IN (142, 107);
 DELETE FROM RefColumn WHERE Tab_LinkID IN (142, 107);
 DELETE FROM RefTab WHERE Tab_LinkID IN (142, 107);
@@ -1291,6 +1292,8 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (142, 38, 142038, 'CMD_SV_NOTES', 'Notes', 'Notes', 'U', 1200, 2100, 7400, 1, 38, 'N', 'Y', 'Y', 'N', NULL),
 (142, 39, 142039, 'CMD_LINK_ASSOCIATE', 'Link', 'Link', 'U', 1200, 2100, 8600, 1, 39, 'N', 'Y', 'Y', 'N', NULL),
 (142, 40, 142040, 'CMD_LINK_CONTACT', 'Link', 'Link', 'U', 1200, 2100, 9800, 1, 40, 'N', 'Y', 'Y', 'N', NULL),
+(142, 41, 142041, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 6500, 4000, 1, 42, 'N', 'Y', 'N', 'N', NULL),
+(142, 42, 142042, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 6500, 6200, 1, 43, 'N', 'Y', 'N', 'N', NULL),
 (142, 1188, 143188, 'Notes', 'Notes', 'Notes', 'M', 6000, 4100, 1800, 1, 41, 'N', 'Y', 'Y', 'N', NULL);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (142, 1, 1, 'Code', 2000, 'Y', 0), (142, 4, 2, 'Name', 3000, 'Y', 0);
 -- 053_ASP's sales opportunities data centre (RENVAREL_SalesOpps, web.config SaleOpportunities=107) opens an opportunity on
@@ -1305,5 +1308,5 @@ SELECT 107, Col_ID, Column_Ref - 35000, CName, SLabel, Description, CType, CSize
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES
 (107, 11, 107011, 'Opp_Created', 'Created', 'Created', 'D', 1500, 2500, 1800, 1, 11, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
 (107, 14, 107014, 'OPP_PROBABILITY', '% Probability', '% Probability', 'N', 800, 2900, 4000, 1, 14, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
-(107, 15, 107015, 'TABSUBMISSION', 'Details', 'Details', 'T', 6000, 7000, 1800, 1, 42, 'N', 'Y', 'Y', 'N', 'Details', 1, 1);
+(107, 15, 107015, 'TABSUBMISSION', 'Details', 'Details', 'T', 6000, 7000, 1800, 1, 44, 'N', 'Y', 'Y', 'N', 'Details', 1, 1);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (107, 1, 1, 'Code', 2000, 'Y', 0), (107, 4, 2, 'Name', 3000, 'Y', 0);

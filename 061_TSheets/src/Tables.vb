@@ -7,7 +7,7 @@ Public Enum TblNum
     ContactAssociates = 65
     Emails = 57
     EmailsArchive = 58
-    Projects = 142
+    Projects = 66
     OrdersHeader = 62
     OrdersDetail = 63
     InvoiceDetails = 74
@@ -16,8 +16,8 @@ Public Enum TblNum
     QuotesDetails = 108
     Users = 72
     Groups = 1
-    Places = 120
-    Plays = 121
+    Places = 142
+    Plays = 107
     Products = 60
     POHeader = 126
     PODetail = 140
