@@ -1237,3 +1237,39 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (57, 121, 57121, 'RecurrenceID', 'Recurrence', 'Recurrence', 'N', 800, 5300, 4600, 1, 65, 'N', 'N', 'N', 'N', NULL, NULL, NULL, NULL);
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES (57, 34, 57034, 'TabGeneral', 'Details', 'Details', 'T', 6000, 800, 6900, 1800, 1, 34, 'N', 'Y', 'Y', 'N', 'General', 1, 1);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (57, 1, 1, 'Activity ID', 1000, 'Y', 0), (57, 3, 2, 'Description', 3000, 'Y', 0), (57, 7, 3, 'Start Date', 1500, 'Y', 0);
+
+-- 011_ASP's expenses data centre (RENVAREL_Expenses, web.config Expense=59) opens and adds an expense on Results.aspx?TableNumber=59
+-- (061 clsSWCustom.SWMainNew, the web Screen Wizard): screen 59 over Results_Expenses keyed by ExpenseID (a new ID from
+-- SeqNumbers.Results_Expenses), with the fields that 061's expense rules (Lib_SW_Results: SetLookups, SWReCalc and RecalcExpense,
+-- SWValidInput (UpdatedOn/UpdatedBy), SWJustAfterSave) name, and the buttons CMDCONTACT and CMD_REPORTS (SWButtonClick).
+DELETE FROM RefParent WHERE Tab_LinkID = 59;
+DELETE FROM RefColumn WHERE Tab_LinkID = 59;
+DELETE FROM RefTab WHERE Tab_LinkID = 59;
+DELETE FROM RefGrid WHERE Tab_LinkID = 59;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 59;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (59, 'Results_Expenses', 'Expenses', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (59, -1, 'N', 'ExpenseID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (59, 1, 'General');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp, SeqName, SeqFieldName, InclTime) VALUES
+(59, 1, 59001, 'ExpenseID', 'Expense ID', 'Expense ID', 'S', 1000, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'A', 'SeqNumbers', 'Results_Expenses', NULL),
+(59, 2, 59002, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1000, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 3, 59003, 'ExpenseDate', 'Date', 'Date', 'D', 1500, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 4, 59004, 'ExpenseAmount', 'Amount', 'Amount', 'N', 1500, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 5, 59005, 'ExpenseDescription', 'Description', 'Description', 'C', 4000, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 6, 59006, 'ExpenseBy', 'Expense By', 'Expense By', 'C', 2000, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 7, 59007, 'ExpenseCategory', 'Category', 'Category', 'C', 2000, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 8, 59008, 'ExpenseType', 'Type', 'Type', 'C', 2000, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 9, 59009, 'CategoryCode', 'Project', 'Project', 'C', 2000, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 10, 59010, 'BilledInvoiceID', 'Invoice ID', 'Invoice ID', 'N', 1000, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 11, 59011, 'ExpensePaidToID', 'Paid To ID', 'Paid To ID', 'N', 1000, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 12, 59012, 'ExpensePaidTo', 'Paid To', 'Paid To', 'C', 3000, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 13, 59013, 'Lbl_Contact_Info', '', '', 'L', 3000, 500, 4000, 1, 13, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 14, 59014, 'LBL_EXPENSECATEGORY', '', '', 'L', 3000, 2500, 4000, 1, 14, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 15, 59015, 'LBL_EXPENSETYPE', '', '', 'L', 3000, 2900, 4000, 1, 15, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 16, 59016, 'Lbl_Project_Info', '', '', 'L', 3000, 3300, 4000, 1, 16, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 17, 59017, 'Lbl_Invoice_Info', '', '', 'L', 3000, 3700, 4000, 1, 17, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 18, 59018, 'CMDCONTACT', 'Contact', 'Contact', 'U', 1200, 4900, 1800, 1, 18, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 19, 59019, 'CMD_REPORTS', 'Reports', 'Reports', 'U', 1200, 4900, 3200, 1, 19, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(59, 20, 59020, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 5300, 1800, 1, 20, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
+(59, 21, 59021, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 5300, 4000, 1, 21, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (59, 1, 1, 'Expense ID', 1000, 'Y', 0), (59, 3, 2, 'Date', 1500, 'Y', 0), (59, 5, 3, 'Description', 3000, 'Y', 0);

@@ -247,6 +247,7 @@ Public Class SitePagesTests
     ' Each data centre opens its grid's one row (the others deleted) on the record screen web.config names, which saves an edit.
     <Theory>
     <InlineData("RENVAREL_Activities.aspx", "DELETE FROM Results_Activities WHERE ActivityID <> 99001", "TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", "Visit the hall", "SW3", "Visit the hall roof", "SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", "Visit the hall roof 2026-12-01")>
+    <InlineData("RENVAREL_Expenses.aspx", "DELETE FROM Results_Expenses WHERE ExpenseID <> 99015", "TableNumber=59&WhereClause=(Results_Expenses.ExpenseID=99015)", "Taxi to the hall", "SW5", "Taxi to the hall and back", "SELECT CONCAT(ExpenseDescription, ' ', DATE(ExpenseDate)) FROM Results_Expenses WHERE ExpenseID = 99015", "Taxi to the hall and back 2026-12-01")>
     Public Sub ADataCenterOpensARecordOnItsScreenWhichSavesAnEdit(page As String, others As String, screen As String, shown As String, field As String, value As String, check As String, expected As String)
         DataCenterRows()
         Sql(others)
