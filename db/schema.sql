@@ -1273,3 +1273,48 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (59, 20, 59020, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 5300, 1800, 1, 20, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
 (59, 21, 59021, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 5300, 4000, 1, 21, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (59, 1, 1, 'Expense ID', 1000, 'Y', 0), (59, 3, 2, 'Date', 1500, 'Y', 0), (59, 5, 3, 'Description', 3000, 'Y', 0);
+
+-- 027_ASP's payments data centre (RENVAREL_Payments, web.config Payments=61) opens and adds a payment on Results.aspx?TableNumber=61:
+-- screen 61 over Results_Payments keyed by PaymentID (a new ID from SeqNumbers.Results_Payments), with the fields that 061's payment
+-- rules (Lib_SW_Results: SWLoadAfterInit, SetLookups, SWBeforeNew's BeforeNewPayments, SWReCalc's RecalcPayments, SWValidInput's
+-- ValidatePayments and UpdatedOn/UpdatedBy, SWJustAfterSave's SavePayments) name, and the buttons CMDCONTACT, CMDINVOICE, CMD_REPORTS
+-- and CMDLETTERS (SWButtonClick); the Str_/Lng_/Dbl_ values are hidden labels.
+DELETE FROM RefParent WHERE Tab_LinkID = 61;
+DELETE FROM RefColumn WHERE Tab_LinkID = 61;
+DELETE FROM RefTab WHERE Tab_LinkID = 61;
+DELETE FROM RefGrid WHERE Tab_LinkID = 61;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 61;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (61, 'Results_Payments', 'Payments', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (61, -1, 'N', 'PaymentID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (61, 1, 'General');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp, SeqName, SeqFieldName, InclTime) VALUES
+(61, 1, 61001, 'PaymentID', 'Payment ID', 'Payment ID', 'S', 1000, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'A', 'SeqNumbers', 'Results_Payments', NULL),
+(61, 2, 61002, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1000, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 3, 61003, 'InvoiceID', 'Invoice #', 'Invoice #', 'N', 1000, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 4, 61004, 'ProductCode', 'Product', 'Product', 'C', 2000, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 5, 61005, 'CategoryCode', 'Project', 'Project', 'C', 2000, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 6, 61006, 'PaymentDate', 'Date', 'Date', 'D', 1500, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 7, 61007, 'PaymentAmount', 'Amount', 'Amount', 'N', 1500, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 8, 61008, 'PaymentType', 'Type', 'Type', 'C', 2000, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 9, 61009, 'PaymentReference', 'Reference', 'Reference', 'C', 2000, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 10, 61010, 'CCExpiration', 'Expires', 'Expires', 'D', 1500, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 11, 61011, 'CCAuthorization', 'Authorization', 'Authorization', 'C', 1500, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 12, 61012, 'BatchNumber', 'Batch', 'Batch', 'C', 2000, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 13, 61013, 'PaymentDescription', 'Description', 'Description', 'M', 6000, 4900, 1800, 1, 13, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 14, 61014, 'Lbl_Contact_Info', '', '', 'L', 3000, 500, 4000, 1, 14, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 15, 61015, 'Lbl_Invoice_Info', '', '', 'L', 3000, 900, 4000, 1, 15, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 16, 61016, 'Lbl_Product_Info', '', '', 'L', 3000, 1300, 4000, 1, 16, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 17, 61017, 'Lbl_Project_Info', '', '', 'L', 3000, 1700, 4000, 1, 17, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 18, 61018, 'Str_TrackQty', '', '', 'L', 1500, 5700, 6500, 1, 18, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 19, 61019, 'Dbl_QtyOnHand', '', '', 'L', 1500, 6100, 6500, 1, 19, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 20, 61020, 'Lng_OldContactID', '', '', 'L', 1500, 6500, 6500, 1, 20, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 21, 61021, 'Lng_OldInvoiceID', '', '', 'L', 1500, 6900, 6500, 1, 21, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 22, 61022, 'Str_OldProductCode', '', '', 'L', 1500, 7300, 6500, 1, 22, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 23, 61023, 'Dbl_oldPaymentAmount', '', '', 'L', 1500, 7700, 6500, 1, 23, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 24, 61024, 'CMDCONTACT', 'Contact', 'Contact', 'U', 1200, 5700, 1800, 1, 24, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 25, 61025, 'CMDINVOICE', 'Invoice', 'Invoice', 'U', 1200, 5700, 3200, 1, 25, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 26, 61026, 'CMD_REPORTS', 'Reports', 'Reports', 'U', 1200, 6100, 1800, 1, 26, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 27, 61027, 'CMDLETTERS', 'Letters', 'Letters', 'U', 1200, 6100, 3200, 1, 27, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(61, 28, 61028, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 6500, 1800, 1, 28, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
+(61, 29, 61029, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 6500, 4000, 1, 29, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (61, 1, 1, 'Payment ID', 1000, 'Y', 0), (61, 6, 2, 'Date', 1500, 'Y', 0), (61, 7, 3, 'Amount', 1500, 'Y', 0);

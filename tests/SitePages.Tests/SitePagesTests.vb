@@ -248,6 +248,7 @@ Public Class SitePagesTests
     <Theory>
     <InlineData("RENVAREL_Activities.aspx", "DELETE FROM Results_Activities WHERE ActivityID <> 99001", "TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", "Visit the hall", "SW3", "Visit the hall roof", "SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", "Visit the hall roof 2026-12-01")>
     <InlineData("RENVAREL_Expenses.aspx", "DELETE FROM Results_Expenses WHERE ExpenseID <> 99015", "TableNumber=59&WhereClause=(Results_Expenses.ExpenseID=99015)", "Taxi to the hall", "SW5", "Taxi to the hall and back", "SELECT CONCAT(ExpenseDescription, ' ', DATE(ExpenseDate)) FROM Results_Expenses WHERE ExpenseID = 99015", "Taxi to the hall and back 2026-12-01")>
+    <InlineData("RENVAREL_Payments.aspx", "DELETE FROM Results_Payments WHERE PaymentID <> 99014", "TableNumber=61&WhereClause=(Results_Payments.PaymentID='99014')", "Hall Church", "SW3", "99011", "SELECT CONCAT(InvoiceID, ' ', PaymentAmount) FROM Results_Payments WHERE PaymentID = 99014", "99011 12.5000")>
     Public Sub ADataCenterOpensARecordOnItsScreenWhichSavesAnEdit(page As String, others As String, screen As String, shown As String, field As String, value As String, check As String, expected As String)
         DataCenterRows()
         Sql(others)
