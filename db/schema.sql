@@ -1160,7 +1160,7 @@ ALTER TABLE Results_Contacts ALTER COLUMN Private SET DEFAULT 'N';
 
 -- 027_ASP's activities data centre (RENVAREL_Activities, web.config Activities=57) opens and adds an activity on Results.aspx?TableNumber=57
 -- (061 clsSWCustom.SWMainNew, the web Screen Wizard): screen 57 over Results_Activities keyed by ActivityID (a new ID from
--- SeqNumbers.Results_Activities), with the fields that 061's activity rules (Lib_SW_Results: SWLoadAfterInit, SetLookups,
+-- SeqNumbers.Results_Activities), with the fields that 061's activity rules (Lib_SW_Results: SWLoadAfterInit, SetLookups, SWBeforeNew's AddedOn/AddedBy,
 -- ActivitiesValidInput, SWJustAfterSave) name, its buttons CMDLETTERS, CMDNOWStart and CMDNOWEnd, and RecurrenceID as SW121 (SWBeforeEdit's script).
 DELETE FROM RefParent WHERE Tab_LinkID = 57;
 DELETE FROM RefColumn WHERE Tab_LinkID = 57;
@@ -1234,7 +1234,9 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (57, 62, 57062, 'OverrideProductPrice', 'Override Price', 'Override Price', 'B', 1200, 4100, 7800, 1, 62, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
 (57, 63, 57063, 'ShowLinkedInfo', 'Show Linked Info', 'Show Linked Info', 'B', 1200, 3700, 6000, 1, 63, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
 (57, 64, 57064, 'CMD_NOTES_DATE', 'Date', 'Date', 'U', 1200, 6100, 7800, 1, 64, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
-(57, 121, 57121, 'RecurrenceID', 'Recurrence', 'Recurrence', 'N', 800, 5300, 4600, 1, 65, 'N', 'N', 'N', 'N', NULL, NULL, NULL, NULL);
+(57, 121, 57121, 'RecurrenceID', 'Recurrence', 'Recurrence', 'N', 800, 5300, 4600, 1, 65, 'N', 'N', 'N', 'N', NULL, NULL, NULL, NULL),
+(57, 65, 57065, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 8100, 6200, 1, 66, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
+(57, 66, 57066, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 8100, 8400, 1, 67, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL);
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES (57, 34, 57034, 'TabGeneral', 'Details', 'Details', 'T', 6000, 800, 6900, 1800, 1, 34, 'N', 'Y', 'Y', 'N', 'General', 1, 1);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (57, 1, 1, 'Activity ID', 1000, 'Y', 0), (57, 3, 2, 'Description', 3000, 'Y', 0), (57, 7, 3, 'Start Date', 1500, 'Y', 0);
 
@@ -1278,7 +1280,9 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (109, 25, 109025, 'CMD_CONVERT2INVOICE', 'To Invoice', 'To Invoice', 'U', 1200, 5300, 1800, 1, 25, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
 (109, 26, 109026, 'CMD_CONVERT2PO', 'To P.O.', 'To P.O.', 'U', 1200, 5300, 3200, 1, 26, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL),
 (109, 27, 109027, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 5700, 1800, 1, 27, 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
-(109, 28, 109028, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 5700, 4000, 1, 28, 'N', 'Y', 'N', 'N', NULL, NULL, NULL);
+(109, 28, 109028, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 5700, 4000, 1, 28, 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(109, 29, 109029, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 6100, 1800, 1, 29, 'N', 'Y', 'N', 'N', NULL, NULL, NULL),
+(109, 30, 109030, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 6100, 4000, 1, 30, 'N', 'Y', 'N', 'N', NULL, NULL, NULL);
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, LabelText, UDFTabs, UDFTabsPerRow) VALUES (109, 29, 109029, 'TAB_ITEMS_PAYMENT', 'Items', 'Items', 'T', 6000, 800, 6100, 1800, 1, 29, 'N', 'Y', 'Y', 'N', 'General', 1, 1);
 UPDATE RefColumn SET CDefVal = 'DATE' WHERE Tab_LinkID = 109 AND CName = 'QuoteDate';
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (109, 1, 1, 'Quote #', 1000, 'Y', 0), (109, 3, 2, 'Date', 1500, 'Y', 0), (109, 2, 3, 'Contact ID', 1000, 'Y', 0);
@@ -1480,7 +1484,9 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (59, 18, 59018, 'CMDCONTACT', 'Contact', 'Contact', 'U', 1200, 4900, 1800, 1, 18, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
 (59, 19, 59019, 'CMD_REPORTS', 'Reports', 'Reports', 'U', 1200, 4900, 3200, 1, 19, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
 (59, 20, 59020, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 5300, 1800, 1, 20, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
-(59, 21, 59021, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 5300, 4000, 1, 21, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL);
+(59, 21, 59021, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 5300, 4000, 1, 21, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(59, 22, 59022, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 5700, 1800, 1, 22, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
+(59, 23, 59023, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 5700, 4000, 1, 23, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (59, 1, 1, 'Expense ID', 1000, 'Y', 0), (59, 3, 2, 'Date', 1500, 'Y', 0), (59, 5, 3, 'Description', 3000, 'Y', 0);
 
 -- 027_ASP's payments data centre (RENVAREL_Payments, web.config Payments=61) opens and adds a payment on Results.aspx?TableNumber=61:
@@ -1525,5 +1531,7 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (61, 26, 61026, 'CMD_REPORTS', 'Reports', 'Reports', 'U', 1200, 6100, 1800, 1, 26, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
 (61, 27, 61027, 'CMDLETTERS', 'Letters', 'Letters', 'U', 1200, 6100, 3200, 1, 27, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
 (61, 28, 61028, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 6500, 1800, 1, 28, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
-(61, 29, 61029, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 6500, 4000, 1, 29, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL);
+(61, 29, 61029, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 6500, 4000, 1, 29, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(61, 30, 61030, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 6900, 1800, 1, 30, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
+(61, 31, 61031, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 6900, 4000, 1, 31, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (61, 1, 1, 'Payment ID', 1000, 'Y', 0), (61, 6, 2, 'Date', 1500, 'Y', 0), (61, 7, 3, 'Amount', 1500, 'Y', 0);

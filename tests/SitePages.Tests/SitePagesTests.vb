@@ -213,7 +213,7 @@ Public Class SitePagesTests
         Sql("DELETE FROM Results_Contacts WHERE ContactID = 99001", "DELETE FROM Results_Orders WHERE InvoiceID = 99011",
         "DELETE FROM Results_SalesOrders WHERE SalesOrderID = 99012", "DELETE FROM Results_Quotes WHERE QuoteID = 99013", "DELETE FROM Results_Payments WHERE PaymentID = 99014",
         "DELETE FROM Results_Expenses WHERE ExpenseID = 99015", "DELETE FROM Results_Activities WHERE ActivityID = 99001", "DELETE FROM Results_ContactAssociates WHERE AssociateID = 99017",
-        "DELETE FROM Results_Products WHERE ProductCode = 'SHINGLE'", "DELETE FROM Results_Projects WHERE Code IN ('PRJ9', 'OPP9')", "DELETE FROM Results_Activities WHERE ActivityID = 99016",
+        "DELETE FROM Results_Products WHERE ProductCode = 'SHINGLE'", "DELETE FROM Results_Projects WHERE Code IN ('PRJ9', 'OPP9')", "DELETE FROM Results_Activities WHERE ActivityID = 99016", "DELETE FROM Lookup_ActivityTypes WHERE Code = 'ORGAN'",
         "INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, Private) VALUES (99001, 'Hall Church', 'Hall', 'N')",
         "INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, Term, SalesRep) VALUES (99011, 99001, '2026-12-01', 'Net 30', 'ADMIN')",
         "INSERT INTO Results_SalesOrders (SalesOrderID, ContactID, OrderDate) VALUES (99012, 99001, '2026-12-01')",
@@ -224,7 +224,8 @@ Public Class SitePagesTests
         "INSERT INTO Results_ContactAssociates (AssociateID, ContactID, DisplayName) VALUES (99017, 99001, 'Bob Verger')",
         "INSERT INTO Results_Products (ProductCode, ProductDescription, Price) VALUES ('SHINGLE', 'Roof shingle', 3.5)",
         "INSERT INTO Results_Projects (Code, ProjectName, ContactID, IsOpportunity) VALUES ('PRJ9', 'New hall roof', 99001, 'N'), ('OPP9', 'Heat the hall', 99001, 'Y')",
-        "INSERT INTO Results_Activities (ActivityID, ContactID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo, ActivityGroup) VALUES (99016, 99001, 'Service the organ', '2026-12-01', '2026-12-01 10:00', 60, 'N', 'ADMIN', 'Services')")
+        "INSERT INTO Results_Activities (ActivityID, ContactID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo, ActivityGroup) VALUES (99016, 99001, 'Service the organ', '2026-12-01', '2026-12-01 10:00', 60, 'N', 'ADMIN', 'Services')",
+        "INSERT INTO Lookup_ActivityTypes (Code, Description, ActivityGroup) VALUES ('ORGAN', 'Organ service', 'Services')")
     End Sub
 
     <Theory>
@@ -275,6 +276,37 @@ Public Class SitePagesTests
         Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
             db.Open()
             Assert.Equal(expected, New OdbcCommand(check, db).ExecuteScalar())
+        End Using
+    End Sub
+
+    ' Each data centre's Add opens a new record on its screen (SWBeforeNew's defaults), which saves it with the fields typed in.
+    <Theory>
+    <InlineData("RENVAREL_Activities.aspx", "SW3=Paint the hall", "SELECT COUNT(*) FROM Results_Activities WHERE Description = 'Paint the hall' AND AddedBy = 'ADMIN'")>
+    <InlineData("RENVAREL_ServiceOrders.aspx", "SW2=ORGAN&SW3=Tune the organ", "SELECT COUNT(*) FROM Results_Activities WHERE Description = 'Tune the organ' AND ActivityGroup = 'Services'")>
+    <InlineData("RENVAREL_Expenses.aspx", "SW5=Bus to the hall", "SELECT COUNT(*) FROM Results_Expenses WHERE ExpenseDescription = 'Bus to the hall'")>
+    <InlineData("RENVAREL_Payments.aspx", "SW2=99001&SW3=99011", "SELECT COUNT(*) FROM Results_Payments WHERE InvoiceID = 99011")>
+    <InlineData("RENVAREL_Invoices.aspx", "SW8=PO 78", "SELECT COUNT(*) FROM Results_Orders WHERE PurchaseOrder = 'PO 78'")>
+    <InlineData("RENVAREL_Products.aspx", "SW1=SLATE&SW2=Slate", "SELECT COUNT(*) FROM Results_Products WHERE ProductCode = 'SLATE'")>
+    <InlineData("RENVAREL_Quotes.aspx", "SW7=10", "SELECT COUNT(*) FROM Results_Quotes WHERE ValidFor = 10")>
+    <InlineData("RENVAREL_Projects.aspx", "SW1=PRJ8&SW4=Bell tower", "SELECT COUNT(*) FROM Results_Projects WHERE Code = 'PRJ8' AND IsOpportunity = 'N'")>
+    <InlineData("RENVAREL_SalesOpps.aspx", "SW1=OPP8&SW4=Heat the tower", "SELECT COUNT(*) FROM Results_Projects WHERE Code = 'OPP8' AND IsOpportunity = 'Y'")>
+    Public Sub ADataCenterAddsARecordOnItsScreen(page As String, typed As String, count As String)
+        DataCenterRows()
+        Sql(count.Replace("SELECT COUNT(*) FROM", "DELETE FROM"))
+        page &= "?" & UserString("admin", "results")
+        Dim html = [Get](page, "")
+        Dim add = Regex.Match(html, "name=""([^""]*\$cmdNew)""").Groups(1).Value
+        Dim [to] = http.PostAsync(site.Url & page, New FormUrlEncodedContent(AllFields(html, add, "New", add & ".x", "1", add & ".y", "1"))).Result.Headers.Location.OriginalString
+        html = [Get]([to].TrimStart("/"c), "")
+        Dim action = WebUtility.HtmlDecode(Regex.Match(html, "<form id=SWMain [^>]*action=""([^""]*)""").Groups(1).Value)
+        Dim record = New Dictionary(Of String, String) From {{"Tab", "1"}, {"UDFTab", "1"}, {"AutoPostBack", "N"}, {"AutoPostBackCol_ID", "0"}}   ' as the toolbar's onSave submits it
+        For Each m As Match In Regex.Matches(html, "<input type=""(?:hidden|text)""[^>]* name=""(SW\d+)""[^>]*value = ""([^""]*)""") : record(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value) : Next
+        For Each m As Match In Regex.Matches(html, "<select[^>]* name=""(SW\w+)""[^>]*>(?:(?!</select>).)*<option value=""([^""]*)"" selected", RegexOptions.Singleline) : record(m.Groups(1).Value) = m.Groups(2).Value : Next
+        For Each pair In typed.Split("&"c) : record(pair.Split("="c)(0)) = pair.Split("="c)(1) : Next
+        http.PostAsync(action, New FormUrlEncodedContent(record)).Result.EnsureSuccessStatusCode()
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal(Of Object)(1L, New OdbcCommand(count, db).ExecuteScalar())
         End Using
     End Sub
 
