@@ -1535,3 +1535,54 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (61, 30, 61030, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 6900, 1800, 1, 30, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
 (61, 31, 61031, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 6900, 4000, 1, 31, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (61, 1, 1, 'Payment ID', 1000, 'Y', 0), (61, 6, 2, 'Date', 1500, 'Y', 0), (61, 7, 3, 'Amount', 1500, 'Y', 0);
+
+-- 021_ASP's sales orders data centre (RENVAREL_SalesOrders, web.config SalesOrdersNameSearch=503) opens and adds a sales order on
+-- Results.aspx?TableNumber=503 (061 clsSWCustom.SWMainNew): screen 503 over Results_SalesOrders keyed by SalesOrderID (a new ID from
+-- SeqNumbers.Results_SalesOrders), with the fields that 061's sales order rules (Lib_SW_Results: SWLoadAfterInit's LoadAfterInitSalesOrders,
+-- SWBeforeNew's DefaultSalesOrders and AddedOn/AddedBy, SWReCalc's RecalcSalesOrders, SWValidInput's ValidateSalesOrders and UpdatedOn/UpdatedBy,
+-- SWJustBeforeSave and SWJustAfterSave's ShipVia) name, and the buttons LoadAfterInitSalesOrders and SWButtonClick name.
+DELETE FROM RefParent WHERE Tab_LinkID = 503;
+DELETE FROM RefColumn WHERE Tab_LinkID = 503;
+DELETE FROM RefTab WHERE Tab_LinkID = 503;
+DELETE FROM RefGrid WHERE Tab_LinkID = 503;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 503;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (503, 'Results_SalesOrders', 'Sales Orders', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (503, -1, 'N', 'SalesOrderID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (503, 1, 'Sales Order');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp, SeqName, SeqFieldName, CIntDigits, CDecDigits) VALUES
+(503, 1, 503001, 'SalesOrderID', 'Order #', 'Order #', 'S', 1000, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'A', 'SeqNumbers', 'Results_SalesOrders', NULL, NULL),
+(503, 2, 503002, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1000, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 3, 503003, 'OrderDate', 'Order Date', 'Order Date', 'D', 1500, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 4, 503004, 'CategoryCode', 'Project', 'Project', 'C', 2000, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 5, 503005, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 2000, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 6, 503006, 'Term', 'Term', 'Term', 'C', 2000, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 7, 503007, 'ShipVia', 'Ship Via', 'Ship Via', 'C', 2000, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 8, 503008, 'TaxRate', 'Tax Rate', 'Tax Rate', 'N', 1000, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, 10, 2),
+(503, 9, 503009, 'DiscountRate', 'Discount', 'Discount', 'N', 1000, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, 10, 2),
+(503, 10, 503010, 'BillToAssociateID', 'Bill To', 'Bill To', 'N', 1000, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 11, 503011, 'ShipToAssociateID', 'Ship To', 'Ship To', 'N', 1000, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 12, 503012, 'LinkedContactID', 'Linked Contact', 'Linked Contact', 'N', 1000, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 13, 503013, 'TotalAmount', 'Total', 'Total', 'N', 1200, 100, 6000, 1, 13, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(503, 14, 503014, 'TaxableAmount', 'Taxable', 'Taxable', 'N', 1200, 500, 6000, 1, 14, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(503, 15, 503015, 'TaxAmount', 'Tax', 'Tax', 'N', 1200, 900, 6000, 1, 15, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(503, 16, 503016, 'Lbl_Contact_Info', '', '', 'L', 3000, 500, 4000, 1, 16, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 17, 503017, 'Lbl_BillTo_Info', '', '', 'L', 3000, 3700, 4000, 1, 17, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 18, 503018, 'Lbl_ShipTo_Info', '', '', 'L', 3000, 4100, 4000, 1, 18, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 19, 503019, 'CMD_EDIT_CONTACT', 'Edit', 'Edit', 'U', 1200, 4900, 1800, 1, 19, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 20, 503020, 'CMD_ADD_CONTACT', 'Add', 'Add', 'U', 1200, 4900, 3000, 1, 20, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 21, 503021, 'CMD_FIND_CONTACT', 'Find', 'Find', 'U', 1200, 4900, 4200, 1, 21, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 22, 503022, 'CMD_LINK_CONTACT', 'Link', 'Link', 'U', 1200, 4900, 5400, 1, 22, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 23, 503023, 'CMD_DUPLICATE', 'Duplicate', 'Duplicate', 'U', 1200, 5300, 1800, 1, 23, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 24, 503024, 'CMD_UPDATE', 'Update', 'Update', 'U', 1200, 5300, 3000, 1, 24, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 25, 503025, 'CMD_LINK_BILLTO', 'Link', 'Link', 'U', 1200, 3700, 7200, 1, 25, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 26, 503026, 'CMD_LINK_SHIPTO', 'Link', 'Link', 'U', 1200, 4100, 7200, 1, 26, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 27, 503027, 'CMD_LINK_PROJECT', 'Link', 'Link', 'U', 1200, 1300, 4000, 1, 27, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 28, 503028, 'CMD_CONVERTORDER2INVOICE', 'To Invoice', 'To Invoice', 'U', 1200, 5700, 1800, 1, 28, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 29, 503029, 'CMD_RAPID_ADD', 'Rapid Add', 'Rapid Add', 'U', 1200, 5700, 3000, 1, 29, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 30, 503030, 'CMD_PRINT_SALESORDER', 'Print', 'Print', 'U', 1200, 5700, 4200, 1, 30, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 31, 503031, 'CMD_SIGNATURE', 'Signature', 'Signature', 'U', 1200, 5700, 5400, 1, 31, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 32, 503032, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 6100, 1800, 1, 32, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 33, 503033, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 6100, 4000, 1, 33, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 34, 503034, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 6500, 1800, 1, 34, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(503, 35, 503035, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 6500, 4000, 1, 35, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (503, 1, 1, 'Order #', 1000, 'Y', 0), (503, 3, 2, 'Order Date', 1500, 'Y', 0), (503, 13, 3, 'Total', 1500, 'Y', 0);
