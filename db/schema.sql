@@ -1535,3 +1535,66 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (61, 30, 61030, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 6900, 1800, 1, 30, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
 (61, 31, 61031, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 6900, 4000, 1, 31, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (61, 1, 1, 'Payment ID', 1000, 'Y', 0), (61, 6, 2, 'Date', 1500, 'Y', 0), (61, 7, 3, 'Amount', 1500, 'Y', 0);
+
+-- 053_ASP's associates data centre (RENVAREL_ContactAssociates, TblNum.Associates=65) opens and adds an associate on
+-- Results.aspx?TableNumber=65: screen 65 over Results_ContactAssociates keyed by AssociateID (a new ID from
+-- SeqNumbers.Results_ContactAssociates), with the fields that 061's associate rules (Lib_SW_Results: SWLoadAfterInit's ContactID,
+-- SWBeforeNew's AddedOn/AddedBy, SWValidInput's ValidateContactsNew (names, CityStateZip, AllPhoneNumbers) and UpdatedOn/UpdatedBy,
+-- SWReCalc's RecalcContactAssociates (Activities, Projects), SWJustBeforeSave/SWJustAfterSave's RecalcGeocoding (address)) name, and
+-- SWButtonClick's buttons and the e-mail and web fields they read.
+DELETE FROM RefParent WHERE Tab_LinkID = 65;
+DELETE FROM RefColumn WHERE Tab_LinkID = 65;
+DELETE FROM RefTab WHERE Tab_LinkID = 65;
+DELETE FROM RefGrid WHERE Tab_LinkID = 65;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 65;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (65, 'Results_ContactAssociates', 'Associates', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (65, -1, 'N', 'AssociateID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (65, 1, 'General');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp, SeqName, SeqFieldName, InclTime) VALUES
+(65, 1, 65001, 'AssociateID', 'Associate ID', 'Associate ID', 'S', 1000, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'A', 'SeqNumbers', 'Results_ContactAssociates', NULL),
+(65, 2, 65002, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1000, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 3, 65003, 'Prefix', 'Prefix', 'Prefix', 'C', 2000, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 4, 65004, 'FirstName', 'First Name', 'First Name', 'C', 2000, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 5, 65005, 'MiddleName', 'Middle Name', 'Middle Name', 'C', 2000, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 6, 65006, 'LastName', 'Last Name', 'Last Name', 'C', 2000, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 7, 65007, 'Suffix', 'Suffix', 'Suffix', 'C', 2000, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 8, 65008, 'CompanyName', 'Company', 'Company', 'C', 2000, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 9, 65009, 'FullName', 'Full Name', 'Full Name', 'C', 2000, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 10, 65010, 'DisplayName', 'Display Name', 'Display Name', 'C', 2000, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 11, 65011, 'Salutation', 'Salutation', 'Salutation', 'C', 2000, 4100, 1800, 1, 11, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 12, 65012, 'AddressLine1', 'Address', 'Address', 'C', 3000, 4500, 1800, 1, 12, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 13, 65013, 'AddressLine2', 'Address 2', 'Address 2', 'C', 3000, 4900, 1800, 1, 13, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 14, 65014, 'City', 'City', 'City', 'C', 2000, 5300, 1800, 1, 14, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 15, 65015, 'State', 'State', 'State', 'C', 2000, 5700, 1800, 1, 15, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 16, 65016, 'ZipCode', 'Zip Code', 'Zip Code', 'C', 2000, 6100, 1800, 1, 16, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 17, 65017, 'Country', 'Country', 'Country', 'C', 2000, 6500, 1800, 1, 17, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 18, 65018, 'CityStateZip', 'City State Zip', 'City State Zip', 'C', 3000, 6900, 1800, 1, 18, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(65, 19, 65019, 'PhoneWork', 'Work', 'Work', 'C', 2000, 7300, 1800, 1, 19, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 20, 65020, 'PhoneWorkExt', 'Ext', 'Ext', 'C', 1000, 7700, 1800, 1, 20, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 21, 65021, 'PhoneHome', 'Home', 'Home', 'C', 2000, 8100, 1800, 1, 21, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 22, 65022, 'PhoneHomeExt', 'Ext', 'Ext', 'C', 1000, 8500, 1800, 1, 22, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 23, 65023, 'PhoneFax', 'Fax', 'Fax', 'C', 2000, 8900, 1800, 1, 23, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 24, 65024, 'PhoneFaxExt', 'Ext', 'Ext', 'C', 1000, 100, 6500, 1, 24, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 25, 65025, 'PhoneMobile', 'Mobile', 'Mobile', 'C', 2000, 500, 6500, 1, 25, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 26, 65026, 'PhoneMobileExt', 'Ext', 'Ext', 'C', 1000, 900, 6500, 1, 26, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 27, 65027, 'PhonePager', 'Pager', 'Pager', 'C', 2000, 1300, 6500, 1, 27, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 28, 65028, 'PhonePagerExt', 'Ext', 'Ext', 'C', 1000, 1700, 6500, 1, 28, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 29, 65029, 'AllPhoneNumbers', 'Phones', 'Phones', 'C', 4000, 2100, 6500, 1, 29, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(65, 30, 65030, 'Email', 'E-mail', 'E-mail', 'C', 3000, 2500, 6500, 1, 30, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 31, 65031, 'Email2', 'E-mail 2', 'E-mail 2', 'C', 3000, 2900, 6500, 1, 31, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 32, 65032, 'WebSite', 'Web Site', 'Web Site', 'C', 3000, 3300, 6500, 1, 32, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 33, 65033, 'CMDGOPRIMARYEMAIL', 'E-mail', 'E-mail', 'U', 1200, 3700, 6500, 1, 33, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 34, 65034, 'CMDGOEMAIL', 'E-mail 2', 'E-mail 2', 'U', 1200, 4100, 6500, 1, 34, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 35, 65035, 'CMDGOWEB', 'Web', 'Web', 'U', 1200, 4500, 6500, 1, 35, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 36, 65036, 'CMD_MAP_ADDR', 'Map', 'Map', 'U', 1200, 4900, 6500, 1, 36, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 37, 65037, 'CMDCONTACT', 'Contact', 'Contact', 'U', 1200, 5300, 6500, 1, 37, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 38, 65038, 'CMDLETTERS', 'Letters', 'Letters', 'U', 1200, 5700, 6500, 1, 38, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 39, 65039, 'CMDEMAIL', 'E-mail Log', 'E-mail Log', 'U', 1200, 6100, 6500, 1, 39, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 40, 65040, 'CMD_FULL_NAME', 'Full Name', 'Full Name', 'U', 1200, 6500, 6500, 1, 40, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 41, 65041, 'Activities', 'Activities', 'Activities', 'U', 1200, 6900, 6500, 1, 41, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 42, 65042, 'Projects', 'Projects', 'Projects', 'U', 1200, 7300, 6500, 1, 42, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL),
+(65, 43, 65043, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 7700, 6500, 1, 43, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
+(65, 44, 65044, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 8100, 6500, 1, 44, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL),
+(65, 45, 65045, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 8500, 6500, 1, 45, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
+(65, 46, 65046, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 8900, 6500, 1, 46, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (65, 1, 1, 'Associate ID', 1000, 'Y', 0), (65, 10, 2, 'Display Name', 2500, 'Y', 0), (65, 2, 3, 'Contact ID', 1000, 'Y', 0);

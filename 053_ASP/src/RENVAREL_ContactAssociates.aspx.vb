@@ -62,6 +62,11 @@ Partial Public Class RENVAREL_ContactAssociates
             Response.Redirect("Unauthorized.aspx?UserString=" & Sys.objSecurity.UserString, True)
             Exit Sub
         End If
+        ' The record screen (Results.aspx) goes on from the request list that each data center starts with its own URL.
+        Session("Counter") = 0
+        Dim requestList As New System.Collections.SortedList
+        requestList.Add(Session("Counter"), MainWeb.SysSWServerHost + Sys.WebParent.request.rawURL)
+        Session("requestString") = requestList
 
         Dim sConnectionString As String = BuildRENVARELConnectionString(Sys)
         m_DatabaseStorageProvider = New DatabaseStorageProvider(Sys, Sys.objSecurity.UserID & "_RENVAREL_ContactAssociates")
@@ -142,6 +147,15 @@ Partial Public Class RENVAREL_ContactAssociates
         m_SearchParameters.Add(prm)
         Return prm.ParameterName
     End Function
+
+    Protected Sub RadGrid1_ItemComand(ByVal source As Object, ByVal e As GridCommandEventArgs) Handles RadGrid1.ItemCommand
+        Select Case e.CommandName
+            Case "New"
+                Response.Redirect("~/Results.aspx?TableNumber=" & TblNum.Associates & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y")
+            Case "OpenColumn"
+                Response.Redirect(getNavForQuickView(CStr(e.CommandArgument)))
+        End Select
+    End Sub
 
     Protected Overrides Sub RaisePostBackEvent(ByVal sourceControl As System.Web.UI.IPostBackEventHandler, ByVal eventArgument As String)
         MyBase.RaisePostBackEvent(sourceControl, eventArgument)

@@ -257,6 +257,7 @@ Public Class SitePagesTests
     <InlineData("RENVAREL_SalesOpps.aspx", "DELETE FROM Results_Projects WHERE Code <> 'OPP9'", "TableNumber=107&WhereClause=(Results_Projects.Code='OPP9')", "Heat the hall", "SW4", "Heat the hall floor", "SELECT CONCAT(ProjectName, ' ', IsOpportunity) FROM Results_Projects WHERE Code = 'OPP9'", "Heat the hall floor Y")>
     <InlineData("RENVAREL_Expenses.aspx", "DELETE FROM Results_Expenses WHERE ExpenseID <> 99015", "TableNumber=59&WhereClause=(Results_Expenses.ExpenseID=99015)", "Taxi to the hall", "SW5", "Taxi to the hall and back", "SELECT CONCAT(ExpenseDescription, ' ', DATE(ExpenseDate)) FROM Results_Expenses WHERE ExpenseID = 99015", "Taxi to the hall and back 2026-12-01")>
     <InlineData("RENVAREL_Payments.aspx", "DELETE FROM Results_Payments WHERE PaymentID <> 99014", "TableNumber=61&WhereClause=(Results_Payments.PaymentID='99014')", "Hall Church", "SW3", "99011", "SELECT CONCAT(InvoiceID, ' ', PaymentAmount) FROM Results_Payments WHERE PaymentID = 99014", "99011 12.5000")>
+    <InlineData("RENVAREL_ContactAssociates.aspx", "DELETE FROM Results_ContactAssociates WHERE AssociateID <> 99017", "TableNumber=65&WhereClause=(Results_ContactAssociates.AssociateID=99017)", "Bob Verger", "SW19", "555-0100", "SELECT CONCAT(DisplayName, ' ', AllPhoneNumbers) FROM Results_ContactAssociates WHERE AssociateID = 99017", "Bob Verger Work: 555-0100")>
     Public Sub ADataCenterOpensARecordOnItsScreenWhichSavesAnEdit(page As String, others As String, screen As String, shown As String, field As String, value As String, check As String, expected As String)
         DataCenterRows()
         Sql(others)
@@ -290,6 +291,7 @@ Public Class SitePagesTests
     <InlineData("RENVAREL_Quotes.aspx", "SW7=10", "SELECT COUNT(*) FROM Results_Quotes WHERE ValidFor = 10")>
     <InlineData("RENVAREL_Projects.aspx", "SW1=PRJ8&SW4=Bell tower", "SELECT COUNT(*) FROM Results_Projects WHERE Code = 'PRJ8' AND IsOpportunity = 'N'")>
     <InlineData("RENVAREL_SalesOpps.aspx", "SW1=OPP8&SW4=Heat the tower", "SELECT COUNT(*) FROM Results_Projects WHERE Code = 'OPP8' AND IsOpportunity = 'Y'")>
+    <InlineData("RENVAREL_ContactAssociates.aspx", "SW2=99001&SW9=Ann Verger", "SELECT COUNT(*) FROM Results_ContactAssociates WHERE FullName = 'Ann Verger' AND LastName = 'Verger' AND ContactID = 99001")>
     Public Sub ADataCenterAddsARecordOnItsScreen(page As String, typed As String, count As String)
         DataCenterRows()
         Sql(count.Replace("SELECT COUNT(*) FROM", "DELETE FROM"))
