@@ -1044,7 +1044,7 @@ Partial Public Class ctlReference
 					Case "N", "S", "A"
 						If arrFieldProp(objSWField.Index, constcZombie) = "Y" Then
 							lkpLookup = arrFieldProp(objSWField.Index, constcCControl)
-							If (strActivity = "NOACT") And lkpLookup.Value <> objSWField.Value Then
+							If (strActivity = "NOACT") AndAlso lkpLookup.Value <> objSWField.Value Then
 								If Not RefreshControls() Then
 									Call CancelReference(True)
 									Return ValidColFields

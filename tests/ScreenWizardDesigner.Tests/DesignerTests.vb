@@ -206,6 +206,7 @@ Public Class DesignerTests
             "INSERT INTO RefCombo (Tab_LinkID, Col_ID, Combo_Ref, Combo_Tab_LinkID, Combo_Col_ID) VALUES (957, 1, 1, 956, 2)")
         Dim form = Open(db, 4)
         Dim ctl = Ref(form)
+        ctl.GetType().GetField("m_blnRetrieveAll", Any).SetValue(ctl, True)   ' the shipped fields outnumber the grid's MaxRows: Retrieve All, as its menu does
         ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "95602", False, True})
         Dim messages = DesignerTests.Messages("Yes")
         [Set](ctl, "SLabel", "Title")
