@@ -1535,3 +1535,71 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (61, 30, 61030, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 6900, 1800, 1, 30, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 'Y'),
 (61, 31, 61031, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 6900, 4000, 1, 31, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (61, 1, 1, 'Payment ID', 1000, 'Y', 0), (61, 6, 2, 'Date', 1500, 'Y', 0), (61, 7, 3, 'Amount', 1500, 'Y', 0);
+
+-- Screen 62's lines: its child grid ORDERSDETAIL (RefGrids, linked by InvoiceID) is a UDF grid that 061's SWFillUDFGrid fills with
+-- each line's link and its product, description, quantities, tax, total and sequence (FillOrdersDetailGrid), and its button Add Line
+-- (CMDADDORDERSDETAIL) opens a new line with the invoice's ID: screen 63 (web.config InvoicesDetail=63) over Results_OrdersDetail keyed by
+-- OrdersDetailID (a new ID from SeqNumbers.Results_OrdersDetails), with the fields that 061's line rules (Lib_SW_Results: SWLoadAfterInit,
+-- SetLookups, SWBeforeNew's DefaultOrdersDetail, SWReCalc's RecalcOrdersDetail, SWValidInput's ValidateOrdersDetail, SWJustAfterSave's
+-- SaveOrdersDetail) name, the Dbl_/Str_ working values as labels (On Hand and Price shown, as RecalcOrdersDetail shows them), and
+-- SWButtonClick's buttons CMDCONTACT, CMDINVOICE and CMD_REPORT. The product posts back when changed (AutoPostBack), for SWButtonClick's
+-- PRODUCTCODE prices the line; the line's total and tax keep a 0 (DefNull) rather than Null, as SaveOrdersDetail sums them into the invoice.
+DELETE FROM RefParent WHERE Tab_LinkID = 63;
+DELETE FROM RefColumn WHERE Tab_LinkID = 63;
+DELETE FROM RefTab WHERE Tab_LinkID = 63;
+DELETE FROM RefGrid WHERE Tab_LinkID = 63;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 63;
+DELETE FROM RefGrids WHERE Tab_LinkID = 62;
+DELETE FROM RefGridsLink WHERE Tab_LinkID = 62;
+DELETE FROM RefGridsFields WHERE Tab_LinkID = 62;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (63, 'Results_OrdersDetail', 'Invoice Lines', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (63, -1, 'N', 'OrdersDetailID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (63, 1, 'General');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CCombo, CProp, SeqName, SeqFieldName, CIntDigits, CDecDigits) VALUES
+(63, 1, 63001, 'OrdersDetailID', 'Line #', 'Line #', 'S', 1000, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'A', 'SeqNumbers', 'Results_OrdersDetails', NULL, NULL),
+(63, 2, 63002, 'InvoiceID', 'Invoice #', 'Invoice #', 'N', 1000, 500, 1800, 1, 2, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 3, 63003, 'ContactID', 'Contact ID', 'Contact ID', 'N', 1000, 900, 1800, 1, 3, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 4, 63004, 'ActivityID', 'Activity ID', 'Activity ID', 'N', 1000, 1300, 1800, 1, 4, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 5, 63005, 'ProductCode', 'Product', 'Product', 'C', 2000, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 6, 63006, 'Description', 'Description', 'Description', 'C', 4000, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 7, 63007, 'PrintSequence', 'Sequence', 'Sequence', 'N', 800, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 8, 63008, 'OrderedDate', 'Ordered', 'Ordered', 'D', 1500, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 9, 63009, 'UnitOfMeasure', 'Unit', 'Unit', 'C', 800, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 10, 63010, 'QtyOrdered', 'Ordered Qty', 'Ordered Qty', 'N', 1000, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 11, 63011, 'QtyShipped', 'Shipped Qty', 'Shipped Qty', 'N', 1000, 3700, 4000, 1, 11, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 12, 63012, 'QtyBackOrdered', 'Back Ordered', 'Back Ordered', 'N', 1000, 3700, 6200, 1, 12, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 13, 63013, 'DiscountRate', 'Discount', 'Discount', 'N', 1000, 4100, 1800, 1, 13, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, 10, 2),
+(63, 14, 63014, 'UnitPrice', 'Unit Price', 'Unit Price', 'N', 1200, 4100, 4000, 1, 14, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, 10, 4),
+(63, 15, 63015, 'CostAtPOS', 'Cost', 'Cost', 'N', 1200, 4100, 6200, 1, 15, 'N', 'N', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(63, 16, 63016, 'TotalPrice', 'Total', 'Total', 'N', 1200, 4500, 1800, 1, 16, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(63, 17, 63017, 'Taxable', 'Taxable', 'Taxable', 'C', 400, 4500, 4000, 1, 17, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 18, 63018, 'TaxAmount', 'Tax', 'Tax', 'N', 1200, 4500, 6200, 1, 18, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, 10, 2),
+(63, 19, 63019, 'TotalWeight', 'Weight', 'Weight', 'N', 1200, 4900, 1800, 1, 19, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 20, 63020, 'SalesRep', 'Sales Rep', 'Sales Rep', 'C', 2000, 5300, 1800, 1, 20, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 21, 63021, 'ClassCode', 'Class', 'Class', 'C', 2000, 5700, 1800, 1, 21, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 22, 63022, 'CategoryCode', 'Project', 'Project', 'C', 2000, 6100, 1800, 1, 22, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 23, 63023, 'ProductLocation', 'Location', 'Location', 'C', 2000, 6500, 1800, 1, 23, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 24, 63024, 'FromSalesOrdersDetailID', 'S.O. Line', 'S.O. Line', 'N', 1000, 6900, 1800, 1, 24, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 25, 63025, 'Dbl_QtyOnHand', 'On Hand', 'On Hand', 'L', 1000, 1700, 4000, 1, 25, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 26, 63026, 'Dbl_ProductPrice', 'Price', 'Price', 'L', 1000, 1700, 6200, 1, 26, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 27, 63027, 'Dbl_Cost', '', '', 'L', 1000, 7300, 6500, 1, 27, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 28, 63028, 'Dbl_Weight', '', '', 'L', 1000, 7700, 6500, 1, 28, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 29, 63029, 'Str_TrackQty', '', '', 'L', 1000, 8100, 6500, 1, 29, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 30, 63030, 'Str_DescChgd', '', '', 'L', 1000, 8500, 6500, 1, 30, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 31, 63031, 'Str_OldTaxable', '', '', 'L', 1000, 8900, 6500, 1, 31, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 32, 63032, 'Dbl_OldQtyOrdered', '', '', 'L', 1000, 9300, 6500, 1, 32, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 33, 63033, 'Dbl_OldTotalPrice', '', '', 'L', 1000, 9700, 6500, 1, 33, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 34, 63034, 'Dbl_OldTaxAmount', '', '', 'L', 1000, 10100, 6500, 1, 34, 'N', 'N', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 35, 63035, 'CMDCONTACT', 'Contact', 'Contact', 'U', 1200, 900, 4000, 1, 35, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 36, 63036, 'CMDINVOICE', 'Invoice', 'Invoice', 'U', 1200, 500, 4000, 1, 36, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 37, 63037, 'CMD_REPORT', 'Reports', 'Reports', 'U', 1200, 7300, 1800, 1, 37, 'N', 'Y', 'Y', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 38, 63038, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 7700, 1800, 1, 38, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 39, 63039, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 7700, 4000, 1, 39, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 40, 63040, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 8100, 1800, 1, 40, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL),
+(63, 41, 63041, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 8100, 4000, 1, 41, 'N', 'Y', 'N', 'N', NULL, NULL, NULL, NULL, NULL);
+UPDATE RefColumn SET AutoPostBack = 'Y' WHERE Tab_LinkID = 63 AND CName = 'ProductCode';
+UPDATE RefColumn SET DefNull = 'Y' WHERE Tab_LinkID = 63 AND CName IN ('TotalPrice', 'TaxAmount');
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (63, 1, 1, 'Line #', 1000, 'Y', 0), (63, 5, 2, 'Product', 2000, 'Y', 0), (63, 16, 3, 'Total', 1500, 'Y', 0);
+INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab, UDFGrid) VALUES (62, 1, 63, 'ORDERSDETAIL', 1, 9300, 1800, 1500, 8000, 0, 0, 'Y');
+INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (62, 1, 1, 2);
+INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize) VALUES (62, 1, 1, 5, 'Product', 1500), (62, 1, 2, 6, 'Description', 3000), (62, 1, 3, 10, 'Ordered', 900), (62, 1, 4, 11, 'Shipped', 900), (62, 1, 5, 18, 'Tax', 1000), (62, 1, 6, 16, 'Total', 1200), (62, 1, 7, 7, 'Seq', 700);

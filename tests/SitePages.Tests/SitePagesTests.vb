@@ -310,6 +310,35 @@ Public Class SitePagesTests
         End Using
     End Sub
 
+    ' An invoice opened from its data centre adds a line (Add Line opens screen 63 with the invoice's ID): the product priced on its
+    ' post-back, the save stores the line's total, totals the invoice and lists the line in the invoice's ORDERSDETAIL grid.
+    <Fact>
+    Public Sub AnInvoiceAddsALineWhichTotalsTheInvoice()
+        DataCenterRows()
+        Sql("DELETE FROM Results_Orders WHERE InvoiceID <> 99011", "DELETE FROM Results_OrdersDetail WHERE InvoiceID = 99011")
+        Dim page = "RENVAREL_Invoices.aspx?" & UserString("admin", "results")
+        Dim html = [Get](page, "")
+        Dim open = Regex.Match(html, "name=""([^""]*\$OpenColumn)""").Groups(1).Value
+        Dim invoice = http.PostAsync(site.Url & page, New FormUrlEncodedContent(AllFields(html, open & ".x", "1", open & ".y", "1"))).Result.Headers.Location.OriginalString.TrimStart("/"c)
+        html = [Get](invoice, "")
+        html = [Get](Regex.Match(html, "Title=""Add Line""[^>]*window.open\(""[^""]*(Results.aspx[^""]*)""").Groups(1).Value, "")
+        Dim save = Function(typed As String)   ' the screen's fields as the browser posts them, with those typed in
+                       Dim record = New Dictionary(Of String, String) From {{"Tab", "1"}, {"UDFTab", "1"}}
+                       For Each m As Match In Regex.Matches(html, "<input type=""(?:hidden|text)""[^>]* name=""(SW\d+)""[^>]*value = ""([^""]*)""") : record(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value) : Next
+                       For Each m As Match In Regex.Matches(html, "<select[^>]* name=""(SW\w+)""[^>]*>(?:(?!</select>).)*<option value=""([^""]*)"" selected", RegexOptions.Singleline) : record(m.Groups(1).Value) = m.Groups(2).Value : Next
+                       For Each pair In typed.Split("&"c) : record(pair.Split("="c)(0)) = pair.Split("="c)(1) : Next
+                       Return http.PostAsync(WebUtility.HtmlDecode(Regex.Match(html, "<form id=SWMain [^>]*action=""([^""]*)""").Groups(1).Value), New FormUrlEncodedContent(record)).Result.Content.ReadAsStringAsync().Result
+                   End Function
+        html = save("SW5=SHINGLE&AutoPostBack=Y&AutoPostBackCol_ID=5")   ' the product's onchange posts back
+        save("SW10=4&AutoPostBack=N&AutoPostBackCol_ID=0")   ' the toolbar's onSave
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal(Of Object)("SHINGLE 4 14.0000 14.0000", New OdbcCommand("SELECT CONCAT(d.ProductCode, ' ', d.QtyOrdered, ' ', d.TotalPrice, ' ', o.InvoiceAmount) FROM Results_OrdersDetail d JOIN Results_Orders o ON o.InvoiceID = d.InvoiceID WHERE d.InvoiceID = 99011", db).ExecuteScalar())
+        End Using
+        html = [Get](invoice, "")
+        Assert.Contains(">Roof shingle<", html)
+    End Sub
+
     <Fact>
     Public Sub TheActivitiesTodayOnlyAndTheProjectsCodeSearchFilterTheirGrids()
         DataCenterRows()   ' activity 99001 of 2026-12-01, project PRJ9
