@@ -246,6 +246,17 @@ Public Class SitePagesTests
         Assert.Contains(contact, html)
     End Sub
 
+    ' Posts a record screen's fields as the browser does, with those typed in ("SW3=...&SW5=..."), as the toolbar's onSave
+    ' submits them unless typed otherwise; returns the page that comes back.
+    Private Function SaveRecord(html As String, typed As String) As String
+        Dim record = New Dictionary(Of String, String) From {{"Tab", "1"}, {"UDFTab", "1"}, {"AutoPostBack", "N"}, {"AutoPostBackCol_ID", "0"}}
+        For Each m As Match In Regex.Matches(html, "<input type=""(?:hidden|text)""[^>]* name=""(SW\d+)""[^>]*value = ""([^""]*)""") : record(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value) : Next
+        For Each m As Match In Regex.Matches(html, "<select[^>]* name=""(SW\w+)""[^>]*>(?:(?!</select>).)*<option value=""([^""]*)"" selected", RegexOptions.Singleline) : record(m.Groups(1).Value) = m.Groups(2).Value : Next
+        For Each pair In typed.Split("&"c) : record(pair.Split("="c)(0)) = pair.Split("="c)(1) : Next
+        Dim saved = http.PostAsync(WebUtility.HtmlDecode(Regex.Match(html, "<form id=SWMain [^>]*action=""([^""]*)""").Groups(1).Value), New FormUrlEncodedContent(record)).Result
+        Return saved.EnsureSuccessStatusCode().Content.ReadAsStringAsync().Result
+    End Function
+
     ' Each data centre opens its grid's one row (the others deleted) on the record screen web.config names, which saves an edit.
     <Theory>
     <InlineData("RENVAREL_Activities.aspx", "DELETE FROM Results_Activities WHERE ActivityID <> 99001", "TableNumber=57&WhereClause=(Results_Activities.ActivityID=99001)", "Visit the hall", "SW3", "Visit the hall roof", "SELECT CONCAT(Description, ' ', DATE(StartDate)) FROM Results_Activities WHERE ActivityID = 99001", "Visit the hall roof 2026-12-01")>
@@ -269,12 +280,7 @@ Public Class SitePagesTests
         Assert.Contains("Results.aspx?" & screen, [to])
         html = [Get]([to].TrimStart("/"c), "")
         Assert.Contains(shown, html)
-        Dim action = WebUtility.HtmlDecode(Regex.Match(html, "<form id=SWMain [^>]*action=""([^""]*)""").Groups(1).Value)
-        Dim record = New Dictionary(Of String, String) From {{"Tab", "1"}, {"UDFTab", "1"}, {"AutoPostBack", "N"}, {"AutoPostBackCol_ID", "0"}}   ' as the toolbar's onSave submits it
-        For Each m As Match In Regex.Matches(html, "<input type=""(?:hidden|text)""[^>]* name=""(SW\d+)""[^>]*value = ""([^""]*)""") : record(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value) : Next
-        For Each m As Match In Regex.Matches(html, "<select[^>]* name=""(SW\w+)""[^>]*>(?:(?!</select>).)*<option value=""([^""]*)"" selected", RegexOptions.Singleline) : record(m.Groups(1).Value) = m.Groups(2).Value : Next
-        record(field) = value
-        http.PostAsync(action, New FormUrlEncodedContent(record)).Result.EnsureSuccessStatusCode()
+        SaveRecord(html, field & "=" & value)
         Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
             db.Open()
             Assert.Equal(expected, New OdbcCommand(check, db).ExecuteScalar())
@@ -302,12 +308,7 @@ Public Class SitePagesTests
         Dim add = Regex.Match(html, "name=""([^""]*\$cmdNew)""").Groups(1).Value
         Dim [to] = http.PostAsync(site.Url & page, New FormUrlEncodedContent(AllFields(html, add, "New", add & ".x", "1", add & ".y", "1"))).Result.Headers.Location.OriginalString
         html = [Get]([to].TrimStart("/"c), "")
-        Dim action = WebUtility.HtmlDecode(Regex.Match(html, "<form id=SWMain [^>]*action=""([^""]*)""").Groups(1).Value)
-        Dim record = New Dictionary(Of String, String) From {{"Tab", "1"}, {"UDFTab", "1"}, {"AutoPostBack", "N"}, {"AutoPostBackCol_ID", "0"}}   ' as the toolbar's onSave submits it
-        For Each m As Match In Regex.Matches(html, "<input type=""(?:hidden|text)""[^>]* name=""(SW\d+)""[^>]*value = ""([^""]*)""") : record(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value) : Next
-        For Each m As Match In Regex.Matches(html, "<select[^>]* name=""(SW\w+)""[^>]*>(?:(?!</select>).)*<option value=""([^""]*)"" selected", RegexOptions.Singleline) : record(m.Groups(1).Value) = m.Groups(2).Value : Next
-        For Each pair In typed.Split("&"c) : record(pair.Split("="c)(0)) = pair.Split("="c)(1) : Next
-        http.PostAsync(action, New FormUrlEncodedContent(record)).Result.EnsureSuccessStatusCode()
+        SaveRecord(html, typed)
         Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
             db.Open()
             Assert.Equal(Of Object)(1L, New OdbcCommand(count, db).ExecuteScalar())
@@ -326,15 +327,8 @@ Public Class SitePagesTests
         Dim invoice = http.PostAsync(site.Url & page, New FormUrlEncodedContent(AllFields(html, open & ".x", "1", open & ".y", "1"))).Result.Headers.Location.OriginalString.TrimStart("/"c)
         html = [Get](invoice, "")
         html = [Get](Regex.Match(html, "Title=""Add Line""[^>]*window.open\(""[^""]*(Results.aspx[^""]*)""").Groups(1).Value, "")
-        Dim save = Function(typed As String)   ' the screen's fields as the browser posts them, with those typed in
-                       Dim record = New Dictionary(Of String, String) From {{"Tab", "1"}, {"UDFTab", "1"}}
-                       For Each m As Match In Regex.Matches(html, "<input type=""(?:hidden|text)""[^>]* name=""(SW\d+)""[^>]*value = ""([^""]*)""") : record(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value) : Next
-                       For Each m As Match In Regex.Matches(html, "<select[^>]* name=""(SW\w+)""[^>]*>(?:(?!</select>).)*<option value=""([^""]*)"" selected", RegexOptions.Singleline) : record(m.Groups(1).Value) = m.Groups(2).Value : Next
-                       For Each pair In typed.Split("&"c) : record(pair.Split("="c)(0)) = pair.Split("="c)(1) : Next
-                       Return http.PostAsync(WebUtility.HtmlDecode(Regex.Match(html, "<form id=SWMain [^>]*action=""([^""]*)""").Groups(1).Value), New FormUrlEncodedContent(record)).Result.Content.ReadAsStringAsync().Result
-                   End Function
-        html = save("SW5=SHINGLE&AutoPostBack=Y&AutoPostBackCol_ID=5")   ' the product's onchange posts back
-        save("SW10=4&AutoPostBack=N&AutoPostBackCol_ID=0")   ' the toolbar's onSave
+        html = SaveRecord(html, "SW5=SHINGLE&AutoPostBack=Y&AutoPostBackCol_ID=5")   ' the product's onchange posts back
+        SaveRecord(html, "SW10=4")
         Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
             db.Open()
             Assert.Equal(Of Object)("SHINGLE 4 14.0000 14.0000", New OdbcCommand("SELECT CONCAT(d.ProductCode, ' ', d.QtyOrdered, ' ', d.TotalPrice, ' ', o.InvoiceAmount) FROM Results_OrdersDetail d JOIN Results_Orders o ON o.InvoiceID = d.InvoiceID WHERE d.InvoiceID = 99011", db).ExecuteScalar())
