@@ -36,7 +36,7 @@ Public Class ToolsTests
         Desk.Begin()
         Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9771, 9772, 9773)")
         Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, City, AssignedTo, Private) VALUES " &
-            "(9771, 'Ames q7', 'Ames q7', 'Lille q7', 'ADMIN', 'N'), (9772, 'Bost q7', 'Bost q7', 'Lille q7', 'ADMIN', 'N'), (9773, 'Cole q7', 'Cole q7', 'Brest q7', 'ADMIN', 'N')")
+            "(9771, 'Ames', 'Ames', 'Lille', 'ADMIN', 'N'), (9772, 'Bost', 'Bost', 'Lille', 'ADMIN', 'N'), (9773, 'Cole', 'Cole', 'Brest', 'ADMIN', 'N')")
         Desk.Start()
         Dim stage = 0, rows As String() = {}
         Dim Find = Function(c As Control, name As String) c.Controls.Find(name, True)(0)
@@ -66,7 +66,7 @@ Public Class ToolsTests
                     ElseIf f.GetType().Name = "frmFilterFields" AndAlso stage = 1 Then
                         stage = 2
                         DirectCast(Find(f, "cboOperation"), ComboBox).SelectedIndex = 0   ' =  Equal
-                        DirectCast(Find(f, "txtValue"), VBP_Controls.ctlTextBox).Text = "Lille q7"
+                        DirectCast(Find(f, "txtValue"), VBP_Controls.ctlTextBox).Text = "Lille"
                         DirectCast(Find(f, "cmdOK"), Button).PerformClick()
                         Return True
                     ElseIf f.GetType().Name = "frmQuery" Then
@@ -74,7 +74,7 @@ Public Class ToolsTests
                     End If
                     Return False
                 End Function)
-            Assert.Equal(New String() {"Ames q7|Lille q7", "Bost q7|Lille q7"}, rows)
+            Assert.Equal(New String() {"Ames|Lille", "Bost|Lille"}, rows)
         Finally
             Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9771, 9772, 9773)")
         End Try
