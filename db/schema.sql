@@ -98,6 +98,12 @@ ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS LastContactID Int;
 CREATE TABLE IF NOT EXISTS Lookup_ContactTypes (Code VarChar(10) PRIMARY KEY, EventID Int);
 ALTER TABLE Results_SystemConfiguration ADD COLUMN IF NOT EXISTS GeocodingKey VarChar(100);
 
+-- 040_ScreenWizard: the designer's own screens live in a database of their own, swref (DSN SWRef, as SWMain opens the
+-- SWRef database), apart from the program's screens of the same numbers (028's 1 groups, 2 users).
+DROP DATABASE IF EXISTS swref;
+CREATE DATABASE swref;
+CREATE TABLE swref.RefParent LIKE RefParent; CREATE TABLE swref.RefColumn LIKE RefColumn; CREATE TABLE swref.RefTab LIKE RefTab; CREATE TABLE swref.RefGrid LIKE RefGrid; CREATE TABLE swref.RefGrids LIKE RefGrids; CREATE TABLE swref.RefGridsLink LIKE RefGridsLink; CREATE TABLE swref.RefGridsFields LIKE RefGridsFields; CREATE TABLE swref.RefCombo LIKE RefCombo; CREATE TABLE swref.RefUDFCombo LIKE RefUDFCombo; CREATE TABLE swref.RefAddLinks LIKE RefAddLinks; CREATE TABLE swref.RefDelete LIKE RefDelete; CREATE TABLE swref.RefDBSpecific LIKE RefDBSpecific; CREATE TABLE swref.RefProperties LIKE RefProperties;
+USE swref;
 -- 040_ScreenWizard: the designer's own screens (its SWRef store, swref.mdb before): 1 screen definitions (RefParent),
 -- 2 tabs (RefTab, keyed by RowID; a child grid of screen 1), 4 fields (RefColumn), 5 list columns (RefGrid, keyed by
 -- RowID; a child grid of screen 1; its Col_ID picks from screen 4's fields of the screen, Lib_SW.SetLookups fills the
@@ -162,6 +168,7 @@ INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Sort,
 INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab) VALUES (1, 3, 7, 'GRIDS', 1, 5700, 100, 1500, 5000, 0, 0);
 INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (1, 3, 1, 2);
 INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize, Sort) VALUES (1, 3, 1, 3, 'Grid', 800, 'A'), (1, 3, 2, 4, 'Grid Name', 2000, NULL), (1, 3, 3, 5, 'Child Screen', 1200, NULL);
+USE results;
 INSERT INTO SeqNumbers (Tab_LinkID) SELECT 0 FROM DUAL WHERE NOT EXISTS (SELECT * FROM SeqNumbers);
 UPDATE SeqNumbers SET Tab_LinkID = 1000 WHERE IFNULL(Tab_LinkID, 0) < 1000;
 UPDATE SeqNumbers SET Column_Ref = 100000 WHERE IFNULL(Column_Ref, 0) < 100000;

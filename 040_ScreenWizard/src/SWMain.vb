@@ -112,8 +112,9 @@ Partial Module SWMain
                   ";TRUSTED_CONNECTION=Yes;Connect Timeout=600;"
       End If
     ElseIf intDBType = pSQLSERVER Then
-      ' On an ODBC data source the SWRef screens live in that same database.
-      objSWRefCommonDB.ODBCDSName = objCommonDB.ODBCDSName
+      ' On an ODBC data source the SWRef screens live in their own database, SWRef (as on a server above), through
+      ' the data source of that name with the same login.
+      objSWRefCommonDB.ODBCDSName = "SWRef"
       objSWRefCommonDB.ODBCUserID = objCommonDB.ODBCUserID
       objSWRefCommonDB.ODBCPassword = objCommonDB.ODBCPassword
     Else

@@ -5,17 +5,17 @@ Imports CommonDBLayer
 Imports ScreenWizard
 Imports Xunit
 
-' The Screen Wizard designer (040, SWMain.Main) against the MariaDB DSN `Results` (db/setup), which also holds
-' the designer's own screens (its SWRef store, seeded by the 040 section of db/schema.sql). Forms run under xvfb;
+' The Screen Wizard designer (040, SWMain.Main) against the MariaDB DSN `Results` (db/setup), with the designer's
+' own screens in the DSN `SWRef` (its SWRef store, seeded by the 040 section of db/schema.sql). Forms run under xvfb;
 ' the toolbar and field handlers of the hosted ctlReference are called as a click would.
 Public Class DesignerTests
     Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
     Private Shared ReadOnly Main As Type = GetType(frmRefModal).Assembly.GetType("ScreenWizard.SWMain")
 
-    Private Shared Function Db() As clsCommonDBLayer
+    Private Shared Function Db(Optional dsn As String = "Results") As clsCommonDBLayer
         Dim newDb = New clsCommonDBLayer()
         newDb.ConnectionType = clsCommonDBLayer.ConnectionTypeType.DBNetwork
-        newDb.ODBCDSName = "Results" : newDb.ODBCUserID = "results" : newDb.ODBCPassword = "results"
+        newDb.ODBCDSName = dsn : newDb.ODBCUserID = "results" : newDb.ODBCPassword = "results"
         newDb.DefNullString = "" : newDb.DefNullNumeric = 0 : newDb.DefNullBoolean = False
         Return newDb
     End Function
@@ -30,21 +30,19 @@ Public Class DesignerTests
         Return DirectCast(data, Object(,))
     End Function
 
-    ' The connections SWMain.Main sets up for an ODBC data source (one database for data, definitions and
-    ' SWRef), with the designer's screens as db/schema.sql seeds them.
+    ' The connections SWMain.Main sets up for an ODBC data source (one database for data and definitions, the
+    ' designer's screens in SWRef).
     Private Shared Function Connect() As clsCommonDBLayer
         Dim db = DesignerTests.Db()
-        For Each f In {"objCommonDB", "objRefCommonDB", "objSWRefCommonDB"} : Main.GetField(f).SetValue(Nothing, db) : Next
+        For Each f In {"objCommonDB", "objRefCommonDB"} : Main.GetField(f).SetValue(Nothing, db) : Next
+        Main.GetField("objSWRefCommonDB").SetValue(Nothing, DesignerTests.Db("SWRef"))
         Main.GetField("intDBType").SetValue(Nothing, 2)
         Main.GetField("intRefDBType", Any).SetValue(Nothing, 2)
-        Dim schema = File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../db/schema.sql"))
-        Exec(db, schema.SkipWhile(Function(l) Not l.StartsWith("-- 040_ScreenWizard: the designer's own screens")).Skip(1) _
-            .TakeWhile(Function(l) Not l.StartsWith("-- 0")).Where(Function(l) l.Length > 0 AndAlso Not l.StartsWith("--")).ToArray())
         Return db
     End Function
 
     Private Shared Function Open(db As clsCommonDBLayer, table As Long) As frmRefModal
-        Dim form = New frmRefModal With {.intDBType = 2, .objCommonDB = db, .objRefCommonDB = db, .TableNumber = table}
+        Dim form = New frmRefModal With {.intDBType = 2, .objCommonDB = db, .objRefCommonDB = DesignerTests.Db("SWRef"), .TableNumber = table}
         form.Init()
         ' One retrieval holds every field row: db/ also seeds the desktop program's record screens (past the default 200).
         Ref(form).GetType().GetField("MaxRows").SetValue(Ref(form), 1000L)
