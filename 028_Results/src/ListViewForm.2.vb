@@ -10,7 +10,7 @@ Partial Public Class ListViewForm
     Public WithEvents RadioButton2 As System.Windows.Forms.RadioButton
     Public WithEvents RadioButton1 As System.Windows.Forms.RadioButton
 
-    Private Sub ListViewForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ListViewForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The path must end in a backslash because query paths are appended straight to it, as in
         ' g_strThisPath & "XML\...".
         If String.IsNullOrWhiteSpace(QBIGlobals.g_strThisPath) Then

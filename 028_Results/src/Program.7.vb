@@ -276,6 +276,8 @@ Partial Module Program
             .OLEDBUserID = IIf(Sys.Configuration.EncryptConnectionInfo = "Y", xx_uncrypt(Sys.Configuration.SqlUsername), Sys.Configuration.SqlUsername)
             .OLEDBPassword = IIf(Sys.Configuration.EncryptConnectionInfo = "Y", xx_uncrypt(Sys.Configuration.SqlPassword), Sys.Configuration.SqlPassword)
             .ContinuousConnection = (Sys.Configuration.ContinuousConnection = "Y")
+            ' A connection string naming an ODBC data source (DSN=) opens through the ODBC path.
+            If strConnection.StartsWith("DSN=", StringComparison.OrdinalIgnoreCase) Then .ODBCDSName = strConnection.Split(";"c)(0).Substring(4) : .ODBCUserID = .OLEDBUserID : .ODBCPassword = .OLEDBPassword
         End With
         CommonDB.DefNullBoolean = False
         CommonDB.DefNullNumeric = 0
@@ -314,6 +316,7 @@ Partial Module Program
             RefCommonDB.OLEDBUserID = IIf(Sys.Configuration.EncryptConnectionInfo = "Y", xx_uncrypt(Sys.Configuration.SqlUsername), Sys.Configuration.SqlUsername)
             RefCommonDB.OLEDBPassword = IIf(Sys.Configuration.EncryptConnectionInfo = "Y", xx_uncrypt(Sys.Configuration.SqlPassword), Sys.Configuration.SqlPassword)
             RefCommonDB.ContinuousConnection = (Sys.Configuration.ContinuousConnection = "Y")
+            RefCommonDB.ODBCDSName = CommonDB.ODBCDSName : RefCommonDB.ODBCUserID = CommonDB.ODBCUserID : RefCommonDB.ODBCPassword = CommonDB.ODBCPassword
 
         End If
 

@@ -24,7 +24,7 @@ Public Class SelectDuplicateForm
         AutoSize = True
         AutoSizeMode = AutoSizeMode.GrowAndShrink
         lstFields.Items.AddRange({"Display Name", "First and Last Name", "Phonetic First and Last Name", "Company Name",
-                                  "Phonetic Company Name", "Primary Email Address", "Work Phone Number", "Home Phone Number"})
+                                  "Phonetic Company Name", "Address Line 1 and City Name", "Primary Email Address", "Work Phone Number", "Home Phone Number"})
         lstFields.SelectedIndex = 0
         Dim panel As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .AutoSize = True, .Padding = New Padding(10)}
         Dim buttons As New FlowLayoutPanel With {.AutoSize = True}
