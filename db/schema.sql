@@ -701,7 +701,8 @@ INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_
 -- 028_Results project, sales opportunity and service order screens (added for a contact from the Contacts data centre's Add menu):
 -- screen 76 (projects) and 89 (sales opportunities) over Results_Projects keyed by the typed Code, as SWJustBeforeDelete reads it,
 -- with the fields that SWBeforeNew (BeforeNewProjectORSalesOpp), SetLookups, SWLoadAfterInit (the 16-page TABSUBMISSION, job
--- costs, user fields) and SWValidInput read; 89 takes 76's fields. Screen 91 (service orders) takes the activity screen 30's.
+-- costs, user fields) and SWValidInput read, and the labels RecalcProjectTracking fills (the client, the hours of the project's
+-- activities, the total of its invoice lines); 89 takes 76's fields. Screen 91 (service orders) takes the activity screen 30's.
 DELETE FROM RefParent WHERE Tab_LinkID IN (76, 89, 91);
 DELETE FROM RefColumn WHERE Tab_LinkID IN (76, 89, 91);
 DELETE FROM RefTab WHERE Tab_LinkID IN (76, 89, 91);
@@ -740,7 +741,10 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (76, 27, 7627, 'UserField07', 'User 7', 'User 7', 'N', 1200, 285, 5700, 1800, 1, 27, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
 (76, 28, 7628, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 6100, 1800, 1, 28, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL),
 (76, 29, 7629, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 285, 6100, 4000, 1, 29, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL),
-(76, 30, 7630, 'TABSUBMISSION', 'Details', 'Details', 'T', 6000, 800, 6500, 1800, 1, 30, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Details', 16);
+(76, 30, 7630, 'TABSUBMISSION', 'Details', 'Details', 'T', 6000, 800, 6500, 1800, 1, 30, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Details', 16),
+(76, 31, 7631, 'Lbl_Link_Client', '', '', 'L', 3000, 285, 500, 6200, 1, 31, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 32, 7632, 'LBL_TOTAL_HOURS', '', '', 'L', 3000, 285, 3300, 6200, 1, 32, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(76, 33, 7633, 'TOTAL_INVOICED', '', '', 'L', 3000, 285, 3700, 6200, 1, 33, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL);
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, LabelText, UDFTabs)
 SELECT 89, Col_ID, Column_Ref + 1300, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, LabelText, UDFTabs FROM RefColumn WHERE Tab_LinkID = 76;
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, SeqName, SeqFieldName, LabelText, UDFTabs, InclTime)

@@ -1,5 +1,5 @@
 ' Members held nowhere in the first commit, written from their callers (issue 20). Where the callers
-' do not show what the routine must do (the QuickBooks request layouts, the congressional data source)
+' do not show what the routine must do (the DORLEDEX remittance requests, the congressional data source)
 ' the plainest form is kept: it leaves the record and the request as they are.
 Imports LorraTia.Results.Framework
 
@@ -23,7 +23,21 @@ Partial Module SWResults
         End If
     End Sub
 
+    ''' <summary>As 061's web version (screen 142): the client's name, the project's hours from its activities and its total
+    ''' invoiced from its invoice lines (both by the project's code), on the full check.</summary>
     Public Sub RecalcProjectTracking(ByVal v_blnCheckAll As Boolean, ByVal v_strColumnName As String, ByRef r_objSW As clsSW, ByVal v_strActivity As String, ByVal v_lngTableNumber As Integer)
+        If Not v_blnCheckAll Then Exit Sub
+        r_objSW.Fields("Lbl_Link_Client").Value = IIf(Val(r_objSW.Fields("ContactID").Value) > 0, LookupLabelInfo("CONTACT", "NAME_ONLY", r_objSW.Fields("ContactID").Value), " ")
+        r_objSW.Fields("LBL_TOTAL_HOURS").Value = " " : r_objSW.Fields("TOTAL_INVOICED").Value = " "
+        If Len(Trim(r_objSW.Fields("Code").Value)) > 0 Then
+            Dim p As New Dictionary(Of String, Object) From {{"@code", Trim(r_objSW.Fields("Code").Value)}}
+            Dim act = DatabaseHelper.Read("SELECT COALESCE(SUM(DurationTotal), 0) AS TotalDuration, COALESCE(SUM(BillQuantity), 0) AS TotalBill FROM Results_Activities WHERE CategoryCode = @code", p)(0)
+            r_objSW.Fields("LBL_TOTAL_HOURS").Value = "Total Hours: " & Format(act("TotalDuration") / 60, "#,##0.00") & "    Billable: " & Format(act("TotalBill"), "#,##0.00")
+            r_objSW.Fields("TOTAL_INVOICED").Value = "Total Invoiced To-Date: " & Format(DatabaseHelper.ReadScalar("SELECT COALESCE(SUM(TotalPrice), 0) FROM Results_OrdersDetail WHERE CategoryCode = @code", p), "Currency")
+        End If
+        For Each strField As String In {"Lbl_Link_Client", "LBL_TOTAL_HOURS", "TOTAL_INVOICED"}
+            r_objSW.Fields(strField).Changed = True
+        Next
     End Sub
 
     ''' <summary>The checks of 030's web version: bill-to code, duration, date and time, description.</summary>
@@ -120,11 +134,30 @@ Partial Module SWResults
 End Module
 
 Partial Module QBIMain
-    ' The QuickBooks request builders: the request field layout is held nowhere, so these leave the
-    ' request as the caller built it (SetPaymentParams fills the slots of the XML folder's PaymentAddMod.txt;
+    ' The QuickBooks request builders fill the slots of the XML folder's requests (SetPaymentParams those of PaymentAddMod.txt;
     ' the invoice, sales order and quote exports' builders are their forms' own InvoiceExport and SalesOrderExport,
     ' Catalog.Form.Invoice.2.vb and QBIExportSalesOrdersForm.2.vb).
+    ''' <summary>After a purchase order's export (v_tblA QuickBooks' reply, a row per line after the order's): records in QuickBooks
+    ''' the quantities received in Results (QtyReceived) that its lines do not hold yet (ReceivedQuantity), as an item receipt
+    ''' of XML\ItemReceiptAdd.txt linked to the exported lines.</summary>
     Public Sub ReceiptItems(ByVal v_tblA As DataTable, ByVal v_lngID As Integer)
+        Dim rsX As New DataTable
+        Dim intCnt As Integer = 0
+        Dim strParam(67, v_tblA.Rows.Count) As String
+        For intRow = 2 To v_tblA.Rows.Count - 1
+            For Each l In DatabaseHelper.Read("SELECT d.QtyReceived, d.Description, p.QBI_ListID FROM Results_PurchaseOrdersDetail d LEFT JOIN Results_Products p ON p.ProductCode = d.ProductCode WHERE d.PurchaseOrderID = @id AND d.QBI_TxnLineID = @line AND d.QtyReceived > @qty",
+                    New Dictionary(Of String, Object) From {{"@id", v_lngID}, {"@line", GetDTValue(v_tblA, "<TxnLineID>", intRow)}, {"@qty", Val(GetDTValue(v_tblA, "<ReceivedQuantity>", intRow))}})
+                intCnt += 1
+                strParam(31, intCnt) = l("Description") & "" : strParam(33, intCnt) = l("QBI_ListID") & ""
+                strParam(35, intCnt) = CStr(l("QtyReceived") - Val(GetDTValue(v_tblA, "<ReceivedQuantity>", intRow)))
+                strParam(66, intCnt) = GetDTValue(v_tblA, "<TxnID>", 1) : strParam(67, intCnt) = GetDTValue(v_tblA, "<TxnLineID>", intRow)
+            Next
+        Next
+        If intCnt = 0 Then Exit Sub
+        strParam(0, 0) = CStr(intCnt) : strParam(43, 1) = CStr(v_lngID)
+        strParam(2, 1) = GetDTValue(v_tblA, "<VendorRef><ListID>", 1) : strParam(45, 1) = "Received for PO # " & v_lngID
+        ExportInvoicesToQB(strParam, rsX, "ItemReceiptAdd.txt", "<ItemLineRet><TxnLineID>")
+        LogMe("PO # " & v_lngID & IIf(GetDTValue(rsX, "<TxnID>", 1) <> "", " Receipt of " & intCnt & " line(s) added", " Problem adding the receipt " & GetDTValue(rsX, "<ErrMsg>", 1)), 400 + g_intDoingWhat)
     End Sub
     ''' <summary>Fills the payment's request slots from its grid row (lvwARow), by the columns' headings: 1 the QB customer,
     ''' 2 the date, 3 the amount, 4 the reference, 5 the QB payment method and 6 the QB invoice it pays.</summary>
@@ -136,7 +169,19 @@ Partial Module QBIMain
             Next
         Next
     End Sub
+    ''' <summary>The payment's card transaction (Results_Payments' card fields, as CreditCardForm saves them) into slots 8-30 of
+    ''' its request, PaymentAddMod.txt's CreditCardTxnInfo (left out with the card number).</summary>
     Public Sub AddPaymentCreditCardInfo(ByRef r_strParam(,) As String, ByVal v_intOutCnt As Integer, ByVal v_lngPaymentID As Integer)
+        Dim strCols() As String = {"CCNumber", "CCExpirationMonth", "CCExpirationYear", "CCNameOnCard", "CCAddress", "CCPostalCode", "CCCommercialCardCode", "CCTransactionMode", "CCTxnType",
+            "CCResultCode", "CCResultMessage", "CCTransID", "CCMerchantAccountNumber", "CCAuthorizationCode", "CCAVSStreet", "CCAVSZip", "CCCardSecurityCodeMatch", "CCReconBatchID",
+            "CCPaymentGroupingCode", "CCPaymentStatus", "CCTxnAuthorizationTime", "CCTxnAuthorizationStamp", "CCClientTransID"}
+        For Each r In DatabaseHelper.Read("SELECT " & Join(strCols, ", ") & " FROM Results_Payments WHERE PaymentID = @id", New Dictionary(Of String, Object) From {{"@id", v_lngPaymentID}})
+            For i = 0 To UBound(strCols)
+                r_strParam(8 + i, v_intOutCnt) = NullB(r(strCols(i)))
+            Next
+            ' Only the card's last four digits are stored (encrypted).
+            If r_strParam(8, v_intOutCnt) <> "" Then r_strParam(8, v_intOutCnt) = "xxxxxxxxxxxx" & xx_uncryptHigh(r_strParam(8, v_intOutCnt), False)
+        Next
     End Sub
     Public Function SetRemittanceParams(ByRef lvwA As ListView, ByRef r_strParam(,) As String, ByVal v_dtRemit As DataTable, ByRef r_intBatchCount As Integer, ByRef r_strDesClass As String) As Double
         Return 0

@@ -5,7 +5,8 @@
 // modified date range or entity, when asked; with an iterator, MaxReturned at a time).
 // List names are unique across the name lists, and item names across the item kinds, as in QuickBooks (an add of a name
 // in use is refused with 3100), and a reference by ListID must name a held record (3140). An inventory adjustment sets the
-// quantity on hand of its items. A transaction's added lines get TxnLineIDs, and the transaction its RefNumber and total.
+// quantity on hand of its items, and an item receipt adds to the received quantity of the purchase order lines it links to.
+// A transaction's added lines get TxnLineIDs, and the transaction its RefNumber and total.
 // A job's (sub-customer's) full name carries its parent's. The profit and loss by job report is built from the transactions held.
 using System;
 using System.Collections.Generic;
@@ -95,6 +96,12 @@ namespace QBXMLRP2Lib
                             var item = held.Where(h => h.Key.StartsWith("Item")).SelectMany(h => h.Value).FirstOrDefault(x => (string)x.Element("ListID") == (string)l.Element("ItemRef")?.Element("ListID"));
                             var qty = l.Element("QuantityAdjustment")?.Element("NewQuantity");
                             if (item != null && qty != null) { item.Element("QuantityOnHand")?.Remove(); item.Add(new XElement("QuantityOnHand", qty.Value)); }
+                        }
+                        // A receipt's line linked to a purchase order's line adds its quantity to that line's received quantity.
+                        foreach (var l in data.Elements("ItemLineRet"))
+                        {
+                            var po = held.TryGetValue("PurchaseOrder", out var pos) ? pos.SelectMany(x => x.Elements("PurchaseOrderLineRet")).FirstOrDefault(x => (string)x.Element("TxnLineID") == (string)l.Element("LinkToTxn")?.Element("TxnLineID")) : null;
+                            if (po != null) po.SetElementValue("ReceivedQuantity", ((decimal?)po.Element("ReceivedQuantity") ?? 0) + ((decimal?)l.Element("Quantity") ?? 0));
                         }
                     }
                     else

@@ -110,4 +110,31 @@ Public Class ProjectScreenTests
             Assert.Equal("Fix boiler", Assert.Single(grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)(), Function(r) r.Cells("ContactID").Value.ToString() = "9974").Cells("Description").Value)
         End Sub)
     End Sub
+    ' A project opened from the Projects data centre shows its client, the hours of its activities and the total of its invoice lines.
+    <Fact>
+    Public Sub A_project_opened_from_its_data_centre_shows_its_client_hours_and_total_invoiced()
+        WithContact(9975, "DELETE FROM Results_Projects WHERE Code = 'HAVN79'; DELETE FROM Results_Activities WHERE CategoryCode = 'HAVN79'; DELETE FROM Results_OrdersDetail WHERE CategoryCode = 'HAVN79'", Sub(main)
+            Desk.Sql("INSERT INTO Results_Projects (Code, ProjectName, ContactID, AssignedTo, IsOpportunity, IsComplete) VALUES ('HAVN79', 'Haven', 9975, 'ADMIN', 'N', 'N')")
+            Desk.Sql("INSERT INTO Results_Activities (ActivityID, ContactID, CategoryCode, DurationTotal, BillQuantity) VALUES (99751, 9975, 'HAVN79', 90, 1.5), (99752, 9975, 'HAVN79', 60, 0)")
+            Desk.Sql("INSERT INTO Results_OrdersDetail (OrdersDetailID, InvoiceID, CategoryCode, TotalPrice) VALUES (99751, 99751, 'HAVN79', 1250)")
+            Desk.Sql("UPDATE SecUsers SET UserConfiguration = 'CFG_PREVIEWNEWSCREENS=N" & vbCrLf & "' WHERE UserID = 'ADMIN'")
+            Program.Sys.ReadPersonalConfiguration()
+            Dim dc = DataCentreTests.Open(main, "Projects & Contracts Management")
+            Dim grid = dc.GridControl.BaseGridView
+            Dim row = grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) r.Cells("Code").Value.ToString() = "HAVN79")
+            Dim shown As New Dictionary(Of String, String)
+            Desk.Run(Sub() Desk.Call(grid, "OnDoubleClickRow", New Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs(row)), Function(f)
+                If TypeOf f IsNot SWMainForm OrElse shown.Count > 0 Then Return TypeOf f Is SWMainForm
+                Dim props = DirectCast(GetType(TorviLin.ctlReference).GetField("arrFieldProp", Any).GetValue(DirectCast(f, SWMainForm).ctlSWRefMain), Object(,))
+                For i = 0 To props.GetLength(0) - 1
+                    If TypeOf props(i, 44) Is Control Then shown(Convert.ToString(props(i, 0)).ToUpper()) = DirectCast(props(i, 44), Control).Text
+                Next
+                f.BeginInvoke(New Action(AddressOf f.Close))
+                Return True
+            End Function)
+            Assert.Equal("Client, Cy", shown("LBL_LINK_CLIENT"))
+            Assert.Equal("Total Hours: 2.50    Billable: 1.50", shown("LBL_TOTAL_HOURS"))
+            Assert.EndsWith("1,250.00", shown("TOTAL_INVOICED"))
+        End Sub)
+    End Sub
 End Class

@@ -76,4 +76,35 @@ Public Class QuickBooksMoreTests
         Assert.Equal("", Convert.ToString(rows(1)("QBI_TxnID")))
         Assert.Contains(Desk.Seen, Function(s) s.Contains("Add Payment failed") AndAlso s.Contains("8000FFFF-1"))
     End Sub
+    <Fact>
+    Public Sub A_card_payment_is_exported_with_its_card_transaction_when_QBI_AddCCPmtInfo_is_ticked()
+        Company("h36c", "QBI_LastPaymentExportDate", "1980/01/01", "QBI_AddCCPmtInfo", "1")
+        Dim tag = Guid.NewGuid().ToString("N").Substring(0, 6)
+        QBIIni.WriteIniParam("[QBI]", "QBI_ARAccountListID", Id("<AccountAddRq><AccountAdd><Name>AR " & tag & "</Name><AccountType>AccountsReceivable</AccountType></AccountAdd></AccountAddRq>"))
+        Dim cust = Id("<CustomerAddRq><CustomerAdd><Name>Cara Card " & tag & "</Name></CustomerAdd></CustomerAddRq>")
+        Dim inv = Id("<InvoiceAddRq><InvoiceAdd><CustomerRef><ListID>" & cust & "</ListID></CustomerRef></InvoiceAdd></InvoiceAddRq>", "TxnID")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 36311")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, QBI_ListID) VALUES (36311, 'Cara Card', @c)", "@c", cust)
+        Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID = 36311")
+        Desk.Sql("INSERT INTO Results_Orders (InvoiceID, ContactID, QBI_TxnID) VALUES (36311, 36311, @t)", "@t", inv)
+        ' the card's last four digits as CreditCardForm stores them
+        Dim last4 = GetType(MainForm).Assembly.GetType("Results.SWUtilities").GetMethod("xx_cryptHigh").Invoke(Nothing, {"6781"})
+        Desk.Sql("DELETE FROM Results_Payments WHERE PaymentID = 36311")
+        Desk.Sql("INSERT INTO Results_Payments (PaymentID, ContactID, InvoiceID, PaymentAmount, PaymentDate, PaymentReference, UpdatedOn, CCNumber, CCExpirationMonth, CCExpirationYear, CCNameOnCard, " &
+            "CCTransactionMode, CCTxnType, CCResultCode, CCResultMessage, CCTransID, CCMerchantAccountNumber, CCAuthorizationCode, CCPaymentGroupingCode, CCPaymentStatus, CCTxnAuthorizationTime) VALUES " &
+            "(36311, 36311, 36311, 25, @d, '2001', @now, @n, 12, 2030, 'Cara Card', 'CardNotPresent', 'Charge', 0, 'Status OK', 'YY1000', '5247710000000001', '123456', 4, 'Completed', @at)",
+            "@d", System.DateTime.Today, "@now", System.DateTime.Now, "@n", last4, "@at", New System.DateTime(2026, 3, 4, 10, 20, 30))
+
+        Dim hub = New QBIDesktopForm()
+        Run(Sub() hub.cmdExportPayments_Click(hub.cmdExportPayments, EventArgs.Empty), "QBIExportPaymentsForm",
+            Sub(f) Export(f, "cmdLoadPayments", Function(r) r.SubItems(2).Text = "36311"))
+
+        ' QuickBooks holds the payment with the card's transaction: the masked card, its holder and the gateway's result.
+        Dim txn = DirectCast(DatabaseHelper.Read("SELECT QBI_TxnID FROM Results_Payments WHERE PaymentID = 36311", Nothing)(0)("QBI_TxnID"), String)
+        Dim card = Qb("<ReceivePaymentQueryRq requestID=""1""></ReceivePaymentQueryRq>").Descendants("ReceivePaymentRet").Single(Function(p) p.Element("TxnID").Value = txn).Element("CreditCardTxnInfo")
+        Dim input = card.Element("CreditCardTxnInputInfo"), result = card.Element("CreditCardTxnResultInfo")
+        Assert.Equal({"xxxxxxxxxxxx6781", "12", "2030", "Cara Card", "CardNotPresent", "Charge"}, {"CreditCardNumber", "ExpirationMonth", "ExpirationYear", "NameOnCard", "TransactionMode", "CreditCardTxnType"}.Select(Function(n) input.Element(n).Value))
+        Assert.Equal({"0", "Status OK", "YY1000", "5247710000000001", "123456", "4", "Completed", "2026-03-04T10:20:30"},
+            {"ResultCode", "ResultMessage", "CreditCardTransID", "MerchantAccountNumber", "AuthorizationCode", "PaymentGroupingCode", "PaymentStatus", "TxnAuthorizationTime"}.Select(Function(n) result.Element(n).Value))
+    End Sub
 End Class

@@ -38,6 +38,45 @@ Public Class QuickBooksPurchaseTests
         Lines(po.Elements("PurchaseOrderLineRet").ToList(), {itemA, itemB}, "SELECT QBI_TxnLineID FROM Results_PurchaseOrdersDetail WHERE PurchaseOrderID = 22401 ORDER BY PrintSequence")
     End Sub
     <Fact>
+    Public Sub A_purchase_order_received_in_part_is_exported_with_the_receipt_of_that_quantity()
+        Company("h36r", "QBI_LastPurchaseOrderExportDate", System.DateTime.Today.AddDays(-1).ToString("MM/dd/yyyy"))
+        Dim tag = "H36R" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim vend = Id("<VendorAddRq><VendorAdd><Name>Rae Reed " & tag & "</Name></VendorAdd></VendorAddRq>")
+        Dim itemA = Id("<ItemServiceAddRq><ItemServiceAdd><Name>" & tag & "A</Name></ItemServiceAdd></ItemServiceAddRq>")
+        Dim itemB = Id("<ItemServiceAddRq><ItemServiceAdd><Name>" & tag & "B</Name></ItemServiceAdd></ItemServiceAddRq>")
+        Desk.Sql("DELETE FROM Results_Products WHERE ProductCode LIKE 'H36R%'")
+        Desk.Sql("INSERT INTO Results_Products (ProductCode, ProductDescription, QBI_ListID) VALUES (@a, 'Paper', @la), (@b, 'Toner', @lb)", "@a", tag & "A", "@la", itemA, "@b", tag & "B", "@lb", itemB)
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 36301")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, QBI_ListID) VALUES (36301, 'Rae Reed', @v)", "@v", vend)
+        Desk.Sql("DELETE FROM Results_PurchaseOrders WHERE PurchaseOrderID = 36301")
+        Desk.Sql("INSERT INTO Results_PurchaseOrders (PurchaseOrderID, ContactID, OrderDate, TotalAmount, UpdatedOn) VALUES (36301, 36301, @d, 90, @now)", "@d", System.DateTime.Today, "@now", System.DateTime.Now)
+        Desk.Sql("DELETE FROM Results_PurchaseOrdersDetail WHERE PurchaseOrderID = 36301")
+        Desk.Sql("INSERT INTO Results_PurchaseOrdersDetail (PurchaseOrdersDetailID, PurchaseOrderID, PrintSequence, ProductCode, Description, QtyOrdered, QtyReceived, TotalPrice, DiscountRate) VALUES " &
+            "(36301, 36301, 1, @a, 'Paper boxes', 3, 2, 60, 0), (36302, 36301, 2, @b, 'Toner', 1, 0, 30, 0)", "@a", tag & "A", "@b", tag & "B")
+
+        Dim hub = New QBIDesktopForm()
+        Run(Sub() hub.cmdExportPOs_Click(hub.cmdExportPOs, EventArgs.Empty), "QBIExportSalesOrdersForm",
+            Sub(f) Export(f, "cmdLoadSalesOrders", Function(r) r.SubItems(1).Text = "36301"))
+
+        ' QuickBooks holds the order and a receipt from its vendor of the 2 received against the order's first line, which shows them received.
+        Dim txn = DirectCast(DatabaseHelper.Read("SELECT QBI_TxnID FROM Results_PurchaseOrders WHERE PurchaseOrderID = 36301", Nothing)(0)("QBI_TxnID"), String)
+        Dim po = Qb("<PurchaseOrderQueryRq requestID=""1""></PurchaseOrderQueryRq>").Descendants("PurchaseOrderRet").Single(Function(p) p.Element("TxnID").Value = txn)
+        Dim receipt = Qb("<ItemReceiptQueryRq requestID=""1""></ItemReceiptQueryRq>").Descendants("ItemReceiptRet").Single(Function(r) r.Element("VendorRef").Element("ListID").Value = vend)
+        Dim line = receipt.Element("ItemLineRet")
+        Assert.Equal({itemA, "2", txn, po.Elements("PurchaseOrderLineRet").First().Element("TxnLineID").Value}, {line.Element("ItemRef").Element("ListID").Value, line.Element("Quantity").Value, line.Element("LinkToTxn").Element("TxnID").Value, line.Element("LinkToTxn").Element("TxnLineID").Value})
+        Assert.Single(receipt.Elements("ItemLineRet"))
+        Assert.Equal({"2", Nothing}, po.Elements("PurchaseOrderLineRet").Select(Function(l) CStr(l.Element("ReceivedQuantity"))))
+
+        ' The toner arrives too: the re-export changes the received order without its lines and receives only the toner.
+        Desk.Sql("UPDATE Results_PurchaseOrdersDetail SET QtyReceived = 1 WHERE PurchaseOrdersDetailID = 36302")
+        Desk.Sql("UPDATE Results_PurchaseOrders SET UpdatedOn = @now WHERE PurchaseOrderID = 36301", "@now", System.DateTime.Now.AddMinutes(1))
+        Run(Sub() hub.cmdExportPOs_Click(hub.cmdExportPOs, EventArgs.Empty), "QBIExportSalesOrdersForm",
+            Sub(f) Export(f, "cmdLoadSalesOrders", Function(r) r.SubItems(1).Text = "36301"))
+        Dim receipts = Qb("<ItemReceiptQueryRq requestID=""1""></ItemReceiptQueryRq>").Descendants("ItemReceiptRet").Where(Function(r) r.Element("VendorRef").Element("ListID").Value = vend).ToList()
+        Assert.Equal({itemA, itemB}, receipts.Select(Function(r) r.Element("ItemLineRet").Element("ItemRef").Element("ListID").Value))
+        Assert.Equal({"2", "1"}, receipts.Select(Function(r) r.Element("ItemLineRet").Element("Quantity").Value))
+    End Sub
+    <Fact>
     Public Sub A_negative_invoice_is_exported_as_a_credit_memo_in_the_second_pass()
         Company("h22k", "QBI_LastInvoiceExportDate", System.DateTime.Today.AddDays(-1).ToString("MM/dd/yyyy"))
         Dim tag = "H22K" & Guid.NewGuid().ToString("N").Substring(0, 6)
