@@ -1,7 +1,7 @@
 // Stand-in for the QuickBooks qbXML request processor (QBXMLRP2Lib). QuickBooks is a host program, so this is a plain
 // stand-in: it opens no company file and answers qbXML requests from the records it holds. An ...AddRq stores the
 // record (with a new ListID/TxnID), a ...ModRq changes the stored record of that ListID/TxnID when its EditSequence is
-// current, and a ...QueryRq returns the stored records of that type (those of a given FullName/ListID, or of a name range, active status or
+// current, and a ...QueryRq returns the stored records of that type (those of a given FullName/ListID/TxnID, or of a name range, active status or
 // modified date range or entity, when asked; with an iterator, MaxReturned at a time).
 // List names are unique across the name lists, and item names across the item kinds, as in QuickBooks (an add of a name
 // in use is refused with 3100), and a reference by ListID must name a held record (3140). An inventory adjustment sets the
@@ -115,8 +115,10 @@ namespace QBXMLRP2Lib
                         {
                             foreach (var e in data.Elements().Where(e => e.Name != idTag && e.Name != "EditSequence"))
                             {
-                                ret.Element(e.Name)?.Remove();
-                                ret.Add(e);
+                                // A field keeps its place among the record's fields (before the lines), as QuickBooks returns them.
+                                var was = ret.Element(e.Name);
+                                if (was != null && !e.Name.LocalName.EndsWith("LineRet")) was.ReplaceWith(e);
+                                else { was?.Remove(); ret.Add(e); }
                                 if (e.Name == "Name") ret.Element("FullName").Value = e.Value;
                             }
                             ret.Element("TimeModified").Value = DateTime.Now.ToString("s");
@@ -129,8 +131,8 @@ namespace QBXMLRP2Lib
                 else if (kind.EndsWith("Query"))
                 {
                     var type = kind.Substring(0, kind.Length - 5);
-                    var names = rq.Elements("FullName").Select(e => e.Value).Concat(rq.Elements("ListID").Select(e => e.Value)).ToList();
-                    var found = held.Where(h => h.Key == type || type == "Item" && h.Key.StartsWith("Item")).SelectMany(h => h.Value).Where(x => names.Count == 0 || names.Contains((string)x.Element("FullName")) || names.Contains((string)x.Element("ListID"))).ToList();
+                    var names = rq.Elements("FullName").Concat(rq.Elements("ListID")).Concat(rq.Elements("TxnID")).Select(e => e.Value).ToList();
+                    var found = held.Where(h => h.Key == type || type == "Item" && h.Key.StartsWith("Item")).SelectMany(h => h.Value).Where(x => names.Count == 0 || names.Contains((string)x.Element("FullName")) || names.Contains((string)x.Element("ListID")) || names.Contains((string)x.Element("TxnID"))).ToList();
                     // A name range gives the records from FromName on, in name order, at most MaxReturned of them.
                     var from = (string)rq.Element("NameRangeFilter")?.Element("FromName");
                     // An item query gives the records of each item kind together, as QuickBooks does.

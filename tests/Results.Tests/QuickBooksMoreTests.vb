@@ -81,6 +81,9 @@ Public Class QuickBooksMoreTests
         Company("h36c", "QBI_LastPaymentExportDate", "1980/01/01", "QBI_AddCCPmtInfo", "1")
         Dim tag = Guid.NewGuid().ToString("N").Substring(0, 6)
         QBIIni.WriteIniParam("[QBI]", "QBI_ARAccountListID", Id("<AccountAddRq><AccountAdd><Name>AR " & tag & "</Name><AccountType>AccountsReceivable</AccountType></AccountAdd></AccountAddRq>"))
+        Dim method = Id("<PaymentMethodAddRq><PaymentMethodAdd><Name>Visa " & tag & "</Name></PaymentMethodAdd></PaymentMethodAddRq>")
+        Desk.Sql("DELETE FROM Lookup_PaymentTypes WHERE Code = 'H36CVISA'")
+        Desk.Sql("INSERT INTO Lookup_PaymentTypes (Code, Description, QBI_QBTypeListID) VALUES ('H36CVISA', 'Visa', @m)", "@m", method)
         Dim cust = Id("<CustomerAddRq><CustomerAdd><Name>Cara Card " & tag & "</Name></CustomerAdd></CustomerAddRq>")
         Dim inv = Id("<InvoiceAddRq><InvoiceAdd><CustomerRef><ListID>" & cust & "</ListID></CustomerRef></InvoiceAdd></InvoiceAddRq>", "TxnID")
         Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 36311")
@@ -90,9 +93,9 @@ Public Class QuickBooksMoreTests
         ' the card's last four digits as CreditCardForm stores them
         Dim last4 = GetType(MainForm).Assembly.GetType("Results.SWUtilities").GetMethod("xx_cryptHigh").Invoke(Nothing, {"6781"})
         Desk.Sql("DELETE FROM Results_Payments WHERE PaymentID = 36311")
-        Desk.Sql("INSERT INTO Results_Payments (PaymentID, ContactID, InvoiceID, PaymentAmount, PaymentDate, PaymentReference, UpdatedOn, CCNumber, CCExpirationMonth, CCExpirationYear, CCNameOnCard, " &
+        Desk.Sql("INSERT INTO Results_Payments (PaymentID, ContactID, InvoiceID, PaymentAmount, PaymentDate, PaymentType, PaymentReference, UpdatedOn, CCNumber, CCExpirationMonth, CCExpirationYear, CCNameOnCard, " &
             "CCTransactionMode, CCTxnType, CCResultCode, CCResultMessage, CCTransID, CCMerchantAccountNumber, CCAuthorizationCode, CCPaymentGroupingCode, CCPaymentStatus, CCTxnAuthorizationTime) VALUES " &
-            "(36311, 36311, 36311, 25, @d, '2001', @now, @n, 12, 2030, 'Cara Card', 'CardNotPresent', 'Charge', 0, 'Status OK', 'YY1000', '5247710000000001', '123456', 4, 'Completed', @at)",
+            "(36311, 36311, 36311, 25, @d, 'H36CVISA', '2001', @now, @n, 12, 2030, 'Cara Card', 'CardNotPresent', 'Charge', 0, 'Status OK', 'YY1000', '5247710000000001', '123456', 4, 'Completed', @at)",
             "@d", System.DateTime.Today, "@now", System.DateTime.Now, "@n", last4, "@at", New System.DateTime(2026, 3, 4, 10, 20, 30))
 
         Dim hub = New QBIDesktopForm()
