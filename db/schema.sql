@@ -1715,3 +1715,6 @@ INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_
 INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab, UDFGrid) VALUES (62, 1, 63, 'ORDERSDETAIL', 1, 9300, 1800, 1500, 8000, 0, 0, 'Y');
 INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (62, 1, 1, 2);
 INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize) VALUES (62, 1, 1, 5, 'Product', 1500), (62, 1, 2, 6, 'Description', 3000), (62, 1, 3, 10, 'Ordered', 900), (62, 1, 4, 11, 'Shipped', 900), (62, 1, 5, 18, 'Tax', 1000), (62, 1, 6, 16, 'Total', 1200), (62, 1, 7, 7, 'Seq', 700);
+-- 033_ASP Recurrence.aspx (FillDuration; SaveRecurrence takes the chosen one) and 028's RecurringAppointmentsSetupForm: the activity
+-- durations, in minutes, that a recurrence offers.
+INSERT INTO Lookup_ActivityDurations (TimeDuration, TimeDisplay) VALUES (15, '15 minutes'), (30, '30 minutes'), (45, '45 minutes'), (60, '1 hour'), (90, '1.5 hours'), (120, '2 hours'), (180, '3 hours'), (240, '4 hours'), (480, '8 hours');

@@ -517,8 +517,7 @@ Public Class SitePagesTests
     <Fact>
     Public Sub RecurrenceGenerateSavesTheDailyActivities()
         DataCenterRows()
-        Sql("DELETE FROM Lookup_ActivityDurations", "INSERT INTO Lookup_ActivityDurations (TimeDuration, TimeDisplay) VALUES (30, '30 minutes'), (60, '1 hour')",
-            "UPDATE Results_Activities SET StartTime = '9:00 AM' WHERE ActivityID = 99001")
+        Sql("UPDATE Results_Activities SET StartTime = '9:00 AM' WHERE ActivityID = 99001")
         Dim us = UserString("admin", "results")
         Dim html = [Get]("Recurrence.aspx?ActivityID=99001", us)
         html = Post("Recurrence.aspx?ActivityID=99001&" & us, AllFields(html, "ctl00$ContentPlaceHolder1$DAILY", "optEveryDay", "ctl00$ContentPlaceHolder1$END", "optEndAfter",
@@ -534,16 +533,17 @@ Public Class SitePagesTests
     <Fact>
     Public Sub RecurrenceGeneratesAWeeklySeriesPostedAsABrowserPostsIt()
         DataCenterRows()
-        Sql("DELETE FROM Lookup_ActivityDurations", "INSERT INTO Lookup_ActivityDurations (TimeDuration, TimeDisplay) VALUES (30, '30 minutes'), (60, '1 hour')",
-            "UPDATE Results_Activities SET StartDate = '2026-12-07', StartDateTime = '2026-12-07 09:00', StartTime = '9:00 AM' WHERE ActivityID = 99001")
+        Sql("UPDATE Results_Activities SET StartDate = '2026-12-07', StartDateTime = '2026-12-07 09:00', StartTime = '9:00 AM' WHERE ActivityID = 99001")
         Dim page = "Recurrence.aspx?ActivityID=99001&" & UserString("admin", "results")
         ' A Monday's activity. Only the radio groups with a ticked button are posted: Weekly is clicked, then End After 4 and Generate.
         Dim html = Post(page, AllFields([Get](page, ""), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$optWeekly", "ctl00$ContentPlaceHolder1$PICK", "optWeekly"))
+        Assert.Contains("Weeks must between 1 and 52!", Post(page, AllFields(html, "ctl00$ContentPlaceHolder1$intWkWeeks", "0", "ctl00$ContentPlaceHolder1$btnGenerate", "Generate")))
         html = Post(page, AllFields(html, "ctl00$ContentPlaceHolder1$END", "optEndAfter", "ctl00$ContentPlaceHolder1$intRangeOccurences", "4", "ctl00$ContentPlaceHolder1$btnGenerate", "Generate"))
         Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
             db.Open()
             Assert.Equal("2026-12-07,2026-12-14,2026-12-21,2026-12-28", New OdbcCommand("SELECT GROUP_CONCAT(DATE(StartDate) ORDER BY StartDate) FROM Results_Activities WHERE RecurrenceID > 0 AND RecurrenceID = " &
                 "(SELECT RecurrenceID FROM Results_Activities WHERE ActivityID = 99001)", db).ExecuteScalar())
+            Assert.Equal(1, CInt(New OdbcCommand("SELECT COUNT(*) FROM Results_Recurrences WHERE RecurrenceID = (SELECT RecurrenceID FROM Results_Activities WHERE ActivityID = 99001)", db).ExecuteScalar()))
         End Using
     End Sub
 
