@@ -1718,3 +1718,6 @@ INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabe
 -- 033_ASP Recurrence.aspx (FillDuration; SaveRecurrence takes the chosen one) and 028's RecurringAppointmentsSetupForm: the activity
 -- durations, in minutes, that a recurrence offers.
 INSERT INTO Lookup_ActivityDurations (TimeDuration, TimeDisplay) VALUES (15, '15 minutes'), (30, '30 minutes'), (45, '45 minutes'), (60, '1 hour'), (90, '1.5 hours'), (120, '2 hours'), (180, '3 hours'), (240, '4 hours'), (480, '8 hours');
+-- 028_Results ZipFind (SWResults.28.vb; ZipValidate on a contact's or associate's save): the zip code lookup, one row a zip code with its
+-- city, state and country (ZipID is what the picker of several matches returns).
+CREATE TABLE IF NOT EXISTS Lookup_ZipCodes (ZipID Int AUTO_INCREMENT PRIMARY KEY, ZipCode VarChar(10), City VarChar(50), State VarChar(20), Country VarChar(50));
