@@ -71,7 +71,7 @@ Public Class ContactsSearchControl
         AddSearchField("Exclude associates", ExAssociatesCheckBox)
         AddSearchField("Phonetic search", PhoneticCheckBox)
         FillLookupCombo(TypeComboBox, "SELECT Code, Description FROM Lookup_ContactTypes ORDER By Code", "Code")
-        FillLookupCombo(SourceComboBox, "SELECT Code, Description FROM Lookup_ContactSources WHERE (EXCLUDEFROMLIST <> 'Y') ORDER By Code", "Code")
+        FillLookupCombo(SourceComboBox, "SELECT Code, Description FROM Lookup_ContactSources WHERE (EXCLUDEFROMLIST <> 'Y' OR EXCLUDEFROMLIST Is Null) ORDER By Code", "Code")
         FillLookupCombo(RepComboBox, UsersLookupSQL, "UserID")
         FillLookupCombo(TerritoryComboBox, "SELECT Code, Description FROM Lookup_Territories ORDER By Code", "Code")
         ResetFields()
