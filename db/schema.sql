@@ -1772,3 +1772,16 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (137, 2, 1, 'Contact ID', 1000, 'Y', 0), (137, 5, 2, 'Related Contact', 1000, 'Y', 0), (137, 7, 3, 'Relation', 2000, 'Y', 0);
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp) VALUES (1027, 39, 1027039, 'ContactType', 'Type', 'Type', 'C', 2000, 285, 6500, 1800, 1, 39, 'N', 'Y', 'Y', 'N', 'Y', NULL), (1027, 40, 1027040, 'ContactSource', 'Source', 'Source', 'C', 2000, 285, 6900, 1800, 1, 40, 'N', 'Y', 'Y', 'N', 'Y', NULL);
 INSERT INTO RefCombo (Tab_LinkID, Col_ID, Combo_Ref, Combo_Tab_LinkID, Combo_Col_ID, CSize, Col2Bind, Add_Col_ID) VALUES (1027, 39, 1, 134, 1, 1000, 'Y', 0), (1027, 39, 2, 134, 2, 2000, 'N', 0), (1027, 40, 1, 135, 1, 1000, 'Y', 0), (1027, 40, 2, 135, 2, 2000, 'N', 0);
+-- 028_Results Startup Wizard's Setup Contact Types (StartWizardForm.cmdContactTypes_Click) opens screen 10 (G_con_intTableContactTypes):
+-- the contact types (Lookup_ContactTypes) keyed by the typed Code (CProp 'A', a duplicate refused), with its Description and the
+-- AddedOn/AddedBy (SWBeforeNew) and UpdatedOn/UpdatedBy (SWValidInput) stamps, as screen 134.
+DELETE FROM RefParent WHERE Tab_LinkID = 10;
+DELETE FROM RefColumn WHERE Tab_LinkID = 10;
+DELETE FROM RefTab WHERE Tab_LinkID = 10;
+DELETE FROM RefGrid WHERE Tab_LinkID = 10;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 10;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (10, 'Lookup_ContactTypes', 'Contact Types', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (10, -1, 'C', 'Code');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (10, 1, 'Contact Types');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp) VALUES (10, 1, 10001, 'Code', 'Code', 'Code', 'C', 1500, 285, 100, 1800, 1, 1, 'N', 'Y', 'Y', 'Y', 'N', 'A'), (10, 2, 10002, 'Description', 'Description', 'Description', 'C', 4000, 285, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', 'N', NULL), (10, 3, 10003, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 285, 900, 1800, 1, 3, 'N', 'Y', 'N', 'N', 'N', NULL), (10, 4, 10004, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 285, 1300, 1800, 1, 4, 'N', 'Y', 'N', 'N', 'N', NULL), (10, 5, 10005, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 1700, 1800, 1, 5, 'N', 'Y', 'N', 'N', 'N', NULL), (10, 6, 10006, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 285, 2100, 1800, 1, 6, 'N', 'Y', 'N', 'N', 'N', NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (10, 1, 1, 'Code', 1500, 'Y', 0), (10, 2, 2, 'Description', 3000, 'Y', 0);
