@@ -117,7 +117,7 @@ namespace LorraTia.Results.Framework
         public override CreateResponse Create(QueryParams request)
         {
             int key = DatabaseHelper.Command(request);
-            return new CreateResponse { rowsAdded = 1, primaryKey = key.ToString() };
+            return new CreateResponse { rowsAdded = 1, primaryKey = request.table.hasPrimaryKey && request.table.primaryKey.EnumType != SqlTypes.INT ? (request.key ?? request.values[request.table[request.table.primaryKey.name]]).ToString() : key.ToString() };
         }
 
         public override ReadResponse Read(QueryParams request)

@@ -46,6 +46,19 @@ namespace LorraTiaResultsFramework.Tests
         }
 
         [Fact]
+        public void RecordsKeyedByTextAnswerTheirOwnKeys()
+        {
+            var api = ApiFixture.As("ADMIN", "ADMINPASS");
+            DatabaseHelper.Command("DELETE FROM Lookup_ActivityDurations WHERE TimeDisplay LIKE 'v154 %'");
+            foreach (var d in new[] { "v154 short", "v154 long" })
+            {
+                string key = (string)Send(api, "activitydurations", QueryCommand.CREATE, "{\"timedisplay\":\"" + d + "\",\"timeduration\":" + d.Length + "}")["primaryKey"];
+                Assert.Equal(d, key);
+                Assert.Equal(d.Length.ToString(), Column(Send(api, "get/activitydurations/" + System.Uri.EscapeDataString(key), QueryCommand.READ)["records"].Single(), "timeduration"));
+            }
+        }
+
+        [Fact]
         public void AnUnknownEntityAnswersUnknownError()
         {
             var reply = Send(ApiFixture.As("ADMIN", "ADMINPASS"), "nosuchthing", QueryCommand.CREATE, "{}");
