@@ -472,7 +472,7 @@ Public Class ReportsForm
                     Dim finalFilter = api.GetFinalSavedFilter(CStr(filterJSON(0)("Filter")))
                     Dim searchParameters = New Specialized.NameValueCollection()
                     searchParameters.Set("filter", "{""where"":" & finalFilter & "}")
-                    advancedSQL = api.GetReadRequestCrystalReportsFilter(_dataCenter, searchParameters)
+                    advancedSQL = api.GetReadRequestCrystalReportsFilter(If(_dataCenter = "Associates", "ContactAssociates", _dataCenter), searchParameters)
                 Else
                     clQBQuery.QBSQLString(Sys.DB_Type, CommonDB, RefCommonDB, _tableNumber, CStr(rowID), CommonQuery.LevelType.Filters, _sourceTable, advancedSQL, True, IIf(isZalveMex, "FA", "FULL"), False)
                 End If

@@ -159,6 +159,39 @@ Public Class ReportOutputTests
         Assert.False(shown)
     End Sub
     <Fact>
+    Public Sub An_associates_report_run_with_a_saved_filter_on_city_selects_the_associates_of_that_city()
+        Start(9509, "ASSOCIATES-REPORTS", "T9509 Associate List.rpt")
+        Desk.Sql("DELETE FROM Results_ContactAssociates WHERE AssociateID IN (9509, 9510, 9511)")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9509")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, AssignedTo) VALUES (9509, 'Oak, Ola', 'ADMIN')")
+        Desk.Sql("INSERT INTO Results_ContactAssociates (AssociateID, ContactID, DisplayName, City) VALUES (9509, 9509, 'Ash, Al', 'Dunmore'), (9510, 9509, 'Birch, Bo', 'Dunmore'), (9511, 9509, 'Cedar, Cy', 'Elkton')")
+        Desk.Sql("DELETE FROM Results_SavedFilters WHERE FilterID = 9509")
+        Desk.Sql("INSERT INTO Results_SavedFilters (FilterID, Title, Filter, Grid) VALUES (9509, 'In Dunmore', '{""city"":{""eq"":""Dunmore""}}', 'Associates')")
+        Program.Sys.Configuration.PreviewNewScreens = "Y"   ' the saved filters of the framework's screens
+        Dim formula As String = Nothing
+        Try
+            ' The associates data centre's Standard Reports with its named search picked.
+            Desk.Run(Sub() SWResults.LoadReports("ASSOCIATES-REPORTS", , , , True, 9509), Function(f)
+                If TypeOf f IsNot ReportsForm Then Return False
+                Dim r = DirectCast(f, ReportsForm)
+                For Each row In r.BaseGridView.Rows
+                    If row.Cells("ReportName").Value.ToString() = "T9509 Associate List.rpt" Then r.BaseGridView.ActiveRow = row
+                Next
+                Tool(r, "Open Preview").PerformClick()
+                formula = TryCast(r.CrystalReportViewer1.ReportSource, ReportDocument)?.RecordSelectionFormula
+                r.Close()
+                Return True
+            End Function)
+        Finally
+            Program.Sys.Configuration.PreviewNewScreens = "N"
+        End Try
+        Assert.True(formula IsNot Nothing, String.Join("; ", Desk.Seen))
+        ' The report's records: the associates with their contacts, as the selection formula picks them.
+        Assert.Equal(2L, Convert.ToInt64(DatabaseHelper.ReadScalar("SELECT COUNT(*) FROM Results_ContactAssociates JOIN Results_Contacts ON Results_Contacts.ContactID = Results_ContactAssociates.ContactID " &
+            "WHERE AssociateID IN (9509, 9510, 9511) AND " & formula.Replace("{", "").Replace("}", ""))))
+    End Sub
+
+    <Fact>
     Public Sub Graph_charts_the_listed_sales_opportunities_by_rep_in_Excel()
         Dim main = Desk.Start()
         Desk.Sql("DELETE FROM Lookup_GraphCombos WHERE ID = 9508")
