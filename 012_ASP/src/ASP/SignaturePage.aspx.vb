@@ -13,6 +13,7 @@ Namespace ASP
     <CompilerGlobalScope()>
     Public Class signaturepage_aspx
         Inherits Global.SignaturePage
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' Shared by every instance of this page, so the dependency list is built once per type
