@@ -237,7 +237,7 @@ Public Class clsCommonDB
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*varchar\s*(?:\(\d+\)\s*)?,\s*([\w.]+)\s*,\s*101\s*\)", "DATE_FORMAT($1, '%m/%d/%Y')", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*varchar\s*(?:\(\d+\)\s*)?,\s*('[^']*')\s*,\s*101\s*\)", "$1", RegexOptions.IgnoreCase) ' of a quoted text, the text itself
         v_strSQL = Regex.Replace(v_strSQL, "CONVERT\s*\(\s*DateTime\s*,\s*'(\d{4})/(\d\d)/(\d\d)( \d\d:\d\d:\d\d)?'\s*,\s*101\s*\)", "'$1-$2-$3$4'", RegexOptions.IgnoreCase)
-        v_strSQL = Regex.Replace(v_strSQL, "(?<=(?:=|\bVALUES\s*\(.*[(,])\s*)'(\d{1,2}/\d{1,2}/\d{4}( \d{1,2}:\d\d:\d\d( [AP]M)?)?)'", Function(m) "'" & Date.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture).ToString("yyyy-MM-dd HH:mm:ss") & "'", RegexOptions.IgnoreCase) ' = 'm/d/yyyy [time]', a date as VB writes it, also as a value in VALUES (...)
+        v_strSQL = Regex.Replace(v_strSQL, "(?<=(?:[=<>]|\b(?:BETWEEN|AND)|\bVALUES\s*\(.*[(,])\s*)'(\d{1,2}/\d{1,2}/\d{4}( \d{1,2}:\d\d:\d\d( [AP]M)?)?)'", Function(m) "'" & Date.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture).ToString("yyyy-MM-dd HH:mm:ss") & "'", RegexOptions.IgnoreCase) ' = (or <, >, BETWEEN ... AND) 'm/d/yyyy [time]', a date as VB writes it, also as a value in VALUES (...)
         ' MaxValue, a column of the screen definitions, is a reserved word in MariaDB: quoted outside literals.
         v_strSQL = Regex.Replace(v_strSQL, "(?<![\[\w'])MaxValue(?![\]\w'])", "[MaxValue]", RegexOptions.IgnoreCase)
         v_strSQL = Regex.Replace(v_strSQL, "(?<=(?:\bSET|,)\s*)\bLong(?=\s*=)", "[Long]", RegexOptions.IgnoreCase) ' so is Long, the contacts' longitude, in an UPDATE's SET list

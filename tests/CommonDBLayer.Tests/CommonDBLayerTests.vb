@@ -127,4 +127,14 @@ Public Class CommonDBLayerTests
         Assert.Equal(2, top.GetLength(0))
         Assert.Equal(4, System.Convert.ToInt32(top(1, 0)))
     End Sub
+
+    <Fact>
+    Public Sub VBPrintedDatesAreReadInEveryComparison()
+        ' as mQuoteSearch bounds its quotes: QuoteDate > 'after' And QuoteDate < 'before', the dates as VB prints them
+        Dim db = Table("DBLayerTest6")
+        db.ExecuteSQL("ALTER TABLE DBLayerTest6 ADD Made datetime")
+        db.ExecuteSQL("INSERT INTO DBLayerTest6 (ID, Name, Made) VALUES (1, 'a', '12/17/2026'), (2, 'b', '12/17/2026 10:20:30 AM'), (3, 'c', '12/19/2026')")
+        Assert.Equal(2, Count(db, "SELECT COUNT(*) FROM DBLayerTest6 WHERE Made > '12/16/2026' And Made < '12/18/2026'"))
+        Assert.Equal(2, Count(db, "SELECT COUNT(*) FROM DBLayerTest6 WHERE Made BETWEEN '12/16/2026' AND '12/18/2026'"))
+    End Sub
 End Class
