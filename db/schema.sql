@@ -1715,8 +1715,9 @@ INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_
 INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab, UDFGrid) VALUES (62, 1, 63, 'ORDERSDETAIL', 1, 9300, 1800, 1500, 8000, 0, 0, 'Y');
 INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (62, 1, 1, 2);
 INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize) VALUES (62, 1, 1, 5, 'Product', 1500), (62, 1, 2, 6, 'Description', 3000), (62, 1, 3, 10, 'Ordered', 900), (62, 1, 4, 11, 'Shipped', 900), (62, 1, 5, 18, 'Tax', 1000), (62, 1, 6, 16, 'Total', 1200), (62, 1, 7, 7, 'Seq', 700);
--- 011_ASP (ActivityDocumentsLookup): T-SQL's CHARINDEX, which MariaDB lacks (LOCATE takes the same arguments).
+-- 011_ASP (ActivityDocumentsLookup): T-SQL's CHARINDEX, which MariaDB lacks (LOCATE takes the same arguments), and the activity types the portal shows.
 CREATE FUNCTION IF NOT EXISTS CHARINDEX(f LongText, s LongText) RETURNS Int DETERMINISTIC RETURN LOCATE(f, s);
+ALTER TABLE Lookup_ActivityTypes ADD COLUMN IF NOT EXISTS IncludeInClientPortal VarChar(1);
 -- 061 SWDocumentsCode (an associate's letter, table 31): the merge field list takes QBField = 'N', as for screen 64.
 UPDATE RefColumn SET QBField = 'N' WHERE Tab_LinkID = 31;
 -- 027_ASP (PortalDocuments, the portal's Documents tab): the documents it lists, each a link, by the portal modules and security that see it.

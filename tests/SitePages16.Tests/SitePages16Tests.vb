@@ -437,4 +437,52 @@ Public Class SitePages16Tests
             smtp.Stop()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub AnInvoiceIsSignedAndItsSignatureIsShownAgain()
+        Sql("DELETE FROM Results_Documents")
+        Dim us = HttpUtility.UrlDecode(LogIn())
+        Const signature As String = "[{""lx"":20,""ly"":34,""mx"":20,""my"":35}]"
+        Assert.Contains("Signature accepted.", PageMethod("SignaturePage.aspx/AddSignature", "{""userString"":""" & us & """,""objectType"":""i"",""objectID"":4711,""contactID"":""5"",""categoryCode"":"""",""signature"":""" & signature.Replace("""", "\""") & """}"))
+        Assert.Equal("I4711/InvoiceSignature.bmp", Sql("SELECT Location FROM Results_Documents WHERE InvoiceID = 4711 AND DocumentType = 'SIGNATURE'"))
+        Assert.Contains("""d"":""" & signature & """", PageMethod("SignaturePage.aspx/GetSignature", "{""userString"":""" & us & """,""objectType"":""i"",""objectID"":4711}"))
+    End Sub
+
+    <Fact>
+    Public Sub TheLanvoDorPortalListsAnActivitysDocuments()
+        Sql("DELETE FROM Results_Activities", "DELETE FROM Results_Documents", "DELETE FROM Lookup_DocumentTypes", "DELETE FROM Lookup_ActivityTypes",
+            "INSERT INTO Lookup_ActivityTypes (Code, IncludeInClientPortal) VALUES ('SURVEY', 'Y')", "INSERT INTO Lookup_DocumentTypes (Code, IncludeInClientPortal) VALUES ('PHOTO', 'Y')",
+            "INSERT INTO Results_Activities (ActivityID, ActivityType, Description, StartDate, Private) VALUES (61, 'SURVEY', 'Roof survey', '2026-12-01', 'N')",
+            "INSERT INTO Results_Documents (DocumentID, ActivityID, DocumentType, Location, Description, Private) VALUES (1, 61, 'PHOTO', 'A61/front.jpg', 'Front', 'N'), (2, 61, 'PHOTO', 'A61/back.jpg', 'Back', 'N')")
+        Dim entry = "PortalEntry.aspx?id=LANVODOR&AcceptsCookies=true"
+        Dim page = Post(entry, [Get](entry), New Dictionary(Of String, String) From {{"TXTUSERID", "lv"}, {"TXTPASSWORD", "lvpw"}, {"CmdLogin", "Login"}}).Headers.Location.OriginalString.TrimStart("/"c)
+        Dim html = Post(page, [Get](page), New Dictionary(Of String, String) From {{"ctl00$ContentPlaceHolder1$btnSearch", "Search"}}).Content.ReadAsStringAsync().Result
+        Assert.Contains("Roof survey", html)
+        ' The row double-clicked (selected first) opens its documents.
+        html = Post(page, html, New Dictionary(Of String, String) From {{"__EVENTTARGET", "ctl00$ContentPlaceHolder1$RadGrid1"}, {"__EVENTARGUMENT", "RowDblClicked:61"}, {"ctl00$ContentPlaceHolder1$RadGrid1", "0"}}).Content.ReadAsStringAsync().Result
+        Assert.Contains(">front.jpg<", html)
+        Assert.Contains(">back.jpg<", html)
+    End Sub
+
+    <Fact>
+    Public Sub APortalContactsDocumentsTabListsThePortalDocuments()
+        Sql("INSERT INTO Results_Contacts (ContactID, FirstName, LastName, DisplayName, PortalLoginUserName, PortalLoginPassword) VALUES (5, 'Ann', 'Lee', 'Lee, Ann', 'ann', 'pw')",
+            "DELETE FROM PortalDocuments", "INSERT INTO PortalDocuments (DocumentName, DocumentURL, Module) VALUES ('Price list', 'http://example.org/prices.pdf', ''), ('Order form', 'http://example.org/order.pdf', '')")
+        Dim entry = "PortalEntry.aspx?id=INFO&AcceptsCookies=true"
+        Dim page = Post(entry, [Get](entry), New Dictionary(Of String, String) From {{"TXTUSERID", "ann"}, {"TXTPASSWORD", "pw"}, {"CmdLogin", "Login"}}).Headers.Location.OriginalString.TrimStart("/"c)
+        Dim click = Function(h As String, pattern As String) Post(page, h, New Dictionary(Of String, String) From {{"__EVENTTARGET", "ctl00$RadRibbonBar1"},
+            {"__EVENTARGUMENT", Regex.Match(WebUtility.HtmlDecode(h), pattern).Groups(1).Value}})
+        ' The Documents tab (PORTAL_TAB_SHOW_DOCS), then its button.
+        Dim html = click([Get](page), "'(t:\d+)'\);return false;"">Documents<").Content.ReadAsStringAsync().Result
+        Dim list = [Get](click(html, "_value:'portal.documents.manage'.*?__doPostBack\('ctl00\$RadRibbonBar1','([^']*)'\)").Headers.Location.OriginalString.TrimStart("/"c))
+        Assert.Contains("Price list", list)
+        Assert.Contains("Order form", list)
+    End Sub
+
+    <Fact>
+    Public Sub AnAssociatesLettersOfferTheAssociatesFieldsAsMergeFields()
+        Dim fields = [Get]("SWDocumentFields.aspx?TableNumber=31&UserString=" & LogIn())
+        Assert.Contains("doSelect('\nSW*31|4|0|0*-First Name (First Name)')", fields)
+        Assert.Contains("doSelect('\nSW*31|8|0|0*-Company (Company)')", fields)
+    End Sub
 End Class
