@@ -1722,3 +1722,11 @@ ALTER TABLE Lookup_ActivityTypes ADD COLUMN IF NOT EXISTS IncludeInClientPortal 
 UPDATE RefColumn SET QBField = 'N' WHERE Tab_LinkID = 31;
 -- 027_ASP (PortalDocuments, the portal's Documents tab): the documents it lists, each a link, by the portal modules and security that see it.
 CREATE TABLE IF NOT EXISTS PortalDocuments (DocumentID Int AUTO_INCREMENT PRIMARY KEY, DocumentName VarChar(255), DocumentURL VarChar(255), Module VarChar(50), Security VarChar(255));
+-- 061 Lib_SW_Results (ContactsButtonClick): screen 64's buttons Groups (ContCatAdd.aspx), Full Name (SubmitFullNameForContact.aspx) and
+-- Search (BasicSearch.aspx); screen 65's fields numbered as SubmitFullNameforContactAssociate's OK script writes them (SW2-SW8 the
+-- names, full name and salutation, SW10 the company, SW127 the display name), its contact ID moved to 9.
+DELETE FROM RefColumn WHERE Tab_LinkID = 64 AND Col_ID IN (67, 68, 69);
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo) VALUES (64, 67, 64067, 'CMD_LOAD_GROUPS', 'Groups', 'Groups', 'U', 2000, 285, 13300, 1800, 1, 67, 'N', 'Y', 'Y', 'N', 'N'), (64, 68, 64068, 'CMD_FULL_NAME', 'Full Name', 'Full Name', 'U', 2000, 285, 13300, 6000, 1, 68, 'N', 'Y', 'Y', 'N', 'N'), (64, 69, 64069, 'CMDSOUNDEX', 'Search', 'Search', 'U', 2000, 285, 13700, 1800, 1, 69, 'N', 'Y', 'Y', 'N', 'N');
+UPDATE RefColumn SET Col_ID = CASE CName WHEN 'ContactID' THEN 9 WHEN 'Prefix' THEN 2 WHEN 'FirstName' THEN 3 WHEN 'MiddleName' THEN 4 WHEN 'LastName' THEN 5 WHEN 'Suffix' THEN 6 WHEN 'FullName' THEN 7 WHEN 'Salutation' THEN 8 WHEN 'CompanyName' THEN 10 WHEN 'DisplayName' THEN 127 ELSE Col_ID END WHERE Tab_LinkID = 65;
+UPDATE RefColumn SET Column_Ref = 65000 + Col_ID WHERE Tab_LinkID = 65;
+UPDATE RefGrid SET Col_ID = CASE Col_ID WHEN 10 THEN 127 WHEN 2 THEN 9 ELSE Col_ID END WHERE Tab_LinkID = 65;

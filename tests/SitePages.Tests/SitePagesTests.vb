@@ -299,7 +299,7 @@ Public Class SitePagesTests
     <InlineData("RENVAREL_Projects.aspx", "SW1=PRJ8&SW4=Bell tower", "SELECT COUNT(*) FROM Results_Projects WHERE Code = 'PRJ8' AND IsOpportunity = 'N'")>
     <InlineData("RENVAREL_SalesOpps.aspx", "SW1=OPP8&SW4=Heat the tower", "SELECT COUNT(*) FROM Results_Projects WHERE Code = 'OPP8' AND IsOpportunity = 'Y'")>
     <InlineData("RENVAREL_SalesOrders.aspx", "SW2=99001&SW6=Net 10", "SELECT COUNT(*) FROM Results_SalesOrders WHERE Term = 'Net 10' AND AddedBy = 'ADMIN'")>
-    <InlineData("RENVAREL_ContactAssociates.aspx", "SW2=99001&SW9=Ann Verger", "SELECT COUNT(*) FROM Results_ContactAssociates WHERE FullName = 'Ann Verger' AND LastName = 'Verger' AND ContactID = 99001")>
+    <InlineData("RENVAREL_ContactAssociates.aspx", "SW9=99001&SW7=Ann Verger", "SELECT COUNT(*) FROM Results_ContactAssociates WHERE FullName = 'Ann Verger' AND LastName = 'Verger' AND ContactID = 99001")>
     Public Sub ADataCenterAddsARecordOnItsScreen(page As String, typed As String, count As String)
         DataCenterRows()
         Sql(count.Replace("SELECT COUNT(*) FROM", "DELETE FROM"))
@@ -665,5 +665,43 @@ Public Class SitePagesTests
         Dim html = [Get]("Calendar2.aspx", UserString("admin", "results"))
         Assert.Contains("Choir practice", html)
         Assert.DoesNotContain("Harvest supper", html)
+    End Sub
+
+    ' Contact 8101 (Ann Quill of Acme) and its associate 8201 (Bob Quill), opened on their record screens 64 and 65.
+    Private Function QuillScreen(screen As String, us As String) As String
+        Sql("DELETE FROM Results_Contacts WHERE ContactID = 8101", "DELETE FROM Results_ContactAssociates WHERE AssociateID = 8201",
+            "INSERT INTO Results_Contacts (ContactID, FirstName, LastName, CompanyName, DisplayName) VALUES (8101, 'Ann', 'Quill', 'Acme', 'Quill, Ann')",
+            "INSERT INTO Results_ContactAssociates (AssociateID, ContactID, FirstName, LastName, CompanyName, DisplayName) VALUES (8201, 8101, 'Bob', 'Quill', 'Acme', 'Quill, Bob')")
+        [Get]("RENVAREL_Contacts.aspx", us)
+        Return [Get]("Results.aspx?TableNumber=" & screen & "&ActType=Edit&FormOnly=Y", us)
+    End Function
+
+    <Fact>
+    Public Sub AContactIsPutIntoTwoGroupsFromItsScreen()
+        Sql("DELETE FROM Lookup_ContactCategoryCodes", "DELETE FROM Results_ContactCategories",
+            "INSERT INTO Lookup_ContactCategoryCodes (Code, Description, ProjectCategory) VALUES ('NEWS', 'Newsletter', 'Mail'), ('VIP', 'Very important', 'Sales')")
+        Dim html = QuillScreen("64&WhereClause=(Results_Contacts.ContactID=8101)", UserString("admin", "results"))
+        Dim page = Regex.Match(html, "Title=""Groups""[^>]*window.open\('[^']*/(ContCatAdd.aspx[^']*)'").Groups(1).Value
+        Post(page, Form([Get](page, ""), "treCategories_cs_0_0", "on", "treCategories_cs_1_0", "on", "btnAddAndExit", "Add and Exit"))
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal(Of Object)("NEWS,VIP", New OdbcCommand("SELECT GROUP_CONCAT(CategoryCode ORDER BY CategoryCode) FROM Results_ContactCategories WHERE ContactID = 8101", db).ExecuteScalar())
+        End Using
+    End Sub
+
+    ' The screen's Full Name button opens its page, whose OK script writes the prefix, full name and salutation into the screen's
+    ' fields (as the script names them); the screen saves them into the record's own columns.
+    <Theory>
+    <InlineData("64&WhereClause=(Results_Contacts.ContactID=8101)", "SELECT CONCAT_WS('|', FullName, Salutation, CompanyName) FROM Results_Contacts WHERE ContactID = 8101", "Dr Ann Quill|Dr Quill|Acme")>
+    <InlineData("65&WhereClause=(Results_ContactAssociates.AssociateID=8201)", "SELECT CONCAT_WS('|', FullName, Salutation, CompanyName, ContactID) FROM Results_ContactAssociates WHERE AssociateID = 8201", "Dr Bob Quill|Dr Quill|Acme|8101")>
+    Public Sub AFullNameAndSalutationAreChosenAndSavedIntoTheRecordsOwnFields(screen As String, check As String, expected As String)
+        Dim html = QuillScreen(screen, UserString("admin", "results"))
+        Dim popup = [Get](Regex.Match(html, "Title=""Full Name""[^>]*window.open\('[^']*/(SubmitFullName[^']*)'").Groups(1).Value, "")
+        Dim field = Function(box As String) Regex.Match(popup, "SWMain\.(SW\d+)\.value\s*=\s*document\.getElementById\(""" & box & """\)", RegexOptions.IgnoreCase).Groups(1).Value
+        SaveRecord(html, $"{field("txtPrefix")}=Dr&{field("txtFullName")}={expected.Split("|"c)(0)}&{field("txtSalutation")}=Dr Quill")
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal(Of Object)(expected, New OdbcCommand(check, db).ExecuteScalar())
+        End Using
     End Sub
 End Class
