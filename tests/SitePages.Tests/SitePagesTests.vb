@@ -704,4 +704,20 @@ Public Class SitePagesTests
             Assert.Equal(Of Object)(expected, New OdbcCommand(check, db).ExecuteScalar())
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheContactScreensSearchFindsAContactByNameAndPhonetically()
+        Dim html = QuillScreen("64&WhereClause=(Results_Contacts.ContactID=8101)", UserString("admin", "results"))
+        Sql("UPDATE Results_Contacts SET SoundExLastName = 'Q400' WHERE ContactID = 8101", "DELETE FROM Results_Contacts WHERE ContactID IN (8102, 8103)",
+            "INSERT INTO Results_Contacts (ContactID, FirstName, LastName, DisplayName, SoundExLastName) VALUES (8102, 'Al', 'Quil', 'Quil, Al', 'Q400'), (8103, 'Cy', 'Stone', 'Stone, Cy', 'S350')")
+        Dim page = Regex.Match(html, "Title=""Search""[^>]*window.open\('[^']*/(BasicSearch.aspx[^']*)'").Groups(1).Value
+        html = [Get](page, "")
+        For Each typed As String() In {New String() {"Quill", "", "Quill, Ann", "Quil, Al"}, New String() {"Quil", "on", "Quil, Al", "Stone, Cy"}}
+            Dim fields = Form(html, "txtbLastName", typed(0), "rblSearchType", "AND", "btnSearch", "Apply Filter")
+            If typed(1) = "on" Then fields("chkbLastNameSoundex") = "on"   ' Phonetic
+            Dim list = [Get](Regex.Match(Post(page, fields), "window.opener.parent.location.href=""[^""]*/(Results.aspx[^""]*)""").Groups(1).Value, "")
+            Assert.Contains(typed(2), list)
+            Assert.DoesNotContain(typed(3), list)
+        Next
+    End Sub
 End Class
