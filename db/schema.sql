@@ -1796,3 +1796,18 @@ INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (1
 INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (10, 1, 'Contact Types');
 INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp) VALUES (10, 1, 10001, 'Code', 'Code', 'Code', 'C', 1500, 285, 100, 1800, 1, 1, 'N', 'Y', 'Y', 'Y', 'N', 'A'), (10, 2, 10002, 'Description', 'Description', 'Description', 'C', 4000, 285, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'N', 'N', NULL), (10, 3, 10003, 'AddedOn', 'Added On', 'Added On', 'D', 1500, 285, 900, 1800, 1, 3, 'N', 'Y', 'N', 'N', 'N', NULL), (10, 4, 10004, 'AddedBy', 'Added By', 'Added By', 'C', 1500, 285, 1300, 1800, 1, 4, 'N', 'Y', 'N', 'N', 'N', NULL), (10, 5, 10005, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 1700, 1800, 1, 5, 'N', 'Y', 'N', 'N', 'N', NULL), (10, 6, 10006, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 285, 2100, 1800, 1, 6, 'N', 'Y', 'N', 'N', 'N', NULL);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (10, 1, 1, 'Code', 1500, 'Y', 0), (10, 2, 2, 'Description', 3000, 'Y', 0);
+-- 011_ASP (ActivityDocumentsLookup): T-SQL's CHARINDEX, which MariaDB lacks (LOCATE takes the same arguments), and the activity types the portal shows.
+CREATE FUNCTION IF NOT EXISTS CHARINDEX(f LongText, s LongText) RETURNS Int DETERMINISTIC RETURN LOCATE(f, s);
+ALTER TABLE Lookup_ActivityTypes ADD COLUMN IF NOT EXISTS IncludeInClientPortal VarChar(1);
+-- 061 SWDocumentsCode (an associate's letter, table 31): the merge field list takes QBField = 'N', as for screen 64.
+UPDATE RefColumn SET QBField = 'N' WHERE Tab_LinkID = 31;
+-- 027_ASP (PortalDocuments, the portal's Documents tab): the documents it lists, each a link, by the portal modules and security that see it.
+CREATE TABLE IF NOT EXISTS PortalDocuments (DocumentID Int AUTO_INCREMENT PRIMARY KEY, DocumentName VarChar(255), DocumentURL VarChar(255), Module VarChar(50), Security VarChar(255));
+-- 061 Lib_SW_Results (ContactsButtonClick): screen 64's buttons Groups (ContCatAdd.aspx), Full Name (SubmitFullNameForContact.aspx) and
+-- Search (BasicSearch.aspx); screen 65's fields numbered as SubmitFullNameforContactAssociate's OK script writes them (SW2-SW8 the
+-- names, full name and salutation, SW10 the company, SW127 the display name), its contact ID moved to 9.
+DELETE FROM RefColumn WHERE Tab_LinkID = 64 AND Col_ID IN (67, 68, 69);
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo) VALUES (64, 67, 64067, 'CMD_LOAD_GROUPS', 'Groups', 'Groups', 'U', 2000, 285, 13300, 1800, 1, 67, 'N', 'Y', 'Y', 'N', 'N'), (64, 68, 64068, 'CMD_FULL_NAME', 'Full Name', 'Full Name', 'U', 2000, 285, 13300, 6000, 1, 68, 'N', 'Y', 'Y', 'N', 'N'), (64, 69, 64069, 'CMDSOUNDEX', 'Search', 'Search', 'U', 2000, 285, 13700, 1800, 1, 69, 'N', 'Y', 'Y', 'N', 'N');
+UPDATE RefColumn SET Col_ID = CASE CName WHEN 'ContactID' THEN 9 WHEN 'Prefix' THEN 2 WHEN 'FirstName' THEN 3 WHEN 'MiddleName' THEN 4 WHEN 'LastName' THEN 5 WHEN 'Suffix' THEN 6 WHEN 'FullName' THEN 7 WHEN 'Salutation' THEN 8 WHEN 'CompanyName' THEN 10 WHEN 'DisplayName' THEN 127 ELSE Col_ID END WHERE Tab_LinkID = 65;
+UPDATE RefColumn SET Column_Ref = 65000 + Col_ID WHERE Tab_LinkID = 65;
+UPDATE RefGrid SET Col_ID = CASE Col_ID WHEN 10 THEN 127 WHEN 2 THEN 9 ELSE Col_ID END WHERE Tab_LinkID = 65;
