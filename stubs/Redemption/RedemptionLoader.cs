@@ -26,7 +26,8 @@ namespace Redemption
     public class SafeContactItem : SafeItem
     {
         private string email;
-        public string Email1Address { get => email ?? (Item as ContactItem)?.Email1Address; set => email = value; }
+        /// <summary>Set on the wrapped Outlook contact (kept here only while none is wrapped).</summary>
+        public string Email1Address { get => email ?? (Item as ContactItem)?.Email1Address; set { if (Item is ContactItem c) c.Email1Address = value; else email = value; } }
     }
     public class SafeAppointmentItem : SafeItem { }
     public interface MAPIFolder { string Name { get; } object Parent { get; } }

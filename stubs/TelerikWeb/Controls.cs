@@ -289,9 +289,11 @@ namespace Telerik.Web.UI
         public T FindItemByValue(string value) { return Items.FindItemByValue(value); }
         public T FindItemByText(string text) { return Items.FindItemByText(text); }
         protected bool changed;
+        bool bound;
 
         public override void DataBind()
         {
+            bound = true;
             base.DataBind();
             object src = DataSource;
             if (src == null && !string.IsNullOrEmpty(DataSourceID) && NamingContainer.FindControl(DataSourceID) is IDataSource ds)
@@ -315,7 +317,8 @@ namespace Telerik.Web.UI
             Items.Clear();
             foreach (var a in (string[][])p.Second) Items.Add(new T { Text = a[0], Value = a[1], Selected = a[2] == "1", Checked = a[3] == "1" });
         }
-        protected override void OnPreRender(EventArgs e) { base.OnPreRender(e); Page?.RegisterRequiresPostBack(this); }
+        // As a data-bound control, it binds its DataSourceID itself on the first request (a postback's items come from view state).
+        protected override void OnPreRender(EventArgs e) { if (!bound && !string.IsNullOrEmpty(DataSourceID) && !Page.IsPostBack) DataBind(); base.OnPreRender(e); Page?.RegisterRequiresPostBack(this); }
         public virtual bool LoadPostData(string postDataKey, NameValueCollection postCollection)
         {
             var posted = new HashSet<string>(postCollection.GetValues(UniqueID) ?? new string[0]);

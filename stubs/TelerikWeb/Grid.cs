@@ -620,15 +620,17 @@ namespace Telerik.Web.UI
             EnsureChildControls();
             MasterTableView.BuildItems();
             bound = true;
-            (Events[EvDataBound] as EventHandler)?.Invoke(this, EventArgs.Empty);
+            if (!restoring) (Events[EvDataBound] as EventHandler)?.Invoke(this, EventArgs.Empty);
         }
         protected override void CreateChildControls() { if (!Controls.Contains(MasterTableView)) Controls.Add(MasterTableView); }
         protected override void OnInit(EventArgs e) { base.OnInit(e); EnsureChildControls(); }
         protected override void OnLoad(EventArgs e)
         {
             base.OnLoad(e);
-            if (Page != null && Page.IsPostBack && !bound) Rebind(GridRebindReason.PostBackEvent);
+            // A postback's items stand for those a RadGrid restores from view state: built again, without DataBound (the posted selection stands).
+            if (Page != null && Page.IsPostBack && !bound) { restoring = true; Rebind(GridRebindReason.PostBackEvent); restoring = false; }
         }
+        bool restoring;
         protected override void OnPreRender(EventArgs e)
         {
             if (!bound) Rebind(Page != null && Page.IsPostBack ? GridRebindReason.PostBackEvent : GridRebindReason.InitialLoad);

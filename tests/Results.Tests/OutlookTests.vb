@@ -39,6 +39,7 @@ Public Class OutlookTests
         Assert.Equal("Helper (H22)", ann.Categories)
         Assert.Equal("555-1000 x12", ann.BusinessTelephoneNumber)
         Assert.Equal("0", ann.OrganizationalIDNumber)
+        Assert.All(items, Sub(c) Assert.Equal("ann@acme.example", c.Email1Address)) ' set through Redemption's SafeContactItem
         DatabaseHelper.Command("DELETE FROM Results_Contacts", Nothing)
     End Sub
 End Class

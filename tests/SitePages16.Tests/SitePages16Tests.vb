@@ -211,9 +211,14 @@ Public Class SitePages16Tests
     <Fact>
     Public Sub RequestCustomFormShowsItsFormOnlyWhenItsSettingsNameKnownCodes()
         Sql("DELETE FROM Lookup_ContactTypes", "DELETE FROM Lookup_ActivityTypes", "INSERT INTO SecUsers (UserID) VALUES ('ADMIN')",
-            "INSERT INTO Lookup_ContactTypes (Code) VALUES ('PROSPECT')", "INSERT INTO Lookup_ActivityTypes (Code, DefaultStartDateCode, DefaultStartTimeCode) VALUES ('REQUEST', 'T', 'T')") ' the request's activity starts now
+            "INSERT INTO Lookup_ContactTypes (Code) VALUES ('PROSPECT')", "INSERT INTO Lookup_ActivityTypes (Code, DefaultStartDateCode, DefaultStartTimeCode) VALUES ('REQUEST', 'T', 'T')", ' the request's activity starts now
+            "DELETE FROM Lookup_States", "DELETE FROM Lookup_ContactCategoryCodes WHERE ProjectCategory = 'Elevator Stops'", "INSERT INTO Lookup_States (Code, Description) VALUES ('TX', 'Texas')",
+            "INSERT INTO Lookup_ContactCategoryCodes (Code, Description, ProjectCategory, AddedOn) VALUES ('S3', 'Three stops', 'Elevator Stops', '2026-01-02'), ('S2', 'Two stops', 'Elevator Stops', '2026-01-01')")
         Dim html = [Get]("RequestCustomForm.aspx")
         Assert.Contains("id=""divValidSetup""", html) ' App_Data/RequestCustom.xml's four names are all known
+        ' The required Job State and Elevator Stops lists are filled from their data sources.
+        Assert.Matches("rcbJobState""[^>]*>\s*<option value=""TX"">Texas</option>", html)
+        Assert.Matches("rcbElevatorStops""[^>]*>\s*<option value=""S2"">Two stops</option>\s*<option value=""S3"">Three stops</option>", html)
         Dim N = Function(id As String) Regex.Match(html, "name=""([^""]*" & id & ")""").Groups(1).Value
         html = Post("RequestCustomForm.aspx", html, New Dictionary(Of String, String) From {{N("rtbFirstName"), "Ann"}, {N("rtbLastName"), "Lee"}, {N("rtbEmail"), "ann@example.com"},
             {N("rtbPhone"), "555-0100"}, {N("rtbJobCity"), "Austin"}, {N("rtbHeightToSecond"), "12"}, {N("rbSubmit"), "Submit"}}).Content.ReadAsStringAsync().Result
@@ -292,6 +297,28 @@ Public Class SitePages16Tests
         form.Add(New ByteArrayContent(Encoding.ASCII.GetBytes("hello")), Regex.Match(html, "type=""file""[^>]*name=""([^""]+)""").Groups(1).Value, "n.txt")
         Assert.Contains("note.txt", http.PostAsync(site.Url & page, form).Result.Content.ReadAsStringAsync().Result)
         Assert.Equal("hello|Cab receipt", File.ReadAllText(Path.Combine(folder, "note.txt")) & "|" & File.ReadAllText(Path.Combine(folder, "note.txt.desc")))
+    End Sub
+
+    <Fact>
+    Public Sub TheActivitiesVaultButtonOpensTheSelectedActivitysDocuments()
+        Sql("DELETE FROM Results_SystemConfiguration", "DELETE FROM Results_Activities",
+            "INSERT INTO Results_SystemConfiguration (BelnoRenID, BelnoRenQBFileID, BelnoRenRestEMail, BelnoRenRestPin) VALUES ('F2', 'Q1', 'a@b.example', '1234')",
+            "INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, Private) VALUES (6, 'Hall Church', 'Hall', 'N')",
+            "INSERT INTO Results_Activities (ActivityID, ContactID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo) VALUES " &
+            "(99018, 6, 'Tune the organ', '2026-12-01', '2026-12-01 09:00', 60, 'N', 'ADMIN'), (99019, 6, 'Sweep the nave', '2026-12-02', '2026-12-02 09:00', 60, 'N', 'ADMIN')",
+            $"INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " &
+            $"VALUES ('Admin', '{Utility.xx_crypt("1")}', '{Utility.xx_crypt("Ann")}', '{Utility.xx_crypt("Admin")}', '{Utility.xx_crypt("ADMIN")}', '{Utility.xx_crypt("N")}', '{Utility.xx_crypt("RESULTS")}', 'Y', '{Utility.xx_crypt("1")}', 'Y', 1, 0, '')")
+        Dim us = LogIn("admin", "results")
+        Dim page = "RENVAREL_Activities.aspx?UserString=" & us
+        Dim html = [Get](page)
+        ' The second row is clicked (the first is selected when the grid binds), then the vault button.
+        Dim second = Regex.Match(html, "_r1""(?:(?!</tr>).)*?>(Tune the organ|Sweep the nave)<", RegexOptions.Singleline).Groups(1).Value
+        Dim bar = Regex.Match(html, "__doPostBack\(&#39;([^&]*rtbSV)&#39;,&#39;(\d+:\d+)&#39;\)").Groups
+        Dim grid = Regex.Match(html, "id=""[^""]*_sel"" name=""([^""]+)""").Groups(1).Value
+        html = Post(page, html, New Dictionary(Of String, String) From {{"__EVENTTARGET", bar(1).Value}, {"__EVENTARGUMENT", bar(2).Value}, {grid, "1"}}).Content.ReadAsStringAsync().Result
+        Assert.Contains("window.open('./BelnoRen/SV_View2.aspx?UserString=", html)
+        Assert.Contains(", " & second, [Get]("BelnoRen/SV_View2.aspx?UserString=" & us))
+        Assert.NotEqual("", second)
     End Sub
 
     <Fact>

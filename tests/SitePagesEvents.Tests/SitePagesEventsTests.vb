@@ -423,6 +423,16 @@ Public Class SitePagesEventsTests
     End Sub
 
     <Fact>
+    Public Sub AMobilePageMethodAnsweredInXmlIsTheXmlItself()
+        Dim mobile = MobileUser(), client = mobile.Item1, us = mobile.Item2
+        Sql("INSERT INTO SecUsers (UserID, FullName, IncludeInLookupList) VALUES ('ANNL', 'Ann Lee', 'Y')")
+        ' As IIS answers a ResponseFormat.Xml method, and the mobile pages' script reads it (dataType "xml").
+        Dim r = client.PostAsync(site.Url & "Mobile/mUsersSearch.aspx/GetUsersSearchResults", New StringContent("{""userString"":""" & us & """,""userID"":"""",""userName"":""Ann""}", Encoding.UTF8, "application/json")).Result
+        Assert.Equal("text/xml", r.Content.Headers.ContentType.MediaType)
+        Assert.Equal("ANNL", Xml.Linq.XDocument.Parse(r.Content.ReadAsStringAsync().Result).Root.Element("Users").Element("USERID").Value)
+    End Sub
+
+    <Fact>
     Public Sub MobileProjectDetailsReadTheProject()
         Dim mobile = MobileUser(), client = mobile.Item1, us = mobile.Item2
         Sql("INSERT INTO Results_Projects (Code, ProjectName, ContractAmount) VALUES ('P1', 'Roof', 1250.5)")
