@@ -36,10 +36,10 @@ public class XmlPageMethods : IHttpModule
                 if (answer != null && answer.Count == 1 && answer.ContainsKey("d") && answer["d"] is string)
                     data = response.ContentEncoding.GetBytes((string)answer["d"]);
             }
-            next.Write(data, 0, data.Length);
+            if (data.Length > 0) next.Write(data, 0, data.Length);
             next.Flush();
         }
 
-        public override void Close() { Flush(); next.Close(); base.Close(); }
+        public override void Close() { if (Length > 0) Flush(); next.Close(); base.Close(); }
     }
 }
