@@ -5,6 +5,36 @@
 <html>
 <head>
     <title>mQuote</title>
+    <meta name="viewport" content="width=device-width, initial-scale=1" />
+    <link rel="stylesheet" type="text/css" href="../StyleSheets/JQueryMobile/jquery.mobile-1.3.1.min.css" />
+    <script type="text/javascript" src="../Scripts/JQuery/jquery-1.7.2.min.js"></script>
+    <script type="text/javascript" src="../Scripts/JQueryMobile/jquery.mobile-1.3.1.min.js"></script>
+    <script type="text/javascript">
+        // The quote's lines (GetQuoteDetails), each opening its line page mQuoteItem; Add Item picks a product in mProductItemSearch.
+        var queryStringVars = [];
+        $(document).ready(function () {
+            var hashes = window.location.href.slice(window.location.href.indexOf('?') + 1).split('&');
+            for (var i = 0; i < hashes.length; i++) { var hash = hashes[i].split("="); queryStringVars[hash[0]] = hash[1]; }
+            var us = queryStringVars["UserString"], quoteID = queryStringVars["quoteID"];
+            $('#btnGoBack').click(function () { window.location.href = "mHome.aspx?UserString=" + us; });
+            $(document).ajaxError(function (event, jqXHR) { $('#divQuoteReminder').text((jqXHR.responseText.match(/"Message":"([^"]*)"/) || ["", jqXHR.responseText])[1]); });
+            $.ajax({ type: "POST", url: "mQuote.aspx/GetQuoteDetails", contentType: "application/json; charset=utf-8", dataType: "xml",
+                data: "{userString:'" + us + "', quoteID:'" + quoteID + "'}",
+                success: function (xml) {
+                    var query = "?UserString=" + us + "&quoteID=" + quoteID + "&contactID=" + $(xml).find("ContactID").first().text();
+                    $('#btnAddItem').click(function () { window.location.href = "mProductItemSearch.aspx" + query + "&action=quote"; return false; });
+                    $(xml).find("QuotesDetailID").parent().each(function () {
+                        $('<a rel="external" data-role="button"></a>').attr("href", "mQuoteItem.aspx" + query + "&quoteItemID=" + $(this).find("QuotesDetailID").text())
+                            .text($(this).find("QTYOrdered").text() + " " + $(this).find("Description").text() + " " + $(this).find("TotalPrice").text()).appendTo('#divItems');
+                    });
+                    $('#txtQuoteTaxable').val($(xml).find("TaxableAmount").first().text());
+                    $('#txtQuoteTax').val($(xml).find("TaxAmount").first().text());
+                    $('#txtQuoteTotal').val($(xml).find("QuoteAmount").first().text());
+                    $('#divItems').trigger("create");
+                }
+            });
+        });
+    </script>
 
     <script type="text/javascript">
 

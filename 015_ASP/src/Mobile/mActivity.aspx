@@ -94,6 +94,47 @@
                 blnDisableImageResize = true;
             }
 </script>
+<script type="text/javascript" src="../Scripts/JQuery/jquery-1.7.2.min.js"></script>
+<script type="text/javascript" src="../Scripts/JQueryMobile/jquery.mobile-1.3.1.min.js"></script>
+<script type="text/javascript">
+    // The activity as GetActivityDetails reads it; its products each open their line page mActivityProduct. Saving a member of a
+    // recurrence asks first (mActivityRecurrenceConfirm): "All Members" calls UpdateActivity(), "This Member Only" DisableRecurrence().
+    var queryStringVars = [], activity = $();
+    function field(name) { return activity.find(name).first().text(); }
+    function UpdateActivity() {
+        var a = { userString: queryStringVars["UserString"], activityID: field("ActivityID"), isCompleted: field("Completed") == "Y", activityType: field("ActivityType"), priority: field("Priority"),
+            startDate: field("StartDate"), startTime: field("StartTime"), endDate: field("EndDate"), endTime: field("EndTime"), isAllDay: field("AllDayActivity") == "Y", description: field("Description"),
+            location: field("Location"), status: field("ActivityStatus"), assignedTo: field("AssignedTo"), isPrivate: field("Private") == "Y", notes: field("Notes"), internalNotes: field("InternalNotes"),
+            resolution: field("Resolution"), contactLink: field("ContactID"), associateLink: field("AssociateID"), projectLink: field("ProjectCode"), recurrenceID: field("RecurrenceID") };
+        $.ajax({ type: "POST", url: "mActivity.aspx/UpdateActivity", contentType: "application/json; charset=utf-8", dataType: "json", data: JSON.stringify(a),
+            success: function (data) { $('#activityMessages h4').text(data.d); } });
+    }
+    function DisableRecurrence() { activity.find("RecurrenceID").text(""); UpdateActivity(); }
+    $(document).ready(function () {
+        var hashes = window.location.href.slice(window.location.href.indexOf('?') + 1).split('&');
+        for (var i = 0; i < hashes.length; i++) { var hash = hashes[i].split("="); queryStringVars[hash[0]] = hash[1]; }
+        $(document).ajaxError(function (event, jqXHR) { $('#activityMessages h4').text((jqXHR.responseText.match(/"Message":"([^"]*)"/) || ["", jqXHR.responseText])[1]); });
+        if (!queryStringVars["activityID"]) return;
+        $.ajax({ type: "POST", url: "mActivity.aspx/GetActivityDetails", contentType: "application/json; charset=utf-8", dataType: "xml",
+            data: "{userString:'" + queryStringVars["UserString"] + "', activityID:'" + queryStringVars["activityID"] + "', followupActivityID:'0'}",
+            success: function (xml) {
+                activity = $(xml).find("Activity").first();
+                var query = "?UserString=" + queryStringVars["UserString"] + "&activityID=" + field("ActivityID") + "&contactID=" + field("ContactID");
+                $(xml).find("ActivitiesProductsID").parent().each(function () {
+                    var row = $("<tr><td><a rel='external' data-role='button' data-mini='true'>Edit</a></td><td></td></tr>").appendTo('#tbodyItems');
+                    row.find("a").attr("href", "mActivityProduct.aspx" + query + "&activitiesProductsID=" + $(this).find("ActivitiesProductsID").text());
+                    row.find("td").eq(1).text($(this).find("Description").text());
+                });
+                $('#tbodyItems').trigger("create");
+                $('#btnAddProduct').click(function () { window.location.href = "mProductItemSearch.aspx" + query + "&action=activity"; return false; });
+                $('#btnSaveActivity').click(function () {
+                    if (field("RecurrenceID") != "" && field("RecurrenceID") != "0") $.mobile.changePage("mActivityRecurrenceConfirm.aspx", { role: "dialog" });
+                    else UpdateActivity();
+                });
+            }
+        });
+    });
+</script>
 <div data-role="content">
                     <div id="divbtnStart" runat="server" class="ui-block-c">
                         <br />
