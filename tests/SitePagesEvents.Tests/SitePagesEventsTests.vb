@@ -567,6 +567,27 @@ Public Class SitePagesEventsTests
     End Sub
 
     <Fact>
+    Public Sub MobilePagesOpenTheirRecordsAndLinePagesWithTheLibrariesTheyLoad()
+        Dim mobile = MobileUserWithAnActivity(), client = mobile.Item1, us = mobile.Item2
+        Sql("INSERT INTO Results_Projects (Code, ProjectName) VALUES ('P1', 'Roof')")
+        Dim quote = Regex.Match([Call](client, "Mobile/mQuote.aspx/CreateQuote", "{""userString"":""" & us & """,""contactID"":21}"), """d"":""(\d+)""").Groups(1).Value
+        Dim invoice = Regex.Match([Call](client, "Mobile/mInvoice.aspx/CreateInvoice", "{""userString"":""" & us & """,""contactID"":21}"), """d"":""(\d+)""").Groups(1).Value
+        ' Each page calls its page methods and opens the record or line page (its script runs in the browser); jQuery and jQuery Mobile are served.
+        For Each page In {"mAssociateSearch.aspx?contactID=21|mAssociateSearch.aspx/GetAssociateSearchResults|mAssociateDetails.aspx?UserString=",
+                "mProject.aspx?code=P1|mProject.aspx/GetProjectDetails|var sUserID = 'ADMIN'", "mQuote.aspx?quoteID=" & quote & "|mQuote.aspx/GetQuoteDetails|""mQuoteItem.aspx"" + query + ""&quoteItemID=""",
+                "mInvoice.aspx?invoiceID=" & invoice & "|mInvoice.aspx/GetInvoiceDetails|""mInvoiceItem.aspx"" + query + ""&invoiceItemID=""",
+                "mActivity.aspx?activityID=7|mActivity.aspx/GetActivityDetails|""mActivityProduct.aspx"" + query + ""&activitiesProductsID="""}
+            Dim parts = page.Split("|"c)
+            Dim html = client.GetStringAsync(site.Url & "Mobile/" & parts(0) & "&UserString=" & us).Result
+            Assert.Contains(parts(1), html) : Assert.Contains(parts(2), html)
+            Dim libraries = Regex.Matches(html, "(?:src|href)=""\.\./(\S+/jquery[.\-]\S+\.(?:js|css))""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
+            Assert.Equal(If(page.StartsWith("mActivity"), 2, 3), libraries.Count)
+            For Each library In libraries : Assert.Equal(HttpStatusCode.OK, client.GetAsync(site.Url & library).Result.StatusCode) : Next
+        Next
+        Assert.Contains("function DisableRecurrence()", client.GetStringAsync(site.Url & "Mobile/mActivity.aspx?activityID=7&UserString=" & us).Result)
+    End Sub
+
+    <Fact>
     Public Sub MobileConfirmationDialogsAreServed()
         Assert.Contains("Are you sure you want to delete this item?", [Get]("Mobile/mDeleteConfirm.aspx").Content.ReadAsStringAsync().Result)
         Assert.Contains("Edit all members of this recurrence?", [Get]("Mobile/mActivityRecurrenceConfirm.aspx").Content.ReadAsStringAsync().Result)
