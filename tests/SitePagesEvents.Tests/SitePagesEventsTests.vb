@@ -574,7 +574,7 @@ Public Class SitePagesEventsTests
         Dim invoice = Regex.Match([Call](client, "Mobile/mInvoice.aspx/CreateInvoice", "{""userString"":""" & us & """,""contactID"":21}"), """d"":""(\d+)""").Groups(1).Value
         ' Each page calls its page methods and opens the record or line page (its script runs in the browser); jQuery and jQuery Mobile are served.
         For Each page In {"mAssociateSearch.aspx?contactID=21|mAssociateSearch.aspx/GetAssociateSearchResults|mAssociateDetails.aspx?UserString=",
-                "mProject.aspx?code=P1|mProject.aspx/GetProjectDetails|var sUserID = 'ADMIN'", "mQuote.aspx?quoteID=" & quote & "|mQuote.aspx/GetQuoteDetails|""mQuoteItem.aspx"" + query + ""&quoteItemID=""",
+                "mProject.aspx?code=P1|mProject.aspx/GetProjectDetails|var sUserID = 'Admin'", "mQuote.aspx?quoteID=" & quote & "|mQuote.aspx/GetQuoteDetails|""mQuoteItem.aspx"" + query + ""&quoteItemID=""",
                 "mInvoice.aspx?invoiceID=" & invoice & "|mInvoice.aspx/GetInvoiceDetails|""mInvoiceItem.aspx"" + query + ""&invoiceItemID=""",
                 "mActivity.aspx?activityID=7|mActivity.aspx/GetActivityDetails|""mActivityProduct.aspx"" + query + ""&activitiesProductsID="""}
             Dim parts = page.Split("|"c)
