@@ -423,6 +423,16 @@ Public Class SitePagesEventsTests
     End Sub
 
     <Fact>
+    Public Sub AMobilePageMethodAnsweredInXmlIsTheXmlItself()
+        Dim mobile = MobileUser(), client = mobile.Item1, us = mobile.Item2
+        Sql("INSERT INTO SecUsers (UserID, FullName, IncludeInLookupList) VALUES ('ANNL', 'Ann Lee', 'Y')")
+        ' As IIS answers a ResponseFormat.Xml method, and the mobile pages' script reads it (dataType "xml").
+        Dim r = client.PostAsync(site.Url & "Mobile/mUsersSearch.aspx/GetUsersSearchResults", New StringContent("{""userString"":""" & us & """,""userID"":"""",""userName"":""Ann""}", Encoding.UTF8, "application/json")).Result
+        Assert.Equal("text/xml", r.Content.Headers.ContentType.MediaType)
+        Assert.Equal("ANNL", Xml.Linq.XDocument.Parse(r.Content.ReadAsStringAsync().Result).Root.Element("Users").Element("USERID").Value)
+    End Sub
+
+    <Fact>
     Public Sub MobileProjectDetailsReadTheProject()
         Dim mobile = MobileUser(), client = mobile.Item1, us = mobile.Item2
         Sql("INSERT INTO Results_Projects (Code, ProjectName, ContractAmount) VALUES ('P1', 'Roof', 1250.5)")
@@ -554,6 +564,27 @@ Public Class SitePagesEventsTests
         Dim found = [Call](client, "Mobile/mActivityAvailable.aspx/GetActivityAvailableResults", "{""userString"":""" & us & """,""userLatitude"":39.79,""userLongitude"":-89.64,""distance"":10,""activityType"":""unselected"",""activityStartDate"":""""}")
         Assert.Matches("Count=""2""[\s\S]*<ActivityID>8</ActivityID>[\s\S]*<ActivityID>9</ActivityID>", found)
         Assert.DoesNotContain("<ActivityID>7</ActivityID>", found)
+    End Sub
+
+    <Fact>
+    Public Sub MobilePagesOpenTheirRecordsAndLinePagesWithTheLibrariesTheyLoad()
+        Dim mobile = MobileUserWithAnActivity(), client = mobile.Item1, us = mobile.Item2
+        Sql("INSERT INTO Results_Projects (Code, ProjectName) VALUES ('P1', 'Roof')")
+        Dim quote = Regex.Match([Call](client, "Mobile/mQuote.aspx/CreateQuote", "{""userString"":""" & us & """,""contactID"":21}"), """d"":""(\d+)""").Groups(1).Value
+        Dim invoice = Regex.Match([Call](client, "Mobile/mInvoice.aspx/CreateInvoice", "{""userString"":""" & us & """,""contactID"":21}"), """d"":""(\d+)""").Groups(1).Value
+        ' Each page calls its page methods and opens the record or line page (its script runs in the browser); jQuery and jQuery Mobile are served.
+        For Each page In {"mAssociateSearch.aspx?contactID=21|mAssociateSearch.aspx/GetAssociateSearchResults|mAssociateDetails.aspx?UserString=",
+                "mProject.aspx?code=P1|mProject.aspx/GetProjectDetails|var sUserID = 'Admin'", "mQuote.aspx?quoteID=" & quote & "|mQuote.aspx/GetQuoteDetails|""mQuoteItem.aspx"" + query + ""&quoteItemID=""",
+                "mInvoice.aspx?invoiceID=" & invoice & "|mInvoice.aspx/GetInvoiceDetails|""mInvoiceItem.aspx"" + query + ""&invoiceItemID=""",
+                "mActivity.aspx?activityID=7|mActivity.aspx/GetActivityDetails|""mActivityProduct.aspx"" + query + ""&activitiesProductsID="""}
+            Dim parts = page.Split("|"c)
+            Dim html = client.GetStringAsync(site.Url & "Mobile/" & parts(0) & "&UserString=" & us).Result
+            Assert.Contains(parts(1), html) : Assert.Contains(parts(2), html)
+            Dim libraries = Regex.Matches(html, "(?:src|href)=""\.\./(\S+/jquery[.\-]\S+\.(?:js|css))""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
+            Assert.Equal(If(page.StartsWith("mActivity"), 2, 3), libraries.Count)
+            For Each library In libraries : Assert.Equal(HttpStatusCode.OK, client.GetAsync(site.Url & library).Result.StatusCode) : Next
+        Next
+        Assert.Contains("function DisableRecurrence()", client.GetStringAsync(site.Url & "Mobile/mActivity.aspx?activityID=7&UserString=" & us).Result)
     End Sub
 
     <Fact>
