@@ -74,13 +74,17 @@ Public Class PasswordControl
 
     Private Sub cmdOK_Click(sender As Object, e As EventArgs) Handles cmdOK.Click
         Dim userID As String = UCase(Trim(txtUserID.Text))
-        Dim rows = DatabaseHelper.Read("SELECT Field1, Field2, Field3, Field6, Field8, Field9, LimitToAssigned, OverRidePrivateFlag, LastContactID, UserID, QBI, WAM, Department FROM SecUsers WHERE Field4 = @user",
+        Dim rows = DatabaseHelper.Read("SELECT Field1, Field2, Field3, Field6, Field8, Field9, LimitToAssigned, OverRidePrivateFlag, LastContactID, UserID, QBI, WAM, Department, LoginAllowed FROM SecUsers WHERE Field4 = @user",
                                        New Dictionary(Of String, Object) From {{"@user", SWUtilities.xx_crypt(userID)}})
         If rows.Count = 0 Then
             lblMessage.Text = "Invalid User ID or Password."
             Exit Sub
         End If
         Dim row = rows(0)
+        If Not SWUtilities.CharacterCheck(row("LoginAllowed")).Equals("Y") Then
+            lblMessage.Text = "Login Error - Login not allowed."
+            Exit Sub
+        End If
         If UCase(SWUtilities.CharacterCheck(row("Field8"))) <> "N" AndAlso
            UCase(SWUtilities.xx_uncrypt(SWUtilities.CharacterCheck(row("Field6")))) <> UCase(txtPassword.Text) Then
             lblMessage.Text = "Invalid User ID or Password."

@@ -160,4 +160,15 @@ Public Class SecurityTests
         Assert.Equal("Y", Program.DisableRecordDeletionForUser)
         DatabaseHelper.Command("DELETE FROM SecUsers WHERE UserID = 'TCONF'", Nothing)
     End Sub
+
+    <Fact>
+    Public Sub A_user_whose_login_is_not_allowed_is_refused()
+        Start()
+        AddUser("TALLOW", "PW", 71, 0)
+        DatabaseHelper.Command("UPDATE SecUsers SET LoginAllowed = 'N' WHERE UserID = 'TALLOW'", Nothing)
+        Assert.False(Login("TALLOW", "pw"))
+        DatabaseHelper.Command("UPDATE SecUsers SET LoginAllowed = 'Y' WHERE UserID = 'TALLOW'", Nothing)
+        Assert.True(Login("TALLOW", "pw"))
+        DatabaseHelper.Command("DELETE FROM SecUsers WHERE UserID = 'TALLOW'", Nothing)
+    End Sub
 End Class
