@@ -1715,3 +1715,8 @@ INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_
 INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab, UDFGrid) VALUES (62, 1, 63, 'ORDERSDETAIL', 1, 9300, 1800, 1500, 8000, 0, 0, 'Y');
 INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (62, 1, 1, 2);
 INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize) VALUES (62, 1, 1, 5, 'Product', 1500), (62, 1, 2, 6, 'Description', 3000), (62, 1, 3, 10, 'Ordered', 900), (62, 1, 4, 11, 'Shipped', 900), (62, 1, 5, 18, 'Tax', 1000), (62, 1, 6, 16, 'Total', 1200), (62, 1, 7, 7, 'Seq', 700);
+-- 028_Results sales and purchase orders (screens 123 and 126): a line's quantities and amounts, which SaveSalesOrdersDetail counts
+-- (QtyOrdered > QtyInvoiced keeps the order open) and sums, and the order's amounts, which SavePurchaseOrdersDetail adds its lines to,
+-- keep a 0 (DefNull) rather than Null.
+UPDATE RefColumn SET DefNull = 'Y' WHERE Tab_LinkID = 123 AND CName IN ('QtyOrdered', 'QtyShipped', 'QtyBackOrdered', 'QtyInvoiced', 'TotalPrice', 'TaxAmount', 'TotalWeight');
+UPDATE RefColumn SET DefNull = 'Y' WHERE Tab_LinkID = 126 AND CName IN ('TotalAmount', 'TaxableAmount', 'TaxAmount', 'PaymentAmount', 'BalanceDueAmount');

@@ -44,31 +44,49 @@ Public Class SalesOrderScreenTests
     End Sub
 
     <Fact>
-    Public Sub A_line_added_through_the_orders_grid_is_taxed_at_the_orders_rate_and_totals_the_order()
+    Public Sub Lines_added_through_the_orders_grid_are_taxed_at_the_orders_rate_and_the_order_becomes_an_invoice_of_its_total()
         Dim main = Desk.Start()
-        Desk.Sql("DELETE FROM Results_SalesOrdersDetail WHERE ContactID = 12402")
-        Desk.Sql("DELETE FROM Results_SalesOrders WHERE ContactID = 12402")
-        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 12402")
+        Dim Clean As Action = Sub()
+                                  For Each t In New String() {"Results_SalesOrdersDetail", "Results_SalesOrders", "Results_OrdersDetail", "Results_Orders", "Results_Contacts"} : Desk.Sql($"DELETE FROM {t} WHERE ContactID = 12402") : Next
+                                  Desk.Sql("DELETE FROM Results_Products WHERE ProductCode LIKE 'H35S%'")
+                              End Sub
+        Clean()
         Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, InvTaxRate, InvTerm, UpdatedOn) VALUES (12402, 'Liner, Lou', 'Liner', 'ADMIN', 'N', 8, 'NET15', NOW() + INTERVAL 1 DAY)")
+        Desk.Sql("INSERT INTO Results_Products (ProductCode, ProductDescription, Price, Taxable) VALUES ('H35SA', 'Widget', 120, 'Y'), ('H35SB', 'Bracket', 15.5, 'N')")
+        Program.Sys.LIC_TypeCode = "PRO"   ' the edition that the To Invoice button asks for
+        Dim n = 0
         Try
             AddForContact(main, 12402, "Sales Order", Sub(ctl)
                 [Set](ctl, "OrderDate", DateTime.Today)
                 Press(ctl, "cmdSave_Click")
                 Dim grid = DirectCast(ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl), Object(,))
-                [Call](ctl, "GridNew_Click", grid(0, 14), EventArgs.Empty)   ' the child grid's New button
+                [Call](ctl, "GridNew_Click", grid(0, 14), EventArgs.Empty)   ' the child grid's New button, once for each line
+                [Call](ctl, "GridNew_Click", grid(0, 14), EventArgs.Empty)
+                DirectCast(Field(ctl, "CMD_CONVERTORDER2INVOICE"), Button).PerformClick()
             End Sub, Sub(line)
-                [Set](line, "Description", "Widget")
-                [Type](line, "Taxable", True)
-                [Type](line, "UnitPrice", 12.5)
-                [Type](line, "QtyOrdered", 2)
+                n += 1
+                [Set](line, "ProductCode", If(n = 1, "H35SA", "H35SB"))
+                [Set](line, "Description", If(n = 1, "Widget", "Bracket"))
+                [Type](line, "Taxable", n = 1)
+                [Type](line, "UnitPrice", If(n = 1, 120, 15.5))
+                [Type](line, "QtyOrdered", If(n = 1, 2, 4))
                 Press(line, "cmdSave_Click")
             End Sub)
             Dim order = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT SalesOrderID, TaxableAmount, TaxAmount, TotalAmount FROM Results_SalesOrders WHERE ContactID = 12402", Nothing)
-            Assert.Equal(New Object() {25D, 2D, 27D}, Assert.Single(order).Values.Skip(1).ToArray())   ' SaveSalesOrdersDetail
-            Dim lines = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT SalesOrderID, QtyShipped, TotalPrice, TaxAmount, SalesRep FROM Results_SalesOrdersDetail WHERE ContactID = 12402", Nothing)
-            Assert.Equal(New Object() {order(0)("SalesOrderID"), 2.0, 25D, 2D, "ADMIN"}, Assert.Single(lines).Values.ToArray())   ' DefaultSalesOrdersDetail, RecalcSalesOrdersDetail
+            Assert.Equal(New Object() {240D, 19.2D, 321.2D}, Assert.Single(order).Values.Skip(1).ToArray())   ' SaveSalesOrdersDetail
+            Assert.Equal(New Object() {order(0)("SalesOrderID"), 2.0, 240D, 19.2D, "ADMIN"}, LorraTia.Results.Framework.DatabaseHelper.Read("SELECT SalesOrderID, QtyShipped, TotalPrice, TaxAmount, SalesRep FROM Results_SalesOrdersDetail WHERE ContactID = 12402 AND ProductCode = 'H35SA'", Nothing)(0).Values.ToArray())   ' DefaultSalesOrdersDetail, RecalcSalesOrdersDetail
+            Dim invoice = Assert.Single(LorraTia.Results.Framework.DatabaseHelper.Read("SELECT InvoiceID, InvoiceAmount FROM Results_Orders WHERE ContactID = 12402", Nothing))
+            Assert.Equal(321.2D, Convert.ToDecimal(invoice("InvoiceAmount")))   ' ConvertSalesOrder2Invoice
+            Assert.Equal(New Object() {"H35SA", 2.0, 240D, "H35SB", 4.0, 62D}, LorraTia.Results.Framework.DatabaseHelper.Read("SELECT ProductCode, QtyOrdered, TotalPrice FROM Results_OrdersDetail WHERE InvoiceID = " & invoice("InvoiceID").ToString() & " ORDER BY ProductCode", Nothing).SelectMany(Function(r) r.Values).ToArray())
         Finally
-            DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Results_SalesOrdersDetail WHERE ContactID = 12402") : Desk.Sql("DELETE FROM Results_SalesOrders WHERE ContactID = 12402") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 12402")
+            Program.Sys.LIC_TypeCode = Nothing
+            DataCentreTests.Close(main) : Clean()
         End Try
     End Sub
+
+    ' A field's control on the screen (column 44 of its field array).
+    Private Shared Function Field(ctl As Object, name As String) As Control
+        Dim props = DirectCast(ctl.GetType().GetField("arrFieldProp", Any).GetValue(ctl), Object(,))
+        Return DirectCast(props(Enumerable.Range(0, props.GetLength(0)).First(Function(i) String.Equals(Convert.ToString(props(i, 0)), name, StringComparison.OrdinalIgnoreCase)), 44), Control)
+    End Function
 End Class
