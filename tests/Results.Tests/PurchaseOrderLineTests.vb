@@ -11,7 +11,7 @@ Public Class PurchaseOrderLineTests
     End Function
 
     ' Leaving a field (the next field's GotFocus validates and recalculates the one left).
-    Private Shared Sub Leave(ctl As Object, name As String)
+    Friend Shared Sub Leave(ctl As Object, name As String)
         ctl.GetType().GetMethod("ValidCol", Any).Invoke(ctl, New Object() {name, 7, False, 0, Nothing, False})
     End Sub
 

@@ -84,4 +84,60 @@ Public Class PurchaseOrderScreenTests
             DataCentreTests.Close(main) : Clean()
         End Try
     End Sub
+
+    ' A new order (OpenRecord's add path, AddEditRecord with no ID) saved, then two lines added through its PURCHASEORDERSDETAIL grid.
+    <Fact>
+    Public Sub A_new_purchase_order_totals_its_lines()
+        Dim main = Desk.Start()
+        Dim Clean As Action = Sub()
+                                  Desk.Sql("DELETE FROM Results_PurchaseOrdersDetail WHERE ContactID = 12601")
+                                  Desk.Sql("DELETE FROM Results_PurchaseOrders WHERE ContactID = 12601")
+                                  PurchaseOrderScreenTests.Clean()
+                              End Sub
+        Clean()
+        Desk.Sql("INSERT INTO Lookup_ContactTypes (Code, QBI_ListToUpdate) VALUES ('H21PV', 'V')")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, ContactType, AssignedTo, Private) VALUES (12601, 'Vendor, Vic', 'Vendor', 'H21PV', 'ADMIN', 'N')")
+        Program.SetCustomVariables()
+        Desk.Sql("UPDATE SecUsers SET UserConfiguration = 'CFG_PREVIEWNEWSCREENS=N" & vbCrLf & "' WHERE UserID = 'ADMIN'")
+        Program.Sys.ReadPersonalConfiguration()   ' the classic screens
+        Dim n = 0
+        Try
+            Desk.Seen.Clear()
+            Dim handled = New HashSet(Of Form)()
+            Desk.Run(Sub() SWResults.AddEditRecord(main, 126, "Purchase Orders", False, "", True, True), Function(f)
+                If handled.Contains(f) Then Return True
+                Dim steps As Action(Of TorviLin.ctlReference)
+                If TypeOf f Is SWMainForm Then
+                    steps = Sub(ctl)
+                        [Set](ctl, "ContactID", 12601)
+                        [Set](ctl, "OrderDate", DateTime.Today)
+                        Press(ctl, "cmdSave_Click")
+                        Dim grids = DirectCast(ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl), Object(,))
+                        For i = 1 To 2 : ctl.GetType().GetMethod("GridNew_Click", Any).Invoke(ctl, New Object() {grids(0, 14), EventArgs.Empty}) : Next
+                    End Sub
+                ElseIf TypeOf f Is TorviLin.frmRefModal Then
+                    steps = Sub(line)
+                        n += 1
+                        [Set](line, "Description", If(n = 1, "Hinge", "Lock"))
+                        [Set](line, "UnitPrice", If(n = 1, 22.5, 65))
+                        PurchaseOrderLineTests.Leave(line, "UNITPRICE")
+                        [Set](line, "QtyOrdered", If(n = 1, 10, 3))
+                        PurchaseOrderLineTests.Leave(line, "QTYORDERED")
+                        Press(line, "cmdSave_Click")
+                    End Sub
+                Else
+                    Return False
+                End If
+                handled.Add(f)
+                Dim c = DirectCast(If(TypeOf f Is SWMainForm, DirectCast(f, SWMainForm).ctlSWRefMain, f.GetType().GetProperty("ctlReference1", Any).GetValue(f)), TorviLin.ctlReference)
+                f.BeginInvoke(New Action(Sub()
+                    Try : steps(c) : Catch ex As Exception : Desk.Seen.Add(ex.ToString()) : Finally : f.Close() : End Try
+                End Sub))
+                Return True
+            End Function)
+            Assert.Equal(New Object() {420D, 420D}, PurchaseOrderScreenTests.Row("SELECT TotalAmount, BalanceDueAmount FROM Results_PurchaseOrders WHERE ContactID = 12601"))   ' SavePurchaseOrdersDetail
+        Finally
+            DataCentreTests.Close(main) : Clean()
+        End Try
+    End Sub
 End Class
