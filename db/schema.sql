@@ -1720,3 +1720,6 @@ INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabe
 -- keep a 0 (DefNull) rather than Null.
 UPDATE RefColumn SET DefNull = 'Y' WHERE Tab_LinkID = 123 AND CName IN ('QtyOrdered', 'QtyShipped', 'QtyBackOrdered', 'QtyInvoiced', 'TotalPrice', 'TaxAmount', 'TotalWeight');
 UPDATE RefColumn SET DefNull = 'Y' WHERE Tab_LinkID = 126 AND CName IN ('TotalAmount', 'TaxableAmount', 'TaxAmount', 'PaymentAmount', 'BalanceDueAmount');
+-- 061 Rapid Add (Lib_SW_Results.vb) inserts a sales order's lines without QtyInvoiced: it starts at 0, as the order's open lines are
+-- those with QtyOrdered > QtyInvoiced.
+ALTER TABLE Results_SalesOrdersDetail ALTER COLUMN QtyInvoiced SET DEFAULT 0;

@@ -462,6 +462,29 @@ Public Class SitePagesTests
     End Sub
 
     <Fact>
+    Public Sub TwoRapidAddedLinesAreConvertedToAnInvoiceOfTheOrdersTotal()
+        DataCenterRows()
+        Sql("DELETE FROM Results_SalesOrdersDetail WHERE SalesOrderID = 99012", "DELETE FROM Results_Products WHERE ProductCode = 'FLASHING'", "DELETE FROM Lookup_ProductCategories WHERE Code = 'ROOF'",
+            "INSERT INTO Lookup_ProductCategories (Code, Description) VALUES ('ROOF', 'Roofing')", "INSERT INTO Results_Products (ProductCode, ProductDescription, Price) VALUES ('FLASHING', 'Roof flashing', 12)",
+            "UPDATE Results_Products SET ProductCategory = 'ROOF' WHERE ProductCode IN ('SHINGLE', 'FLASHING')")
+        Dim us = UserString("admin", "results")
+        [Get]("RENVAREL_SalesOrders.aspx", us)
+        Dim page = "SalesOrderRapidAdd.aspx?SalesOrderID=99012"
+        Dim html = [Get](page, us)
+        Dim boxes = Regex.Matches(html, "name=""([^""]*)"" type=""checkbox""")
+        http.PostAsync(site.Url & page & "&" & us, New FormUrlEncodedContent(Form(html, boxes(0).Groups(1).Value, "on", boxes(1).Groups(1).Value, "on", "btnAddAndExit", "Add and Exit"))).Result.Dispose()
+        page = "ConvertSalesOrderToInvoice.aspx?SalesOrderID=99012"
+        html = Post(page & "&" & us, Form([Get](page, us), "btnNo", "No"))
+        Dim id = Regex.Match(html, "Created Invoice ID (\d+)")
+        Sql("DELETE FROM Results_Products WHERE ProductCode = 'FLASHING'")
+        Assert.True(id.Success, Regex.Match(html, "(Error creating Invoice|This Sales Order)[^<]*").Value)
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal(15.5D, Convert.ToDecimal(New OdbcCommand("SELECT InvoiceAmount FROM Results_Orders WHERE InvoiceID = " & id.Groups(1).Value, db).ExecuteScalar()))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WAMActivitiesListsThePendingActivitiesAndSortsByStart()
         Dim today = DateTime.Now.ToString("yyyy-MM-dd")
         Sql("DELETE FROM Results_Activities", "INSERT INTO Results_Activities (ActivityID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo, Completed) VALUES " &
