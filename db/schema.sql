@@ -1723,3 +1723,24 @@ UPDATE RefColumn SET DefNull = 'Y' WHERE Tab_LinkID = 126 AND CName IN ('TotalAm
 -- 061 Rapid Add (Lib_SW_Results.vb) inserts a sales order's lines without QtyInvoiced: it starts at 0, as the order's open lines are
 -- those with QtyOrdered > QtyInvoiced.
 ALTER TABLE Results_SalesOrdersDetail ALTER COLUMN QtyInvoiced SET DEFAULT 0;
+-- 028_Results home page (HomeEditForm.LoadDataCenters, HomePageForm.LoadDataCenterGrid): the data centres that OpenDataCenter opens, each
+-- with its table number (the screen of its saved searches), the main table and key that the count reads, its reports module and the
+-- amounts that a calculation may take (DCFields, FIELD^Label|...); SetCustomScreenNumberVariables renumbers 1, 4, 5, 7, 12 and 13.
+ALTER TABLE Lookup_DataCenters ADD COLUMN IF NOT EXISTS DCFields VarChar(1000), ADD COLUMN IF NOT EXISTS DCSortOrder Int;
+DELETE FROM Lookup_DataCenters WHERE DataCenterID BETWEEN 1 AND 15;
+INSERT INTO Lookup_DataCenters (DataCenterID, DCName, DCScreenNumber, DCReportModule, DCMainTable, DCUniqueField, DCFields, DCSortOrder) VALUES
+(1, 'Contacts', 27, 'CONTACTS', 'Results_Contacts', 'ContactID', NULL, 1),
+(2, 'Activities', 30, 'ACTIVITIES', 'Results_Activities', 'ActivityID', NULL, 2),
+(3, 'Calendar', 30, 'ACTIVITIES', 'Results_Activities', 'ActivityID', NULL, 3),
+(4, 'Documents', 32, NULL, 'Results_Documents', 'DocumentID', NULL, 4),
+(5, 'Projects', 76, 'PROJECTS', 'Results_Projects', 'Code', NULL, 5),
+(6, 'Sales Opportunities', 89, 'SALES-OPPORTUNITIES', 'Results_Projects', 'Code', NULL, 6),
+(7, 'Payments', 161, 'PAYMENTS', 'Results_Payments', 'PaymentID', 'PaymentAmount^Payment Amount', 7),
+(8, 'Invoices', 43, 'ORDERS', 'Results_Orders', 'InvoiceID', 'InvoiceAmount^Invoice Amount|BalanceDueAmount^Balance Due', 8),
+(9, 'Expenses', 42, 'EXPENSES', 'Results_Expenses', 'ExpenseID', 'ExpenseAmount^Expense Amount', 9),
+(10, 'Products', 44, 'PRODUCTS', 'Results_Products', 'ProductCode', NULL, 10),
+(11, 'Sales Orders', 124, 'SALES-ORDERS', 'Results_SalesOrders', 'SalesOrderID', 'TotalAmount^Total Amount', 11),
+(12, 'Quotes', 95, 'QUOTES', 'Results_Quotes', 'QuoteID', 'QuoteAmount^Quote Amount', 12),
+(13, 'Service Orders', 91, 'SERVICE-ORDERS', 'Results_Activities', 'ActivityID', NULL, 13),
+(14, 'Purchase Orders', 125, NULL, 'Results_PurchaseOrders', 'PurchaseOrderID', 'TotalAmount^Total Amount', 14),
+(15, 'Associates', 31, NULL, 'Results_ContactAssociates', 'AssociateID', NULL, 15);

@@ -325,7 +325,7 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraGridColumn(string key) : this() { Key = key; }
         internal void Attach(DataGridViewColumn dc)
         {
-            Column = dc; Header.Apply(); if (hidden) dc.Visible = false; if (width >= 0) dc.Width = Math.Max(width, 2);
+            Column = dc; Header.Apply(); if (hidden) dc.Visible = false; if (width >= 0) dc.Width = Math.Max(width, dc.MinimumWidth);
             if (!string.IsNullOrEmpty(Format)) dc.DefaultCellStyle.Format = Format;
         }
         public string Key { get; set; }
