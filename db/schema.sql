@@ -637,33 +637,6 @@ INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Descriptio
 (30, 28, 30028, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 285, 5700, 4000, 1, 28, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL, NULL, NULL, NULL),
 (30, 29, 30029, 'Tab_Activities', 'Details', 'Details', 'T', 6000, 800, 6100, 1800, 1, 29, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL, 'Notes', 1, NULL);
 INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (30, 1, 1, 'Activity ID', 1000, 'Y', 0), (30, 3, 2, 'Description', 3000, 'Y', 0), (30, 6, 3, 'Start Date', 1500, 'Y', 0);
--- 028_Results users screen: screen 72 ("Users Maintenance", SWResults.SecurityUsers) over SecUsers keyed by RowID; the
--- login's fields are stored enciphered (Field4 user ID, Field2/Field3 names, Field6 password, Field1 user number, Field9 group).
--- SWValidInput stamps UpdatedOn/UpdatedBy on every screen it validates.
-ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS UpdatedOn DateTime, ADD COLUMN IF NOT EXISTS UpdatedBy VarChar(20);
-DELETE FROM RefParent WHERE Tab_LinkID = 72;
-DELETE FROM RefColumn WHERE Tab_LinkID = 72;
-DELETE FROM RefTab WHERE Tab_LinkID = 72;
-DELETE FROM RefGrid WHERE Tab_LinkID = 72;
-DELETE FROM RefDBSpecific WHERE Tab_LinkID = 72;
-INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (72, 'SecUsers', 'Users', 'N');
-INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (72, -1, 'N', 'RowID');
-INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (72, 1, 'User');
-INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, Encrypt, InclTime) VALUES
-(72, 1, 72001, 'RowID', 'Row', 'Row', 'A', 1000, 285, 100, 1800, 1, 1, 'N', 'N', 'N', 'N', 'N', 'A', NULL, NULL),
-(72, 2, 72002, 'UserID', 'User ID', 'User ID', 'C', 2000, 285, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'Y', 'N', NULL, NULL, NULL),
-(72, 3, 72003, 'Field4', 'Login ID', 'Login ID', 'C', 2000, 285, 900, 1800, 1, 3, 'N', 'Y', 'Y', 'Y', 'N', NULL, 'Y', NULL),
-(72, 4, 72004, 'Field2', 'First Name', 'First Name', 'C', 2000, 285, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Y', NULL),
-(72, 5, 72005, 'Field3', 'Last Name', 'Last Name', 'C', 2000, 285, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Y', NULL),
-(72, 6, 72006, 'Field6', 'Password', 'Password', 'C', 2000, 285, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Y', NULL),
-(72, 7, 72007, 'Field1', 'User Number', 'User Number', 'C', 1000, 285, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Y', NULL),
-(72, 8, 72008, 'Field9', 'Group Number', 'Group Number', 'C', 1000, 285, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Y', NULL),
-(72, 9, 72009, 'FullName', 'Full Name', 'Full Name', 'C', 3000, 285, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
-(72, 10, 72010, 'LoginAllowed', 'Login Allowed', 'Login Allowed', 'B', 1500, 285, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
-(72, 11, 72011, 'IncludeInLookupList', 'In Lookups', 'In Lookups', 'B', 1500, 285, 3700, 3500, 1, 11, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
-(72, 12, 72012, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 4100, 1800, 1, 12, 'N', 'N', 'N', 'N', 'N', NULL, NULL, 'Y'),
-(72, 13, 72013, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 285, 4100, 3500, 1, 13, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL);
-INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (72, 2, 1, 'User ID', 1500, 'Y', 0), (72, 9, 2, 'Full Name', 2500, 'Y', 0);
 -- 028_Results payment record screen: screen 161 (G_con_intTablePayments; the Contacts data centre's Add > Payment and the Payments
 -- data centre), over Results_Payments keyed by PaymentID (SeqNumbers.Results_Payments), with the fields that SWBeforeNew
 -- (BeforeNewPayments), RecalcPayments, ValidatePayments and SavePayments read; the Str_/Lng_/Dbl_ values are hidden labels.
@@ -1722,3 +1695,55 @@ INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_
 INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab, UDFGrid) VALUES (62, 1, 63, 'ORDERSDETAIL', 1, 9300, 1800, 1500, 8000, 0, 0, 'Y');
 INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (62, 1, 1, 2);
 INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize) VALUES (62, 1, 1, 5, 'Product', 1500), (62, 1, 2, 6, 'Description', 3000), (62, 1, 3, 10, 'Ordered', 900), (62, 1, 4, 11, 'Shipped', 900), (62, 1, 5, 18, 'Tax', 1000), (62, 1, 6, 16, 'Total', 1200), (62, 1, 7, 7, 'Seq', 700);
+
+-- 028_Results users screen: screen 2, to which SWResults keys its user rules (a new user's number, SeqNumbers.UserNbr after
+-- the Admin's 1, and the default group Staff_Office; the fields that ValidateUsers and the screen's setup read), opened by
+-- "Users Maintenance" (SWResults.SecurityUsers) and the Startup Wizard's Setup Users; over SecUsers keyed by RowID; the
+-- login's fields are stored enciphered (Field4 user ID, Field2/Field3 names, Field6 password, Field1 user number, Field9 group).
+-- SWValidInput stamps UpdatedOn/UpdatedBy on every screen it validates.
+ALTER TABLE SecUsers ADD COLUMN IF NOT EXISTS UpdatedOn DateTime, ADD COLUMN IF NOT EXISTS UpdatedBy VarChar(20);
+DELETE FROM RefParent WHERE Tab_LinkID = 2;
+DELETE FROM RefColumn WHERE Tab_LinkID = 2;
+DELETE FROM RefTab WHERE Tab_LinkID = 2;
+DELETE FROM RefGrid WHERE Tab_LinkID = 2;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 2;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (2, 'SecUsers', 'Users', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (2, -1, 'N', 'RowID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (2, 1, 'User');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp, Encrypt, InclTime) VALUES
+(2, 1, 2001, 'RowID', 'Row', 'Row', 'A', 1000, 285, 100, 1800, 1, 1, 'N', 'N', 'N', 'N', 'N', 'A', NULL, NULL),
+(2, 2, 2002, 'UserID', 'User ID', 'User ID', 'C', 2000, 285, 500, 1800, 1, 2, 'N', 'Y', 'Y', 'Y', 'N', NULL, NULL, NULL),
+(2, 3, 2003, 'Field4', 'Login ID', 'Login ID', 'C', 2000, 285, 900, 1800, 1, 3, 'N', 'Y', 'N', 'N', 'N', NULL, 'Y', NULL),
+(2, 4, 2004, 'Field2', 'First Name', 'First Name', 'C', 2000, 285, 1300, 1800, 1, 4, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Y', NULL),
+(2, 5, 2005, 'Field3', 'Last Name', 'Last Name', 'C', 2000, 285, 1700, 1800, 1, 5, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Y', NULL),
+(2, 6, 2006, 'Field6', 'Password', 'Password', 'C', 2000, 285, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Y', NULL),
+(2, 7, 2007, 'Field1', 'User Number', 'User Number', 'C', 1000, 285, 2500, 1800, 1, 7, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Y', NULL),
+(2, 8, 2008, 'Field9', 'Group Number', 'Group Number', 'C', 1000, 285, 2900, 1800, 1, 8, 'N', 'Y', 'Y', 'N', 'N', NULL, 'Y', NULL),
+(2, 9, 2009, 'FullName', 'Full Name', 'Full Name', 'C', 3000, 285, 3300, 1800, 1, 9, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(2, 10, 2010, 'LoginAllowed', 'Login Allowed', 'Login Allowed', 'B', 1500, 285, 3700, 1800, 1, 10, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(2, 11, 2011, 'IncludeInLookupList', 'In Lookups', 'In Lookups', 'B', 1500, 285, 3700, 3500, 1, 11, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(2, 12, 2012, 'UpdatedOn', 'Updated On', 'Updated On', 'D', 1500, 285, 4100, 1800, 1, 12, 'N', 'N', 'N', 'N', 'N', NULL, NULL, 'Y'),
+(2, 13, 2013, 'UpdatedBy', 'Updated By', 'Updated By', 'C', 1500, 285, 4100, 3500, 1, 13, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL),
+(2, 14, 2014, 'Field5', 'Indicator', 'Indicator', 'C', 500, 285, 4500, 1800, 1, 14, 'N', 'N', 'N', 'N', 'N', NULL, NULL, NULL),
+(2, 15, 2015, 'OverRidePrivateFlag', 'Override Private Flags', 'Override Private Flags', 'B', 2500, 285, 4500, 3500, 1, 15, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL),
+(2, 16, 2016, 'EmailPassword', 'E-mail Password', 'E-mail Password', 'C', 2000, 285, 4900, 1800, 1, 16, 'N', 'Y', 'Y', 'N', 'N', NULL, NULL, NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (2, 2, 1, 'User ID', 1500, 'Y', 0), (2, 9, 2, 'Full Name', 2500, 'Y', 0);
+INSERT INTO SecGroups (Field1, Field2) VALUES ('27', '609374797972567979827678');
+UPDATE SeqNumbers SET UserNbr = 1, SecGroups = 2;
+
+-- 040_ScreenWizard (the designer's screens in swref): what they store for a new field or list column is what TorviLin
+-- reads back: a field made on Fields (4) or UDF Columns (6) is visible and enabled (ctlReference.SetupControls shows only
+-- Visible/Enabled 'Y'), and a list column made on List Columns (5) shows the screen's own field (SetupGrid reads
+-- Link_Tab_LinkID = 0; DefNull keeps the 0).
+DELETE FROM swref.RefColumn WHERE Tab_LinkID IN (5, 6) AND Col_ID IN (11, 38, 39);
+UPDATE swref.RefColumn SET CDefVal = 'Y' WHERE Tab_LinkID = 4 AND CName IN ('Visible', 'Enabled');
+INSERT INTO swref.RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CTop, CLeft, CSize, CHeight, Tab, TabIndex, Reference, Visible, Enabled, CReq, CDefVal, DefNull) VALUES (5, 11, 511, 'Link_Tab_LinkID', 'Link Screen', 'Link Screen', 'N', 2900, 1800, 800, 285, 1, 11, 'N', 'N', 'Y', 'N', '0', 'Y'), (6, 38, 638, 'Visible', 'Visible', 'Visible', 'C', 7700, 1800, 400, 285, 1, 38, 'N', 'N', 'Y', 'N', 'Y', NULL), (6, 39, 639, 'Enabled', 'Enabled', 'Enabled', 'C', 7700, 4500, 400, 285, 1, 39, 'N', 'N', 'Y', 'N', 'Y', NULL);
+
+-- 040_ScreenWizard (the designer's screens in swref): screen 1's FIELDS grid over the Fields screen 4 (its Combo... and
+-- Link... buttons), linked and listed as its other grids are.
+DELETE FROM swref.RefGrids WHERE Tab_LinkID = 1 AND Grid_ID = 5;
+DELETE FROM swref.RefGridsLink WHERE Tab_LinkID = 1 AND Grid_ID = 5;
+DELETE FROM swref.RefGridsFields WHERE Tab_LinkID = 1 AND Grid_ID = 5;
+INSERT INTO swref.RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab) VALUES (1, 5, 4, 'FIELDS', 1, 8900, 100, 1500, 5000, 0, 0);
+INSERT INTO swref.RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (1, 5, 1, 2);
+INSERT INTO swref.RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabel, CSize, Sort) VALUES (1, 5, 1, 3, 'Column', 800, 'A'), (1, 5, 2, 4, 'Field Name', 2000, NULL), (1, 5, 3, 5, 'Field Label', 2000, NULL);

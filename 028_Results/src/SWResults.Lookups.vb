@@ -87,11 +87,11 @@ Partial Module SWResults
     End Function
 
     ''' <summary>
-    ''' Opens the users' security screen (table 72, SecUsers); v_blnUserOnly opens it on the current
+    ''' Opens the users' security screen (table 2, SecUsers, to which the user rules are keyed); v_blnUserOnly opens it on the current
     ''' user's own record.
     ''' </summary>
     Public Sub SecurityUsers(ByVal v_blnUserOnly As Boolean)
-        AddEditRecord(Program.MainForm, 72, "Users Maintenance", True, IIf(v_blnUserOnly, CObj(Program.Security.UserNbr), ""))
+        AddEditRecord(Program.MainForm, 2, "Users Maintenance", True, IIf(v_blnUserOnly, CObj(Program.Security.UserNbr), ""))
     End Sub
 
     ''' <summary>

@@ -5,7 +5,7 @@ Imports Results
 Imports Xunit
 
 ' The activity record screen (SWMainForm, table 30, with SWResults' activity rules) that the calendar's
-' "Add Appointment" and "Open Appointment" open, its recurrence button, and the users screen (72) of
+' "Add Appointment" and "Open Appointment" open, its recurrence button, and the users screen (2) of
 ' "Users Maintenance", driven through the screens' own handlers as a click would.
 Public Class ActivityScreenTests
     Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.Static
@@ -160,6 +160,50 @@ Public Class ActivityScreenTests
             Assert.Equal("ADMIN", user("UpdatedBy"))
         Finally
             Desk.CloseAll() : Desk.Sql("DELETE FROM SecUsers WHERE UserID = 'NEWBIE'")
+        End Try
+    End Sub
+
+    Private Shared Function LogsIn(user As String, password As String) As Boolean
+        Using login = New SecurityLoginForm()
+            login.ctlPasswordMain.txtUserID.Text = user : login.ctlPasswordMain.txtPassword.Text = password
+            Desk.Call(login.ctlPasswordMain, "cmdOK_Click", Nothing, EventArgs.Empty)
+            Return login.LoginSucceeded
+        End Using
+    End Function
+
+    ' The user rules keyed to screen 2 (SWResults' number and default group, ValidateUsers), from Users Maintenance
+    ' and the Startup Wizard's Setup Users; the users log in with their passwords.
+    <Fact>
+    Public Sub Users_screen_gives_new_users_their_number_and_group_and_they_log_in()
+        Dim main = Desk.Start()
+        Dim users = "('INGA', 'INGA LUND', 'OLE', 'WIZ')"
+        Desk.Sql("DELETE FROM SecUsers WHERE UserID IN " & users)
+        ' (Login Allowed only where the user logs in: the licence counts such users.)
+        Dim Add = Sub(ctl As TorviLin.ctlReference, user As String, first As String, last As String, password As String)
+                      Field(ctl, "UserID").Text = user : Field(ctl, "Field2").Text = first : Field(ctl, "Field3").Text = last : Field(ctl, "Field6").Text = password
+                      DirectCast(Field(ctl, "LoginAllowed"), CheckBox).Checked = password <> ""
+                      Press(ctl, "cmdSave_Click")
+                  End Sub
+        Try
+            Desk.Seen.Clear()
+            OnScreen(Sub() Desk.Call(main, "ProcessMenuOption", "Users Maintenance", 0), Sub(ctl)
+                Add(ctl, "INGA LUND", "Inga", "Lund", "pw1")
+                Field(ctl, "UserID").Text = "INGA" : Press(ctl, "cmdSave_Click")
+                Press(ctl, "cmdAdd_ButtonClick")
+                Add(ctl, "OLE", "Ole", "Berg", "")
+            End Sub)
+            Assert.Contains(Desk.Seen, Function(m) m.Contains("Empty Spaces are NOT Allowed in the UserID Field!"))
+            OnScreen(Sub() Desk.Call(New StartWizardForm(), "cmdUsers_Click", Nothing, EventArgs.Empty), Sub(ctl) Add(ctl, "WIZ", "Wiz", "Ard", "pw3"))
+            Dim rows = DatabaseHelper.Read("SELECT UserID, Field1, Field4, Field9, FullName FROM SecUsers WHERE UserID IN " & users & " ORDER BY UserID", Nothing)
+            Assert.Equal(New Object() {"INGA", "OLE", "WIZ"}, rows.Select(Function(r) r("UserID")).ToArray())
+            Assert.Equal(SWUtilities.xx_crypt("INGA"), rows(0)("Field4"))
+            Assert.Equal("Inga Lund", rows(0)("FullName"))
+            Dim numbers = rows.Select(Function(r) CInt(SWUtilities.xx_uncrypt(CStr(r("Field1"))))).ToArray()
+            Assert.True(numbers.Min() > 1 AndAlso numbers.Distinct().Count() = 3, String.Join(",", numbers))
+            Assert.All(rows, Sub(r) Assert.Equal(SWUtilities.xx_crypt("2"), r("Field9")))
+            Assert.Equal(New Boolean() {True, False, True}, {LogsIn("inga", "PW1"), LogsIn("INGA", "pw3"), LogsIn("WIZ", "pw3")})
+        Finally
+            Desk.CloseAll() : Desk.Sql("DELETE FROM SecUsers WHERE UserID IN " & users) : Desk.Start()
         End Try
     End Sub
 End Class
