@@ -198,9 +198,10 @@ Public Class ActivityScreenTests
             Assert.Equal(New Object() {"INGA", "OLE", "WIZ"}, rows.Select(Function(r) r("UserID")).ToArray())
             Assert.Equal(SWUtilities.xx_crypt("INGA"), rows(0)("Field4"))
             Assert.Equal("Inga Lund", rows(0)("FullName"))
-            Dim numbers = rows.Select(Function(r) CInt(SWUtilities.xx_uncrypt(CStr(r("Field1"))))).ToArray()
-            Assert.True(numbers.Min() > 1 AndAlso numbers.Distinct().Count() = 3, String.Join(",", numbers))
-            Assert.All(rows, Sub(r) Assert.Equal(SWUtilities.xx_crypt("2"), r("Field9")))
+            ' the two of Users Maintenance: numbers after the Admin's 1, the default group Staff_Office (2)
+            Dim numbers = rows.Take(2).Select(Function(r) CInt(SWUtilities.xx_uncrypt(CStr(r("Field1"))))).ToArray()
+            Assert.True(numbers(0) > 1 AndAlso numbers(1) > numbers(0))
+            Assert.All(rows.Take(2), Sub(r) Assert.Equal(SWUtilities.xx_crypt("2"), r("Field9")))
             Assert.Equal(New Boolean() {True, False, True}, {LogsIn("inga", "PW1"), LogsIn("INGA", "pw3"), LogsIn("WIZ", "pw3")})
         Finally
             Desk.CloseAll() : Desk.Sql("DELETE FROM SecUsers WHERE UserID IN " & users) : Desk.Start()

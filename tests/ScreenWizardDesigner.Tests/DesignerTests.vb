@@ -446,4 +446,165 @@ Public Class DesignerTests
         Assert.Null(Rows(db, "SELECT Grid_ID FROM RefGridsLink WHERE Tab_LinkID = 955 UNION SELECT Grid_ID FROM RefGridsFields WHERE Tab_LinkID = 955"))
         form.Dispose()
     End Sub
+
+    ' Adds a row through the grid of screen 1 with this heading, filling the child screen it opens.
+    Private Shared Sub AddRow(ctl As Object, header As String, fill As Action(Of Object))
+        ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, Grid(ctl, header))
+        WhileChild(Sub() ctl.GetType().GetMethod("GridAttr_Add_Click", Any).Invoke(ctl, New Object() {Nothing, EventArgs.Empty}), Sub(child)
+                                                                                                                                  fill(child) : Press(child, "cmdSave_Click")
+                                                                                                                              End Sub)
+    End Sub
+
+    Private Shared Function Typed(ParamArray pairs As String()) As Action(Of Object)
+        Return Sub(child)
+                   For i = 0 To pairs.Length - 1 Step 2 : [Set](child, pairs(i), pairs(i + 1)) : Next
+               End Sub
+    End Function
+
+    ' Presses Preview on screen 1; what `look` reads from the preview window (frmRefPreview).
+    Private Shared Function Preview(ctl As Object, look As Func(Of Form, String)) As String
+        Dim seen As String = Nothing
+        Dim timer = New Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub(s, e)
+                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) TypeOf x Is frmRefPreview)
+                If f IsNot Nothing Then timer.Stop() : seen = look(f) : f.Dispose()
+            End Sub
+        timer.Start()
+        ctl.GetType().GetMethod("SW_Click", Any).Invoke(ctl, New Object() {Row(ctl, "CMDPREVIEW")})
+        Return seen
+    End Function
+
+    ' A screen made from screen 1's grids (a field on the Fields screen, one on UDF Columns, two list columns) previews
+    ' with both fields shown and its list.
+    <Fact>
+    Public Sub PreviewsANewScreenMadeOnItsGrids()
+        Dim db = Connect()
+        Dim form = Open(db, 1)
+        Dim ctl = Ref(form)
+        Press(ctl, "cmdAdd_ButtonClick")
+        [Set](ctl, "TableName", "Results_Prodcts") : [Set](ctl, "User_Reference", "Products")
+        Dim messages = DesignerTests.Messages()
+        Press(ctl, "cmdSave_Click")
+        Assert.Contains("Table Does Not Exist!!", messages)
+        [Set](ctl, "TableName", "Results_Products")
+        Press(ctl, "cmdSave_Click")
+        watcher.Stop()
+        AddRow(ctl, "Caption", Typed("TabID", "1", "TabDescription", "Product"))
+        AddRow(ctl, "Caption", Typed("TabID", "2", "TabDescription", "Notes"))
+        AddRow(ctl, "Field Name", Typed("Col_ID", "1", "CName", "ProductCode", "SLabel", "Code", "CType", "C", "CSize", "1500", "CHeight", "285", "CTop", "100", "CLeft", "1800", "Tab", "1"))
+        AddRow(ctl, "UDF Label", Typed("Col_ID", "2", "CName", "ProductDescription", "LabelText", "Description", "CType", "C", "CSize", "3000", "CHeight", "285", "CTop", "500", "CLeft", "1800"))
+        For Each c In {(1, "Code"), (2, "Description")}
+            AddRow(ctl, "Heading", Sub(child)
+                                       Dim col = Field(child, "Col_ID")
+                                       col.GetType().GetProperty("Value").SetValue(col, c.Item1, New Object() {False})
+                                       [Set](child, "SLabel", c.Item2) : [Set](child, "CSize", "1500")
+                                   End Sub)
+        Next
+        Dim shown = Preview(ctl, Function(f)
+                                     Dim p = f.GetType().GetProperty("ctlReference1", Any).GetValue(f)
+                                     Dim list = DirectCast(p.GetType().GetProperty("grdReference", Any).GetValue(p), ListView)
+                                     Return String.Join(",", list.Columns.Cast(Of ColumnHeader)().Select(Function(h) h.Text)) & ";" & Props(p)(Row(p, "ProductCode"), 18) & Props(p)(Row(p, "ProductDescription"), 18)
+                                 End Function)
+        Assert.Equal("Code,Description;YY", shown)
+        form.Dispose()
+    End Sub
+
+    ' Moves the item with this text from one list of the child grid window to another, as a drag and drop does.
+    Private Shared Sub Drop(f As Form, source As String, target As String, text As String)
+        Dim lists = All(f).OfType(Of ListBox)().ToDictionary(Function(l) l.Name)
+        Dim from = lists(source)
+        from.SelectedIndex = Enumerable.Range(0, from.Items.Count).First(Function(i) DirectCast(from.Items(i), ValvoTo.clsListBoxItem).Text = text)
+        f.GetType().GetMethod(target & "_DragDrop", Any).Invoke(f, New Object() {lists(target), New DragEventArgs(New DataObject(from), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+    End Sub
+
+    ' A grid is refused without a name; its Fields... window (frmChildGrid) links it and picks its columns, and the
+    ' screen's preview shows it.
+    <Fact>
+    Public Sub AddsAChildGridWithItsLinkAndColumns()
+        Dim db = Connect()
+        For Each t In {"RefGrids", "RefGridsLink", "RefGridsFields"} : Exec(db, "DELETE FROM " & t & " WHERE Tab_LinkID = 1027") : Next
+        Dim form = Open(db, 7)
+        Dim ctl = Ref(form)
+        Press(ctl, "cmdAdd_ButtonClick")
+        Typed("Tab_LinkID", "1027", "Grid_ID", "1", "Child_Tab_LinkID", "30", "GridTab", "1", "GridTop", "3000", "GridLeft", "100", "GridWidth", "5000", "GridHeight", "1500")(ctl)
+        Dim messages = DesignerTests.Messages("Yes")
+        Press(ctl, "cmdSave_Click")
+        Assert.Contains(messages, Function(m) m.Contains("Required Field: Grid Name"))
+        [Set](ctl, "Grid_Name", "ACTIVITIES")
+        Press(ctl, "cmdSave_Click")
+        Dim timer = New Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub(s, e)
+                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) TypeOf x Is frmChildGrid)
+                If f Is Nothing Then Return
+                timer.Stop()
+                Drop(f, "lstParentFields", "lstParentLink", "ContactID") : Drop(f, "lstChildFields", "lstChildLink", "ContactID")
+                Drop(f, "lstChildFields", "lstGridFields", "Description") : Drop(f, "lstChildFields", "lstGridFields", "StartDate")
+                Press(f, "cmdOK_Click")
+            End Sub
+        timer.Start()
+        ctl.GetType().GetMethod("SW_Click", Any).Invoke(ctl, New Object() {Row(ctl, "CMDGRIDOPEN")})
+        Assert.Equal(New Object() {1, 5}, Rows(db, "SELECT Col_ID, Child_Col_ID FROM RefGridsLink WHERE Tab_LinkID = 1027").Cast(Of Object)().Select(Function(v) CObj(Convert.ToInt32(v))).ToArray())
+        form.Dispose()
+
+        form = Open(db, 1)
+        ctl = Ref(form)
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "1027", False, True})
+        Dim shown = Preview(ctl, Function(f)
+                                     Dim g = Grid(f.GetType().GetProperty("ctlReference1", Any).GetValue(f), "Start Date")
+                                     Return String.Join(",", g.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText))
+                                 End Function)
+        Assert.Equal("Description,Start Date", shown)
+        form.Dispose()
+    End Sub
+
+    ' The Fields screen's Combo... (frmCombo) gives a field a combo over a lookup screen's table; the preview offers its codes.
+    <Fact>
+    Public Sub GivesAFieldAComboOverALookupTable()
+        Dim db = Connect()
+        For Each t In {"RefParent", "RefColumn", "RefTab", "RefDBSpecific", "RefCombo", "RefGrid"} : Exec(db, "DELETE FROM " & t & " WHERE Tab_LinkID IN (958, 959)") : Next
+        Exec(db, "DELETE FROM Lookup_ActivityTypes WHERE Code IN ('CALL', 'MEET')", "INSERT INTO Lookup_ActivityTypes (Code, Description) VALUES ('CALL', 'Call'), ('MEET', 'Meeting')",
+            "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (958, 'Lookup_ActivityTypes', 'Activity types'), (959, 'Results_Activities', 'Activity')",
+            "INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (959, 1, 'Main')",
+            "INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (959, -1, 'N', 'ActivityID')",
+            "INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (959, 1, 1, 'Type', 2000, 'Y', 0)",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, CType, CSize, CHeight, CTop, CLeft, Tab, Reference, Visible, Enabled, CReq, CCombo) VALUES (958, 1, 95801, 'Code', 'Code', 'C', 1000, 285, 100, 1800, 1, 'N', 'Y', 'Y', 'N', 'N'), (959, 1, 95901, 'ActivityType', 'Type', 'C', 2000, 285, 100, 1800, 1, 'N', 'Y', 'Y', 'N', 'Y')")
+        Dim form = Open(db, 4)
+        Dim ctl = Ref(form)
+        ctl.GetType().GetField("m_blnRetrieveAll", Any).SetValue(ctl, True)
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "95901", False, True})
+        DesignerTests.Messages("No")   ' not a UDF combo
+        Dim timer = New Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub(s, e)
+                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) TypeOf x Is frmCombo)
+                If f Is Nothing Then Return
+                timer.Stop()
+                Dim cbo = DirectCast(f.GetType().GetProperty("cboRefParent", Any).GetValue(f), VBP_Controls.ctlComboBox)
+                cbo.ListIndex = Enumerable.Range(0, CInt(cbo.ListCount)).First(Function(i) CInt(cbo.ItemData(i)) = 958)
+                f.GetType().GetMethod("cboRefParent_Change", Any).Invoke(f, New Object() {Nothing})
+                Dim pick = f.GetType().GetProperty("ctlMultiSelect1", Any).GetValue(f)
+                DirectCast(pick.GetType().GetProperty("lstLeft", Any).GetValue(pick), ListView).Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Code").Selected = True
+                Press(pick, "cmdAdd_Click")
+                DesignerTests.Messages("Yes")
+                Press(f, "cmdOK_Click")
+            End Sub
+        timer.Start()
+        ctl.GetType().GetMethod("SW_Click", Any).Invoke(ctl, New Object() {Row(ctl, "cmdComboBox")})
+        watcher.Stop()
+        Assert.Equal(New Object() {958, 1}, Rows(db, "SELECT Combo_Tab_LinkID, Combo_Col_ID FROM RefCombo WHERE Tab_LinkID = 959").Cast(Of Object)().Select(Function(v) CObj(Convert.ToInt32(v))).ToArray())
+        form.Dispose()
+
+        form = Open(db, 1)
+        ctl = Ref(form)
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "959", False, True})
+        Dim shown = Preview(ctl, Function(f)
+                                     Dim combo = DirectCast(Field(f.GetType().GetProperty("ctlReference1", Any).GetValue(f), "ActivityType"), VBP_Controls.ctlComboBox)
+                                     combo.RaiseComboEdit(Nothing)
+                                     Return String.Join(",", Enumerable.Range(0, CInt(combo.ListCount)).Select(Function(i) combo.List(i)))
+                                 End Function)
+        Assert.Equal("CALL,MEET", shown)
+        form.Dispose()
+    End Sub
 End Class
