@@ -539,6 +539,8 @@ Public Class DesignerTests
                 Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) TypeOf x Is frmChildGrid)
                 If f Is Nothing Then Return
                 timer.Stop()
+                Dim table = DirectCast(f.GetType().GetProperty("cboChildTables", Any).GetValue(f), VBP_Controls.ctlComboBox)
+                table.ListIndex = table.ListIndex   ' the child screen (30) picked, as the user does, lists its fields
                 Drop(f, "lstParentFields", "lstParentLink", "ContactID") : Drop(f, "lstChildFields", "lstChildLink", "ContactID")
                 Drop(f, "lstChildFields", "lstGridFields", "Description") : Drop(f, "lstChildFields", "lstGridFields", "StartDate")
                 Press(f, "cmdOK_Click")
