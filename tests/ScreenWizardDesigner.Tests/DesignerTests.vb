@@ -514,7 +514,8 @@ Public Class DesignerTests
     Private Shared Sub Drop(f As Form, source As String, target As String, text As String)
         Dim lists = All(f).OfType(Of ListBox)().ToDictionary(Function(l) l.Name)
         Dim from = lists(source)
-        from.SelectedIndex = Enumerable.Range(0, from.Items.Count).First(Function(i) DirectCast(from.Items(i), ValvoTo.clsListBoxItem).Text = text)
+        from.SelectedIndex = Enumerable.Range(0, from.Items.Count).Where(Function(i) String.Equals(DirectCast(from.Items(i), ValvoTo.clsListBoxItem).Text, text, StringComparison.OrdinalIgnoreCase)).DefaultIfEmpty(-1).First()
+        If from.SelectedIndex < 0 Then Throw New Exception(source & ":" & text & " in " & String.Join(",", from.Items.Cast(Of ValvoTo.clsListBoxItem)().Select(Function(x) x.Text)))
         f.GetType().GetMethod(target & "_DragDrop", Any).Invoke(f, New Object() {lists(target), New DragEventArgs(New DataObject(from), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
     End Sub
 
@@ -539,11 +540,15 @@ Public Class DesignerTests
                 Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) TypeOf x Is frmChildGrid)
                 If f Is Nothing Then Return
                 timer.Stop()
-                Dim table = DirectCast(f.GetType().GetProperty("cboChildTables", Any).GetValue(f), VBP_Controls.ctlComboBox)
-                table.ListIndex = table.ListIndex   ' the child screen (30) picked, as the user does, lists its fields
-                Drop(f, "lstParentFields", "lstParentLink", "ContactID") : Drop(f, "lstChildFields", "lstChildLink", "ContactID")
-                Drop(f, "lstChildFields", "lstGridFields", "Description") : Drop(f, "lstChildFields", "lstGridFields", "StartDate")
-                Press(f, "cmdOK_Click")
+                Try
+                    Dim table = DirectCast(f.GetType().GetProperty("cboChildTables", Any).GetValue(f), VBP_Controls.ctlComboBox)
+                    table.ListIndex = table.ListIndex   ' the child screen (30) picked, as the user does, lists its fields
+                    Drop(f, "lstParentFields", "lstParentLink", "ContactID") : Drop(f, "lstChildFields", "lstChildLink", "ContactID")
+                    Drop(f, "lstChildFields", "lstGridFields", "Description") : Drop(f, "lstChildFields", "lstGridFields", "StartDate")
+                    Press(f, "cmdOK_Click")
+                Finally
+                    If Not f.IsDisposed Then f.Close()
+                End Try
             End Sub
         timer.Start()
         ctl.GetType().GetMethod("SW_Click", Any).Invoke(ctl, New Object() {Row(ctl, "CMDGRIDOPEN")})
@@ -584,13 +589,14 @@ Public Class DesignerTests
                 If f Is Nothing Then Return
                 timer.Stop()
                 Dim cbo = DirectCast(f.GetType().GetProperty("cboRefParent", Any).GetValue(f), VBP_Controls.ctlComboBox)
-                cbo.ListIndex = Enumerable.Range(0, CInt(cbo.ListCount)).First(Function(i) CInt(cbo.ItemData(i)) = 958)
+                cbo.ListIndex = Enumerable.Range(0, CInt(cbo.ListCount)).First(Function(i) Convert.ToInt32(cbo.ItemData(i)) = 958)
                 f.GetType().GetMethod("cboRefParent_Change", Any).Invoke(f, New Object() {Nothing})
                 Dim pick = f.GetType().GetProperty("ctlMultiSelect1", Any).GetValue(f)
-                DirectCast(pick.GetType().GetProperty("lstLeft", Any).GetValue(pick), ListView).Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Code").Selected = True
+                DirectCast(pick.GetType().GetProperty("lstLeft", Any).GetValue(pick), ListView).Items.Cast(Of ListViewItem)().First(Function(i) String.Equals(i.Text, "Code", StringComparison.OrdinalIgnoreCase)).Selected = True
                 Press(pick, "cmdAdd_Click")
                 DesignerTests.Messages("Yes")
                 Press(f, "cmdOK_Click")
+                If Not f.IsDisposed Then f.Close()
             End Sub
         timer.Start()
         ctl.GetType().GetMethod("SW_Click", Any).Invoke(ctl, New Object() {Row(ctl, "cmdComboBox")})
