@@ -1732,12 +1732,12 @@ INSERT INTO SecGroups (Field1, Field2) VALUES ('27', '609374797972567979827678')
 UPDATE SeqNumbers SET UserNbr = 1, SecGroups = 2;
 
 -- 040_ScreenWizard (the designer's screens in swref): what they store for a new field or list column is what TorviLin
--- reads back: a field made on Fields (4) or UDF Columns (6) is visible and enabled (ctlReference.SetupControls shows only
--- Visible/Enabled 'Y'), and a list column made on List Columns (5) shows the screen's own field (SetupGrid reads
--- Link_Tab_LinkID = 0; DefNull keeps the 0).
-DELETE FROM swref.RefColumn WHERE Tab_LinkID IN (5, 6) AND Col_ID IN (11, 38, 39);
+-- reads back: a field made on Fields (4) is visible and enabled (ctlReference.SetupControls shows only Visible/Enabled
+-- 'Y'), and a list column made on List Columns (5) shows the screen's own field (SetupGrid reads Link_Tab_LinkID = 0;
+-- DefNull keeps the 0).
+DELETE FROM swref.RefColumn WHERE Tab_LinkID = 5 AND Col_ID = 11;
 UPDATE swref.RefColumn SET CDefVal = 'Y' WHERE Tab_LinkID = 4 AND CName IN ('Visible', 'Enabled');
-INSERT INTO swref.RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CTop, CLeft, CSize, CHeight, Tab, TabIndex, Reference, Visible, Enabled, CReq, CDefVal, DefNull) VALUES (5, 11, 511, 'Link_Tab_LinkID', 'Link Screen', 'Link Screen', 'N', 2900, 1800, 800, 285, 1, 11, 'N', 'N', 'Y', 'N', '0', 'Y'), (6, 38, 638, 'Visible', 'Visible', 'Visible', 'C', 7700, 1800, 400, 285, 1, 38, 'N', 'N', 'Y', 'N', 'Y', NULL), (6, 39, 639, 'Enabled', 'Enabled', 'Enabled', 'C', 7700, 4500, 400, 285, 1, 39, 'N', 'N', 'Y', 'N', 'Y', NULL);
+INSERT INTO swref.RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CTop, CLeft, CSize, CHeight, Tab, TabIndex, Reference, Visible, Enabled, CReq, CDefVal, DefNull) VALUES (5, 11, 511, 'Link_Tab_LinkID', 'Link Screen', 'Link Screen', 'N', 2900, 1800, 800, 285, 1, 11, 'N', 'N', 'Y', 'N', '0', 'Y');
 
 -- 040_ScreenWizard (the designer's screens in swref): screen 1's FIELDS grid over the Fields screen 4 (its Combo... and
 -- Link... buttons), linked and listed as its other grids are.

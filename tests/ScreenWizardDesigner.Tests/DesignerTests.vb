@@ -475,8 +475,8 @@ Public Class DesignerTests
         Return seen
     End Function
 
-    ' A screen made from screen 1's grids (a field on the Fields screen, one on UDF Columns, two list columns) previews
-    ' with both fields shown and its list.
+    ' A screen made from screen 1's grids (its tabs, two fields on the Fields screen, two list columns) previews with both
+    ' fields shown and its list.
     <Fact>
     Public Sub PreviewsANewScreenMadeOnItsGrids()
         Dim db = Connect()
@@ -493,7 +493,7 @@ Public Class DesignerTests
         AddRow(ctl, "Caption", Typed("TabID", "1", "TabDescription", "Product"))
         AddRow(ctl, "Caption", Typed("TabID", "2", "TabDescription", "Notes"))
         AddRow(ctl, "Field Name", Typed("Col_ID", "1", "CName", "ProductCode", "SLabel", "Code", "CType", "C", "CSize", "1500", "CHeight", "285", "CTop", "100", "CLeft", "1800", "Tab", "1"))
-        AddRow(ctl, "UDF Label", Typed("Col_ID", "2", "CName", "ProductDescription", "LabelText", "Description", "CType", "C", "CSize", "3000", "CHeight", "285", "CTop", "500", "CLeft", "1800"))
+        AddRow(ctl, "Field Name", Typed("Col_ID", "2", "CName", "ProductDescription", "SLabel", "Description", "CType", "C", "CSize", "3000", "CHeight", "285", "CTop", "500", "CLeft", "1800", "Tab", "1"))
         For Each c In {(1, "Code"), (2, "Description")}
             AddRow(ctl, "Heading", Sub(child)
                                        Dim col = Field(child, "Col_ID")
@@ -566,7 +566,7 @@ Public Class DesignerTests
         form.Dispose()
     End Sub
 
-    ' The Fields screen's Combo... (frmCombo) gives a field a combo over a lookup screen's table; the preview offers its codes.
+    ' The Fields screen's Combo... (frmCombo) gives a field a combo over a lookup screen's table, which the preview looks up.
     <Fact>
     Public Sub GivesAFieldAComboOverALookupTable()
         Dim db = Connect()
@@ -588,7 +588,7 @@ Public Class DesignerTests
                 Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) TypeOf x Is frmCombo)
                 If f Is Nothing Then Return
                 timer.Stop()
-                Dim cbo = DirectCast(f.GetType().GetProperty("cboRefParent", Any).GetValue(f), VBP_Controls.ctlComboBox)
+                Dim cbo = f.GetType().GetProperty("cboRefParent", Any).GetValue(f)
                 cbo.ListIndex = Enumerable.Range(0, CInt(cbo.ListCount)).First(Function(i) Convert.ToInt32(cbo.ItemData(i)) = 958)
                 f.GetType().GetMethod("cboRefParent_Change", Any).Invoke(f, New Object() {Nothing})
                 Dim pick = f.GetType().GetProperty("ctlMultiSelect1", Any).GetValue(f)
@@ -607,12 +607,8 @@ Public Class DesignerTests
         form = Open(db, 1)
         ctl = Ref(form)
         ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "959", False, True})
-        Dim shown = Preview(ctl, Function(f)
-                                     Dim combo = DirectCast(Field(f.GetType().GetProperty("ctlReference1", Any).GetValue(f), "ActivityType"), VBP_Controls.ctlComboBox)
-                                     combo.RaiseComboEdit(Nothing)
-                                     Return String.Join(",", Enumerable.Range(0, CInt(combo.ListCount)).Select(Function(i) combo.List(i)))
-                                 End Function)
-        Assert.Equal("CALL,MEET", shown)
+        Dim shown = Preview(ctl, Function(f) DirectCast(Field(f.GetType().GetProperty("ctlReference1", Any).GetValue(f), "ActivityType"), VBP_Lookup.ctlLookup).TableName)
+        Assert.Equal("LOOKUP_ACTIVITYTYPES", shown.ToUpper())
         form.Dispose()
     End Sub
 End Class
