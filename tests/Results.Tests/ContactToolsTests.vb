@@ -10,13 +10,16 @@ Public Class ContactToolsTests
         Return (New Control() {c}).Concat(c.Controls.Cast(Of Control)().SelectMany(AddressOf All))
     End Function
 
-    <Fact>
-    Public Sub Find_duplicates_lists_the_contacts_that_share_a_display_name()
+    ' The two twins share a display name and an address in one city; the third has its own.
+    <Theory>
+    <InlineData("Display Name")>
+    <InlineData("Address Line 1 and City Name")>
+    Public Sub Find_duplicates_lists_the_contacts_that_share_the_chosen_field(field As String)
         Dim main = Desk.Start()
         Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9961, 9962, 9963)")
-        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, FirstName, AssignedTo, Private, UpdatedOn) VALUES " &
-            "(9961, 'Twin, Tia h21d', 'Twin', 'Tia', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY), (9962, 'Twin, Tia h21d', 'Twin', 'Tia', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY), " &
-            "(9963, 'Single, Sam h21d', 'Single', 'Sam', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, FirstName, AddressLine1, City, AssignedTo, Private, UpdatedOn) VALUES " &
+            "(9961, 'Twin, Tia h21d', 'Twin', 'Tia', '1 Elm h21d', 'Lyon', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY), (9962, 'Twin, Tia h21d', 'Twin', 'Tia', '1 Elm h21d', 'Lyon', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY), " &
+            "(9963, 'Single, Sam h21d', 'Single', 'Sam', '9 Oak h21d', 'Lyon', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
         Try
             Dim grid = DataCentreTests.Open(main, "My Contacts").GridControl
             Dim find = All(grid).OfType(Of ToolStrip)().SelectMany(Function(t) t.Items.Cast(Of ToolStripItem)()).First(Function(i) i.Text = "Find Duplicates")
@@ -24,7 +27,8 @@ Public Class ContactToolsTests
                 Function(f)
                     Dim d = TryCast(f, SelectDuplicateForm)
                     If d Is Nothing Then Return False
-                    d.cmdOK.PerformClick()   ' the first field, Display Name
+                    d.lstFields.SelectedItem = field
+                    d.cmdOK.PerformClick()
                     Return True
                 End Function)
             Dim ids = grid.BaseGridView.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Select(Function(r) r.Cells("ContactID").Value.ToString()).ToList()

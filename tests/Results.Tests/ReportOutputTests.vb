@@ -89,6 +89,29 @@ Public Class ReportOutputTests
         Assert.True(rows(1)("PrintedDate") Is Nothing OrElse TypeOf rows(1)("PrintedDate") Is DBNull)
     End Sub
 
+    ' Print Invoices asks for the invoices' date range (the list form's date page) and prints the invoice report on it.
+    <Fact>
+    Public Sub Print_invoices_asks_for_the_date_range_and_prints_the_invoices_of_that_range()
+        Start(9509, "ORDERS-INVOICES", "T9509 Invoice List.rpt")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9509")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName) VALUES (9509, 'Print, Pia')")
+        Desk.Start()   ' counts the contacts, as the start does
+        Dim page As String = Nothing, printed As String = Nothing
+        Use("Print Invoices", "T9509 Invoice List.rpt", Sub(r)
+            Tool(r, "Print").PerformClick() : printed = r.CrystalReportViewer1.SelectionFormula
+        End Sub, Function(f)
+            Dim l = TryCast(f, ListViewForm)
+            If l Is Nothing OrElse page IsNot Nothing Then Return False
+            page = l.Text
+            l.dteTmpltStart.Value = #3/1/2026# : l.dteTmpltEnd.Value = #3/31/2026#
+            l.cmdTmpltGo.PerformClick()
+            Desk.Seen.Add("DBG out=" & l.m_strOutput & " cs=" & l.cmdTmpltGo.CanSelect & " tab=" & l.tbcMain.SelectedIndex)
+            Return True
+        End Function)
+        Assert.True(page = "Invoice Date Range Selection", String.Join("; ", Desk.Seen))
+        Assert.True("({Results_Orders.InvoiceDate} >= Date(2026,3,1) AND {Results_Orders.InvoiceDate} <= Date(2026,3,31))" = printed?.Trim(), printed & String.Join("; ", Desk.Seen))
+    End Sub
+
     <Fact>
     Public Sub Export_writes_the_loaded_report_to_the_file_the_user_picks()
         Start(9504, "CONTACTS-REPORTS", "T9504 Contact List.rpt")

@@ -110,4 +110,39 @@ Public Class ToolsTests
             System.IO.File.Delete(Program.Sys.INIPath) : Program.Sys.INIPath = ini
         End Try
     End Sub
+
+    ' Reset Year-To-Date Counters: refused to a user who is not an administrator; for ADMIN the exclusive access reconnects
+    ' the program's connections, the counters are zeroed and the connections go on working.
+    <Fact>
+    Public Sub Reset_year_to_date_counters_zeroes_them_for_an_administrator_only()
+        Desk.Start()
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9781, 9782)")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, InvYTDBilled, InvYTDPaid) VALUES (9781, 'Ytd, Al', 1200.50, 800), (9782, 'Ytd, Bo', 340, 0)")
+        Desk.Sql("DELETE FROM SecUsers WHERE UserID = 'TYTD'")
+        Desk.Sql("INSERT INTO SecUsers (UserID, Field1, Field4, Field6, Field8, Field9, LoginAllowed) VALUES ('TYTD', @f1, @f4, @f6, 'Y', @f9, 'Y')",
+            "@f1", SWUtilities.xx_crypt("97"), "@f4", SWUtilities.xx_crypt("TYTD"), "@f6", SWUtilities.xx_crypt("PW"), "@f9", SWUtilities.xx_crypt("0"))
+        Dim Total = Function(db As CommonDBLayer.clsCommonDBLayer)
+                        Dim rs As CommonDBLayer.Arrayset = Nothing
+                        Assert.True(db.OpenArraySet("SELECT SUM(InvYTDBilled + InvYTDPaid) AS T FROM Results_Contacts WHERE ContactID IN (9781, 9782)", rs))
+                        Return CDbl(rs.Fields("T").Value)
+                    End Function
+        Try
+            Using login = New SecurityLoginForm()
+                login.ctlPasswordMain.txtUserID.Text = "TYTD" : login.ctlPasswordMain.txtPassword.Text = "pw"
+                Desk.Call(login.ctlPasswordMain, "cmdOK_Click", Nothing, EventArgs.Empty)
+            End Using
+            Desk.Seen.Clear()
+            Desk.Menu("Reset Year-To-Date Counters")
+            Assert.Contains(Desk.Seen, Function(s) s.Contains("No Access Rights"))
+            Assert.Equal(2340.5, Total(Program.CommonDB))
+            Desk.Start()
+            Desk.Seen.Clear()
+            Desk.Menu("Reset Year-To-Date Counters")
+            Assert.DoesNotContain(Desk.Seen, Function(s) s.Contains("Connection Failure"))
+            Assert.Equal(0.0, Total(Program.CommonDB))
+            Assert.Equal(0.0, Total(Program.RefCommonDB))
+        Finally
+            Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9781, 9782)") : Desk.Sql("DELETE FROM SecUsers WHERE UserID = 'TYTD'")
+        End Try
+    End Sub
 End Class
