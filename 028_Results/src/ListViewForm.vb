@@ -27,7 +27,7 @@ Partial Public Class ListViewForm
     ''' Dim at class level gives Private access, the same as the Private fields below, so only this
     ''' class can set it.
     ''' </summary>
-    Dim m_intOnlyTab As Integer
+    Dim m_intOnlyTab As Integer = -1
 
     'Parms for Split Commission Grid
     Public m_strSVType As String

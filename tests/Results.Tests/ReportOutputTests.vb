@@ -105,7 +105,6 @@ Public Class ReportOutputTests
             page = l.Text
             l.dteTmpltStart.Value = #3/1/2026# : l.dteTmpltEnd.Value = #3/31/2026#
             l.cmdTmpltGo.PerformClick()
-            Desk.Seen.Add("DBG out=" & l.m_strOutput & " cs=" & l.cmdTmpltGo.CanSelect & " tab=" & l.tbcMain.SelectedIndex)
             Return True
         End Function)
         Assert.True(page = "Invoice Date Range Selection", String.Join("; ", Desk.Seen))
