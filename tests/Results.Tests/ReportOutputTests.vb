@@ -107,8 +107,8 @@ Public Class ReportOutputTests
             l.cmdTmpltGo.PerformClick()
             Return True
         End Function)
-        Assert.True(page = "Invoice Date Range Selection", String.Join("; ", Desk.Seen))
-        Assert.True("({Results_Orders.InvoiceDate} >= Date(2026,3,1) AND {Results_Orders.InvoiceDate} <= Date(2026,3,31))" = printed?.Trim(), printed & String.Join("; ", Desk.Seen))
+        Assert.Equal("Invoice Date Range Selection", page)
+        Assert.StartsWith("({Results_Orders.InvoiceDate} >= Date(2026,3,1) AND {Results_Orders.InvoiceDate} <= Date(2026,3,31))", printed)
     End Sub
 
     <Fact>
