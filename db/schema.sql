@@ -1719,15 +1719,26 @@ INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Column_Ref, Child_Col_ID, SLabe
 -- durations, in minutes, that a recurrence offers.
 INSERT INTO Lookup_ActivityDurations (TimeDuration, TimeDisplay) VALUES (15, '15 minutes'), (30, '30 minutes'), (45, '45 minutes'), (60, '1 hour'), (90, '1.5 hours'), (120, '2 hours'), (180, '3 hours'), (240, '4 hours'), (480, '8 hours');
 -- 028_Results ZipFind (SWResults.28.vb; ZipValidate on a contact's or associate's save): the zip code lookup, one row a zip code with its
--- city, state and country (ZipID is what the picker of several matches returns).
+-- city, state and country; and screen 50, where ZipFind lets the user pick among the matching rows (any button returns the row's ZipID,
+-- SWMainForm's ButtonClick), over Lookup_ZipCodes keyed by ZipID, with its Select button.
 CREATE TABLE IF NOT EXISTS Lookup_ZipCodes (ZipID Int AUTO_INCREMENT PRIMARY KEY, ZipCode VarChar(10), City VarChar(50), State VarChar(20), Country VarChar(50));
+DELETE FROM RefParent WHERE Tab_LinkID = 50;
+DELETE FROM RefColumn WHERE Tab_LinkID = 50;
+DELETE FROM RefTab WHERE Tab_LinkID = 50;
+DELETE FROM RefGrid WHERE Tab_LinkID = 50;
+DELETE FROM RefDBSpecific WHERE Tab_LinkID = 50;
+INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (50, 'Lookup_ZipCodes', 'Zip Codes', 'N');
+INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (50, -1, 'N', 'ZipID');
+INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (50, 1, 'Zip Codes');
+INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CSize, CHeight, CTop, CLeft, Tab, TabIndex, Reference, Visible, Enabled, CReq, CCombo, CProp) VALUES (50, 1, 50001, 'ZipID', 'Zip ID', 'Zip ID', 'A', 1000, 285, 100, 1800, 1, 1, 'N', 'Y', 'N', 'N', 'N', 'A'), (50, 2, 50002, 'ZipCode', 'Zip Code', 'Zip Code', 'C', 1500, 285, 500, 1800, 1, 2, 'N', 'Y', 'N', 'N', 'N', NULL), (50, 3, 50003, 'City', 'City', 'City', 'C', 3000, 285, 900, 1800, 1, 3, 'N', 'Y', 'N', 'N', 'N', NULL), (50, 4, 50004, 'State', 'State', 'State', 'C', 1000, 285, 1300, 1800, 1, 4, 'N', 'Y', 'N', 'N', 'N', NULL), (50, 5, 50005, 'Country', 'Country', 'Country', 'C', 2000, 285, 1700, 1800, 1, 5, 'N', 'Y', 'N', 'N', 'N', NULL), (50, 6, 50006, 'CMD_SELECT', 'Select', 'Select', 'U', 1200, 285, 2100, 1800, 1, 6, 'N', 'Y', 'Y', 'N', 'N', NULL);
+INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (50, 2, 1, 'Zip Code', 1200, 'Y', 0), (50, 3, 2, 'City', 2500, 'Y', 0), (50, 4, 3, 'State', 800, 'Y', 0);
 -- 028_Results contact lookup screens (MainForm ProcessMenuOption): ContactUser01 opens 134, the contact types (Lookup_ContactTypes);
 -- ContactUser02 and RelationType open 135, the contact sources (Lookup_ContactSources); ContactUser04/05 open 138 and 139 (their lists,
 -- Lookup_ContactUser04/05); the products data centre's Product Group Maintenance (ProductsRENVAREL) opens 168, the product lines
 -- (Lookup_ProductCategories, which its grid and search pane list). Each is keyed by the typed Code (CProp 'A': a second add of a code is
 -- refused as a duplicate), with its Description and the AddedOn/AddedBy (SWBeforeNew) and UpdatedOn/UpdatedBy (SWValidInput) stamps.
 -- ContactUser03 opens 137, the contact relation (G_con_intTableContactRelations) over Results_ContactRelations, whose ID the database
--- gives (the reverse relation that SWJustAfterSave writes names none), with the fields 137's rules name (SWBeforeNew's ContactID,
+-- gives as the RowID that a screen's add reads back (the reverse relation that SWJustAfterSave writes names none), with the fields 137's rules name (SWBeforeNew's ContactID,
 -- AssociateID and CategoryCode, SWValidInput's RelationWith, RelationWithAssociate and dates, SWReCalc's labels, SWJustAfterSave's
 -- RelationTypeReverse). The contact screen 1027 offers the types and sources (ContactType and ContactSource over 134 and 135).
 DELETE FROM RefParent WHERE Tab_LinkID IN (134,135,137,138,139,168);
@@ -1739,7 +1750,7 @@ DELETE FROM RefColumn WHERE Tab_LinkID = 1027 AND Col_ID IN (39, 40);
 DELETE FROM RefCombo WHERE Tab_LinkID = 1027 AND Col_ID IN (39, 40);
 CREATE TABLE IF NOT EXISTS Lookup_ContactUser04 (Code VarChar(35) NOT NULL PRIMARY KEY, Description VarChar(100), AddedBy VarChar(20), AddedOn DateTime, UpdatedBy VarChar(20), UpdatedOn DateTime);
 CREATE TABLE IF NOT EXISTS Lookup_ContactUser05 (Code VarChar(35) NOT NULL PRIMARY KEY, Description VarChar(100), AddedBy VarChar(20), AddedOn DateTime, UpdatedBy VarChar(20), UpdatedOn DateTime);
-CREATE TABLE IF NOT EXISTS Results_ContactRelations (RelationID Int AUTO_INCREMENT PRIMARY KEY, ContactID Int, AssociateID Int, CategoryCode VarChar(20), RelationWith Int, RelationWithAssociate Int, RelationType VarChar(35), RelationTypeReverse VarChar(35), EffectiveDate DateTime, ExpirationDate DateTime, AddedBy VarChar(20), AddedOn DateTime, UpdatedBy VarChar(20), UpdatedOn DateTime);
+CREATE TABLE IF NOT EXISTS Results_ContactRelations (RowID Int AUTO_INCREMENT PRIMARY KEY, RelationID Int AS (RowID) VIRTUAL, ContactID Int, AssociateID Int, CategoryCode VarChar(20), RelationWith Int, RelationWithAssociate Int, RelationType VarChar(35), RelationTypeReverse VarChar(35), EffectiveDate DateTime, ExpirationDate DateTime, AddedBy VarChar(20), AddedOn DateTime, UpdatedBy VarChar(20), UpdatedOn DateTime);
 INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (134, 'Lookup_ContactTypes', 'Contact Types', 'N');
 INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (134, -1, 'C', 'Code');
 INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (134, 1, 'Contact Types');
