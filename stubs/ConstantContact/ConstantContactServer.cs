@@ -141,5 +141,13 @@ namespace ConstantContact.StandIn
         }
 
         public void Dispose() => _listener.Close();
+
+        // As a program: ConstantContact.StandIn.exe <port> <user> <password> (INI CC_BASEURI=http://127.0.0.1:<port>; the
+        // program's Constant Contact user name and password).
+        static void Main(string[] args)
+        {
+            Console.WriteLine("Serving " + new ConstantContactServer(int.Parse(args[0]), args[1], args[2]).BaseUri);
+            Thread.Sleep(Timeout.Infinite);
+        }
     }
 }

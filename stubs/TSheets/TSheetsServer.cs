@@ -114,5 +114,12 @@ namespace TSheets.StandIn
         }
 
         public void Dispose() => _listener.Close();
+
+        // As a program: TSheets.StandIn.exe <port> (INI TSHEETS_BASEURI=http://127.0.0.1:<port>/api/v1).
+        static void Main(string[] args)
+        {
+            Console.WriteLine("Serving " + new TSheetsServer(int.Parse(args[0])).BaseUri);
+            Thread.Sleep(Timeout.Infinite);
+        }
     }
 }

@@ -38,5 +38,13 @@ namespace UpdateEndpoint.StandIn
         }
 
         public void Dispose() => _listener.Close();
+
+        // As a program: UpdateEndpoint.StandIn.exe <port> <folder> (app setting OverrideEndpoint=http://127.0.0.1:<port>/latest.json).
+        static void Main(string[] args)
+        {
+            new UpdateServer(args[1], int.Parse(args[0]));
+            Console.WriteLine("Serving " + Path.GetFullPath(args[1]) + " on http://127.0.0.1:" + args[0] + "/");
+            Thread.Sleep(Timeout.Infinite);
+        }
     }
 }
