@@ -2231,6 +2231,7 @@ Partial Class Mobile_mActivity
             ErrorLog.WriteEvent(ex.Source, ex.Message, ex.StackTrace, ex.GetBaseException.ToString, Nothing)
             Throw New Exception("Failed To Email Report.  " & ex.Message)
         Finally
+            emailMessage.Attachments.Dispose()
             emailMessage.Dispose()
             smtp.Dispose()
         End Try

@@ -852,6 +852,7 @@ Public Class Mobile_mInvoice
             ErrorLog.WriteEvent(ex.Source, ex.Message, ex.StackTrace, ex.GetBaseException.ToString)
             Throw New Exception("Failed To Email Invoice.  " & ex.Message)
         Finally
+            objMailMessage.Attachments.Dispose()
             objMailMessage.Dispose()
             objSmtpClient.Dispose()
         End Try

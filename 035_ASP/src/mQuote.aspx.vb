@@ -1025,6 +1025,7 @@ Partial Class Mobile_mQuote
             ErrorLog.WriteEvent(ex.Source, ex.Message, ex.StackTrace, ex.GetBaseException.ToString)
             Throw New Exception("Failed To Email Quote.  " & ex.Message)
         Finally
+            mail.Attachments.Dispose()
             mail.Dispose()
             client.Dispose()
         End Try

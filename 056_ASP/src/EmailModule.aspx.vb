@@ -337,6 +337,7 @@ Public Class EmailModule
             ' left at its default of false.
             smtp.Port = 25
             smtp.Send(mail)
+            mail.Attachments.Dispose()
             lblError.Text = "Email Sent Successfully."
 
         Catch ex As Exception

@@ -500,6 +500,8 @@ Public Class SitePagesEventsTests
         Assert.Contains("Email Sent", Send("Mobile/mQuote.aspx/EmailQuote", """quoteID"":" & quote))
         Assert.Contains(Directory.GetFiles(site.Mail), Function(f) File.ReadAllText(f).Contains("Invoice_" & invoice & ".pdf") AndAlso File.ReadAllText(f).Contains("To: bo@example.org"))
         Assert.Contains(Directory.GetFiles(site.Mail), Function(f) File.ReadAllText(f).Contains("Quote_" & quote & ".pdf") AndAlso File.ReadAllText(f).Contains("Subject: Your form"))
+        ' Printed again after the mail, which closed its attachment: the PDF is written anew.
+        Assert.Contains("/_Attachments/I" & invoice & "/Invoice_" & invoice & ".pdf", Print("Mobile/mInvoice.aspx/PrintInvoice", """invoiceID"":" & invoice, "Form.rpt"))
     End Sub
 
     <Fact>
