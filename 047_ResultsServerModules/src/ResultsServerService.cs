@@ -59,7 +59,7 @@ namespace ResultsServer
                 }
                 if (Kernel == null)
                 {
-                    Kernel = App.RegisterIXTEVEX(new ServiceConfig { UsesRelay = true, UsesTransportListener = true }, ctx => IXTEVEXLicense.CreateLicense(customerID));
+                    Kernel = App.RegisterIXTEVEX(new ServiceConfig { UsesRelay = true, UsesTransportListener = true }, ctx => IXTEVEXLicense.CreateLicense(DatabaseHelper.ReadScalar("SELECT CustomerID FROM Results_SystemConfiguration")?.ToString()));
                     Kernel.Bind<IAuthenticationProvider<UserModel>>().ToMethod(ctx => ResultsAnywhereServer.AuthenticationProvider);
                 }
                 App.StartIXTEVEX();

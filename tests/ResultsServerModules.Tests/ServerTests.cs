@@ -72,6 +72,25 @@ namespace ResultsServerModules.Tests
         }
 
         [Fact]
+        public void AStartAfterTheCustomerIDIsSetSendsTheNewOne()
+        {
+            try
+            {
+                ServerFixture.Sql("UPDATE Results_SystemConfiguration SET CustomerID = ' '");
+                fixture.Service.ReadResponse("StartService");
+                Assert.Contains("whitespace", fixture.Service.GetServiceStatus());
+                ServerFixture.Sql("UPDATE Results_SystemConfiguration SET CustomerID = '2077'");
+                fixture.Service.ReadResponse("StartService");
+                Assert.Contains("IXTEVEX Authentication Failed", fixture.Service.GetServiceStatus());
+                Assert.Equal("2077", ((IXTEVEXLicense)ResultsServerService.Kernel.Get<AlneBex.Common.ServiceModel.Authentication.IAuthRequest>()).license["CustomerID1"]);
+            }
+            finally
+            {
+                ServerFixture.Sql("UPDATE Results_SystemConfiguration SET CustomerID = '1042'");
+            }
+        }
+
+        [Fact]
         public void StartRefusesAuthRequestsWithoutKeyVersionOrLicenceEntries()
         {
             fixture.Service.ReadResponse("StartService");
