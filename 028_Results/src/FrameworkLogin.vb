@@ -42,7 +42,7 @@ Public Class FrameworkLogin
         Try
             user = DirectCast(Program.api.EmbeddedLogin(Trim(txtUserID.Text), txtPassword.Text, New Dictionary(Of String, Object)), LorraTia.Results.BusinessLogic.ResultsUser)
         Catch ex As Exception
-            lblMessage.Text = ex.Message
+            lblMessage.Text = If(TryCast(ex, LorraTia.Results.Framework.ApiException)?.user, ex.Message)
             Exit Sub
         End Try
         If Not Program.DisableLicensing AndAlso Not LicensingClient.ValidateLicense(user.userName) Then Exit Sub

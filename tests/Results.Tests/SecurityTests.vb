@@ -160,4 +160,35 @@ Public Class SecurityTests
         Assert.Equal("Y", Program.DisableRecordDeletionForUser)
         DatabaseHelper.Command("DELETE FROM SecUsers WHERE UserID = 'TCONF'", Nothing)
     End Sub
+
+    <Fact>
+    Public Sub The_framework_login_shows_the_APIs_text_for_a_wrong_password_and_takes_the_right_one()
+        Desk.Start()
+        If Program.api Is Nothing Then Desk.Run(Sub()
+            ResultsAPIController.InitializeAPI()
+            ResultsAPIController._apiInitialized.WaitOne(30000)
+        End Sub)
+        Dim wrong As String = Nothing, right As Exception = Nothing, rightText As String = Nothing, busy As Boolean = False
+        Desk.Run(Sub() Program.ShowLogin(False), Function(f)
+            Dim login = TryCast(f, FrameworkLogin)
+            If login Is Nothing Then Return False
+            If busy Then Return True
+            busy = True
+            ' The user's clicks, from the dialog's own message loop.
+            login.BeginInvoke(New Action(Sub()
+                login.txtUserID.Text = "ADMIN" : login.txtPassword.Text = "WRONG"
+                login.cmdLogin.PerformClick()
+                wrong = login.lblMessage.Text
+                login.lblMessage.Text = "" : login.txtPassword.Text = "PW"
+                right = Record.Exception(Sub() login.cmdLogin.PerformClick())
+                rightText = login.lblMessage.Text
+                login.Close()
+            End Sub))
+            Return True
+        End Function)
+        Assert.Equal("The provided username and/or password was incorrect.", wrong)
+        ' The right password passes the API's check and goes on to the licence client's seat check, which refuses here (never activated).
+        Assert.Equal("", rightText)
+        Assert.Equal("First time activation without internet.", right?.Message)
+    End Sub
 End Class
