@@ -217,8 +217,8 @@ Public Class SitePages16Tests
         Dim html = [Get]("RequestCustomForm.aspx")
         Assert.Contains("id=""divValidSetup""", html) ' App_Data/RequestCustom.xml's four names are all known
         ' The required Job State and Elevator Stops lists are filled from their data sources.
-        Assert.Matches("rcbJobState""[^>]*>\s*<option value=""TX"">Texas</option>", html)
-        Assert.Matches("rcbElevatorStops""[^>]*>\s*<option value=""S2"">Two stops</option>\s*<option value=""S3"">Three stops</option>", html)
+        Assert.Matches("rcbJobState""[^>]*>\s*<option value=""TX"">\s*Texas\s*</option>", html)
+        Assert.Matches("rcbElevatorStops""[^>]*>\s*<option value=""S2"">\s*Two stops\s*</option>\s*<option value=""S3"">\s*Three stops\s*</option>", html)
         Dim N = Function(id As String) Regex.Match(html, "name=""([^""]*" & id & ")""").Groups(1).Value
         html = Post("RequestCustomForm.aspx", html, New Dictionary(Of String, String) From {{N("rtbFirstName"), "Ann"}, {N("rtbLastName"), "Lee"}, {N("rtbEmail"), "ann@example.com"},
             {N("rtbPhone"), "555-0100"}, {N("rtbJobCity"), "Austin"}, {N("rtbHeightToSecond"), "12"}, {N("rbSubmit"), "Submit"}}).Content.ReadAsStringAsync().Result
@@ -301,11 +301,12 @@ Public Class SitePages16Tests
 
     <Fact>
     Public Sub TheActivitiesVaultButtonOpensTheSelectedActivitysDocuments()
+        Dim today = DateTime.Now.ToString("yyyy-MM-dd") ' listed also when the post leaves "Include Activities before Today" unticked
         Sql("DELETE FROM Results_SystemConfiguration", "DELETE FROM Results_Activities",
             "INSERT INTO Results_SystemConfiguration (BelnoRenID, BelnoRenQBFileID, BelnoRenRestEMail, BelnoRenRestPin) VALUES ('F2', 'Q1', 'a@b.example', '1234')",
             "INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, Private) VALUES (6, 'Hall Church', 'Hall', 'N')",
             "INSERT INTO Results_Activities (ActivityID, ContactID, Description, StartDate, StartDateTime, DurationTotal, AllDayActivity, AssignedTo) VALUES " &
-            "(99018, 6, 'Tune the organ', '2026-12-01', '2026-12-01 09:00', 60, 'N', 'ADMIN'), (99019, 6, 'Sweep the nave', '2026-12-02', '2026-12-02 09:00', 60, 'N', 'ADMIN')",
+            $"(99018, 6, 'Tune the organ', '{today}', '{today} 09:00', 60, 'N', 'ADMIN'), (99019, 6, 'Sweep the nave', '{today}', '{today} 10:00', 60, 'N', 'ADMIN')",
             $"INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " &
             $"VALUES ('Admin', '{Utility.xx_crypt("1")}', '{Utility.xx_crypt("Ann")}', '{Utility.xx_crypt("Admin")}', '{Utility.xx_crypt("ADMIN")}', '{Utility.xx_crypt("N")}', '{Utility.xx_crypt("RESULTS")}', 'Y', '{Utility.xx_crypt("1")}', 'Y', 1, 0, '')")
         Dim us = LogIn("admin", "results")
@@ -317,8 +318,8 @@ Public Class SitePages16Tests
         Dim grid = Regex.Match(html, "id=""[^""]*_sel"" name=""([^""]+)""").Groups(1).Value
         html = Post(page, html, New Dictionary(Of String, String) From {{"__EVENTTARGET", bar(1).Value}, {"__EVENTARGUMENT", bar(2).Value}, {grid, "1"}}).Content.ReadAsStringAsync().Result
         Assert.Contains("window.open('./BelnoRen/SV_View2.aspx?UserString=", html)
-        Assert.Contains(", " & second, [Get]("BelnoRen/SV_View2.aspx?UserString=" & us))
         Assert.NotEqual("", second)
+        Assert.Contains(", " & second, [Get]("BelnoRen/SV_View2.aspx?UserString=" & us))
     End Sub
 
     <Fact>
