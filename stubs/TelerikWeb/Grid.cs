@@ -691,13 +691,13 @@ namespace Telerik.Web.UI
             if (item != null) HandleCommand(new GridCommandEventArgs(item, this, new CommandEventArgs("RowClick", i.ToString())));
         }
 
-        // Client row selection: a click marks the row and stores the selected item indexes in a hidden field named
+        // Client row selection: a click marks the row (a Ctrl+click adds it, with multi-row selection) and stores the selected item indexes in a hidden field named
         // after the grid, read back on postback; a double click calls ClientEvents.OnRowDblClick with the row's data keys.
         internal void AddRowScript(GridDataItem item, string[] keys)
         {
             foreach (var k in keys) item.Attributes["data-key-" + k] = Convert.ToString(DataBinder.Eval(item.DataItem, k));
             var ev = ClientSettings.ClientEvents;
-            string call = "radGridSelect(this,'" + ClientID + "'," + item.ItemIndex + "," + (AllowMultiRowSelection ? "true" : "false") + ",'" + ev.OnRowSelected + "');";
+            string call = "radGridSelect(this,'" + ClientID + "'," + item.ItemIndex + "," + (AllowMultiRowSelection ? "event.ctrlKey" : "false") + ",'" + ev.OnRowSelected + "');";
             if (ClientSettings.Selecting.AllowRowSelect) item.Attributes["onclick"] = call;
             if (ClientSettings.EnablePostBackOnRowClick) item.Attributes["onclick"] = call + Page.ClientScript.GetPostBackEventReference(this, "RowClick:" + item.ItemIndex);
             if (!string.IsNullOrEmpty(ev.OnRowDblClick)) item.Attributes["ondblclick"] = "if(typeof " + ev.OnRowDblClick + "==='function')" + ev.OnRowDblClick + "(this,radGridArgs(this));";
