@@ -1726,7 +1726,6 @@ ALTER TABLE Results_SalesOrdersDetail ALTER COLUMN QtyInvoiced SET DEFAULT 0;
 -- 028_Results home page (HomeEditForm.LoadDataCenters, HomePageForm.LoadDataCenterGrid): the data centres that OpenDataCenter opens, each
 -- with its table number (the screen of its saved searches), the main table and key that the count reads, its reports module and the
 -- amounts that a calculation may take (DCFields, FIELD^Label|...); SetCustomScreenNumberVariables renumbers 1, 4, 5, 7, 12 and 13.
-ALTER TABLE Lookup_DataCenters ADD COLUMN IF NOT EXISTS DCFields VarChar(1000), ADD COLUMN IF NOT EXISTS DCSortOrder Int;
 DELETE FROM Lookup_DataCenters WHERE DataCenterID BETWEEN 1 AND 15;
 INSERT INTO Lookup_DataCenters (DataCenterID, DCName, DCScreenNumber, DCReportModule, DCMainTable, DCUniqueField, DCFields, DCSortOrder) VALUES
 (1, 'Contacts', 27, 'CONTACTS', 'Results_Contacts', 'ContactID', NULL, 1),
