@@ -7,7 +7,7 @@ Imports Xunit
 Public Class HomePageTests
     <Fact>
     Public Sub The_home_page_counts_the_users_saved_searches_and_adds_one_from_its_Add_window()
-        Desk.Start()
+        Dim main = Desk.Start()
         Dim Clean As Action = Sub()
                                   Desk.Sql("DELETE FROM Results_HomePages WHERE HPSearchDescr LIKE '%h39'")
                                   Desk.Sql("DELETE FROM QBWhere WHERE QBProperties_RowID IN (9391, 9392)")
@@ -24,6 +24,7 @@ Public Class HomePageTests
         Dim activities = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT DataCenterID FROM Lookup_DataCenters WHERE DCName = 'Activities'", Nothing)(0)("DataCenterID")
         Desk.Sql("INSERT INTO Results_HomePages (HomePageID, HPDataCenterID, HPNamedSearchID, HPSearchDescr, HPSequence, HPAssignedTo, HPShowCount) VALUES (9391, @dc, 9391, 'My activities h39', 1, 'ADMIN', 'Y'), (9392, @dc, 9391, 'Theirs h39', 2, 'OTHER', 'Y')", "@dc", activities)
         Try
+            Desk.Run(Sub() main.Show())   ' the home page is a child of the shown main window
             Desk.Menu("My Home Page")
             Dim home = HomePageForm.GetInstance()
             Dim grid = DirectCast(home.GetType().GetProperty("BaseGridView", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.Instance).GetValue(home), Infragistics.Win.UltraWinGrid.UltraGrid)
@@ -49,7 +50,7 @@ Public Class HomePageTests
             Assert.Contains(Desk.Seen, Function(s) s.Contains("Fields cannot be left blank."))
             Assert.Equal(New String() {"My activities h39=4", "Follow-ups h39=1"}, Listed())
         Finally
-            Desk.CloseAll() : Clean()
+            DataCentreTests.Close(main) : Clean()
         End Try
     End Sub
 End Class
