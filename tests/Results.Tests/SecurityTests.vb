@@ -170,6 +170,9 @@ Public Class SecurityTests
         DatabaseHelper.Command("UPDATE SecUsers SET LoginAllowed = 'Y' WHERE UserID = 'TALLOW'", Nothing)
         Assert.True(Login("TALLOW", "pw"))
         DatabaseHelper.Command("DELETE FROM SecUsers WHERE UserID = 'TALLOW'", Nothing)
+    End Sub
+
+    <Fact>
     Public Sub The_framework_login_shows_the_APIs_text_for_a_wrong_password_and_takes_the_right_one()
         Desk.Start()
         If Program.api Is Nothing Then Desk.Run(Sub()
