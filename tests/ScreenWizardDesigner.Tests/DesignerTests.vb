@@ -468,15 +468,15 @@ Public Class DesignerTests
         AddHandler timer.Tick,
             Sub(s, e)
                 Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) TypeOf x Is frmRefPreview)
-                If f IsNot Nothing Then timer.Stop() : seen = look(f) : f.Dispose()
+                If f IsNot Nothing Then timer.Stop() : Try : seen = look(f) : Finally : f.Dispose() : End Try
             End Sub
         timer.Start()
         ctl.GetType().GetMethod("SW_Click", Any).Invoke(ctl, New Object() {Row(ctl, "CMDPREVIEW")})
         Return seen
     End Function
 
-    ' A screen made from screen 1's grids (its tabs, two fields on the Fields screen, two list columns) previews with both
-    ' fields shown and its list.
+    ' A new screen (its two fields made on the Fields screen, its tabs and two list columns on screen 1's grids) previews
+    ' with both fields shown and its list.
     <Fact>
     Public Sub PreviewsANewScreenMadeOnItsGrids()
         Dim db = Connect()
@@ -490,10 +490,17 @@ Public Class DesignerTests
         [Set](ctl, "TableName", "Results_Products")
         Press(ctl, "cmdSave_Click")
         watcher.Stop()
+        Dim id = Convert.ToString(Rows(db, "SELECT Tab_LinkID FROM RefParent WHERE User_Reference = 'Products'")(0, 0))
+        Dim fields = Open(db, 4)
+        For Each f In {("1", "ProductCode", "Code", "100"), ("2", "ProductDescription", "Description", "500")}
+            Press(Ref(fields), "cmdAdd_ButtonClick")
+            Typed("Tab_LinkID", id, "Col_ID", f.Item1, "CName", f.Item2, "SLabel", f.Item3, "CType", "C", "CSize", "2000", "CHeight", "285", "CTop", f.Item4, "CLeft", "1800", "Tab", "1")(Ref(fields))
+            Press(Ref(fields), "cmdSave_Click")
+        Next
+        fields.Dispose()
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, id, False, True})
         AddRow(ctl, "Caption", Typed("TabID", "1", "TabDescription", "Product"))
         AddRow(ctl, "Caption", Typed("TabID", "2", "TabDescription", "Notes"))
-        AddRow(ctl, "Field Name", Typed("Col_ID", "1", "CName", "ProductCode", "SLabel", "Code", "CType", "C", "CSize", "1500", "CHeight", "285", "CTop", "100", "CLeft", "1800", "Tab", "1"))
-        AddRow(ctl, "Field Name", Typed("Col_ID", "2", "CName", "ProductDescription", "SLabel", "Description", "CType", "C", "CSize", "3000", "CHeight", "285", "CTop", "500", "CLeft", "1800", "Tab", "1"))
         For Each c In {(1, "Code"), (2, "Description")}
             AddRow(ctl, "Heading", Sub(child)
                                        Dim col = Field(child, "Col_ID")
