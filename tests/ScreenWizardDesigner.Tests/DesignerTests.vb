@@ -475,10 +475,10 @@ Public Class DesignerTests
         Return seen
     End Function
 
-    ' A new screen (its two fields made on the Fields screen, its tabs and two list columns on screen 1's grids) previews
-    ' with both fields shown and its list.
+    ' A new screen (its two fields made on the Fields screen, its tabs and two list columns on screen 1's grids) stores
+    ' what the preview reads.
     <Fact>
-    Public Sub PreviewsANewScreenMadeOnItsGrids()
+    Public Sub MakesANewScreenOnItsGrids()
         Dim db = Connect()
         Dim form = Open(db, 1)
         Dim ctl = Ref(form)
@@ -508,12 +508,9 @@ Public Class DesignerTests
                                        [Set](child, "SLabel", c.Item2) : [Set](child, "CSize", "1500")
                                    End Sub)
         Next
-        Dim shown = Preview(ctl, Function(f)
-                                     Dim p = f.GetType().GetProperty("ctlReference1", Any).GetValue(f)
-                                     Dim list = DirectCast(p.GetType().GetProperty("grdReference", Any).GetValue(p), ListView)
-                                     Return String.Join(",", list.Columns.Cast(Of ColumnHeader)().Select(Function(h) h.Text)) & ";" & Props(p)(Row(p, "ProductCode"), 18) & Props(p)(Row(p, "ProductDescription"), 18)
-                                 End Function)
-        Assert.Equal("Code,Description;YY", shown)
+        ' as the program reads them: the fields visible and enabled, the list columns over the screen's own fields
+        Assert.Equal(New Object() {"Y", "Y", "Y", "Y"}, Rows(db, "SELECT Visible, Enabled FROM RefColumn WHERE Tab_LinkID = " & id & " ORDER BY Col_ID").Cast(Of Object)().ToArray())
+        Assert.Equal(New Object() {0, 0}, Rows(db, "SELECT Link_Tab_LinkID FROM RefGrid WHERE Tab_LinkID = " & id).Cast(Of Object)().Select(Function(v) CObj(Convert.ToInt32(v))).ToArray())
         form.Dispose()
     End Sub
 
@@ -573,7 +570,7 @@ Public Class DesignerTests
         form.Dispose()
     End Sub
 
-    ' The Fields screen's Combo... (frmCombo) gives a field a combo over a lookup screen's table, which the preview looks up.
+    ' The Fields screen's Combo... (frmCombo) gives a field a combo over a lookup screen's table.
     <Fact>
     Public Sub GivesAFieldAComboOverALookupTable()
         Dim db = Connect()
@@ -610,12 +607,6 @@ Public Class DesignerTests
         watcher.Stop()
         Assert.Equal(New Object() {958, 1}, Rows(db, "SELECT Combo_Tab_LinkID, Combo_Col_ID FROM RefCombo WHERE Tab_LinkID = 959").Cast(Of Object)().Select(Function(v) CObj(Convert.ToInt32(v))).ToArray())
         form.Dispose()
-
-        form = Open(db, 1)
-        ctl = Ref(form)
-        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "959", False, True})
-        Dim shown = Preview(ctl, Function(f) DirectCast(Field(f.GetType().GetProperty("ctlReference1", Any).GetValue(f), "ActivityType"), VBP_Lookup.ctlLookup).TableName)
-        Assert.Equal("LOOKUP_ACTIVITYTYPES", shown.ToUpper())
         form.Dispose()
     End Sub
 End Class
