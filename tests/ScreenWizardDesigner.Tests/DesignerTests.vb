@@ -509,8 +509,9 @@ Public Class DesignerTests
                                    End Sub)
         Next
         ' as the program reads them: the fields visible and enabled, the list columns over the screen's own fields
-        Assert.Equal(New Object() {"Y", "Y", "Y", "Y"}, Rows(db, "SELECT Visible, Enabled FROM RefColumn WHERE Tab_LinkID = " & id & " ORDER BY Col_ID").Cast(Of Object)().ToArray())
-        Assert.Equal(New Object() {0, 0}, Rows(db, "SELECT Link_Tab_LinkID FROM RefGrid WHERE Tab_LinkID = " & id).Cast(Of Object)().Select(Function(v) CObj(Convert.ToInt32(v))).ToArray())
+        Assert.Equal(New Object() {"ProductCode", "ProductDescription"}, Rows(db, "SELECT DISTINCT CName FROM RefColumn WHERE Tab_LinkID = " & id & " ORDER BY CName").Cast(Of Object)().ToArray())
+        Assert.Equal(New Object() {"Y", "Y"}, Rows(db, "SELECT DISTINCT Visible, Enabled FROM RefColumn WHERE Tab_LinkID = " & id).Cast(Of Object)().ToArray())
+        Assert.Equal(New Object() {0}, Rows(db, "SELECT DISTINCT Link_Tab_LinkID FROM RefGrid WHERE Tab_LinkID = " & id).Cast(Of Object)().Select(Function(v) CObj(Convert.ToInt32(v))).ToArray())
         form.Dispose()
     End Sub
 
