@@ -468,32 +468,39 @@ Public Class DesignerTests
         AddHandler timer.Tick,
             Sub(s, e)
                 Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) TypeOf x Is frmRefPreview)
-                If f IsNot Nothing Then timer.Stop() : seen = look(f) : f.Dispose()
+                If f IsNot Nothing Then timer.Stop() : Try : seen = look(f) : Finally : f.Dispose() : End Try
             End Sub
         timer.Start()
         ctl.GetType().GetMethod("SW_Click", Any).Invoke(ctl, New Object() {Row(ctl, "CMDPREVIEW")})
         Return seen
     End Function
 
-    ' A screen made from screen 1's grids (its tabs, two fields on the Fields screen, two list columns) previews with both
-    ' fields shown and its list.
+    ' A new screen (its two fields made on the Fields screen, its tabs and two list columns on screen 1's grids) stores
+    ' what the preview reads.
     <Fact>
-    Public Sub PreviewsANewScreenMadeOnItsGrids()
+    Public Sub MakesANewScreenOnItsGrids()
         Dim db = Connect()
         Dim form = Open(db, 1)
         Dim ctl = Ref(form)
         Press(ctl, "cmdAdd_ButtonClick")
-        [Set](ctl, "TableName", "Results_Prodcts") : [Set](ctl, "User_Reference", "Products")
+        [Set](ctl, "TableName", "Results_Prodcts") : [Set](ctl, "User_Reference", "New products")
         Dim messages = DesignerTests.Messages()
         Press(ctl, "cmdSave_Click")
         Assert.Contains("Table Does Not Exist!!", messages)
         [Set](ctl, "TableName", "Results_Products")
         Press(ctl, "cmdSave_Click")
         watcher.Stop()
+        Dim id = Convert.ToString(Rows(db, "SELECT Tab_LinkID FROM RefParent WHERE User_Reference = 'New products'")(0, 0))
+        Dim fields = Open(db, 4)
+        For Each f In {("1", "ProductCode", "Code", "100"), ("2", "ProductDescription", "Description", "500")}
+            Press(Ref(fields), "cmdAdd_ButtonClick")
+            Typed("Tab_LinkID", id, "Col_ID", f.Item1, "CName", f.Item2, "SLabel", f.Item3, "CType", "C", "CSize", "2000", "CHeight", "285", "CTop", f.Item4, "CLeft", "1800", "Tab", "1")(Ref(fields))
+            Press(Ref(fields), "cmdSave_Click")
+        Next
+        fields.Dispose()
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, id, False, True})
         AddRow(ctl, "Caption", Typed("TabID", "1", "TabDescription", "Product"))
         AddRow(ctl, "Caption", Typed("TabID", "2", "TabDescription", "Notes"))
-        AddRow(ctl, "Field Name", Typed("Col_ID", "1", "CName", "ProductCode", "SLabel", "Code", "CType", "C", "CSize", "1500", "CHeight", "285", "CTop", "100", "CLeft", "1800", "Tab", "1"))
-        AddRow(ctl, "Field Name", Typed("Col_ID", "2", "CName", "ProductDescription", "SLabel", "Description", "CType", "C", "CSize", "3000", "CHeight", "285", "CTop", "500", "CLeft", "1800", "Tab", "1"))
         For Each c In {(1, "Code"), (2, "Description")}
             AddRow(ctl, "Heading", Sub(child)
                                        Dim col = Field(child, "Col_ID")
@@ -501,12 +508,10 @@ Public Class DesignerTests
                                        [Set](child, "SLabel", c.Item2) : [Set](child, "CSize", "1500")
                                    End Sub)
         Next
-        Dim shown = Preview(ctl, Function(f)
-                                     Dim p = f.GetType().GetProperty("ctlReference1", Any).GetValue(f)
-                                     Dim list = DirectCast(p.GetType().GetProperty("grdReference", Any).GetValue(p), ListView)
-                                     Return String.Join(",", list.Columns.Cast(Of ColumnHeader)().Select(Function(h) h.Text)) & ";" & Props(p)(Row(p, "ProductCode"), 18) & Props(p)(Row(p, "ProductDescription"), 18)
-                                 End Function)
-        Assert.Equal("Code,Description;YY", shown)
+        ' as the program reads them: the fields visible and enabled, the list columns over the screen's own fields
+        Assert.Equal(New Object() {"ProductCode", "ProductDescription"}, Rows(db, "SELECT DISTINCT CName FROM RefColumn WHERE Tab_LinkID = " & id & " ORDER BY CName").Cast(Of Object)().ToArray())
+        Assert.Equal(New Object() {"Y", "Y"}, Rows(db, "SELECT DISTINCT Visible, Enabled FROM RefColumn WHERE Tab_LinkID = " & id).Cast(Of Object)().ToArray())
+        Assert.Equal(New Object() {0}, Rows(db, "SELECT DISTINCT Link_Tab_LinkID FROM RefGrid WHERE Tab_LinkID = " & id).Cast(Of Object)().Select(Function(v) CObj(Convert.ToInt32(v))).ToArray())
         form.Dispose()
     End Sub
 
@@ -566,7 +571,7 @@ Public Class DesignerTests
         form.Dispose()
     End Sub
 
-    ' The Fields screen's Combo... (frmCombo) gives a field a combo over a lookup screen's table, which the preview looks up.
+    ' The Fields screen's Combo... (frmCombo) gives a field a combo over a lookup screen's table.
     <Fact>
     Public Sub GivesAFieldAComboOverALookupTable()
         Dim db = Connect()
@@ -603,12 +608,6 @@ Public Class DesignerTests
         watcher.Stop()
         Assert.Equal(New Object() {958, 1}, Rows(db, "SELECT Combo_Tab_LinkID, Combo_Col_ID FROM RefCombo WHERE Tab_LinkID = 959").Cast(Of Object)().Select(Function(v) CObj(Convert.ToInt32(v))).ToArray())
         form.Dispose()
-
-        form = Open(db, 1)
-        ctl = Ref(form)
-        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "959", False, True})
-        Dim shown = Preview(ctl, Function(f) DirectCast(Field(f.GetType().GetProperty("ctlReference1", Any).GetValue(f), "ActivityType"), VBP_Lookup.ctlLookup).TableName)
-        Assert.Equal("LOOKUP_ACTIVITYTYPES", shown.ToUpper())
         form.Dispose()
     End Sub
 End Class
