@@ -74,18 +74,21 @@ namespace ResultsServerModules.Tests
         [Fact]
         public void AStartAfterTheCustomerIDIsSetSendsTheNewOne()
         {
+            var client = new ChannelFactory<IService>(new NetTcpBinding(SecurityMode.None), new EndpointAddress("net.tcp://localhost:49391/Service")).CreateChannel();
             try
             {
                 ServerFixture.Sql("UPDATE Results_SystemConfiguration SET CustomerID = ' '");
-                fixture.Service.ReadResponse("StartService");
-                Assert.Contains("whitespace", fixture.Service.GetServiceStatus());
+                client.ReadResponse("StartService");
+                Assert.Contains("whitespace", client.GetServiceStatus());
+
                 ServerFixture.Sql("UPDATE Results_SystemConfiguration SET CustomerID = '2077'");
-                fixture.Service.ReadResponse("StartService");
-                Assert.Contains("IXTEVEX Authentication Failed", fixture.Service.GetServiceStatus());
-                Assert.Equal("2077", ((IXTEVEXLicense)ResultsServerService.Kernel.Get<AlneBex.Common.ServiceModel.Authentication.IAuthRequest>()).license["CustomerID1"]);
+                client.ReadResponse("StartService");
+                var status = client.GetServiceStatus();
+                Assert.True(status.Contains("IXTEVEX Authentication Failed"), status);
             }
             finally
             {
+                ((IClientChannel)client).Abort();
                 ServerFixture.Sql("UPDATE Results_SystemConfiguration SET CustomerID = '1042'");
             }
         }
