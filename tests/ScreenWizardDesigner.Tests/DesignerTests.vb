@@ -476,9 +476,9 @@ Public Class DesignerTests
     End Function
 
     ' A new screen (its two fields made on the Fields screen, its tabs and two list columns on screen 1's grids) stores
-    ' what the preview reads.
+    ' what the program reads, and previews with both fields shown and its list.
     <Fact>
-    Public Sub MakesANewScreenOnItsGrids()
+    Public Sub PreviewsANewScreenMadeOnItsGrids()
         Dim db = Connect()
         Dim form = Open(db, 1)
         Dim ctl = Ref(form)
@@ -512,6 +512,12 @@ Public Class DesignerTests
         Assert.Equal(New Object() {"ProductCode", "ProductDescription"}, Rows(db, "SELECT DISTINCT CName FROM RefColumn WHERE Tab_LinkID = " & id & " ORDER BY CName").Cast(Of Object)().ToArray())
         Assert.Equal(New Object() {"Y", "Y"}, Rows(db, "SELECT DISTINCT Visible, Enabled FROM RefColumn WHERE Tab_LinkID = " & id).Cast(Of Object)().ToArray())
         Assert.Equal(New Object() {0}, Rows(db, "SELECT DISTINCT Link_Tab_LinkID FROM RefGrid WHERE Tab_LinkID = " & id).Cast(Of Object)().Select(Function(v) CObj(Convert.ToInt32(v))).ToArray())
+        Dim shown = Preview(ctl, Function(f)
+                                     Dim p = f.GetType().GetProperty("ctlReference1", Any).GetValue(f)
+                                     Dim list = DirectCast(p.GetType().GetProperty("grdReference", Any).GetValue(p), ListView)
+                                     Return String.Join(",", list.Columns.Cast(Of ColumnHeader)().Select(Function(h) h.Text)) & ";" & Props(p)(Row(p, "ProductCode"), 18) & Props(p)(Row(p, "ProductDescription"), 18)
+                                 End Function)
+        Assert.Equal("Sys Row ID,Code,Description;YY", shown)   ' (the list's key column first)
         form.Dispose()
     End Sub
 
