@@ -577,7 +577,7 @@ Public Class DesignerTests
         form.Dispose()
     End Sub
 
-    ' The Fields screen's Combo... (frmCombo) gives a field a combo over a lookup screen's table.
+    ' The Fields screen's Combo... (frmCombo) gives a field a combo over a lookup screen's table, which the preview looks up.
     <Fact>
     Public Sub GivesAFieldAComboOverALookupTable()
         Dim db = Connect()
@@ -613,6 +613,13 @@ Public Class DesignerTests
         ctl.GetType().GetMethod("SW_Click", Any).Invoke(ctl, New Object() {Row(ctl, "cmdComboBox")})
         watcher.Stop()
         Assert.Equal(New Object() {958, 1}, Rows(db, "SELECT Combo_Tab_LinkID, Combo_Col_ID FROM RefCombo WHERE Tab_LinkID = 959").Cast(Of Object)().Select(Function(v) CObj(Convert.ToInt32(v))).ToArray())
+        form.Dispose()
+
+        form = Open(db, 1)
+        ctl = Ref(form)
+        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, "959", False, True})
+        Dim shown = Preview(ctl, Function(f) DirectCast(Field(f.GetType().GetProperty("ctlReference1", Any).GetValue(f), "ActivityType"), VBP_Lookup.ctlLookup).TableName)
+        Assert.Equal("LOOKUP_ACTIVITYTYPES", shown.ToUpper())
         form.Dispose()
         form.Dispose()
     End Sub
