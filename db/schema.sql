@@ -1861,8 +1861,9 @@ UPDATE SeqNumbers SET UserNbr = 1, SecGroups = 2;
 
 -- 040_ScreenWizard (the designer's screens in swref): what they store for a new field or list column is what TorviLin
 -- reads back: a field made on Fields (4) is visible and enabled (ctlReference.SetupControls shows only Visible/Enabled
--- 'Y'), and a list column made on List Columns (5) shows the screen's own field (SetupGrid reads Link_Tab_LinkID = 0;
+-- 'Y'; UDF Columns (6), which holds no such field, stores the columns' default 'Y'), and a list column made on List Columns (5) shows the screen's own field (SetupGrid reads Link_Tab_LinkID = 0;
 -- DefNull keeps the 0).
+ALTER TABLE RefColumn ALTER COLUMN Visible SET DEFAULT 'Y', ALTER COLUMN Enabled SET DEFAULT 'Y';
 DELETE FROM swref.RefColumn WHERE Tab_LinkID = 5 AND Col_ID = 11;
 UPDATE swref.RefColumn SET CDefVal = 'Y' WHERE Tab_LinkID = 4 AND CName IN ('Visible', 'Enabled');
 INSERT INTO swref.RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, Description, CType, CTop, CLeft, CSize, CHeight, Tab, TabIndex, Reference, Visible, Enabled, CReq, CDefVal, DefNull) VALUES (5, 11, 511, 'Link_Tab_LinkID', 'Link Screen', 'Link Screen', 'N', 2900, 1800, 800, 285, 1, 11, 'N', 'N', 'Y', 'N', '0', 'Y');

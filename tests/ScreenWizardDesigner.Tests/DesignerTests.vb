@@ -387,6 +387,7 @@ Public Class DesignerTests
                                           Press(child, "cmdSave_Click")
                                       End Sub)
         Assert.Equal(New String() {"2:MoreTabs=Extra|Other", "3:Notes=Notes"}, Stored())
+        Assert.Equal(New Object() {"Y", "Y"}, Rows(db, "SELECT Visible, Enabled FROM RefColumn WHERE Tab_LinkID = 954 AND Col_ID = 3").Cast(Of Object)().ToArray())
 
         grid.CurrentCell = grid.Rows(1).Cells(1)
         WhileChild(Sub() Menu("Open"), Sub(child)
