@@ -44,7 +44,9 @@ namespace QBXMLRP2Lib
         public string ProcessRequest(string ticket, string inputRequest)
         {
             var rs = new XElement("QBXMLMsgsRs");
-            var msgs = XDocument.Parse(inputRequest).Descendants("QBXMLMsgsRq").FirstOrDefault();
+            var doc = XDocument.Parse(inputRequest);
+            doc.DescendantNodes().OfType<XComment>().Remove();   // a request's comments are not part of what QuickBooks keeps
+            var msgs = doc.Descendants("QBXMLMsgsRq").FirstOrDefault();
             foreach (var rq in msgs?.Elements() ?? Enumerable.Empty<XElement>())
             {
                 var rqName = rq.Name.LocalName; if (!rqName.EndsWith("Rq")) continue;
