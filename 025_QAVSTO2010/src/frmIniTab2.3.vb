@@ -437,8 +437,8 @@ if1:
         oDlg.ShowDialog()
         ' The dialog result is not read. After a cancel, FileName keeps its preset, which here is
         ' the box's own text, so that text is written back unchanged. A name without a backslash
-        ' leaves the box as it was.
-        If InStr(1, oDlg.FileName, "\", CompareMethod.Text) = 0 Then Exit Sub
+        ' or the platform's directory separator leaves the box as it was.
+        If InStr(1, oDlg.FileName, "\", CompareMethod.Text) = 0 AndAlso InStr(1, oDlg.FileName, IO.Path.DirectorySeparatorChar, CompareMethod.Text) = 0 Then Exit Sub
 
         oTxt.Text = oDlg.FileName
         MyDoEvents()
@@ -475,9 +475,9 @@ if1:
         oDlg.ShowReadOnly = False
         oDlg.ShowDialog()
 if2:
-        ' The preset name has no backslash, so a cancelled dialog exits here and the path box
-        ' keeps its value.
-        If InStr(1, oDlg.FileName, "\", CompareMethod.Text) = 0 Then Exit Sub
+        ' The preset name has no backslash or directory separator, so a cancelled dialog exits
+        ' here and the path box keeps its value.
+        If InStr(1, oDlg.FileName, "\", CompareMethod.Text) = 0 AndAlso InStr(1, oDlg.FileName, IO.Path.DirectorySeparatorChar, CompareMethod.Text) = 0 Then Exit Sub
 
         txtResultsExe.Text = oDlg.FileName
         Application.DoEvents()
@@ -513,9 +513,9 @@ if1:
         oDlg.ShowReadOnly = False
         oDlg.ShowDialog()
 if2:
-        ' The preset name has no backslash, so a cancelled dialog exits here and the path box
-        ' keeps its value.
-        If InStr(1, oDlg.FileName, "\", CompareMethod.Text) = 0 Then Exit Sub
+        ' The preset name has no backslash or directory separator, so a cancelled dialog exits
+        ' here and the path box keeps its value.
+        If InStr(1, oDlg.FileName, "\", CompareMethod.Text) = 0 AndAlso InStr(1, oDlg.FileName, IO.Path.DirectorySeparatorChar, CompareMethod.Text) = 0 Then Exit Sub
 
         txtResultsWebExe.Text = oDlg.FileName
         Application.DoEvents()

@@ -249,6 +249,45 @@ Public Class AddInTests
     End Sub
 
     <Fact>
+    Public Sub SettingsBrowseTakesTheFilesPickedInTheFileDialog()
+        Settings()
+        Dim ini = Dir & "/Results.INI", exe = Dir & "/QuickAdd.exe"
+        File.WriteAllText(ini, "") : File.WriteAllText(exe, "")
+        ' Each step: a button of the form, then the names typed in the file dialog it opens and Open; an empty name is Cancel.
+        Dim steps = New Queue(Of String)({"cmdBrowseIni|" & Dir & "/none.ini|" & ini, "cmdBrowseExe|" & exe, "cmdBrowseWExe|" & exe, "cmdBrowseExe|", "cmdSave"})
+        Dim typed = New Queue(Of String)(), busy = False
+        Dim shown = Dialogs(Sub() Home.Press("ConfigButton"),
+            Function(f)
+                If f.Text.StartsWith("Select/Identify") Then
+                    If typed.Count = 0 Then Return True
+                    Dim name = typed.Dequeue()
+                    If name = "" Then Click(DirectCast(f.CancelButton, Button)) : Return True
+                    f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = name
+                    Click(DirectCast(f.AcceptButton, Button))
+                    Return True
+                End If
+                If Not TypeOf f Is QA_VSTO_2010.frmIniTab2 Then Return False
+                If busy Then Return True
+                If steps.Count = 0 Then f.Close() : Return True
+                Dim s = steps.Dequeue().Split("|"c)
+                typed = New Queue(Of String)(s.Skip(1))
+                busy = True
+                Click(DirectCast(f.GetType().GetProperty(s(0)).GetValue(f), Button))
+                busy = False
+                Return True
+            End Function)
+        Assert.Equal(New String() {"Open | """ & Dir & "/none.ini"" does not exist. Please verify that you have entered the correct file name.", "Results QuickAdd | Settings saved!"}, shown)
+        Dim boxes As String() = Nothing
+        Dialogs(Sub() Home.Press("ConfigButton"),
+            Function(f)
+                Dim form = TryCast(f, QA_VSTO_2010.frmIniTab2)
+                If form IsNot Nothing Then boxes = {form.txtResultsIni.Text, form.txtResultsExe.Text, form.txtResultsWebExe.Text} : f.Close()
+                Return form IsNot Nothing
+            End Function)
+        Assert.Equal({ini, exe, exe}, boxes)
+    End Sub
+
+    <Fact>
     Public Sub RefusedSelectionsShowTheirMessageAndStartNothing()
         Settings("OutputTo=1")
         App.ActiveExplorer().ClearSelection()
