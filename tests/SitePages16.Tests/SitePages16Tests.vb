@@ -90,6 +90,17 @@ Public Class SitePages16Tests
         Return Regex.Unescape(http.PostAsync(site.Url & page, New StringContent(json, Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result)
     End Function
 
+    ' Runs tests/browser.js on a page of the site, its steps on standard input; the steps' answer (the last line, JSON).
+    Private Function Browse(page As String, steps As String) As String
+        Dim script = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../browser.js"))
+        Using p = Process.Start(New ProcessStartInfo("node", $"""{script}"" ""{site.Url}{page}""") With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+            p.StandardInput.Write(steps) : p.StandardInput.Close()
+            Dim lines = p.StandardOutput.ReadToEnd().Trim().Split(ControlChars.Lf)
+            p.WaitForExit()
+            Return lines.Last()
+        End Using
+    End Function
+
     <Fact>
     Public Sub PortalEntryLogsAPortalContactInAndRoutesToItsPortal()
         Sql("INSERT INTO Results_Contacts (ContactID, FirstName, LastName, DisplayName, PortalLoginUserName, PortalLoginPassword) VALUES (5, 'Ann', 'Lee', 'Lee, Ann', 'ann', 'pw')")
@@ -183,16 +194,23 @@ Public Class SitePages16Tests
     <Fact>
     Public Sub FindAChurchListsTheStatesAndTheChurchesOfAState()
         Sql("DELETE FROM Lookup_States", "INSERT INTO Lookup_States (Code, Description) VALUES ('TX', 'Texas'), ('OH', 'Ohio')",
-            "INSERT INTO Results_Contacts (ContactID, CompanyName, ContactType, City, State, ZipCode) VALUES (11, 'First Church', 'C-CH', 'Austin', 'TX', '73301'), (12, 'Ohio Church', 'C-CH', 'Akron', 'OH', '44301'), (13, 'A Shop', 'CUST', 'Austin', 'TX', '73301')",
-            "INSERT INTO Results_ContactAssociates (AssociateID, ContactID, AssociateType, City, State, ZipCode) VALUES (1, 12, 'CHURCH-LOC', 'Dallas', 'TX', '75201')")
-        Assert.Matches("<code>OH</code>.*<description>Ohio</description>.*<code>TX</code>", PageMethod("FindAChurch.aspx/GetFormData", "{}").Replace(vbLf, ""))
-        Dim churches = PageMethod("FindAChurch.aspx/GetChurchSearchResults", "{""city"":"""",""state"":""TX"",""zipcode"":""""}")
-        Assert.Contains("Count=""2""", churches)
-        Assert.Contains("First Church", churches)
-        Assert.Contains("Ohio Church", churches)
-        Assert.DoesNotContain("A Shop", churches)
-        Assert.Contains("First Church", PageMethod("FindAChurchHQ.aspx/GetChurchSearchResults", "{""city"":""Austin"",""state"":""unselected"",""zipcode"":""""}"))
-        Assert.Contains("<CompanyName>First Church</CompanyName>", PageMethod("ChurchDetails.aspx/GetChurchDetails", "{""userString"":"""",""contactID"":""11""}"))
+            "INSERT INTO Results_Contacts (ContactID, CompanyName, DisplayName, ContactType, City, State, ZipCode, CityStateZip) VALUES (11, 'Grace Chapel', 'Grace Chapel', 'C-CH', 'Austin', 'TX', '73301', 'Austin, TX 73301'), " &
+            "(12, 'Hope Church', 'Hope Church', 'C-CH', 'Akron', 'OH', '44301', 'Akron, OH 44301'), (13, 'A Shop', 'A Shop', 'CUST', 'Austin', 'TX', '73301', 'Austin, TX 73301')",
+            "INSERT INTO Results_ContactAssociates (AssociateID, ContactID, AssociateType, City, State, ZipCode, CityStateZip) VALUES (1, 12, 'CHURCH-LOC', 'Dallas', 'TX', '75201', 'Dallas, TX 75201')",
+            $"UPDATE Results_SystemConfiguration SET LIC_Serial = '{Utility.xx_crypt("27683")}'") ' the page is DORLEDEX's
+        Try
+            ' Search with no state chosen, then Texas picked in the list.
+            Assert.Equal("{""states"":[""(choose a state)"",""Ohio"",""Texas""],""refused"":[""Please enter a state and city to search within.""],""listed"":[""Grace Chapel, Austin, TX 73301"",""Hope Church, Dallas, TX 75201""]}",
+                Browse("FindAChurch.aspx", "const s = document.getElementById('state'), listed = () => [...document.querySelectorAll('#results div')].map(d => d.textContent);
+                    await page.until(() => s.options.length > 1); const states = [...s.options].map(o => o.text);
+                    document.querySelector('button').click(); await page.until(() => page.alerts.length);
+                    s.value = 'TX'; s.dispatchEvent(new window.Event('change')); await page.until(() => listed().length);
+                    return { states, refused: page.alerts, listed: listed(), errors: page.errors.length ? page.errors : undefined };"))
+        Finally
+            Sql("UPDATE Results_SystemConfiguration SET LIC_Serial = NULL")
+        End Try
+        Assert.Contains("Grace Chapel", PageMethod("FindAChurchHQ.aspx/GetChurchSearchResults", "{""city"":""Austin"",""state"":""unselected"",""zipcode"":""""}"))
+        Assert.Contains("<CompanyName>Grace Chapel</CompanyName>", PageMethod("ChurchDetails.aspx/GetChurchDetails", "{""userString"":"""",""contactID"":""11""}"))
     End Sub
 
     <Fact>
