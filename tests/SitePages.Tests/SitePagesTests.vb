@@ -62,7 +62,8 @@ Public Class SitePagesTests
     Implements IClassFixture(Of PagesSite)
 
     ReadOnly site As PagesSite
-    ReadOnly http As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .UseCookies = True}) With {.Timeout = TimeSpan.FromMinutes(3)}
+    ReadOnly cookies As New CookieContainer
+    ReadOnly http As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .UseCookies = True, .CookieContainer = cookies}) With {.Timeout = TimeSpan.FromMinutes(3)}
 
     Public Sub New(site As PagesSite)
         Me.site = site
@@ -742,5 +743,38 @@ Public Class SitePagesTests
             Assert.Contains(typed(2), list)
             Assert.DoesNotContain(typed(3), list)
         Next
+    End Sub
+
+    ' Runs tests/browser.js (jsdom: the page as a browser shows it, its scripts run) on a page of the site with this test's
+    ' cookies and the steps given (a script's body); answers the JSON line it prints last.
+    Private Function Browser(page As String, steps As String) As String
+        Dim root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."))
+        Dim url = site.Url & page
+        Dim p = Process.Start(New ProcessStartInfo("node", $"""{root}/tests/browser.js"" ""{url}"" ""{cookies.GetCookieHeader(New Uri(url))}""") With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+        p.StandardInput.Write(steps) : p.StandardInput.Close()
+        Dim out = p.StandardOutput.ReadToEnd() : p.WaitForExit()
+        Return out.TrimEnd().Split(ControlChars.Lf).Last()
+    End Function
+
+    ' A new activity from the activities data centre's Add: the start date's calendar button shows a month, and the day
+    ' picked fills the date's year, month and day.
+    <Fact>
+    Public Sub ANewActivitysStartDateIsPickedFromItsCalendar()
+        Dim page = "RENVAREL_Activities.aspx?" & UserString("admin", "results")
+        Dim html = [Get](page, "")
+        Dim add = Regex.Match(html, "name=""([^""]*\$cmdNew)""").Groups(1).Value
+        Dim [to] = http.PostAsync(site.Url & page, New FormUrlEncodedContent(AllFields(html, add, "New", add & ".x", "1", add & ".y", "1"))).Result.Headers.Location.OriginalString
+        ' (jsdom lacks a form's named fields, SWMain.SW7Y, which the button's script reads as browsers give them)
+        Dim result = Browser([to].TrimStart("/"c), "
+            const f = document.getElementById('SWMain');
+            for (const e of f.elements) if (e.name && !(e.name in f)) Object.defineProperty(f, e.name, { get: () => f.elements[e.name] });
+            document.getElementById('ADate7').click();
+            const month = [...document.querySelectorAll('table')].pop();
+            const title = month.rows[0].cells[1].textContent;
+            [...month.querySelectorAll('a')].find(a => a.textContent === '17').click();
+            return [title, f.SW7Y.value, f.SW7M.value, f.SW7D.value].join(' ');")
+        Assert.Matches("^""\w+ \d{4} \d{4} \d{1,2} 17""$", result)   ' the month shown, then the year, month and day filled in
+        Dim got = result.Trim(""""c).Split(" "c)
+        Assert.Equal(got(0) & " " & got(1), New DateTime(CInt(got(2)), CInt(got(3)), 1).ToString("MMMM yyyy", Globalization.CultureInfo.InvariantCulture))
     End Sub
 End Class
