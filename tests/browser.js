@@ -1,5 +1,5 @@
 // Test helper: a page of the site as a browser shows it. jsdom (npm, installed by tests/run into out/npm) loads the
-// page with its scripts and the files they load, posts its forms (jsdom only fires the submit), records alert/confirm
+// page with its scripts and the files they load, gives its forms' fields by name, posts its forms (jsdom only fires the submit), records alert/confirm
 // (confirm answers page.confirmAnswer, true unless set), then runs the steps read from standard input as the body of
 // an async function (page, window, document) and prints what they return as JSON on the last line.
 // Usage: node tests/browser.js <url> [cookie header] < steps.js
@@ -39,7 +39,10 @@ class Page {
         w.addEventListener("submit", e => setTimeout(() => { if (!e.defaultPrevented) page.submission = page.submission || { form: e.target, submitter: e.submitter }; }));
       } });
     this.window = this.dom.window; this.document = this.window.document;
-    return new Promise(r => this.window.addEventListener("load", () => setTimeout(r, 50)));
+    // a form's fields by name (form.field), which browsers give and jsdom lacks
+    const named = () => { for (const f of this.document.forms) for (const e of f.elements) if (e.name && !(e.name in f)) Object.defineProperty(f, e.name, { get: () => f.elements[e.name] }); };
+    this.window.addEventListener("DOMContentLoaded", named);
+    return new Promise(r => this.window.addEventListener("load", () => { named(); setTimeout(r, 50); }));
   }
   // Posts the form that the page has submitted (waits up to 5 s for one) and shows the answer.
   async submitted() {

@@ -764,10 +764,8 @@ Public Class SitePagesTests
         Dim html = [Get](page, "")
         Dim add = Regex.Match(html, "name=""([^""]*\$cmdNew)""").Groups(1).Value
         Dim [to] = http.PostAsync(site.Url & page, New FormUrlEncodedContent(AllFields(html, add, "New", add & ".x", "1", add & ".y", "1"))).Result.Headers.Location.OriginalString
-        ' (jsdom lacks a form's named fields, SWMain.SW7Y, which the button's script reads as browsers give them)
         Dim result = Browser([to].TrimStart("/"c), "
             const f = document.getElementById('SWMain');
-            for (const e of f.elements) if (e.name && !(e.name in f)) Object.defineProperty(f, e.name, { get: () => f.elements[e.name] });
             document.getElementById('ADate7').click();
             const month = [...document.querySelectorAll('table')].pop();
             const title = month.rows[0].cells[1].textContent;
