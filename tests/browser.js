@@ -32,6 +32,8 @@ class Page {
     this.submission = null;
     this.dom = new JSDOM(html, { url, cookieJar: this.jar, runScripts: "dangerously", resources: "usable", pretendToBeVisual: true, virtualConsole: vc,
       beforeParse(w) {
+        // a form's fields by name (form.field), which browsers give and jsdom lacks
+        w.addEventListener("DOMContentLoaded", () => { for (const f of w.document.forms) for (const e of f.elements) if (e.name && !(e.name in f)) Object.defineProperty(f, e.name, { get: () => f.elements[e.name] }); });
         w.alert = m => page.alerts.push(String(m));
         w.confirm = m => { page.alerts.push(String(m)); return page.confirmAnswer; };
         w.open = u => { page.opened.push(String(u)); return null; };
@@ -39,10 +41,7 @@ class Page {
         w.addEventListener("submit", e => setTimeout(() => { if (!e.defaultPrevented) page.submission = page.submission || { form: e.target, submitter: e.submitter }; }));
       } });
     this.window = this.dom.window; this.document = this.window.document;
-    // a form's fields by name (form.field), which browsers give and jsdom lacks
-    const named = () => { for (const f of this.document.forms) for (const e of f.elements) if (e.name && !(e.name in f)) Object.defineProperty(f, e.name, { get: () => f.elements[e.name] }); };
-    this.window.addEventListener("DOMContentLoaded", named);
-    return new Promise(r => this.window.addEventListener("load", () => { named(); setTimeout(r, 50); }));
+    return new Promise(r => this.window.addEventListener("load", () => setTimeout(r, 50)));
   }
   // Posts the form that the page has submitted (waits up to 5 s for one) and shows the answer.
   async submitted() {
