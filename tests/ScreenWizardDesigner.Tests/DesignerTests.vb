@@ -43,9 +43,10 @@ Public Class DesignerTests
 
     Private Shared Function Open(db As clsCommonDBLayer, table As Long) As frmRefModal
         Dim form = New frmRefModal With {.intDBType = 2, .objCommonDB = db, .objRefCommonDB = DesignerTests.Db("SWRef"), .TableNumber = table}
+        ' One retrieval holds every field row (the Fields screen lists them all as it opens): db/ also seeds the desktop
+        ' program's record screens (past the default 200).
+        Ref(form).GetType().GetField("MaxRows").SetValue(Ref(form), 10000L)
         form.Init()
-        ' One retrieval holds every field row: db/ also seeds the desktop program's record screens (past the default 200).
-        Ref(form).GetType().GetField("MaxRows").SetValue(Ref(form), 1000L)
         form.Show()
         Application.DoEvents()
         Return form
@@ -476,8 +477,8 @@ Public Class DesignerTests
         Return seen
     End Function
 
-    ' A new screen (its two fields made on the Fields screen, its tabs and two list columns on screen 1's grids) stores
-    ' what the program reads, and previews with both fields shown and its list.
+    ' A new screen (its two fields, tabs and two list columns added on screen 1's grids: FIELDS > Add opens the Fields
+    ' screen on the new field) stores what the program reads, and previews with both fields shown on its tab and its list.
     <Fact>
     Public Sub PreviewsANewScreenMadeOnItsGrids()
         Dim db = Connect()
@@ -492,15 +493,10 @@ Public Class DesignerTests
         Press(ctl, "cmdSave_Click")
         watcher.Stop()
         Dim id = Convert.ToString(Rows(db, "SELECT Tab_LinkID FROM RefParent WHERE User_Reference = 'New products'")(0, 0))
-        Dim fields = Open(db, 4)
         For Each f In {("1", "ProductCode", "Code", "100"), ("2", "ProductDescription", "Description", "500")}
-            Press(Ref(fields), "cmdAdd_ButtonClick")
-            Typed("Tab_LinkID", id, "Col_ID", f.Item1, "CName", f.Item2, "SLabel", f.Item3, "CType", "C", "CSize", "2000", "CHeight", "285", "CTop", f.Item4, "CLeft", "1800", "Tab", "1")(Ref(fields))
-            Press(Ref(fields), "cmdSave_Click")
+            AddRow(ctl, "Field Name", Typed("Col_ID", f.Item1, "CName", f.Item2, "SLabel", f.Item3, "CType", "C", "CSize", "2000", "CHeight", "285", "CTop", f.Item4, "CLeft", "1800", "Tab", "1"))
         Next
-        fields.Dispose()
-        ctl.GetType().GetMethod("FilterReference", Any).Invoke(ctl, New Object() {True, id, False, True})
-        AddRow(ctl, "Caption", Typed("TabID", "1", "TabDescription", "Product"))
+        AddRow(ctl, "Caption", Typed("TabID", "1", "TabDescription", "General"))
         AddRow(ctl, "Caption", Typed("TabID", "2", "TabDescription", "Notes"))
         For Each c In {(1, "Code"), (2, "Description")}
             AddRow(ctl, "Heading", Sub(child)
@@ -516,9 +512,9 @@ Public Class DesignerTests
         Dim shown = Preview(ctl, Function(f)
                                      Dim p = f.GetType().GetProperty("ctlReference1", Any).GetValue(f)
                                      Dim list = DirectCast(p.GetType().GetProperty("grdReference", Any).GetValue(p), ListView)
-                                     Return String.Join(",", list.Columns.Cast(Of ColumnHeader)().Select(Function(h) h.Text)) & ";" & Props(p)(Row(p, "ProductCode"), 18) & Props(p)(Row(p, "ProductDescription"), 18)
+                                     Return String.Join(",", list.Columns.Cast(Of ColumnHeader)().Select(Function(h) h.Text)) & ";" & String.Join(",", {"ProductCode", "ProductDescription"}.Select(Function(n) Props(p)(Row(p, n), 18) & Field(p, n).Parent.Text))
                                  End Function)
-        Assert.Equal("Sys Row ID,Code,Description;YY", shown)   ' (the list's key column first)
+        Assert.Equal("Sys Row ID,Code,Description;YGeneral,YGeneral", shown)   ' (the list's key column first)
         form.Dispose()
     End Sub
 
