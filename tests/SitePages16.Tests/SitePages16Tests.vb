@@ -25,7 +25,6 @@ Public Class Site16
         File.AppendAllText(Path.Combine(dir, "Results.INI"), vbLf & "PORTAL_LOGIN_LanvoDor_ID=lv" & vbLf & "PORTAL_LOGIN_LanvoDor_Password=lvpw" & vbLf)
         Dim ini = Path.Combine(dir, "Results.INI")
         File.WriteAllText(ini, File.ReadAllText(ini).Replace("127.0.0.1,1433", "127.0.0.1," & sql.Port))
-        Directory.CreateDirectory(Path.Combine(dir, "att"))
         Directory.CreateDirectory(Path.Combine(dir, "reports"))
         File.WriteAllText(Path.Combine(dir, "reports", "Contacts.rpt"), "")
         Dim l = New TcpListener(IPAddress.Loopback, 0) : l.Start() : Dim port As Integer = DirectCast(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
@@ -330,7 +329,7 @@ Public Class SitePages16Tests
         form.Add(New ByteArrayContent(Encoding.ASCII.GetBytes("hello")), "MyFile", "note.txt")
         form.Add(New StringContent("Upload"), "cmdUpload")
         Assert.Contains("Your File Uploaded Sucessfully", http.PostAsync(site.Url & page, form).Result.Content.ReadAsStringAsync().Result)
-        Assert.Equal("hello", File.ReadAllText(Path.Combine(site.Dir, "att", "note.txt")))
+        Assert.Equal("hello", File.ReadAllText(Path.Combine(site.Dir, "_Attachments", "note.txt")))
     End Sub
 
     <Fact>
@@ -432,7 +431,7 @@ Public Class SitePages16Tests
     Public Sub ActivityImageViewerShowsTheDocumentsTheClientPortalMayShow()
         Sql("DELETE FROM results_documents", "DELETE FROM Lookup_DocumentTypes", "INSERT INTO Lookup_DocumentTypes (Code, IncludeInClientPortal) VALUES ('PHOTO', 'Y'), ('INTERNAL', 'N')",
             "INSERT INTO results_documents (documentid, location, LocationType, DocumentType, DocumentDate, Description, Private) VALUES " &
-            $"(1, 'http://img.example/a.png', 'W', 'PHOTO', NOW(), 'A', 'N'), (2, '{site.Dir}/att/pics/b.png', 'D', 'PHOTO', NOW(), 'B', 'N'), (3, 'http://img.example/c.png', 'W', 'INTERNAL', NOW(), 'C', 'N'), (4, 'http://img.example/d.png', 'W', 'PHOTO', NOW(), 'D', 'Y')")
+            $"(1, 'http://img.example/a.png', 'W', 'PHOTO', NOW(), 'A', 'N'), (2, '{site.Dir}/_Attachments/pics/b.png', 'D', 'PHOTO', NOW(), 'B', 'N'), (3, 'http://img.example/c.png', 'W', 'INTERNAL', NOW(), 'C', 'N'), (4, 'http://img.example/d.png', 'W', 'PHOTO', NOW(), 'D', 'Y')")
         Dim html = [Get]("ActivityImageViewer.aspx?DocIDs=1,2,3,4&UserString=" & LogIn())
         Assert.Contains("http://img.example/a.png", html)
         Assert.Contains("/_Attachments/pics/b.png", html)

@@ -498,10 +498,14 @@ Public Class SitePagesEventsTests
         Dim invoice = Regex.Match([Call](client, "Mobile/mInvoice.aspx/CreateInvoice", "{""userString"":""" & us & """,""contactID"":21}"), """d"":""(\d+)""").Groups(1).Value
         Dim quote = Regex.Match([Call](client, "Mobile/mQuote.aspx/CreateQuote", "{""userString"":""" & us & """,""contactID"":21}"), """d"":""(\d+)""").Groups(1).Value
         Dim Print = Function(method As String, id As String, report As String) [Call](client, method, "{""userString"":""" & us & """," & id & ",""reportName"":""" & report & """}")
-        Assert.Contains("/_Attachments/I" & invoice & "/Invoice_" & invoice & ".pdf", Print("Mobile/mInvoice.aspx/PrintInvoice", """invoiceID"":" & invoice, "Form.rpt"))
+        Dim link = Regex.Match(Print("Mobile/mInvoice.aspx/PrintInvoice", """invoiceID"":" & invoice, "Form.rpt"), "http[^""]*").Value
+        Assert.EndsWith("/_Attachments/I" & invoice & "/Invoice_" & invoice & ".pdf", link)
+        Dim pdf = http.GetAsync(link).Result ' the link the phone opens serves the PDF written
+        Assert.Equal(HttpStatusCode.OK, pdf.StatusCode)
+        Assert.StartsWith("Form", pdf.Content.ReadAsStringAsync().Result)
         Assert.Contains("/_Attachments/Q" & quote & "/Quote_" & quote & ".pdf", Print("Mobile/mQuote.aspx/PrintQuote", """quoteID"":" & quote, "Form.rpt"))
         Assert.Contains("/_Attachments/A7/Activity_7.pdf", Print("Mobile/mActivity.aspx/PrintReport", """activityID"":7", "Form.rpt"))
-        Assert.True(File.Exists(site.Dir & "/att/A7/Activity_7.pdf"))
+        Assert.True(File.Exists(site.Dir & "/_Attachments/A7/Activity_7.pdf"))
         Assert.Contains("Failed To Get Report For Print.  Report file not found", Print("Mobile/mActivity.aspx/PrintReport", """activityID"":7", "None.rpt"))
         For Each f In Directory.GetFiles(site.Mail) : File.Delete(f) : Next
         Dim Send = Function(method As String, id As String) [Call](client, method, "{""userString"":""" & us & """," & id & ",""reportName"":""Form.rpt"",""emailFrom"":""admin%40example.org""," &
@@ -533,8 +537,8 @@ Public Class SitePagesEventsTests
     <Fact>
     Public Sub MobileActivityDocumentsAreListedWithTheirWebPathsAndDeleted()
         Dim mobile = MobileUserWithAnActivity(), client = mobile.Item1, us = mobile.Item2
-        Dim file = site.Dir & "/att/A7/plan.pdf"
-        Directory.CreateDirectory(site.Dir & "/att/A7") : IO.File.WriteAllText(file, "plan")
+        Dim file = site.Dir & "/_Attachments/A7/plan.pdf"
+        Directory.CreateDirectory(site.Dir & "/_Attachments/A7") : IO.File.WriteAllText(file, "plan")
         Sql("DELETE FROM Results_Documents", "INSERT INTO Results_Documents (DocumentID, ActivityID, DocumentType, Description, Location, LocationType, Private) " &
             $"VALUES (61, 7, 'PDF', 'Plan', '{file}', 'D', 'N'), (62, 7, 'SIGNATURE', 'Signed', 'x', 'D', 'N')")
         Dim docs = [Call](client, "Mobile/mActivity.aspx/GetDocuments", "{""userString"":""" & us & """,""activityID"":7}")
@@ -629,7 +633,7 @@ Public Class SitePagesEventsTests
         Sql("DELETE FROM Results_Documents")
         Dim answer = client.PostAsync(site.Url & "Mobile/FileUploadHandler.ashx", Upload(us, "A", "note.txt")).Result.Content.ReadAsStringAsync().Result
         Assert.Contains("""Location"":""A7/note.txt""", answer)
-        Assert.Equal("hello", File.ReadAllText(site.Dir & "/att/A7/note.txt"))
+        Assert.Equal("hello", File.ReadAllText(site.Dir & "/_Attachments/A7/note.txt"))
         Assert.Equal(Of Object)("A7/note.txt Plan 7 21 ADMIN", Scalar("SELECT CONCAT_WS(' ', d.Location, d.Description, d.ActivityID, d.ContactID, a.UpdatedBy) FROM Results_Documents d JOIN Results_Activities a ON a.ActivityID = d.ActivityID"))
     End Sub
 
