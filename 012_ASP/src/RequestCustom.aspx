@@ -21,6 +21,7 @@
             border: 0;
         }
     </style>
+    <form id="form1" runat="server">
     <telerik:radscriptmanager id="RadScriptManager1" runat="server">
     </telerik:radscriptmanager>
     <p>
@@ -29,6 +30,7 @@
     <telerik:RadButton ID="RadButton1" runat="server" Text="Return To Home Page" Skin="Bootstrap"
         BackColor="LightGray" Height="40px" Width="200px">
     </telerik:RadButton>
+    </form>
     <div id="myiframecontainer">
         <iframe id="myiframe" src="RequestCustomForm.aspx"  onload="scroll(0,0);"></iframe>
     </div>

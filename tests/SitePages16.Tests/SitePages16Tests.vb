@@ -229,6 +229,17 @@ Public Class SitePages16Tests
     End Sub
 
     <Fact>
+    Public Sub RequestCustomShowsItsButtonAndTheRequestFormInItsFrame()
+        Dim page = http.GetAsync(site.Url & "RequestCustom.aspx").Result
+        Assert.Equal(HttpStatusCode.OK, page.StatusCode)
+        Dim html = page.Content.ReadAsStringAsync().Result
+        Assert.Contains("Return To Home Page", html)
+        Dim frame = Regex.Match(html, "<iframe id=""myiframe"" src=""([^""]+)""").Groups(1).Value
+        Assert.Equal("RequestCustomForm.aspx", frame)
+        Assert.Equal(HttpStatusCode.OK, http.GetAsync(site.Url & frame).Result.StatusCode)
+    End Sub
+
+    <Fact>
     Public Sub CRPreviewShowsTheReportWithItsOwnFilter()
         Sql("DELETE FROM Results_Reports", "INSERT INTO Results_Reports (ReportName, ReportFilter) VALUES ('Contacts.rpt', '{Results_Contacts.State} = ''TX''')")
         Dim us = LogIn()
