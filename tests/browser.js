@@ -36,6 +36,8 @@ class Page {
         w.confirm = m => { page.alerts.push(String(m)); return page.confirmAnswer; };
         w.open = u => { page.opened.push(String(u)); return null; };
         w.HTMLFormElement.prototype.submit = function () { page.submission = page.submission || { form: this }; };
+        // the document's named forms (document.SWMain), which browsers have and jsdom lacks
+        w.document.addEventListener("DOMContentLoaded", () => { for (const f of w.document.forms) if (f.name && !(f.name in w.document)) Object.defineProperty(w.document, f.name, { value: f, configurable: true }); });
         w.addEventListener("submit", e => setTimeout(() => { if (!e.defaultPrevented) page.submission = page.submission || { form: e.target, submitter: e.submitter }; }));
       } });
     this.window = this.dom.window; this.document = this.window.document;

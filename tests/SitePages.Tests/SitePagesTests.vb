@@ -62,7 +62,8 @@ Public Class SitePagesTests
     Implements IClassFixture(Of PagesSite)
 
     ReadOnly site As PagesSite
-    ReadOnly http As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .UseCookies = True}) With {.Timeout = TimeSpan.FromMinutes(3)}
+    ReadOnly cookies As New CookieContainer
+    ReadOnly http As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .UseCookies = True, .CookieContainer = cookies}) With {.Timeout = TimeSpan.FromMinutes(3)}
 
     Public Sub New(site As PagesSite)
         Me.site = site
@@ -725,6 +726,34 @@ Public Class SitePagesTests
         Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
             db.Open()
             Assert.Equal(Of Object)(expected, New OdbcCommand(check, db).ExecuteScalar())
+        End Using
+    End Sub
+
+    ' A page in a browser (tests/browser.js, with this session's cookies), running the steps given; answers what they return (JSON).
+    Private Function Browser(page As String, steps As String) As String
+        Dim root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."))
+        Dim p = Process.Start(New ProcessStartInfo("node", $"""{root}/tests/browser.js"" ""{site.Url}{page}"" ""{cookies.GetCookieHeader(New Uri(site.Url))}""") With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+        p.StandardInput.Write(steps) : p.StandardInput.Close()
+        Dim out = p.StandardOutput.ReadToEnd() : p.WaitForExit()
+        Return out.TrimEnd().Split(ControlChars.Lf).Last()
+    End Function
+
+    ' The contact screen's toolbar in a browser (stubs/pinToolbarJs): a changed field and Save store the change, a blank last
+    ' name is refused by the screen's script, and Delete asks, then deletes.
+    <Fact>
+    Public Sub TheContactScreensToolbarSavesRefusesABlankLastNameAndDeletes()
+        Dim us = UserString("admin", "results")
+        Dim screen = "Results.aspx?TableNumber=64&WhereClause=(Results_Contacts.ContactID=8101)&ActType=Edit&FormOnly=Y&" & us
+        QuillScreen("64&WhereClause=(Results_Contacts.ContactID=8101)", us)
+        Dim steps = "const click = tag => page.document.querySelector('#toolbar [data-tag=' + tag + ']').click();" &
+            "const type = (title, text) => { const f = page.document.querySelector('input[title=""' + title + '""]'); f.dispatchEvent(new page.window.KeyboardEvent('keydown')); f.value = text; };"
+        Assert.Contains("Validation Error - Required Field: Last Name", Browser(screen, steps &
+            "type('Company', 'Globex'); click('cmdSave'); await page.submitted(); type('Last Name', ''); click('cmdSave'); await page.submitted(); return page.alerts;"))
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal(Of Object)("Quill|Globex", New OdbcCommand("SELECT CONCAT_WS('|', LastName, CompanyName) FROM Results_Contacts WHERE ContactID = 8101", db).ExecuteScalar())
+            Assert.Contains("Do you really want to delete this record?", Browser(screen, steps & "click('cmdDelete'); await page.open(page.opened[0]); return page.alerts;"))
+            Assert.Equal(Of Object)(0L, New OdbcCommand("SELECT COUNT(*) FROM Results_Contacts WHERE ContactID = 8101", db).ExecuteScalar())
         End Using
     End Sub
 
