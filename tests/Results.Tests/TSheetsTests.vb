@@ -64,4 +64,100 @@ Public Class TSheetsTests
             End Try
         End Using
     End Sub
+
+    ' Export to TSheets from the ribbon: the users are listed (names decrypted), and Contacts ticked sends two contacts.
+    <Fact>
+    Public Sub Export_to_TSheets_from_the_ribbon_lists_the_users_and_makes_jobcodes_of_two_contacts()
+        Dim main = Desk.Start()
+        Using api = New TSheets.StandIn.TSheetsServer(18232)
+            Try
+                Program.Sys.Configuration.TSheetsBaseUri = api.BaseUri
+                api.List("current_user")(7) = JObject.Parse("{'id':7,'client_url':'acme','permissions':{'admin':true}}")
+                Desk.Sql("UPDATE Results_SystemConfiguration SET TSheetsToken = @t", "@t", SWUtilities.xx_cryptHigh("token-43"))
+                Desk.Run(Sub() main.Show())   ' the TSheets ribbon group shows with a token saved
+                Desk.Sql("DELETE FROM Lookup_ContactTypes WHERE Code = 'H43TS'")
+                Desk.Sql("INSERT INTO Lookup_ContactTypes (Code, QBI_ListToUpdate) VALUES ('H43TS', 'C')")
+                Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (43011, 43012)")
+                Desk.Sql("INSERT INTO Results_Contacts (ContactID, FullName, DisplayName, ContactType) VALUES (43011, 'Ames', 'Ames Ltd', 'H43TS'), (43012, 'Bell', 'Bell Inc', 'H43TS')")
+                Dim users = New List(Of String)()
+                Desk.Seen.Clear()
+                Ribbon(main, "Export to TSheets", Function(f)
+                    Dim l = TryCast(f, ListViewForm)
+                    If l Is Nothing OrElse users.Count > 0 Then Return l IsNot Nothing
+                    users.AddRange(l.lvwPickTSSynch.Items.Cast(Of System.Windows.Forms.ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text & " " & i.SubItems(3).Text))
+                    l.BeginInvoke(New Action(Sub()
+                        Try
+                            l.chkTSExportContacts.Checked = True
+                            l.cmdTSExportData.PerformClick()
+                        Finally
+                            l.Close()
+                        End Try
+                    End Sub))
+                    Return True
+                End Function)
+                Assert.Contains("ADMIN Ada Admin", users)
+                Assert.Contains(Desk.Seen, Function(x) x.Contains("Export completed"))
+                For Each entry In {(id:=43011, name:="Ames Ltd"), (id:=43012, name:="Bell Inc")}
+                    Dim ts = Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT TSheetsID FROM Results_Contacts WHERE ContactID = " & entry.id, Nothing))
+                    Assert.Equal(entry.name, CStr(api.List("jobcodes")(ts)("name")))
+                Next
+            Finally
+                DataCentreTests.Close(main)
+                Desk.Sql("UPDATE Results_SystemConfiguration SET TSheetsToken = NULL")
+            End Try
+        End Using
+    End Sub
+
+    ' Notify Staff from the ribbon: the users in TSheets are listed; nobody ticked is refused, then the one ticked is notified.
+    <Fact>
+    Public Sub Notify_Staff_from_the_ribbon_lists_the_TSheets_users_and_notifies_the_one_chosen()
+        Dim main = Desk.Start()
+        Using api = New TSheets.StandIn.TSheetsServer(18233)
+            Try
+                Program.Sys.Configuration.TSheetsBaseUri = api.BaseUri
+                api.List("current_user")(7) = JObject.Parse("{'id':7,'client_url':'acme','permissions':{'admin':true}}")
+                Desk.Sql("UPDATE Results_SystemConfiguration SET TSheetsToken = @t", "@t", SWUtilities.xx_cryptHigh("token-43"))
+                Desk.Run(Sub() main.Show())   ' the TSheets ribbon group shows with a token saved
+                Desk.Sql("DELETE FROM SecUsers WHERE UserID IN ('TS43A', 'TS43B')")
+                Desk.Sql("INSERT INTO SecUsers (UserID, Field2, Field3, TSheetsID) VALUES ('TS43A', @a2, @a3, 4301), ('TS43B', @b2, @b3, 4302)",
+                    "@a2", SWUtilities.xx_crypt("Ann"), "@a3", SWUtilities.xx_crypt("Ash"), "@b2", SWUtilities.xx_crypt("Ben"), "@b3", SWUtilities.xx_crypt("Birch"))
+                Dim users = New List(Of String)()
+                Desk.Seen.Clear()
+                Ribbon(main, "Notify Staff", Function(f)
+                    Dim l = TryCast(f, ListViewForm)
+                    If l Is Nothing OrElse users.Count > 0 Then Return l IsNot Nothing
+                    users.AddRange(l.lvwPickTSNotify.Items.Cast(Of System.Windows.Forms.ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text & " " & i.SubItems(3).Text))
+                    l.BeginInvoke(New Action(Sub()
+                        Try
+                            l.txtTSNText.Text = "Staff meeting at ten"
+                            l.cmdTSNGo.PerformClick()   ' nobody ticked
+                            l.lvwPickTSNotify.Items.Cast(Of System.Windows.Forms.ListViewItem)().First(Function(i) i.SubItems(1).Text = "TS43B").Checked = True
+                            l.cmdTSNGo.PerformClick()
+                        Finally
+                            l.Close()
+                        End Try
+                    End Sub))
+                    Return True
+                End Function)
+                Assert.Equal({"TS43A Ann Ash", "TS43B Ben Birch"}, users)
+                Assert.Contains(Desk.Seen, Function(x) x.Contains("Please check at least one user to receive the notification"))
+                Assert.Contains(Desk.Seen, Function(x) x.Contains("Notification processing has finished"))
+                Dim sent = api.List("notifications").Values.Single()
+                Assert.Equal("4302", CStr(sent("user_id")))
+                Assert.Equal("Staff meeting at ten", CStr(sent("message")))
+            Finally
+                DataCentreTests.Close(main)
+                Desk.Sql("UPDATE Results_SystemConfiguration SET TSheetsToken = NULL")
+                Desk.Sql("DELETE FROM SecUsers WHERE UserID IN ('TS43A', 'TS43B')")
+            End Try
+        End Using
+    End Sub
+
+    ' Clicks a button on the main form's Time & Expenses ribbon tab, as the user does.
+    Private Shared Sub Ribbon(main As MainForm, button As String, onModal As Func(Of System.Windows.Forms.Form, Boolean))
+        Dim ribbonStrip = main.Controls.Cast(Of System.Windows.Forms.Control)().SelectMany(Function(c) c.Controls.OfType(Of System.Windows.Forms.MenuStrip)()).Single()
+        Dim tab = ribbonStrip.Items.OfType(Of System.Windows.Forms.ToolStripMenuItem)().Single(Function(t) t.Text = "Time & Expenses")
+        Dim item = tab.DropDownItems.Cast(Of System.Windows.Forms.ToolStripItem)().Single(Function(i) i.Text = button)
+        Desk.Run(AddressOf item.PerformClick, onModal)
+    End Sub
 End Class
