@@ -773,17 +773,6 @@ Public Class SitePagesTests
         Next
     End Sub
 
-    ' Runs tests/browser.js (jsdom: the page as a browser shows it, its scripts run) on a page of the site with this test's
-    ' cookies and the steps given (a script's body); answers the JSON line it prints last.
-    Private Function Browser(page As String, steps As String) As String
-        Dim root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."))
-        Dim url = site.Url & page
-        Dim p = Process.Start(New ProcessStartInfo("node", $"""{root}/tests/browser.js"" ""{url}"" ""{cookies.GetCookieHeader(New Uri(url))}""") With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
-        p.StandardInput.Write(steps) : p.StandardInput.Close()
-        Dim out = p.StandardOutput.ReadToEnd() : p.WaitForExit()
-        Return out.TrimEnd().Split(ControlChars.Lf).Last()
-    End Function
-
     ' A new activity from the activities data centre's Add: the start date's calendar button shows a month, and the day
     ' picked fills the date's year, month and day.
     <Fact>
