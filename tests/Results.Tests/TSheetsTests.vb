@@ -68,13 +68,9 @@ Public Class TSheetsTests
     ' Export to TSheets from the ribbon: the users are listed (names decrypted), and Contacts ticked sends two contacts.
     <Fact>
     Public Sub Export_to_TSheets_from_the_ribbon_lists_the_users_and_makes_jobcodes_of_two_contacts()
-        Dim main = Desk.Start()
         Using api = New TSheets.StandIn.TSheetsServer(18232)
+            Dim main = StartWithToken(api)
             Try
-                Program.Sys.Configuration.TSheetsBaseUri = api.BaseUri
-                api.List("current_user")(7) = JObject.Parse("{'id':7,'client_url':'acme','permissions':{'admin':true}}")
-                Desk.Sql("UPDATE Results_SystemConfiguration SET TSheetsToken = @t", "@t", SWUtilities.xx_cryptHigh("token-43"))
-                Desk.Run(Sub() main.Show())   ' the TSheets ribbon group shows with a token saved
                 Desk.Sql("DELETE FROM Lookup_ContactTypes WHERE Code = 'H43TS'")
                 Desk.Sql("INSERT INTO Lookup_ContactTypes (Code, QBI_ListToUpdate) VALUES ('H43TS', 'C')")
                 Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (43011, 43012)")
@@ -111,13 +107,9 @@ Public Class TSheetsTests
     ' Notify Staff from the ribbon: the users in TSheets are listed; nobody ticked is refused, then the one ticked is notified.
     <Fact>
     Public Sub Notify_Staff_from_the_ribbon_lists_the_TSheets_users_and_notifies_the_one_chosen()
-        Dim main = Desk.Start()
         Using api = New TSheets.StandIn.TSheetsServer(18233)
+            Dim main = StartWithToken(api)
             Try
-                Program.Sys.Configuration.TSheetsBaseUri = api.BaseUri
-                api.List("current_user")(7) = JObject.Parse("{'id':7,'client_url':'acme','permissions':{'admin':true}}")
-                Desk.Sql("UPDATE Results_SystemConfiguration SET TSheetsToken = @t", "@t", SWUtilities.xx_cryptHigh("token-43"))
-                Desk.Run(Sub() main.Show())   ' the TSheets ribbon group shows with a token saved
                 Desk.Sql("DELETE FROM SecUsers WHERE UserID IN ('TS43A', 'TS43B')")
                 Desk.Sql("INSERT INTO SecUsers (UserID, Field2, Field3, TSheetsID) VALUES ('TS43A', @a2, @a3, 4301), ('TS43B', @b2, @b3, 4302)",
                     "@a2", SWUtilities.xx_crypt("Ann"), "@a3", SWUtilities.xx_crypt("Ash"), "@b2", SWUtilities.xx_crypt("Ben"), "@b3", SWUtilities.xx_crypt("Birch"))
@@ -152,6 +144,16 @@ Public Class TSheetsTests
             End Try
         End Using
     End Sub
+
+    ' The program at the TSheets stand-in with a token saved, shown (the TSheets ribbon group shows with a token saved).
+    Private Shared Function StartWithToken(api As TSheets.StandIn.TSheetsServer) As MainForm
+        Dim main = Desk.Start()
+        Program.Sys.Configuration.TSheetsBaseUri = api.BaseUri
+        api.List("current_user")(7) = JObject.Parse("{'id':7,'client_url':'acme','permissions':{'admin':true}}")
+        Desk.Sql("UPDATE Results_SystemConfiguration SET TSheetsToken = @t", "@t", SWUtilities.xx_cryptHigh("token-43"))
+        Desk.Run(Sub() main.Show())
+        Return main
+    End Function
 
     ' Clicks a button on the main form's Time & Expenses ribbon tab, as the user does.
     Private Shared Sub Ribbon(main As MainForm, button As String, onModal As Func(Of System.Windows.Forms.Form, Boolean))
