@@ -1,3 +1,4 @@
+Imports System.IO
 Imports System.Windows.Forms
 Imports Results
 Imports Xunit
@@ -92,6 +93,51 @@ Public Class InvoiceScreenTests
             Desk.Sql("DELETE FROM Results_Orders WHERE ContactID = 94501")
             Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 94501")
             Desk.Sql("DELETE FROM Lookup_ContactTypes WHERE Code = 'CUST4501'")
+        End Try
+    End Sub
+
+    ' GridAttr > Print on the line grid, OK in the print dialog: the job goes to the default printer, the CUPS queue Results
+    ' that tests/run sets up, which writes it as a PDF to /tmp/results-print.pdf: the title, header and both lines on one page.
+    <Fact>
+    Public Sub The_line_grid_prints_its_lines_on_one_page()
+        Dim main = Desk.Start()
+        Dim clean = Sub()
+                        For Each t In New String() {"Results_OrdersDetail", "Results_Orders", "Results_Contacts"} : Desk.Sql($"DELETE FROM {t} WHERE ContactID = 94601") : Next
+                        Desk.Sql("DELETE FROM Lookup_ContactTypes WHERE Code = 'CUST4601'")
+                    End Sub
+        clean()
+        Desk.Sql("INSERT INTO Lookup_ContactTypes (Code, QBI_ListToUpdate) VALUES ('CUST4601', 'C')")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, ContactType, AssignedTo, Private, UpdatedOn) VALUES (94601, 'Print, Pat', 'Print', 'CUST4601', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
+        Dim job = "/tmp/results-print.pdf", n = 0
+        Dim run = Function(tool As String, args As String) Process.Start(New ProcessStartInfo(tool, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+        File.Delete(job)
+        Try
+            AddForContact(main, 94601, "Invoice", Sub(ctl)
+                [Set](ctl, "InvoiceDate", DateTime.Today)
+                Press(ctl, "cmdSave_Click")
+                Dim grids = DirectCast(ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl), Object(,))
+                Dim lines = Enumerable.Range(0, grids.GetLength(0)).Select(Function(i) TryCast(grids(i, 13), Control)).First(Function(g) g IsNot Nothing AndAlso Convert.ToString(grids(DirectCast(g.Tag, Integer), 4)) = "ORDERSDETAIL")
+                ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, lines)
+                Press(ctl, "GridAttr_Add_Click")
+                Press(ctl, "GridAttr_Add_Click")
+                Press(ctl, "GridAttr_Print_Click")   ' the print dialog's OK
+            End Sub, Sub(line)
+                n += 1
+                [Set](line, "Description", "Consulting")
+                [Set](line, "QtyOrdered", n + 1)
+                [Set](line, "UnitPrice", 40)
+                Press(line, "cmdSave_Click")
+            End Sub)
+            For i = 1 To 60   ' until the queue has written the job
+                If File.Exists(job) AndAlso run("lpstat", "-o Results") = "" Then Exit For
+                Threading.Thread.Sleep(500)
+            Next
+            Dim text = run("pdftotext", "-layout " & job & " -")
+            Assert.Matches("^Invoices: Invoice\s+Seq\s+Product\s+Qty\s+Total\s+10\s+2\s+80\.0000\s+20\s+3\s+120\.0000\s+Page 1\s+$", text)
+            Assert.Matches("Pages:\s+1\n", run("pdfinfo", job))
+        Finally
+            DataCentreTests.Close(main)
+            clean()
         End Try
     End Sub
 End Class
