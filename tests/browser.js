@@ -33,7 +33,10 @@ class Page {
     this.dom = new JSDOM(html, { url, cookieJar: this.jar, runScripts: "dangerously", resources: "usable", pretendToBeVisual: true, virtualConsole: vc,
       beforeParse(w) {
         // a form's fields by name (form.field), which browsers give and jsdom lacks
-        w.addEventListener("DOMContentLoaded", () => { for (const f of w.document.forms) for (const e of f.elements) if (e.name && !(e.name in f)) Object.defineProperty(f, e.name, { get: () => f.elements[e.name] }); });
+        // (looked up as the page reads them, so a script inside the form finds the fields parsed before it)
+        const base = Object.getPrototypeOf(w.HTMLFormElement.prototype);
+        Object.setPrototypeOf(w.HTMLFormElement.prototype, new Proxy(base, { get: (t, k, form) =>
+          typeof k === "string" && !(k in t) && form instanceof w.HTMLFormElement && form.elements.namedItem(k) || Reflect.get(t, k, form) }));
         w.alert = m => page.alerts.push(String(m));
         w.confirm = m => { page.alerts.push(String(m)); return page.confirmAnswer; };
         w.open = u => { page.opened.push(String(u)); return null; };
