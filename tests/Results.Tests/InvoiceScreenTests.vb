@@ -69,11 +69,7 @@ Public Class InvoiceScreenTests
         Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, ContactType, AssignedTo, Private, InvTaxRate, UpdatedOn) VALUES (94501, 'Lines, Lou', 'Lines', 'CUST4501', 'ADMIN', 'N', 10, NOW() + INTERVAL 1 DAY)")
         Try
             AddForContact(main, 94501, "Invoice", Sub(ctl)
-                [Set](ctl, "InvoiceDate", DateTime.Today)
-                Press(ctl, "cmdSave_Click")
-                Dim grids = DirectCast(ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl), Object(,))
-                Dim lines = Enumerable.Range(0, grids.GetLength(0)).Select(Function(i) TryCast(grids(i, 13), Control)).First(Function(g) g IsNot Nothing AndAlso Convert.ToString(grids(DirectCast(g.Tag, Integer), 4)) = "ORDERSDETAIL")
-                ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, lines)
+                SaveAndPickTheLineGrid(ctl)
                 Press(ctl, "GridAttr_Add_Click")
             End Sub, Sub(line)
                 [Set](line, "Description", "Consulting")
@@ -113,11 +109,7 @@ Public Class InvoiceScreenTests
         File.Delete(job)
         Try
             AddForContact(main, 94601, "Invoice", Sub(ctl)
-                [Set](ctl, "InvoiceDate", DateTime.Today)
-                Press(ctl, "cmdSave_Click")
-                Dim grids = DirectCast(ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl), Object(,))
-                Dim lines = Enumerable.Range(0, grids.GetLength(0)).Select(Function(i) TryCast(grids(i, 13), Control)).First(Function(g) g IsNot Nothing AndAlso Convert.ToString(grids(DirectCast(g.Tag, Integer), 4)) = "ORDERSDETAIL")
-                ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, lines)
+                SaveAndPickTheLineGrid(ctl)
                 Press(ctl, "GridAttr_Add_Click")
                 Press(ctl, "GridAttr_Add_Click")
                 Press(ctl, "GridAttr_Print_Click")   ' the print dialog's OK
@@ -139,5 +131,14 @@ Public Class InvoiceScreenTests
             DataCentreTests.Close(main)
             clean()
         End Try
+    End Sub
+
+    ' Saves the new invoice and makes its line grid the one the grid commands (GridAttr) act on.
+    Private Shared Sub SaveAndPickTheLineGrid(ctl As TorviLin.ctlReference)
+        [Set](ctl, "InvoiceDate", DateTime.Today)
+        Press(ctl, "cmdSave_Click")
+        Dim grids = DirectCast(ctl.GetType().GetField("arrGridProp", Any).GetValue(ctl), Object(,))
+        Dim lines = Enumerable.Range(0, grids.GetLength(0)).Select(Function(i) TryCast(grids(i, 13), Control)).First(Function(g) g IsNot Nothing AndAlso Convert.ToString(grids(DirectCast(g.Tag, Integer), 4)) = "ORDERSDETAIL")
+        ctl.GetType().GetField("ctlCheck", Any).SetValue(ctl, lines)
     End Sub
 End Class

@@ -75,22 +75,10 @@ Public Class TSheetsTests
                 Desk.Sql("INSERT INTO Lookup_ContactTypes (Code, QBI_ListToUpdate) VALUES ('H43TS', 'C')")
                 Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (43011, 43012)")
                 Desk.Sql("INSERT INTO Results_Contacts (ContactID, FullName, DisplayName, ContactType) VALUES (43011, 'Ames', 'Ames Ltd', 'H43TS'), (43012, 'Bell', 'Bell Inc', 'H43TS')")
-                Dim users = New List(Of String)()
-                Desk.Seen.Clear()
-                Ribbon(main, "Export to TSheets", Function(f)
-                    Dim l = TryCast(f, ListViewForm)
-                    If l Is Nothing OrElse users.Count > 0 Then Return l IsNot Nothing
-                    users.AddRange(l.lvwPickTSSynch.Items.Cast(Of System.Windows.Forms.ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text & " " & i.SubItems(3).Text))
-                    l.BeginInvoke(New Action(Sub()
-                        Try
-                            l.chkTSExportContacts.Checked = True
-                            l.cmdTSExportData.PerformClick()
-                        Finally
-                            l.Close()
-                        End Try
-                    End Sub))
-                    Return True
-                End Function)
+                Dim users = Ribbon(main, "Export to TSheets", Function(l) l.lvwPickTSSynch, Sub(l)
+                    l.chkTSExportContacts.Checked = True
+                    l.cmdTSExportData.PerformClick()
+                End Sub)
                 Assert.Contains("ADMIN Ada Admin", users)
                 Assert.Contains(Desk.Seen, Function(x) x.Contains("Export completed"))
                 For Each entry In {(id:=43011, name:="Ames Ltd"), (id:=43012, name:="Bell Inc")}
@@ -113,24 +101,12 @@ Public Class TSheetsTests
                 Desk.Sql("DELETE FROM SecUsers WHERE UserID IN ('TS43A', 'TS43B')")
                 Desk.Sql("INSERT INTO SecUsers (UserID, Field2, Field3, TSheetsID) VALUES ('TS43A', @a2, @a3, 4301), ('TS43B', @b2, @b3, 4302)",
                     "@a2", SWUtilities.xx_crypt("Ann"), "@a3", SWUtilities.xx_crypt("Ash"), "@b2", SWUtilities.xx_crypt("Ben"), "@b3", SWUtilities.xx_crypt("Birch"))
-                Dim users = New List(Of String)()
-                Desk.Seen.Clear()
-                Ribbon(main, "Notify Staff", Function(f)
-                    Dim l = TryCast(f, ListViewForm)
-                    If l Is Nothing OrElse users.Count > 0 Then Return l IsNot Nothing
-                    users.AddRange(l.lvwPickTSNotify.Items.Cast(Of System.Windows.Forms.ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text & " " & i.SubItems(3).Text))
-                    l.BeginInvoke(New Action(Sub()
-                        Try
-                            l.txtTSNText.Text = "Staff meeting at ten"
-                            l.cmdTSNGo.PerformClick()   ' nobody ticked
-                            l.lvwPickTSNotify.Items.Cast(Of System.Windows.Forms.ListViewItem)().First(Function(i) i.SubItems(1).Text = "TS43B").Checked = True
-                            l.cmdTSNGo.PerformClick()
-                        Finally
-                            l.Close()
-                        End Try
-                    End Sub))
-                    Return True
-                End Function)
+                Dim users = Ribbon(main, "Notify Staff", Function(l) l.lvwPickTSNotify, Sub(l)
+                    l.txtTSNText.Text = "Staff meeting at ten"
+                    l.cmdTSNGo.PerformClick()   ' nobody ticked
+                    l.lvwPickTSNotify.Items.Cast(Of System.Windows.Forms.ListViewItem)().First(Function(i) i.SubItems(1).Text = "TS43B").Checked = True
+                    l.cmdTSNGo.PerformClick()
+                End Sub)
                 Assert.Equal({"TS43A Ann Ash", "TS43B Ben Birch"}, users)
                 Assert.Contains(Desk.Seen, Function(x) x.Contains("Please check at least one user to receive the notification"))
                 Assert.Contains(Desk.Seen, Function(x) x.Contains("Notification processing has finished"))
@@ -155,11 +131,27 @@ Public Class TSheetsTests
         Return main
     End Function
 
-    ' Clicks a button on the main form's Time & Expenses ribbon tab, as the user does.
-    Private Shared Sub Ribbon(main As MainForm, button As String, onModal As Func(Of System.Windows.Forms.Form, Boolean))
+    ' Clicks a button on the main form's Time & Expenses ribbon tab, as the user does; in the list window it opens, takes the
+    ' users listed (ID and names), runs the steps and closes the window. Answers the users listed.
+    Private Shared Function Ribbon(main As MainForm, button As String, list As Func(Of ListViewForm, System.Windows.Forms.ListView), steps As Action(Of ListViewForm)) As List(Of String)
         Dim ribbonStrip = main.Controls.Cast(Of System.Windows.Forms.Control)().SelectMany(Function(c) c.Controls.OfType(Of System.Windows.Forms.MenuStrip)()).Single()
         Dim tab = ribbonStrip.Items.OfType(Of System.Windows.Forms.ToolStripMenuItem)().Single(Function(t) t.Text = "Time & Expenses")
         Dim item = tab.DropDownItems.Cast(Of System.Windows.Forms.ToolStripItem)().Single(Function(i) i.Text = button)
-        Desk.Run(AddressOf item.PerformClick, onModal)
-    End Sub
+        Dim users = New List(Of String)()
+        Desk.Seen.Clear()
+        Desk.Run(AddressOf item.PerformClick, Function(f)
+            Dim l = TryCast(f, ListViewForm)
+            If l Is Nothing OrElse users.Count > 0 Then Return l IsNot Nothing
+            users.AddRange(list(l).Items.Cast(Of System.Windows.Forms.ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text & " " & i.SubItems(3).Text))
+            l.BeginInvoke(New Action(Sub()
+                Try
+                    steps(l)
+                Finally
+                    l.Close()
+                End Try
+            End Sub))
+            Return True
+        End Function)
+        Return users
+    End Function
 End Class
