@@ -1,6 +1,6 @@
 // Test helper: a page of the site as a browser shows it. jsdom (npm, installed by tests/run into out/npm) loads the
 // page with its scripts and the files they load, gives its forms' fields by name, posts its forms (jsdom only fires the submit), records alert/confirm
-// (confirm answers page.confirmAnswer, true unless set), then runs the steps read from standard input as the body of
+// (confirm answers OK), then runs the steps read from standard input as the body of
 // an async function (page, window, document) and prints what they return as JSON on the last line.
 // Usage: node tests/browser.js <url> [cookie header] < steps.js
 const path = require("path");
@@ -10,7 +10,7 @@ class Page {
   constructor(cookies, url) {
     this.jar = new CookieJar();
     for (const c of (cookies || "").split(";").map(s => s.trim()).filter(Boolean)) this.jar.setCookieSync(c, url);
-    this.alerts = []; this.errors = []; this.opened = []; this.confirmAnswer = true;
+    this.alerts = []; this.errors = []; this.opened = [];
   }
   // Loads a URL (GET, or POST of a url-encoded body), following redirects; resolves when the page's load event has run.
   async open(url, body) {
@@ -19,7 +19,6 @@ class Page {
         headers: { cookie: this.jar.getCookieStringSync(url), ...(body ? { "content-type": "application/x-www-form-urlencoded" } : {}) } });
       for (const c of res.headers.getSetCookie()) this.jar.setCookieSync(c, url);
       if (res.status >= 300 && res.status < 400 && res.headers.get("location")) { url = new URL(res.headers.get("location"), url).href; body = undefined; continue; }
-      this.status = res.status;
       return this.show(await res.text(), url);
     }
     throw new Error("too many redirects");
@@ -38,7 +37,7 @@ class Page {
         Object.setPrototypeOf(w.HTMLFormElement.prototype, new Proxy(base, { get: (t, k, form) =>
           typeof k === "string" && !(k in t) && form instanceof w.HTMLFormElement && form.elements.namedItem(k) || Reflect.get(t, k, form) }));
         w.alert = m => page.alerts.push(String(m));
-        w.confirm = m => { page.alerts.push(String(m)); return page.confirmAnswer; };
+        w.confirm = m => { page.alerts.push(String(m)); return true; };
         w.open = u => { page.opened.push(String(u)); return null; };
         w.HTMLFormElement.prototype.submit = function () { page.submission = page.submission || { form: this }; };
         // the document's named forms (document.SWMain), which browsers have and jsdom lacks
