@@ -92,6 +92,40 @@ Public Class TSheetsTests
         End Using
     End Sub
 
+    ' Export to TSheets from the ribbon with Contacts and Projects ticked: each project becomes a jobcode under its contact's
+    ' jobcode; a project without a contact is named and not sent.
+    <Fact>
+    Public Sub Export_to_TSheets_with_Projects_ticked_makes_jobcodes_of_projects_under_their_contacts()
+        Using api = New TSheets.StandIn.TSheetsServer(18246)
+            Dim main = StartWithToken(api)
+            Try
+                Desk.Sql("DELETE FROM Lookup_ContactTypes WHERE Code = 'H46TS'")
+                Desk.Sql("INSERT INTO Lookup_ContactTypes (Code, QBI_ListToUpdate) VALUES ('H46TS', 'C')")
+                Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (46011, 46012)")
+                Desk.Sql("INSERT INTO Results_Contacts (ContactID, FullName, DisplayName, ContactType) VALUES (46011, 'Ames', 'Ames Ltd', 'H46TS'), (46012, 'Bell', 'Bell Inc', 'H46TS')")
+                Desk.Sql("DELETE FROM Results_Projects WHERE Code IN ('P46-1', 'P46-2', 'P46-3')")
+                Desk.Sql("INSERT INTO Results_Projects (Code, ProjectName, ContactID) VALUES ('P46-1', 'Roof', 46011), ('P46-2', 'Deck', 46012), ('P46-3', 'Loose', NULL)")
+                Ribbon(main, "Export to TSheets", Function(l) l.lvwPickTSSynch, Sub(l)
+                    l.chkTSExportContacts.Checked = True
+                    l.chkTSExportProjects.Checked = True
+                    l.cmdTSExportData.PerformClick()
+                End Sub)
+                Assert.Contains(Desk.Seen, Function(x) x.Contains("Export completed"))
+                Assert.Contains(Desk.Seen, Function(x) x.Contains("Can't update project code P46-3"))
+                For Each entry In {(code:="P46-1", contact:=46011), (code:="P46-2", contact:=46012)}
+                    Dim ts = Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT TSheetsID FROM Results_Projects WHERE Code = '" & entry.code & "'", Nothing))
+                    Dim parent = Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT TSheetsID FROM Results_Contacts WHERE ContactID = " & entry.contact, Nothing))
+                    Assert.Equal(entry.code, CStr(api.List("jobcodes")(ts)("name")))
+                    Assert.Equal(parent, CInt(api.List("jobcodes")(ts)("parent_id")))
+                Next
+                Assert.DoesNotContain(api.List("jobcodes").Values, Function(j) CStr(j("name")) = "P46-3")
+            Finally
+                DataCentreTests.Close(main)
+                Desk.Sql("UPDATE Results_SystemConfiguration SET TSheetsToken = NULL")
+            End Try
+        End Using
+    End Sub
+
     ' Notify Staff from the ribbon: the users in TSheets are listed; nobody ticked is refused, then the one ticked is notified.
     <Fact>
     Public Sub Notify_Staff_from_the_ribbon_lists_the_TSheets_users_and_notifies_the_one_chosen()
