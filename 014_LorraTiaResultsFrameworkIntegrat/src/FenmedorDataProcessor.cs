@@ -8,8 +8,9 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 {
     /// <summary>
     /// Links the sales pulled from FENMEDOR Master to their licences (orders), matches each sale to
-    /// a contact by its end-user CAN or else by company name, and writes them uncommitted into
-    /// results_fenmedor_productsordered and results_fenmedor_productsordereddetail.
+    /// a contact by its end-user CAN or else by company name, and writes them (with their order number,
+    /// product, type and version) uncommitted into results_fenmedor_productsordered and
+    /// results_fenmedor_productsordereddetail.
     /// </summary>
     public class FenmedorDataProcessor
     {
@@ -39,6 +40,9 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
             var saleCans = salesAnalyzer.FindFields("end user can", null, "can");
             var saleNames = salesAnalyzer.FindFields("company name", null, "company");
             var saleOrderNumbers = salesAnalyzer.FindFields("order number", null, "order", "num");
+            var saleProducts = salesAnalyzer.FindFields("product", "type", "product");
+            var saleProductTypes = salesAnalyzer.FindFields("product type", null, "product", "type");
+            var saleVersionYears = salesAnalyzer.FindFields("version year", null, "version");
             var licenseNumbers = new HeuristicAnalyzer(_orders).FindFields("license number", null, "licen");
 
             var orderedTable = Schema.get("results_fenmedor_productsordered");
@@ -85,6 +89,9 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
                         [orderedTable["endusercan"]] = can,
                         [orderedTable["contactid"]] = contactId,
                         [orderedTable["originalordernumber"]] = salesAnalyzer.FindFirstData(saleOrderNumbers, relation.parent).Trim(),
+                        [orderedTable["irpproduct"]] = salesAnalyzer.FindFirstData(saleProducts, relation.parent).Trim(),
+                        [orderedTable["irpproducttype"]] = salesAnalyzer.FindFirstData(saleProductTypes, relation.parent).Trim(),
+                        [orderedTable["irpversionyear"]] = salesAnalyzer.FindFirstData(saleVersionYears, relation.parent).Trim(),
                         [orderedTable["checksum"]] = checksum,
                         [orderedTable["commited"]] = false
                     }

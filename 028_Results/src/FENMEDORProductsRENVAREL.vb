@@ -66,10 +66,10 @@ Public Class FENMEDORProductsRENVAREL : Inherits RENVAREL
       .SetColumn("ContactType", "Contact Type", BaseGridControl.ColumnType.Text, 110, True, False)
       .SetColumn("IRPCAN", "CAN", BaseGridControl.ColumnType.NumericText, 80, True, False)
       .SetColumn("OriginalOrderNumber", "Original Order #", BaseGridControl.ColumnType.Text, 110, True, False)
-      .SetColumn("FENMEDORProduct", "Product", BaseGridControl.ColumnType.Text, 110, True, False)
-      .SetColumn("FENMEDORProduct", "Product", BaseGridControl.ColumnType.Text, 110, True, False)
-      .SetColumn("FENMEDORProductType", "Product Type", BaseGridControl.ColumnType.Text, 100, True, False)
-      .SetColumn("FENMEDORVersionYear", "Version/Year", BaseGridControl.ColumnType.Text, 100, True, False)
+      .SetColumn("IRPProduct", "Product", BaseGridControl.ColumnType.Text, 110, True, False)
+      .SetColumn("IRPProduct", "Product", BaseGridControl.ColumnType.Text, 110, True, False)
+      .SetColumn("IRPProductType", "Product Type", BaseGridControl.ColumnType.Text, 100, True, False)
+      .SetColumn("IRPVersionYear", "Version/Year", BaseGridControl.ColumnType.Text, 100, True, False)
       .SetColumn("DateSold", "Date Sold", BaseGridControl.ColumnType.Date, True)
       .SetColumn("PromoType", "Promo Type", BaseGridControl.ColumnType.Text, 100, True, False)
       .SetColumn("ProductUsers", "Product Users", BaseGridControl.ColumnType.NumericText, 80, True, False)
@@ -125,9 +125,9 @@ Public Class FENMEDORProductsRENVAREL : Inherits RENVAREL
                & "Results_Contacts.PhoneWork, " _
                & "Results_Contacts.Email, " _
                & "{0}.OriginalOrderNumber, " _
-               & "{0}.FENMEDORProduct, " _
-               & "{0}.FENMEDORProductType, " _
-               & "{0}.FENMEDORVersionYear, " _
+               & "{0}.IRPProduct, " _
+               & "{0}.IRPProductType, " _
+               & "{0}.IRPVersionYear, " _
                & "{0}.DateSold, " _
                & "{0}.PromoType, " _
                & "{0}.Users AS ProductUsers, " _

@@ -30,9 +30,9 @@ Public Class FENMEDORProductsSearchControl
 
     Public Function GetFilter() As String
         Dim filter As String = String.Empty
-        filter = AddLikeFilter(filter, "RESULTS_FENMEDOR_ProductsOrdered.FENMEDORProduct", ProductTextBox.Text)
-        filter = AddLikeFilter(filter, "RESULTS_FENMEDOR_ProductsOrdered.FENMEDORProductType", ProductTypeTextBox.Text)
-        filter = AddLikeFilter(filter, "RESULTS_FENMEDOR_ProductsOrdered.FENMEDORVersionYear", VersionYearTextBox.Text)
+        filter = AddLikeFilter(filter, "RESULTS_FENMEDOR_ProductsOrdered.IRPProduct", ProductTextBox.Text)
+        filter = AddLikeFilter(filter, "RESULTS_FENMEDOR_ProductsOrdered.IRPProductType", ProductTypeTextBox.Text)
+        filter = AddLikeFilter(filter, "RESULTS_FENMEDOR_ProductsOrdered.IRPVersionYear", VersionYearTextBox.Text)
         filter = AddLikeFilter(filter, "RESULTS_FENMEDOR_ProductsOrderedDetail.LicenseNumber", LicenseNumberTextBox.Text)
         filter = AddLikeFilter(filter, "RESULTS_FENMEDOR_ProductsOrderedDetail.ProductKey", ProductKeyTextBox.Text)
         If SalesRepComboBox.Value IsNot Nothing AndAlso CStr(SalesRepComboBox.Value) <> "" Then

@@ -24,6 +24,7 @@ Public Class FenmedorSettingsTests
             Sub()
                 ResultsAPIController.InitializeAPI()
                 ok = ResultsAPIController._apiInitialized.WaitOne(30000) AndAlso ResultsAPIController.LoginAPI("ADMIN", "PW")
+                Program.ReadUserConfiguration()   ' after LoginAPI, as FrameworkLogin does: the session's login time is the last one stamped
                 main.Show()
             End Sub)
         Assert.True(ok AndAlso Program.isIntuitFENMEDOR, String.Join("; ", Desk.Seen))
@@ -34,12 +35,18 @@ Public Class FenmedorSettingsTests
             "@u", user, "@p", LorraTia.Results.BusinessLogic.ResultsDesktopAuthProvider.r4w_crypt(password), "@e", enabled, "@d", System.DateTime.Now.AddDays(-30))
     End Sub
 
+    ' A command of the ribbon's Sales & Marketing tab, as the user sees it.
+    Private Shared Function Command(text As String) As ToolStripItem
+        Dim tab = main.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of MenuStrip)()).Single().Items.OfType(Of ToolStripMenuItem)().Single(Function(t) t.Text = "Sales & Marketing")
+        Dim item = tab.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = text)
+        Assert.True(item.Available)
+        Return item
+    End Function
+
     ' Opens FENMEDOR Master Settings from the ribbon; each tick hands the form to step until it returns true (then it is closed).
     Private Shared Function Settings([step] As Func(Of FENMEDORSettingsForm, Boolean)) As List(Of String)
         Desk.Seen.Clear()
-        Dim tab = main.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of MenuStrip)()).Single().Items.OfType(Of ToolStripMenuItem)().Single(Function(t) t.Text = "Sales & Marketing")
-        Dim item = tab.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "FENMEDOR Master Settings")
-        Assert.True(item.Available)
+        Dim item = Command("FENMEDOR Master Settings")
         Dim clock = Stopwatch.StartNew()
         Dim shown As FENMEDORSettingsForm = Nothing
         Desk.Run(Sub() item.PerformClick(),
@@ -80,17 +87,19 @@ Public Class FenmedorSettingsTests
         Assert.Equal(Of Object)(60, row("refresh_interval"))
     End Sub
 
-    <Fact>
-    Public Sub Sync_now_imports_the_sales_and_licences_and_links_them_to_contacts()
-        Start()
+    ' Saves the account, puts the sales (order number, product, type, version; each with its licence) for the contact with
+    ' CAN 220901 in the QuickBase stand-in, and runs Sync Now from the settings form until it has finished.
+    Private Shared Sub Sync(ParamArray sales As (order As String, product As String, type As String, version As String)())
         Account(User, Password, True)
         Desk.Sql("DELETE FROM results_fenmedor_productsordereddetail")
         Desk.Sql("DELETE FROM results_fenmedor_productsordered")
         Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 22091")
         Desk.Sql("INSERT INTO Results_Contacts (ContactID, IRPCAN, CompanyName) VALUES (22091, 220901, 'Fenwick Tools')")
         quickBase.Tables.Clear()
-        quickBase.AddRecord("PRODUCTION_SALES_DB_ID", System.DateTime.Now.AddDays(-1), ("order_number", "SO-2291"), ("end_user_can", "220901"), ("company_name", "Fenwick Tools"))
-        quickBase.AddRecord("PRODUCTION_ORDERS_DB_ID", System.DateTime.Now.AddDays(-1), ("order_number", "SO-2291"), ("license_number", "LIC-2291"))
+        For Each s In sales
+            quickBase.AddRecord("PRODUCTION_SALES_DB_ID", System.DateTime.Now.AddDays(-1), ("order_number", s.order), ("end_user_can", "220901"), ("company_name", "Fenwick Tools"), ("product", s.product), ("product_type", s.type), ("version_year", s.version))
+            quickBase.AddRecord("PRODUCTION_ORDERS_DB_ID", System.DateTime.Now.AddDays(-1), ("order_number", s.order), ("license_number", "LIC" & s.order.Substring(2)))
+        Next
         Dim [step] As Integer = 0
         Dim seen = Settings(
             Function(f)
@@ -106,10 +115,57 @@ Public Class FenmedorSettingsTests
                 Return False
             End Function)
         Assert.True([step] = 3, String.Join("; ", seen))
+    End Sub
+
+    <Fact>
+    Public Sub Sync_now_imports_the_sales_and_licences_and_links_them_to_contacts()
+        Start()
+        Sync(("SO-2291", "Payroll", "Desktop", "2023"))
         Dim sale = DatabaseHelper.Read("SELECT originalordernumber, contactid, commited FROM results_fenmedor_productsordered").Single()
         Assert.Equal(Of Object)("SO-2291", sale("originalordernumber"))
         Assert.Equal(Of Object)(22091, sale("contactid"))
         Assert.Equal(Of Object)(True, sale("commited"))
         Assert.Equal(Of Object)("LIC-2291", DatabaseHelper.ReadScalar("SELECT licensenumber FROM results_fenmedor_productsordereddetail", Nothing))
+    End Sub
+
+    ' Sales & Marketing > FENMEDOR Products lists the synced sales with their product, type and version; its search pane's
+    ' Product keeps the one sale of that product, a product that no sale has is reported; a row opens its sale (screen 206).
+    <Fact>
+    Public Sub Fenmedor_products_lists_the_synced_sales_finds_them_by_product_and_opens_one()
+        Start()
+        Sync(("SO-2301", "Payroll", "Desktop", "2023"), ("SO-2302", "Tax Suite", "Online", "2024"))
+        ' The user's "Preview New Screens" unticked: the classic record screens (the preview's HTML screens aren't shipped).
+        Desk.Sql("UPDATE SecUsers SET UserConfiguration = 'CFG_PREVIEWNEWSCREENS=N" & vbCrLf & "' WHERE UserID = 'ADMIN'")
+        Program.Sys.ReadPersonalConfiguration()
+        Desk.Run(AddressOf Command("FENMEDOR Products").PerformClick)
+        Dim form = main.MdiChildren.OfType(Of RENVARELForm)().Last()
+        Dim dc = DirectCast(GetType(RENVARELForm).GetField("_renvarel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), RENVAREL)
+        Dim grid = dc.GridControl.BaseGridView
+        Dim listed = Function() grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Select(Function(r) String.Join(" ", {"OriginalOrderNumber", "IRPProduct", "IRPProductType", "IRPVersionYear"}.Select(Function(k) r.Cells(k).Value))).OrderBy(Function(r) r).ToArray()
+        Try
+            Assert.Equal({"SO-2301 Payroll Desktop 2023", "SO-2302 Tax Suite Online 2024"}, listed())
+            Dim product = DirectCast(dc.StandardSearchControl.GetType().GetProperty("ProductTextBox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(dc.StandardSearchControl), TextBox)
+            product.Text = "tax"
+            Desk.Run(AddressOf dc.StandardSearchControl.FindButton.PerformClick)
+            Assert.Equal({"SO-2302 Tax Suite Online 2024"}, listed())
+            Dim shown As New Dictionary(Of String, String)
+            Desk.Run(Sub() Desk.Call(grid, "OnDoubleClickRow", New Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs(grid.Rows(0))),
+                Function(f)
+                    If TypeOf f IsNot SWMainForm OrElse shown.Count > 0 Then Return TypeOf f Is SWMainForm
+                    Dim props = DirectCast(GetType(TorviLin.ctlReference).GetField("arrFieldProp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(DirectCast(f, SWMainForm).ctlSWRefMain), Object(,))
+                    For i = 0 To props.GetLength(0) - 1
+                        If TypeOf props(i, 44) Is Control Then shown(Convert.ToString(props(i, 0)).ToUpper()) = DirectCast(props(i, 44), Control).Text
+                    Next
+                    f.BeginInvoke(New Action(AddressOf f.Close))
+                    Return True
+                End Function)
+            Assert.Equal({"SO-2302", "Tax Suite", "Online", "2024"}, {"ORIGINALORDERNUMBER", "IRPPRODUCT", "IRPPRODUCTTYPE", "IRPVERSIONYEAR"}.Select(Function(k) shown(k)))
+            product.Text = "Audit"
+            Desk.Seen.Clear()
+            Desk.Run(AddressOf dc.StandardSearchControl.FindButton.PerformClick)
+            Assert.Contains(Desk.Seen, Function(s) s.Contains("No Records that match your search criteria could be found"))
+        Finally
+            Desk.Run(Sub() form.Close())
+        End Try
     End Sub
 End Class
