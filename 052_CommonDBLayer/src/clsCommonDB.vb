@@ -218,11 +218,12 @@ Public Class clsCommonDB
         End If
         ' A batch of two SELECTs, the first ending in ORDER BY, needs a separator (the DSN allows several statements).
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bORDER\s+BY\s+[\w.\[\], ]+?)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase)
-        v_strSQL = Regex.Replace(v_strSQL, "(?<=\bFROM\s+\w+)\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' so does one ending in FROM table
+        v_strSQL = Regex.Replace(v_strSQL, "(?<=\bFROM\s+\w+)\s+(?=(SELECT|INSERT)\s)", "; ", RegexOptions.IgnoreCase) ' so does one ending in FROM table (a SELECT, or an INSERT after DELETE FROM table)
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s[^()';]*\w)(?<!\b(UNION|ALL))\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in a plain WHERE
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE\s+[\w.]+\s*=\s*'[^']*')\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in WHERE column = 'value'
         v_strSQL = Regex.Replace(v_strSQL, "(?<=\bWHERE[\s(](?:(?!\bINSERT\b)[^;])*[)'])\s+(?=SELECT\s)", "; ", RegexOptions.IgnoreCase) ' or in a WHERE ending in a parenthesis or a string
-        v_strSQL = Regex.Replace(v_strSQL, "\)\s+(?=UPDATE\s)", "); ", RegexOptions.IgnoreCase) ' and an UPDATE after an INSERT's VALUES (...)
+        v_strSQL = Regex.Replace(v_strSQL, "\)\s+(?=(UPDATE|INSERT)\s)", "); ", RegexOptions.IgnoreCase) ' and an UPDATE or INSERT after an INSERT's VALUES (...)
+        v_strSQL = Regex.Replace(v_strSQL, "\[dbo\]\.", "", RegexOptions.IgnoreCase) ' SQL Server's owner [dbo]. (tables are the database's own here)
         ' T-SQL's "UPDATE alias SET ... FROM table alias JOIN ..." is MariaDB's "UPDATE table alias JOIN ... SET ...".
         v_strSQL = Regex.Replace(v_strSQL, "^\s*UPDATE\s+(\w+)\s+SET\s+((?:(?!\bSELECT\b).)*?)\s+FROM\s+((?:(?!\bWHERE\b).)*\b\1\b(?:(?!\bWHERE\b).)*?)(\s+WHERE\b.*)?$", "UPDATE $3 SET $2$4", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         ' T-SQL's column alias "Name = CASE ... END" as the last item before FROM is "CASE ... END AS Name".

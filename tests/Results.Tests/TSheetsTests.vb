@@ -92,6 +92,39 @@ Public Class TSheetsTests
         End Using
     End Sub
 
+    ' Export to TSheets, Service Items ticked: the account's custom fields are imported, and an activity type and two service products become Service Item items.
+    <Fact>
+    Public Sub Export_to_TSheets_from_the_ribbon_makes_service_items_of_the_activity_types_and_service_products()
+        Using api = New TSheets.StandIn.TSheetsServer(18247)
+            Dim main = StartWithToken(api)
+            Try
+                api.List("customfields")(4601) = JObject.Parse("{'id':4601,'name':'Service Item','short_code':'si','active':true,'last_modified':'2024-01-02T03:04:05+00:00','created':'2024-01-01T00:00:00+00:00'}")
+                api.List("customfields")(4602) = JObject.Parse("{'id':4602,'name':'Billable','short_code':'b','active':true,'last_modified':'2024-01-02T03:04:05+00:00','created':'2024-01-01T00:00:00+00:00'}")
+                Desk.Sql("DELETE FROM Lookup_ActivityTypes WHERE Code = 'H46CALL'")
+                Desk.Sql("INSERT INTO Lookup_ActivityTypes (Code) VALUES ('H46CALL')")
+                Desk.Sql("DELETE FROM Results_Products WHERE ProductCode IN ('H46SVC1', 'H46SVC2')")
+                Desk.Sql("INSERT INTO Results_Products (ProductCode, ProductDescription, Service, Discontinued) VALUES ('H46SVC1', 'Setup', 'Y', 'N'), ('H46SVC2', 'Training', 'Y', 'N')")
+                Ribbon(main, "Export to TSheets", Function(l) l.lvwPickTSSynch, Sub(l)
+                    l.chkTSExportServiceItems.Checked = True
+                    l.cmdTSExportData.PerformClick()
+                End Sub)
+                Assert.Contains(Desk.Seen, Function(x) x.Contains("Export completed"))
+                Assert.Equal(4601, Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT Customfield_id FROM Lookup_TSheetsCustomFields WHERE Name = 'Service Item'", Nothing)))
+                Dim items = api.List("customfielditems").Values.Where(Function(i) CStr(i("customfield_id")) = "4601").ToList()
+                Assert.Contains(items, Function(i) CStr(i("name")) = "H46CALL")
+                For Each code In {"H46SVC1", "H46SVC2"}
+                    Dim ts = Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT TSheetsID FROM Results_Products WHERE ProductCode = '" & code & "'", Nothing))
+                    Assert.Equal(code, CStr(items.Single(Function(i) CInt(i("id")) = ts)("name")))
+                Next
+            Finally
+                DataCentreTests.Close(main)
+                Desk.Sql("UPDATE Results_SystemConfiguration SET TSheetsToken = NULL")
+                Desk.Sql("DELETE FROM Results_Products WHERE ProductCode IN ('H46SVC1', 'H46SVC2')")
+                Desk.Sql("DELETE FROM Lookup_ActivityTypes WHERE Code = 'H46CALL'")
+            End Try
+        End Using
+    End Sub
+
     ' Notify Staff from the ribbon: the users in TSheets are listed; nobody ticked is refused, then the one ticked is notified.
     <Fact>
     Public Sub Notify_Staff_from_the_ribbon_lists_the_TSheets_users_and_notifies_the_one_chosen()
