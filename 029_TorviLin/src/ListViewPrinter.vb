@@ -25,18 +25,25 @@ Public Class ListViewPrinter
         m_objTitleFont = v_objTitleFont
         m_objTitleColor = v_objTitleColor
         m_blnPaging = v_blnWithPaging
+        ' The callers set a 0x0 custom paper named Letter on PrinterSettings.DefaultPageSettings, a fresh copy on .NET but
+        ' kept by Mono: the page then takes the printer's paper of that name (else its first).
+        Dim colPapers = v_objDocument.PrinterSettings.PaperSizes.Cast(Of PaperSize)()
+        If v_objDocument.DefaultPageSettings.PaperSize.Width = 0 Then v_objDocument.DefaultPageSettings.PaperSize = If(colPapers.FirstOrDefault(Function(p) p.PaperName = v_objDocument.DefaultPageSettings.PaperSize.PaperName), colPapers.First())
     End Sub
 
     ''' <summary>
     ''' Draws the next page; returns True while items are left for another page.
     ''' </summary>
     Public Function DrawDataGridView(g As Graphics) As Boolean
+        ' Drawn in points (72 an inch; the page settings are in hundredths of an inch): Mono's print Graphics places text in
+        ' points whatever its PageUnit, so in its default unit a cell's text falls outside the cell and is not drawn.
+        g.PageUnit = GraphicsUnit.Point
         Dim objMargins As Margins = m_objDocument.DefaultPageSettings.Margins
         Dim objBounds As Rectangle = m_objDocument.DefaultPageSettings.Bounds
-        Dim sngLeft As Single = objBounds.Left + objMargins.Left
-        Dim sngTop As Single = objBounds.Top + objMargins.Top
-        Dim sngWidth As Single = objBounds.Width - objMargins.Left - objMargins.Right
-        Dim sngBottom As Single = objBounds.Bottom - objMargins.Bottom
+        Dim sngLeft As Single = (objBounds.Left + objMargins.Left) * 0.72
+        Dim sngTop As Single = (objBounds.Top + objMargins.Top) * 0.72
+        Dim sngWidth As Single = (objBounds.Width - objMargins.Left - objMargins.Right) * 0.72
+        Dim sngBottom As Single = (objBounds.Bottom - objMargins.Bottom) * 0.72
         Dim sngRowHeight As Single = m_objList.Font.GetHeight(g) + 4
         Dim sngTotal As Single = 0
 
@@ -66,6 +73,7 @@ Public Class ListViewPrinter
 
     Private Sub DrawRow(g As Graphics, objItem As ListViewItem, sngLeft As Single, sngTop As Single, sngScale As Single, sngHeight As Single)
         For Each objColumn As ColumnHeader In m_objList.Columns
+            If objColumn.Width = 0 Then Continue For   ' a hidden column (the screens' Sys Row ID)
             Dim objCell As New RectangleF(sngLeft, sngTop, objColumn.Width * sngScale, sngHeight)
             Dim strText As String = objColumn.Text
             If Not objItem Is Nothing Then strText = IIf(objColumn.Index < objItem.SubItems.Count, objItem.SubItems(objColumn.Index).Text, "")

@@ -58,6 +58,9 @@ Friend Module PrintSW
 
 			pd.PrinterSettings = objPrintDialog.PrinterSettings
 			pd.DefaultPageSettings = objPrintDialog.PrinterSettings.DefaultPageSettings
+			' The 0x0 custom paper set above goes to a copy on .NET but is kept by Mono, whose page would then be 0x0: the page
+			' takes the printer's paper of that name (else its first).
+			If pd.DefaultPageSettings.PaperSize.Width = 0 Then pd.DefaultPageSettings.PaperSize = If(pd.PrinterSettings.PaperSizes.Cast(Of PaperSize)().FirstOrDefault(Function(p) p.PaperName = pd.DefaultPageSettings.PaperSize.PaperName), pd.PrinterSettings.PaperSizes(0))
 			pd.DefaultPageSettings.Margins = New Margins(40, 40, 40, 40)
 			' Lets pending paint messages run, so the area under the closed print dialog is
 			' redrawn before it is captured.
@@ -94,8 +97,8 @@ Friend Module PrintSW
 		' bottom border, so one border is subtracted to get the title bar alone.
 		actualborderwidth = borderwidth \ 2
 		actualtitlebarheightnoborder = titlebarheight - actualborderwidth
-		' Drawn through WinForms itself, so no Win32 screen copy is needed.
-		r_frmParent.DrawToBitmap(formImage, New Rectangle(0, 0, sz.Width, sz.Height))
+		' A copy of the window as the screen shows it (Mono's DrawToBitmap paints the form alone, without its controls).
+		formGraphics.CopyFromScreen(r_frmParent.Location, Point.Empty, sz)
 
 	End Sub
 

@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Windows.Forms
 Imports Results
 Imports Xunit
@@ -104,11 +103,9 @@ Public Class InvoiceScreenTests
         clean()
         Desk.Sql("INSERT INTO Lookup_ContactTypes (Code, QBI_ListToUpdate) VALUES ('CUST4601', 'C')")
         Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, ContactType, AssignedTo, Private, UpdatedOn) VALUES (94601, 'Print, Pat', 'Print', 'CUST4601', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
-        Dim job = "/tmp/results-print.pdf", n = 0
-        Dim run = Function(tool As String, args As String) Process.Start(New ProcessStartInfo(tool, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
-        File.Delete(job)
+        Dim n = 0
         Try
-            AddForContact(main, 94601, "Invoice", Sub(ctl)
+            Printed(Sub() AddForContact(main, 94601, "Invoice", Sub(ctl)
                 SaveAndPickTheLineGrid(ctl)
                 Press(ctl, "GridAttr_Add_Click")
                 Press(ctl, "GridAttr_Add_Click")
@@ -119,14 +116,9 @@ Public Class InvoiceScreenTests
                 [Set](line, "QtyOrdered", n + 1)
                 [Set](line, "UnitPrice", 40)
                 Press(line, "cmdSave_Click")
-            End Sub)
-            For i = 1 To 60   ' until the queue has written the job
-                If File.Exists(job) AndAlso run("lpstat", "-o Results") = "" Then Exit For
-                Threading.Thread.Sleep(500)
-            Next
-            Dim text = run("pdftotext", "-layout " & job & " -")
-            Assert.Matches("^Invoices: Invoice\s+Seq\s+Product\s+Qty\s+Total\s+10\s+2\s+80\.0000\s+20\s+3\s+120\.0000\s+Page 1\s+$", text)
-            Assert.Matches("Pages:\s+1\n", run("pdfinfo", job))
+            End Sub))
+            Assert.Matches("^Invoices: Invoice\s+Seq\s+Product\s+Qty\s+Total\s+10\s+2\s+80\.0000\s+20\s+3\s+120\.0000\s+Page 1\s+$", Tool("pdftotext", "-layout " & Job & " -"))
+            Assert.Matches("Pages:\s+1\n", Tool("pdfinfo", Job))
         Finally
             DataCentreTests.Close(main)
             clean()

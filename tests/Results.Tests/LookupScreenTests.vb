@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Results
 Imports Xunit
 
-' The lookup screens of the Setup menu and the Startup Wizard, and the zip code lookup of a contact's save, on the shipped rows.
+' The lookup screens of the Setup menu (and their Print menu) and the Startup Wizard, and the zip code lookup of a contact's save, on the shipped rows.
 Partial Public Class RecordScreenTests
     ' A field's control, Nothing when the screen has no such field.
     Private Shared Function Field(ctl As Object, name As String) As Object
@@ -125,6 +125,42 @@ Partial Public Class RecordScreenTests
             Assert.Equal(New Object() {9971, 9970, "Child of", "ADMIN"}, rows(1).Values.ToArray())
         Finally
             DataCentreTests.Close(main) : clean()
+        End Try
+    End Sub
+
+    ' Runs a Print menu item of the Contact Types screen, which lists the types H46A and H46B.
+    Private Shared Sub PrintContactTypes(main As MainForm, item As String)
+        Desk.Sql("DELETE FROM Lookup_ContactTypes WHERE Code LIKE 'H46%'")
+        Desk.Sql("INSERT INTO Lookup_ContactTypes (Code, Description) VALUES ('H46A', 'Alpha type'), ('H46B', 'Beta type')")
+        Printed(Sub() OnScreen(Sub() Desk.Call(main, "ProcessMenuOption", "ContactUser01", 0), Sub(ctl) Press(ctl, item)))
+    End Sub
+
+    ' Print > Print List on the Contact Types screen, OK in the print dialog: the title, header and both types on one page.
+    <Fact>
+    Public Sub The_contact_types_screen_prints_its_list_on_one_page()
+        Dim main = Desk.Start()
+        Try
+            PrintContactTypes(main, "PrintListToolStripMenuItem_Click")
+            Assert.Matches("^Contact Types\s+Code\s+Description\s+H46A\s+Alpha type\s+H46B\s+Beta type\s+Page 1\s+$", Tool("pdftotext", "-layout " & Job & " -"))
+            Assert.Matches("Pages:\s+1\n", Tool("pdfinfo", Job))
+        Finally
+            DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Lookup_ContactTypes WHERE Code LIKE 'H46%'")
+        End Try
+    End Sub
+
+    ' Print > Print Window on the Contact Types screen, OK in the print dialog: one page that holds the window's image.
+    <Fact>
+    Public Sub The_contact_types_screen_prints_its_window_on_one_page()
+        Dim main = Desk.Start()
+        Try
+            PrintContactTypes(main, "PrintWindowToolStripMenuItem_Click")
+            Assert.Matches("Pages:\s+1\n", Tool("pdfinfo", Job))
+            IO.File.Delete(Job & "-000.png") : Tool("pdfimages", "-png " & Job & " " & Job)   ' its one image: the window's controls and text, not a plain background
+            Using image = New Drawing.Bitmap(Job & "-000.png")
+                Assert.True(Enumerable.Range(0, image.Width * image.Height).Select(Function(i) image.GetPixel(i Mod image.Width, i \ image.Width)).Distinct().Count() > 20)
+            End Using
+        Finally
+            DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Lookup_ContactTypes WHERE Code LIKE 'H46%'")
         End Try
     End Sub
 End Class

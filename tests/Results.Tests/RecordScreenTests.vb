@@ -24,6 +24,24 @@ Public Class RecordScreenTests
         Return New Control() {c}.Concat(c.Controls.Cast(Of Control)().SelectMany(AddressOf All))
     End Function
 
+    ' Runs a tool (pdftotext, pdfinfo, pdfimages) and returns what it writes.
+    Friend Shared Function Tool(name As String, args As String) As String
+        Return Process.Start(New ProcessStartInfo(name, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+    End Function
+
+    ' The default printer, the CUPS queue Results that tests/run sets up, writes each job as a PDF here.
+    Friend Const Job As String = "/tmp/results-print.pdf"
+
+    ' Runs `print` (the print dialog answered OK), then waits until the queue has written the job.
+    Friend Shared Sub Printed(print As Action)
+        IO.File.Delete(Job)
+        print()
+        For i = 1 To 60
+            If IO.File.Exists(Job) AndAlso Tool("lpstat", "-o Results") = "" Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+    End Sub
+
     ' Clicks an entry of a data centre grid's drop-down menu (Open, Add).
     Private Shared Function Menu(dc As RENVAREL, menuText As String, entry As String) As Action
         Return Sub()
