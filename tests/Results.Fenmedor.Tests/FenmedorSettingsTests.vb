@@ -148,17 +148,7 @@ Public Class FenmedorSettingsTests
             product.Text = "tax"
             Desk.Run(AddressOf dc.StandardSearchControl.FindButton.PerformClick)
             Assert.Equal({"SO-2302 Tax Suite Online 2024"}, listed())
-            Dim shown As New Dictionary(Of String, String)
-            Desk.Run(Sub() Desk.Call(grid, "OnDoubleClickRow", New Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs(grid.Rows(0))),
-                Function(f)
-                    If TypeOf f IsNot SWMainForm OrElse shown.Count > 0 Then Return TypeOf f Is SWMainForm
-                    Dim props = DirectCast(GetType(TorviLin.ctlReference).GetField("arrFieldProp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(DirectCast(f, SWMainForm).ctlSWRefMain), Object(,))
-                    For i = 0 To props.GetLength(0) - 1
-                        If TypeOf props(i, 44) Is Control Then shown(Convert.ToString(props(i, 0)).ToUpper()) = DirectCast(props(i, 44), Control).Text
-                    Next
-                    f.BeginInvoke(New Action(AddressOf f.Close))
-                    Return True
-                End Function)
+            Dim shown = Desk.OpenRow(grid, grid.Rows(0))
             Assert.Equal({"SO-2302", "Tax Suite", "Online", "2024"}, {"ORIGINALORDERNUMBER", "IRPPRODUCT", "IRPPRODUCTTYPE", "IRPVERSIONYEAR"}.Select(Function(k) shown(k)))
             product.Text = "Audit"
             Desk.Seen.Clear()

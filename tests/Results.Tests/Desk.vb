@@ -77,6 +77,21 @@ Friend NotInheritable Class Desk
         Return o.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.Static).Invoke(o, args)
     End Function
 
+    ' Double-clicks a data centre's row and returns the texts of the record screen it opens, by field name (upper case); the screen is closed.
+    Public Shared Function OpenRow(grid As Object, row As Infragistics.Win.UltraWinGrid.UltraGridRow) As Dictionary(Of String, String)
+        Dim shown As New Dictionary(Of String, String)
+        Run(Sub() [Call](grid, "OnDoubleClickRow", New Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs(row)), Function(f)
+            If TypeOf f IsNot SWMainForm OrElse shown.Count > 0 Then Return TypeOf f Is SWMainForm
+            Dim props = DirectCast(GetType(TorviLin.ctlReference).GetField("arrFieldProp", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(DirectCast(f, SWMainForm).ctlSWRefMain), Object(,))
+            For i = 0 To props.GetLength(0) - 1
+                If TypeOf props(i, 44) Is Control Then shown(Convert.ToString(props(i, 0)).ToUpper()) = DirectCast(props(i, 44), Control).Text
+            Next
+            f.BeginInvoke(New Action(AddressOf f.Close))
+            Return True
+        End Function)
+        Return shown
+    End Function
+
     ' Texts of the modal windows that opened (message boxes and dialogs), in order.
     Public Shared Seen As List(Of String) = New List(Of String)()
 

@@ -135,13 +135,13 @@ Partial Public Class RecordScreenTests
         Printed(Sub() OnScreen(Sub() Desk.Call(main, "ProcessMenuOption", "ContactUser01", 0), Sub(ctl) Press(ctl, item)))
     End Sub
 
-    ' Print > Print List on the Contact Types screen, OK in the print dialog: the title, header and both types on one page.
+    ' Print > Print List on the Contact Types screen, OK in the print dialog: the title, header and both types (among any others) on one page.
     <Fact>
     Public Sub The_contact_types_screen_prints_its_list_on_one_page()
         Dim main = Desk.Start()
         Try
             PrintContactTypes(main, "PrintListToolStripMenuItem_Click")
-            Assert.Matches("^Contact Types\s+Code\s+Description\s+H46A\s+Alpha type\s+H46B\s+Beta type\s+Page 1\s+$", Tool("pdftotext", "-layout " & Job & " -"))
+            Assert.Matches("^Contact Types\s+Code\s+Description\s[\s\S]*\bH46A\s+Alpha type\s+H46B\s+Beta type\s[\s\S]*\bPage 1\s+$", Tool("pdftotext", "-layout " & Job & " -"))
             Assert.Matches("Pages:\s+1\n", Tool("pdfinfo", Job))
         Finally
             DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Lookup_ContactTypes WHERE Code LIKE 'H46%'")

@@ -122,16 +122,7 @@ Public Class ProjectScreenTests
             Dim dc = DataCentreTests.Open(main, "Projects & Contracts Management")
             Dim grid = dc.GridControl.BaseGridView
             Dim row = grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) r.Cells("Code").Value.ToString() = "HAVN79")
-            Dim shown As New Dictionary(Of String, String)
-            Desk.Run(Sub() Desk.Call(grid, "OnDoubleClickRow", New Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs(row)), Function(f)
-                If TypeOf f IsNot SWMainForm OrElse shown.Count > 0 Then Return TypeOf f Is SWMainForm
-                Dim props = DirectCast(GetType(TorviLin.ctlReference).GetField("arrFieldProp", Any).GetValue(DirectCast(f, SWMainForm).ctlSWRefMain), Object(,))
-                For i = 0 To props.GetLength(0) - 1
-                    If TypeOf props(i, 44) Is Control Then shown(Convert.ToString(props(i, 0)).ToUpper()) = DirectCast(props(i, 44), Control).Text
-                Next
-                f.BeginInvoke(New Action(AddressOf f.Close))
-                Return True
-            End Function)
+            Dim shown = Desk.OpenRow(grid, row)
             Assert.Equal("Client, Cy", shown("LBL_LINK_CLIENT"))
             Assert.Equal("Total Hours: 2.50    Billable: 1.50", shown("LBL_TOTAL_HOURS"))
             Assert.EndsWith("1,250.00", shown("TOTAL_INVOICED"))

@@ -65,9 +65,10 @@ Public Class TSheetsTests
         End Using
     End Sub
 
-    ' Export to TSheets from the ribbon: the users are listed (names decrypted), and Contacts ticked sends two contacts.
+    ' Export to TSheets from the ribbon: the users are listed (names decrypted); Contacts and Projects ticked send two contacts,
+    ' and each project as a jobcode under its contact's jobcode; a project without a contact is named and not sent.
     <Fact>
-    Public Sub Export_to_TSheets_from_the_ribbon_lists_the_users_and_makes_jobcodes_of_two_contacts()
+    Public Sub Export_to_TSheets_from_the_ribbon_lists_the_users_and_makes_jobcodes_of_two_contacts_and_their_projects()
         Using api = New TSheets.StandIn.TSheetsServer(18232)
             Dim main = StartWithToken(api)
             Try
@@ -75,48 +76,21 @@ Public Class TSheetsTests
                 Desk.Sql("INSERT INTO Lookup_ContactTypes (Code, QBI_ListToUpdate) VALUES ('H43TS', 'C')")
                 Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (43011, 43012)")
                 Desk.Sql("INSERT INTO Results_Contacts (ContactID, FullName, DisplayName, ContactType) VALUES (43011, 'Ames', 'Ames Ltd', 'H43TS'), (43012, 'Bell', 'Bell Inc', 'H43TS')")
-                Dim users = Ribbon(main, "Export to TSheets", Function(l) l.lvwPickTSSynch, Sub(l)
-                    l.chkTSExportContacts.Checked = True
-                    l.cmdTSExportData.PerformClick()
-                End Sub)
-                Assert.Contains("ADMIN Ada Admin", users)
-                Assert.Contains(Desk.Seen, Function(x) x.Contains("Export completed"))
-                For Each entry In {(id:=43011, name:="Ames Ltd"), (id:=43012, name:="Bell Inc")}
-                    Dim ts = Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT TSheetsID FROM Results_Contacts WHERE ContactID = " & entry.id, Nothing))
-                    Assert.Equal(entry.name, CStr(api.List("jobcodes")(ts)("name")))
-                Next
-            Finally
-                DataCentreTests.Close(main)
-                Desk.Sql("UPDATE Results_SystemConfiguration SET TSheetsToken = NULL")
-            End Try
-        End Using
-    End Sub
-
-    ' Export to TSheets from the ribbon with Contacts and Projects ticked: each project becomes a jobcode under its contact's
-    ' jobcode; a project without a contact is named and not sent.
-    <Fact>
-    Public Sub Export_to_TSheets_with_Projects_ticked_makes_jobcodes_of_projects_under_their_contacts()
-        Using api = New TSheets.StandIn.TSheetsServer(18246)
-            Dim main = StartWithToken(api)
-            Try
-                Desk.Sql("DELETE FROM Lookup_ContactTypes WHERE Code = 'H46TS'")
-                Desk.Sql("INSERT INTO Lookup_ContactTypes (Code, QBI_ListToUpdate) VALUES ('H46TS', 'C')")
-                Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (46011, 46012)")
-                Desk.Sql("INSERT INTO Results_Contacts (ContactID, FullName, DisplayName, ContactType) VALUES (46011, 'Ames', 'Ames Ltd', 'H46TS'), (46012, 'Bell', 'Bell Inc', 'H46TS')")
                 Desk.Sql("DELETE FROM Results_Projects WHERE Code IN ('P46-1', 'P46-2', 'P46-3')")
-                Desk.Sql("INSERT INTO Results_Projects (Code, ProjectName, ContactID) VALUES ('P46-1', 'Roof', 46011), ('P46-2', 'Deck', 46012), ('P46-3', 'Loose', NULL)")
-                Ribbon(main, "Export to TSheets", Function(l) l.lvwPickTSSynch, Sub(l)
+                Desk.Sql("INSERT INTO Results_Projects (Code, ProjectName, ContactID) VALUES ('P46-1', 'Roof', 43011), ('P46-2', 'Deck', 43012), ('P46-3', 'Loose', NULL)")
+                Dim users = Ribbon(main, "Export to TSheets", Function(l) l.lvwPickTSSynch, Sub(l)
                     l.chkTSExportContacts.Checked = True
                     l.chkTSExportProjects.Checked = True
                     l.cmdTSExportData.PerformClick()
                 End Sub)
+                Assert.Contains("ADMIN Ada Admin", users)
                 Assert.Contains(Desk.Seen, Function(x) x.Contains("Export completed"))
                 Assert.Contains(Desk.Seen, Function(x) x.Contains("Can't update project code P46-3"))
-                For Each entry In {(code:="P46-1", contact:=46011), (code:="P46-2", contact:=46012)}
-                    Dim ts = Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT TSheetsID FROM Results_Projects WHERE Code = '" & entry.code & "'", Nothing))
-                    Dim parent = Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT TSheetsID FROM Results_Contacts WHERE ContactID = " & entry.contact, Nothing))
-                    Assert.Equal(entry.code, CStr(api.List("jobcodes")(ts)("name")))
-                    Assert.Equal(parent, CInt(api.List("jobcodes")(ts)("parent_id")))
+                For Each entry In {(id:=43011, name:="Ames Ltd", project:="P46-1"), (id:=43012, name:="Bell Inc", project:="P46-2")}
+                    Dim ts = Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT TSheetsID FROM Results_Contacts WHERE ContactID = " & entry.id, Nothing))
+                    Assert.Equal(entry.name, CStr(api.List("jobcodes")(ts)("name")))
+                    Dim job = api.List("jobcodes")(Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT TSheetsID FROM Results_Projects WHERE Code = '" & entry.project & "'", Nothing)))
+                    Assert.Equal({entry.project, CStr(ts)}, {CStr(job("name")), CStr(job("parent_id"))})
                 Next
                 Assert.DoesNotContain(api.List("jobcodes").Values, Function(j) CStr(j("name")) = "P46-3")
             Finally
