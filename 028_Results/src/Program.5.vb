@@ -99,7 +99,7 @@ Partial Module Program
         End Select
     End Sub
 
-    Public WithEvents LFileMain As LFile
+    Public WithEvents LFileMain As New LFile
     Private _dataFile As String
     Private _dataPath As String
     Private _forceDConv As Boolean
