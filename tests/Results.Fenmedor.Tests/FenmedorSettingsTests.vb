@@ -35,9 +35,9 @@ Public Class FenmedorSettingsTests
             "@u", user, "@p", LorraTia.Results.BusinessLogic.ResultsDesktopAuthProvider.r4w_crypt(password), "@e", enabled, "@d", System.DateTime.Now.AddDays(-30))
     End Sub
 
-    ' A command of the ribbon's Sales & Marketing tab, as the user sees it.
-    Private Shared Function Command(text As String) As ToolStripItem
-        Dim tab = main.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of MenuStrip)()).Single().Items.OfType(Of ToolStripMenuItem)().Single(Function(t) t.Text = "Sales & Marketing")
+    ' A command of the ribbon's Sales & Marketing tab (or another), as the user sees it.
+    Private Shared Function Command(text As String, Optional tabText As String = "Sales & Marketing") As ToolStripItem
+        Dim tab = main.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of MenuStrip)()).Single().Items.OfType(Of ToolStripMenuItem)().Single(Function(t) t.Text = tabText)
         Dim item = tab.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = text)
         Assert.True(item.Available)
         Return item
@@ -157,5 +157,44 @@ Public Class FenmedorSettingsTests
         Finally
             Desk.Run(Sub() form.Close())
         End Try
+    End Sub
+
+    ' Tools > Setup's FENMEDOR Products, Product Types and Version/Year (screens 203, 204, 205): a save with no code is refused;
+    ' the codes then added with their descriptions are stored and listed on the screen.
+    <Theory>
+    <InlineData("FENMEDOR Products", "Lookup_FENMEDOR_Products")>
+    <InlineData("FENMEDOR Product Types", "Lookup_FENMEDOR_ProductTypes")>
+    <InlineData("FENMEDOR Version/Year", "Lookup_FENMEDOR_VersionYear")>
+    Public Sub A_fenmedor_setup_lookup_stores_and_lists_the_codes_added_and_needs_a_code(text As String, table As String)
+        Start()
+        Desk.Sql("DELETE FROM " & table & " WHERE Code LIKE 'F49%'")
+        Desk.Seen.Clear()
+        Dim listed As String() = Nothing, screen As SWMainForm = Nothing
+        Desk.Run(AddressOf Command(text, "Tools").PerformClick,
+            Function(f)
+                If TypeOf f IsNot SWMainForm OrElse f Is screen Then Return f Is screen
+                screen = DirectCast(f, SWMainForm)
+                Dim ctl = screen.ctlSWRefMain
+                Dim props = Function() DirectCast(GetType(TorviLin.ctlReference).GetField("arrFieldProp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(ctl), Object(,))
+                Dim box = Function(name As String) DirectCast(props()(Enumerable.Range(0, props().GetLength(0)).First(Function(i) String.Equals(Convert.ToString(props()(i, 0)), name, StringComparison.OrdinalIgnoreCase)), 44), Control)
+                screen.BeginInvoke(New Action(Sub()
+                    Try
+                        For Each code In {"", "F49A", "F49B"}
+                            If code <> "F49A" Then Desk.Call(ctl, "cmdAdd_ButtonClick", Nothing, EventArgs.Empty)
+                            box("Code").Text = code : box("Description").Text = "Entry " & code
+                            Desk.Call(ctl, "cmdSave_Click", Nothing, EventArgs.Empty)
+                        Next
+                        listed = DirectCast(GetType(TorviLin.ctlReference).GetProperty("grdReference", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(ctl), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text).Where(Function(s) s.StartsWith("F49")).OrderBy(Function(s) s).ToArray()
+                    Catch ex As Exception
+                        Desk.Seen.Add(ex.ToString())
+                    Finally
+                        screen.Close()
+                    End Try
+                End Sub))
+                Return True
+            End Function)
+        Assert.Contains(Desk.Seen, Function(s) s.Contains("Required Field: Code"))
+        Assert.Equal({"F49A Entry F49A", "F49B Entry F49B"}, listed)
+        Assert.Equal({"F49A Entry F49A", "F49B Entry F49B"}, DatabaseHelper.Read("SELECT Code, Description FROM " & table & " WHERE Code LIKE 'F49%' ORDER BY Code").Select(Function(r) r("Code") & " " & r("Description")).ToArray())
     End Sub
 End Class
