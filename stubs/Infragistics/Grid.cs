@@ -530,7 +530,8 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraGridBand Band => col.Band;
         public object Value
         {
-            get => Cell?.Value ?? DBNull.Value;
+            // An unbound column's cell that was never set holds the column's default cell value, null.
+            get => Cell == null ? DBNull.Value : Cell.Value ?? (Cell.OwningColumn.IsDataBound ? DBNull.Value : null);
             set
             {
                 var c = Cell; if (c == null) return;

@@ -107,14 +107,14 @@ Public Class ContactMergeTests
     <Fact>
     Public Sub Export_to_excel_writes_only_the_checked_contacts_of_the_grid()
         Dim main = Desk.Start()
-        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9993, 9994)")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9993, 9994, 9995)")
         Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, UpdatedOn) VALUES " &
-            "(9993, 'Excel, Ella', 'Excel', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY), (9994, 'Excel, Emil', 'Excel', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
+            "(9993, 'Excel, Ella', 'Excel', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY), (9994, 'Excel, Emil', 'Excel', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY), (9995, 'Excel, Eve', 'Excel', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
         Dim file = Path.Combine(Path.GetTempPath(), "h21a" & Guid.NewGuid().ToString("N") & ".xls")
         Dim handled = New HashSet(Of Form)()
         Try
             Dim grid = DataCentreTests.Open(main, "My Contacts").GridControl
-            ' The user ticks both contacts, then clears Emil's box.
+            ' The user ticks two contacts, then clears Emil's box; Eve's is never touched.
             For Each r In grid.BaseGridView.Rows.Cast(Of UltraGridRow)().Where(Function(row) (New String() {"9993", "9994"}).Contains(row.Cells("ContactID").Value.ToString())) : r.Cells("Checked").Value = True : Next
             grid.BaseGridView.Rows.Cast(Of UltraGridRow)().Single(Function(r) r.Cells("ContactID").Value.ToString() = "9994").Cells("Checked").Value = False
             Dim excel = All(grid).OfType(Of ToolStrip)().SelectMany(Function(t) t.Items.OfType(Of ToolStripDropDownItem)()).SelectMany(Function(i) i.DropDownItems.Cast(Of ToolStripItem)()).First(Function(i) i.Text = "Export to Excel")
@@ -133,8 +133,9 @@ Public Class ContactMergeTests
             Dim sheet = System.IO.File.ReadAllText(file)
             Assert.Contains("Excel, Ella", sheet)
             Assert.DoesNotContain("Excel, Emil", sheet)
+            Assert.DoesNotContain("Excel, Eve", sheet)
         Finally
-            DataCentreTests.Close(main) : System.IO.File.Delete(file) : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9993, 9994)")
+            DataCentreTests.Close(main) : System.IO.File.Delete(file) : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9993, 9994, 9995)")
         End Try
     End Sub
 
