@@ -33,7 +33,6 @@ Friend NotInheritable Class Desk
         Program.LoadINIParameters()
         Program.ValidateINIParameters()
         Program.ConnectToDatabase()
-        Directory.CreateDirectory(Path.Combine(Program.Sys.Configuration.DataDirectory, "XML", "QBOE"))
         If Not QBIOptimization.DisableQBIOptimization AndAlso Not qbi Then QBIOptimization.Init()
         qbi = True
         Dim cfg = Program.Sys.Configuration

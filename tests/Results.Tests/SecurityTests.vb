@@ -29,8 +29,6 @@ Public Class SecurityTests
         Program.LoadINIParameters()
         Program.ValidateINIParameters()
         Program.ConnectToDatabase()
-        ' The QBI INI cache (Program.2's startup step) also loads the data directory's XML\QBOE templates.
-        Directory.CreateDirectory(Path.Combine(Program.Sys.Configuration.DataDirectory, "XML", "QBOE"))
         If Not QBIOptimization.DisableQBIOptimization AndAlso Not started Then QBIOptimization.Init()
         started = True
         Dim cfg = Program.Sys.Configuration

@@ -29,6 +29,12 @@ Public Class StartupTests
         DatabaseHelper.Command("DELETE FROM SecUsers WHERE UserID = @u", user)
         DatabaseHelper.Command("INSERT INTO SecUsers (UserID, Field1, Field4, Field6, Field8, LoginAllowed, Department) VALUES (@u, @f1, @f4, @f6, 'Y', 'Y', 'SALES')", user)
 
+        ' Startup's QBI cache reads the data directory's XML and XML\QBOE folders, as the build lays them out (once a process).
+        Dim cacheThread = GetType(QBIOptimization).GetField("_xmlCacheThread", BindingFlags.NonPublic Or BindingFlags.Static)
+        If cacheThread.GetValue(Nothing) Is Nothing Then QBIOptimization.Init()
+        DirectCast(cacheThread.GetValue(Nothing), Threading.Thread).Join(60000)
+        Assert.False(QBIOptimization.DisableQBIOptimization)
+
         Dim main = New MainForm()
         Program._mainForm = main
         Using login = New SecurityLoginForm()
