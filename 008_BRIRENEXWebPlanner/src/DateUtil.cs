@@ -211,7 +211,7 @@ namespace BRIRENEX.WebPlanner
     {
 
       // No separators are written, giving the same fixed layout IsoToDateTime reads back.
-      string s = dt.Year + IntToZStr(dt.Month,2) + IntToZStr(dt.Day,2) + 'T' +
+      string s = IntToZStr(dt.Year,4) + IntToZStr(dt.Month,2) + IntToZStr(dt.Day,2) + 'T' +
         IntToZStr(dt.Hour,2) + IntToZStr(dt.Minute,2) + IntToZStr(dt.Second,2);
         return s;
     }
