@@ -266,12 +266,14 @@ namespace BRIRENEX.WebPlanner.Design
     {
       WebPlanner p = (WebPlanner)this.Component;
       PlannerEvent pe = p.DefaultEvent;
+      this.BeginUpdate("Items");
       // Copies the default event's colors onto every existing item.
       for (int i = 0; i < p.Items.Count; i++)
       {
         PlannerEvent currentEvent = (PlannerEvent)p.Items[i];
         currentEvent.SetColors(pe);
       }
+      this.EndUpdate("Items", null, null);
       this.UpdateDesignTimeHtml();
     }
     #endregion
