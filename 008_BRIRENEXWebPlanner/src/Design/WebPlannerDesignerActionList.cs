@@ -67,13 +67,13 @@ namespace BRIRENEX.WebPlanner.Design
       }
       set
       {
-        this._controlDesigner.BeginUpdate("AutoSize");
+        this._controlDesigner.BeginUpdate("SideBar");
         // Only Left or Top is set, so a LeftRight or TopBottom layout collapses to one side.
         if (value == WebPlannerOrientation.Vertical)
           this.WebPlanner.SideBar.Position = SideBarPosition.Left; 
         else
           this.WebPlanner.SideBar.Position = SideBarPosition.Top;
-        this._controlDesigner.EndUpdate("AutoSize", !this.WebPlanner.AutoSize, this.WebPlanner.AutoSize);
+        this._controlDesigner.EndUpdate("SideBar", null, null);
       }
     }
 
