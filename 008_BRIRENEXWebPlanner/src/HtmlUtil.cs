@@ -21,16 +21,16 @@ namespace BRIRENEX.WebPlanner
     public static string ColorToStyle(Color color1, Color color2, GradientDirection direction, BrowserType browser)
     {
       string tdStyle = string.Empty;
-      string gradientType = "1";
+      string gradientType = "0";
 
-      //Specifying gradienttype="1", would result in a vertical gradient and 
-      //"0" would give a horizontal gradient
+      //Specifying gradienttype="0", would result in a vertical gradient and 
+      //"1" would give a horizontal gradient
       if ((color1 == Color.Empty || color2 == Color.Empty) || browser != BrowserType.IE) 
         tdStyle = " background-color:" + RGBtoHex(color1) + "; ";
       else 
       {
         if (direction == GradientDirection.Horizontal)
-          gradientType = "0";
+          gradientType = "1";
         tdStyle = " FILTER: progid:DXImageTransform.Microsoft.Gradient(GradientType=" 
           + gradientType + ", StartColorStr=" + RGBtoHex(color1) + ",EndColorStr=" 
           + RGBtoHex(color2) + ")";
