@@ -56,7 +56,6 @@ namespace BRIRENEX.WebPlanner {
 				return "Multi month";
 			}
 		}
-		[DefaultValue(1)]
 		public int StartMonth {
 			get { 
 				return _startMonth; 

@@ -67,7 +67,7 @@ namespace BRIRENEX.WebPlanner
     ///the WeekController component is used for a week planner.
     ///</summary>
     [Description("The number of the starting month."),
-    DefaultValue(1), NotifyParentProperty(true)]
+    NotifyParentProperty(true)]
     public int Month
     {
       get { return _month; }
