@@ -295,6 +295,7 @@ namespace LorraTia.Results.BusinessLogic
             #endregion
             if (!readOnly)
             {
+                applySecurity(request);
                 int rows = (int)ProcessMeta.get("results_contactassociates").ProcessEdit(request);
                 return new UpdateResponse { rowsModified = rows, success = rows > 0 };
             }

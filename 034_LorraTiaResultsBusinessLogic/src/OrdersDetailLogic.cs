@@ -72,6 +72,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 if (readOnly == false)
                 {
+                    applySecurity(request);
                     int pk = (int)ProcessMeta.get("results_ordersdetail").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
                     retVal.rowsModified = pk;

@@ -77,6 +77,7 @@ namespace LorraTia.Results.BusinessLogic
                 if (readOnly == false)
                 {
                     int pk;
+                    applySecurity(request);
                     pk = (int)ProcessMeta.get("results_payments").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
                     retVal.rowsModified = pk;

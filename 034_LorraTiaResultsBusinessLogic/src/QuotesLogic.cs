@@ -62,6 +62,7 @@ namespace LorraTia.Results.BusinessLogic
             
 
 			if(!read_only) {
+				applySecurity(request);
 				int modified = (int)ProcessMeta.get("results_quotes").ProcessEdit(request);
 				return new UpdateResponse() {rowsModified=modified, success=(modified > 0)};
             }

@@ -65,6 +65,8 @@ namespace LorraTia.Results.BusinessLogic
                 return new UpdateResponse { success = false, errorCode = ApiError.ACCESS_DENIED, usrMessage = "Expenses are read only for this user." };
             }
 
+            this.applySecurity(request);
+
             var records = ProcessMeta.get("results_expenses").ProcessEdit(request);
             int rowsModified = (int)records;
 

@@ -147,6 +147,7 @@ namespace LorraTia.Results.BusinessLogic
                     return resp;
                 }
             }
+            applySecurity(request);
             if (j.isopportunity == "Y") return UpdateSalesOpp(request);
             else
                 return UpdateProject(request);

@@ -59,6 +59,7 @@ namespace LorraTia.Results.BusinessLogic
                 return new UpdateResponse() { success = false, errorCode = ApiError.ACCESS_DENIED };
             } 
 			if(!read_only) {
+				applySecurity(request);
 				int modified = (int)ProcessMeta.get("results_salesorders").ProcessEdit(request);
 				return new UpdateResponse() {rowsModified=modified, success=(modified > 0)};
 			}

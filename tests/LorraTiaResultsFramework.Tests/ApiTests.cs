@@ -46,6 +46,23 @@ namespace LorraTiaResultsFramework.Tests
         }
 
         [Fact]
+        public void AnExpenseIsUpdatedOnlyWhereItsContactIsVisibleToTheUser()
+        {
+            var api = ApiFixture.As("ADMIN", "ADMINPASS");
+            DatabaseHelper.Command("DELETE FROM Results_Contacts WHERE ContactID = 990001");
+            DatabaseHelper.Command("DELETE FROM Results_Expenses WHERE ExpenseID = 990001");
+            DatabaseHelper.Command("INSERT INTO Results_Contacts (ContactID, AssignedTo, Private) VALUES (990001, 'OTHER', 'Y')");
+            DatabaseHelper.Command("INSERT INTO Results_Expenses (ExpenseID, ContactID, ExpenseDescription) VALUES (990001, 990001, 'fw-test kept')");
+
+            Assert.False((bool)Send(api, "expenses/990001", QueryCommand.UPDATE, "{\"expensedescription\":\"fw-test changed\"}")["success"]);
+            Assert.Equal("fw-test kept", DatabaseHelper.ReadScalar("SELECT ExpenseDescription FROM Results_Expenses WHERE ExpenseID = 990001"));
+
+            DatabaseHelper.Command("UPDATE Results_Contacts SET Private = 'N' WHERE ContactID = 990001");
+            Assert.True((bool)Send(api, "expenses/990001", QueryCommand.UPDATE, "{\"expensedescription\":\"fw-test changed\"}")["success"]);
+            Assert.Equal("fw-test changed", DatabaseHelper.ReadScalar("SELECT ExpenseDescription FROM Results_Expenses WHERE ExpenseID = 990001"));
+        }
+
+        [Fact]
         public void RecordsKeyedByTextAnswerTheirOwnKeys()
         {
             var api = ApiFixture.As("ADMIN", "ADMINPASS");
