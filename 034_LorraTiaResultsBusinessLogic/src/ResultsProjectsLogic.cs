@@ -39,6 +39,7 @@ namespace LorraTia.Results.BusinessLogic
 		public override CreateResponse Create(QueryParams request)
 		{
             results_projects j = new results_projects(request);
+            j.readFromRequest();
             if (j.isopportunity == "Y") return CreateSalesOpp(request);
             else
                 return CreateProject(request);
@@ -53,7 +54,6 @@ namespace LorraTia.Results.BusinessLogic
                 if (readOnly == false)
                 {
                     ProcessMeta.get("results_salesopps").ProcessAdd(request);
-                    DatabaseHelper.Command(request);
                     CreateResponse retVal = new CreateResponse();
                     retVal.rowsAdded = 1;
                     retVal.success = true;
@@ -135,6 +135,7 @@ namespace LorraTia.Results.BusinessLogic
         public override UpdateResponse Update(QueryParams request)
 		{
             results_projects j = new results_projects(request);
+            j.readFromRequest();
             results_projects stored = (results_projects)MappingMeta.get("results_projects", request.key, QueryCommand.READ);
             if (stored != null && (stored.isopportunity == "Y") != (j.isopportunity == "Y"))
             {

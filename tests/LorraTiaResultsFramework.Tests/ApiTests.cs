@@ -63,6 +63,17 @@ namespace LorraTiaResultsFramework.Tests
         }
 
         [Fact]
+        public void AnOpportunityIsCreatedOnceWithoutTheProjectsMargins()
+        {
+            var api = ApiFixture.As("ADMIN", "ADMINPASS");
+            DatabaseHelper.Command("DELETE FROM Results_Projects WHERE Code = 'fw-test opp'");
+            int before = System.Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT Count(*) FROM Results_Projects"));
+            Assert.True((bool)Send(api, "projects", QueryCommand.CREATE, "{\"code\":\"fw-test opp\",\"projectid\":990001,\"isopportunity\":\"Y\"}")["success"]);
+            Assert.Equal(before + 1, System.Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT Count(*) FROM Results_Projects")));
+            Assert.Equal(System.DBNull.Value, DatabaseHelper.ReadScalar("SELECT ContractAmount FROM Results_Projects WHERE Code = 'fw-test opp'"));
+        }
+
+        [Fact]
         public void RecordsKeyedByTextAnswerTheirOwnKeys()
         {
             var api = ApiFixture.As("ADMIN", "ADMINPASS");
