@@ -34,7 +34,7 @@ namespace BelnoRen.Server
     [Serializable]
     [DebuggerStepThrough]
     [DebuggerNonUserCode]
-    public sealed class WorkflowNotAvailableException : BelnoRenException
+    public sealed partial class WorkflowNotAvailableException : BelnoRenException
     {
         internal WorkflowNotAvailableException(SerializationInfo info, StreamingContext context) : base(info, context) { }
         
