@@ -91,9 +91,9 @@ namespace BRIRENEX.WebPlanner.Design
     private void SetProperty(string propertyName, object value)
     {
       // Get property using TypeDescriptor
-      System.ComponentModel.PropertyDescriptor pdStaffsAllowed = System.ComponentModel.TypeDescriptor.GetProperties(this.WebPlanner)[propertyName];
+      System.ComponentModel.PropertyDescriptor propertyDescriptor = System.ComponentModel.TypeDescriptor.GetProperties(this.WebPlanner)[propertyName];
       // Call SetValue
-      pdStaffsAllowed.SetValue(this.WebPlanner, value);
+      propertyDescriptor.SetValue(this.WebPlanner, value);
     }
 
     private string GetCategory(object source, string propertyName)
