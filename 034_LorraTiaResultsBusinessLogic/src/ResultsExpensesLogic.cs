@@ -67,8 +67,7 @@ namespace LorraTia.Results.BusinessLogic
 
             this.applySecurity(request);
 
-            var records = ProcessMeta.get("results_expenses").ProcessEdit(request);
-            int rowsModified = (int)records;
+            int rowsModified = (int)ProcessMeta.get("results_expenses").ProcessEdit(request);
 
             return new UpdateResponse { rowsModified = rowsModified, success = (rowsModified > 0) };
         }
