@@ -1,4 +1,4 @@
-' Members held nowhere in the first commit, written from their callers (issue 20). Where the callers
+' Members held nowhere in the first commit, written from their callers. Where the callers
 ' do not show what the routine must do (the DORLEDEX remittance requests, the congressional data source)
 ' the plainest form is kept: it leaves the record and the request as they are.
 Imports LorraTia.Results.Framework

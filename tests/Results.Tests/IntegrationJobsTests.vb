@@ -5,7 +5,7 @@ Imports LorraTia.Results.Framework
 Imports Results
 Imports Xunit
 
-' Issue 22's integration jobs, each through 028's own code behind the licence check (Desk.Begin), against the stand-ins.
+' The integration jobs, each through 028's own code behind the licence check (Desk.Begin), against the stand-ins.
 Public Class IntegrationJobsTests
     <Fact>
     Public Sub Mail_sent_now_through_Outlook_is_filed_in_Sent_Items_and_one_without_an_address_is_refused()

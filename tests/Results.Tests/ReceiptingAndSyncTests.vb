@@ -3,7 +3,7 @@ Imports Newtonsoft.Json.Linq
 Imports Results
 Imports Xunit
 
-' Issue 22's remaining integration jobs, each through 028's own code behind the licence check (Desk.Begin), against the stand-ins.
+' The remaining integration jobs, each through 028's own code behind the licence check (Desk.Begin), against the stand-ins.
 Public Class ReceiptingAndSyncTests
     <Fact>
     Public Sub Contacts_go_to_TSheets_as_jobcodes_and_one_deleted_there_is_added_again()
