@@ -77,8 +77,8 @@ namespace LorraTiaResultsFramework.Tests
         public void RecordsKeyedByTextAnswerTheirOwnKeys()
         {
             var api = ApiFixture.As("ADMIN", "ADMINPASS");
-            DatabaseHelper.Command("DELETE FROM Lookup_ActivityDurations WHERE TimeDisplay LIKE 'v154 %'");
-            foreach (var d in new[] { "v154 short", "v154 long" })
+            DatabaseHelper.Command("DELETE FROM Lookup_ActivityDurations WHERE TimeDisplay LIKE 'fw-test %'");
+            foreach (var d in new[] { "fw-test short", "fw-test long" })
             {
                 string key = (string)Send(api, "activitydurations", QueryCommand.CREATE, "{\"timedisplay\":\"" + d + "\",\"timeduration\":" + d.Length + "}")["primaryKey"];
                 Assert.Equal(d, key);
