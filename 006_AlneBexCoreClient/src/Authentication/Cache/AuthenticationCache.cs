@@ -22,6 +22,7 @@ namespace AlneBex.Core.Client.Authentication.Cache
             int key = authRequest.license.GetHashCode();
             // The lock makes the check and the add one step, so concurrent callers create only one
             // client per key.
+            IAuthClient ret;
             lock (SyncRoot)
             {
                 if (!ContainsKey(key))
@@ -30,11 +31,11 @@ namespace AlneBex.Core.Client.Authentication.Cache
                     client.Initialize(authRequest);
                     Add(key, client);
                 }
+                ret = this[key];
             }
 
             // Authentication runs outside the lock so the await does not hold it. An expired
             // client is re-authenticated before it is returned.
-            var ret = this[key];
             if (!ret.IsAuthenticated)
                 await ret.AuthenticateAsync();
             return ret;
