@@ -79,7 +79,7 @@ namespace AlneBex.Core.Client.Http
 
         public virtual async Task<List<TResponse>> GetAsync<TResponse>(IGet<List<TResponse>> request, ODataQuery<TResponse> query)
         {
-            var httpRequest = await CreateHttpRequest<TResponse>(HttpMethod.Get, request);
+            var httpRequest = await CreateHttpRequest<List<TResponse>>(HttpMethod.Get, request);
 
             // An empty query string leaves the request URI exactly as the route template produced
             // it.
