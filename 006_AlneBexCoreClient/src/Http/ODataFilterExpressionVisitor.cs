@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using System.Linq;
 using System.Linq.Expressions;
 using System.Text;
@@ -16,6 +17,18 @@ namespace AlneBex.Core.Client.Http
         public ODataFilterExpressionVisitor(StringBuilder builder)
         {
             this.builder = builder;
+        }
+
+        protected override Expression VisitUnary(UnaryExpression node)
+        {
+            if (node.NodeType == ExpressionType.Not)
+            {
+                builder.Append("not (");
+                Visit(node.Operand);
+                builder.Append(")");
+                return node;
+            }
+            return base.VisitUnary(node);
         }
 
         protected override Expression VisitBinary(BinaryExpression node)
@@ -92,9 +105,17 @@ namespace AlneBex.Core.Client.Http
                     case TypeCode.Object:
                         throw new NotSupportedException(string.Format("The constant for '{0}' is not supported", node.Value));
 
-                    // Remaining primitives are written unquoted, using their ToString output.
+                    case TypeCode.Char:
+                        builder.Append("'" + node.Value.ToString().Replace("'", "''") + "'");
+                        break;
+
+                    case TypeCode.DateTime:
+                        builder.Append("datetime'" + ((DateTime)node.Value).ToString("yyyy-MM-ddTHH:mm:ss.fffffff", CultureInfo.InvariantCulture) + "'");
+                        break;
+
+                    // Remaining primitives are written unquoted, using invariant-culture formatting.
                     default:
-                        builder.Append(node.Value);
+                        builder.Append(Convert.ToString(node.Value, CultureInfo.InvariantCulture));
                         break;
                 }
             }
@@ -103,10 +124,10 @@ namespace AlneBex.Core.Client.Http
 
         protected override Expression VisitMember(MemberExpression node)
         {
-            // Members not declared on T, such as captured locals, are evaluated now by compiling
-            // and running a small delegate, then written as constants. Members of T are written by
-            // name.
-            if (node.Member.DeclaringType != typeof(T))
+            // Members not reached from the filter parameter, such as captured locals, are evaluated
+            // now by compiling and running a small delegate, then written as constants. Members
+            // reached from the parameter are written as a property path.
+            if (!IsParameterPath(node))
             {
                 var op = Expression.Convert(node, typeof(object));
                 var lambda = Expression.Lambda<Func<object>>(op);
@@ -115,8 +136,22 @@ namespace AlneBex.Core.Client.Http
                 VisitConstant(Expression.Constant(value));
             }
             else
+            {
+                if (node.Expression is MemberExpression)
+                {
+                    Visit(node.Expression);
+                    builder.Append("/");
+                }
                 builder.Append(node.Member.Name);
+            }
             return node;
+        }
+
+        private static bool IsParameterPath(Expression expression)
+        {
+            while (expression is MemberExpression)
+                expression = ((MemberExpression)expression).Expression;
+            return expression is ParameterExpression;
         }
 
         protected override Expression VisitMethodCall(MethodCallExpression node)
