@@ -91,14 +91,18 @@ namespace Microsoft.ServiceBus.Messaging
 
         public static MessagingFactory Create(Uri address, TokenProvider tokenProvider) => new MessagingFactory(address);
 
+        public bool IsClosed { get; private set; }
+        public void Close() { IsClosed = true; }
+
         public QueueClient CreateQueueClient(string path) =>
-            new QueueClient(queues.GetOrAdd(new Uri(address, path).ToString().ToLowerInvariant(), _ => new BlockingCollection<BrokeredMessage>()));
+            new QueueClient(this, queues.GetOrAdd(new Uri(address, path).ToString().ToLowerInvariant(), _ => new BlockingCollection<BrokeredMessage>()));
     }
 
     public class QueueClient
     {
         readonly BlockingCollection<BrokeredMessage> queue;
-        internal QueueClient(BlockingCollection<BrokeredMessage> queue) { this.queue = queue; }
+        internal QueueClient(MessagingFactory factory, BlockingCollection<BrokeredMessage> queue) { MessagingFactory = factory; this.queue = queue; }
+        public MessagingFactory MessagingFactory { get; }
         public bool IsClosed { get; private set; }
         public void Close() { IsClosed = true; }
         public Task SendAsync(BrokeredMessage message)

@@ -155,6 +155,8 @@ namespace AlneBex.Core.Client.Queue
                 // ignored.
                 if (!queueClient?.IsClosed ?? false)
                     queueClient?.Close();
+                if (!queueClient?.MessagingFactory.IsClosed ?? false)
+                    queueClient?.MessagingFactory.Close();
             }
             catch(UnauthorizedAccessException) { }
         }
