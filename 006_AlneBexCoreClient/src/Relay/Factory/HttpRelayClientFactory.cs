@@ -16,7 +16,7 @@ namespace AlneBex.Core.Client.Relay.Factory
         readonly IAuthenticationCache authCache;
         readonly Func<IHttpRelayClient> clientFactory;
         readonly Func<IAzureResources> resourceFactory;
-        readonly object Lock = new object();
+        static readonly object Lock = new object();
 
         static Dictionary<int, IHttpRelayClient> cache = new Dictionary<int, IHttpRelayClient>();
 
@@ -32,9 +32,12 @@ namespace AlneBex.Core.Client.Relay.Factory
         {
             // Keyed by the licence hash code, so two licences with the same hash share one client.
             int key = authRequest.license.GetHashCode();
-            // Checked outside the lock, so concurrent first calls may each authenticate and build
+            // Checked before authenticating, so concurrent first calls may each authenticate and build
             // a client; only the first is stored.
-            if (!cache.ContainsKey(key))
+            bool cached;
+            lock (Lock)
+                cached = cache.ContainsKey(key);
+            if (!cached)
             {
                 var authClient = await authCache.GetClientAsync(authRequest);
                 var resources = resourceFactory.Invoke();
@@ -50,7 +53,8 @@ namespace AlneBex.Core.Client.Relay.Factory
                         cache.Add(key, client);
                 }
             }
-            return cache[key];
+            lock (Lock)
+                return cache[key];
         }
     }
 }
