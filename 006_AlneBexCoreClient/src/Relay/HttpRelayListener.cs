@@ -95,6 +95,7 @@ namespace AlneBex.Core.Client.Relay
                 {
                     WebServiceHost host = null;
                     ConnectionStatusBehavior connectionStatusBehavior = null;
+                    bool lockTaken = false;
 
                     // Throttles the restart loop so a host that keeps failing retries at most once
                     // every 30 seconds.
@@ -106,6 +107,7 @@ namespace AlneBex.Core.Client.Relay
                         // get the mutex within 10ms simply exits.
                         if (!listenerLock.WaitOne(10))
                             return;
+                        lockTaken = true;
 
                         InitializeListener(out host, out connectionStatusBehavior);
                         ListenerThread_KeepAlive();
@@ -121,7 +123,8 @@ namespace AlneBex.Core.Client.Relay
                         // can start a new thread.
                         isStarted = false;
                         ListenerThread_Cleanup(host, connectionStatusBehavior);
-                        listenerLock.ReleaseMutex();
+                        if (lockTaken)
+                            listenerLock.ReleaseMutex();
                     }
                 });
                 listenerThread.Start();
