@@ -175,7 +175,7 @@ namespace AlneBex.Core.Client.Transport
 
                                     reading = false;
                                 }
-                                catch (RelayException)
+                                catch (Exception)
                                 {
                                     reading = false;
                                     connected = false;
@@ -223,7 +223,7 @@ namespace AlneBex.Core.Client.Transport
                                     writing = false;
                                 }
                             }
-                            catch (RelayException)
+                            catch (Exception)
                             {
                                 lock (sync)
                                 {
