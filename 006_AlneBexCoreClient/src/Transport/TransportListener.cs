@@ -84,9 +84,11 @@ namespace AlneBex.Core.Client.Transport {
 				listenerThread = new Thread(() => {
 					EnforceRetryTimeout();
 					HybridConnectionListener[] listeners = null;
+					var lockAcquired = false;
 
 					try {
-						if (!listenerLock.WaitOne(10))
+						lockAcquired = listenerLock.WaitOne(10);
+						if (!lockAcquired)
 							return;
 
 						listeners = InitializeListeners();
@@ -103,7 +105,8 @@ namespace AlneBex.Core.Client.Transport {
 							}
 						}
 
-						listenerLock.ReleaseMutex();
+						if (lockAcquired)
+							listenerLock.ReleaseMutex();
 					}
 				});
 
@@ -259,7 +262,8 @@ namespace AlneBex.Core.Client.Transport {
 					if (logger.IsDebugEnabled)
 						logger.Debug("Transport-Listener: Received Erroneous Transport Message - " + (message?.MessageLabel ?? "(nil)"));
 
-					transportConnections.Remove(conn);
+					lock (sync)
+						transportConnections.Remove(conn);
 					conn.Close();
 				} else {
 					if (logger.IsTraceEnabled && message.MessageLabel != "PING")
@@ -273,9 +277,11 @@ namespace AlneBex.Core.Client.Transport {
 						else 
 							EnqueueMessage(message);
 					} else {
-						ListTransportClients(conn);
-						conn.Acknowledgement = (message as TransportMessage<TransportAck>).Message;
-						transportConnections.Where(acknowledged => acknowledged != conn && acknowledged.Connected && acknowledged.Acknowledged).ToList().ForEach(acknowledged => NotifyClientConnected(conn, acknowledged));
+						lock (sync) {
+							ListTransportClients(conn);
+							conn.Acknowledgement = (message as TransportMessage<TransportAck>).Message;
+							transportConnections.Where(acknowledged => acknowledged != conn && acknowledged.Connected && acknowledged.Acknowledged).ToList().ForEach(acknowledged => NotifyClientConnected(conn, acknowledged));
+						}
 					}
 				}
 			}
