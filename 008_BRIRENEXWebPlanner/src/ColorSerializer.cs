@@ -1,5 +1,6 @@
 using System;
 using System.Runtime.Serialization;
+using System.Globalization;
 using System.Drawing;
 
 namespace BRIRENEX.WebPlanner
@@ -19,12 +20,18 @@ namespace BRIRENEX.WebPlanner
 		{
 			string colorName = info.GetString( name );
 			
-			// A stored "0" is read back as Color.Empty. Any other name goes to Color.FromName,
-			// which gives a colour that is not a known colour when the name is not recognised.
+			// A stored "0" is read back as Color.Empty. Any other name goes to Color.FromName;
+			// a name that is not recognised is read as the ARGB hex value that Name gives for RGB colours.
 			if ( colorName.Equals( "0" ) )
 				return System.Drawing.Color.Empty;
 			else
-				return Color.FromName( colorName );
+			{
+				Color color = Color.FromName( colorName );
+				int argb;
+				if ( !color.IsKnownColor && int.TryParse( colorName, NumberStyles.HexNumber, CultureInfo.InvariantCulture, out argb ) )
+					return Color.FromArgb( argb );
+				return color;
+			}
 		}
     
 		/// <summary>
