@@ -20,6 +20,7 @@ namespace BRIRENEX.WebPlanner
 		/// This holds only the Font. The Style itself is not exposed, so Font has no setter and is
 		/// edited in place.
 		/// </summary>
+		[NonSerialized()]
 		private Style _style = new Style();
 		private Color _backColor = Color.FromKnownColor( KnownColor.Info );
 		private int _deltaX = 40;
@@ -101,6 +102,8 @@ namespace BRIRENEX.WebPlanner
 		{
 			get 
 			{
+				if ( this._style == null )
+					this._style = new Style();
 				return this._style.Font;
 			}
 		}
