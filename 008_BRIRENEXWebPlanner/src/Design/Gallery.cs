@@ -232,10 +232,10 @@ static Gallery()
 							// The value goes in a val attribute, which LoadProps reads back as the
 							// first attribute.
 							writer.WriteStartElement(pds.DisplayName);
-							writer.WriteAttributeString("val", pds.GetValue(obj).ToString());
+							writer.WriteAttributeString("val", Convert.ToString(pds.GetValue(obj)));
 							writer.WriteEndElement();
 						}
-						else
+						else if(pds.GetValue(obj) != null)
 						{
 							writer.WriteStartElement(pds.DisplayName);
 							// LoadProps ignores this comment node, since it acts only on elements.
