@@ -101,7 +101,7 @@ namespace BRIRENEX.WebPlanner.Design
                         // derived again next time.
                         StartingDir = Path.GetDirectoryName(val);
                         // If the file lies in the default directory, keep just the file name
-                        if (val.IndexOf(defdir, 0, val.Length) == 0)
+                        if (String.Equals(StartingDir, defdir, StringComparison.OrdinalIgnoreCase))
                             val = Path.GetFileName(val);
                         // With defdir C:\Proj, a chosen C:\Proj\a.gif is stored as a.gif.
                         value = val;
