@@ -206,10 +206,14 @@ namespace BRIRENEX.WebPlanner.Design
 
 						ListItemCollection lst = form.AsListItemCollection;
 						// Clearing first keeps items from being added twice. The property keeps
-						// its collection instance, and only the contents change.
-						List.Clear();
-						foreach(ListItem li in lst)
-							List.Add(li);
+						// its collection instance, and only the contents change. An unedited list
+						// comes back as that same instance and is left as it is.
+						if (lst != List)
+						{
+							List.Clear();
+							foreach(ListItem li in lst)
+								List.Add(li);
+						}
 
 						context.OnComponentChanged();
 					}

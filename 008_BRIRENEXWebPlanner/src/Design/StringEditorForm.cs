@@ -139,9 +139,8 @@ namespace BRIRENEX.WebPlanner.Design
       }
       set 
       {
-        // Setting Text afterwards fires TextChanged and so sets _modified. As a result, the
-        // getter's shortcut that returns the original collection only works if _modified is reset
-        // somewhere.
+        // Setting Text afterwards fires TextChanged and so sets _modified, so _modified is reset
+        // after it for the getter's shortcut that returns the original collection.
         _originalListItemCollection = value;
         System.Text.StringBuilder sb = new System.Text.StringBuilder(1024);
         bool first = true;
@@ -158,6 +157,7 @@ namespace BRIRENEX.WebPlanner.Design
             sb.Append(System.Environment.NewLine + l.Text);
         }
         textBoxStrings.Text = sb.ToString();
+        _modified = false;
       }
     }
 
@@ -195,6 +195,7 @@ namespace BRIRENEX.WebPlanner.Design
             sb.Append(System.Environment.NewLine + l);
         }
         textBoxStrings.Text = sb.ToString();
+        _modified = false;
       }
     }
     /// <summary>
