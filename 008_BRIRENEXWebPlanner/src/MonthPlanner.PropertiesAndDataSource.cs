@@ -785,7 +785,7 @@ namespace BRIRENEX.WebPlanner
 
 				{
 
-					return RetrievalStartDate.AddDays(41);
+					return RetrievalStartDate.AddDays(42).AddTicks(-1);
 
 				}
 
@@ -794,8 +794,8 @@ namespace BRIRENEX.WebPlanner
 				{
 
 					// When other-month days are hidden, retrieval covers only the displayed month.
-					// The time is midnight.
-					return new DateTime(Year, Month, DateTime.DaysInMonth(Year,Month));
+					// The time is the end of the last day.
+					return new DateTime(Year, Month, DateTime.DaysInMonth(Year,Month)).AddDays(1).AddTicks(-1);
 
 				}
 

@@ -262,4 +262,34 @@ public class PlannerTests
         Assert.Contains("20240304T090000", all);
         Assert.Contains("20240304T110000", all);
     }
+
+    // A month planner that shows March 2024 without the days of the other months.
+    static MonthPlanner March()
+    {
+        Planner("Month");   // a request with its session
+        return new MonthPlanner { ID = "mp", Year = 2024, Month = 3, ShowDaysInOtherMonth = false };
+    }
+
+    // March bound to one row: a daily stand-up through the month, stored as the series span and its first occurrence.
+    static MonthPlanner StandUps(out System.Data.DataTable table)
+    {
+        var mp = March();
+        mp.KeyField = "ID"; mp.SubjectField = "Subject"; mp.RecurrencyField = "Recurrency";
+        mp.StartTimeField = "StartTime"; mp.EndTimeField = "EndTime";
+        mp.FirstStartTimeField = "FirstStart"; mp.FirstEndTimeField = "FirstEnd";
+        table = new System.Data.DataTable();
+        foreach (var c in new[] { "ID", "Subject", "Recurrency", "StartTime", "EndTime", "FirstStart", "FirstEnd" }) table.Columns.Add(c);
+        table.Rows.Add("1", "Stand-up", "D1 #31", "2024-03-01 09:00", "2024-03-31 09:15", "2024-03-01 09:00", "2024-03-01 09:15");
+        return mp;
+    }
+
+    [Fact] public void ARecurringRowIsRetrievedUpToTheLastDayOfTheMonth() => Hosted(nameof(ARecurringRowIsRetrievedUpToTheLastDayOfTheMonth_));
+    static void ARecurringRowIsRetrievedUpToTheLastDayOfTheMonth_()
+    {
+        var mp = StandUps(out var table);
+        mp.DataSource = table;
+        mp.DataBind();
+        Assert.Equal(31, mp.Items.Count);
+        Assert.Equal(new DateTime(2024, 3, 31, 9, 0, 0), ((PlannerEvent)mp.Items[30]).StartTime);
+    }
 }
