@@ -228,12 +228,12 @@ namespace BRIRENEX.WebPlanner
 
 			if (NotesField != string.Empty)
 				columnsToUpdate.Add(NotesField, plannerEvent.Notes);
-			// The first-time columns always get the edited event's own times, whether or not the
-			// event recurs.
+			// The first-time columns get the edited event's own times when it does not recur, and
+			// the series' first-occurrence times when it does.
 			if (FirstStartTimeField != string.Empty)
-				columnsToUpdate.Add(FirstStartTimeField, plannerEvent.PlannerStartTime);
+				columnsToUpdate.Add(FirstStartTimeField, (plannerEvent.Recurrency == string.Empty) ? (object)plannerEvent.PlannerStartTime : plannerEvent.RecurrencyStartTimeFirst);
 			if (FirstEndTimeField != string.Empty)
-				columnsToUpdate.Add(FirstEndTimeField, plannerEvent.PlannerEndTime);
+				columnsToUpdate.Add(FirstEndTimeField, (plannerEvent.Recurrency == string.Empty) ? (object)plannerEvent.PlannerEndTime : plannerEvent.RecurrencyEndTimeFirst);
 			if (ResourceField != string.Empty)
 				columnsToUpdate.Add(ResourceField, plannerEvent.ResourceID);
 			if (RecurrencyField != string.Empty)

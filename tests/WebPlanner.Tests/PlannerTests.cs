@@ -22,6 +22,39 @@ public class ExportPage : Page
     }
 }
 
+// The page that holds a month planner, with the data source it is bound to and what the page does while it loads.
+public class MonthPage : Page
+{
+    public MonthPlanner Planner;
+    public Control Source;
+    public Action Loaded;
+    protected override void OnLoad(EventArgs e)
+    {
+        base.OnLoad(e);
+        var form = new System.Web.UI.HtmlControls.HtmlForm { ID = "form1" };
+        Controls.Add(form);
+        if (Source != null) form.Controls.Add(Source);
+        form.Controls.Add(Planner);
+        if (Loaded != null) Loaded();
+    }
+}
+
+// A data source control over one table, as a SqlDataSource serves the planner; it keeps the values of the last update.
+public class RowSource : DataSourceControl
+{
+    public System.Data.DataTable Table;
+    public System.Collections.IDictionary Updated;
+    protected override DataSourceView GetView(string viewName) => new RowView(this);
+    class RowView : DataSourceView
+    {
+        readonly RowSource source;
+        public RowView(RowSource source) : base(source, "rows") { this.source = source; }
+        public override bool CanUpdate => true;
+        protected override System.Collections.IEnumerable ExecuteSelect(DataSourceSelectArguments arguments) => source.Table.DefaultView;
+        protected override int ExecuteUpdate(System.Collections.IDictionary keys, System.Collections.IDictionary values, System.Collections.IDictionary oldValues) { source.Updated = values; return 1; }
+    }
+}
+
 // The WebPlanner as a page fills it (as 061's clsCalendar does): resources, events with their times, then post backs.
 public class PlannerTests
 {
@@ -291,5 +324,22 @@ public class PlannerTests
         mp.DataBind();
         Assert.Equal(31, mp.Items.Count);
         Assert.Equal(new DateTime(2024, 3, 31, 9, 0, 0), ((PlannerEvent)mp.Items[30]).StartTime);
+    }
+
+    [Fact] public void EditingALaterOccurrenceKeepsTheFirstTimesOfTheSeries() => Hosted(nameof(EditingALaterOccurrenceKeepsTheFirstTimesOfTheSeries_));
+    static void EditingALaterOccurrenceKeepsTheFirstTimesOfTheSeries_()
+    {
+        var mp = StandUps(out var table);
+        var rows = new RowSource { ID = "rows", Table = table };
+        mp.DataSourceID = "rows";
+        HttpContext.Current.Session["mSequenceNumber"] = 1;   // the sequence the page rendered, so the post back is current
+        new MonthPage { Planner = mp, Source = rows, Loaded = () =>
+        {
+            mp.DataBind();
+            ((IPostBackDataHandler)mp).LoadPostData("mp", new System.Collections.Specialized.NameValueCollection());
+            ((IPostBackEventHandler)mp).RaisePostBackEvent("UpdEdit15");   // the notes of the stand-up on 16 March
+        } }.ProcessRequest(HttpContext.Current);
+        Assert.Equal(new DateTime(2024, 3, 1, 9, 0, 0), rows.Updated["FirstStart"]);
+        Assert.Equal(new DateTime(2024, 3, 1, 9, 15, 0), rows.Updated["FirstEnd"]);
     }
 }
