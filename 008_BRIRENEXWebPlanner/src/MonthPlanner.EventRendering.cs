@@ -684,10 +684,10 @@ namespace BRIRENEX.WebPlanner
 						switch (_eventCaption.CaptionHintStyle)
 						{
 							case CaptionHintContent.CaptionHint:
-								tooltip=anEvent.Caption.Hint;
+								tooltip=HttpUtility.HtmlAttributeEncode(anEvent.Caption.Hint);
 								break;
 							case CaptionHintContent.Caption:
-								tooltip=fullTotals + fullHint;
+								tooltip=fullTotals + HttpUtility.HtmlAttributeEncode(fullHint);
 								break;
 							case CaptionHintContent.CaptionAndNotes:
 								StringBuilder tmp=new StringBuilder();
@@ -699,16 +699,16 @@ namespace BRIRENEX.WebPlanner
 									ListItem val=anEvent.Text[i];
 									if (val.Text!=string.Empty)
 									{
-										tmp.Append(val.Text);
+										tmp.Append(HttpUtility.HtmlAttributeEncode(val.Text));
 										if (cc<ts2-1)
 											tmp.Append("\r\n");
 									}
 								}
 
 								if (tmp.Length>0)
-									tooltip=fullTotals + fullHint + "\r\n" + tmp.ToString();
+									tooltip=fullTotals + HttpUtility.HtmlAttributeEncode(fullHint) + "\r\n" + tmp.ToString();
 								else
-									tooltip=fullTotals + fullHint;
+									tooltip=fullTotals + HttpUtility.HtmlAttributeEncode(fullHint);
 								break;
 						}
 
