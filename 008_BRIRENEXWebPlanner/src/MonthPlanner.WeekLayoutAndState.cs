@@ -151,6 +151,7 @@ namespace BRIRENEX.WebPlanner
 						plannerEvent = this.FindEvent((int)diff.TotalDays);
 					else
 					{
+						plannerEvent = null;
 						if (dtimeRenderDate.Month == Month)
 							plannerEvent = this.FindEvent((int)diff.TotalDays);
 					}
@@ -519,7 +520,7 @@ namespace BRIRENEX.WebPlanner
 						ev.BeginExt = -1;
 						ev.EndExt = -1;
 					}
-					else if (DateTime.Compare(ev.StartTime, new DateTime(Year, Month, DateTime.DaysInMonth(Year, Month))) > 0)
+					else if (DateTime.Compare(ev.StartTime.Date, new DateTime(Year, Month, DateTime.DaysInMonth(Year, Month))) > 0)
 					{
 						ev.BeginExt = -1;
 						ev.EndExt = -1;

@@ -342,4 +342,18 @@ public class PlannerTests
         Assert.Equal(new DateTime(2024, 3, 1, 9, 0, 0), rows.Updated["FirstStart"]);
         Assert.Equal(new DateTime(2024, 3, 1, 9, 15, 0), rows.Updated["FirstEnd"]);
     }
+
+    [Fact] public void AnEventOnTheLastDayOfTheMonthIsShownWhenOtherMonthDaysAreHidden() => Hosted(nameof(AnEventOnTheLastDayOfTheMonthIsShownWhenOtherMonthDaysAreHidden_));
+    static void AnEventOnTheLastDayOfTheMonthIsShownWhenOtherMonthDaysAreHidden_()
+    {
+        var mp = March();
+        var pe = mp.CreateEvent();
+        pe.Key = "1";
+        pe.Caption.Text = "Review";
+        pe.StartTime = new DateTime(2024, 3, 31, 9, 0, 0);
+        pe.EndTime = new DateTime(2024, 3, 31, 10, 0, 0);
+        new MonthPage { Planner = mp }.ProcessRequest(HttpContext.Current);
+        HttpContext.Current.Response.Flush();
+        Assert.Contains("mpITEM0_", output.ToString());
+    }
 }
