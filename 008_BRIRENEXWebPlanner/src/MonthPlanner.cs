@@ -266,7 +266,7 @@ namespace BRIRENEX.WebPlanner
 
 				// Only a non-negative posted index that differs from the current one replaces the
 				// selection. A blank or single-space token leaves the selection unchanged.
-				if ((this.SelectedIndex != intInd_) && (intInd_>-1) && (intInd_<=_events.Count))
+				if ((this.SelectedIndex != intInd_) && (intInd_>-1) && (intInd_<_events.Count))
 					this.SelectedIndex = intInd_;
 			}
 

@@ -103,7 +103,7 @@ namespace BRIRENEX.WebPlanner
             {
               Position = int.Parse(_postbackTempValue.Substring(0, _postbackTempValue.IndexOf('|')));
 
-              if ((SelectedIndex != Position) && Position > -1 && Position <= _events.Count)
+              if ((SelectedIndex != Position) && Position > -1 && Position < _events.Count)
               {
                 SelectedIndex = Position;
               }
