@@ -76,7 +76,7 @@ namespace BRIRENEX.WebPlanner
 
 		[Category("Behavior")]
 		[Description("The message displayed when asking the user to confirm the deletion of a recurrent event.")]
-		[DefaultValue("Are you sure you want delete this event?")]
+		[DefaultValue("Delete this item only and not full recurrent series?")]
 		[Bindable(true)]
 		[NotifyParentProperty(true)]
 		[Browsable(true)]
@@ -127,7 +127,7 @@ namespace BRIRENEX.WebPlanner
 
 		[Category("Behavior")]
 		[Description("The message displayed when asking the user to confirm the deletion of a recurrent event.")]
-		[DefaultValue("Are you sure you want delete this event?")]
+		[DefaultValue("Create event as an exception on recurrent series?")]
 		[Bindable(true)]
 		[NotifyParentProperty(true)]
 		[Browsable(true)]
