@@ -926,6 +926,7 @@ namespace BRIRENEX.WebPlanner
 			target.Layer = this.Layer;
 			target.Hint = this.Hint;
 			target.ReadOnly = this.ReadOnly;
+			target.ResourceID = this.ResourceID;
 			target.Recurrency = this.Recurrency;
 			target.Selected = this.Selected;
 			target.SelectionColor = this.SelectionColor;
