@@ -165,7 +165,7 @@ namespace BRIRENEX.WebPlanner
         /// Gets or sets the direction of the background gradient of the
         /// PlannerSideBar.
 		/// </summary>
-        [DefaultValue(GradientDirection.Vertical)]
+        [DefaultValue(GradientDirection.Horizontal)]
         [Description("The direction of the background gradient.")]
         [NotifyParentProperty(true)]
         public GradientDirection GradientDirection
@@ -468,7 +468,7 @@ namespace BRIRENEX.WebPlanner
         private string _dateTimeFormat = DefaultDateTimeFormat;
         private Color _foreColor = Color.Black;
         /// <summary>
-        /// This initial value differs from the Vertical value declared in DefaultValue on the
+        /// This initial value matches the Horizontal value declared in DefaultValue on the
         /// property.
         /// </summary>
         private GradientDirection _gradientDirection = GradientDirection.Horizontal;
