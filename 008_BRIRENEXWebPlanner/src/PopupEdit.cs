@@ -40,7 +40,7 @@ namespace BRIRENEX.WebPlanner
 
 		/// <summary>
 		/// Only the keys written by GetObjectData are read here. Opacity and the button texts keep
-		/// their field initializer values after deserialization.
+		/// their field initializer values when their keys are absent.
 		/// </summary>
 		protected PopupEdit(SerializationInfo info, StreamingContext context)
 		{
@@ -53,6 +53,15 @@ namespace BRIRENEX.WebPlanner
 			_style = new Style();
 			FontSerializer.Deserialize(info, _style, "Font");
 			_SubjectLabel = info.GetString("SubjectLabel");
+			foreach (SerializationEntry entry in info)
+			{
+				if (entry.Name == "Opacity")
+					_opacity = info.GetInt32("Opacity");
+				else if (entry.Name == "AcceptText")
+					_acceptText = info.GetString("AcceptText");
+				else if (entry.Name == "CancelText")
+					_cancelText = info.GetString("CancelText");
+			}
 		}
 
 		void ISerializable.GetObjectData(SerializationInfo info, StreamingContext context)
@@ -64,6 +73,9 @@ namespace BRIRENEX.WebPlanner
 			info.AddValue("PopupBorderColor", _popupBorderColor.Name);
 			FontSerializer.Serialize(info, _style, "Font");
 			info.AddValue("SubjectLabel", _SubjectLabel);
+			info.AddValue("Opacity", _opacity);
+			info.AddValue("AcceptText", _acceptText);
+			info.AddValue("CancelText", _cancelText);
 		}
 
 		[Description("The text used for the accept button.")]
