@@ -69,7 +69,7 @@ namespace BRIRENEX.WebPlanner
 		/// Gets or sets the active end.
 		/// </summary>
 		/// <value>The active end.</value>
-        [DefaultValue(40), Description("The end cell of the active time zone.")]
+        [DefaultValue(28), Description("The end cell of the active time zone.")]
         [NotifyParentProperty(true)]
         public int ActiveEnd
         {
@@ -84,7 +84,7 @@ namespace BRIRENEX.WebPlanner
 		/// Gets or sets the active start.
 		/// </summary>
 		/// <value>The active start.</value>
-        [DefaultValue(16), Description("The starting cell of the active time zone.")]
+        [DefaultValue(4), Description("The starting cell of the active time zone.")]
         [NotifyParentProperty(true)]
         public int ActiveStart
         {
