@@ -85,9 +85,9 @@ namespace BRIRENEX.WebPlanner {
 						throw new ArgumentOutOfRangeException("NumberOfDays", value, "Please specify a value larger than zero.");
 					}
 					_numberOfDays = value;
-					// Only the fields change here; the planner sees the new range at its next
-					// refresh.
+					// The planner is refreshed with the new range.
 					_endDate=_startDate.AddDays(_numberOfDays-1);
+					UpdatePlanner(true);
 				}
 			}
 		}
@@ -148,8 +148,8 @@ namespace BRIRENEX.WebPlanner {
 			}
 		}
 		/// <summary>
-		/// NumberOfDays is not kept in the session, so after a load it may not match the restored
-		/// start and end dates until one of the setters recomputes it.
+		/// NumberOfDays is not kept in the session; after a load it is recomputed from the restored
+		/// start and end dates.
 		/// </summary>
 		protected void LoadFromViewState()
 		{
@@ -161,7 +161,10 @@ namespace BRIRENEX.WebPlanner {
 			if (value != null) _endDate = Convert.ToDateTime(value);
 			
 			value = ss[ViewStateID+"StartDate"];
-			if (value != null) _startDate = Convert.ToDateTime(value);
+			if (value != null) {
+				_startDate = Convert.ToDateTime(value);
+				if (_endDate >= _startDate) _numberOfDays = (_endDate - _startDate).Days + 1;
+			}
 		}
 		protected override void LoadViewState(object savedState)
 		{
