@@ -1605,11 +1605,12 @@ namespace BRIRENEX.WebPlanner
 
 			{
 
-				// This is kept in session state, so all MonthPlanners in one session share it.
+				// This is kept per control in session state, keyed by ElementID, so two MonthPlanners in one
+				// session keep separate counters.
 				// With no session value, it reads as 0.
-				if (System.Web.HttpContext.Current.Session[MSEQUENCE_NUMBER] != null)
+				if (System.Web.HttpContext.Current.Session[MSEQUENCE_NUMBER + ElementID] != null)
 
-					return (int) System.Web.HttpContext.Current.Session[MSEQUENCE_NUMBER];
+					return (int) System.Web.HttpContext.Current.Session[MSEQUENCE_NUMBER + ElementID];
 
 				else
 
@@ -1625,11 +1626,11 @@ namespace BRIRENEX.WebPlanner
 				// negative. A value of int.MaxValue is never stored.
 				if (value == int.MaxValue)
 
-					System.Web.HttpContext.Current.Session[MSEQUENCE_NUMBER] = 1;
+					System.Web.HttpContext.Current.Session[MSEQUENCE_NUMBER + ElementID] = 1;
 
 				else
 
-					System.Web.HttpContext.Current.Session[MSEQUENCE_NUMBER] = value;
+					System.Web.HttpContext.Current.Session[MSEQUENCE_NUMBER + ElementID] = value;
 
 			}
 

@@ -56,18 +56,23 @@ namespace BRIRENEX.WebPlanner
     {
       get
       {
-        if( HttpContext.Current.Session[WL_SEQUENCE_NUMBER] != null )
-          return( (int)HttpContext.Current.Session[WL_SEQUENCE_NUMBER] );
+        if( HttpContext.Current.Session[SequenceKey] != null )
+          return( (int)HttpContext.Current.Session[SequenceKey] );
         else
           return( 0 );
       }
       set
       {
         if( value == int.MaxValue )
-          HttpContext.Current.Session[WL_SEQUENCE_NUMBER] = 1;
+          HttpContext.Current.Session[SequenceKey] = 1;
         else
-          HttpContext.Current.Session[WL_SEQUENCE_NUMBER] = value;
+          HttpContext.Current.Session[SequenceKey] = value;
       }
+    }
+
+    private string SequenceKey
+    {
+      get { return( WL_SEQUENCE_NUMBER + HttpContext.Current.Request.Path + UniqueID ); }
     }
 
     [
@@ -610,6 +615,8 @@ namespace BRIRENEX.WebPlanner
         _javaScript.Append( "function " + ID + "ISelect(el,sc,sf,ct){\n" );
         foreach( PlannerEvent ev in _events )
         {
+          if( !ev.Visible )
+            continue;
           _javaScript.Append( " oel = document.getElementById('" + ID + "E" + _events.IndexOf(ev) + "');\n" );
           if( ev.BackColor != Color.Empty )
             _javaScript.Append( " oel.style.backgroundColor = '" + HtmlUtil.RGBtoHex( ev.BackColor ) + "';\n" ); 

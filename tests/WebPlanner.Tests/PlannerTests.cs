@@ -332,7 +332,7 @@ public class PlannerTests
         var mp = StandUps(out var table);
         var rows = new RowSource { ID = "rows", Table = table };
         mp.DataSourceID = "rows";
-        HttpContext.Current.Session["mSequenceNumber"] = 1;   // the sequence the page rendered, so the post back is current
+        HttpContext.Current.Session["mSequenceNumber" + mp.ClientID] = 1;   // the sequence the page rendered, so the post back is current
         new MonthPage { Planner = mp, Source = rows, Loaded = () =>
         {
             mp.DataBind();
