@@ -213,7 +213,7 @@ namespace BRIRENEX.WebPlanner
                             int ind = item.Text.IndexOf('|');
                             if (ind >= 0)
                             {
-                                string f1 = item.Text.Substring(0, ind - 2);
+                                string f1 = item.Text.Substring(0, Math.Max(0, ind - 2));
                                 string f2 = item.Text.Substring(ind + 1);
                                 item.Text = f1 + f2;
                             }
@@ -306,9 +306,9 @@ namespace BRIRENEX.WebPlanner
                         if ((tmpProperties.OwnerID == User.UserID) && User.Admin)
                         {
                             if (tmpProperties.ReadOnly)
-                                tmpBool = !User.AdminRights.Edit || !User.AdminRights.Insert;
+                                tmpBool = User.AdminRights.Edit && User.AdminRights.Insert;
                             else
-                                tmpBool = false;
+                                tmpBool = true;
                         }
                         else
                         {
@@ -423,7 +423,7 @@ namespace BRIRENEX.WebPlanner
                 int ind = item.Text.IndexOf('|');
                 if (ind >= 0)
                 {
-                    string f1 = item.Text.Substring(0, ind - 2);
+                    string f1 = item.Text.Substring(0, Math.Max(0, ind - 2));
                     string f2 = item.Text.Substring(ind + 1);
                     item.Text = f1 + f2;
                 }
@@ -437,7 +437,7 @@ namespace BRIRENEX.WebPlanner
                 sb.Append(item.Text);
                 if (plannerEvent.Editing)
                 {
-                    if (k < plannerEvent.Text.Count) sb.Append("\\r");
+                    if (k < plannerEvent.Text.Count) sb.Append("\r");
                 }
                 else
                     if (k < plannerEvent.Text.Count) sb.Append("<BR>");
@@ -584,8 +584,8 @@ namespace BRIRENEX.WebPlanner
                     Convert.ToInt32(_bShowSelRight) + ", " + plannerEventIndex.ToString() + ", \"" +
                     HtmlUtil.RGBtoHex(plannerEvent.SelectionColor) + "\", \"" +
                     HtmlUtil.RGBtoHex(plannerEvent.SelectionFontColor) + "\", \"" +
-                    plannerEvent.Key + "\", " + Convert.ToInt32(_bEditRight) + ", \"" +
-                    cs + "\", \"" + sHint + "\", " + wTH.ToString() +
+                    JsEncode(plannerEvent.Key) + "\", " + Convert.ToInt32(_bEditRight) + ", \"" +
+                    cs + "\", \"" + JsEncode(sHint) + "\", " + wTH.ToString() +
                     ", \"" + HtmlUtil.RGBtoHex(CaptionBackColor) + "\", \"" + ss8 + "\", " +
                     iHeight + ", \"" + ha + "\", \"" + plannerEvent.Caption.Font.Name +
                     "\", \"" + HtmlUtil.RGBtoHex(plannerEvent.Caption.ForeColor) + "\", \"" +
@@ -610,12 +610,12 @@ namespace BRIRENEX.WebPlanner
                     strTime + "\", " + iGradientType + ", " + _width.ToString() + ", " + _captionLength.ToString() + ", \"" +
                     sBackColor + "\", \"" + HtmlUtil.RGBtoHex(bc) + "\", \"" +
                     HtmlUtil.RGBtoHex(fc) + "\", " + _height.ToString() + ", " + (iCaptionHeight - iHeight).ToString() + ", " +
-                    iCaptionHeight.ToString() + ", \"" + strNotes + "\", \"" +
-                    sb.ToString() + "\", \"" + HtmlUtil.RGBtoHex(plannerEvent.TrackBarColor) + "\", " + (iRowSpan * _height - 3).ToString() +
-                    ", " + dy.ToString() + ", \"" + tag + "\", " + bEDbl.ToString().ToLower() + ", " +
+                    iCaptionHeight.ToString() + ", \"" + JsEncode(strNotes) + "\", \"" +
+                    JsEncode(sb.ToString()) + "\", \"" + HtmlUtil.RGBtoHex(plannerEvent.TrackBarColor) + "\", " + (iRowSpan * _height - 3).ToString() +
+                    ", " + dy.ToString() + ", \"" + JsEncode(tag) + "\", " + bEDbl.ToString().ToLower() + ", " +
                     bEMOver.ToString().ToLower() + ", " + bEMDwn.ToString().ToLower() + ", " + bERClick.ToString().ToLower() + ", " +
                     bECustClick.ToString().ToLower() + ", " + bEditEv.ToString().ToLower() + ", " + plannerEvent.Flagged.ToString().ToLower() +
-                    ", \"" + HtmlUtil.RGBtoHex(plannerEvent.FlagColor) + "\", \"" + plannerEvent.FlagHint + "\", \"" +
+                    ", \"" + HtmlUtil.RGBtoHex(plannerEvent.FlagColor) + "\", \"" + JsEncode(plannerEvent.FlagHint) + "\", \"" +
 					plannerEvent.ShowViewTarget.ToString().ToLower() + "\", " + this.TrackBarWidth + 
                     ");\n");
 
@@ -1195,6 +1195,12 @@ namespace BRIRENEX.WebPlanner
             }
         }
 
+        private static string JsEncode(string s)
+        {
+            if (s == null) return string.Empty;
+            return s.Replace("\\", "\\\\").Replace("\"", "\\\"").Replace("'", "\\'")
+                .Replace("\r", "\\r").Replace("\n", "\\n").Replace("</", "<\\/");
+        }
 
     } // end of class
 }

@@ -152,6 +152,17 @@ public class PlannerTests
         Assert.Contains("id=\"R0C0\"", html);                    // a free cell of the grid
     }
 
+    [Fact] public void AnEventTextLineWithAPipeNearItsStartRenders() => Hosted(nameof(AnEventTextLineWithAPipeNearItsStartRenders_));
+    static void AnEventTextLineWithAPipeNearItsStartRenders_()
+    {
+        var wp = Planner("Day");
+        var pe = Add(wp, "1", 9, new DateTime(2024, 3, 4, 9, 30, 0), new DateTime(2024, 3, 4, 10, 30, 0));
+        pe.Text.Add("A|Room 4");
+        new ExportPage { Planner = wp }.ProcessRequest(HttpContext.Current);
+        HttpContext.Current.Response.Flush();
+        Assert.Contains("id=\"RenderItemwp0\"", output.ToString());
+    }
+
     [Fact] public void WeekTimelineAndMonthViewsPlaceEventsByTheirDays() => Hosted(nameof(WeekTimelineAndMonthViewsPlaceEventsByTheirDays_));
     static void WeekTimelineAndMonthViewsPlaceEventsByTheirDays_()
     {
