@@ -764,7 +764,7 @@ namespace BRIRENEX.WebPlanner
 
             // The completion cell after the time slots is used when completion is at the bottom or
             // both.
-            if (Completion.Visible && Completion.Position != HeaderPosition.Top)
+            if (Completion.Visible && Completion.Position != HeaderPosition.Top && ok == 1)
             {
               int rows = 0;
               for (int grp2 = 0; grp2 < PositionsPerGroup; grp2++)
