@@ -351,6 +351,7 @@ namespace BRIRENEX.WebPlanner {
                 _sideBar = (PlannerSideBar)o;
             
             // Runs whether or not a side bar came from session.
+            _sideBar.TimeStringsRetrieved -= new TimeStringsRetrievedEventHandler (TimeStringsRetrievedHandler);
             _sideBar.TimeStringsRetrieved += new TimeStringsRetrievedEventHandler (TimeStringsRetrievedHandler);
 
             return;
