@@ -287,7 +287,8 @@ namespace BRIRENEX.WebPlanner
             if (plannerItem != null)
             {
               ev = new PlannerEventClickEventArgs(itemIndex, plannerItem, true);
-              u(this, ev);
+              if (u != null)
+                u(this, ev);
             }
           }
 
@@ -300,7 +301,8 @@ namespace BRIRENEX.WebPlanner
             if (plannerItem != null)
             {
               ev = new PlannerEventClickEventArgs(itemIndex, plannerItem, true);
-              ac(this, ev);
+              if (ac != null)
+                ac(this, ev);
               if (ev.SelectEvent)
                 Select(plannerItem);
             }
@@ -987,7 +989,8 @@ namespace BRIRENEX.WebPlanner
                 }
               }
               ev = new PlannerEventClickEventArgs(itemIndex, plannerItem, true);
-              o(this, ev);
+              if (o != null)
+                o(this, ev);
             }
           }
 
@@ -1011,7 +1014,8 @@ namespace BRIRENEX.WebPlanner
                 }
               }
               ev = new PlannerEventClickEventArgs(itemIndex, plannerItem, true);
-              p(this, ev);
+              if (p != null)
+                p(this, ev);
             }
           }
 

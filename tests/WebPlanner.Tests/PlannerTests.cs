@@ -274,6 +274,17 @@ public class PlannerTests
         Assert.Equal(DetailEditTypes.Edit, p.DetailType);
     }
 
+    [Fact] public void ClicksOnAnEventWithoutAPageHandlerDoNotFail() => Hosted(nameof(ClicksOnAnEventWithoutAPageHandlerDoNotFail_));
+    static void ClicksOnAnEventWithoutAPageHandlerDoNotFail_()
+    {
+        var wp = Planner("Day");
+        Add(wp, "42", 7, new DateTime(2024, 3, 4, 9, 0, 0), new DateTime(2024, 3, 4, 10, 0, 0));
+        PostBack(wp, "DblClick#0");
+        HttpContext.Current.Session["SequenceNumber" + wp.ClientID] = 1;
+        PostBack(wp, "FirstSel#0");
+        Assert.Equal(1, wp.Items.Count);
+    }
+
     [Fact] public void RecurringEventsExpandAndSkipTheirExceptions() => Hosted(nameof(RecurringEventsExpandAndSkipTheirExceptions_));
     static void RecurringEventsExpandAndSkipTheirExceptions_()
     {
