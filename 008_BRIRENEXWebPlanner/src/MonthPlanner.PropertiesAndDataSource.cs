@@ -1694,14 +1694,14 @@ namespace BRIRENEX.WebPlanner
 		/// Inserts the given PlannerEvent in the data source, if one is set.
 		/// </summary>
 		/// <param name="plannerEvent">The PlannerEvent to insert.</param>
-		/// <returns>True.</returns>
+		/// <returns>False when an Inserting handler refused the insert.</returns>
 		public bool InsertPlannerEvent(PlannerEvent plannerEvent)
 		{
-			// This only writes to the data source when DataSourceID is set. The result is always
-			// true, so callers never take their removal branch.
+			// This only writes to the data source when DataSourceID is set.
+			_insertAllowed = true;
 			if (this.DataSourceID != string.Empty)
 				InsertInDataSource(plannerEvent);
-			return true;
+			return _insertAllowed;
 		}
 
 		#endregion
@@ -1817,6 +1817,8 @@ namespace BRIRENEX.WebPlanner
 			}
 		}
 
+		private bool _insertAllowed = true;
+
 		protected void InsertInDataSource(PlannerEvent plannerEvent)
 		{
 			if (bn != null)
@@ -1825,7 +1827,10 @@ namespace BRIRENEX.WebPlanner
 				OnEventInserting(insertingArgs);
 				// Returning here skips the insert, the inserted event and DataBind.
 				if (!insertingArgs.AllowInsert)
+				{
+					_insertAllowed = false;
 					return;
+				}
 			}
 			HybridDictionary values = new HybridDictionary();
 			// A GUID key is generated only when the database does not assign one and a KeyField is

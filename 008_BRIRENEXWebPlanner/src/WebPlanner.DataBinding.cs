@@ -751,7 +751,10 @@ namespace BRIRENEX.WebPlanner
         PlannerEventInsertingEventArgs e1 = new PlannerEventInsertingEventArgs(plannerEvent);
         OnEventInserting(e1);
         if (!e1.AllowInsert)
+        {
+          _insertAllowed = false;
           return;
+        }
       }
       HybridDictionary values = new HybridDictionary();
       // With AutoIncrementKey the database assigns the key, so none is sent. Otherwise a new GUID
@@ -796,6 +799,8 @@ namespace BRIRENEX.WebPlanner
       DataBind();
     }
 
+    private bool _insertAllowed = true;
+
     /// <summary>
     /// Returning false tells the data source view the exception, if any, was not handled, so a
     /// failed delete is rethrown after the rebind.
@@ -811,18 +816,24 @@ namespace BRIRENEX.WebPlanner
     /// </summary>
     public bool InsertPlannerEvent(PlannerEvent plannerEvent)
     {
+      bool allowed = true;
       if (DataSourceID != string.Empty)
+      {
+        _insertAllowed = true;
         InsertInDataSource(plannerEvent);
+        allowed = _insertAllowed;
+      }
       else
       {
         if (x != null)
         {
           PlannerEventInsertingEventArgs e = new PlannerEventInsertingEventArgs(plannerEvent);
           OnEventInserting(e);
+          allowed = e.AllowInsert;
         }
       }
-      // Returns true in every path, including when an Inserting handler set AllowInsert to false.
-      return true;
+      // Returns false when an Inserting handler set AllowInsert to false.
+      return allowed;
     }
 
     /// <summary>

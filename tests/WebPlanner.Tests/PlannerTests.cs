@@ -246,6 +246,17 @@ public class PlannerTests
         Assert.Equal("1", deleted.Key);
     }
 
+    [Fact] public void AnInsertRefusedByTheInsertingHandlerIsNotKept() => Hosted(nameof(AnInsertRefusedByTheInsertingHandlerIsNotKept_));
+    static void AnInsertRefusedByTheInsertingHandlerIsNotKept_()
+    {
+        var wp = Planner("Day");
+        Add(wp, "1", 7, new DateTime(2024, 3, 4, 9, 0, 0), new DateTime(2024, 3, 4, 10, 0, 0));
+        wp.EventInserting += (s, e) => e.AllowInsert = false;
+        PostBack(wp, "AddItem#4#X5#X1#Lunch");
+        Assert.Equal(1, wp.Items.Count);
+        Assert.Equal("1", ((PlannerEvent)wp.Items[0]).Key);
+    }
+
     [Fact] public void SelectedCellsAndWaitListDropsReachThePage() => Hosted(nameof(SelectedCellsAndWaitListDropsReachThePage_));
     static void SelectedCellsAndWaitListDropsReachThePage_()
     {
