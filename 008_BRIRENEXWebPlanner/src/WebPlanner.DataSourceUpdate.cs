@@ -61,13 +61,13 @@ namespace BRIRENEX.WebPlanner
       if(this.OwnerIDField!=string.Empty)
         values.Add(this.OwnerIDField, plannerEvent.OwnerID);
 
-      // The first-occurrence fields always take the event's own start and end, even when the main
-      // time fields hold the series span.
+      // The first-occurrence fields take the first occurrence's start and end for a recurring
+      // event, even when the main time fields hold the series span.
       if(this.FirstStartTimeField!=string.Empty)
-        values.Add(this.FirstStartTimeField, plannerEvent.PlannerStartTime);
+        values.Add(this.FirstStartTimeField, plannerEvent.Recurrency==string.Empty ? (object)plannerEvent.PlannerStartTime : plannerEvent.RecurrencyStartTimeFirst);
 
       if(this.FirstEndTimeField!=string.Empty)
-        values.Add(this.FirstEndTimeField, plannerEvent.PlannerEndTime);
+        values.Add(this.FirstEndTimeField, plannerEvent.Recurrency==string.Empty ? (object)plannerEvent.PlannerEndTime : plannerEvent.RecurrencyEndTimeFirst);
 
       if(this.ResourceField!=string.Empty)
         values.Add(this.ResourceField, plannerEvent.ResourceID);
