@@ -233,10 +233,9 @@ namespace BRIRENEX.WebPlanner
 								sctext += "writeprogressinel(\""+StyleUniqueID+"CompletionB" + x + "\","+display+",'"+bgcolor+"','"+HtmlUtil.RGBtoHex( Completion.BackColor  ) +"','"+HtmlUtil.RGBtoHex( Completion.BorderColor  )+"','"+fstyle+"',"+((Completion.Margin ==0)?Completion.Margin :Completion.Margin +1)+",1,0);";
 							}
 						}
-						// The script key is fixed rather than tied to ElementID, so only the first
-						// completion script registered under this key is used when several
-						// planners share a page.
-						Page.ClientScript.RegisterStartupScript(GetType(), "webplanner_completion_script", sctext, true);
+						// The script key is tied to ElementID, so each planner on a page
+						// registers its own completion script.
+						Page.ClientScript.RegisterStartupScript(GetType(), "webplanner_completion_script"+ElementID, sctext, true);
 				}
 				#endregion
 			}
