@@ -349,9 +349,9 @@ namespace BRIRENEX.WebPlanner
                             if (pstyle.OwnerID == this.User.UserID && this.User.Admin)
                             {
                                 if (pstyle.ReadOnly)
-                                    qqq = !(this.User.AdminRights.Edit && this.User.AdminRights.Insert);
+                                    qqq = this.User.AdminRights.Edit && this.User.AdminRights.Insert;
                                 else
-                                    qqq = false;
+                                    qqq = true;
                             }
                             if (pstyle.OwnerID != this.User.UserID && !this.User.Admin)
                                 qqq = false;
