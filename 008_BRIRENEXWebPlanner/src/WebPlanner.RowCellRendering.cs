@@ -202,9 +202,9 @@ public partial class WebPlanner : System.Web.UI.WebControls.DataBoundControl, IP
 							if (style.OwnerID == User.UserID && User.Admin)
 							{
 								if (style.ReadOnly)
-									styleEditable = !User.AdminRights.Edit;
+									styleEditable = User.AdminRights.Edit;
 								else
-									styleEditable = false;
+									styleEditable = true;
 							}
 							else
 							{
