@@ -319,7 +319,7 @@ namespace BRIRENEX.WebPlanner
               }
 
               // Only render cell's content if the outer table is open.
-              if ((j == 0 && _sideBar.Visible && fSideBarAtLeft) || (j - 1) % PositionsPerGroup == 0)
+              if ((j == 0 && _sideBar.Visible && fSideBarAtLeft) || (j > 0 && (j - 1) % PositionsPerGroup == 0))
               {
                 htmlText.AppendFormat("<div style=\"overflow:hidden;" + " height:{0}px\">\n{1}\n</div>\n\n</td>\n", _header.Height, lstrCaption);
               }
@@ -599,7 +599,7 @@ namespace BRIRENEX.WebPlanner
                         fAddCell = true;
                         gDate = Mode.CurrentDate.AddMonths(i - 1);
                         // make sure that events are found if planner mode is multi month
-                        if (DateTime.Compare(PlannerEvent.PlannerEndTime.Date, gDate) >= 0 && DateTime.Compare(gDate.AddDays(DateTime.DaysInMonth(Mode.CurrentDate.Year, Mode.CurrentDate.Month)), PlannerEvent.PlannerStartTime.Date) >= 0)
+                        if (DateTime.Compare(PlannerEvent.PlannerEndTime.Date, gDate) >= 0 && DateTime.Compare(gDate.AddDays(DateTime.DaysInMonth(gDate.Year, gDate.Month)), PlannerEvent.PlannerStartTime.Date) >= 0)
                           fDateEquals = true;
                         if (DateTime.Compare(PlannerEvent.PlannerEndTime.Date, new DateTime(0)) == 0 &&
                           DateTime.Compare(new DateTime(0), PlannerEvent.PlannerStartTime.Date) == 0)
@@ -779,8 +779,8 @@ namespace BRIRENEX.WebPlanner
 
         // The header table is closed here. The event rows go into a new table inside a div with a
         // fixed height and its own scrolling, so the headers stay in place while the rows scroll.
-        htmlText.AppendFormat("</TABLE><DIV id=\"div{3}\" onScroll=\"GetScrollPos()\" style=\"overflow:auto;height:" + intHeight + "px;" + strWidth + "\"><TABLE onBlur=\"{5}\" onMouseUp=\"tableMU(event)\" onmousemove=\"tableMM(event)\" onmouseover=\"tableMO(event)\" onmousedown=\"tableMD(event)\"" +
-          " id=\"TABLE{3}\"" + setPlannerObj + lstrMouseEvents + strAreaBackground + "width=\"{0}\" {1} border=\"1\" bordercolor=\"{2}\" cellpadding=\"0\" cellspacing=\"0\">\n", fTableWidth, lstrBorderCollapse, lstrBorderColor, ElementID, HtmlUtil.RGBtoHex(OverlapColor), lstrScrollpos);
+        htmlText.AppendFormat("</TABLE><DIV id=\"div{3}\" onScroll=\"GetScrollPos()\" style=\"overflow:auto;height:" + intHeight + "px;" + strWidth + "\"><TABLE onBlur=\"{5}\" onMouseUp=\"tableMU(event)\" onmousemove=\"" + setPlannerObj + "tableMM(event)\" onmouseover=\"tableMO(event)\" onmousedown=\"tableMD(event)\"" +
+          " id=\"TABLE{3}\"" + lstrMouseEvents + strAreaBackground + "width=\"{0}\" {1} border=\"1\" bordercolor=\"{2}\" cellpadding=\"0\" cellspacing=\"0\">\n", fTableWidth, lstrBorderCollapse, lstrBorderColor, ElementID, HtmlUtil.RGBtoHex(OverlapColor), lstrScrollpos);
       }
 
       // data body
@@ -886,8 +886,8 @@ namespace BRIRENEX.WebPlanner
       }
       // When not in AutoSize mode close scrollable DIV and table
       if (!AutoSize)
-        htmlText.AppendFormat("</TABLE></DIV><TABLE onMouseUp=\"tableMU(event)\" onmousemove=\"tableMM(event)\" onmouseover=\"tableMO(event)\" onmousedown=\"tableMD(event)\" " +
-          setPlannerObj + lstrMouseEvents + strBackground + "width=\"{0}\" {1} border=\"1\" bordercolor=\"{2}\" cellpadding=\"0\" cellspacing=\"0\">\n", fTableWidth, lstrBorderCollapse, lstrBorderColor, ElementID, HtmlUtil.RGBtoHex(OverlapColor));
+        htmlText.AppendFormat("</TABLE></DIV><TABLE onMouseUp=\"tableMU(event)\" onmousemove=\"" + setPlannerObj + "tableMM(event)\" onmouseover=\"tableMO(event)\" onmousedown=\"tableMD(event)\" " +
+          lstrMouseEvents + strBackground + "width=\"{0}\" {1} border=\"1\" bordercolor=\"{2}\" cellpadding=\"0\" cellspacing=\"0\">\n", fTableWidth, lstrBorderCollapse, lstrBorderColor, ElementID, HtmlUtil.RGBtoHex(OverlapColor));
 
       // Footer - Completion
       if (Completion.Visible && (Completion.Position == HeaderPosition.Bottom || Completion.Position == HeaderPosition.Both))
@@ -1204,7 +1204,7 @@ namespace BRIRENEX.WebPlanner
                 lstrGradient = "FILTER: progid:DXImageTransform.Microsoft.Gradient(GradientType=" + iG + ", StartColorStr=" + HtmlUtil.RGBtoHex(header.BackColor) + ",EndColorStr=" +
                   HtmlUtil.RGBtoHex(header.BackColorTo) + ");";
               }
-              htmlText.AppendFormat("<td valign=\"middle\" style=\"border:1px solid " + HtmlUtil.RGBtoHex(Header.LineColor) + ";\" style=\"" + lstrGradient + "text-align:{0};height:{1}px;font-family:{2};font-size:{3};background-color:{4}\" colspan=\"{5}\">{6}</td>", Header.Alignment.ToString().ToLower(), Header.Height, Header.SubGroupFont.Name, Header.SubGroupFont.Size, HtmlUtil.RGBtoHex(header.BackColor), lintSpan, header.Caption.Replace("\"", "&quot;"));
+              htmlText.AppendFormat("<td valign=\"middle\" style=\"" + lstrGradient + "text-align:{0};height:{1}px;font-family:{2};font-size:{3};background-color:{4};border:1px solid " + HtmlUtil.RGBtoHex(Header.LineColor) + ";\" colspan=\"{5}\">{6}</td>", Header.Alignment.ToString().ToLower(), Header.Height, Header.SubGroupFont.Name, Header.SubGroupFont.Size, HtmlUtil.RGBtoHex(header.BackColor), lintSpan, header.Caption.Replace("\"", "&quot;"));
             }
             // SideBar
             if (SideBar.Visible && (SideBar.Position == SideBarPosition.Right || SideBar.Position == SideBarPosition.LeftRight))
