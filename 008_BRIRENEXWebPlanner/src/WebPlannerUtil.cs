@@ -188,7 +188,7 @@ namespace BRIRENEX.WebPlanner
 					break;
 				case "Timeline":
 					thedate = new DateTime(
-						planner.Mode.PeriodStartDate.Year,
+						planner.Mode.CurrentDate.Year,
 						planner.Mode.CurrentDate.Month,
 						planner.Mode.CurrentDate.Day);
 					TotalMinutes = planner.Display.TimeUnit * (CalcCell + planner.Display.StartPosition) +
