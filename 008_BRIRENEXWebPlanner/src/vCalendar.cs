@@ -41,7 +41,7 @@ namespace BRIRENEX.WebPlanner
 				Page.Response.Write("VERSION:1.0\n");
 					
 				// Start and end times are written in ISO form as DateUtil produces it. Caption and
-				// Notes are written unescaped under the quoted-printable label.
+				// Notes are written quoted-printable encoded under the quoted-printable label.
 				GeneratevCalEvent(Page, DateUtil.DateTimeToIso(pe.StartTime), DateUtil.DateTimeToIso(pe.EndTime), pe.Caption.Text, pe.Notes);
 					
 				Page.Response.Write("END:VCALENDAR\n");
@@ -108,12 +108,27 @@ namespace BRIRENEX.WebPlanner
 			Page.Response.Write("BEGIN:VEVENT\n");
 			Page.Response.Write("DTSTART:"+starttime+"\n");
 			Page.Response.Write("DTEND:"+endtime+"\n");
-			Page.Response.Write("SUMMARY;ENCODING=QUOTED-PRINTABLE:"+subject+"\n");
+			Page.Response.Write("SUMMARY;ENCODING=QUOTED-PRINTABLE:"+EncodeQuotedPrintable(subject)+"\n");
 			// "=0D=0A" is a quoted-printable CRLF, ending the description text with a line break.
-			Page.Response.Write("DESCRIPTION;ENCODING=QUOTED-PRINTABLE:"+body+"=0D=0A\n");
+			Page.Response.Write("DESCRIPTION;ENCODING=QUOTED-PRINTABLE:"+EncodeQuotedPrintable(body)+"=0D=0A\n");
 			// Every event is exported with the same fixed priority of 3.
 			Page.Response.Write("PRIORITY:3\n");
 			Page.Response.Write("END:VEVENT\n");
+		}
+
+		private static string EncodeQuotedPrintable(string text)
+		{
+			if (text == null)
+				return string.Empty;
+			System.Text.StringBuilder sb = new System.Text.StringBuilder(text.Length);
+			foreach (char c in text)
+			{
+				if (c == '=' || c < ' ' || c == '\x7f')
+					sb.Append('=').Append(((int)c).ToString("X2"));
+				else
+					sb.Append(c);
+			}
+			return sb.ToString();
 		}
 	}
 }
