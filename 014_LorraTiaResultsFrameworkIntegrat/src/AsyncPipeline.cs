@@ -78,17 +78,19 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 			{
 				_dataReady.WaitOne();
 				T item;
+				bool finished = _isFinished;
 
-				// Drains everything queued before checking the flag, so items added before Finish
+				// Reads the flag before draining everything queued, so items added before Finish
 				// are processed before completion is signalled.
 				while(_data.TryDequeue(out item))
 				{
 					ProcessItem(item, _isFinished);
 				}
 
-				if (_isFinished)
+				if (finished)
 				{
 					_complete.Set();
+					break;
 				}
 			}
 		}
@@ -199,17 +201,22 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 				_dataReady.WaitOne();
 				T1 item1 = default(T1);
 				T2 item2 = default(T2);
+				bool finished = _isFinished;
+				bool got1;
 
-				while(_data1.TryDequeue(out item1) || _data2.TryDequeue(out item2))
+				while((got1 = _data1.TryDequeue(out item1)) || _data2.TryDequeue(out item2))
 				{
-					ProcessItemT1(item1, _isFinished);
-					ProcessItemT2(item2, _isFinished);
+					if (got1)
+						ProcessItemT1(item1, _isFinished);
+					else
+						ProcessItemT2(item2, _isFinished);
 					item2 = default(T2);
 				}
 
-				if (_isFinished)
+				if (finished)
 				{
 					_complete.Set();
+					break;
 				}
 			}
 		}
