@@ -287,9 +287,8 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 
         public void startUpdateLoop(bool immediate, IntegrationMeta.AsyncIntegrationCallback callback = null)
         {
-            // Waits at most half a second for a running sync to finish, then carries on and aborts
-            // the old loop anyway.
-            running.WaitOne(500);
+            // Waits for a running sync to finish before aborting the old loop.
+            running.WaitOne();
 
             currentCallback = callback;
             if (updateThread != null)
@@ -325,7 +324,10 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
                     // refreshInterval is in minutes; the default of 240 sleeps for 4 hours between
                     // syncs.
                     Thread.Sleep(60000 * currentConfig.refreshInterval);
-                    update();
+                    if (currentConfig.enabled)
+                    {
+                        update();
+                    }
                 }
                 catch (ThreadAbortException)
                 {
@@ -365,7 +367,19 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 
                 // Takes the lock before starting the heartbeat and before resetting running, so
                 // other machines see the owner straight away.
-                setCurrentSyncOwner(Environment.MachineName);
+                DatabaseHelper.Command("update results_fenmedor_configuration set current_sync_owner = @P0 where ISNULL(current_sync_owner, '') = ''", new Dictionary<string, object>()
+                {
+                    ["@P0"] = Environment.MachineName
+                });
+                owner = getCurrentSyncOwner();
+                if (owner != Environment.MachineName)
+                {
+                    if (currentCallback != null)
+                    {
+                        ShowNotification("Cannot Sync", $"The computer {owner} is currently performing a sync.", onlyOk:true);
+                    }
+                    return;
+                }
 
                 beginUpdateCheckIn();
                 running.Reset();
@@ -438,8 +452,8 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
                 }
 
                 // Order matters: the timestamp is saved only after success, and it is saved before
-                // the lock clears. On an exception none of these steps run, so the lock stays held
-                // and the heartbeat keeps going.
+                // the lock clears. On an exception the catch below stops the heartbeat and clears
+                // the lock, and the uncommitted rows remain for isStable to report.
                 setLastUpdate(safeTimestamp);
                 endUpdateCheckIn();
                 setCurrentSyncOwner("");
@@ -448,6 +462,12 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
             catch (Exception e)
             {
                 Errors.log(e);
+
+                if (_checkInThread != null && _checkInThread.IsAlive)
+                {
+                    endUpdateCheckIn();
+                    setCurrentSyncOwner("");
+                }
 
                 AuditEvent("Sync failed, see error.log");
 
@@ -717,8 +737,8 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
             global.persist();
 
             // Every branch replaces the settings and reconnects; the loop restarts unless the
-            // integration ends up disabled. Disabling does not stop a loop that is already
-            // running.
+            // integration ends up disabled. Disabling leaves a running loop in place, but the
+            // loop skips syncs while disabled.
             if (!currentConfig.enabled && config.enabled)
             {
                 currentConfig = config;

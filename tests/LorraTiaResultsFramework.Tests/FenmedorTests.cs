@@ -59,5 +59,29 @@ namespace LorraTiaResultsFramework.Tests
                 Assert.Equal("sync@example.com", ((FENMEDORGlobalConfiguration)IntegrationMeta.getGlobalConfiguration("FENMEDORMaster")).username);
             }
         }
+
+        [Fact]
+        public void ASyncThatCannotReachQuickBaseReleasesItsLock()
+        {
+            ApiFixture.As("ADMIN", "ADMINPASS");
+            Environment.SetEnvironmentVariable("QuickBaseURL", "http://127.0.0.1:18089/db/");
+            using (new QuickBaseServer(Environment.GetEnvironmentVariable("QuickBaseURL"), "sync@example.com", "qb-secret"))
+            {
+                IntegrationMeta.raiseCustomEvent("login", "FENMEDORMaster", null);
+                IntegrationMeta.setGlobalConfiguration("FENMEDORMaster", new FENMEDORGlobalConfiguration
+                {
+                    username = "sync@example.com", password = "qb-secret", enabled = true, refreshInterval = 240,
+                    lastUpdate = DateTime.Now.AddDays(-30), notifyOfOrphans = true, useWindowsNotifications = true
+                });
+            }
+
+            // The stand-in has stopped, so every request of the sync fails and the sync gives up.
+            var finished = new ManualResetEvent(false);
+            IntegrationMeta.raiseAsyncEvent("updaterecords", "FENMEDORMaster", null, args => finished.Set());
+            Assert.True(finished.WaitOne(60000));
+
+            Assert.Equal("", FENMEDORIntegration.getCurrentSyncOwner());
+            Assert.True(FENMEDORIntegration.isStable());
+        }
     }
 }
