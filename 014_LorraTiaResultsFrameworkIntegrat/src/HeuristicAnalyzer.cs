@@ -94,7 +94,7 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 			// Turns distances into weights from 1 for the closest column down to 0 for the
 			// farthest. With distances 0, 2, 4 the largest is 4, giving 1, 0.5 and 0.
 			double[] normalized = new double[fields.fieldOrdinals.Length];
-			double largestScore = fields.distanceScores.Max();
+			double largestScore = fields.distanceScores.DefaultIfEmpty(0).Max();
 			for(int i = 0; i < fields.distanceScores.Length; i++)
 			{
 				normalized[i] = (largestScore - fields.distanceScores[i]) / largestScore;
