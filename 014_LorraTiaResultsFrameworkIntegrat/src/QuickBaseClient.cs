@@ -217,6 +217,14 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 				// the window advances.
 				handle.WaitOne();
 
+				// Chunks of this window may already have reached the callback, so a retry would add
+				// a second response to them; the download ends here instead.
+				if (_currentReadError != null)
+				{
+					FENMEDORIntegration.AuditEvent("request failed at data retrieval stage, giving up");
+					throw new IOException("System failed to read data from FENMEDOR master.", _currentReadError);
+				}
+
 				consecutiveFailures = 0;
 				epoch = nextEpoch;
 				limit += new TimeSpan(180, 0, 0, 0);
@@ -335,6 +343,8 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 
 		private PacketTransferredCallback _currentOperationCallback;
 
+		private Exception _currentReadError;
+
 		private EventWaitHandle _currentCompletionHandle;	// These things are not thread-safe, but they don't need to be. They are only called on
 		private DataLoadedCallback _currentCallback;		// the completion of a fully processed async call and the internal logic of a request
 		private Stream _currentResponseStream;				// is thread safe. However, if this behaviour changes in the future (if some way of
@@ -347,6 +357,7 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 		/// </summary>
 		private void _getResponseAysnc(HttpWebResponse response, EventWaitHandle completionHandle, DataLoadedCallback callback)
 		{
+			_currentReadError = null;
 			_currentPacketLength = (Int32)response.ContentLength;
 			_currentCompletionHandle = completionHandle;
 			_currentOffset = 0;
@@ -363,7 +374,17 @@ namespace LorraTia.Results.Framework.Integrations.FENMEDORMaster
 		private void _asyncDataCallback(IAsyncResult data)
 		{
 			// Data acquired, let the user handle it via callback
-			var bytesRead = _currentResponseStream.EndRead(data);
+			int bytesRead;
+			try
+			{
+				bytesRead = _currentResponseStream.EndRead(data);
+			}
+			catch (Exception ex)
+			{
+				_currentReadError = ex;
+				_currentCompletionHandle.Set();
+				return;
+			}
 			var newData = new Byte[bytesRead];
 
 			for (int x = 0; x < bytesRead; x++)
