@@ -163,7 +163,7 @@ namespace LorraTia.Results.Framework
                 {
                     return new ApiResponse
                     {
-                        success = true,
+                        success = false,
                         errorCode = e.code,
                         usrMessage = e.user,
                         devMessage = e.dev
@@ -248,7 +248,7 @@ namespace LorraTia.Results.Framework
                 {
                     return new ApiResponse
                     {
-                        success = true,
+                        success = false,
                         errorCode = e.code,
                         usrMessage = e.user,
                         devMessage = e.dev
@@ -472,7 +472,7 @@ namespace LorraTia.Results.Framework
                     {
                         return query.method.Invoke(logic, new Object[] { query.customData, user });
                     }
-                    catch
+                    catch (System.Reflection.TargetParameterCountException)
                     {
                         // retry with qp parameter
                         return query.method.Invoke(logic, new Object[] { query.customData, user , qp});
@@ -513,7 +513,7 @@ namespace LorraTia.Results.Framework
                     {
                         return query.method.Invoke(logic, new Object[] { query.primaryKey, query.customData, user });
                     }
-                    catch
+                    catch (System.Reflection.TargetParameterCountException)
                     {
                         return query.method.Invoke(logic, new Object[] { query.primaryKey, query.customData, user, qp });
                     }

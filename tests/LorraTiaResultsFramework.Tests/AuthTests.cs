@@ -1,4 +1,5 @@
 using System.Collections.Generic;
+using System.Collections.Specialized;
 using LorraTia.Results.BusinessLogic;
 using LorraTia.Results.Framework;
 using Xunit;
@@ -16,6 +17,14 @@ namespace LorraTiaResultsFramework.Tests
 
             var refused = Assert.Throws<ApiException>(() => ApiFixture.Api.EmbeddedLogin("CLERK", "WRONGPASS", new Dictionary<string, object>()));
             Assert.Equal(ApiError.INVALID_LOGIN_CREDENTIALS, refused.code);
+        }
+
+        [Fact]
+        public void AuthenticateWithAWrongPasswordAnswersUnsuccessful()
+        {
+            var reply = (ApiResponse)ApiFixture.Api.Authenticate(new NameValueCollection { { "grant_type", "password" }, { "userName", "CLERK" }, { "password", "WRONGPASS" } });
+            Assert.False(reply.success);
+            Assert.Equal(ApiError.INVALID_LOGIN_CREDENTIALS, reply.errorCode);
         }
 
         [Fact]
