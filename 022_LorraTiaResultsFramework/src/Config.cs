@@ -108,7 +108,7 @@ namespace LorraTia.Results.Framework
             DirectoryInfo directoryInfo = new DirectoryInfo(folderPath);
             try
             {
-                directoryInfo.GetAccessControl(AccessControlSections.All);
+                directoryInfo.GetAccessControl(AccessControlSections.Access);
                 return true;
             }
             catch (PrivilegeNotHeldException)
