@@ -96,9 +96,7 @@ namespace LorraTia.Results.Framework
             // see UnexpectedException for both restricted and missing tables.
             try
             {
-                // Lookups are case-sensitive against the dictionary, and init stores every name in
-                // lower case, so a mixed-case key misses even though the restriction check ignores
-                // case.
+                // Lookups ignore case against the dictionary, matching the restriction check.
                 if (ignoreRestrictions)
                     return _tables[key];
                 else if (restricted.Contains(key, StringComparer.OrdinalIgnoreCase))
@@ -182,7 +180,7 @@ namespace LorraTia.Results.Framework
                 restricted = restrictedTables;
 
             // Each call discards the previous cache, including any tables added through addTable.
-            _tables = new Dictionary<string, SqlTable>();
+            _tables = new Dictionary<string, SqlTable>(StringComparer.OrdinalIgnoreCase);
 
             // The error-log table is excluded from all three reads, so it is never cached even
             // when ignoreRestrictions is set.
