@@ -115,9 +115,9 @@ namespace LorraTia.Results.Framework
                 }
                 catch (Exception ex)
                 {
-                    // The connection string goes into the exception data. In SQL login mode it
-                    // holds the password.
-                    throw new UnexpectedException("An unanticipated exception occured while attempting to connect to the SQL server.", new Dictionary<string, object>() { { "Connection String", connection.ConnectionString } }, ex, ApiError.UNKNOWN);
+                    // The connection string goes into the exception data, with the password
+                    // blanked.
+                    throw new UnexpectedException("An unanticipated exception occured while attempting to connect to the SQL server.", new Dictionary<string, object>() { { "Connection String", new SqlConnectionStringBuilder(connection.ConnectionString) { Password = string.Empty }.ConnectionString } }, ex, ApiError.UNKNOWN);
                 }
                 finally
                 {
@@ -486,7 +486,11 @@ namespace LorraTia.Results.Framework
             Tuple<string, Dictionary<string, object>> construction = DatabaseHelper.ConstructQueryString(q);
             if (q.table.hasPrimaryKey && q.table.primaryKey.EnumType == SqlTypes.INT && q.verb == QueryCommand.CREATE)
             {
-                return CommandScalar(connection, construction.Item1, construction.Item2);
+                int rSet = CommandScalar(connection, construction.Item1, construction.Item2);
+                if (tableUsesSEQ(q.table.name)
+                        || tableHasSEQ(q.table.name))
+                    Command(connection, $"UPDATE [dbo].[SEQNUMBERS] SET [{columnInSEQ(q.table.name)}] = ISNULL((SELECT MAX([dbo].[{q.table.name}].[{q.table.primaryKey.name}]) FROM [dbo].[{q.table.name}]), 1000)");
+                return rSet;
             }
             else
             {
@@ -505,9 +509,9 @@ namespace LorraTia.Results.Framework
                     int[] returnData = new int[command.Length];
                     for (int i = 0; i < command.Length; i++)
                     {
-                        // Parameters pile up on the one shared command across iterations.
-                        // Statement i therefore also sees every parameter added for earlier
-                        // statements, and repeating a name throws.
+                        // The shared command's parameters are cleared before each statement, so
+                        // statement i sees only its own parameters.
+                        cmd.Parameters.Clear();
                         if (parameters != null && parameters[i] != null)
                         {
                             foreach (KeyValuePair<string, object> parameter in parameters[i])
