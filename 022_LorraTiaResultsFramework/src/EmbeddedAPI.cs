@@ -234,7 +234,7 @@ namespace LorraTia.Results.Framework
                         }
                         else if (wc.comparison == WhereType.IN || wc.comparison == WhereType.NIN)
                         {
-                            string ccSubClause = "{0} {1} ({2})";
+                            string ccSubClause = "{0} {1} [{2}]";
                             List<string> valueList = new List<string>();
                             foreach (var x in wc.valueList)
                             {
