@@ -32,9 +32,10 @@ namespace LorraTia.Results.Framework
             // ManualReset keeps the handle signaled until the loop resets it, so no enqueue is
             // missed while the loop is busy writing.
             logWait = new EventWaitHandle(false, EventResetMode.ManualReset);
-            // This is a foreground thread that loops forever, so it keeps the process alive.
+            // This is a background thread that loops forever, so it does not keep the process alive.
             // Calling init twice starts a second writer.
             logThread = new Thread(logLoop);
+            logThread.IsBackground = true;
             logThread.Start();
 
             isInitialized = true;
@@ -86,10 +87,16 @@ namespace LorraTia.Results.Framework
                         //Break out if we cant dequeue
                         if (!exceptionQueue.TryDequeue(out toLog)) { break; }
 
-                        var obj = JsonConvert.SerializeObject(toLog);
-                        // An I/O failure here escapes the loop and ends the logging thread for
-                        // good, because only ThreadAbortException is caught.
-                        File.AppendAllText(Path.Combine(Config.path, "error.log"), obj + "\r\n----------\r\n");
+                        try
+                        {
+                            var obj = JsonConvert.SerializeObject(toLog);
+                            // An entry that cannot be serialized or written is dropped, and the
+                            // logging thread carries on.
+                            File.AppendAllText(Path.Combine(Config.path, "error.log"), obj + "\r\n----------\r\n");
+                        }
+                        catch (Exception)
+                        {
+                        }
                     }
                     // An item enqueued between the last drain and this Reset waits until the next
                     // log call signals again.
