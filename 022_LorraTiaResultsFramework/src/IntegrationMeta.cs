@@ -595,8 +595,8 @@ namespace LorraTia.Results.Framework
         private static void _loadAssembly(Assembly container)
         {
             // IsAssignableFrom also matches IntegrationController itself and abstract subclasses,
-            // and CreateInstance throws on those.
-            Type[] integrationClasses = container.GetTypes().Where((x) => typeof(IntegrationController).IsAssignableFrom(x)).ToArray();
+            // so abstract types are skipped.
+            Type[] integrationClasses = container.GetTypes().Where((x) => typeof(IntegrationController).IsAssignableFrom(x) && !x.IsAbstract).ToArray();
             foreach (Type integrationClass in integrationClasses)
             {
                 _loadClass(integrationClass);
@@ -814,12 +814,19 @@ namespace LorraTia.Results.Framework
         public static void raiseAsyncEvent(string eventName, string integrationName, IntegrationEventArgs args, AsyncIntegrationCallback callback)
         {
             IntegrationAttributes integration = _integrations[integrationName];
+            MethodInfo asyncEvent = integration.namedAsyncEvents[eventName];
             // Each call starts a new foreground thread, which can keep the process running until
             // the handler returns; the callback is invoked on that thread, not the UI thread.
             new Thread(delegate ()
             {
-                // An exception here is thrown on the worker thread, where nothing catches it.
-                integration.namedAsyncEvents[eventName].Invoke(integration.controller, new object[] { args, callback });
+                // An exception from the handler is caught here so it does not end the process.
+                try
+                {
+                    asyncEvent.Invoke(integration.controller, new object[] { args, callback });
+                }
+                catch (Exception)
+                {
+                }
             }).Start();
         }
 
