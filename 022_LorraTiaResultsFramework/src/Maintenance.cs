@@ -21,6 +21,7 @@ namespace LorraTia.Results.Framework
     public static EventWaitHandle running;
 
     private static string module;
+    private static readonly object moduleLock = new object();
     private static string updateDirectory;
     private static string updateLog;
 
@@ -50,8 +51,7 @@ namespace LorraTia.Results.Framework
             string.Format("Invalid permissions on {0}.", updateDirectory), ApiError.UNKNOWN);
         }
       }
-      // Holds the path of the file to apply next. It is also the lock object, and assigning a new
-      // string inside the lock swaps the object other threads lock on.
+      // Holds the path of the file to apply next. It is read and written under moduleLock.
       module = "";
       // Starts unsignalled, so the update thread blocks until a file event arrives.
       updating = new EventWaitHandle(false, EventResetMode.ManualReset);
@@ -75,7 +75,7 @@ namespace LorraTia.Results.Framework
     /// when nothing is loaded under that key. An equal or lower version is ignored.
     /// </summary>
     private static void runUpdate(string path) {
-      var update = Assembly.LoadFile(path);
+      var update = Assembly.Load(File.ReadAllBytes(path));
 
       var logicClasses = update.GetTypes()
                                .Where(x => x.GetCustomAttribute<Logic>() != null)
@@ -170,7 +170,7 @@ namespace LorraTia.Results.Framework
       // Short pause before the file is loaded, which gives the writer time to finish before the
       // path is handed to the update thread.
       Thread.Sleep(100);
-      lock(module) {
+      lock(moduleLock) {
         module = e.FullPath;
       }
       updating.Set();
@@ -180,7 +180,7 @@ namespace LorraTia.Results.Framework
       while(true) {
         updating.WaitOne();
         try {
-          lock(module) {
+          lock(moduleLock) {
             // Errors are logged and not rethrown, so one bad update does not end the loop.
             runUpdate(module);
           }
