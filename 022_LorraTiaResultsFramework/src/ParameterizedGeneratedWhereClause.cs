@@ -140,8 +140,8 @@ namespace LorraTia.Results.Framework
                 const string sqlBaseString = "{0} {1} ({2})";
                 string columnName = clause.column.name;
                 List<string> parameters = new List<string>();
-                // Each list item gets its own parameter. An empty valueList yields "IN ()", which
-                // SQL Server rejects.
+                // Each list item gets its own parameter. An empty valueList uses an empty subquery,
+                // so IN matches no rows and NOT IN matches every row.
                 foreach (var val in clause.valueList)
                 {
                     string paramName = "@W" + _parameterIndex;
@@ -152,7 +152,8 @@ namespace LorraTia.Results.Framework
 
                 string comparison = ComparisonToString(clause.comparison);
 
-                _whereString = string.Format(sqlBaseString, columnName, comparison, string.Join(", ", parameters));
+                string valueString = parameters.Count > 0 ? string.Join(", ", parameters) : "SELECT NULL WHERE 1 = 0";
+                _whereString = string.Format(sqlBaseString, columnName, comparison, valueString);
             }
             else
             {

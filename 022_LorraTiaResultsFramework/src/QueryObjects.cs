@@ -387,7 +387,7 @@ namespace LorraTia.Results.Framework
                     parameters.Add(val);
                 }
                 string comparisonString = ParameterizedGeneratedWhereClause.ComparisonToString(comparison);
-                return string.Format(sqlBaseString, comparisonString, string.Join(", ", parameterNames));
+                return string.Format(sqlBaseString, comparisonString, parameterNames.Count > 0 ? string.Join(", ", parameterNames) : "SELECT NULL WHERE 1 = 0");
             }
             // Any other operator given a list yields an empty string, which
             // getComparisonSQL(prefix) still joins in with AND.

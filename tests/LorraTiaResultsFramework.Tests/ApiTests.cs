@@ -74,6 +74,15 @@ namespace LorraTiaResultsFramework.Tests
         }
 
         [Fact]
+        public void AnEmptyInListMatchesNoRecords()
+        {
+            var api = ApiFixture.As("ADMIN", "ADMINPASS");
+            var page = Send(api, "get/activities", QueryCommand.READ, null, new JObject { ["filter"] = "{\"where\":{\"activityid\":{\"in\":[]}}}" }.ToString());
+            Assert.True((bool)page["success"], page.ToString());
+            Assert.Empty(page["records"]);
+        }
+
+        [Fact]
         public void RecordsKeyedByTextAnswerTheirOwnKeys()
         {
             var api = ApiFixture.As("ADMIN", "ADMINPASS");
