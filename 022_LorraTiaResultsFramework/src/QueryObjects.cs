@@ -349,10 +349,9 @@ namespace LorraTia.Results.Framework
                 else
                 {
                     object value;
-                    // JSON floats are narrowed to float, so a value like 0.1 loses precision
-                    // compared with double.
+                    // JSON floats are read as double, so a value like 0.1 keeps its precision.
                     if (pair.Value.Type == JTokenType.Float)
-                        value = float.Parse(pair.Value.ToString());
+                        value = double.Parse(pair.Value.ToString());
                     else if (pair.Value.Type == JTokenType.Integer)
                         value = int.Parse(pair.Value.ToString());
                     else
