@@ -50,6 +50,11 @@ namespace LorraTia.Results.Framework
                         a.Set(this, null);
                         continue;
                     }
+                    if (val == null)
+                    {
+                        a.Set(this, o);
+                        continue;
+                    }
                     switch (type.Split('.')[1])
                     {
                         case "Int32":
@@ -312,7 +317,7 @@ namespace LorraTia.Results.Framework
             {
                 object val = item.Value.Get(this);
                 string key = item.Key;
-                if (val != null && key != "rowid" && request.table.hasColumn(key))
+                if (val != null && key != "rowid" && request.table.hasColumn(key) && key != request.table.primaryKey.name)
                 {
                     SqlColumn c = request.table[key];
                     if (request.values.ContainsKey(c))
