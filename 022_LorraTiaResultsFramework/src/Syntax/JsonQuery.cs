@@ -722,7 +722,7 @@ namespace LorraTia.Results.Framework.Syntax
                     {
                         cluster &= new CustomWhereClause(columnString.Substring(1), controlDef);
                     }
-                    else if (tableRef.hasColumn(columnString))
+                    else if (tableRef.hasColumn(columnArgumentString))
                     {
                         SqlColumn column = tableRef[columnArgumentString];
                         // The cluster's logic is set only when an element is added; a list holding
