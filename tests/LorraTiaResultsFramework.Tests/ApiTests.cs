@@ -74,12 +74,33 @@ namespace LorraTiaResultsFramework.Tests
         }
 
         [Fact]
+        public void AFilterAfterAnotherParameterStillFilters()
+        {
+            var api = ApiFixture.As("ADMIN", "ADMINPASS");
+            DatabaseHelper.Command("DELETE FROM Results_Activities WHERE Description LIKE 'fw-test %' OR Description = 'fw-other'");
+            foreach (var d in new[] { "fw-test later", "fw-other" })
+                Send(api, "activities", QueryCommand.CREATE, "{\"description\":\"" + d + "\",\"assignedto\":\"ADMIN\"}");
+            var form = new JObject { ["page"] = "1", ["filter"] = "{\"where\":{\"description\":{\"like\":\"fw-test %\"}}}" };
+            Assert.Equal("fw-test later", Column(Send(api, "get/activities", QueryCommand.READ, null, form.ToString())["records"].Single(), "description"));
+        }
+
+        [Fact]
         public void AnEmptyInListMatchesNoRecords()
         {
             var api = ApiFixture.As("ADMIN", "ADMINPASS");
             var page = Send(api, "get/activities", QueryCommand.READ, null, new JObject { ["filter"] = "{\"where\":{\"activityid\":{\"in\":[]}}}" }.ToString());
             Assert.True((bool)page["success"], page.ToString());
             Assert.Empty(page["records"]);
+        }
+
+        [Fact]
+        public void AValueSetInTheKeyValueStoreIsReadBack()
+        {
+            var api = ApiFixture.As("ADMIN", "ADMINPASS");
+            DatabaseHelper.Command("DELETE FROM keyvaluestore WHERE store_key = 'fw-test colour'");
+            var set = Send(api, "keyvaluestore/set/fw-test colour", QueryCommand.UPDATE, null, "{\"value\":\"blue\"}");
+            Assert.True((bool)set["success"], set.ToString());
+            Assert.Equal("blue", Column(Send(api, "get/keyvaluestore/get/fw-test colour", QueryCommand.READ)["records"].Single(), "store_value"));
         }
 
         [Fact]

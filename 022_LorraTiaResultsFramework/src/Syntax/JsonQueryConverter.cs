@@ -122,37 +122,38 @@ namespace LorraTia.Results.Framework.Syntax
             else
             {
                 // Names not registered as logic classes are treated as custom endpoints, which
-                // need a method name in split[2] and return without a table.
+                // need a method name in the segment after the class name and return without a table.
                 function = LogicMeta.getCustomEndpointClass(urlKeyCall);
+                int methodIndex = verb == QueryCommand.READ ? 2 : 1;
                 query = new JsonQuery();
                 if (formData != null && formData.HasKeys()) {
                     query.customData = formData;
                 }
                 query.logic = function;
                 query.user = user;
-                if (function.hasCustomMethod(split[2].ToLower()))
+                if (function.hasCustomMethod(split[methodIndex].ToLower()))
                 {
-                    query.method = function.customMethods[split[2].ToLower()];
+                    query.method = function.customMethods[split[methodIndex].ToLower()];
                     query.isCustom = true;
                 }
-                else if (function.hasCustomKeyMethod(split[2].ToLower()))
+                else if (function.hasCustomKeyMethod(split[methodIndex].ToLower()))
                 {
-                    query.method = function.customKeyMethods[split[2].ToLower()];
+                    query.method = function.customKeyMethods[split[methodIndex].ToLower()];
                     query.isKeyCustom = true;
-                    if (split.Length < 4)
+                    if (split.Length < methodIndex + 2)
                     {
                         throw new UnexpectedException(String.Format("Custom key method {0} of {1} was called without a key specified.", query.method.Name, function.table), ApiError.UNKNOWN);
                     }
                     // Everything after the method segment is rejoined with '/', so keys containing
                     // slashes survive.
-                    query.primaryKey = String.Join("/", split.sub(3));
+                    query.primaryKey = String.Join("/", split.sub(methodIndex + 1));
                 }
                 else
                 {
                     throw new UnexpectedException("An attempt was made to access a custom method that does not exist, on a custom endpoint that does exist.",
                         new Dictionary<string, object>
                         {
-                            {"custom class", split[1].ToLower() }
+                            {"custom class", urlKeyCall }
                         }, ApiError.UNKNOWN);
                 }
                 return query;
@@ -231,11 +232,17 @@ namespace LorraTia.Results.Framework.Syntax
                 return query;
             }
             String filterJSON = null;
-            // The filter is read only when "filter" is the first query-string key; a filter given
-            // after another parameter is ignored.
-            if (formData != null && formData.HasKeys() && formData.Keys[0].ToLower() == "filter")
+            // The filter is read from the "filter" query-string key, wherever it appears.
+            if (formData != null && formData.HasKeys())
             {
-                filterJSON = formData[formData.Keys[0]];
+                foreach (string formKey in formData.AllKeys)
+                {
+                    if (formKey != null && formKey.ToLower() == "filter")
+                    {
+                        filterJSON = formData[formKey];
+                        break;
+                    }
+                }
             }
             if (filterJSON != null && !String.IsNullOrWhiteSpace(filterJSON))
             {
@@ -290,14 +297,13 @@ namespace LorraTia.Results.Framework.Syntax
             JsonQuery query = convert(url, formData, user, verb);
             try
             {
-                // A null body throws NullReferenceException here, which is wrapped, and then again
-                // when building the error details.
+                // A null body throws NullReferenceException here, which is wrapped.
                 string rawBody = body.ToString();
                 query.data = JsonConvert.DeserializeObject<Dictionary<string, object>>(rawBody, _jsonSettings);
             } catch (Exception e) {
                 throw new UnexpectedException("The body of an API request could not be deserialized.", new Dictionary<string, object>
                 {
-                    {"body", body.ToString() }
+                    {"body", body != null ? body.ToString() : null }
                 }, e, ApiError.UNKNOWN);
             }
             // Needed because the table setter ran inside convert before data was assigned, leaving
