@@ -33,7 +33,20 @@ namespace LorraTia.Results.BusinessLogic
                     return;
                 }
                 // get the json uuid
-                JObject jo = JsonConvert.DeserializeObject(rdRequested.internalnotes) as JObject;
+                JObject jo;
+                try
+                {
+                    jo = JsonConvert.DeserializeObject(rdRequested.internalnotes) as JObject;
+                }
+                catch (JsonException)
+                {
+                    // requested internalnotes are plain text, don't do anything
+                    return;
+                }
+                if (jo == null)
+                {
+                    return;
+                }
                 JValue uuidObj = jo.GetValue("Identifier") as JValue;
                 if (uuidObj == null || uuidObj.Value == null || String.IsNullOrEmpty(uuidObj.Value.ToString()))
                 {
@@ -54,6 +67,11 @@ namespace LorraTia.Results.BusinessLogic
             init(req);
             current = MappingMeta.get("results_documents", req);
             current.readFromDatabase();
+            results_documents rdCurrent = current as results_documents;
+            if (this.uploadIdentifier != null && rdCurrent != null)
+            {
+                this.originalInternalNotes = rdCurrent.internalnotes;
+            }
         }
 
         protected override void InitiateAddProcess(QueryParams req)

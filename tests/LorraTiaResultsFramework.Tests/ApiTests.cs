@@ -63,6 +63,15 @@ namespace LorraTiaResultsFramework.Tests
         }
 
         [Fact]
+        public void ADocumentIsCreatedWithPlainTextInternalNotes()
+        {
+            var api = ApiFixture.As("ADMIN", "ADMINPASS");
+            var reply = Send(api, "documents", QueryCommand.CREATE, "{\"description\":\"fw-test doc\",\"internalnotes\":\"Call back on Monday\"}");
+            Assert.True((bool)reply["success"], reply.ToString());
+            Assert.Equal("Call back on Monday", DatabaseHelper.ReadScalar("SELECT InternalNotes FROM Results_Documents WHERE DocumentID = " + (string)reply["primaryKey"]));
+        }
+
+        [Fact]
         public void AnOpportunityIsCreatedOnceWithoutTheProjectsMargins()
         {
             var api = ApiFixture.As("ADMIN", "ADMINPASS");
