@@ -68,9 +68,9 @@ namespace LorraTia.Results.BusinessLogic
                 where = new WhereBlock(ClauseBooleanArgument.AND, new WhereClause(table["username"], WhereType.EQUALS, us.userName), new WhereClause(table["store_key"], WhereType.EQUALS, key as string))
             };
 
-            // An update happens only when exactly one row exists; any other count, zero or more,
-            // goes to insert.
-            if (DatabaseHelper.Read(query).Count == 1)
+            // An update happens when one or more rows exist; only when none exists does it
+            // go to insert.
+            if (DatabaseHelper.Read(query).Count > 0)
             {
                 query = new QueryParams
                 {
