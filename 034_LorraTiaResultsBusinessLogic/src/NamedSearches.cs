@@ -42,8 +42,8 @@ namespace LorraTia.Results.BusinessLogic
         {
             int intKey = int.Parse(key as string);
             //Look up the data center of this search and the main data center table
-            string appendAssignedTo = "";
-            Dictionary<string, object> assignedParams = null;
+            string assignedColumn = null;
+            bool hideAssigned = false;
             var listTables = DatabaseHelper.Read("SELECT dcmaintable FROM Lookup_DataCenters where DATACENTERID = (SELECT TOP(1) HPDataCenterID from Results_Homepages WHERE HPNamedSearchID = @nsid)",
                 new Dictionary<string, object>
             {
@@ -65,11 +65,7 @@ namespace LorraTia.Results.BusinessLogic
 
             if (searchTable.hasColumn("assignedto") && user.limitToAssigned)
             {
-                appendAssignedTo = " AND " + searchTable["assignedto"].name + " = @assignedto";
-                assignedParams = new Dictionary<string, object>
-                {
-                    {"assignedto", user.userName },
-                };
+                assignedColumn = searchTable["assignedto"].name;
             }
 
             //Get the sql statement from the database for this search
@@ -92,6 +88,11 @@ namespace LorraTia.Results.BusinessLogic
                 string[] reqFields = JsonConvert.DeserializeObject<List<string>>(dictArgs["fields"]).Where(x => searchTable.hasColumn(x.ToLower())).ToArray();
                 if (reqFields.Length > 0)
                 {
+                    if (assignedColumn != null && !reqFields.Any(f => string.Equals(f, assignedColumn, StringComparison.OrdinalIgnoreCase)))
+                    {
+                        reqFields = reqFields.Concat(new[] { assignedColumn }).ToArray();
+                        hideAssigned = true;
+                    }
                     //Now we fake a query, for best results the SQL statement should contain a * followed by a from for us to replace
                     //We need to split the statement here to add out results in
                     string reformed = String.Join(", ", reqFields);
@@ -101,13 +102,27 @@ namespace LorraTia.Results.BusinessLogic
                     sqlStatement = start + " " + reformed + " " + end;
                 }
             }
-            var list = DatabaseHelper.Read(sqlStatement + appendAssignedTo, assignedParams);
+            var list = DatabaseHelper.Read(sqlStatement);
+            if (assignedColumn != null)
+            {
+                list.RemoveAll(r => !isAssignedTo(r, assignedColumn, user.userName));
+                if (hideAssigned)
+                {
+                    list.ForEach(r => r.Remove(r.Keys.First(k => string.Equals(k, assignedColumn, StringComparison.OrdinalIgnoreCase))));
+                }
+            }
             return new ReadResponse
             {
                 success = true,
                 records = list,
                 recordCount = list.Count
             };
+        }
+
+        private static bool isAssignedTo(Dictionary<string, object> row, string column, string userName)
+        {
+            var cell = row.FirstOrDefault(kv => string.Equals(kv.Key, column, StringComparison.OrdinalIgnoreCase));
+            return cell.Key != null && string.Equals((cell.Value as string)?.TrimEnd(), userName?.TrimEnd(), StringComparison.OrdinalIgnoreCase);
         }
     }
 

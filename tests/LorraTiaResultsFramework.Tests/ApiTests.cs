@@ -158,5 +158,23 @@ namespace LorraTiaResultsFramework.Tests
             var form = new System.Collections.Specialized.NameValueCollection { { "filter", "{\"where\":{\"description\":{\"eq\":\"O'Neil\"}}}" } };
             Assert.Contains("description = 'O''Neil'", api.GetReadRequestSQL("activities", form));
         }
+
+        [Fact]
+        public void ANamedSearchWithAnOrShowsALimitedUserOnlyTheirOwnRows()
+        {
+            ApiFixture.As("ADMIN", "ADMINPASS");
+            var values = new System.Collections.Generic.Dictionary<string, object> { { "num", LorraTia.Results.BusinessLogic.ResultsDesktopAuthProvider.r4w_crypt("3") }, { "pwd", LorraTia.Results.BusinessLogic.ResultsDesktopAuthProvider.r4w_crypt("LIMITEDPASS") } };
+            DatabaseHelper.Command("DELETE FROM SECUSERS WHERE USERID = 'LIMITED'");
+            DatabaseHelper.Command("INSERT INTO SECUSERS (USERID, FIELD1, FIELD6, FIELD8, LoginAllowed, LimitToAssigned, OverRidePrivateFlag) VALUES ('LIMITED', @num, @pwd, 'Y', 'Y', 'Y', 'N')", values);
+            DatabaseHelper.Command("DELETE FROM Results_Activities WHERE ActivityID IN (990011, 990012)");
+            DatabaseHelper.Command("INSERT INTO Results_Activities (ActivityID, Description, AssignedTo) VALUES (990011, 'fw-search mine', 'LIMITED'), (990012, 'fw-search other', 'OTHER')");
+            DatabaseHelper.Command("DELETE FROM Lookup_DataCenters WHERE DataCenterID = 990001");
+            DatabaseHelper.Command("INSERT INTO Lookup_DataCenters (DataCenterID, DCMainTable) VALUES (990001, 'Results_Activities')");
+            DatabaseHelper.Command("DELETE FROM Results_HomePages WHERE HomePageID = 990001");
+            DatabaseHelper.Command("INSERT INTO Results_HomePages (HomePageID, HPDataCenterID, HPNamedSearchID, SQLStatement) VALUES (990001, 990001, 990001, 'SELECT * FROM Results_Activities WHERE Description = ''fw-search other'' OR Description = ''fw-search mine''')");
+
+            var reply = Send(ApiFixture.As("LIMITED", "LIMITEDPASS"), "get/dashboard/getresults/990001", QueryCommand.READ);
+            Assert.Equal("fw-search mine", Column(reply["records"].Single(), "description"));
+        }
     }
 }
