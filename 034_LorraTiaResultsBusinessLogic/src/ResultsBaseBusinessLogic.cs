@@ -83,13 +83,13 @@ namespace LorraTia.Results.BusinessLogic
         public override CreateResponse Create(QueryParams request)
         {
             if (request.table.hasColumn("addedby"))
-                request.values.Add(request.table["addedby"], request.user.getIdentifier());
+                request.values[request.table["addedby"]] = request.user.getIdentifier();
             if (request.table.hasColumn("updatedby"))
-                request.values.Add(request.table["updatedby"], request.user.getIdentifier());
+                request.values[request.table["updatedby"]] = request.user.getIdentifier();
             if (request.table.hasColumn("addedon"))
-                request.values.Add(request.table["addedon"], DateTime.Now);
+                request.values[request.table["addedon"]] = DateTime.Now;
             if (request.table.hasColumn("updatedon"))
-                request.values.Add(request.table["updatedon"], DateTime.Now);
+                request.values[request.table["updatedon"]] = DateTime.Now;
             return base.Create(request);
         }
         public override UpdateResponse Update(QueryParams request)
