@@ -32,7 +32,7 @@ namespace LorraTia.Results.BusinessLogic
                 }, false);
                 if (credCheck.Count == 1)
                 {
-                    if ((credCheck[0]["FIELD8"] as string) != "N" && !BCrypt.Net.BCrypt.Verify(password, credCheck[0]["passwordhashbcrypt"] as string, false, BCrypt.Net.HashType.SHA384))
+                    if ((credCheck[0]["FIELD8"] as string) != "N" && !BCrypt.Net.BCrypt.Verify(password.ToUpper(), credCheck[0]["passwordhashbcrypt"] as string, false, BCrypt.Net.HashType.SHA384))
                     {
                         throw new ApiException("The provided username and/or password was incorrect.", "Invalid login credentials.", ApiError.INVALID_LOGIN_CREDENTIALS);
                     }
@@ -117,7 +117,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 if (user.ContainsKey("LastToken") && user.ContainsKey("TokenExpiration") && user["TokenExpiration"] != null && (DateTime)user["TokenExpiration"] > DateTime.Now)
                 {
-                    loggedIn.Add(user["LastToken"] as string, new ResultsUser(users[0], user, (DateTime)user["TokenExpiration"], new Dictionary<string, object>()));
+                    loggedIn.Add(user["LastToken"] as string, new ResultsUser(user, user, (DateTime)user["TokenExpiration"], new Dictionary<string, object>()));
                 }
             }
         }

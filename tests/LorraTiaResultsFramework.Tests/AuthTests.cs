@@ -20,6 +20,13 @@ namespace LorraTiaResultsFramework.Tests
         }
 
         [Fact]
+        public void EmbeddedLoginAcceptsThePasswordTypedInLowerCase()
+        {
+            var user = (ResultsUser)ApiFixture.Api.EmbeddedLogin("CLERK", "clerkpass", new Dictionary<string, object>());
+            Assert.Equal("CLERK", user.userName);
+        }
+
+        [Fact]
         public void AuthenticateWithAWrongPasswordAnswersUnsuccessful()
         {
             var reply = (ApiResponse)ApiFixture.Api.Authenticate(new NameValueCollection { { "grant_type", "password" }, { "userName", "CLERK" }, { "password", "WRONGPASS" } });
