@@ -33,7 +33,6 @@ namespace LorraTia.Results.BusinessLogic
 
             int contactId = (int)ProcessMeta.get("results_documents").ProcessAdd(request);
 
-            user.lastContactID = contactId;
             return new CreateResponse { rowsAdded = 1, success = true, primaryKey = contactId.ToString() };
         }
 
