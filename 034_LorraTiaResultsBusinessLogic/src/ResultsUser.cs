@@ -50,7 +50,7 @@ namespace LorraTia.Results.BusinessLogic
                     group = "0";
                 userName = (string)lc["userid"];
                 tokenExpiration = exp;
-                userNumber = ResultsDesktopAuthProvider.r4w_uncrypt((string)d("field1", 0));
+                userNumber = ResultsDesktopAuthProvider.r4w_uncrypt((string)d("field1", "0"));
                 firstName = ResultsDesktopAuthProvider.r4w_uncrypt((string)d("field2", ""));
                 lastName = ResultsDesktopAuthProvider.r4w_uncrypt((string)d("field3", ""));
                 this.group = int.Parse(group);
