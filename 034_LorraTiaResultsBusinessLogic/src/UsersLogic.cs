@@ -250,6 +250,11 @@ namespace LorraTia.Results.BusinessLogic
         [CustomMethod("resendemail")]
         public Object resendemail(NameValueCollection args, ResultsUser user, QueryParams request)
         {
+            var isAccessRights = false;
+            if (!ResultsDesktopAuthProvider.ValidUser(user, "&Users Maintenance", ref isAccessRights))
+            {
+                throw new ApiException("This user cannot resend user emails.", null, Framework.ApiError.ACCESS_DENIED);
+            }
             secusers usersProcess = (secusers)MappingMeta.get("secusers", ResultsDesktopAuthProvider.r4w_crypt(args.Get("id").ToUpper()), QueryCommand.READ);
             usersProcess.SendEmail();
             return new ApiResponse
