@@ -317,7 +317,7 @@ namespace LorraTia.Results.BusinessLogic
                 {
                     this.overrideproductprice = res.get("defaultoverrideproductprice", "N") as string;
                 }
-                if (this.billunitprice == 0.0)
+                if (!this.billunitprice.HasValue || this.billunitprice == 0.0)
                 {
                     this.billunitprice = res.get("defaultbillunitprice", 0.0) as double?;
                 }
@@ -373,7 +373,7 @@ namespace LorraTia.Results.BusinessLogic
                 // all-day default is applied, so it is based on the incoming flag.
                 if (alldayactivity != "Y")
                 {
-                    if (startdatetime != enddatetime)
+                    if (startdatetime.HasValue && enddatetime.HasValue && startdatetime != enddatetime)
                     {
                         this.durationtotal = Math.Ceiling(this.enddatetime.Value.Subtract(this.startdatetime.Value).TotalMinutes);
                         TimeSpan span = new TimeSpan(0, (int)this.durationtotal.Value, 0);
@@ -519,8 +519,8 @@ namespace LorraTia.Results.BusinessLogic
         /// Counts activities for the same assigned user, excluding this row, that overlap the range
         /// sdt..edt. One row starting before sdt and ending at or after sdt counts, as does one
         /// ending after edt and starting at or before edt, or one lying wholly inside the range.
-        /// Touching endpoints count as a conflict. Assumes activityid has a value, because .Value
-        /// throws on an unsaved row.
+        /// Touching endpoints count as a conflict. An unsaved row has no activityid yet, so 0 is
+        /// used in its place.
         /// </summary>
         private void checkConflicts(DateTime sdt, DateTime edt)
         {
@@ -539,8 +539,8 @@ namespace LorraTia.Results.BusinessLogic
 
 
                 Dictionary<string, object> param = new Dictionary<string, object>();
-                var actid = this.activityid.Value;
-                param.Add("user", (user as ResultsUser).userName);
+                var actid = this.activityid ?? 0;
+                param.Add("user", String.IsNullOrWhiteSpace(this.assignedto) ? (user as ResultsUser).userName : this.assignedto);
                 param.Add("id", actid);
                 param.Add("sdt", sdt);
                 param.Add("edt", edt);
