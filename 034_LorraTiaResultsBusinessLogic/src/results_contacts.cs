@@ -324,7 +324,7 @@ namespace LorraTia.Results.BusinessLogic
 
             // Every value reaches the query as a named parameter, and only fixed column text is
             // joined into the string.
-            string query = "SELECT * FROM Results_Contacts WHERE";
+            string query = "SELECT * FROM Results_Contacts WHERE (";
             var param = new Dictionary<string, object>();
 
             //The ordering of this is important. The query answers you the question of "Hey, this first or last name or company name is already taken. Which one?"
@@ -345,10 +345,17 @@ namespace LorraTia.Results.BusinessLogic
             if (companyName != null)
             {
                 // The OR is appended with no grouping, so SQL precedence reads the filter as
-                // (FirstName AND LastName) OR CompanyName. With only a company name the clause is
+                // (FirstName AND LastName) OR CompanyName. With only a company name the bracketed clause is
                 // just "CompanyName = @_companyname".
                 query += (firstName != null || lastName != null ? " OR" : "") + " CompanyName = @_companyname";
                 param.Add("_companyname", companyName);
+            }
+
+            query += ")";
+            if (contactid.HasValue)
+            {
+                query += " AND contactid <> @_contactid";
+                param.Add("_contactid", contactid.Value);
             }
 
             var results = DatabaseHelper.Read(query, param, true);
