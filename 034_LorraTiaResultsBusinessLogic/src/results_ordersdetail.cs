@@ -264,12 +264,12 @@ namespace LorraTia.Results.BusinessLogic
                 2. Make changes on old
                 - I get this to allow a change of contact for whatever reason, though this should be highly regulated
             */
-            double? detailSubtotal = totalprice + taxamount;
+            double? detailSubtotal = totalprice + (taxamount ?? 0);
             // The contact changed, so the old contact loses the whole previous subtotal and the
             // new contact gains the whole new one.
             if(oldContact != null)
             {
-                double? oldDetailSubtotal = oldDetail.totalprice + oldDetail.taxamount;
+                double? oldDetailSubtotal = oldDetail.totalprice + (oldDetail.taxamount ?? 0);
 
                 oldContact.invhtdbilled = oldContact.invhtdbilled - oldDetailSubtotal;
                 oldContact.invytdbilled = oldContact.invytdbilled - oldDetailSubtotal;
@@ -282,7 +282,7 @@ namespace LorraTia.Results.BusinessLogic
             } 
             else if (oldDetail != null)
             {
-                double? oldDetailSubtotal = oldDetail.totalprice + oldDetail.taxamount;
+                double? oldDetailSubtotal = oldDetail.totalprice + (oldDetail.taxamount ?? 0);
                 double? difference = detailSubtotal - oldDetailSubtotal;
 
                 contact.invhtdbilled = contact.invhtdbilled + difference;

@@ -72,6 +72,22 @@ namespace LorraTiaResultsFramework.Tests
         }
 
         [Fact]
+        public void AnInvoiceLineWithoutTaxAddsItsPriceToTheContactsTotals()
+        {
+            var api = ApiFixture.As("ADMIN", "ADMINPASS");
+            DatabaseHelper.Command("DELETE FROM Results_Contacts WHERE ContactID = 990002");
+            DatabaseHelper.Command("DELETE FROM Results_Orders WHERE InvoiceID = 990002");
+            DatabaseHelper.Command("DELETE FROM Results_Products WHERE ProductCode = 'fw-test product'");
+            DatabaseHelper.Command("INSERT INTO Results_Contacts (RowID, ContactID, InvHTDBilled, InvYTDBilled, InvBalanceDue) VALUES (990002, 990002, 100, 100, 100)");
+            DatabaseHelper.Command("INSERT INTO Results_Orders (InvoiceID, ContactID) VALUES (990002, 990002)");
+            DatabaseHelper.Command("INSERT INTO Results_Products (ProductCode, SoldQtyToDate) VALUES ('fw-test product', 0)");
+
+            var reply = Send(api, "ordersdetail", QueryCommand.CREATE, "{\"invoiceid\":990002,\"contactid\":990002,\"productcode\":\"fw-test product\",\"qtyordered\":1,\"totalprice\":50}");
+            Assert.True((bool)reply["success"], reply.ToString());
+            Assert.Equal(150.0, System.Convert.ToDouble(DatabaseHelper.ReadScalar("SELECT InvBalanceDue FROM Results_Contacts WHERE ContactID = 990002")));
+        }
+
+        [Fact]
         public void AnOpportunityIsCreatedOnceWithoutTheProjectsMargins()
         {
             var api = ApiFixture.As("ADMIN", "ADMINPASS");
