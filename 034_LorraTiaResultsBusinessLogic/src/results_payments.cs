@@ -115,7 +115,9 @@ namespace LorraTia.Results.BusinessLogic
     oldc.invhtdpaid=oldc.invhtdpaid + newamount;
     // An invoiceid of zero or less means no invoice, so the balance due is left alone.
     if(invoiceid.HasValue && invoiceid>0)
-     oldc.invbalancedue = oldc.invbalancedue - newamount;
+     oldc.invbalancedue = oldc.invbalancedue - paymentamount;
+    if(before != null && before.contactid == contactid && before.invoiceid.HasValue && before.invoiceid>0)
+     oldc.invbalancedue = oldc.invbalancedue + before.paymentamount;
     oldc.persist();
     
     if(invoiceid.HasValue && invoiceid>0)

@@ -88,6 +88,22 @@ namespace LorraTiaResultsFramework.Tests
         }
 
         [Fact]
+        public void APaymentThatGainsAnInvoiceIsTakenFromTheBalanceDue()
+        {
+            var api = ApiFixture.As("ADMIN", "ADMINPASS");
+            DatabaseHelper.Command("DELETE FROM Results_Contacts WHERE ContactID = 990003");
+            DatabaseHelper.Command("DELETE FROM Results_Orders WHERE InvoiceID = 990003");
+            DatabaseHelper.Command("DELETE FROM Results_Payments WHERE PaymentID = 990003");
+            DatabaseHelper.Command("INSERT INTO Results_Contacts (RowID, ContactID, InvHTDPaid, InvYTDPaid, InvBalanceDue) VALUES (990003, 990003, 40, 40, 100)");
+            DatabaseHelper.Command("INSERT INTO Results_Orders (InvoiceID, ContactID, PaymentAmount, BalanceDueAmount) VALUES (990003, 990003, 0, 100)");
+            DatabaseHelper.Command("INSERT INTO Results_Payments (PaymentID, ContactID, PaymentAmount) VALUES (990003, 990003, 40)");
+
+            var reply = Send(api, "payments/990003", QueryCommand.UPDATE, "{\"invoiceid\":990003}");
+            Assert.True((bool)reply["success"], reply.ToString());
+            Assert.Equal(60.0, System.Convert.ToDouble(DatabaseHelper.ReadScalar("SELECT InvBalanceDue FROM Results_Contacts WHERE ContactID = 990003")));
+        }
+
+        [Fact]
         public void AnOpportunityIsCreatedOnceWithoutTheProjectsMargins()
         {
             var api = ApiFixture.As("ADMIN", "ADMINPASS");
