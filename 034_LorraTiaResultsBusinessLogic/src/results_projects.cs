@@ -356,8 +356,9 @@ namespace LorraTia.Results.BusinessLogic
 				contractamount = 0.00;
 			else
 				contractamount = Math.Round(val(contractamount), 2);
-			// The margins read costtotal as it stood on entry to validate, because the new total
-			// is only written on the last line.
+			// The margins read costtotal as recomputed from the current material, labor and other
+			// costs.
+			costtotal = Math.Round(val(costmaterials) + val(costlabor) + val(costother), 2);
 			grossmarginamount = Math.Round(val(contractamount) - val(costtotal), 2);
 			// costcommission is stored as text and parsed here. Null counts as zero, and text that
 			// does not parse throws a FormatException out of validate. For example, contract 1000,
@@ -376,7 +377,6 @@ namespace LorraTia.Results.BusinessLogic
 				grossmarginnetpercent = Math.Round(val(grossmarginnetamount) / val(contractamount), 2);
 			// This uses the same null and NaN handling as the gross percent above.
 			grossmarginnetpercent = double.IsNaN(val(grossmarginnetpercent)) ? 0.00 : val(grossmarginnetpercent);
-			costtotal = Math.Round(val(costmaterials) + val(costlabor) + val(costother), 2);
 		}
 
 		/// <summary>
