@@ -360,7 +360,7 @@ namespace LorraTia.Results.BusinessLogic
 		/// </summary>
 		public override void validate()
 		{
-			if (RAEnable == false && (raregister == 1 || raregister == 2))
+			if (RAEnable == false && (raregister == 1 || raregister == 2) && !String.IsNullOrEmpty(this.uniqueEmail))
 				UnregisterUser();
 
 			// Set by SOAPManual so the remote GetUser lookup is not repeated within one validate
