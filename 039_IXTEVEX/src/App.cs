@@ -230,7 +230,7 @@ namespace IXTEVEX
 
         private static IEnumerable<Type> GetTypesWith<T>()
         {
-            return GetAllTypes().Where(type => typeof(T).IsAssignableFrom(type));
+            return GetAllTypes().Where(type => typeof(T).IsAssignableFrom(type) && !type.IsAbstract && !type.ContainsGenericParameters);
         }
 
         private static IEnumerable<Type> GetAllTypes()
