@@ -59,7 +59,7 @@ namespace LorraTia.Results.Utilities
 		public DefaultINIFile(string dataFilesPath, string programFilesPath, string sqlServer, string sqlDatabase, bool localRef)
 		{
 			var values = new Dictionary<string, string> {
-				{ "DIR_DATA", dataFilesPath },
+				{ "DIR_DATA", (dataFilesPath.EndsWith("\\") ? dataFilesPath : dataFilesPath + "\\") },
 				{ "DIR_ATTACHMENTS", Path.Combine(dataFilesPath, "_Attachments\\") },
 				{ "DIR_DOCUMENTS", Path.Combine(dataFilesPath, "_Documents\\") },
 				{ "DIR_EXPORT", Path.Combine(dataFilesPath, "_Export\\") },
