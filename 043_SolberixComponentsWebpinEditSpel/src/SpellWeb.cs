@@ -8,6 +8,7 @@ namespace Solberix.Components.Web.pinEdit.Spell
 	using System.Web.UI;
 	using System.ComponentModel;
 	using System.Collections;
+	using System.Text.RegularExpressions;
 	
 
 	[
@@ -332,7 +333,7 @@ namespace Solberix.Components.Web.pinEdit.Spell
 		{
             String openerOfOpener = "";
 							
-			if( correctionNotifyListener != null )
+			if( correctionNotifyListener != null && Regex.IsMatch( correctionNotifyListener , @"^[A-Za-z_$][\w$]*(\.[A-Za-z_$][\w$]*)*$" ) )
 				openerOfOpener = openerWindow + "." + correctionNotifyListener + "(badWords[index].start, text.substring(badWords[index].start,badWords[index].end), document.forms[0].word.value);";		
 		
 			String doneText = JSProv.getFinishedMessageJS( CultureText.Get( this._finishedText , guiLanguage ) );
@@ -368,6 +369,13 @@ namespace Solberix.Components.Web.pinEdit.Spell
 		private static string attrText( string t )
 		{
 			return HttpUtility.HtmlAttributeEncode( t ).Replace( "'" , "&#39;" );
+		}
+
+		private static bool isSafePageUrl( string u )
+		{
+			return u.IndexOf( ':' ) < 0
+				|| u.StartsWith( "http:" , StringComparison.OrdinalIgnoreCase )
+				|| u.StartsWith( "https:" , StringComparison.OrdinalIgnoreCase );
 		}
 
 		private string lineEnd( string t )
@@ -657,7 +665,7 @@ namespace Solberix.Components.Web.pinEdit.Spell
 					
 				CheckerEngine.AllowMixedCase = allowMixedCase;
 				
-				if( Page.Request.Form.Get("SSLFriendlyPage") != null && !Page.Request.Form.Get("SSLFriendlyPage").Equals("") )
+				if( Page.Request.Form.Get("SSLFriendlyPage") != null && !Page.Request.Form.Get("SSLFriendlyPage").Equals("") && isSafePageUrl( Page.Request.Form.Get("SSLFriendlyPage") ) )
 					sslFriendlyPage = Page.Request.Form.Get("SSLFriendlyPage");
 
 				updateUIText();
