@@ -501,7 +501,7 @@ namespace Solberix.Components.Web.pinRibbon {
         /// </summary>
         private void UpdateRibbonXml(XmlNode node)
         {
-            if (node.Attributes.Count > 0 && node.Attributes["id"] != null && node.Attributes["tag"] != null)
+            if (node.Attributes != null && node.Attributes.Count > 0 && node.Attributes["id"] != null && node.Attributes["tag"] != null)
             {
                 // One event object is reused for every attribute of this node, so handlers see the
                 // same Id and Tag, while Type and Value are reset on each call.

@@ -43,6 +43,11 @@ public class pinRibbonTests
 				page.Ribbon.Localize += (s, e) => ids.Add(e.Id + ":" + e.Type);
 				page.Unload += (s, e) => output.Write(string.Join(",", ids) + "|");
 			}
+			else if (scenario == "comment")
+			{
+				page.Ribbon.RibbonXMLString = "<customUI><ribbon><tabs><tab id='tHome' tag='home' label='Home'><!-- clipboard --><group id='gClip' tag='clip' label='Clipboard'/></tab></tabs></ribbon></customUI>";
+				page.Ribbon.Localize += (s, e) => { if (e.Tag == "clip") e.Value = "Zwischenablage"; };
+			}
 			else page.Ribbon.RibbonXMLString = "<tab id='x'";
 			HttpContext context = new HttpContext(new SimpleWorkerRequest("ribbon.aspx", "", output));
 			HttpContext.Current = context;
@@ -82,6 +87,12 @@ public class pinRibbonTests
 		string html = Render("events");
 		Assert.StartsWith("tHome:Label,gClip:Label,bPaste:Label,bPaste:ScreenTip,bCut:Label|", html);
 		Assert.Contains("label=\"Paste\"", html);
+	}
+
+	[Fact]
+	public void CommentInsideATabIsPassedOverWhenLocalizing()
+	{
+		Assert.Contains("<group id=\"gClip\" tag=\"clip\" label=\"Zwischenablage\" />", Render("comment"));
 	}
 
 	[Fact]
