@@ -77,12 +77,11 @@ Module CommonSystem
             If l_objCommon.OpenArraySet(l_strSQL, r_arsProperties) Then
                 ' An empty result is not cached, so the next web call queries the database again.
                 If Not r_arsProperties.IsEmptySet Then
-                    l_objCommon.CloseConnection()
-
                     ' Store the properties in the application
                     If Not v_blnWindowsApplication Then Sys.WebParent.Application("arsProperties") = r_arsProperties
                 End If
             End If
+            l_objCommon.CloseConnection()
         End If
 
         ' Return record index if requested
