@@ -153,7 +153,7 @@ Public Class clsSystem
         ' rather than an error.
         If Len(Trim(Dir(INIFile))) > 0 Then
             FreeFile()
-            Dim iniFileReader As System.IO.StreamReader = System.IO.File.OpenText(INIFile)
+            Using iniFileReader As System.IO.StreamReader = System.IO.File.OpenText(INIFile)
             Dim strLine As String
             Dim intPos As Integer
             strLine = iniFileReader.ReadLine
@@ -165,16 +165,16 @@ Public Class clsSystem
                     If intPos > 0 Then
                         objDPS = New clsSystemItem
                         objDPS.Value = Trim(Mid(strLine, intPos + 1))
-                        ' The key keeps any spaces before '=', so "Server =x" is stored under
-                        ' "SERVER ". The value is trimmed.
-                        objDPS.Name = UCase(Left(strLine, intPos - 1))
+                        ' Spaces around '=' are dropped, so "Server =x" is stored under
+                        ' "SERVER". The value is trimmed.
+                        objDPS.Name = UCase(Trim(Left(strLine, intPos - 1)))
                         ' A key repeated in the file makes Add throw, which ends the load.
                         m_colDPS.Add(objDPS, objDPS.Name)
                     End If
                 End If
                 strLine = iniFileReader.ReadLine
             End While
-            iniFileReader.Close()
+            End Using
         End If
     End Sub
 
@@ -199,8 +199,8 @@ Public Class clsSystem
                 Dim s As String = arrCI.Fields(1).value
                 iCurrentPos = 1
                 iNextPos = InStr(s, vbCrLf)
-                ' Only lines ended by vbCrLf are processed. From "A=1" & vbCrLf & "B=2", only A=1
-                ' is applied. Text that begins with vbCrLf stops the loop at once.
+                ' Lines are split on vbCrLf; text after the last vbCrLf is applied as the final
+                ' line. Text that begins with vbCrLf stops the loop at once.
                 Do While iNextPos > 1
                     strRecord = Mid(s, iCurrentPos, iNextPos - iCurrentPos)
                     ProcessIniLine(strRecord)
@@ -208,6 +208,7 @@ Public Class clsSystem
                     iCurrentPos = iNextPos + 2
                     iNextPos = InStr(iCurrentPos, s, vbCrLf)
                 Loop
+                If iNextPos = 0 Then ProcessIniLine(Mid(s, iCurrentPos))
 
                 g_blnPersonalSettingsHaveBeenRead = True
 
@@ -233,18 +234,18 @@ Public Class clsSystem
 
         If Len(Trim(line)) = 0 Then Exit Sub
 
-        ' A section header is stored under its trimmed text with the value "[]". The same header
-        ' seen twice makes Add throw.
+        ' A section header is stored under its trimmed text with the value "[]". A header already
+        ' present is kept as it is.
         If Left(line, 1) = "[" Then
             objDPS = New clsSystemItem
             objDPS.Value = "[]"
             objDPS.Name = Trim(line)
-            m_colDPS.Add(objDPS, objDPS.Name)
+            If Not m_colDPS.Contains(objDPS.Name) Then m_colDPS.Add(objDPS, objDPS.Name)
 
         Else
             intPos = InStr(1, line, "=", CompareMethod.Text)
             If intPos > 0 Then
-                strName = UCase(Left(line, intPos - 1))
+                strName = UCase(Trim(Left(line, intPos - 1)))
                 strValue = Trim(Mid(line, intPos + 1))
                 If m_colDPS.Contains(strName) Then
                     ' An existing key is overwritten rather than duplicated.
@@ -295,9 +296,12 @@ Public Class clsSystem
                     objDPS.Value = arrL.Fields(gintCo).Value(glngPropID)
                     objDPS.Name = arrL.Fields(gintCo).Name
 
-                    ' No duplicate handling here: a column name already in the collection makes
-                    ' Add throw.
-                    m_colDPS.Add(objDPS, objDPS.Name)
+                    ' A column name already in the collection has its value replaced.
+                    If m_colDPS.Contains(objDPS.Name) Then
+                        m_colDPS(objDPS.Name).Value = objDPS.Value
+                    Else
+                        m_colDPS.Add(objDPS, objDPS.Name)
+                    End If
                 Next
 
             End If

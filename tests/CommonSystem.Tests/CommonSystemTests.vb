@@ -104,6 +104,26 @@ Public Class CommonSystemTests
     End Sub
 
     <Fact>
+    Public Sub PropertiesLoadedAgainReplaceTheirValues()
+        Exec(Db(), "DELETE FROM Properties", "INSERT INTO Properties (RowID, PropertyOrder) VALUES (2, 5)")
+        Dim sys = New clsSystem With {.INIFile = Ini("ODBCDSName=Results" & vbCrLf & "ODBCUserID=results" & vbCrLf & "ODBCPassword=results" & vbCrLf), .WindowsApplication = True, .PropertyRowID = 2}
+        sys.LoadConfiguration()
+        Assert.True(sys.LoadPropertyConfiguration())
+        Exec(Db(), "UPDATE Properties SET PropertyOrder = 7 WHERE RowID = 2")
+        Assert.True(sys.LoadPropertyConfiguration(True))
+        Assert.Equal("7", sys("PropertyOrder"))
+    End Sub
+
+    <Fact>
+    Public Sub PersonalConfigurationAppliesALastLineWithoutALineBreak()
+        Exec(Db(), "DELETE FROM SecUsers WHERE UserID = 'PAT'", "INSERT INTO SecUsers (UserID, UserConfiguration) VALUES ('PAT', 'Theme=Blue" & vbCrLf & "ROWS=20')")
+        Dim sys = LoggedIn("PAT", 1)
+        Assert.True(sys.ReadPersonalConfiguration())
+        Assert.Equal("Blue", sys("THEME"))
+        Assert.Equal("20", sys("ROWS"))
+    End Sub
+
+    <Fact>
     Public Sub ValidUserGrantsANodeThroughTheUsersGroupAndRefusesOthers()
         Dim db = CommonSystemTests.Db()
         Exec(db, "DELETE FROM SecNodes", "DELETE FROM SecAccess", "DELETE FROM SecGroupUsers",
