@@ -213,6 +213,24 @@ Public Class SitePages16Tests
     End Sub
 
     <Fact>
+    Public Sub FindAChurchHQListsAChurchsSecureWebsiteAndOneLineForNoChurches()
+        Sql("DELETE FROM Lookup_States", "INSERT INTO Lookup_States (Code, Description) VALUES ('TX', 'Texas')",
+            "INSERT INTO Results_Contacts (ContactID, CompanyName, DisplayName, ContactType, City, State, ZipCode, CityStateZip, WebSite) VALUES (11, 'Grace Chapel', 'Grace Chapel', 'C-CH', 'Austin', 'TX', '73301', 'Austin, TX 73301', 'https://grace.example')",
+            $"UPDATE Results_SystemConfiguration SET LIC_Serial = '{Utility.xx_crypt("27683")}'") ' the page is DORLEDEX's
+        Try
+            Assert.Equal("{""sites"":[""https://grace.example""],""none"":[""Churches"",""No Churches""]}",
+                Browse("FindAChurchHQ.aspx", "const $ = window.jQuery, items = () => [...document.querySelectorAll('#lstChurchesResults li')];
+                    await page.until(() => document.querySelectorAll('#lstStates option').length > 1);
+                    $('#txtCity').val('Austin'); $('#btnChurchSearch').click(); await page.until(() => items().length > 1);
+                    const sites = [...document.querySelectorAll('#lstChurchesResults a[target=_blank]')].map(a => a.getAttribute('href'));
+                    $('#txtCity').val('Nowhere'); $('#btnChurchSearch').click(); await page.until(() => $('#hResults').text() == 'Search Results: 0');
+                    return { sites, none: items().map(li => li.textContent) };"))
+        Finally
+            Sql("UPDATE Results_SystemConfiguration SET LIC_Serial = NULL")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SubmitFullNameforContactOffersDisplayNamesAndSavesTheName()
         Dim page = "SubmitFullNameforContact.aspx?Prefix=Dr&FirstName=Ann&LastName=Lee&Company=Acme"
         Dim html = [Get](page)
