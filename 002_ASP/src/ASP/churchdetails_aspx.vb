@@ -174,10 +174,10 @@ Namespace ASP
                 "                    var errorVars = [];", _
                 "                    for (var i = 0; i < hashes.length; i++) {", _
                 "                        hash = hashes[i].split("":"");", _
-                "                        if (hash.count = 2) {", _
+                "                        if (hash.length >= 2) {", _
                 "                            key = hash[0].replace(/""/g, """");", _
                 "                            errorVars.push(key);", _
-                "                            errorVars[key] = hash[1].replace(/""/g, """");", _
+                "                            errorVars[key] = hash.slice(1).join("":"").replace(/""/g, """");", _
                 "                        }", _
                 "                    }", _
                 "                    if (errorVars[""ExceptionType""] == ""System.UnauthorizedAccessException"") {", _
