@@ -31,7 +31,7 @@ Partial Public Class ActivitySummary
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        If Not ResultsCommon.SetSys(CType(Me, XForm), Sys) Or Sys.objSecurity Is Nothing Then
+        If Not ResultsCommon.SetSys(CType(Me, XForm), Sys) OrElse Sys.objSecurity Is Nothing Then
             XRedirect("Results.aspx?activity=security", True)
         Else
 
@@ -225,7 +225,7 @@ Partial Public Class ActivitySummary
 
         'This could be restructured to suit needs, but for now
         'it takes somewhat of a long time for it to remove
-        For iSessionPointer = 0 To iSessionCount - 1
+        Do While iSessionPointer <= iSessionCount
             bolRemove = False
             For iRunningCount = 1 To iWAMPropertiesCount
                 ' Remove any from the cache that are not 
@@ -237,14 +237,15 @@ Partial Public Class ActivitySummary
             Next
             If bolRemove = False Then
                 Session.Remove(Session.Keys.Item(iSessionPointer))
-                If iSessionPointer < iSessionCount And iSessionPointer > 0 Then
+                If iSessionPointer < iSessionCount Then
                     iSessionPointer -= 1
                     iSessionCount -= 1
                 Else
-                    Exit Sub
+                    Exit Do
                 End If
             End If
-        Next
+            iSessionPointer += 1
+        Loop
         Sys.WebParent.XSession("NoMenu") = ""
     End Sub
 
