@@ -11,8 +11,12 @@ Module MyIniCon
         Dim l_strDefaultReturn As String
 
         l_intSize = 200
-        l_strValue = Space$(l_intSize)
-        l_intLen = GetPrivateProfileString(v_strSection, v_strParam, v_strDefault, l_strValue, l_intSize, v_strIniFile)
+        Do
+            l_strValue = Space$(l_intSize)
+            l_intLen = GetPrivateProfileString(v_strSection, v_strParam, v_strDefault, l_strValue, l_intSize, v_strIniFile)
+            If l_intLen < l_intSize - 1 Or l_intSize > Short.MaxValue \ 2 Then Exit Do
+            l_intSize = l_intSize * 2
+        Loop
         l_strDefaultReturn = Left$(l_strValue, l_intLen)
 
         GetIniParam = l_strDefaultReturn
@@ -22,6 +26,7 @@ Module MyIniCon
         Dim l_intLen As Short
 
         l_intLen = WritePrivateProfileString(v_strSection, v_strParam, v_strVlu, v_strIniFile)
+        If l_intLen = 0 Then Throw New System.ComponentModel.Win32Exception()
     End Sub
 
     Public Function MyGetSetting(ByRef v_strSectionName As String, ByRef v_strSection As String,
