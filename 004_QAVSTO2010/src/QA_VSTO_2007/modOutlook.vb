@@ -22,9 +22,9 @@ Module modOutlook
     Public gActivatedExplorer As Outlook.Explorer
     Public Declare Function GetTempPath Lib "kernel32" Alias "GetTempPathA" (ByVal nBufferLength As Long, _
            ByVal lpBuffer As String) As Long
-    Declare Function SetWindowPos Lib "user32" (ByVal hwnd As Long, _
-            ByVal hWndInsertAfter As Long, ByVal x As Long, ByVal y As Long, _
-            ByVal cx As Long, ByVal cy As Long, ByVal wFlags As Long) As Long
+    Declare Function SetWindowPos Lib "user32" (ByVal hwnd As Integer, _
+            ByVal hWndInsertAfter As Integer, ByVal x As Integer, ByVal y As Integer, _
+            ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags As Integer) As Integer
     Private Const HWND_TOPMOST As Integer = -1
     Private Const HWND_NOTOPMOST As Integer = -2
     Private Const SWP_NOMOVE As Integer = 2
@@ -363,8 +363,8 @@ ParentErr:
 
                     ' A keep-in-touch reply goes to the SIT file instead of the e-mail file. A
                     ' declined repeat (2) writes to neither, but the .MSG copy below is still
-                    ' saved. The e-mail file gets its header only when the item index is 1; later
-                    ' items are appended.
+                    ' saved. The e-mail file gets its header with its first record; later
+                    ' records are appended.
                     intStayInTouchResult = StayInTouch(strSITTouchTemplate, strEMailBody, strEMailSubj, strResXMLFile, strEntryID, strStoreID, strMileage)
                     LogMe("StayInTouch returned: " & intStayInTouchResult & "  (0=not StayInTouch, 1=Do It, 2=Don't do it because done before)")
                     If intStayInTouchResult > 0 Then
@@ -635,7 +635,8 @@ GRFErr:
     End Function
 
     ''' <summary>
-    ''' r_intNumOut 1 truncates the file and writes the header; any other value appends. On "*EOF*",
+    ''' r_intNumOut 1 truncates the file and writes the header, as does a record written while the
+    ''' file is missing; any other value appends. On "*EOF*",
     ''' 3 also closes DMARequest and 2 does not, so a file whose header skipped DMARequest
     ''' (AddAppointment) must be closed with 2. r_strXMLFile is ByVal, so a path resolved here is
     ''' not returned and each call resolves it again.
@@ -663,7 +664,7 @@ GRFErr:
         End If
 
 1100:   intFile = FreeFile()
-1110:   If r_intNumOut = 1 Then
+1110:   If r_intNumOut = 1 Or (strWhat <> "*EOF*" And Dir(r_strXMLFile) = "") Then
 1120:       Call FileOpen(intFile, r_strXMLFile, OpenMode.Output)
 1130:       PrintLine(intFile, "<XML>")
 1140:       Call WriteXMLString(intFile, "<WebService>", IniTabData.txtWebService)
@@ -672,7 +673,7 @@ GRFErr:
 1170:       strTmp = IIf(IniTabData.opbEditCal(0), "Y", "N")
 1180:       Call WriteXMLString(intFile, "<EditEach>", strTmp)
 1190:
-1200:       strTmp = IIf(IniTabData.opbEditCal(0), "Y", "N")
+1200:       strTmp = IIf(IniTabData.opbEditUpd(0), "Y", "N")
 1210:       Call WriteXMLString(intFile, "<EditEachUpdate>", strTmp)
 1212:       WriteXMLString(intFile, "<SaveBody>", IIf(IniTabData.opbSaveBody(0), "Y", "N"))
             ' These settings are written only in the header and apply to the whole file.
@@ -1643,6 +1644,7 @@ IMErr:
         If strTx <> r_strWhatMsg Then
             MsgBox("Could not find message " & r_strWhatMsg & _
                     " in message file " & s_strMessageFile)
+            Call FileClose(intFil)
         Else
             r_strInfo = LineInput(intFil)
             Do While Trim(strTx) <> "*START*"
@@ -1793,7 +1795,7 @@ TestFilesErr:
 
             intI += 1
 
-            LogMe("=== Recip # " & intI & " ==== {" & objRecip.Name & "}")
+            If Not objRecip Is Nothing Then LogMe("=== Recip # " & intI & " ==== {" & objRecip.Name & "}")
 
             If objRecip Is Nothing Then
 82:             strRecipients = strRecipients & "n/a^"
@@ -2046,7 +2048,7 @@ IISITErr:
                 LogMe("FDIE I can't find [" & v_strToLeft & "] in " & vbCrLf & r_strBody)
                 Exit Function
             End If
-25:         For lngJ = l_lngI To l_lngI + 50
+25:         For lngJ = l_lngI To Math.Min(l_lngI + 50, Len(r_strBody))
                 strDcm = strDcm & Asc(Mid(r_strBody, lngJ, 1)) & " "
             Next lngJ
 30:
@@ -2057,11 +2059,11 @@ IISITErr:
 
 45:
 50:     If v_strToRight = "" Then
-            ' With no right label the value ends at the earlier of CR and LF. When the body has no
-            ' CR at all, l_lngI stays 0 and the value runs to the end of the body.
+            ' With no right label the value ends at the earlier of CR and LF. When the body has
+            ' neither, the value runs to the end of the body.
             l_lngI = InStr(r_strBody, vbCr)
             l_lngII = InStr(r_strBody, vbLf)
-            If l_lngII > 0 And l_lngII < l_lngI Then
+            If l_lngII > 0 And (l_lngI = 0 Or l_lngII < l_lngI) Then
                 l_lngI = l_lngII
             End If
         Else
@@ -2116,7 +2118,7 @@ FDIErr:
             Call WriteXMLString(intFile, "<DoWhat>", "StayInTouch")
             strTmp = IIf(IniTabData.opbEditCal(0), "Y", "N")
             Call WriteXMLString(intFile, "<EditEach>", strTmp)
-            strTmp = IIf(IniTabData.opbEditCal(0), "Y", "N")
+            strTmp = IIf(IniTabData.opbEditUpd(0), "Y", "N")
             Call WriteXMLString(intFile, "<EditEachUpdate>", strTmp)
             PrintLine(intFile, "<DMARequest requestID=""551149"" statusCode=""0""> ")
         End If
