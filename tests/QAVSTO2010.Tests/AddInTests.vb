@@ -338,6 +338,19 @@ Public Class AddInTests
     End Sub
 
     <Fact>
+    Public Sub ASettingLongerThan199CharactersIsReadWhole()
+        Dim service = "http://127.0.0.1:8080/" & New String("q"c, 230) & "/ResultsQuickAdd.asmx"
+        Settings("WebService=" & service)
+        [Select](Of Outlook.MailItem)(Outlook.OlDefaultFolders.olFolderInbox,
+            Sub(m)
+                m.Subject = "Hi" : m.SenderEmailAddress = "ann@example.com" : Dim sent = DateTime.Now : m.SentOn = sent : m.ReceivedTime = sent
+            End Sub)
+        Assert.Empty(Dialogs(Sub() Home.Press("QuickAddButton")))
+        Assert.Equal(CommandLine, Started())
+        Assert.Equal(service, Value(File.ReadAllText(Xml), "WebService"))
+    End Sub
+
+    <Fact>
     Public Sub ConflictingSettingsAreNotSaved()
         Settings()
         Dim busy As Boolean = False

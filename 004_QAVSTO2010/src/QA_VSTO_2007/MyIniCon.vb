@@ -189,7 +189,7 @@ L0:
         IniTabData.blnLoaded = True
 750:    l_strIniFile = StripPath(IniTabData.txtResultsExe)
 760:    If IniTabData.opbOutputTo(1) Then
-770:        l_strIniFile = StripPath(IniTabData.txtResultsWebExe)
+770:        l_strIniFile = StripPath(IIf(InStr(IniTabData.txtWebService, "\") > 1, IniTabData.txtWebService, IniTabData.txtResultsWebExe))
         End If
 800:    Redemption.RedemptionLoader.DllLocation32Bit = l_strIniFile & "Redemption.dll"
         Redemption.RedemptionLoader.DllLocation64Bit = l_strIniFile & "Redemption64.dll"

@@ -23,11 +23,15 @@ Module MyIniCon
 		Dim v_shtResult As Short
 
 		v_shtNull = 200
-		v_strBuffer = Space(v_shtNull)
-		v_shtResult = GetPrivateProfileString( _
-						v_strSection, _
-						v_strParam, v_strDefault, _
-						v_strBuffer, v_shtNull, v_strIniFile)
+		Do
+			v_strBuffer = Space(v_shtNull)
+			v_shtResult = GetPrivateProfileString( _
+							v_strSection, _
+							v_strParam, v_strDefault, _
+							v_strBuffer, v_shtNull, v_strIniFile)
+			If v_shtResult < v_shtNull - 1 Or v_shtNull > Short.MaxValue \ 2 Then Exit Do
+			v_shtNull = v_shtNull * 2
+		Loop
         v_shtLength = v_shtResult
 		GetIniParam = Left(v_strBuffer, v_shtLength)
 	End Function
@@ -42,6 +46,7 @@ Module MyIniCon
 											v_strParam, _
 											v_strVlu, _
 											v_strIniFile)
+		If v_shtResult = 0 Then Throw New System.ComponentModel.Win32Exception()
 
 	End Sub
 
@@ -75,6 +80,7 @@ Exit_Err:
 		Dim v_strIni As String
 
 		v_strIni = MyIniFileOut(v_strUserFile)
+		On Error GoTo 20
 10:
 		WriteIniParam(v_strIni, v_strSection, v_strKey, v_strSetting)
 
