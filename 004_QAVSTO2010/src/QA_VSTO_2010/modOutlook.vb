@@ -594,7 +594,7 @@ L0:
     End Function
 
     ''' <summary>
-    ''' r_intNumOut 1 truncates the file and writes the header; any other value appends. "*EOF*"
+    ''' r_intNumOut 1, or a file not there yet, truncates the file and writes the header; any other value appends. "*EOF*"
     ''' writes the closing tags, and with 3 it also closes DMARequest. The header opens DMARequest
     ''' for every strWhat except "AddAppointment". An empty file name is resolved through
     ''' GetResFiles.
@@ -623,7 +623,7 @@ L0:
 1040:
         End If
 1100:   l_intF = FreeFile()
-1110:   If r_intNumOut = 1 Then
+1110:   If r_intNumOut = 1 Or Dir(r_strXMLFile, FileAttribute.Normal) = "" Then
 1120:       FileOpen(l_intF, r_strXMLFile, OpenMode.Output)
             'Sends the data to the XML file before transfering
 1130:       PrintLine(l_intF, "<XML>")
@@ -635,7 +635,7 @@ L0:
 1180:       WriteXMLString(l_intF, "<EditEach>", l_strEditEach)
 1190:
             '#### Phase 3486
-1200:       l_strEditEach = IIf(IniTabData.opbEditCal(0), "Y", "N")
+1200:       l_strEditEach = IIf(IniTabData.opbEditUpd(0), "Y", "N")
 1210:       WriteXMLString(l_intF, "<EditEachUpdate>", l_strEditEach)
 1212:       WriteXMLString(l_intF, "<SaveBody>", IIf(IniTabData.opbSaveBody(0), "Y", "N"))
             WriteXMLString(l_intF, "<NoActivity>", IniTabData.txtNoActivity)
@@ -771,7 +771,7 @@ L0:
             Do While Val(l_strResIniFil2) < 1 Or Val(l_strResIniFil2) > 5
                 l_strResIniFil2 = InputBox(l_strMessage, "Select the INI file to use for this QuickAdd")
                 If l_strResIniFil2 = "" Then Exit Sub
-                l_strResIniFil2 = Trim(CStr(Val(Int(l_strResIniFil2))))
+                l_strResIniFil2 = Trim(CStr(Int(Val(l_strResIniFil2))))
             Loop
 
             ' Entry 1 is stored under "ResIniFile" with no digit, so "1" becomes the suffix "".
@@ -834,7 +834,7 @@ L0:
         LogMe("SENT/Received determination: [" & r_strFrom & "] [" & l_strFromList & "] [ " & v_strFolderName & "]")
         ' This is a substring test: any sender text found anywhere in the list matches, ignoring
         ' case.
-        If InStr(l_strFromList, r_strFrom) > 0 Or InStr(UCase(v_strFolderName), "SENT") > 0 Then
+        If (r_strFrom <> "" AndAlso InStr(l_strFromList, r_strFrom) > 0) Or InStr(UCase(v_strFolderName), "SENT") > 0 Then
             ItsASentMail = True
         End If
         ' A list shorter than 5 characters, including the "x" that stands in for an empty list,
@@ -1601,6 +1601,7 @@ L0:
         Loop
         If l_strT <> r_strWhatMsg Then
             MsgBox("Could not find message " & r_strWhatMsg & " in message file " & s_strMessageFile)
+            FileClose(l_intF)
         Else
             '!REQ 1250 First line after message number contains the config flag
             r_strInfo = LineInput(l_intF)
@@ -1738,7 +1739,7 @@ L0:
             'Phase 4426
 80:         Dim ae = Recipient.AddressEntry
             i = i + 1
-            LogMe("=== Recip # " & i & " ==== {" & ae.Name & "}")
+            LogMe("=== Recip # " & i & " ==== {" & If(ae Is Nothing, "", ae.Name) & "}")
             If ae Is Nothing Then
 82:             strRecipients = strRecipients & "n/a" & "^"
                 LogMe("Then Path: AE Is Nothing")
@@ -1967,7 +1968,7 @@ L0:
 50:     If v_strToRight = "" Then
             l_intX = InStr(r_strBody, vbCr)
             l_intY = InStr(r_strBody, vbLf)
-            If l_intY > 0 And l_intY < l_intX Then l_intX = l_intY
+            If l_intY > 0 And (l_intX = 0 Or l_intY < l_intX) Then l_intX = l_intY
         Else
 55:         l_intX = InStr(r_strBody, v_strToRight)
         End If
@@ -2016,7 +2017,7 @@ L0:
             l_strX = IIf(IniTabData.opbEditCal(0), "Y", "N")
             WriteXMLString(intXML, "<EditEach>", l_strX)
 
-            l_strX = IIf(IniTabData.opbEditCal(0), "Y", "N")
+            l_strX = IIf(IniTabData.opbEditUpd(0), "Y", "N")
             WriteXMLString(intXML, "<EditEachUpdate>", l_strX)
             PrintLine(intXML, "<DMARequest requestID=""551149"" statusCode=""0""> ")
         End If
