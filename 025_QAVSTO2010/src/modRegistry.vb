@@ -299,6 +299,7 @@ ERH:
         Select Case strX
             Case "*NoWinDir*"
                 strX = ""
+                strWinIni = ""
 135:
             Case Is <> ""
                 'Use default 1024 INI file

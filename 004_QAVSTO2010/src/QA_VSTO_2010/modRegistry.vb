@@ -70,25 +70,25 @@ Module modRegistry
                                                   (ByVal hKey As Long, _
                                                   ByVal lpValueName As String, _
                                                   ByVal lpReserved As Long, _
-                                                  ByVal lpType As Long, _
+                                                  ByRef lpType As Long, _
                                                   ByVal lpData As String, _
-                                                  ByVal lpcbData As Long) As Long
+                                                  ByRef lpcbData As Long) As Long
 
     Public Declare Function RegQueryValueExLong Lib "advapi32.dll" Alias "RegQueryValueExA" _
                                                 (ByVal hKey As Long, _
                                                 ByVal lpValueName As String, _
                                                 ByVal lpReserved As Long, _
-                                                ByVal lpType As Long, _
-                                                ByVal lpData As Long, _
-                                                ByVal lpcbData As Long) As Long
+                                                ByRef lpType As Long, _
+                                                ByRef lpData As Long, _
+                                                ByRef lpcbData As Long) As Long
 
     Public Declare Function RegQueryValueExNULL Lib "advapi32.dll" Alias "RegQueryValueExA" _
                                                 (ByVal hKey As Long, _
                                                 ByVal lpValueName As String, _
                                                 ByVal lpReserved As Long, _
-                                                ByVal lpType As Long, _
+                                                ByRef lpType As Long, _
                                                 ByVal lpData As Long, _
-                                                ByVal lpcbData As Long) As Long
+                                                ByRef lpcbData As Long) As Long
 
     Public Declare Function RegSetValueExString Lib "advapi32.dll" Alias "RegSetValueExA" _
                                                 (ByVal hKey As Long, _
@@ -103,18 +103,18 @@ Module modRegistry
                                               ByVal lpValueName As String, _
                                               ByVal Reserved As Long, _
                                               ByVal dwType As Long, _
-                                              ByVal lpValue As Long, _
+                                              ByRef lpValue As Long, _
                                               ByVal cbData As Long) As Long
 
     Public Declare Function OSRegOpenKey Lib "advapi32" Alias "RegOpenKeyA" _
                                          (ByVal hKey As Long, _
                                          ByVal lpszSubKey As String, _
-                                         ByVal phkResult As Long) As Long
+                                         ByRef phkResult As Long) As Long
 
     Public Declare Function OSRegCreateKey Lib "advapi32" Alias "RegCreateKeyA" _
                                            (ByVal hKey As Long, _
                                            ByVal lpszSubKey As String, _
-                                           ByVal phkResult As Long) As Long
+                                           ByRef phkResult As Long) As Long
 
     ''' <summary>
     ''' Only REG_SZ and REG_DWORD are written; any other lType writes nothing and returns 0.
@@ -140,7 +140,7 @@ Module modRegistry
     ''' Returns the API result, or -1 for a value type other than REG_SZ or REG_DWORD.
     ''' </summary>
     Public Function QueryValueEx(ByVal lhKey As Long, ByVal szValueName As String, _
-    ByVal vValue As Object) As Long
+    ByRef vValue As Object) As Long
         Dim lResult As Long
         Dim lValueType As Long
         Dim lBuf As Long
@@ -157,7 +157,7 @@ Module modRegistry
         Select Case lValueType
             Case REG_SZ
                 ' For strings
-                sDataBuffer = StrDup(0, CStr(lDataBufSize))
+                sDataBuffer = StrDup(CInt(lDataBufSize), " "c)
                 lResult = RegQueryValueExString(lhKey, szValueName, 0&, lValueType, sDataBuffer, lDataBufSize)
                 If lResult = ERROR_NONE Then
                     vValue = Left(sDataBuffer, CInt(CStr(lDataBufSize)))
@@ -228,9 +228,10 @@ GetKeyValueExError:
             Exit Function
         End If
         lResult = OSRegCreateKey(lKey, sKeyName, lhKey)
+        If lResult <> ERROR_NONE Then Exit Function
         lResult = SetValueEx(lhKey, sValueName, lValueType, vValueSetting)
         RegCloseKey(lhKey)
-        SetKeyValue = True
+        SetKeyValue = (lResult = ERROR_NONE)
 
 SetKeyValueExit:
 
@@ -405,6 +406,7 @@ vbErrorHandler:
         ' The marker is cleared here so it is never treated as a file name.
         If strX = "*NoWinDir*" Then
             strX = ""
+            strPath = ""
         ElseIf strX <> "" Then
 135:        strPath = r_strUserIni
             LogMe("  Found user INI in Win dir: " & strPath)
@@ -420,7 +422,7 @@ vbErrorHandler:
         End If
 
 
-        ' Reached only when strPath was cleared because neither file exists in the shared folder.
+        ' Reached when strPath was cleared because the shared folder cannot be listed or neither file exists in it.
         If strPath = "" Then
             ' If we cannot find the INI file in the Windows directory, look in the current path
 310:        On Error GoTo GenINIError
