@@ -225,6 +225,7 @@ Namespace ASP
             txt.MaxLength = 40
             CType(txt, IAttributeAccessor).SetAttribute("value", "")
             txt.ID = "txtPW1"
+            txt.TextMode = TextBoxMode.Password
             txt.Width = New Unit(120.0R, UnitType.Pixel)
             Return txt
         End Function
@@ -239,6 +240,7 @@ Namespace ASP
             txt.MaxLength = 40
             CType(txt, IAttributeAccessor).SetAttribute("value", "")
             txt.ID = "txtPW2"
+            txt.TextMode = TextBoxMode.Password
             txt.Width = New Unit(120.0R, UnitType.Pixel)
             Return txt
         End Function
