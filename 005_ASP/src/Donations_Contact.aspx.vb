@@ -406,7 +406,7 @@ Partial Public Class Donations_Donations_Contact
 
         If l_strWhat.ToUpper() = "ON" Or l_strWhat.ToUpper() = "TRUE" Then
             VELRIVIATestingCookie.Value = "TRUE"
-            VELRIVIATestingCookie.Expires = CDate("01/01/2020")
+            VELRIVIATestingCookie.Expires = DateTime.MaxValue
             Response.Cookies.Set(VELRIVIATestingCookie)
             l_strMesg = "ERP Cookie will be TRUE"
             If CookieName.ToUpper() = "ERP-DMATESTING" Then
