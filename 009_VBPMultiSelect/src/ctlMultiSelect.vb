@@ -115,7 +115,7 @@ Public Class ctlMultiSelect
                 objListItem = New ListViewItem
                 objListItem.Text = .Items(0).Text
                 objListItem.Tag = .Items(0).Tag
-                For i = 0 To objListItem.SubItems.Count - 1
+                For i = 1 To .Items(0).SubItems.Count - 1
                     objListItem.SubItems.Add(.Items(0).SubItems(i))
                 Next
                 With lstRight
@@ -318,7 +318,7 @@ Public Class ctlMultiSelect
                     objListItem = New ListViewItem
                     objListItem.Text = .Items(j).Text
                     objListItem.Tag = .Items(j).Tag
-                    For i = 0 To objListItem.SubItems.Count - 1
+                    For i = 1 To .Items(j).SubItems.Count - 1
                         objListItem.SubItems.Add(.Items(j).SubItems(i))
                     Next
                     With lstRight
@@ -383,7 +383,7 @@ Public Class ctlMultiSelect
                 objListItem = New ListViewItem
                 objListItem.Text = .Items(0).Text
                 objListItem.Tag = .Items(0).Tag
-                For i = 0 To objListItem.SubItems.Count - 1
+                For i = 1 To .Items(0).SubItems.Count - 1
                     objListItem.SubItems.Add(.Items(0).SubItems(i))
                 Next
                 lstLeft.Items.Add(objListItem)
@@ -416,8 +416,8 @@ Public Class ctlMultiSelect
                     objListItem = New ListViewItem
                     objListItem.Text = .Items(j).Text
                     objListItem.Tag = .Items(j).Tag
-                    For i = 0 To objListItem.SubItems.Count - 1
-                        objListItem.SubItems(i) = .Items(j).SubItems(i)
+                    For i = 1 To .Items(j).SubItems.Count - 1
+                        objListItem.SubItems.Add(.Items(j).SubItems(i))
                     Next
                     lstLeft.Items.Add(objListItem)
                     .Items.RemoveAt(j)
@@ -617,7 +617,7 @@ Public Class ctlMultiSelect
             objListItem = New ListViewItem
             objListItem.Text = objList.SelectedItems(0).Text
             objListItem.Tag = objList.SelectedItems(0).Tag
-            For j = 0 To objListItem.SubItems.Count - 1
+            For j = 1 To objList.SelectedItems(0).SubItems.Count - 1
                 objListItem.SubItems.Add(objList.SelectedItems(0).SubItems(j))
             Next
             ' After inserting at 0 the original sits at i + 1. The RemoveAt below reads its index
@@ -629,7 +629,7 @@ Public Class ctlMultiSelect
             objListItem = New ListViewItem
             objListItem.Text = objList.SelectedItems(0).Text
             objListItem.Tag = objList.SelectedItems(0).Tag
-            For j = 0 To objListItem.SubItems.Count - 1
+            For j = 1 To objList.SelectedItems(0).SubItems.Count - 1
                 objListItem.SubItems.Add(objList.SelectedItems(0).SubItems(j))
             Next
             lstRight.Items.Insert(lstRight.Items.Count, objListItem)
@@ -661,7 +661,7 @@ Public Class ctlMultiSelect
             objListItem = New ListViewItem
             objListItem.Text = objList.SelectedItems(0).Text
             objListItem.Tag = objList.SelectedItems(0).Tag
-            For j = 1 To objListItem.SubItems.Count - 1
+            For j = 1 To objList.SelectedItems(0).SubItems.Count - 1
                 objListItem.SubItems.Add(objList.SelectedItems(0).SubItems(j))
             Next
             ' Inserting at i - 1 pushes the original to i + 1. RemoveAt reads the index again from
@@ -673,7 +673,7 @@ Public Class ctlMultiSelect
             objListItem = New ListViewItem
             objListItem.Text = objList.SelectedItems(0).Text
             objListItem.Tag = objList.SelectedItems(0).Tag
-            For j = 0 To objListItem.SubItems.Count - 1
+            For j = 1 To objList.SelectedItems(0).SubItems.Count - 1
                 objListItem.SubItems.Add(objList.SelectedItems(0).SubItems(j))
             Next
             ' The copy is inserted at i + 2 so that, once the original at i is removed, it lands
@@ -730,7 +730,7 @@ Public Class ctlMultiSelect
         Dim objList As ListView
 
         objList = e.Data.GetData(GetType(ListView))
-        If objList.Name = "lstRight" Then
+        If objList IsNot Nothing AndAlso objList.Name = "lstRight" Then
             Me.RemovePart()
         End If
 
@@ -743,7 +743,7 @@ Public Class ctlMultiSelect
         Dim objList As ListView
 
         objList = e.Data.GetData(GetType(ListView))
-        If objList.Name = "lstRight" Then
+        If objList IsNot Nothing AndAlso objList.Name = "lstRight" Then
             e.Effect = DragDropEffects.Copy
         End If
 
@@ -780,7 +780,7 @@ Public Class ctlMultiSelect
         Dim objList As ListView
 
         objList = e.Data.GetData(GetType(ListView))
-        If objList.Name = "lstLeft" Then
+        If objList IsNot Nothing AndAlso objList.Name = "lstLeft" Then
             Call AddPart()
         End If
 
@@ -793,7 +793,7 @@ Public Class ctlMultiSelect
         Dim objList As ListView
 
         objList = e.Data.GetData(GetType(ListView))
-        If objList.Name = "lstLeft" Then
+        If objList IsNot Nothing AndAlso objList.Name = "lstLeft" Then
             e.Effect = DragDropEffects.Copy
         End If
 

@@ -96,4 +96,22 @@ Public Class MultiSelectTests
         Assert.Equal(1, lv.Items(1).SubItems.Count)
         form.Close()
     End Sub
+
+    <Fact>
+    Public Sub MovedEntriesKeepTheirColumns()
+        Dim form As Form = Nothing
+        Dim ctl = Shown(form)
+        ctl.Cols = 2
+        ctl.AddItemLeftBox("A|1")
+        ctl.AddItemLeftBox("B|2")
+        ctl.LeftListCol = 2
+        ctl.RightListCol = 2
+        [Select](ctl, "lstLeft", 1)
+        Click(ctl, "cmdAdd")
+        Assert.Equal("2", ctl.RightList(1))
+        [Select](ctl, "lstRight", 0)
+        Click(ctl, "cmdRemove")
+        Assert.Equal("1,2", String.Join(",", ctl.LeftList(1), ctl.LeftList(2)))
+        form.Close()
+    End Sub
 End Class
