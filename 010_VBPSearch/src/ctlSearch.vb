@@ -134,6 +134,9 @@ Public Class ctlSearch
                     Me.Controls.Remove(arrSearch(intLoop, pSRCHLBLTO))
                     Me.Controls.Remove(arrSearch(intLoop, pSRCHCONTROLRANGE))
                     Me.Controls.Remove(arrSearch(intLoop, pSRCHCONTROLCOMBO))
+                    For Each intCol As Integer In New Integer() {pSRCHLBLFIELD, pSRCHCONTROLSEARCH, pSRCHLBLTO, pSRCHCONTROLRANGE, pSRCHCONTROLCOMBO}
+                        If TypeOf arrSearch(intLoop, intCol) Is IDisposable Then CType(arrSearch(intLoop, intCol), IDisposable).Dispose()
+                    Next intCol
                 Next intLoop
             End If
             m_arrSearch = value
@@ -309,7 +312,7 @@ Public Class ctlSearch
 
                     ' Each row after the first moves down by the box height plus 4. With 21-high
                     ' boxes, rows sit at 28, 53, 78.
-                    If intLoop > 0 Then
+                    If intLoop2 > 0 Then
                         lngNextTop = lngNextTop + objContr1.Height + 4
                     End If
                     ' In single-field mode the row whose position equals half the count moves to
@@ -476,8 +479,8 @@ Public Class ctlSearch
                 End If
             Next intLoop
 
-            lblSearchAll.Top = objContr1.Top + objContr1.Height + pSRCHCUCASE
-            txtSearchAll.Top = objContr1.Top + objContr1.Height + pSRCHCUCASE
+            lblSearchAll.Top = If(objContr1 Is Nothing, lngNextTop, objContr1.Top + objContr1.Height + pSRCHCUCASE)
+            txtSearchAll.Top = lblSearchAll.Top
             ' Each row uses three tab stops, so four times the row count puts search-all after
             ' them all. For example, 3 rows use 0 to 8 and search-all gets 12.
             txtSearchAll.TabIndex = (intLoop2 + 1) * 4
@@ -486,13 +489,13 @@ Public Class ctlSearch
             cmdCancel.Top = txtSearchAll.Top + txtSearchAll.Height + pSRCHCUCASE
             cmdCancel.TabIndex = (intLoop2 + 1) * 4 + 2
             cmdReset.Top = txtSearchAll.Top + txtSearchAll.Height + pSRCHCUCASE
-            cmdReset.TabIndex = (intLoop2 + 1) * 4 + 2
+            cmdReset.TabIndex = (intLoop2 + 1) * 4 + 3
             picSearchType.Top = cmdSearch.Top - 9
             optInterSection.Checked = Not SearchByOR
             optUnion.Checked = SearchByOR
             lblMaxRows.Top = cmdSearch.Top + 8
             txtMaxRows.Top = cmdSearch.Top + 4
-            txtMaxRows.TabIndex = (intLoop2 + 1) * 4 + 3
+            txtMaxRows.TabIndex = (intLoop2 + 1) * 4 + 4
             txtMaxRows.Text = MaxRows
             ' Search-only mode hides Cancel, Retrieve All and the row limit.
             If SearchOnly Then
@@ -691,6 +694,7 @@ Public Class ctlSearch
         Dim intLoop As Integer
         Dim intCtrls As Integer
         Dim dteEmpty As Date
+        Dim objFirst As Object = Nothing
 
         OK2Search = False
 
@@ -700,6 +704,7 @@ Public Class ctlSearch
             For intLoop = 0 To UBound(arrSearch)
                 If arrSearch(intLoop, pSRCHSORTSEARCH) = "Y" Then
                     intCtrls = intCtrls + 1
+                    If intCtrls = 0 Then objFirst = arrSearch(intLoop, pSRCHCONTROLSEARCH)
                     Select Case arrSearch(intLoop, pSRCHFIELDTYPE)
                         Case "D"
                             ' A Date variable left unset holds Date's default value, used here as
@@ -754,7 +759,7 @@ Public Class ctlSearch
         SearchByOR = False
         optInterSection.Checked = True
 
-        arrSearch(0, pSRCHCONTROLSEARCH).Focus()
+        If Not IsNothing(objFirst) Then objFirst.Focus()
     End Sub
 
     Private Sub cmdHelp_Click(sender As Object, e As EventArgs) Handles cmdHelp.Click
@@ -881,7 +886,7 @@ Public Class ctlSearch
                             Select Case objFieldType
                                 Case "D"
                                     If IsDate(txtSearchAll.Text) Then
-                                        arrSearch(intLoop, pSRCHTEXT) = CStr(Format(txtSearchAll.Text, "yyyy-MM-dd"))
+                                        arrSearch(intLoop, pSRCHTEXT) = CStr(Format(CDate(txtSearchAll.Text), "yyyy-MM-dd"))
                                         arrSearch(intLoop, pSRCHTYPE) = "E"
                                     End If
                                 Case "N", "S"
@@ -911,7 +916,7 @@ Public Class ctlSearch
             If SearchOnly Then
                 ' Only in SearchOnly mode does the panel build the where clause itself. Otherwise
                 ' the caller reads arrSearch.
-                WhereClause = GetWhereFromQuickSearch(intDBType, m_arrSearch, optUnion.Checked, "%")
+                WhereClause = GetWhereFromQuickSearch(intDBType, m_arrSearch, optUnion.Checked, WildChar)
             End If
 
             ' Raised for both Search and Cancel. Handlers tell them apart by OK2Search, and by

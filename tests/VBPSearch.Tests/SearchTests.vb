@@ -107,6 +107,21 @@ Public Class SearchTests
     End Sub
 
     <Fact>
+    Public Sub AFieldNotShownFirstLeavesTheFirstShownRowAtTheTopAndClearEmptiesIt()
+        Dim f = Fields(New String() {"Description", "C", "N"}, New String() {"SortOrder", "N", "N"})
+        f(0, SORTSEARCH) = "N" : f(1, 8) = "20"   ' (column 8: the box's maximum length, which Clear sets again)
+        Dim s = Search(f)
+        Using UI.Host(s)
+            s.ShowSearch()
+            Dim box = DirectCast(f(1, CSEARCH), ctlTextBox)
+            Assert.Equal(28, box.Top)
+            box.Text = "7"
+            UI.Get(Of Button)(s, "cmdClear").PerformClick()
+            Assert.Equal("", box.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SearchAndCancelRaiseCommandExit()
         Dim s = Search(Fields(New String() {"Description", "C", "N"}))
         s.SearchOnly = False

@@ -66,6 +66,9 @@ Public Class ctlSearch
                     Me.Controls.Remove(CType(arrSearch(intCtrl, pSRCHLBLTO), Control))
                     Me.Controls.Remove(CType(arrSearch(intCtrl, pSRCHCONTROLRANGE), Control))
                     Me.Controls.Remove(CType(arrSearch(intCtrl, pSRCHCONTROLCOMBO), Control))
+                    For Each intCol As Integer In New Integer() {pSRCHLBLFIELD, pSRCHCONTROLSEARCH, pSRCHLBLTO, pSRCHCONTROLRANGE, pSRCHCONTROLCOMBO}
+                        If TypeOf arrSearch(intCtrl, intCol) Is IDisposable Then CType(arrSearch(intCtrl, intCol), IDisposable).Dispose()
+                    Next
                 Next
             End If
             m_arrSearch = value
@@ -266,6 +269,7 @@ Public Class ctlSearch
 
         Dim v_lngSearchCtrl As Integer
         Dim v_intCheckCtrl As Integer
+        Dim objFirst As Object = Nothing
 
         'Added clear functionality for Like fields too
         OK2Search = False
@@ -276,6 +280,7 @@ Public Class ctlSearch
             For v_lngSearchCtrl = 0 To UBound(arrSearch)
                 If arrSearch(v_lngSearchCtrl, pSRCHSORTSEARCH) = "Y" Then
                     v_intCheckCtrl = v_intCheckCtrl + 1
+                    If v_intCheckCtrl = 0 Then objFirst = arrSearch(v_lngSearchCtrl, pSRCHCONTROLSEARCH)
 
                     Select Case arrSearch(v_lngSearchCtrl, 5)       'Search Field Type
 
@@ -344,8 +349,7 @@ Public Class ctlSearch
         txtSearchAll.Text = ""
         SearchByOR = False
         optInterSection.Checked = True
-        ' Row 0 must be a shown row, because only shown rows hold controls.
-        arrSearch(0, pSRCHCONTROLSEARCH).Focus()
+        If Not IsNothing(objFirst) Then objFirst.Focus()
 
     End Sub
 
@@ -483,7 +487,7 @@ Public Class ctlSearch
 
                                 Case "D" 'Search field a date/time field
                                     If IsDate(txtSearchAll.Text) Then
-                                        arrSearch(v_lngSearchCtrl, 1) = Format(txtSearchAll.Text, "yyyy-MM-dd")
+                                        arrSearch(v_lngSearchCtrl, 1) = Format(CDate(txtSearchAll.Text), "yyyy-MM-dd")
                                         arrSearch(v_lngSearchCtrl, 4) = "E"
                                     End If
 
@@ -518,7 +522,7 @@ Public Class ctlSearch
             If SearchOnly Then
                 ' The clause is built here only when SearchOnly is set. Otherwise WhereClause
                 ' keeps its previous value.
-                WhereClause = GetWhereFromQuickSearch(intDBType, m_arrSearch, optUnion.Checked, "%")
+                WhereClause = GetWhereFromQuickSearch(intDBType, m_arrSearch, optUnion.Checked, WildChar)
             End If
             RaiseEvent CommandExit(Me)
         End If
@@ -716,7 +720,7 @@ Public Class ctlSearch
 
                     ' Each later row moves down by the control height plus 4; with height 21, tops
                     ' run 28, 53, 78.
-                    If v_lngMaxSrchCtrl > 0 Then intNextStartRow = intNextStartRow + cSearch1.Height + 4
+                    If intSortSearchCount > 0 Then intNextStartRow = intNextStartRow + cSearch1.Height + 4
 
                     If SingleFieldSearch And intSortSearchCount = intMaxSortSearchCount Then
                         intNextStartRow = 4
@@ -906,8 +910,8 @@ Public Class ctlSearch
             Next
 
             ' Positioned from the last shown row's control, which is the bottom of the row stack.
-            lblSearchAll.Top = cSearch1.Top + cSearch1.Height + 10
-            txtSearchAll.Top = cSearch1.Top + cSearch1.Height + 10
+            lblSearchAll.Top = If(cSearch1 Is Nothing, intNextStartRow, cSearch1.Top + cSearch1.Height + 10)
+            txtSearchAll.Top = lblSearchAll.Top
             txtSearchAll.TabIndex = (intSortSearchCount + 1) * 4
             cmdSearch.Top = txtSearchAll.Top + txtSearchAll.Height + 10
             cmdSearch.TabIndex = ((intSortSearchCount + 1) * 4) + 1
@@ -915,14 +919,14 @@ Public Class ctlSearch
             cmdCancel.TabIndex = ((intSortSearchCount + 1) * 4) + 2
 
             cmdReset.Top = txtSearchAll.Top + txtSearchAll.Height + 10
-            cmdReset.TabIndex = ((intSortSearchCount + 1) * 4) + 2
+            cmdReset.TabIndex = ((intSortSearchCount + 1) * 4) + 3
 
             picSearchType.Top = cmdSearch.Top - 9
             optInterSection.Checked = Not SearchByOR  '#TC1930
             optUnion.Checked = SearchByOR   '#TC1930
             lblMaxRows.Top = cmdSearch.Top + 8
             txtMaxRows.Top = cmdSearch.Top + 4
-            txtMaxRows.TabIndex = (intSortSearchCount + 1) * 4 + 3
+            txtMaxRows.TabIndex = (intSortSearchCount + 1) * 4 + 4
             txtMaxRows.Text = MaxRows
             If SearchOnly Then
                 cmdCancel.Visible = False
