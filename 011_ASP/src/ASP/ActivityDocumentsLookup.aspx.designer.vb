@@ -104,9 +104,9 @@ Namespace ASP
             writer.Write(""");" & vbCrLf & "                    var grid = $find(""")
             writer.Write(RadGrid1.ClientID)
             writer.Write(""");" & vbCrLf & vbCrLf &
-                "                    var validationSummary = $find(""")
+                "                    var validationSummary = $get(""")
             writer.Write(lblInfo.ClientID)
-            writer.Write(""").text('');" & vbCrLf & vbCrLf & "                //                var grid = $find(""")
+            writer.Write(""").innerHTML = '';" & vbCrLf & vbCrLf & "                //                var grid = $find(""")
             writer.Write(RadGrid1.ClientID)
             writer.Write(""");" & vbCrLf &
                 "                }" & vbCrLf &
