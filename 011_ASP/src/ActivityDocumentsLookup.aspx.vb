@@ -152,7 +152,7 @@ Public Class ActivityDocumentsLookup
                           & "CASE WHEN RA.AssociateID > 0 THEN RCA.City ELSE RC.City END as City, " _
                           & "CASE WHEN RA.AssociateID > 0 THEN RCA.State ELSE RC.State END as State, " _
                           & "CASE WHEN RA.AssociateID > 0 THEN RCA.ZipCode ELSE RC.ZipCode END as ZipCode, " _
-                          & "(Select COUNT(DocumentID) From Results_Documents Where ActivityID = RA.ActivityID And Results_Documents.DocumentType in (Select code From Lookup_DocumentTypes Where IncludeInClientPortal = 'Y')) as DocumentCount " _
+                          & "(Select COUNT(DocumentID) From Results_Documents Where ActivityID = RA.ActivityID And Results_Documents.Private <> 'Y' And Results_Documents.DocumentType in (Select code From Lookup_DocumentTypes Where IncludeInClientPortal = 'Y')) as DocumentCount " _
                           & " FROM Results_Activities RA INNER JOIN Results_Documents RD on RA.ActivityID = RD.ActivityID " _
                           & " Left Outer Join Results_Contacts RC on RC.ContactID = RA.ContactID " _
                           & " Left Outer Join Results_ContactAssociates RCA on RCA.AssociateID = RA.AssociateID " _
@@ -215,7 +215,7 @@ Public Class ActivityDocumentsLookup
         If (sourceControl Is RadGrid1) AndAlso eventArgument.IndexOf("RowDblClicked") <> -1 Then
 
             For Each item As GridDataItem In RadGrid1.MasterTableView.Items
-                item.Expanded = False
+                If item.ItemIndex <> RadGrid1.SelectedItems(0).ItemIndex Then item.Expanded = False
             Next
             Dim Keyvalue As String = CStr(Integer.Parse(eventArgument.Split(New Char() {":"c})(1)))
 
