@@ -32,7 +32,7 @@ Partial Public Class RENVAREL_Expenses
 
         ' Redirects to the security page when the system object cannot be set up or has no
         ' security context; nothing below runs without one.
-        If Not ResultsCommon.SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        If Not ResultsCommon.SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then
             XRedirect("Results.aspx?activity=security", True)
             Exit Sub
         End If
@@ -366,9 +366,9 @@ Partial Public Class RENVAREL_Expenses
             If dVerbiage.Length > 0 Then
                 dVerbiage = ResultsCommon.sqlEncode(dVerbiage.Trim)
                 myWhere = myWhere & IIf(myWhere.Length > 0, " AND ", "")
-                ' Both bounds are exclusive: a start date of 1 March omits expenses dated exactly
+                ' The start bound is inclusive: a start date of 1 March keeps expenses dated exactly
                 ' 1 March at midnight.
-                myWhere = myWhere & "ExpenseDate > '" & dVerbiage & "'"
+                myWhere = myWhere & "ExpenseDate >= '" & dVerbiage & "'"
             End If
         End If
 
@@ -381,11 +381,11 @@ Partial Public Class RENVAREL_Expenses
             End If
         End If
 
-        ' Index 0 is treated as "anyone"; the match is a prefix LIKE on ExpenseBy.
+        ' Index 0 is treated as "anyone"; the match is an exact match on ExpenseBy.
         If ddlExpenseBy.SelectedIndex > 0 Then
             sValue = ddlExpenseBy.SelectedValue.Replace("'", "''")
             myWhere = myWhere & IIf(Len(Trim(myWhere)) > 0, " AND ", "")
-            myWhere = myWhere & "(Results_Expenses.ExpenseBy Like '" & sValue & "%')"
+            myWhere = myWhere & "(Results_Expenses.ExpenseBy = '" & sValue & "')"
         End If
 
         Return myWhere

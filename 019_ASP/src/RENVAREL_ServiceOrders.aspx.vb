@@ -440,14 +440,14 @@ Partial Class RENVAREL_ServiceOrders
             strWhere = strWhere & "EndDate <= DateAdd(day," & strCriteria & ",'" & String.Format(Now.Date, "MM/dd/yyyy") & "')"
         End If
 
-        ' Both picker bounds are exclusive: StartDate must be after the start date and before the
-        ' end date.
+        ' The start bound is inclusive and the end bound strict: StartDate must be on or after the
+        ' start date and before the end date.
         If dpDateStart.SelectedDate IsNot Nothing Then
             Dim strSD As String = Utility.CC(dpDateStart.SelectedDate.Value)
             If strSD.Length > 0 Then
                 strSD = ResultsCommon.sqlEncode(strSD.Trim)
                 strWhere = strWhere & IIf(strWhere.Length > 0, " AND ", "")
-                strWhere = strWhere & "Results_Activities.StartDate > '" & strSD & "'"
+                strWhere = strWhere & "Results_Activities.StartDate >= '" & strSD & "'"
             End If
         End If
 

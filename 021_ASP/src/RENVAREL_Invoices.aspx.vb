@@ -401,9 +401,9 @@ Partial Class RENVAREL_Invoices
             If DateStart.Length > 0 Then
                 DateStart = ResultsCommon.sqlEncode(DateStart.Trim)
                 sWhere = sWhere & CStr(IIf(sWhere.Length > 0, " AND ", "")) 'add to prev. criteria
-                ' Both date bounds are strict, so an invoice whose InvoiceDate equals the start or
-                ' end value exactly is not returned.
-                sWhere = sWhere & "InvoiceDate > '" & DateStart & "'"
+                ' The start bound is inclusive and the end bound strict, so an invoice whose
+                ' InvoiceDate equals the end value exactly is not returned.
+                sWhere = sWhere & "InvoiceDate >= '" & DateStart & "'"
             End If
         End If
         If dpDateEnd.SelectedDate.HasValue Then

@@ -358,7 +358,7 @@ Partial Class RENVAREL_SalesOrders
             sStartDate = CC(dpDateStart.SelectedDate.Value)
             If sStartDate.Length > 0 Then
                 sStartDate = sqlEncode(sStartDate.Trim)
-                strWhere = strWhere & IIf(Len(Trim(strWhere)) > 0, " AND ", "") & "Results_SalesOrders.OrderDate > '" & sStartDate & "'"
+                strWhere = strWhere & IIf(Len(Trim(strWhere)) > 0, " AND ", "") & "Results_SalesOrders.OrderDate >= '" & sStartDate & "'"
             End If
         End If
 

@@ -380,9 +380,9 @@ Partial Public Class RENVAREL_Payments
             Dim strDBValueds As String = Utility.CC(Me.dpDateStart.SelectedDate.Value)
             If strDBValueds.Length > 0 Then
                 strDBValueds = ResultsCommon.sqlEncode(strDBValueds.Trim)
-                ' Both date bounds are exclusive. A payment whose date equals the start or end
-                ' value is not returned.
-                sWherePart = sWherePart & IIf(sWherePart.Length > 0, " AND ", "") & "PaymentDate > '" & strDBValueds & "'"
+                ' The start bound is inclusive and the end bound exclusive. A payment whose date
+                ' equals the end value is not returned.
+                sWherePart = sWherePart & IIf(sWherePart.Length > 0, " AND ", "") & "PaymentDate >= '" & strDBValueds & "'"
             End If
         End If
         If Me.dpDateEnd.SelectedDate.HasValue Then

@@ -384,8 +384,8 @@ Partial Public Class RENVAREL_Quotes
             If strDateStart.Length > 0 Then
                 strDateStart = sqlEncode(strDateStart.Trim)
                 strRestriction += IIf(strRestriction.Length > 0, " AND ", "")
-                ' Both date bounds are exclusive: QuoteDate > start and QuoteDate < end.
-                strRestriction += "QuoteDate > '" & strDateStart & "'"
+                ' The start bound is inclusive and the end bound exclusive: QuoteDate >= start and QuoteDate < end.
+                strRestriction += "QuoteDate >= '" & strDateStart & "'"
             End If
         End If
 

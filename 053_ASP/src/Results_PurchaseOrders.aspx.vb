@@ -494,8 +494,8 @@ Public Class RENVAREL_PurchaseOrders
       sStartDate = CC(dpDateStart.SelectedDate.Value)
       If sStartDate.Length > 0 Then
         sStartDate = sqlEncode(sStartDate.Trim)
-        ' Both date bounds are exclusive.
-        sWhere = sWhere & IIf(Len(Trim(sWhere)) > 0, " AND ", "") & "Results_PurchaseOrders.OrderDate > '" & sStartDate & "'"
+        ' The start bound is inclusive; the end bound is exclusive.
+        sWhere = sWhere & IIf(Len(Trim(sWhere)) > 0, " AND ", "") & "Results_PurchaseOrders.OrderDate >= '" & sStartDate & "'"
       End If
     End If
 

@@ -247,6 +247,23 @@ Public Class SitePagesTests
         Assert.Contains(contact, html)
     End Sub
 
+    ' A data centre's basic search from the day of its row (lists on their first choice, anyone) lists that row.
+    <Theory>
+    <InlineData("RENVAREL_Invoices.aspx", ">99011<")>
+    <InlineData("RENVAREL_SalesOrders.aspx", ">99012<")>
+    <InlineData("RENVAREL_Quotes.aspx", ">99013<")>
+    <InlineData("RENVAREL_Payments.aspx", ">99014<")>
+    <InlineData("RENVAREL_Expenses.aspx", ">Taxi to the hall<")>
+    Public Sub ADataCentersBasicSearchFromTheDayOfARowListsIt(page As String, row As String)
+        DataCenterRows()
+        page &= "?" & UserString("admin", "results")
+        Dim html = [Get](page, "")
+        Dim search = Regex.Match(html, "<input[^>]*name=""([^""]*cmdSearchBasic)""[^>]*value=""([^""]*)""")
+        Dim fields = AllFields(html, Regex.Match(html, "name=""([^""]*dpDateStart)""").Groups(1).Value, "2026-12-01", search.Groups(1).Value, search.Groups(2).Value)
+        For Each m As Match In Regex.Matches(html, "<select[^>]*name=""([^""]*)""[^>]*>\s*<option[^>]*value=""([^""]*)""") : fields(m.Groups(1).Value) = m.Groups(2).Value : Next
+        Assert.Contains(row, Post(page, fields))
+    End Sub
+
     ' Posts a record screen's fields as the browser does, with those typed in ("SW3=...&SW5=..."), as the toolbar's onSave
     ' submits them unless typed otherwise; returns the page that comes back.
     Private Function SaveRecord(html As String, typed As String) As String
