@@ -179,7 +179,7 @@ Partial Public Class Reports
                         strExistWHERE = "Results_Activities.CATEGORYCODE=N'" & strProjectCode.Replace("'", "''") & "'"
                     End If
                     If strContactID.Length > 0 Then
-                        strExistWHERE = "Results_Activities.ContactID=N'" & strContactID.Replace("'", "''") & "'"
+                        strExistWHERE = strExistWHERE & IIf(strExistWHERE.Length > 0, " AND ", "") & "Results_Activities.ContactID=N'" & strContactID.Replace("'", "''") & "'"
                     End If
                     Sys.WebParent.XSession.Value("QBWhereCrystalReports" & ReportModule.ConvertTableNumber(M_lngTableNumber)) = "{Results_Activities.ActivityID}=" & CrystalNumber(ReportModule.ReportsSysRow)
                 End If
@@ -414,7 +414,7 @@ Partial Public Class Reports
         XSession.Value("QBTitle") = "Reports Filter"
         strAdvanced = strAdvanced & XFormsParameters()
         If ReportModule.ReportsSysRow.Length > 0 Then
-            strAdvancedURL = Sys.SWServerName & Sys.WebForm & "?Activity=ADVSEARCH&ActType=SHOW&" & "TableNumber=" & M_lngTableNumber & "&SysRowID=" & ReportModule.ReportsSysRow & "&UserString=" & Sys.objSecurity.UserString & XFormsParameters()
+            strAdvancedURL = Sys.SWServerName & Sys.WebForm & "?Activity=ADVSEARCH&ActType=SHOW&" & "TableNumber=" & M_lngTableNumber & "&SysRowID=" & Uri.EscapeDataString(ReportModule.ReportsSysRow) & "&UserString=" & Sys.objSecurity.UserString & XFormsParameters()
         Else
             strAdvancedURL = Sys.SWServerName & Sys.WebForm & "?Activity=ADVSEARCH&ActType=SHOW&" & "TableNumber=" & M_lngTableNumber & "&UserString=" & Sys.objSecurity.UserString & XFormsParameters()
         End If
@@ -462,7 +462,7 @@ Partial Public Class Reports
             If m_blnCrystal Then
                 objWriter = New StringWriter()
                 Server.UrlEncode(m_strReportName, objWriter)
-                strReportPath = Sys.SWServerName & "CRPreview.aspx?" & "REPORTNAME=" & objWriter.ToString & "&SF=" & CC(m_strReportFilterCrystal).Replace("%", "*") & "&UserString=" & Sys.objSecurity.UserString
+                strReportPath = Sys.SWServerName & "CRPreview.aspx?" & "REPORTNAME=" & objWriter.ToString & "&SF=" & Uri.EscapeDataString(CC(m_strReportFilterCrystal).Replace("%", "*")) & "&UserString=" & Sys.objSecurity.UserString
             Else
                 strReportPath = Sys.SWServerName & "CRError.htm"
             End If
@@ -780,17 +780,18 @@ Partial Public Class Reports
                     End If
                 End If
                 If (hpSearchDescr.Contains("MINISTER")) Then
-                    strWhere = strWhere & " AND Results_Reports.DORLEDEXPortalListing like '%TD%' OR Results_Reports.DORLEDEXPortalListing like '%DM%'"
+                    strWhere = strWhere & " AND (Results_Reports.DORLEDEXPortalListing like '%TD%' OR Results_Reports.DORLEDEXPortalListing like '%DM%')"
                 ElseIf (hpSearchDescr.Contains("CHURCH")) Then
-                    strWhere = strWhere & " AND Results_Reports.DORLEDEXPortalListing like '%TD%' OR Results_Reports.DORLEDEXPortalListing like '%DC%'"
+                    strWhere = strWhere & " AND (Results_Reports.DORLEDEXPortalListing like '%TD%' OR Results_Reports.DORLEDEXPortalListing like '%DC%')"
                 Else
                     strWhere = strWhere & " AND Results_Reports.DORLEDEXPortalListing like '%TD%' "
                 End If
             ElseIf contactType.ToUpper().StartsWith("M") Then
-                strWhere = strWhere & " AND Results_Reports.DORLEDEXPortalListing like '%TM%' "
+                strWhere = strWhere & " AND (Results_Reports.DORLEDEXPortalListing like '%TM%' "
                 If (Sys.objSecurity.Attributes.ContainsKey("Mission") AndAlso String.Equals(Sys.objSecurity.Attributes("Mission").ToString.ToUpper, "WORLD")) Then
                     strWhere = strWhere & " OR Results_Reports.DORLEDEXPortalListing like '%MW%'"
                 End If
+                strWhere = strWhere & ")"
             End If
         End If
 
