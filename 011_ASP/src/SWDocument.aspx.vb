@@ -207,7 +207,7 @@ Public Class SWDocument
 			If Len(GetCgiValue(Sys, "SysRowID")) > 0 Then
 				MailMerge.LettersSysRowID = CC(GetCgiValue(Sys, "SysRowID"))
 			End If
-			SysRowID = NC(MailMerge.LettersSysRowID)
+			SysRowID = CC(MailMerge.LettersSysRowID)
 
 			If NC(GetCgiValue(Sys, "LetterID")) > 0 Then
 				MailMerge.LetterID = NC(GetCgiValue(Sys, "LetterID"))
@@ -481,6 +481,9 @@ Public Class SWDocument
 						LetterFormPath = Sys.SWServerName & "SWDocument.aspx?LetterID=" & MailMerge.LetterID & "&UserString=" & Sys.objSecurity.UserString & "&TableNumber=" & MailMerge.LettersTableNumber & "&SysRowID=" & MailMerge.LettersSysRowID & "&Win=0" & "&Action=HTML" & MailMerge.GetParentID(ConvertToWeb(TableNumber))
 						LetterFormPath = Replace(LetterFormPath, " ", "%20")
 						XRedirect(LetterFormPath, True)
+					Else
+						lblErrors.Text = "Error saving changes. Please try again."
+						lblErrors.Visible = True
 					End If
 
 				Case "OPEN"
