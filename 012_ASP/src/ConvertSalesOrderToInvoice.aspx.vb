@@ -18,7 +18,7 @@ Public Class ConvertSalesOrderToInvoice
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim strRet As String = String.Empty
 
-        If (Not (ResultsCommon.SetSys(Me, Sys)) Or (Sys.objSecurity Is Nothing)) Then
+        If (Not (ResultsCommon.SetSys(Me, Sys)) OrElse (Sys.objSecurity Is Nothing)) Then
             XRedirect("Results.aspx?activity=security", True)
         Else
             ResultsCommon.SetLicensingValues(Sys)
