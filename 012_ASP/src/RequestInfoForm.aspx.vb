@@ -26,8 +26,11 @@ Partial Class RequestInfoForm
             Dim bBackButton As Boolean = True
             If Not IsNothing(strBackButton) Then
                 ' CBool accepts True/False or numeric text, where "0" hides the link; other text
-                ' throws here, outside the Try below.
-                bBackButton = CBool(strBackButton)
+                ' leaves the link visible.
+                Try
+                    bBackButton = CBool(strBackButton)
+                Catch ex As InvalidCastException
+                End Try
             End If
             If bBackButton Then
                 Me.backbuttonLink.Visible = True
@@ -40,7 +43,10 @@ Partial Class RequestInfoForm
             ' With no header parameter the header stays visible.
             Dim bShowHeader As Boolean = True
             If Not IsNothing(strRemoveHeader) Then
-                bShowHeader = CBool(strRemoveHeader)
+                Try
+                    bShowHeader = CBool(strRemoveHeader)
+                Catch ex As InvalidCastException
+                End Try
             End If
             If bShowHeader Then
                 Me.divHeader.Visible = True
@@ -310,7 +316,7 @@ Partial Class RequestInfoForm
                         For iIXCount = 1 To iCXFields
                             Dim objSWField As New SWField
                             objSWField.Name = objActivitySelectArray.Fields(iIXCount).Name
-                            objSWField.Value = VariantType.Null
+                            objSWField.Value = Nothing
                             objSWField.FieldType = objActivitySelectArray.Fields(iIXCount).FType
                             objActivitySW.Fields.Add(objSWField, objSWField.Name)
                         Next

@@ -675,6 +675,13 @@ Public Class SitePagesTests
     End Sub
 
     <Fact>
+    Public Sub RequestInfoFormOpensWhenItsBackButtonAndHeaderAreWords()
+        Dim page = http.GetAsync(site.Url & "RequestInfoForm.aspx?backbutton=yes&header=yes").Result
+        Assert.Equal(HttpStatusCode.OK, page.StatusCode)
+        Assert.Contains("backbuttonLink", page.Content.ReadAsStringAsync().Result)   ' the link stays
+    End Sub
+
+    <Fact>
     Public Sub RequestInfoFormSavesTheRequestAsALeadWithAnActivity()
         Sql("DELETE FROM Results_Contacts WHERE LastName = 'Lark'", "DELETE FROM Lookup_ActivityTypes WHERE Code = 'CALL'",
             "INSERT INTO Lookup_ActivityTypes (Code, Description, DefaultStartDateCode, DefaultStartDate, DefaultStartTimeCode, DefaultStartTime, DefaultDurationTotal, DefaultAllDayActivity) VALUES ('CALL', 'Phone call', 'T', '2026-12-15', 'T', '9:00 AM', 15, 'N')")
