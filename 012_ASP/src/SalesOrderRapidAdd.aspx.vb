@@ -10,7 +10,7 @@ Public Class SalesOrderRapidAdd
     Dim Sys As clsSystem
 
     Protected Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Form1.Load
-        If Not ResultsCommon.SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        If Not ResultsCommon.SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then
             Me.XRedirect("Results.aspx?activity=security", True)
             Exit Sub
         End If
