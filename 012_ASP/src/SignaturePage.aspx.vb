@@ -48,7 +48,7 @@ Partial Class SignaturePage
         Dim ID As String
         Dim nowDate As String
         Dim sqlUpdate As System.Text.StringBuilder
-        Dim signatureBitmap As Bitmap
+        Dim signatureBitmap As Bitmap = Nothing
         Dim contactNumber As Long
 
         If Not ResultsCommon.SetSysMobile(userString, oSystem, errMsg) Or oSystem.objSecurity Is Nothing Then
@@ -154,6 +154,10 @@ Partial Class SignaturePage
         Catch ex As Exception
             ErrorLog.WriteEvent(ex.Source, ex.Message, ex.StackTrace, ex.GetBaseException.ToString, Nothing)
             Throw New Exception("Failed To Add Signature.")
+        Finally
+            If signatureBitmap IsNot Nothing Then
+                signatureBitmap.Dispose()
+            End If
         End Try
     End Function
 
