@@ -30,7 +30,9 @@ Partial Class RENVAREL_Documents
             Next
 
             Dim formatProvider As New PdfFormatProvider()
-            Dim PathPdf = Server.MapPath("~\Temp") & "\Images.pdf"
+            Dim PdfDir As String = Path.Combine(Server.MapPath("~\Temp"), System.Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(PdfDir)
+            Dim PathPdf = PdfDir & "\Images.pdf"
             Using output As Stream = New FileStream(PathPdf, FileMode.Create)
                 ' Set before Export so it applies to every embedded image.
                 formatProvider.ExportSettings.ImageQuality = Telerik.Windows.Documents.Fixed.FormatProviders.Pdf.Export.ImageQuality.Medium
@@ -39,7 +41,7 @@ Partial Class RENVAREL_Documents
 
             ' Runs after the export Using block has closed the file, so the length sent in
             ' content-length matches the finished PDF.
-            WriteResponseFromFileForRemoteClient(Server.MapPath("~\Temp"), "Images.pdf")
+            WriteResponseFromFileForRemoteClient(PdfDir, "Images.pdf")
         End If
     End Sub
 
