@@ -416,10 +416,11 @@ Public Class Geocoding
                         Sys.objCommonDB.ExecuteSQL(sql)
                     End If
                     recCnt += 1
-                    ' Progress is rounded to a whole percent. For example, 3 of 8 records gives
-                    ' 37.5, which CInt rounds to 38. The loop body never runs when there are no
-                    ' rows, so this division is never reached with a zero count.
-                    progress = CInt((CDbl(recCnt) / totalCnt) * 100)
+                    ' Progress is truncated to a whole percent and held at 99; the worker sets 100
+                    ' once this sub returns. For example, 3 of 8 records gives 37.5, which becomes 37.
+                    ' The loop body never runs when there are no rows, so this division is never
+                    ' reached with a zero count.
+                    progress = Math.Min(99, (recCnt * 100) \ totalCnt)
                 Next
 
             End If
