@@ -113,8 +113,11 @@ Partial Public Class RENVAREL_Expenses
             ElseIf QueryID.Trim.Length > 0 Then
                 ' Round-tripping through CInt gives "7" for "007" so it matches the list values; a
                 ' non-numeric ID throws.
-                ddlNamedSearch.Items.FindByValue(CStr(CInt(QueryID))).Selected = True
-                SaveAdvancedSearchParams()
+                Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CStr(CInt(QueryID)))
+                If Not oQBItem Is Nothing Then
+                    oQBItem.Selected = True
+                    SaveAdvancedSearchParams()
+                End If
             End If
 
             ' Loads layout only when the user has saved one, so first-time users get the designer

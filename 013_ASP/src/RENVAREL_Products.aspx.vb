@@ -72,8 +72,11 @@ Partial Class RENVAREL_Products
                     ElseIf Not Session("ProductsAdvancedSearch") Is Nothing Then
                         SetAdvancedSearchParams()
                     ElseIf strQBID.Trim.Length > 0 Then
-                        Me.ddlNamedSearch.Items.FindByValue(CStr(CInt(strQBID))).Selected = True
-                        SaveAdvancedSearchParams()
+                        Dim oQBItem As ListItem = Me.ddlNamedSearch.Items.FindByValue(CStr(CInt(strQBID)))
+                        If Not oQBItem Is Nothing Then
+                            oQBItem.Selected = True
+                            SaveAdvancedSearchParams()
+                        End If
                     End If
                     If m_DatabaseStorageProvider.HasDefinedSetting Then
                         RadPersistenceManager1.LoadState()
@@ -246,11 +249,13 @@ Partial Class RENVAREL_Products
     End Sub
 
     Protected Sub cmdResetBasic_Click(sender As Object, e As EventArgs) Handles cmdResetBasic.Click
+        ClearAdvancedSearchParams()
         ClearBasicSearchParams()
         PopulateGrid()
     End Sub
 
     Protected Sub cmdSearchBasic_Click(sender As Object, e As EventArgs) Handles cmdSearchBasic.Click
+        ClearAdvancedSearchParams()
         SaveBasicSearchParams()
         PopulateGrid()
     End Sub

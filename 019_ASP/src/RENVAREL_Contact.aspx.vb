@@ -133,8 +133,11 @@ Partial Class RENVAREL_Contacts
                 SetAdvancedSearchParams()
             ElseIf QueryID.Trim.Length > 0 Then
 
-                ddlNamedSearch.Items.FindByValue(CType(QueryID, Integer)).Selected = True
-                SaveAdvancedSearchParams()
+                Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CType(QueryID, Integer))
+                If Not oQBItem Is Nothing Then
+                    oQBItem.Selected = True
+                    SaveAdvancedSearchParams()
+                End If
             End If
 
             ' The stored layout is applied only after the dropdowns are bound and the search state

@@ -108,8 +108,11 @@ Partial Class RENVAREL_Projects
             ElseIf Session.Item("ProjectsAdvancedSearch") IsNot Nothing Then
                 SetAdvancedSearchParams()
             ElseIf strQueryID.Trim.Length > 0 Then
-                Me.ddlNamedSearch.Items.FindByValue(CInt(strQueryID)).Selected = True
-                SaveAdvancedSearchParams()
+                Dim oQBItem As ListItem = Me.ddlNamedSearch.Items.FindByValue(CInt(strQueryID))
+                If Not oQBItem Is Nothing Then
+                    oQBItem.Selected = True
+                    SaveAdvancedSearchParams()
+                End If
             End If
 
             If m_DatabaseStorageProvider.HasDefinedSetting Then

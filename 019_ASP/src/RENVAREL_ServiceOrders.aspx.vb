@@ -121,10 +121,12 @@ Partial Class RENVAREL_ServiceOrders
             ElseIf Me.Session("ServiceOrdersAdvancedSearch") IsNot Nothing Then
                 SetAdvancedSearchParams()
             ElseIf strQueryName.Trim.Length > 0 Then
-                ' The query ID must be numeric and present in ddlNamedSearch, otherwise
-                ' FindByValue returns Nothing and this line throws.
-                ddlNamedSearch.Items.FindByValue(CInt(strQueryName)).Selected = True
-                SaveAdvancedSearchParams()
+                ' The query ID must be numeric; one no longer in ddlNamedSearch is passed over.
+                Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CInt(strQueryName))
+                If Not oQBItem Is Nothing Then
+                    oQBItem.Selected = True
+                    SaveAdvancedSearchParams()
+                End If
             End If
 
             ' LoadState runs only when this user has a stored layout.

@@ -120,9 +120,12 @@ Partial Class RENVAREL_Invoices
                 SetAdvancedSearchParams()
             ElseIf strQueryID.Trim.Length > 0 Then
                 ' CInt normalises the id (for example "007" becomes "7") to match the list values.
-                ' It throws if the id is not numeric or not in the list.
-                ddlNamedSearch.Items.FindByValue(CStr(CInt(strQueryID))).Selected = True
-                SaveAdvancedSearchParams()
+                ' It throws if the id is not numeric.
+                Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CStr(CInt(strQueryID)))
+                If Not oQBItem Is Nothing Then
+                    oQBItem.Selected = True
+                    SaveAdvancedSearchParams()
+                End If
             End If
 
             ' A saved grid layout is applied only on first load and only when this user has one.

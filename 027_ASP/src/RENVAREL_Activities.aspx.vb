@@ -138,10 +138,12 @@ Partial Public Class RENVAREL_Activities
                     Else
                         If strQueryParams.Trim.Length > 0 Then
                             ' The value goes through CInt, so "007" becomes "7" and matches the
-                            ' item value. Text that is not numeric, or an ID not in the list,
-                            ' makes this line fail.
-                            ddlNamedSearch.Items.FindByValue(CStr(CInt(strQueryParams))).Selected = True
-                            SaveAdvancedSearchParams()
+                            ' item value. Text that is not numeric makes this line fail.
+                            Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CStr(CInt(strQueryParams)))
+                            If Not oQBItem Is Nothing Then
+                                oQBItem.Selected = True
+                                SaveAdvancedSearchParams()
+                            End If
                         End If
                     End If
 

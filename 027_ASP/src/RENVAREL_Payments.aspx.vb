@@ -102,8 +102,11 @@ Partial Public Class RENVAREL_Payments
             ElseIf sCurrentDefaultQueryID.Trim().Length > 0 Then
                 ' CInt then CStr turns an ID such as "012" or " 12" into "12", so it can match the
                 ' list item values; text that is not a number raises an error here.
-                ddlNamedSearch.Items.FindByValue(CStr(CInt(sCurrentDefaultQueryID))).Selected = True
-                SaveAdvancedSearchParams()
+                Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CStr(CInt(sCurrentDefaultQueryID)))
+                If Not oQBItem Is Nothing Then
+                    oQBItem.Selected = True
+                    SaveAdvancedSearchParams()
+                End If
             End If
             ' The layout is loaded only when this user has a saved one, so new users get the
             ' default grid.

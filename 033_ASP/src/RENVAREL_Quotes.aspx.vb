@@ -106,9 +106,12 @@ Partial Public Class RENVAREL_Quotes
                         SetAdvancedSearchParams()
                     ElseIf strQueryID.Trim().Length > 0 Then
                         'make sure the named search is selected
-                        ddlNamedSearch.Items.FindByValue(CInt(strQueryID)).Selected = True
-                        'Save the named search params in the same session.
-                        SaveAdvancedSearchParams()
+                        Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CInt(strQueryID))
+                        If Not oQBItem Is Nothing Then
+                            oQBItem.Selected = True
+                            'Save the named search params in the same session.
+                            SaveAdvancedSearchParams()
+                        End If
                     End If
                     'Load Radpane settings if set 
                     If m_DatabaseStorageProvider.HasDefinedSetting Then

@@ -128,9 +128,12 @@ Partial Public Class RENVAREL_SalesOpps
             ElseIf Not Session.Item("SalesOppsAdvancedSearch") Is Nothing Then
                 SetAdvancedSearchParams()
             ElseIf sNamedSearch.Trim.Length > 0 Then
-                ' sNamedSearch must be numeric and match a listed RowID.
-                ddlNamedSearch.Items.FindByValue(CType(sNamedSearch, Integer)).Selected = True
-                SaveAdvancedSearchParams()
+                ' sNamedSearch must be numeric.
+                Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CType(sNamedSearch, Integer))
+                If Not oQBItem Is Nothing Then
+                    oQBItem.Selected = True
+                    SaveAdvancedSearchParams()
+                End If
             End If
 
 

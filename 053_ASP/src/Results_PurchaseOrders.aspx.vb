@@ -154,9 +154,12 @@ Public Class RENVAREL_PurchaseOrders
       Else
         'Set combo
         If DefaultQueryID.Trim.Length > 0 Then
-          ' DefaultQueryID must be numeric and must match an item value in the bound list.
-          ddlNamedSearch.Items.FindByValue(CInt(DefaultQueryID)).Selected = True
-          SaveAdvancedSearchParams()
+          ' DefaultQueryID must be numeric.
+          Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CInt(DefaultQueryID))
+          If Not oQBItem Is Nothing Then
+            oQBItem.Selected = True
+            SaveAdvancedSearchParams()
+          End If
         End If
       End If
       'Load Grid State

@@ -247,6 +247,20 @@ Public Class SitePagesTests
         Assert.Contains(contact, html)
     End Sub
 
+    ' A data centre opened on a named search that is no longer in its list (deleted) still lists its rows.
+    <Theory>
+    <InlineData("RENVAREL_Invoices.aspx", ">99011<")>
+    <InlineData("RENVAREL_SalesOrders.aspx", ">99012<")>
+    <InlineData("RENVAREL_Quotes.aspx", ">99013<")>
+    <InlineData("RENVAREL_Payments.aspx", ">99014<")>
+    <InlineData("RENVAREL_Expenses.aspx", ">Taxi to the hall<")>
+    <InlineData("RENVAREL_Activities.aspx", ">Visit the hall<")>
+    <InlineData("RENVAREL_Products.aspx", ">SHINGLE<")>
+    Public Sub ADataCenterOpensOnANamedSearchNoLongerListed(page As String, row As String)
+        DataCenterRows()
+        Assert.Contains(row, [Get](page & "?QueryID=99999", UserString("admin", "results")))
+    End Sub
+
     ' A data centre's basic search from the day of its row (lists on their first choice, anyone) lists that row.
     <Theory>
     <InlineData("RENVAREL_Invoices.aspx", ">99011<")>
