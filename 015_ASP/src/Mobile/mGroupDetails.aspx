@@ -218,10 +218,10 @@
                     var errorVars = [];
                     for (var i = 0; i < hashes.length; i++) {
                         hash = hashes[i].split(":");
-                        if (hash.count = 2) {
+                        if (hash.length >= 2) {
                             key = hash[0].replace(/"/g, "");
                             errorVars.push(key);
-                            errorVars[key] = hash[1].replace(/"/g, "");
+                            errorVars[key] = hash.slice(1).join(":").replace(/"/g, "");
                         }
                     }
                     if (errorVars["ExceptionType"] == "System.UnauthorizedAccessException") {

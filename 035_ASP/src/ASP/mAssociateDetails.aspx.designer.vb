@@ -159,10 +159,10 @@ Namespace ASP
                 vbTab & "                var errorVars = [];" & vbCrLf &
                 vbTab & "                for (var i = 0; i < hashes.length; i++) {" & vbCrLf &
                 vbTab & "                    hash = hashes[i].split("":"");" & vbCrLf &
-                vbTab & "                    if (hash.count = 2) {" & vbCrLf &
+                vbTab & "                    if (hash.length >= 2) {" & vbCrLf &
                 vbTab & "                        key = hash[0].replace(/""/g, """");" & vbCrLf &
                 vbTab & "                        errorVars.push(key);" & vbCrLf &
-                vbTab & "                        errorVars[key] = hash[1].replace(/""/g, """");" & vbCrLf &
+                vbTab & "                        errorVars[key] = hash.slice(1).join("":"").replace(/""/g, """");" & vbCrLf &
                 vbTab & "                    }" & vbCrLf &
                 vbTab & "                }" & vbCrLf &
                 vbTab & "                if (errorVars[""ExceptionType""] == ""System.UnauthorizedAccessException"") {" & vbCrLf &

@@ -149,10 +149,10 @@ Public Class mobile_mcontactadd_aspx
             vbTab & vbTab & vbTab & vbTab & vbTab & "var errorVars = [];" & vbCrLf & _
             vbTab & vbTab & vbTab & vbTab & vbTab & "for (var i = 0; i < hashes.length; i++) {" & vbCrLf & _
             vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "hash = hashes[i].split("":"");" & vbCrLf & _
-            vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "if (hash.count = 2) {" & vbCrLf & _
+            vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "if (hash.length >= 2) {" & vbCrLf & _
             vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "key = hash[0].replace(/""/g, """");" & vbCrLf & _
             vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "errorVars.push(key);" & vbCrLf & _
-            vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "errorVars[key] = hash[1].replace(/""/g, """");" & vbCrLf & _
+            vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "errorVars[key] = hash.slice(1).join("":"").replace(/""/g, """");" & vbCrLf & _
             vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "}" & vbCrLf & _
             vbTab & vbTab & vbTab & vbTab & vbTab & "}" & vbCrLf & _
             vbTab & vbTab & vbTab & vbTab & vbTab & "if (errorVars[""ExceptionType""] == ""System.UnauthorizedAccessException"") {" & vbCrLf & _

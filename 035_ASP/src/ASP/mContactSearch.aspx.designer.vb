@@ -173,10 +173,10 @@ Namespace ASP
                 "                    var errorVars = [];" & vbCrLf &
                 "                    for (var i = 0; i < hashes.length; i++) {" & vbCrLf &
                 "                        hash = hashes[i].split("":"");" & vbCrLf &
-                "                        if (hash.count = 2) {" & vbCrLf &
+                "                        if (hash.length >= 2) {" & vbCrLf &
                 "                            key = hash[0].replace(/""/g, """");" & vbCrLf &
                 "                            errorVars.push(key);" & vbCrLf &
-                "                            errorVars[key] = hash[1].replace(/""/g, """");" & vbCrLf &
+                "                            errorVars[key] = hash.slice(1).join("":"").replace(/""/g, """");" & vbCrLf &
                 "                        }" & vbCrLf &
                 "                    }" & vbCrLf &
                 "                    if (errorVars[""ExceptionType""] == ""System.UnauthorizedAccessException"") {" & vbCrLf &
