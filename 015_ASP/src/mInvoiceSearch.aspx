@@ -62,6 +62,10 @@
 	    function clearMessage() {
 	        $(messageDiv).html("");
 	    }
+
+	    function htmlEncode(value) {
+	        return String(value).replace(/&/g, "&amp;").replace(/</g, "&lt;").replace(/>/g, "&gt;").replace(/"/g, "&quot;").replace(/'/g, "&#39;");
+	    }
 	</script>
 
 	<script type="text/javascript">
@@ -128,11 +132,12 @@
 	                success: function (xml) {
 	                    $('#lstInvoicesResults').children().remove();
 	                    $(xml).find("Invoice").each(function () {
+	                        var invoiceAmount = "";
 	                        if ($(this).find("InvoiceAmount").text().length > 0) {
 	                            var invoiceAmount = parseFloat($(this).find("InvoiceAmount").text(), 10).toFixed(2);
 	                        }
-	                        var invoice = "<li DisplayName=" + $(this).find("DisplayName").text().replace(/\s+/g, "_") + ">";
-	                        invoice += "<a href=\"mInvoice.aspx?UserString=" + queryStringVars["UserString"] + "&invoiceID=" + $(this).find("InvoiceID").text() + "\" rel=\"external\">" + $(this).find("DisplayName").text();
+	                        var invoice = "<li DisplayName=\"" + htmlEncode($(this).find("DisplayName").text().replace(/\s+/g, "_")) + "\">";
+	                        invoice += "<a href=\"mInvoice.aspx?UserString=" + htmlEncode(queryStringVars["UserString"]) + "&invoiceID=" + htmlEncode($(this).find("InvoiceID").text()) + "\" rel=\"external\">" + htmlEncode($(this).find("DisplayName").text());
 	                        invoice += "<p><br/>";
 	                        invoice += "<em>ID:  </em>" + $(this).find("InvoiceID").text() + "<br/>";
 	                        invoice += "<em>Date:  </em>" + $(this).find("InvoiceDate").text() + "<br/>";

@@ -231,7 +231,7 @@
 
                         if ($('#lstProductItemsResults').children().length < 1) {
                             $('#hResults').text("Search Results: 0");
-                            $('#lstProductItemsResults').append('<li>No Products Found<li>');
+                            $('#lstProductItemsResults').append('<li>No Products Found</li>');
                         } else {
                             var count;
                             var maxRecords;

@@ -98,6 +98,10 @@ Namespace ASP
                 vbTab & "    function clearMessage() {" & vbCrLf &
                 vbTab & "        $(messageDiv).html("""");" & vbCrLf &
                 vbTab & "    }" & vbCrLf &
+                vbCrLf &
+                vbTab & "    function htmlEncode(value) {" & vbCrLf &
+                vbTab & "        return String(value).replace(/&/g, ""&amp;"").replace(/</g, ""&lt;"").replace(/>/g, ""&gt;"").replace(/""/g, ""&quot;"").replace(/'/g, ""&#39;"");" & vbCrLf &
+                vbTab & "    }" & vbCrLf &
                 vbTab & "</script>" & vbCrLf &
                 vbCrLf &
                 vbTab & "<script type=""text/javascript"">" & vbCrLf &
@@ -113,8 +117,8 @@ Namespace ASP
                 vbTab & "                var key;" & vbCrLf &
                 vbTab & "                var errorVars = [];" & vbCrLf &
                 vbTab & "                for (var i = 0; i < hashes.length; i++) {" & vbCrLf &
-                vbTab & "                    hash = hashes[i].split("":"");" & vbCrLf &
-                vbTab & "                    if (hash.count = 2) {" & vbCrLf &
+                vbTab & "                    hash = [hashes[i].substring(0, hashes[i].indexOf("":"")), hashes[i].substring(hashes[i].indexOf("":"") + 1)];" & vbCrLf &
+                vbTab & "                    if (hashes[i].indexOf("":"") > -1) {" & vbCrLf &
                 vbTab & "                        key = hash[0].replace(/""/g, """");" & vbCrLf &
                 vbTab & "                        errorVars.push(key);" & vbCrLf &
                 vbTab & "                        errorVars[key] = hash[1].replace(/""/g, """");" & vbCrLf &
@@ -164,11 +168,12 @@ Namespace ASP
                 vbTab & "                success: function (xml) {" & vbCrLf &
                 vbTab & "                    $('#lstQuotesResults').children().remove();" & vbCrLf &
                 vbTab & "                    $(xml).find(""Quote"").each(function () {" & vbCrLf &
+                vbTab & "                        var quoteAmount = """";" & vbCrLf &
                 vbTab & "                        if ($(this).find(""QuoteAmount"").text().length > 0) {" & vbCrLf &
                 vbTab & "                            var quoteAmount = parseFloat($(this).find(""QuoteAmount"").text(), 10).toFixed(2);" & vbCrLf &
                 vbTab & "                        }" & vbCrLf &
-                vbTab & "                        var quote = ""<li DisplayName="" + $(this).find(""DisplayName"").text().replace(/\s+/g, ""_"") + "">"";" & vbCrLf &
-                vbTab & "                        quote += ""<a href=\""mQuote.aspx?UserString="" + queryStringVars[""UserString""] + ""&quoteID="" + $(this).find(""QuoteID"").text() + ""\"" rel=\""external\"">"" + $(this).find(""DisplayName"").text();" & vbCrLf &
+                vbTab & "                        var quote = ""<li DisplayName=\"""" + htmlEncode($(this).find(""DisplayName"").text().replace(/\s+/g, ""_"")) + ""\"">"";" & vbCrLf &
+                vbTab & "                        quote += ""<a href=\""mQuote.aspx?UserString="" + htmlEncode(queryStringVars[""UserString""]) + ""&quoteID="" + htmlEncode($(this).find(""QuoteID"").text()) + ""\"" rel=\""external\"">"" + htmlEncode($(this).find(""DisplayName"").text());" & vbCrLf &
                 vbTab & "                        quote += ""<p><br/>"";" & vbCrLf &
                 vbTab & "                        quote += ""<em>ID:  </em>"" + $(this).find(""QuoteID"").text() + ""<br/>"";" & vbCrLf &
                 vbTab & "                        quote += ""<em>Date:  </em>"" + $(this).find(""QuoteDate"").text() + ""<br/>"";" & vbCrLf &
@@ -212,7 +217,7 @@ Namespace ASP
                 vbCrLf &
                 vbTab & "                    if ($('#lstQuotesResults').children().length < 1) {" & vbCrLf &
                 vbTab & "                        $('#hResults').text(""Search Results: 0"");" & vbCrLf &
-                vbTab & "                        $('#lstQuotesResults').append('<li>No Quotes<li>');" & vbCrLf &
+                vbTab & "                        $('#lstQuotesResults').append('<li>No Quotes</li>');" & vbCrLf &
                 vbTab & "                    } else {" & vbCrLf &
                 vbTab & "                        var count;" & vbCrLf &
                 vbTab & "                        var maxRecords;" & vbCrLf &

@@ -340,7 +340,7 @@
 
                         if ($('#lstGroupResults').children().length < 1) {
                             $('#hResults').text("Search Results: 0");
-                            $('#lstGroupResults').append('<li>No Groups<li>');
+                            $('#lstGroupResults').append('<li>No Groups</li>');
                         } else {
                             var count;
                             var maxRecords;

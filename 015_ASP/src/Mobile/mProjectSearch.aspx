@@ -256,7 +256,7 @@
 
                         if ($('#lstProjectResults').children().length < 1) {
                             $('#hResults').text("Search Results: 0");
-                            $('#lstProjectResults').append('<li>No Proj./Opp.<li>');
+                            $('#lstProjectResults').append('<li>No Proj./Opp.</li>');
                         } else {
                             var count;
                             var maxRecords;

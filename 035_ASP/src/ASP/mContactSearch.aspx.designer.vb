@@ -310,7 +310,7 @@ Namespace ASP
                 vbCrLf &
                 "                        if ($('#lstContactsResults').children().length < 1) {" & vbCrLf &
                 "                            $('#hResults').text(""Search Results: 0"");" & vbCrLf &
-                "                            $('#lstContactsResults').append('<li>No Contacts<li>');" & vbCrLf &
+                "                            $('#lstContactsResults').append('<li>No Contacts</li>');" & vbCrLf &
                 "                        } else {" & vbCrLf &
                 "                            var count;" & vbCrLf &
                 "                            var maxRecords;" & vbCrLf &

@@ -275,7 +275,7 @@ Public Class mobile_muserssearch_aspx
         html.Append(vbCrLf)
         html.Append("                        if ($('#lstUserResults').children().length < 1) {" & vbCrLf)
         html.Append("                            $('#hResults').text(""Search Results: 0"");" & vbCrLf)
-        html.Append("                            $('#lstUserResults').append('<li>No Records Found<li>');" & vbCrLf)
+        html.Append("                            $('#lstUserResults').append('<li>No Records Found</li>');" & vbCrLf)
         html.Append("                        } else {" & vbCrLf)
         html.Append("                            var count;" & vbCrLf)
         html.Append("                            var maxRecords;" & vbCrLf)

@@ -274,7 +274,7 @@
 
                         if ($('#lstContactsResults').children().length < 1) {
                             $('#hResults').text("Search Results: 0");
-                            $('#lstContactsResults').append('<li>No Contacts<li>');
+                            $('#lstContactsResults').append('<li>No Contacts</li>');
                         } else {
                             var count;
                             var maxRecords;
