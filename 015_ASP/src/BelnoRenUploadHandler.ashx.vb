@@ -56,8 +56,8 @@ Public Class SVDocUploadHandler
                 BelnoRenMod.GetCurRecordInfo(clsSystem, strModule, moduleID, curRecordInfo.strRecordType, curRecordInfo.strRecordID, curRecordInfo.strFileID, curRecordInfo.strApplicationType, String.Empty, String.Empty)
             End If
 
-            For Each strFileKey As String In context.Request.Files
-                Dim file As HttpPostedFile = context.Request.Files(strFileKey)
+            For intFileIndex As Integer = 0 To context.Request.Files.Count - 1
+                Dim file As HttpPostedFile = context.Request.Files(intFileIndex)
                 Dim t() As String
                 Dim strFileName As String = String.Empty
                 ' IE posts the full client path, so only the part after the last backslash is

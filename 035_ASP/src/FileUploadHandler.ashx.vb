@@ -42,8 +42,8 @@ Public Class FileUploadHandler
             dim contactID as integer = HttpUtility.UrlDecode(context.Request.Params("contactID"))
             dim Description as string = HttpUtility.UrlDecode(context.Request.Params("uploadDescription"))
 
-            For Each key As String In context.Request.Files
-                Dim hpf As HttpPostedFile = context.Request.Files(key)
+            For intFileIndex As Integer = 0 To context.Request.Files.Count - 1
+                Dim hpf As HttpPostedFile = context.Request.Files(intFileIndex)
                 
                 Dim fileName As String = String.Empty
                 Dim DirectoryTarget As String = String.Empty
