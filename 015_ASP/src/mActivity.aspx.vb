@@ -317,6 +317,7 @@ Partial Class Mobile_mActivity
 
         Catch ex As Exception
             ErrorLog.WriteEvent(ex.Source, ex.Message, ex.StackTrace, ex.GetBaseException.ToString, Nothing)
+            Throw New Exception("Failed to GetActivityDefaults.  " & ex.Message)
         End Try
 
         Return strReturn
@@ -660,7 +661,7 @@ Partial Class Mobile_mActivity
 
                     'load duration
                     tsDuration = dtmEndDate.Subtract(dtmStartDate)
-                    oSW.DefField("DurationTotal").Value = tsDuration.Minutes
+                    oSW.DefField("DurationTotal").Value = tsDuration.TotalMinutes
                     oSW.DefField("DurationDays").Value = tsDuration.Days
                     oSW.DefField("DurationHours").Value = tsDuration.Hours
                     oSW.DefField("DurationMinutes").Value = tsDuration.Minutes
@@ -781,7 +782,7 @@ Partial Class Mobile_mActivity
         Dim intCount As Integer
 
         If Not objSystem.objSecurity.ValroRix Then
-            sSQL = "SELECT Count(activityID) as recordCount FROM Results_Activities WHERE AssignedTo = '" & ResultsCommon.sqlEncode(assignedTo) & "' AND ActivityID = " & activityID.ToString
+            sSQL = "SELECT Count(activityID) as recordCount FROM Results_Activities WHERE Results_Activities.ActivityID = " & activityID.ToString & ActivityAccessFilter(objSystem)
             If objSystem.objCommonDB.OpenArraySet(sSQL, objArr) = True AndAlso objArr.IsEmptySet = False Then
                 intCount = CInt(objArr.DefField("recordCount").Value(-1))
                 If intCount <> 1 Then
@@ -1079,6 +1080,8 @@ Partial Class Mobile_mActivity
             Throw New UnauthorizedAccessException(strMessage)
         End If
 
+        CheckActivityAccess(objSystem, activityID)
+
         Dim strSQL As String
         Try
             Dim strLoginUserID As String = String.Empty
@@ -1086,7 +1089,7 @@ Partial Class Mobile_mActivity
             Dim strLoginIPAddress As String = String.Empty
             SecurityHTML.UnFormatUserString(userString, strLoginUserID, strLoginPassword, strLoginIPAddress)
 
-            strSQL = "UPDATE Results_Activities SET ContactID = " & contactID & ", UpdatedBy='" & ResultsCommon.sqlEncode(strLoginUserID) & "', UpdatedOn = '" & ResultsCommon.sqlEncode(strLoginIPAddress) & "' WHERE ActivityID = " & activityID
+            strSQL = "UPDATE Results_Activities SET ContactID = " & contactID & ", UpdatedBy='" & ResultsCommon.sqlEncode(strLoginUserID) & "', UpdatedOn = GETDATE() WHERE ActivityID = " & activityID
             objSystem.objCommonDB.ExecuteSQL(strSQL)
             If String.Equals(objSystem.Value("CFG_LogActivityUpdates"), "Y", StringComparison.InvariantCultureIgnoreCase) Then
                 Lib_SW_Results.WriteFieldChangeLogEntry(objSystem, 57, CStr(activityID), "Mobile - SetContact", "E"c, "", "")
@@ -1108,6 +1111,8 @@ Partial Class Mobile_mActivity
         If ResultsCommon.SetSysMobile(userString, objSystem, strMessage) = False Or objSystem.objSecurity Is Nothing Then
             Throw New UnauthorizedAccessException(strMessage)
         End If
+
+        CheckActivityAccess(objSystem, activityID)
 
         Try
             Dim strLoginUserID As String = String.Empty
@@ -1147,7 +1152,7 @@ Partial Class Mobile_mActivity
             If iActContactID = 0 Then
                 sb.Append(", ContactID=" & iAssContactID)
             End If
-            sb.Append(", UpdatedBy='" & ResultsCommon.sqlEncode(strLoginUserID) & "', UpdatedOn = '" & ResultsCommon.sqlEncode(strLoginIPAddress) & "' WHERE ActivityID = " & activityID)
+            sb.Append(", UpdatedBy='" & ResultsCommon.sqlEncode(strLoginUserID) & "', UpdatedOn = GETDATE() WHERE ActivityID = " & activityID)
             objSystem.objCommonDB.ExecuteSQL(sb.ToString)
             If String.Equals(objSystem.Value("CFG_LogActivityUpdates"), "Y", StringComparison.InvariantCultureIgnoreCase) Then
                 Lib_SW_Results.WriteFieldChangeLogEntry(objSystem, 57, CStr(activityID), "Mobile - SetAssociate", "E"c, "", "")
@@ -1169,6 +1174,8 @@ Partial Class Mobile_mActivity
         If ResultsCommon.SetSysMobile(userString, objSystem, strMessage) = False Or objSystem.objSecurity Is Nothing Then
             Throw New UnauthorizedAccessException(strMessage)
         End If
+
+        CheckActivityAccess(objSystem, activityID)
 
         Try
             Dim strLoginUserID As String = String.Empty
@@ -1224,7 +1231,7 @@ Partial Class Mobile_mActivity
             If iActAssociateID = 0 Then
                 sb.Append(", AssociateID=" & iOppAssociateID)
             End If
-            sb.Append(", UpdatedBy='" & ResultsCommon.sqlEncode(strLoginUserID) & "', UpdatedOn = '" & ResultsCommon.sqlEncode(strLoginIPAddress) & "' WHERE ActivityID = " & activityID)
+            sb.Append(", UpdatedBy='" & ResultsCommon.sqlEncode(strLoginUserID) & "', UpdatedOn = GETDATE() WHERE ActivityID = " & activityID)
             objSystem.objCommonDB.ExecuteSQL(sb.ToString)
             If String.Equals(objSystem.Value("CFG_LogActivityUpdates"), "Y", StringComparison.InvariantCultureIgnoreCase) Then
                 Lib_SW_Results.WriteFieldChangeLogEntry(objSystem, 57, CStr(activityID), "Mobile - SetProjOpp", "E"c, "", "")
@@ -1247,6 +1254,8 @@ Partial Class Mobile_mActivity
             Throw New UnauthorizedAccessException(strMessage)
         End If
 
+        CheckActivityAccess(objSystem, activityID)
+
         Dim strSQL As String
         Try
             salesRepID = System.Web.HttpUtility.UrlDecode(salesRepID).Trim()
@@ -1256,7 +1265,7 @@ Partial Class Mobile_mActivity
             Dim strLoginIPAddress As String = String.Empty
             SecurityHTML.UnFormatUserString(userString, strLoginUserID, strLoginPassword, strLoginIPAddress)
 
-            strSQL = "UPDATE Results_Activities SET AssignedTo = '" & ResultsCommon.sqlEncode(salesRepID) & "', UpdatedBy='" & ResultsCommon.sqlEncode(strLoginUserID) & "', UpdatedOn = '" & ResultsCommon.sqlEncode(strLoginIPAddress) & "' WHERE ActivityID = " & activityID
+            strSQL = "UPDATE Results_Activities SET AssignedTo = '" & ResultsCommon.sqlEncode(salesRepID) & "', UpdatedBy='" & ResultsCommon.sqlEncode(strLoginUserID) & "', UpdatedOn = GETDATE() WHERE ActivityID = " & activityID
             objSystem.objCommonDB.ExecuteSQL(strSQL)
             If String.Equals(objSystem.Value("CFG_LogActivityUpdates"), "Y", StringComparison.InvariantCultureIgnoreCase) Then
                 Lib_SW_Results.WriteFieldChangeLogEntry(objSystem, 57, CStr(activityID), "Mobile - SetSalesRep", "E"c, "", "")
@@ -1284,6 +1293,8 @@ Partial Class Mobile_mActivity
             If (blnIsReadOnly) Then
                 Throw New Exception("Read Only access is assigned")
             End If
+        Else
+            Throw New UnauthorizedAccessException("Invalid access")
         End If
 
         Try
@@ -1332,7 +1343,7 @@ Partial Class Mobile_mActivity
             Dim strLoginIPAddress As String = String.Empty
             SecurityHTML.UnFormatUserString(userString, strLoginUserID, strLoginPassword, strLoginIPAddress)
 
-            strSQL = "UPDATE Results_Documents SET Description = '" & ResultsCommon.sqlEncode(documentDesc) & "', UpdatedBy='" & ResultsCommon.sqlEncode(strLoginUserID) & "', UpdatedOn = '" & ResultsCommon.sqlEncode(strLoginIPAddress) & "' WHERE documentID = " & documentID
+            strSQL = "UPDATE Results_Documents SET Description = '" & ResultsCommon.sqlEncode(documentDesc) & "', UpdatedBy='" & ResultsCommon.sqlEncode(strLoginUserID) & "', UpdatedOn = GETDATE() WHERE documentID = " & documentID
             objSystem.objCommonDB.ExecuteSQL(strSQL)
 
             Return "File successfully updated."
@@ -2352,6 +2363,24 @@ Partial Class Mobile_mActivity
             ErrorLog.WriteEvent(ex.Source, ex.Message, ex.StackTrace, ex.GetBaseException.ToString, Nothing)
             Throw New Exception("Failed To generate email, " & ex.Message)
         End Try
+    End Function
+
+    Private Shared Sub CheckActivityAccess(ByVal objSystem As CommonSystem.clsSystem, ByVal activityID As Integer)
+        Dim objCheckArr As New CommonDBLayer.Arrayset
+        Dim strCheckSQL As String = "SELECT Count(ActivityID) as recordCount FROM Results_Activities WHERE Results_Activities.ActivityID = " & activityID & ActivityAccessFilter(objSystem)
+        If Not (objSystem.objCommonDB.OpenArraySet(strCheckSQL, objCheckArr) = True AndAlso objCheckArr.IsEmptySet = False AndAlso CInt(objCheckArr.DefField("recordCount").Value(-1)) = 1) Then
+            Throw New UnauthorizedAccessException("Invalid access")
+        End If
+    End Sub
+
+    Private Shared Function ActivityAccessFilter(ByVal objSystem As CommonSystem.clsSystem) As String
+        Dim strUser As String = ResultsCommon.sqlEncode(objSystem.objSecurity.UserID.ToString)
+        If String.Equals(objSystem.objSecurity.Portal, "InfoPortal") Then
+            Return String.Format(" AND Results_Activities.ContactID = {0} ", objSystem.objSecurity.UserNbr)
+        ElseIf objSystem.objSecurity.ValroRix Then
+            Return String.Format(" AND (Results_Activities.AssignedTo = '{0}' OR Results_Activities.Private <> 'Y') ", strUser)
+        End If
+        Return String.Format(" AND ((Results_Activities.AssignedTo is null or Results_Activities.AssignedTo = '' and Results_Activities.Private = 'N') OR Results_Activities.AssignedTo = '{0}' OR Results_Activities.UpdatedBy = '{0}' OR Results_Activities.AssignedTo in (SELECT UserID FROM SECUSERS WHERE EmployeeContactID = (SELECT EmployeeContactID FROM SECUSERS WHERE USERID = '{0}')) ) ", strUser)
     End Function
 
 End Class
