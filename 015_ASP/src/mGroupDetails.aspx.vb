@@ -306,7 +306,7 @@ Public Class Mobile_mGroupDetails
             remarks = HttpUtility.UrlDecode(remarks).Trim()
 
             If Not String.IsNullOrEmpty(categoryCode) Then
-                sqlSearch = "SELECT CategoryCode FROM Results_ContactCategories WHERE CategoryCode = '" & ResultsCommon.sqlEncode(categoryCode) & "'"
+                sqlSearch = "SELECT Code AS CategoryCode FROM Lookup_ContactCategoryCodes WHERE Code = '" & ResultsCommon.sqlEncode(categoryCode) & "'"
                 If Not objSystem.objCommonDB.OpenArraySet(sqlSearch, lookup) Then
                     Throw New DataException("Validation Data Access Error - SaveGroup")
                 Else
@@ -384,6 +384,12 @@ Public Class Mobile_mGroupDetails
             swObj.DefField("CategoryCode").Value = categoryCode
             swObj.DefField("ContactID").Value = contactID
             swObj.DefField("Remarks").Value = remarks
+            If Not String.IsNullOrEmpty(effectiveDate) Then
+                swObj.DefField("EffectiveDate").Value = tempDate
+            End If
+            If Not String.IsNullOrEmpty(expirationDate) Then
+                swObj.DefField("ExpirationDate").Value = tempDateEx
+            End If
             swObj.DefField("AddedOn").Value = Now
             swObj.DefField("AddedBy").Value = objSystem.objSecurity.ProperUserID
             swObj.DefField("UpdatedOn").Value = Now
@@ -437,8 +443,8 @@ Public Class Mobile_mGroupDetails
                         SqlCmd = "UPDATE Results_ContactCategories SET " & _
                         " ContactID = '" & contactID.ToString & _
                         "', CategoryCode = '" & categoryCode & _
-                        "', Effective = '" & effective & _
-                        "', Expire = '" & expire & _
+                        "', EffectiveDate = '" & effective & _
+                        "', ExpirationDate = '" & expire & _
                         "', remarks = '" & remarks & _
                         "', UpdatedBy = '" & addedBy & _
                         "', UpdatedOn = '" & addedOn & _
@@ -448,7 +454,7 @@ Public Class Mobile_mGroupDetails
                         SqlCmd = "UPDATE Results_ContactCategories SET " & _
                         " ContactID = '" & contactID.ToString & _
                         "', CategoryCode = '" & categoryCode & _
-                        "', Effective = '" & effective & _
+                        "', EffectiveDate = '" & effective & _
                         "', remarks = '" & remarks & _
                         "', UpdatedBy = '" & addedBy & _
                         "', UpdatedOn = '" & addedOn & _
@@ -459,7 +465,7 @@ Public Class Mobile_mGroupDetails
                         SqlCmd = "UPDATE Results_ContactCategories SET " & _
                         " ContactID = '" & contactID.ToString & _
                         "', CategoryCode = '" & categoryCode & _
-                        "', Expire = '" & expire & _
+                        "', ExpirationDate = '" & expire & _
                         "', remarks = '" & remarks & _
                         "', UpdatedBy = '" & addedBy & _
                         "', UpdatedOn = '" & addedOn & _
@@ -481,13 +487,13 @@ Public Class Mobile_mGroupDetails
                 'Ajoute new Item
                 If Not effective = "" Then
                     If Not expire = "" Then
-                        SqlCmd = "Insert Into Results_ContactCategories (ContactID, CategoryCode, Effective, Expire, Remarks, AddedBy, AddedOn, UpdatedBy, UpdatedOn) VALUES ('" & contactID.ToString & "','" & categoryCode & "','" & effective & "','" & expire & "','" & remarks & "','" & addedBy & "','" & addedOn & "','" & addedBy & "','" & addedOn & "')"
+                        SqlCmd = "Insert Into Results_ContactCategories (ContactID, CategoryCode, EffectiveDate, ExpirationDate, Remarks, AddedBy, AddedOn, UpdatedBy, UpdatedOn) VALUES ('" & contactID.ToString & "','" & categoryCode & "','" & effective & "','" & expire & "','" & remarks & "','" & addedBy & "','" & addedOn & "','" & addedBy & "','" & addedOn & "')"
                     Else
-                        SqlCmd = "Insert Into Results_ContactCategories (ContactID, CategoryCode, Effective, Remarks, AddedBy, AddedOn, UpdatedBy, UpdatedOn) VALUES ('" & contactID.ToString & "','" & categoryCode & "','" & effective & "','" & remarks & "','" & addedBy & "','" & addedOn & "','" & addedBy & "','" & addedOn & "')"
+                        SqlCmd = "Insert Into Results_ContactCategories (ContactID, CategoryCode, EffectiveDate, Remarks, AddedBy, AddedOn, UpdatedBy, UpdatedOn) VALUES ('" & contactID.ToString & "','" & categoryCode & "','" & effective & "','" & remarks & "','" & addedBy & "','" & addedOn & "','" & addedBy & "','" & addedOn & "')"
                     End If
                 Else
                     If Not expire = "" Then
-                        SqlCmd = "Insert Into Results_ContactCategories (ContactID, CategoryCode, Expire, Remarks, AddedBy, AddedOn, UpdatedBy, UpdatedOn) VALUES ('" & contactID.ToString & "','" & categoryCode & "','" & expire & "','" & remarks & "','" & addedBy & "','" & addedOn & "','" & addedBy & "','" & addedOn & "')"
+                        SqlCmd = "Insert Into Results_ContactCategories (ContactID, CategoryCode, ExpirationDate, Remarks, AddedBy, AddedOn, UpdatedBy, UpdatedOn) VALUES ('" & contactID.ToString & "','" & categoryCode & "','" & expire & "','" & remarks & "','" & addedBy & "','" & addedOn & "','" & addedBy & "','" & addedOn & "')"
                     Else
                         SqlCmd = "Insert Into Results_ContactCategories (ContactID, CategoryCode, Remarks, AddedBy, AddedOn, UpdatedBy, UpdatedOn) VALUES ('" & contactID.ToString & "','" & categoryCode & "','" & remarks & "','" & addedBy & "','" & addedOn & "','" & addedBy & "','" & addedOn & "')"
                     End If

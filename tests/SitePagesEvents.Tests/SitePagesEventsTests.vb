@@ -245,11 +245,12 @@ Public Class SitePagesEventsTests
         Assert.Contains("Group successfully updated.", Group("UpdateGroup", ",""effectiveDate"":""02/01/2026"",""expirationDate"":""12/31/2026"",""remarks"":""new"""))
         Assert.Equal(Of Object)("new 2026-12-31", Scalar("SELECT CONCAT(Remarks, ' ', DATE(ExpirationDate)) FROM Results_ContactCategories WHERE CategoryID = 5"))
         Assert.Contains("Invalid Expiration Date - it must be greater than the Effective Date.", Group("UpdateGroup", ",""effectiveDate"":""02/01/2026"",""expirationDate"":""01/01/2026"",""remarks"":""x"""))
-        ' AddGroup takes a group code that is already in use.
+        ' AddGroup takes a code of the group codes, also one that no contact has yet, with its effective date.
+        Sql("DELETE FROM Lookup_ContactCategoryCodes WHERE Code = 'GOLD'", "INSERT INTO Lookup_ContactCategoryCodes (Code, Description) VALUES ('GOLD', 'Gold members')")
         Dim Add = Function(code As String) [Call](client, "Mobile/mGroupDetails.aspx/AddGroup", "{""userString"":""" & us & """,""contactID"":22,""categoryCode"":""" & code &
             """,""effectiveDate"":""02/01/2026"",""expirationDate"":"""",""remarks"":""added""}")
-        Dim id = Regex.Match(Add("VIP"), """d"":""(\d+)""").Groups(1).Value
-        Assert.Equal(Of Object)("VIP added", Scalar("SELECT CONCAT(CategoryCode, ' ', Remarks) FROM Results_ContactCategories WHERE ContactID = 22 AND CategoryID = " & id))
+        Dim id = Regex.Match(Add("GOLD"), """d"":""(\d+)""").Groups(1).Value
+        Assert.Equal(Of Object)("GOLD added 2026-02-01", Scalar("SELECT CONCAT(CategoryCode, ' ', Remarks, ' ', DATE(EffectiveDate)) FROM Results_ContactCategories WHERE ContactID = 22 AND CategoryID = " & id))
         Assert.Contains("Invalid Group", Add("NOPE"))
         Assert.Contains("""d"":true", Group("DeleteGroup", ""))
         Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Results_ContactCategories WHERE CategoryID = 5")))
