@@ -458,7 +458,7 @@ Public Class Mobile_mInvoice
             Dim strSystemID As String = String.Empty
             UnFormatUserString(userString, strUserID, strSecurityKey, strSystemID)
 
-            Dim strSQL As String = "UPDATE Results_Orders SET BillToAssociateID = " & associateID & ", UpdatedBy='" & sqlEncode(strUserID) & "', UpdatedOn = '" & sqlEncode(strSystemID) & "' WHERE invoiceID = " & invoiceID
+            Dim strSQL As String = "UPDATE Results_Orders SET BillToAssociateID = " & associateID & ", UpdatedBy='" & sqlEncode(strUserID) & "', UpdatedOn = GETDATE() WHERE invoiceID = " & invoiceID
 
             sys.objCommonDB.ExecuteSQL(strSQL)
 
@@ -487,7 +487,7 @@ Public Class Mobile_mInvoice
             Dim strSystemID As String = String.Empty
             UnFormatUserString(userString, strUserID, strSecurityKey, strSystemID)
 
-            Dim strSQL As String = "UPDATE Results_Orders SET ShipToAssociateID = " & associateID & ", UpdatedBy='" & sqlEncode(strUserID) & "', UpdatedOn = '" & sqlEncode(strSystemID) & "' WHERE invoiceID = " & invoiceID
+            Dim strSQL As String = "UPDATE Results_Orders SET ShipToAssociateID = " & associateID & ", UpdatedBy='" & sqlEncode(strUserID) & "', UpdatedOn = GETDATE() WHERE invoiceID = " & invoiceID
 
             sys.objCommonDB.ExecuteSQL(strSQL)
 
@@ -516,7 +516,7 @@ Public Class Mobile_mInvoice
             Dim strSystemID As String = String.Empty
             UnFormatUserString(userString, strUserID, strSecurityKey, strSystemID)
 
-            Dim strSQL As String = "UPDATE Results_Orders SET CategoryCode = (SELECT code FROM Results_Projects WHERE ProjectID = " & projectID & "), UpdatedBy='" & sqlEncode(strUserID) & "', UpdatedOn = '" & sqlEncode(strSystemID) & "' WHERE invoiceID = " & invoiceID
+            Dim strSQL As String = "UPDATE Results_Orders SET CategoryCode = (SELECT code FROM Results_Projects WHERE ProjectID = " & projectID & "), UpdatedBy='" & sqlEncode(strUserID) & "', UpdatedOn = GETDATE() WHERE invoiceID = " & invoiceID
 
             sys.objCommonDB.ExecuteSQL(strSQL)
 
@@ -548,7 +548,7 @@ Public Class Mobile_mInvoice
             Dim strSystemID As String = String.Empty
             UnFormatUserString(userString, strUserID, strSecurityKey, strSystemID)
 
-            Dim strSQL As String = "UPDATE Results_Orders SET SalesRep = '" & salesRepID & "', UpdatedBy='" & sqlEncode(strUserID) & "', UpdatedOn = '" & sqlEncode(strSystemID) & "' WHERE invoiceID = " & invoiceID
+            Dim strSQL As String = "UPDATE Results_Orders SET SalesRep = '" & salesRepID & "', UpdatedBy='" & sqlEncode(strUserID) & "', UpdatedOn = GETDATE() WHERE invoiceID = " & invoiceID
 
             sys.objCommonDB.ExecuteSQL(strSQL)
 
@@ -610,6 +610,8 @@ Public Class Mobile_mInvoice
             If blnReadOnly Then
                 Throw New Exception("Read Only access is assigned")
             End If
+        Else
+            Throw New UnauthorizedAccessException("Access denied")
         End If
 
 
@@ -663,7 +665,7 @@ Public Class Mobile_mInvoice
             Dim strSystemID As String = String.Empty
             UnFormatUserString(userString, strUserID, strSecurityKey, strSystemID)
 
-            Dim strSQL As String = "UPDATE Results_Documents SET Description = '" & sqlEncode(documentDesc) & "', UpdatedBy='" & sqlEncode(strUserID) & "', UpdatedOn = '" & sqlEncode(strSystemID) & "' WHERE documentID = " & documentID
+            Dim strSQL As String = "UPDATE Results_Documents SET Description = '" & sqlEncode(documentDesc) & "', UpdatedBy='" & sqlEncode(strUserID) & "', UpdatedOn = GETDATE() WHERE documentID = " & documentID
 
             sys.objCommonDB.ExecuteSQL(strSQL)
 

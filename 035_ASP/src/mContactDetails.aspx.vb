@@ -315,7 +315,7 @@ Partial Class Mobile_mContactDetails
             Dim sPrimaryGroup As String = String.Empty
             SecurityHTML.UnFormatUserString(userString, sProperUserId, sUserId, sPrimaryGroup)
 
-            Dim sSQL As String = "UPDATE Results_Contacts SET AssignedTo = '" & ResultsCommon.sqlEncode(salesRepID) & "', UpdatedBy='" & ResultsCommon.sqlEncode(sProperUserId) & "', UpdatedOn = '" & ResultsCommon.sqlEncode(sPrimaryGroup) & "' WHERE ContactID = " & contactID
+            Dim sSQL As String = "UPDATE Results_Contacts SET AssignedTo = '" & ResultsCommon.sqlEncode(salesRepID) & "', UpdatedBy='" & ResultsCommon.sqlEncode(sProperUserId) & "', UpdatedOn = GETDATE() WHERE ContactID = " & contactID
             objSystem.objCommonDB.ExecuteSQL(sSQL)
             Return contactID
 
@@ -343,7 +343,7 @@ Partial Class Mobile_mContactDetails
             Dim sPrimaryGroup As String = String.Empty
             SecurityHTML.UnFormatUserString(userString, sProperUserId, sUserId, sPrimaryGroup)
 
-            Dim sSQL As String = "UPDATE Results_Contacts SET ContactSalesRep = '" & ResultsCommon.sqlEncode(salesRepID) & "', UpdatedBy='" & ResultsCommon.sqlEncode(sProperUserId) & "', UpdatedOn = '" & ResultsCommon.sqlEncode(sPrimaryGroup) & "' WHERE ContactID = " & contactID
+            Dim sSQL As String = "UPDATE Results_Contacts SET ContactSalesRep = '" & ResultsCommon.sqlEncode(salesRepID) & "', UpdatedBy='" & ResultsCommon.sqlEncode(sProperUserId) & "', UpdatedOn = GETDATE() WHERE ContactID = " & contactID
             objSystem.objCommonDB.ExecuteSQL(sSQL)
             Return contactID
 

@@ -606,7 +606,7 @@ Partial Class Mobile_mQuote
             Dim strUpdatePassword As String = String.Empty
             Dim strErrMessage As String = String.Empty
             SecurityHTML.UnFormatUserString(userString, strUpdateUserID, strUpdatePassword, strErrMessage)
-            strSQL = "UPDATE Results_Quotes SET BillToAssociateID = " & associateID & ", UpdatedBy='" & ResultsCommon.sqlEncode(strUpdateUserID) & "', UpdatedOn = '" & ResultsCommon.sqlEncode(strErrMessage) & "' WHERE quoteID = " & quoteID
+            strSQL = "UPDATE Results_Quotes SET BillToAssociateID = " & associateID & ", UpdatedBy='" & ResultsCommon.sqlEncode(strUpdateUserID) & "', UpdatedOn = GETDATE() WHERE quoteID = " & quoteID
             objSystem.objCommonDB.ExecuteSQL(strSQL)
             Return quoteID
 
@@ -632,7 +632,7 @@ Partial Class Mobile_mQuote
             Dim strUpdatePassword As String = String.Empty
             Dim strErrMessage As String = String.Empty
             SecurityHTML.UnFormatUserString(userString, strUpdateUserID, strUpdatePassword, strErrMessage)
-            strSQL = "UPDATE Results_Quotes SET ShipToAssociateID = " & associateID & ", UpdatedBy='" & ResultsCommon.sqlEncode(strUpdateUserID) & "', UpdatedOn = '" & ResultsCommon.sqlEncode(strErrMessage) & "' WHERE quoteID = " & quoteID
+            strSQL = "UPDATE Results_Quotes SET ShipToAssociateID = " & associateID & ", UpdatedBy='" & ResultsCommon.sqlEncode(strUpdateUserID) & "', UpdatedOn = GETDATE() WHERE quoteID = " & quoteID
             objSystem.objCommonDB.ExecuteSQL(strSQL)
             Return quoteID
 
@@ -658,7 +658,7 @@ Partial Class Mobile_mQuote
             Dim strUpdatePassword As String = String.Empty
             Dim strErrMessage As String = String.Empty
             SecurityHTML.UnFormatUserString(userString, strUpdateUserID, strUpdatePassword, strErrMessage)
-            strSQL = "UPDATE Results_Quotes SET CategoryCode = (SELECT code FROM Results_Projects WHERE ProjectID = " & projectID & "), UpdatedBy='" & ResultsCommon.sqlEncode(strUpdateUserID) & "', UpdatedOn = '" & ResultsCommon.sqlEncode(strErrMessage) & "' WHERE quoteID = " & quoteID
+            strSQL = "UPDATE Results_Quotes SET CategoryCode = (SELECT code FROM Results_Projects WHERE ProjectID = " & projectID & "), UpdatedBy='" & ResultsCommon.sqlEncode(strUpdateUserID) & "', UpdatedOn = GETDATE() WHERE quoteID = " & quoteID
             objSystem.objCommonDB.ExecuteSQL(strSQL)
             Return quoteID
 
@@ -686,7 +686,7 @@ Partial Class Mobile_mQuote
             Dim strUpdatePassword As String = String.Empty
             Dim strErrMessage As String = String.Empty
             SecurityHTML.UnFormatUserString(userString, strUpdateUserID, strUpdatePassword, strErrMessage)
-            strSQL = "UPDATE Results_Quotes SET SalesRep = '" & salesRepID & "', UpdatedBy='" & ResultsCommon.sqlEncode(strUpdateUserID) & "', UpdatedOn = '" & ResultsCommon.sqlEncode(strErrMessage) & "' WHERE quoteID = " & quoteID
+            strSQL = "UPDATE Results_Quotes SET SalesRep = '" & salesRepID & "', UpdatedBy='" & ResultsCommon.sqlEncode(strUpdateUserID) & "', UpdatedOn = GETDATE() WHERE quoteID = " & quoteID
             objSystem.objCommonDB.ExecuteSQL(strSQL)
             Return quoteID
 
@@ -795,7 +795,7 @@ Partial Class Mobile_mQuote
             Dim strUpdatePassword As String = String.Empty
             Dim strErrMessage As String = String.Empty
             SecurityHTML.UnFormatUserString(userString, strUpdateUserID, strUpdatePassword, strErrMessage)
-            strSQL = "UPDATE Results_Documents SET Description = '" & ResultsCommon.sqlEncode(documentDesc) & "', UpdatedBy='" & ResultsCommon.sqlEncode(strUpdateUserID) & "', UpdatedOn = '" & ResultsCommon.sqlEncode(strErrMessage) & "' WHERE documentID = " & documentID
+            strSQL = "UPDATE Results_Documents SET Description = '" & ResultsCommon.sqlEncode(documentDesc) & "', UpdatedBy='" & ResultsCommon.sqlEncode(strUpdateUserID) & "', UpdatedOn = GETDATE() WHERE documentID = " & documentID
             objSystem.objCommonDB.ExecuteSQL(strSQL)
             Return True
 
