@@ -52,7 +52,7 @@ Public Class Mobile_mInvoiceSearch
             ' LEFT JOINs keep orders that have no matching contact or associate row; those columns
             ' come back null.
             Dim fromStr As String = " FROM Results_Orders LEFT JOIN  Results_Contacts  ON  Results_Orders.ContactID =  Results_Contacts.ContactID "
-            fromStr = fromStr + " LEFT OUTER JOIN Results_ContactAssociates ON  Results_Orders.ShipToAssociateID =  Results_ContactAssociates.AssociateID "
+            fromStr = fromStr + " LEFT OUTER JOIN Results_ContactAssociates ON  Results_Orders.BillToAssociateID =  Results_ContactAssociates.AssociateID "
             Dim orderStr As String = " ORDER BY Results_Contacts.DisplayName, Results_Orders.InvoiceDate DESC "
             Dim restrictionStr As String = String.Empty
             ' "1=1" lets every optional filter be appended with a leading AND.
