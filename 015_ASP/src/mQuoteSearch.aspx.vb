@@ -97,7 +97,7 @@ Public Class Mobile_mQuoteSearch
 
             If Not String.IsNullOrEmpty(quoteID) Then
                 'validated as numeric at the start
-                strWhereDef &= " And QuoteID = " & quoteID
+                strWhereDef &= " And Results_Quotes.QuoteID = " & quoteID
             End If
 
             If Not String.IsNullOrEmpty(contactID) Then
@@ -126,14 +126,13 @@ Public Class Mobile_mQuoteSearch
             ' Limits the search to quotes the user added or is a resource on. A null Effective or
             ' Expire leaves that side of the period open.
             If clsSystem.objSecurity.WAM AndAlso Not clsSystem.objSecurity.ValroRix Then
-                strQuery &= " LEFT OUTER JOIN Results_QuoteResources on Results_Quotes.QuoteID = Results_QuoteResources.QuoteID "
 
                 Dim strUserString As String = String.Empty
                 Dim strGroupString As String = String.Empty
                 Dim StrAuthenString As String = String.Empty
                 ' Only the user part of the user string is used here.
                 SecurityHTML.UnFormatUserString(userString, strUserString, strGroupString, StrAuthenString)
-                strWhereDef &= " And (Results_Quotes.AddedBy = '" & ResultsCommon.sqlEncode(Trim(strUserString)) & "' OR (Results_QuoteResources.UserID = '" & ResultsCommon.sqlEncode(Trim(strUserString)) & "' AND (Results_QuoteResources.Effective is null OR Results_QuoteResources.Effective <= GETDATE()) AND (Results_QuoteResources.Expire is null OR Results_QuoteResources.Expire >= GETDATE())))"
+                strWhereDef &= " And (Results_Quotes.AddedBy = '" & ResultsCommon.sqlEncode(Trim(strUserString)) & "' OR EXISTS (SELECT 1 FROM Results_QuoteResources WHERE Results_QuoteResources.QuoteID = Results_Quotes.QuoteID AND Results_QuoteResources.UserID = '" & ResultsCommon.sqlEncode(Trim(strUserString)) & "' AND (Results_QuoteResources.Effective is null OR Results_QuoteResources.Effective <= GETDATE()) AND (Results_QuoteResources.Expire is null OR Results_QuoteResources.Expire >= GETDATE())))"
             End If
 
             'there's a limit to the number of records loaded into the list
