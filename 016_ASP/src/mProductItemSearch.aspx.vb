@@ -88,8 +88,9 @@ Partial Public Class Mobile_mProductItemSearch
 			Dim sSQL1 As New StringBuilder
 			' This uses the same FROM and WHERE as the listing, so Count is the total before the
 			' TOP cap; with 120 matches and a cap of 50 the page shows "50 of 120".
-			sSQL1.Append("SELECT Count(*) as recordCount")
+			sSQL1.Append("SELECT Count(*) as recordCount FROM (SELECT DISTINCT ProductCode, ProductCategory, ProductDescription")
 			sSQL1.Append(sResourceString.ToString)
+			sSQL1.Append(") AS DistinctProducts")
 
 			' Get the recordCount
 			rs = New Arrayset
