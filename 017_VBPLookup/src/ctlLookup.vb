@@ -609,7 +609,7 @@ SQLError:
     Public ReadOnly Property Text() As String
         Get
             ' Returns the bound value as text, not the text shown in the box.
-            Text = Me.Value.ToString
+            Text = Convert.ToString(Me.Value)
         End Get
     End Property
     Public Property Enabled() As Boolean
@@ -653,10 +653,10 @@ SQLError:
             dblField.ContextMenuStrip = value
         End Set
     End Property
+    Private ToolTipControl As New System.Windows.Forms.ToolTip
     Public Property ToolTip() As String
 
         Get
-            Dim ToolTipControl As New System.Windows.Forms.ToolTip
             ToolTip = ""
 
             Select Case intCtlType
@@ -669,7 +669,6 @@ SQLError:
             End Select
         End Get
         Set(ByVal Value As String)
-            Dim ToolTipControl As New System.Windows.Forms.ToolTip
             ToolTipControl.SetToolTip(cboField, Value)
             ToolTipControl.SetToolTip(txtField, Value)
             ToolTipControl.SetToolTip(dblField, Value)
@@ -961,6 +960,7 @@ SQLError:
                 RaiseEvent DropDownChange(UniqueID)
             End If
         End With
+        frmTime.Dispose()
     End Sub
 
     Private Sub cmdElipse_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmdElipse.KeyDown
@@ -1002,6 +1002,7 @@ SQLError:
                 RaiseEvent DropDownChange(UniqueID)
             End If
         End With
+        frmTreeBrowse.Dispose()
     End Sub
 
     Private Sub cmdTree_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmdTree.KeyDown
@@ -1020,7 +1021,7 @@ SQLError:
         RaiseEvent DblClick(UniqueID)
     End Sub
 
-    Private Sub dblField_GotFocus(ByVal UniqueID As Object) Handles dblField.GotFocus
+    Private Sub dblField_GotFocus(ByVal v_blnUniqueID As Object) Handles dblField.GotFocus
         RaiseEvent GotFocus(UniqueID)
     End Sub
 
@@ -1069,7 +1070,7 @@ SQLError:
         RaiseEvent DblClick(UniqueID)
     End Sub
 
-    Private Sub txtField_GotFocus(ByVal UniqueID As Object) Handles txtField.GotFocus
+    Private Sub txtField_GotFocus(ByVal v_blnUniqueID As Object) Handles txtField.GotFocus
         RaiseEvent GotFocus(UniqueID)
     End Sub
 
@@ -1124,6 +1125,7 @@ SQLError:
     End Sub
 
     Private Sub ctlLookup_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        ToolTipControl.Dispose()
 
 
     End Sub
