@@ -107,7 +107,7 @@ Public Class frmSearch
         Dim bolValid As Boolean
 
 
-        strWildCard = "%"
+        strWildCard = WildCard
 
         strFilter = ""
         For intListCtr = 0 To UBound(arrSearch)
@@ -367,7 +367,7 @@ Public Class frmSearch
             ' SubItems.Count includes the item's own text at index 0, so the description starts at
             ' sub-item 1. Example: sub-items "Red" and "Active" give "Red, Active".
             intRefs = intItem.SubItems.Count
-            If intRefs > 0 Then
+            If intRefs > 1 Then
                 For intSubItems = 1 To (intRefs - 1)
                     SelectedDesc = SelectedDesc & intItem.SubItems(intSubItems).Text & ", "
                 Next intSubItems
@@ -570,9 +570,9 @@ Public Class frmSearch
             ' Add the Column name and sort direction of each sort column
             strOrderBy = "ORDER BY "
             For varCtr = 0 To varRowCount
-                ' A sort field is skipped when its name already occurs anywhere in the clause
-                ' text.
-                If InStr(strOrderBy, arrSort(pSORTFIELDNAME, varCtr)) = 0 Then
+                ' A sort field is skipped when its name already occurs as a whole entry in the
+                ' clause.
+                If InStr(", " & Mid(strOrderBy, 10), ", " & arrSort(pSORTFIELDNAME, varCtr) & " ") = 0 Then
                     strOrderBy = strOrderBy & arrSort(pSORTFIELDNAME, varCtr) & " " & arrSort(pSORTORDER, varCtr) & ", "
                 End If
             Next varCtr

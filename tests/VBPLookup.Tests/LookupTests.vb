@@ -104,6 +104,22 @@ Public Class LookupTests
     End Sub
 
     <Fact>
+    Public Sub SearchOverOneColumnSelectsTheChosenRow()
+        Dim db = Rows(17, "R", "Warm", "O", "Orange")
+        Dim one = New Object(0, 14) {}
+        Dim code As Object() = {"Code", 40, "Code", "C", "N", "Y", "N", Nothing, "Y", "", "N", "", Nothing, Nothing, "N"}
+        For i As Integer = 0 To 14 : one(0, i) = code(i) : Next
+        Dim f = New frmSearch With {.objCommonDB = db, .MaxRows = 100, .arrDefinitions = one, .WhereClause = "WHERE Tab_LinkID = 17 ", .TableName = "RefUDFCombo"}
+        Using f
+            f.Show()
+            Inner(Of ListView)(f, "grdReference").Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "O").Selected = True
+            Inner(Of Button)(f, "cmdSelect").PerformClick()
+            Assert.Equal("O", f.SelectedText)
+            Assert.Equal("", f.SelectedDesc)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TreeButtonOpensTheTreeAndSetsTheChosenChild()
         Dim db = Rows(17, "R", "Warm", "O", "Warm", "B", "Cool")
         Dim l = Lookup(db, 17, 200)
