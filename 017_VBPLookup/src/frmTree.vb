@@ -303,10 +303,10 @@ Public Class frmTree
         End If
 
         If Len(strSort) > 0 Then
-            strQuerySQL = "SELECT " & strSelect & " FROM " & TableName & " " & strTemp & " ORDER BY " & strSort
+            strQuerySQL = "SELECT " & strSelect & " FROM " & TableName & " " & strTemp & " ORDER BY " & strFirstSort & IIf(strFirstSort <> "", ", ", "") & strSort
         Else
             ' With no bind column, rows sort by the first definition's column.
-            strQuerySQL = "SELECT " & strSelect & " FROM " & TableName & " " & strTemp & " ORDER BY " & arrDefinitions(0, pDEFCNAME)
+            strQuerySQL = "SELECT " & strSelect & " FROM " & TableName & " " & strTemp & " ORDER BY " & strFirstSort & IIf(strFirstSort <> "", ", ", "") & arrDefinitions(0, pDEFCNAME)
         End If
 
         If objCommonDB.OpenArraySet(strQuerySQL, arrTemp) Then
