@@ -148,7 +148,7 @@
 				<tr class="whoImage">
 					<td class="whoImage" align="center" >
 						&nbsp;<asp:Image ID="imgEventSelect" runat="server"
-							Height="70px" ImageUrl="'~/Events/Images/Select.GIF" 
+							Height="70px" ImageUrl="~/Events/Images/Select.GIF" 
 							Width="345px" CssClass="whoImage" ImageAlign="Middle" />  
 					</td>
 				</tr>

@@ -264,7 +264,7 @@ Public Class events_events_who_aspx
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "imgEventSelect"
         ctrl.Height = New Unit(70.0R, UnitType.Pixel)
-        ctrl.ImageUrl = "'~/Events/Images/Select.GIF"
+        ctrl.ImageUrl = "~/Events/Images/Select.GIF"
         ctrl.Width = New Unit(345.0R, UnitType.Pixel)
         ctrl.CssClass = "whoImage"
         ctrl.ImageAlign = ImageAlign.Middle
