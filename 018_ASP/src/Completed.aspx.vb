@@ -38,6 +38,7 @@ Partial Class Events_Events_Completed
             End If
             If Session("State") <> "InvCreate" Then
                 Session("State") = "InvCreate"
+                LoadMyControls()
                 If m_strSendNotificationEMailsTo <> "" Then
                     SendMailConfirmation(m_strSendNotificationEMailsTo)
                 End If
@@ -45,7 +46,6 @@ Partial Class Events_Events_Completed
                 If strG1Email <> "" Then
                     SendMailConfirmation(strG1Email)
                 End If
-                LoadMyControls()
             End If
             If EVENT_WELCOME <> "" Then
                 lblWelcome.Text = EVENT_WELCOME
@@ -59,6 +59,11 @@ Partial Class Events_Events_Completed
     End Sub
 
     Protected Sub CmdGo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdGo.Click
+        If sys Is Nothing Then
+            sys = New CommonSystem.clsSystem
+            InitializeCommonDB()
+            SetStyleSheetAndImage()
+        End If
         Dim strLandURL As String = m_strLandingURL
         Response.Redirect(strLandURL)
     End Sub
@@ -139,7 +144,7 @@ Partial Class Events_Events_Completed
             End With
 
             If strCSSFileName <> "" Then
-                If InStr(strCSSFileName, "\") = 0 Then   'in a logic sense (so far) it's UNC <> vbnullstring, but does not contain a / or \?
+                If InStr(strCSSFileName, "\") = 0 And InStr(strCSSFileName, "/") = 0 Then   'in a logic sense (so far) it's UNC <> vbnullstring, but does not contain a / or \?
                     strCSSFileName = "../Events/StyleSheets/" & strCSSFileName
                 End If
             End If
@@ -234,7 +239,7 @@ Partial Class Events_Events_Completed
 
 CannotadCont:
         MesgBox("Unable to executel SQL: " & Err.Description)
-        Exit Function
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Function
     Public Function GuestDataFromList(ByVal strControlID As String, ByVal lstGuest As SortedList, ByVal strStart As String) As String
         Dim strTemp As String
@@ -312,7 +317,7 @@ CannotadCont:
         Exit Function
 CannotadCont:
         MesgBox("CrAssoc Unable to executel SQL: " & Err.Description)
-        Resume Next
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Function
     Public Function CreateInvoiceHeader(ByVal ContactID As Integer) As Integer
 
@@ -342,7 +347,7 @@ CannotadCont:
 
 CannotAddOrder:
         MesgBox("CIH SQL Error " & Err.Description & vbCrLf & strInsertSQL)
-        Resume Next
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Function
     Public Sub CreateInvoiceDetailsForAGuest(v_intGuestNo As Integer, v_intInvoiceID As Integer, v_intContactID As Integer, ByRef theSequence As Integer)
         ' purpose: store each product on the one invoice
@@ -433,7 +438,7 @@ CannotAddOrder:
 
 CannotAddOrder:
         MesgBox("CID SQL Error " & Err.Description & vbCrLf & strInsertSQL)
-        Resume Next
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Sub
     Public Sub UpdatePaymentRecord(v_intPaymentID As Integer, v_intContactID As Integer, v_intInvoiceID As Integer)
         Dim v_strSQL As String
@@ -479,7 +484,12 @@ CannotAddOrder:
         m_MyMailMessage.Body = strBodyText
         m_MyMailMessage.IsBodyHtml = True
 
-        m_MySMTPClient.Send(m_MyMailMessage)
+        Try
+            m_MySMTPClient.Send(m_MyMailMessage)
+        Finally
+            m_MyMailMessage.Dispose()
+            m_MySMTPClient.Dispose()
+        End Try
     End Sub
     Public Function GetGuest1EmailAddr() As String
         Dim strA As String

@@ -118,9 +118,9 @@ Partial Public Class Events_Events_Login
 
             If strCSSName <> "" Then
                 ' A bare name is taken as a file in the event stylesheet folder. For example
-                ' "blue.css" becomes "../Events/StyleSheets/blue.css". A name holding a backslash
+                ' "blue.css" becomes "../Events/StyleSheets/blue.css". A name holding a backslash or slash
                 ' is used as it stands.
-                If InStr(strCSSName, "\") = 0 Then
+                If InStr(strCSSName, "\") = 0 And InStr(strCSSName, "/") = 0 Then
                     strCSSName = "../Events/StyleSheets/" + strCSSName
                 End If
             End If

@@ -257,9 +257,9 @@ Partial Public Class Events_Events_Products
         With dsGetEvents.Tables(0).Rows(0)
             strStyleSheet = NullB(.Item("CSSFileName"))
             If strStyleSheet <> "" Then
-                ' A name containing a backslash is used as given; any other name is taken from the
+                ' A name containing a backslash or slash is used as given; any other name is taken from the
                 ' Events folder.
-                If InStr(strStyleSheet, "\") = 0 Then
+                If InStr(strStyleSheet, "\") = 0 And InStr(strStyleSheet, "/") = 0 Then
                     strStyleSheet = "../Events/StyleSheets/" & strStyleSheet
                 End If
             End If

@@ -188,7 +188,7 @@ Partial Public Class Events_Events_Review2
         strPromoCodes = Events_Utility.NullB(dsEvents.Tables(0).Rows(0).Item("PromoCodes"))
         strCSSFileName = Events_Utility.NullB(dsEvents.Tables(0).Rows(0).Item("CSSFileName"))
         If strCSSFileName <> "" Then
-            If InStr(strCSSFileName, "\") = 0 Then
+            If InStr(strCSSFileName, "\") = 0 And InStr(strCSSFileName, "/") = 0 Then
                 strCSSFileName = "../Events/StyleSheets/" + strCSSFileName
             End If
         End If

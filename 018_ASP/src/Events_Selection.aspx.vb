@@ -228,8 +228,8 @@ Public Class Events_Events_Selection
             Dim strCustomText As String = ""
             cssFile = Events_Utility.NullB(ds.Tables(0).Rows(0)("CSSFileName"))
             ' A bare file name is looked for in the StyleSheets folder. A value containing a
-            ' backslash is used as it stands.
-            If cssFile <> "" AndAlso InStr(cssFile, "\") = 0 Then
+            ' backslash or slash is used as it stands.
+            If cssFile <> "" AndAlso InStr(cssFile, "\") = 0 AndAlso InStr(cssFile, "/") = 0 Then
                 cssFile = "../Events/StyleSheets/" & cssFile
             End If
 

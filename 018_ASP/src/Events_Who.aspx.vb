@@ -134,8 +134,8 @@ Partial Class Events_Events_Who
             sFinalStyle = Events_Utility.NullB(objDataSet.Tables(0).Rows(0).Item("CSSFileName"))
             If sFinalStyle <> "" Then
                 ' A bare file name such as "blue.css" becomes "../Events/StyleSheets/blue.css". A
-                ' value containing a backslash is used as given.
-                If InStr(sFinalStyle, "\") = 0 Then sFinalStyle = "../Events/StyleSheets/" & sFinalStyle
+                ' value containing a backslash or slash is used as given.
+                If InStr(sFinalStyle, "\") = 0 And InStr(sFinalStyle, "/") = 0 Then sFinalStyle = "../Events/StyleSheets/" & sFinalStyle
             End If
             CType(Me.FindControl("FinalStyle"), System.Web.UI.HtmlControls.HtmlLink).Href = sFinalStyle
 

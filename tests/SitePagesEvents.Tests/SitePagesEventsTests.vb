@@ -813,7 +813,7 @@ Public Class SitePagesEventsTests
         Sql("DELETE FROM Results_ERP_Products", "DELETE FROM Results_Products", "DELETE FROM Results_Payments",
             "INSERT INTO Results_Products (ProductCode, ProductDescription, Price) VALUES ('TICKET', 'Banquet ticket', 40), ('DVD', 'Banquet DVD', 15)",
             "INSERT INTO Results_ERP_Products (EventCode, ProductCode, DisplayOrder) VALUES ('BH2014', 'TICKET', 1), ('BH2014', 'DVD', 2)",
-            "UPDATE Results_ERP_Events SET PromoCodes = 'SPRING=25', SendNotificationEMailsTo = 'events@example.org', EMailSubject = 'Registered'",
+            "UPDATE Results_ERP_Events SET PromoCodes = 'SPRING=25', SendNotificationEMailsTo = 'events@example.org', EMailSubject = 'Registered', LandingURL = 'http://example.org/thanks'",
             "UPDATE Results_ERP_Settings SET QBMS_AppID = '1', QBMS_AppLogin = 'shop.example', QBMS_ConnectionTicket = 'TKT-1', QBMS_ProductionYN = 'N', CC_PaymentType = 'VISA'",
             "DELETE FROM Lookup_PaymentTypes", "INSERT INTO Lookup_PaymentTypes (Code, Description, IsCreditCard) VALUES ('VISA', 'Visa', 'Y')")
         Dim client = New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .CookieContainer = New CookieContainer()})
@@ -837,6 +837,8 @@ Public Class SitePagesEventsTests
         Assert.Equal(Of Object)("DVD 15.0000; SPRING -3.7500", Scalar($"SELECT GROUP_CONCAT(CONCAT(ProductCode, ' ', TotalPrice) ORDER BY PrintSequence SEPARATOR '; ') FROM Results_OrdersDetail WHERE ContactID = {id}"))
         Assert.Equal(Of Object)("11.2500 Status OK", Scalar($"SELECT CONCAT(PaymentAmount, ' ', CCResultMessage) FROM Results_Payments WHERE ContactID = {id} AND InvoiceID > 0"))
         Assert.Equal(2, Directory.GetFiles(site.Mail).Length) ' staff and the registrant
+        ' Continue goes on to the event's landing page.
+        Assert.Equal("http://example.org/thanks", PostBack("Events/Events_Completed.aspx", New Dictionary(Of String, String) From {{"CmdGo", "Continue"}}, client).Headers.Location.ToString())
     End Sub
 
     <Fact>
