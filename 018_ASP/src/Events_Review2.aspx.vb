@@ -83,7 +83,7 @@ Partial Public Class Events_Events_Review2
         Const C_DELIM = ";"
         Dim strPromoCodeToApply As String
 
-        m_PromoCodes = Replace(m_PromoCodes, " ", "").ToUpper()
+        m_PromoCodes = (Replace(m_PromoCodes, " ", "") & "").ToUpper()
         If Left(m_PromoCodes, 1) <> C_DELIM Then
             m_PromoCodes = C_DELIM & m_PromoCodes & C_DELIM
         End If
