@@ -71,10 +71,10 @@ Public Class Events_Events_Selection
         Dim qs As NameValueCollection
         qs = Request.QueryString
         Dim strEvent As String = ""
-        ' The key name is ignored. Any query string value counts as the event code, and when there
+        ' The key name is ignored, except msg. Any other query string value counts as the event code, and when there
         ' are several, the last key's value wins.
         For Each strKey As String In qs.AllKeys
-            strEvent = qs.Item(strKey)
+            If String.Compare(strKey, "msg", True) <> 0 Then strEvent = qs.Item(strKey)
         Next
         '08-17-2014  'if none, default to our entry
         If intN = 1 Or strEvent <> "" Then

@@ -842,6 +842,15 @@ Public Class SitePagesEventsTests
     End Sub
 
     <Fact>
+    Public Sub EventsSelectionShowsTheMessageItIsOpenedWith()
+        Sql("INSERT INTO Results_ERP_Events (EventCode, ShortDescription, EventStartDate, RegistrationOpens, RegistrationCloses, CSSFileName) " &
+            "VALUES ('FALL2030', 'Fall Fair', '2030-09-01', '2000-01-01', '2099-12-31', '')")
+        Dim r = [Get]("Events/Events_Selection.aspx?msg=Your%20session%20has%20ended")
+        Assert.Equal(HttpStatusCode.OK, r.StatusCode)
+        Assert.Contains("Your session has ended", r.Content.ReadAsStringAsync().Result)
+    End Sub
+
+    <Fact>
     Public Sub EventsWhoAsksSeveralAttendeesToConfirmBeforeTheContactForm()
         Dim client = New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .CookieContainer = New CookieContainer()})
         client.GetAsync(site.Url & "Events/Events_Selection.aspx?EventID=BH2014").Wait()
