@@ -187,7 +187,9 @@ Partial Class Events_Events_Who
 
         Dim rdWhoNew As System.Web.UI.WebControls.RadioButton = CType(Me.FindControl("radioNew"), System.Web.UI.WebControls.RadioButton)
 
-        SetWhoRegistered = Val(CType(Me.FindControl("txtTotalGuests"), System.Web.UI.WebControls.TextBox).Text)
+        Dim dGuests As Double = Val(CType(Me.FindControl("txtTotalGuests"), System.Web.UI.WebControls.TextBox).Text)
+        If dGuests > Integer.MaxValue Or dGuests < Integer.MinValue Then dGuests = 0
+        SetWhoRegistered = dGuests
 
     End Function
 
