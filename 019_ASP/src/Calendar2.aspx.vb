@@ -456,8 +456,8 @@ Partial Public Class Calendar2
             listBoxOwnerDepartments.SelectedValue = calendarViewDic("selectedDepartment")
             BindOwners()
 
-            listBoxOwners.ClearChecked()
-            Dim selectedOwners As String = calendarViewDic("selectedOwners")
+            Dim selectedOwners As String = String.Empty
+            If calendarViewDic.TryGetValue("selectedOwners", selectedOwners) Then listBoxOwners.ClearChecked() Else selectedOwners = String.Empty
 
             For Each ownerText As String In selectedOwners.Split(","c)
                 Dim item As RadListBoxItem = listBoxOwners.FindItemByValue(ownerText)

@@ -729,6 +729,13 @@ Public Class SitePagesTests
         Assert.DoesNotContain("Harvest supper", html)
     End Sub
 
+    <Fact>
+    Public Sub TheCalendarOpensAgainAfterAVisitSentToTheLogin()
+        Dim us = UserString("admin", "results")
+        http.GetAsync(site.Url & "Calendar2.aspx").Result.Dispose() ' no user string: sent to the login, the view is kept with no owner ticked
+        Assert.Equal(HttpStatusCode.OK, http.GetAsync(site.Url & "Calendar2.aspx?" & us).Result.StatusCode)
+    End Sub
+
     ' Contact 8101 (Ann Quill of Acme) and its associate 8201 (Bob Quill), opened on their record screens 64 and 65.
     Private Function QuillScreen(screen As String, us As String) As String
         Sql("DELETE FROM Results_Contacts WHERE ContactID = 8101", "DELETE FROM Results_ContactAssociates WHERE AssociateID = 8201",
