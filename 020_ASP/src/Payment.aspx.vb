@@ -57,6 +57,7 @@ Public Class Events_Events_Payment
     Public sys As clsSystem = Nothing
     Dim m_strPaymentType As String
     Dim m_strClassCode As String
+    Dim m_xmlResponse As XmlDocument
     Public m_CCInput As CreditCardInput
     Public m_CCOutput As CreditCardOuput
 
@@ -131,7 +132,7 @@ Public Class Events_Events_Payment
         SetStyleSheetAndImage()
         LoadMyControls()
 
-        EVENT_Payment_WELCOME = Trim(lblWelcome.Text)
+        If EVENT_Payment_WELCOME = "" Then EVENT_Payment_WELCOME = Trim(lblWelcome.Text)
         ' Drops the last word of the label text and appends the price, for example "Amount due:
         ' XXX" with FinalPrice 1234.5 gives "Amount due: $1,234.50". With no space the whole text
         ' is kept, and a missing price shows " $0.00".
@@ -335,8 +336,8 @@ Public Class Events_Events_Payment
         objCSS.Href = strStyleSheetName
 
         'image
-        If Session("EventCode") > "" And Left(Session("EventCode"), 2) <> "**" Then
-            ' Reads the row found above, so the event must exist in Results_ERP_Events.
+        If Session("EventCode") > "" And Left(Session("EventCode"), 2) <> "**" AndAlso ds.Tables(0).Rows.Count > 0 Then
+            ' Reads the row found above, only when the event exists in Results_ERP_Events.
             strImageFile = Trim(NullB(ds.Tables(0).Rows(0).Item("ContactImageFileName")))
             ' Only a backslash marks a path here; a name with forward slashes still gets the
             ' images folder.
@@ -466,6 +467,7 @@ MyErrorHandlerFIS:
         FillInputStructure(v_sngChargeAmt)
         ' Marker kept until a response has been parsed.
         m_CCOutput.strAuthorizationCode = "NotRunYet"
+        m_CCOutput.strStatusMsg = ""
 
         'Set parameters for QBMS_ChargeRequest.txt
         strParameters(8, 1) = txtCCNumber.Text
@@ -498,6 +500,7 @@ MyErrorHandlerFIS:
         Select Case sys.Value("CFG_CCProcessorNo")
             Case 1
                 xmlResponse = ConstantContact.QBMS_SendRequest("QBMS_ChargeRequest.txt", strParameters, v_QBMSInfo)
+                m_xmlResponse = xmlResponse
                 If xmlResponse IsNot Nothing Then LoadResponseStructure()
             Case 2
                 If xmlResponse IsNot Nothing Then
@@ -538,10 +541,9 @@ MyErrorHandlerFIS:
         ' success.
         m_CCOutput.strStatusMsg = ""  'reset each time
         objResponseXML.XmlResolver = Nothing
-        ' Parses the shared ConstantContact.g_strXmlResponse, not the document returned to
-        ' ProcessACharge. Clearing XmlResolver stops the load from fetching any external resource
-        ' named in the response.
-        objResponseXML.LoadXml(ConstantContact.g_strXmlResponse)
+        ' Parses the document returned to ProcessACharge. Clearing XmlResolver stops the load
+        ' from fetching any external resource named in the response.
+        objResponseXML.LoadXml(m_xmlResponse.OuterXml)
 
         ' Under Resume Next a missing element or attribute leaves that field unchanged. Because
         ' the status message was cleared first, a response without one reads as a failure in
@@ -625,8 +627,8 @@ MyErrorHandlerLRS:
         Dim intPaymentID As Integer
         Dim strSQLDate, strSQLDate0 As String
 
-        ' The id is taken from SeqNumbers before the insert and returned even if the insert fails,
-        ' because the error handler resumes past it. SaveCCData then updates by this id.
+        ' The id is taken from SeqNumbers before the insert; an insert error is passed on to the
+        ' caller. SaveCCData then updates by this id.
         intPaymentID = CInt(UtilityDB.NewSeqID(sys.objCommonDB, "Results_Payments", "PaymentID", "SeqNumbers", "Results_Payments", False))
         CreatePaymentRecord = intPaymentID
         Session("PaymentID") = intPaymentID
@@ -653,7 +655,7 @@ MyErrorHandlerLRS:
 
 MyErrorHandlerCPR:
         MesgBox("Bad SQL CPR: " & Err.Description & vbCrLf & strSQL)
-        Resume Next
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Function
 
     Function CreatePaymentRecordDORLEDEX(v_intInvoiceID As Integer, ByVal v_sngChargeAmt As Single, _
@@ -694,7 +696,7 @@ MyErrorHandlerCPR:
 
 MyErrorHandlerCPRPCG:
         MesgBox("Bad SQL CPR: " & Err.Description & vbCrLf & strSQL)
-        Resume Next
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Function
 
     ''' <summary>
@@ -765,8 +767,7 @@ MyErrorHandlerCPRPCG:
         Exit Sub
 MyErrorHandlerSCD:
         MesgBox("error in SCD SQL statement: " & Err.Description & vbCrLf & strSQL)
-        Stop
-        Resume
+        Resume Next
     End Sub
 
     ''' <summary>
