@@ -34,9 +34,9 @@ Partial Class EmailSupport
         Dim oCriteria As System.Web.UI.WebControls.ListItem
         Dim ErrMsg As String
 
-        ' Or evaluates both sides. The page goes to the security screen when the session cannot be
+        ' OrElse stops at the first true side. The page goes to the security screen when the session cannot be
         ' set up or carries no security object.
-        If Not ResultsCommon.SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        If Not ResultsCommon.SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then
             XRedirect("Results.aspx?activity=security", True)
         Else
             ResultsCommon.SetLicensingValues(Sys)
@@ -198,7 +198,7 @@ Partial Class EmailSupport
             oCriteria = Nothing
             txtbUserName.Text = strUserName
             EmailActivities.EmailPassword = strPassword
-            txtbSMTP.Text = strConfirm
+            txtbSMTP.Text = strSMTP
         End If
 
         BuildToolbarEvents()
