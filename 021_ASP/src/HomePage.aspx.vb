@@ -328,7 +328,7 @@ Partial Public Class ResultsHome
                 RetrieveHomePageRecord(dt, e.CommandArgument, "COPY")
 
                 'this is to be done *after* the Retrieve as it uses AssignedTo
-                txtbSequence.Text = HomePage.SetSequenceDefault(dt.Rows(0).Item("HPAssignedTo"))
+                txtbSequence.Text = HomePage.SetSequenceDefault(ddlAssignedTo.SelectedItem.Text)
 
                 lblRecordID.Text = ""
                 lblTitle.Text = "Add Home Page Item"
@@ -340,6 +340,7 @@ Partial Public Class ResultsHome
                     LoadDataCenterGrid(ddlUsers.SelectedValue)
                 Else
                     lblErrors.Text = "Could not delete record. Please try again."
+                    lblErrors.Visible = True
                 End If
 
             Case "REPORT"
@@ -390,6 +391,7 @@ Partial Public Class ResultsHome
         If Trim(txtbCalcDescription.Text).Length = 0 Then
             lblErrors.Text = "Please describe this calculation.."
             lblErrors.Visible = True
+            Exit Sub
         End If
 
         Page.Validate()
@@ -890,6 +892,7 @@ Partial Public Class ResultsHome
         lblErrors.Text = ""
         If Trim(ddlDataCenter.SelectedValue).Length = 0 Then
             lblErrors.Text = "Please select Data Center first."
+            lblErrors.Visible = True
             Exit Sub
         End If
         dst = HomePage.GetScreenInformation(Sys, ddlDataCenter.SelectedValue)
