@@ -10,7 +10,7 @@ Partial Public Class NotifyStaff
 
         ' Both a loaded system object and a security object are required; otherwise the user is
         ' sent to the security results page.
-        If Not SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        If Not SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then
             XRedirect("Results.aspx?activity=security", True)
             Exit Sub
         End If
