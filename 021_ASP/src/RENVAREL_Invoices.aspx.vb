@@ -31,7 +31,7 @@ Partial Class RENVAREL_Invoices
         '  - this object values are set at login
         '  - if not valid then log off, 
         '  - if valid then pass on to next page
-        If Not ResultsCommon.SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        If Not ResultsCommon.SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then
             XRedirect("Results.aspx?activity=security", True)
             Exit Sub
         End If
@@ -186,7 +186,7 @@ Partial Class RENVAREL_Invoices
         ' is due on the 31st. It is blank when the term has no Days. The select list ends with a
         ' space so "FROM" can be appended directly.
         SelectString = "SELECT Results_Orders.ContactID, Results_Contacts.DisplayName, Results_Orders.InvoiceID, " +
-                "Results_Orders.InvoiceDate, CASE WHEN Lookup_InvoiceTerms.Days Is NULL THEN '' ELSE DateAdd(day,Lookup_InvoiceTerms.Days,Results_Orders.InvoiceDate) END as DueDate, " +
+                "Results_Orders.InvoiceDate, CASE WHEN Lookup_InvoiceTerms.Days Is NULL THEN NULL ELSE DateAdd(day,Lookup_InvoiceTerms.Days,Results_Orders.InvoiceDate) END as DueDate, " +
                 "Results_Orders.PurchaseOrder, Results_Orders.InvoiceAmount, Results_Orders.TaxAmount, " +
                 " Results_Orders.PaymentAmount, Results_Orders.BalanceDueAmount, Results_Orders.SalesRep, Results_Orders.CATEGORYCODE, Results_Orders.PrintedDate, " +
                 " Results_Orders.Term, Results_Orders.TaxRate, Results_Orders.DiscountRate, Results_Orders.Remarks, Results_Orders.UpdatedOn, Results_Orders.Updatedby, " +
