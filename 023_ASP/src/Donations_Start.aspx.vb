@@ -6,7 +6,7 @@ Imports System.Drawing
 
 Public Class GlobalVariables
     Public Shared SomeText As String = "Jane Sample"
-    Public Shared SomeNode As Telerik.Web.UI.RadTreeNode
+    <ThreadStatic()> Public Shared SomeNode As Telerik.Web.UI.RadTreeNode
 End Class
 
 Friend Class ChildNodeTemplate
