@@ -48,7 +48,14 @@ Partial Public Class Events_Events_Contact
         lblMsg.Visible = True
       Else
         ' Save and use ContactID
-        Session("ContactID") = CreateContactRecord()
+        Dim intContactID As Integer = CreateContactRecord()
+        If intContactID = 0 Then
+          lblMsg.Text = "Unable to save your contact information -- please try again."
+          lblMsg.ForeColor = Drawing.Color.Red
+          lblMsg.Visible = True
+          Exit Sub
+        End If
+        Session("ContactID") = intContactID
         'Save info that is not part of model into session variables and disk
         SaveDataIntoSession()
         Session("GuestName") = Trim(txtFullName.Text)
@@ -126,6 +133,7 @@ Partial Public Class Events_Events_Contact
         If strCSS <> "" Then
           'See if a relative path => make it absolute
           If InStr(strCSS, "\") = 0 And InStr(strCSS, "/") = 0 Then strCSS = "../Donations/StyleSheets/" & strCSS
+          FinalStyle.Href = strCSS
         End If
         strImage = Trim(NullB(dst.Tables(0).Rows(0)("ContactImageFileName")))
         If strImage <> "" Then

@@ -132,6 +132,14 @@ Public Class SitePagesEventsTests
     End Sub
 
     <Fact>
+    Public Sub EventsContactUsesTheEventsStyleSheet()
+        Sql("UPDATE Results_ERP_Events SET CSSFileName = 'Spring.css' WHERE EventCode = 'BH2014'")
+        Dim client = New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .CookieContainer = New CookieContainer()})
+        client.GetAsync(site.Url & "Events/Events_Selection.aspx?EventID=BH2014").Result.Dispose()   ' the chosen event goes into the session
+        Assert.Contains("href=""../Donations/StyleSheets/Spring.css""", client.GetStringAsync(site.Url & "Events/Events_Contact.aspx").Result)
+    End Sub
+
+    <Fact>
     Public Sub DonationsStartChecksThePortalLogin()
         PostBack("Events/Events_Contact.aspx", Guest("cy@example.org", "IL"))
         Dim ok = PostBack("Donations/Donations_Start.aspx", New Dictionary(Of String, String) From {{"txtUserName", "cy@example.org"}, {"txtPassword", "pw"}, {"cmdGo", "Login"}})
