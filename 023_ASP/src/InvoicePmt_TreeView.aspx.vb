@@ -376,7 +376,7 @@ Partial Class InvoicePmt_TreeView
 
             strKey = M.key                      ' both description and ID are stored together in KEY
             strDonationAccount = strKey.Split("^")
-            strValue = strDonationAccount(4)        ' again the textbox clientID (the ID of the radNode) '"TxtNumber_01"
+            strValue = strDonationAccount(strDonationAccount.Length - 2)        ' again the textbox clientID (the ID of the radNode) '"TxtNumber_01"
         End While
     End Sub
 
