@@ -124,6 +124,7 @@ Public Class Ribbon1
         Dim f As frmIniTab2 = New frmIniTab2()
         Dim t As stdole.IPictureDisp = OLECvt.ToOLEPic(f.picR.Image)
         t = OLECvt.ToOLEPic(f.picR.Image)
+        f.Dispose()
         f = Nothing
         Return t
     End Function
@@ -142,6 +143,7 @@ Public Class Ribbon1
 
         Dim t As stdole.IPictureDisp = OLECvt.ToOLEPic(f.picR.Image)
 
+        f.Dispose()
         f = Nothing
         LogMe("QuickAdd GetImage")
         MyDoEvents()
@@ -190,6 +192,7 @@ Public Class Ribbon1
 
         Dim t As stdole.IPictureDisp = OLECvt.ToOLEPic(f.picAdd.Image)
 
+        f.Dispose()
         f = Nothing
         LogMe("  BlankButton GetImage finished")
         Return t
@@ -241,6 +244,7 @@ Err_BlankButton_GetVisible:
         Dim f As frmIniTab2 = New frmIniTab2()
 
         t = Nothing
+        f.Dispose()
         f = Nothing
         Return t
     End Function
@@ -288,6 +292,7 @@ Err_BlankButton_GetVisible:
         fc.ShowDialog()
         ' Reloading after the dialog closes lets later callbacks read the saved changes.
         LoadIniTabFromINI()
+        fc.Dispose()
         fc = Nothing
 
     End Sub
