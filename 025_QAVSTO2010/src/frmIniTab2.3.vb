@@ -391,7 +391,7 @@ err_Renamed:
         MsgBox("Error In Save Controls (4): " & Erl() & " " & Err.Description _
             & vbCrLf & "[" & v_strUserFile & "]" _
             & "[" & strDefault & "]")
-        SaveControlsToIniFile = bOK
+        SaveControlsToIniFile = False
 
     End Function
 
