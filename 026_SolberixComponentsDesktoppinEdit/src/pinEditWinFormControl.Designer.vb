@@ -3,12 +3,12 @@ Partial Class pinEditWinFormControl
 
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         m_objSpell = Nothing
-        Browser.Dispose()
-        BrowserPreview.Dispose()
-        Timer.Dispose()
-        TimerPreviewDelay.Dispose()
-        lblMessage.Dispose()
         If disposing Then
+            Browser.Dispose()
+            BrowserPreview.Dispose()
+            Timer.Dispose()
+            TimerPreviewDelay.Dispose()
+            lblMessage.Dispose()
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
