@@ -450,6 +450,7 @@ Partial Public Class pinEditWinFormControl
     Private m_sInstallPath As String = ""
     Private m_bLoadDone As Boolean = False
     Private m_bEditorFound As Boolean = False
+    Private m_bEditorMissingShown As Boolean = False
     Private m_enHtmlMode As enHtmlMode = enHtmlMode.All
     Private m_enReturnMode As enReturnMode = enReturnMode.WP
     Private m_sFile As String = ""
@@ -653,9 +654,8 @@ Partial Public Class pinEditWinFormControl
             ExecuteScript("try { document.getElementById('__editData').value = editGetWord();} catch(Error) {}")
             Return Browser.Document.GetElementById("__editData").GetAttribute("value")
         Catch ex As Exception
-            ' The Integer 0 is converted to the String "0", so a failure reads as "0" rather
-            ' than "".
-            Return 0
+            ' A failure reads as an empty string.
+            Return ""
         End Try
     End Function
 
@@ -841,12 +841,12 @@ Partial Public Class pinEditWinFormControl
     <System.ComponentModel.Description("Defines toolbar by XML string")> _
     Public Property ToolbarXMLString As String
         Get
-            Return m_sToolbarXML
+            Return ToolbarXMLText(m_sToolbarXML)
         End Get
         Set(ByVal value As String)
             m_sToolbarXML = value
-            ' Same escaping as ToolbarXMLPath. The getter returns the escaped text, so
-            ' assigning the getter's value back escapes it a second time. Unlike
+            ' Same escaping as ToolbarXMLPath. The getter undoes this escaping, so
+            ' assigning the getter's value back stores the same text again. Unlike
             ' ToolbarXMLPath, this setter does not reload a running editor.
             m_sToolbarXML = m_sToolbarXML.Replace("\", "\\")
             m_sToolbarXML = m_sToolbarXML.Replace(vbCr, "")
@@ -1348,8 +1348,8 @@ Partial Public Class pinEditWinFormControl
         Set(ByVal Value As String)
             m_sLanguage = Trim(Value)
             ' Text is read before Reload so the content survives the new page. Before LOADED
-            ' this read returns "" and clears any pending text.
-            m_sText = Text
+            ' the read is skipped, so any pending text is kept.
+            If m_isLoaded Then m_sText = Text
             Reload()
         End Set
     End Property
@@ -2126,7 +2126,7 @@ Partial Public Class pinEditWinFormControl
     ''' runs from the parent form's Load, from every Paint and from TimerInit. After a
     ''' successful navigation, m_bEditorFound makes every further call return at once;
     ''' Initialize clears the flag to force a new load. When the file is not found the flag
-    ''' stays False, so every later call looks again and shows the message again.
+    ''' stays False, so every later call looks again, but the message is shown only once.
     ''' </summary>
     Private Sub InitEditor()
         Dim url As String
@@ -2157,7 +2157,10 @@ Partial Public Class pinEditWinFormControl
                     Browser.Navigate("file:///" & url & sParameters)
                     m_bEditorFound = True
                 Else
-                    MsgBox("Could not find pinEdit core file at: " & url)
+                    If Not m_bEditorMissingShown Then
+                        m_bEditorMissingShown = True
+                        MsgBox("Could not find pinEdit core file at: " & url)
+                    End If
                 End If
             ElseIf m_sInstallPath = "" Then
                 Try
@@ -2175,7 +2178,8 @@ Partial Public Class pinEditWinFormControl
                         Browser.Navigate("file:///" & url & "/editor/pinEdit.html" & sParameters)
                         m_bEditorFound = True
                         Exit Sub
-                    Else
+                    ElseIf Not m_bEditorMissingShown Then
+                        m_bEditorMissingShown = True
                         MsgBox("Could not find pinEdit core file at: " & url & "\editor\pinEdit.html")
                     End If
                 Catch ex As Exception
@@ -3124,6 +3128,18 @@ Partial Public Class pinEditWinFormControl
         Return True
     End Function
 
+    Private Shared Function ToolbarXMLText(ByVal value As String) As String
+        If value Is Nothing Then Return ""
+        Dim sb As New System.Text.StringBuilder(value.Length)
+        Dim i As Integer = 0
+        Do While i < value.Length
+            If value(i) = "\"c AndAlso i + 1 < value.Length Then i += 1
+            sb.Append(value(i))
+            i += 1
+        Loop
+        Return sb.ToString()
+    End Function
+
     Private Shared Function ScriptString(ByVal value As String) As String
         If value Is Nothing Then Return ""
         Dim sb As New System.Text.StringBuilder(value.Length)
@@ -3270,16 +3286,21 @@ Partial Public Class pinEditWinFormControl
     <System.ComponentModel.Description("Defines the title of pdf document.")> _
     Public Property PdfTitle As String
         Get
-            ' readParameter catches its own errors and returns "". This getter therefore
-            ' returns the page value or "", never the stored field.
+            ' readParameter catches its own errors and returns "". An empty page value, e.g.
+            ' before LOADED, gives the stored field.
             Try
-                Return readParameter("globalPDFTitle")
+                Dim sValue As String = readParameter("globalPDFTitle")
+                If sValue <> "" Then Return sValue
+                Return m_sPDFTitle
             Catch ex As Exception
                 Return m_sPDFTitle
             End Try
         End Get
         Set(ByVal value As String)
             m_sPDFTitle = Trim(value)
+            If m_isLoaded Then
+                ExecuteScript("try{globalPDFTitle = '" & ScriptString(m_sPDFTitle) & "';} catch(Error) {}")
+            End If
         End Set
     End Property
 
@@ -3290,13 +3311,18 @@ Partial Public Class pinEditWinFormControl
     Public Property PdfAuthor As String
         Get
             Try
-                Return readParameter("globalPDFAuthor")
+                Dim sValue As String = readParameter("globalPDFAuthor")
+                If sValue <> "" Then Return sValue
+                Return m_sPDFAuthor
             Catch ex As Exception
                 Return m_sPDFAuthor
             End Try
         End Get
         Set(ByVal value As String)
             m_sPDFAuthor = Trim(value)
+            If m_isLoaded Then
+                ExecuteScript("try{globalPDFAuthor = '" & ScriptString(m_sPDFAuthor) & "';} catch(Error) {}")
+            End If
         End Set
     End Property
 
@@ -3307,13 +3333,18 @@ Partial Public Class pinEditWinFormControl
     Public Property PdfSubject As String
         Get
             Try
-                Return readParameter("globalPDFSubject")
+                Dim sValue As String = readParameter("globalPDFSubject")
+                If sValue <> "" Then Return sValue
+                Return m_sPDFSubject
             Catch ex As Exception
                 Return m_sPDFSubject
             End Try
         End Get
         Set(ByVal value As String)
             m_sPDFSubject = Trim(value)
+            If m_isLoaded Then
+                ExecuteScript("try{globalPDFSubject = '" & ScriptString(m_sPDFSubject) & "';} catch(Error) {}")
+            End If
         End Set
     End Property
 
@@ -3324,13 +3355,18 @@ Partial Public Class pinEditWinFormControl
     Public Property PdfCreator As String
         Get
             Try
-                Return readParameter("globalPDFCreator")
+                Dim sValue As String = readParameter("globalPDFCreator")
+                If sValue <> "" Then Return sValue
+                Return m_sPDFCreator
             Catch ex As Exception
                 Return m_sPDFCreator
             End Try
         End Get
         Set(ByVal value As String)
             m_sPDFCreator = Trim(value)
+            If m_isLoaded Then
+                ExecuteScript("try{globalPDFCreator = '" & ScriptString(m_sPDFCreator) & "';} catch(Error) {}")
+            End If
         End Set
     End Property
 
@@ -3341,13 +3377,18 @@ Partial Public Class pinEditWinFormControl
     Public Property PdfKeyWords As String
         Get
             Try
-                Return readParameter("globalPDFKeyWords")
+                Dim sValue As String = readParameter("globalPDFKeyWords")
+                If sValue <> "" Then Return sValue
+                Return m_sPDFKeyWords
             Catch ex As Exception
                 Return m_sPDFKeyWords
             End Try
         End Get
         Set(ByVal value As String)
             m_sPDFKeyWords = Trim(value)
+            If m_isLoaded Then
+                ExecuteScript("try{globalPDFKeyWords = '" & ScriptString(m_sPDFKeyWords) & "';} catch(Error) {}")
+            End If
         End Set
     End Property
 

@@ -42,6 +42,24 @@ Public Class pinEditTests
     End Sub
 
     <Fact>
+    Public Sub TextSetBeforeTheLanguageInTheFormsLoadIsShown()
+        ' The host form's Load sets Text and then Language before the page reports LOADED.
+        Dim form As Form = New Form()
+        Dim editor As pinEditWinFormControl = New pinEditWinFormControl()
+        editor.EditorDirectory = AppDomain.CurrentDomain.BaseDirectory
+        form.Controls.Add(editor)
+        AddHandler form.Load,
+            Sub()
+                editor.Text = "<p>Draft</p>"
+                editor.Language = "en"
+            End Sub
+        form.Show()
+        Dim i As Integer = 0
+        While i < 500 AndAlso Not editor.ReadyState : Application.DoEvents() : Thread.Sleep(5) : i += 1 : End While
+        Assert.Equal("<p>Draft</p>", Body(editor))
+    End Sub
+
+    <Fact>
     Public Sub UndoAndRedo()
         Dim editor As pinEditWinFormControl = pinEditTests.Editor("one")
         editor.EditSetCursorEnd()
@@ -120,6 +138,20 @@ Public Class pinEditTests
         Using pdf = UglyToad.PdfPig.PdfDocument.Open(Path.Combine(dir, "report.pdf"))
             Assert.Equal("Report", pdf.Information.Title)
             Assert.Contains("Quarterly & yearly report", pdf.GetPage(1).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PdfExportTakesATitleSetAfterLoading()
+        Dim editor As pinEditWinFormControl = pinEditTests.Editor("<p>Minutes</p>", Sub(e) e.PdfTitle = "Draft")
+        Dim dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Directory.CreateDirectory(dir)
+        editor.PdfTitle = "Minutes of May"
+        editor.PdfOutputPath = dir
+        editor.PdfOutputFileName = "minutes.pdf"
+        editor.ClientInterface("", "PDF", "", "", "", "", "")
+        Using pdf = UglyToad.PdfPig.PdfDocument.Open(Path.Combine(dir, "minutes.pdf"))
+            Assert.Equal("Minutes of May", pdf.Information.Title)
         End Using
     End Sub
 
