@@ -17,7 +17,7 @@ Partial Public Class PortalDocuments
         If CBool(Session("IsiPad")) Then
         End If
 
-        If Not ResultsCommon.SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        If Not ResultsCommon.SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then
             Response.Redirect("Results.aspx?activity=security")
         Else
             ResultsCommon.SetLicensingValues(Sys)
@@ -30,7 +30,7 @@ Partial Public Class PortalDocuments
             Dim openButton As ImageButton = DirectCast(editedItem.FindControl("OpenColumn"), ImageButton)
             Dim documentURL As String = editedItem.GetDataKeyValue("DocumentURL").ToString()
             ' Returning false stops the button from posting back.
-            openButton.Attributes.Add("onClick", "OpenDocument('" + documentURL + "');return false;")
+            openButton.Attributes.Add("onClick", "OpenDocument('" + System.Web.HttpUtility.JavaScriptStringEncode(documentURL) + "');return false;")
         End If
     End Sub
 
