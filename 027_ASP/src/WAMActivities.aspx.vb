@@ -36,7 +36,7 @@ Partial Class WAMActivities
 
         ' Without a system object or a security object the user is sent to the security screen,
         ' and nothing else on the page is set up.
-        If SetSys(Me, Sys) = False Or Sys.objSecurity Is Nothing Then
+        If SetSys(Me, Sys) = False OrElse Sys.objSecurity Is Nothing Then
             XRedirect("Results.aspx?activity=security", True)
         Else
 
@@ -793,7 +793,7 @@ Partial Class WAMActivities
 
         If e.Item.ItemType = ListItemType.Item OrElse e.Item.ItemType = ListItemType.AlternatingItem Then
             imgbComplete = CType(e.Item.Cells(2).Controls(1), ImageButton)
-            NewComplete = IIf(imgbComplete.ImageUrl.IndexOf("check") >= 0, "Y", "N")
+            NewComplete = IIf(imgbComplete.ImageUrl.IndexOf("check") >= 0, "N", "Y")
             imgbComplete.Attributes.Add("OnClick", "return confirm('Are you sure you want to change the status of this activity to " & IIf(NewComplete <> "Y", "Pending", "Complete") & " ?');")
         End If
 
