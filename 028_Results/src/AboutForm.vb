@@ -23,6 +23,7 @@ Friend Class AboutForm
 			objKey = oRegKey.OpenSubKey("Software\Microsoft\Shared Tools\MSInfo")
 			If (objKey IsNot Nothing) Then
 				objVal = objKey.GetValue("Path")
+				objKey.Close()
 			End If
 			
 			' Try the alternate key.
@@ -32,6 +33,7 @@ Friend Class AboutForm
 				objKey = oRegKey.OpenSubKey("Software\Microsoft\Shared Tools Location")
 				If (objKey IsNot Nothing) Then
 					objVal = objKey.GetValue("MSInfo")
+					objKey.Close()
 					If (objVal IsNot Nothing) Then
 						path = System.IO.Path.Combine(objVal.ToString(), "MSInfo32.exe")
 					End If
