@@ -276,7 +276,7 @@ Public Class ActivitiesRENVAREL
 		If e.GridColumn.Header.Caption.Equals("Completed") Then
 			' A Boolean True converts to -1 in Visual Basic, so a checked cell exports as Y,
 			' while False or 0 exports as N.
-			If CInt(e.Value) < 0 Then
+			If CInt(e.Value) <> 0 Then
 				e.CurrentWorksheet.Rows(e.CurrentRowIndex).Cells(e.CurrentColumnIndex).Value = "Y"
 			Else
 				e.CurrentWorksheet.Rows(e.CurrentRowIndex).Cells(e.CurrentColumnIndex).Value = "N"
@@ -358,7 +358,7 @@ Public Class ActivitiesRENVAREL
 
 		' Every {0} in the assembled text becomes _tableName here, in the select list, joins,
 		' criteria and order alike.
-		Return String.Format(strSQL, _tableName)
+		Return strSQL.Replace("{0}", _tableName)
 	End Function
 
 	Protected Overrides Sub Initialize()

@@ -324,9 +324,8 @@ Public Class ServiceOrdersRENVAREL
     End Sub
 
     ''' <summary>
-    ''' Every clause is built with {0} in place of the table name, and String.Format runs once over
-    ''' the whole statement at the end. Any text added to these clauses must not hold other braces,
-    ''' or the format call fails or substitutes into it.
+    ''' Every clause is built with {0} in place of the table name, and each {0} is replaced once
+    ''' over the whole statement at the end. Other braces in these clauses are left as they are.
     ''' </summary>
     Protected Overrides Function GetSQL(Optional mode As RENVAREL.SearchMode = RENVAREL.SearchMode.Standard) As String
 
@@ -417,7 +416,7 @@ Public Class ServiceOrdersRENVAREL
         End If
 
         strSQL = strSELECT & strFROM & strWHERE & strORDER
-        Return String.Format(strSQL, _tableName)
+        Return strSQL.Replace("{0}", _tableName)
 
     End Function
 

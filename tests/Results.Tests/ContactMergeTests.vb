@@ -111,24 +111,13 @@ Public Class ContactMergeTests
         Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, UpdatedOn) VALUES " &
             "(9993, 'Excel, Ella', 'Excel', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY), (9994, 'Excel, Emil', 'Excel', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY), (9995, 'Excel, Eve', 'Excel', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
         Dim file = Path.Combine(Path.GetTempPath(), "h21a" & Guid.NewGuid().ToString("N") & ".xls")
-        Dim handled = New HashSet(Of Form)()
         Try
             Dim grid = DataCentreTests.Open(main, "My Contacts").GridControl
             ' The user ticks two contacts, then clears Emil's box; Eve's is never touched.
             For Each r In grid.BaseGridView.Rows.Cast(Of UltraGridRow)().Where(Function(row) (New String() {"9993", "9994"}).Contains(row.Cells("ContactID").Value.ToString())) : r.Cells("Checked").Value = True : Next
             grid.BaseGridView.Rows.Cast(Of UltraGridRow)().Single(Function(r) r.Cells("ContactID").Value.ToString() = "9994").Cells("Checked").Value = False
-            Dim excel = All(grid).OfType(Of ToolStrip)().SelectMany(Function(t) t.Items.OfType(Of ToolStripDropDownItem)()).SelectMany(Function(i) i.DropDownItems.Cast(Of ToolStripItem)()).First(Function(i) i.Text = "Export to Excel")
             Desk.Seen.Clear()
-            Desk.Run(AddressOf excel.PerformClick,
-                Function(f)
-                    If handled.Contains(f) Then Return True
-                    Dim save = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Save")
-                    If save Is Nothing Then Return False
-                    handled.Add(f)
-                    All(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file   ' the save dialog's file name
-                    f.BeginInvoke(New Action(AddressOf save.PerformClick))
-                    Return True
-                End Function)
+            ExportToExcel(grid, file)
             Assert.True(System.IO.File.Exists(file), String.Join(vbLf, Desk.Seen))
             Dim sheet = System.IO.File.ReadAllText(file)
             Assert.Contains("Excel, Ella", sheet)
@@ -137,6 +126,45 @@ Public Class ContactMergeTests
         Finally
             DataCentreTests.Close(main) : System.IO.File.Delete(file) : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9993, 9994, 9995)")
         End Try
+    End Sub
+
+    ' The activities data centre's Completed column (1 for a completed activity) is written as Y or N.
+    <Fact>
+    Public Sub Export_to_excel_writes_a_completed_activity_as_Y()
+        Dim main = Desk.Start()
+        Desk.Sql("DELETE FROM Results_Activities WHERE ActivityID = 99931")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9993")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private) VALUES (9993, 'Excel, Ella', 'Excel', 'ADMIN', 'N')")
+        Desk.Sql("INSERT INTO Results_Activities (ActivityID, ContactID, AssignedTo, StartDate, StartDateTime, Completed, Description) VALUES (99931, 9993, 'ADMIN', CURDATE() + INTERVAL 1 DAY, CURDATE() + INTERVAL 1 DAY, 'Y', 'Done h21a')")
+        Dim file = Path.Combine(Path.GetTempPath(), "h21a" & Guid.NewGuid().ToString("N") & ".xls")
+        Try
+            Dim grid = DataCentreTests.Open(main, "Activities Management").GridControl
+            grid.BaseGridView.Rows.Cast(Of UltraGridRow)().Single(Function(r) r.Cells("ActivityID").Value.ToString() = "99931").Cells("Checked").Value = True
+            ExportToExcel(grid, file)
+            Dim ss = System.Xml.Linq.XNamespace.Get("urn:schemas-microsoft-com:office:spreadsheet")
+            Dim rows = System.Xml.Linq.XDocument.Load(file).Descendants(ss + "Row").Select(Function(r) r.Elements(ss + "Cell").ToDictionary(Function(c) c.Attribute(ss + "Index").Value, Function(c) c.Value)).ToList()
+            Dim completed = rows.First(Function(r) r.ContainsValue("Completed")).First(Function(c) c.Value = "Completed").Key
+            Assert.Equal("Y", rows.Single(Function(r) r.ContainsValue("Done h21a"))(completed))
+        Finally
+            DataCentreTests.Close(main) : System.IO.File.Delete(file)
+            Desk.Sql("DELETE FROM Results_Activities WHERE ActivityID = 99931") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9993")
+        End Try
+    End Sub
+
+    ' Export to Excel from the grid's menu, saved as the given file through the save dialog.
+    Private Shared Sub ExportToExcel(grid As BaseGridControl, file As String)
+        Dim handled = New HashSet(Of Form)()
+        Dim excel = All(grid).OfType(Of ToolStrip)().SelectMany(Function(t) t.Items.OfType(Of ToolStripDropDownItem)()).SelectMany(Function(i) i.DropDownItems.Cast(Of ToolStripItem)()).First(Function(i) i.Text = "Export to Excel")
+        Desk.Run(AddressOf excel.PerformClick,
+            Function(f)
+                If handled.Contains(f) Then Return True
+                Dim save = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Save")
+                If save Is Nothing Then Return False
+                handled.Add(f)
+                All(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file   ' the save dialog's file name
+                f.BeginInvoke(New Action(AddressOf save.PerformClick))
+                Return True
+            End Function)
     End Sub
 
     Private Shared Function Click(f As Form, button As String) As Boolean
