@@ -13,6 +13,7 @@ Friend Class AddActivityForm
 		Dim strSQL As String
 		Dim vResults As Object = Nothing
 		Dim bProjectExists As Boolean = Nothing
+		Dim strPreviousCode As String = ContactCategoryCode
 		
 		ContactCategoryCode = Trim(txtProject.Text)
 		' A blank code skips the check and leaves ContactCategoryCode empty.
@@ -27,6 +28,7 @@ Friend Class AddActivityForm
 			
 			If Not bProjectExists Then
 				MsgBox("The project code entered is not a valid Results project code.")
+				ContactCategoryCode = strPreviousCode
 				Exit Sub
 			End If
 		End If
