@@ -34,7 +34,7 @@ Public Class AppointmentList
 
         Dim strWhere As String = BuildOwnerSQL(ownerKey)
         If Len(Trim(strWhere)) > 0 Then
-            strSQL.Append(strWhere)
+            strSQL.Append(" AND ( " & strWhere & " )")
         End If
         strSQL.Append(" ORDER BY Results_Activities.StartDateTime")
 
@@ -139,11 +139,12 @@ Public Class AppointmentList
             Case "<ALL USERS>"
                 If Program.Security.OverridePrivateFlag = False Then
                     strSQL.AppendFormat(
-                        " OR (Results_Activities.AssignedTo = '{0}' OR (Results_Activities.AssignedTo <> '{0}' " &
+                        " {1} (Results_Activities.AssignedTo = '{0}' OR (Results_Activities.AssignedTo <> '{0}' " &
                         "AND Results_Activities.Private = 'N') OR Results_Activities.AssignedTo IS NULL OR " &
-                        "LTRIM(Results_Activities.AssignedTo) = '')", Replace(Program.Security.ProperUserID, "'", "''"))
+                        "LTRIM(Results_Activities.AssignedTo) = '')", Replace(Program.Security.ProperUserID, "'", "''"),
+                        IIf(multi, "OR", ""))
                 End If
-            Case "{UNASSIGNED_OWNER}"
+            Case "{UNASSIGNED_OWNER}", "<UNASSIGNED!>"
                 strSQL.AppendFormat(
                     " {0} (Results_Activities.AssignedTo IS NULL OR LTRIM(Results_Activities.AssignedTo) = '')",
                     IIf(multi, "OR", ""))
@@ -267,7 +268,8 @@ Public Class AppointmentOwnerList
                 Else
                     ' A current user with no row is still listed by key, but only when the list is
                     ' not limited to one department.
-                    If g_strLimitCalendarUsersToDepartment = "" Or g_strLimitCalendarUsersToDepartment = "<All>" Then
+                    If g_strLimitCalendarUsersToDepartment = "" Or g_strLimitCalendarUsersToDepartment = "<All>" Or
+                       Left(g_strLimitCalendarUsersToDepartment, 4) = "<Sel" Then
                         ownerItems.Add(AppointmentOwnerItem.AddAppointmentOwner(Program.Security.ProperUserID, ""))
                     End If
                 End If
