@@ -126,7 +126,8 @@ Public Class AssociatesGridControl
     Private Sub AssociatesActivateProcessItem_Click(sender As Object, e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs)
         ' This edit event doesn't allow a group to be passed, so it's handled as a special case
         If BaseGridView.ActiveRow Is Nothing OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridGroupByRow _
-                                                OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridFilterRow Then
+                                                OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridFilterRow _
+                                                OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridSummaryRow Then
             MsgBox("Activate a Process requires a highlighted row. Please highlight a row first.", vbOKOnly, "No Highlighted Row")
         Else
             ' Associates use this event handler for linking to Frm Contacts
@@ -201,7 +202,8 @@ Public Class AssociatesGridControl
     ''' </summary>
     Private Sub AssociateLookupCCEventInfoItem_Click(sender As Object, e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs)
         ' This edit event doesn't allow a group to be passed, so it's handled as a special case
-        If BaseGridView.ActiveRow Is Nothing OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridFilterRow OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridGroupByRow Then
+        If BaseGridView.ActiveRow Is Nothing OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridFilterRow OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridGroupByRow _
+                                                OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridSummaryRow Then
             MsgBox("Constant Contact Events View requires a highlighted row. Please highlight a row first.", vbOKOnly, "No Highlighted Row")
         Else
             ' Associates use this event handler for linking to Frm Contacts
