@@ -296,6 +296,7 @@ Public Class AssociatesRENVAREL
             frm.m_intInfoForContactAssociateID = associateID
             frm.m_strInfoForType = "Associate"
             frm.ShowDialog()
+            frm.Dispose()
         End If
     End Sub
 
@@ -770,9 +771,9 @@ Public Class AssociatesRENVAREL
                     Select Case UCase(_duplicatesField)
                         Case "DISPLAY NAME"
                             selectPhrase = "SELECT {0}.AssociateID, {0}.ContactID, {0}.DisplayName, {0}.AssociateType, {0}.LastName, {0}.FirstName, {0}.AssignedTo, {0}.ContactSalesRep, {0}.ContactSource, {0}.AddressLine1, {0}.AddressLine2, {0}.City, {0}.State, {0}.ZipCode, {0}.Country, {0}.AllPhoneNumbers, {0}.Email, {0}.Salutation, {0}.Remarks, {0}.QBI_ImportOn, {0}.QBI_ExportOn, {0}.UpdatedOn, {0}.UpdatedBy " &
-                                ", UCASE(RTrim(LTrim([DisplayName]))) as Duplicates "
+                                ", UCASE(RTrim(LTrim({0}.[DisplayName]))) as Duplicates "
 
-                            advancedPhrase &= " DisplayName In (SELECT [DISPLAYNAME] FROM [Results_ContactAssociates] GROUP BY [DISPLAYNAME] HAVING Count(*)>1 )"
+                            advancedPhrase &= " {0}.DisplayName In (SELECT [DISPLAYNAME] FROM [Results_ContactAssociates] GROUP BY [DISPLAYNAME] HAVING Count(*)>1 )"
 
                             orderByPhrase = "ORDER BY {0}.DisplayName"
 
@@ -838,9 +839,9 @@ Public Class AssociatesRENVAREL
                     Select Case UCase(_duplicatesField)
                         Case "DISPLAY NAME"
                             selectPhrase = "SELECT {0}.AssociateID, {0}.ContactID, {0}.DisplayName, {0}.AssociateType, {0}.LastName, {0}.FirstName, {0}.AssignedTo, {0}.ContactSalesRep, {0}.ContactSource, {0}.AddressLine1, {0}.AddressLine2, {0}.City, {0}.State, {0}.ZipCode, {0}.Country, {0}.AllPhoneNumbers, {0}.Email, {0}.Salutation, {0}.Remarks, {0}.QBI_ImportOn, {0}.QBI_ExportOn, {0}.UpdatedOn, {0}.UpdatedBy " &
-                                ", UPPER(RTrim(LTrim([DisplayName]))) as Duplicates "
+                                ", UPPER(RTrim(LTrim({0}.[DisplayName]))) as Duplicates "
 
-                            advancedPhrase &= " DisplayName In (SELECT [DISPLAYNAME] FROM [Results_ContactAssociates] GROUP BY [DISPLAYNAME] HAVING Count(*)>1 )"
+                            advancedPhrase &= " {0}.DisplayName In (SELECT [DISPLAYNAME] FROM [Results_ContactAssociates] GROUP BY [DISPLAYNAME] HAVING Count(*)>1 )"
 
                             orderByPhrase = "ORDER BY {0}.DisplayName"
 
@@ -914,7 +915,7 @@ Public Class AssociatesRENVAREL
         End If
         sqlText = selectPhrase & " FROM " & fromPhrase & advancedPhrase & orderByPhrase
 
-        Return String.Format(sqlText, _tableName)
+        Return sqlText.Replace("{0}", _tableName)
 
     End Function
 
