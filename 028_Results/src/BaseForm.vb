@@ -47,7 +47,7 @@ Public Class BaseForm
     End Sub
 
         Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
-            MyBase.OnPaint(e)
+            MyBase.OnPaintBackground(e)
 
             If DwmIsCompositionEnabled() = True Then
                 ' Clear the area inside the frame to black to make it glass'y
@@ -60,6 +60,7 @@ Public Class BaseForm
                 Dim brush As Brush = New SolidBrush(Me.BackColor)
 
                 e.Graphics.FillRectangle(brush, rect)
+                brush.Dispose()
             End If
         End Sub
 
