@@ -35,8 +35,8 @@ Public Class BaseSearchControl
 
         For i As Integer = 0 To comboBox.Rows.Count - 1
             ' Comparison ignores case, so "smith" matches "SMITH"; the first matching row wins.
-            If UCase(CStr(value)) & "X" = UCase(CStr(comboBox.Rows(i).Cells(index).Value)) & "X" Then
-                rowIndex = i
+            If UCase(If(IsDBNull(value), "", CStr(value))) & "X" = UCase(If(IsDBNull(comboBox.Rows(i).Cells(index).Value), "", CStr(comboBox.Rows(i).Cells(index).Value))) & "X" Then
+                rowIndex = comboBox.Rows(i).ListIndex
                 Exit For
             End If
         Next
