@@ -185,6 +185,7 @@ L0:
 		' This counter goes up here and back down at the end, so it stays above zero while binding
 		' runs. Both changes must stay paired.
 		m_intNoEvents += 1
+		Try
 		QBIDAO.HourGlassCursor(Me)
 		objAppointmentListBindingSource.DataSource = AppointmentList.GetAppointments(GetSelectedOwnerKeys, m_strExtraWhereClause)
 		With objCalendarSource
@@ -215,8 +216,10 @@ L0:
 		SetWeeklyApptColors()
 		SetMonthlyApptColors()
 		SetTimelineApptColors()
+		Finally
 		m_intNoEvents -= 1
 		QBIDAO.NormalCursor(Me)
+		End Try
 	End Sub
 
 	Public Sub SetWeeklyApptColors()
@@ -236,9 +239,9 @@ L0:
 		UltraMonthViewSingle1.DayDisplayStyle = CType(0, Infragistics.Win.UltraWinSchedule.DayDisplayStyleEnum)
 	End Sub
 	Public Sub SetTimelineApptColors()
-		' Both ends of the range are cut to midnight.
+		' The start of the range is cut to midnight.
 		Dim dteS As DateTime = UltraTimelineView1.VisibleDateTimeRange.StartDateTime.Date
-		Dim dteE As DateTime = UltraTimelineView1.VisibleDateTimeRange.EndDateTime.Date
+		Dim dteE As DateTime = UltraTimelineView1.VisibleDateTimeRange.EndDateTime
 		Dim Appts As AppointmentsSubsetCollection = _
 		  UltraTimelineView1.CalendarInfo.GetAppointmentsInRange(dteS, dteE)
 		SetBarColorForAppointments(Appts)
