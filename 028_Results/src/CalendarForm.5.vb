@@ -75,7 +75,7 @@ Partial Public Class CalendarForm
 
         d.Clear()
 
-        Dim activeDate As Date = IIf(info.ActiveDay IsNot Nothing, info.ActiveDay.Date, Date.Today)
+        Dim activeDate As Date = If(info.ActiveDay IsNot Nothing, info.ActiveDay.Date, Date.Today)
 
         ' The second argument counts extra days, so 0 selects only the active date.
         d.Add(activeDate, 0)
