@@ -29,20 +29,20 @@ Partial Public Class CalendarForm
             Case "Day"
                 ShowScheduleControl(UltraDayView1)
                 UltraCalendarInfo1.SelectedDateRanges.Clear()
-                UltraCalendarInfo1.ActiveDay.Selected = True
+                UltraCalendarInfo1.GetDay(dteCurrent, True).Selected = True
             Case "Week"
                 SelectActiveDay(UltraCalendarInfo1)
                 SelectFullWeek(UltraCalendarInfo1, dteCurrent)
                 SelectActiveDay(CalendarPane1.CalendarInfo)
                 SelectFullWeek(CalendarPane1.CalendarInfo, dteCurrent)
                 ShowScheduleControl(UltraWeekView1)
-                UltraWeekView1.ScrollDayIntoView(UltraCalendarInfo1.ActiveDay.Date)
+                UltraWeekView1.ScrollDayIntoView(dteCurrent)
             Case "Month"
                 ShowScheduleControl(UltraMonthViewSingle1)
-                UltraMonthViewSingle1.ScrollDayIntoView(UltraCalendarInfo1.ActiveDay.Date)
+                UltraMonthViewSingle1.ScrollDayIntoView(dteCurrent)
             Case "TimeLine"
                 ShowScheduleControl(UltraTimelineView1)
-                UltraTimelineView1.EnsureDateTimeVisible(UltraCalendarInfo1.ActiveDay.Date)
+                UltraTimelineView1.EnsureDateTimeVisible(dteCurrent)
 
             Case "RefreshCalendar"
                 RefreshCalendar()
@@ -511,7 +511,7 @@ errInitDept:
 
     ''' <summary>
     ''' The numeric labels are the line numbers that Err.Erl reports in the error message. After an
-    ''' error the message is shown and execution resumes at the next statement.
+    ''' error the message is shown and the paste stops.
     ''' </summary>
     Private Sub PasteAppointmentMenuItem_Click(sender As Object, e As System.EventArgs) Handles PasteAppointmentMenuItem.Click
         On Error GoTo errCmdPaste
@@ -570,7 +570,7 @@ errInitDept:
 
 errCmdPaste:
         MsgBox("error pasting appointment: " & Err.Erl & " " & Err.Description)
-        Resume Next
+        Exit Sub
 
     End Sub
 
