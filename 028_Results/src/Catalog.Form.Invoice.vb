@@ -328,6 +328,7 @@ Friend Class QBIExportInvoicesForm
 		l_intLen = InStr(l_strMsg, "CREDIT MEMO") + 11
 		If l_intLen = 11 Then
 			l_intLen = InStr(l_strMsg, "CREDIT NOTE") + 11
+			If l_intLen = 11 Then l_intLen = Len(l_strMsg)
 		End If
 		l_lngInvoiceID = 0
 		' Moves one character at a time until Val finds a number. Example: "CREDIT MEMO FOR INV
@@ -375,6 +376,7 @@ Friend Class QBIExportInvoicesForm
 			' next-set button path.
 			Do While Me.lvwPick.Items.Count >= MyVal(QBIIni.GetIniParam("[QBI]", "QBI_MaxGridRecords", "1000"))
 				MyDoEvents()
+				Me.lvwPick.Items.Clear()
 				cmdLoadInvoices_Click(Me.cmdLoadInvoices_1, New System.EventArgs())
 				If Me.lvwPick.Items.Count > 0 Then '
 					cmdProcess_Click(Me.cmdProcess, New System.EventArgs())
@@ -969,7 +971,7 @@ LocalError:
             For l_intLoop = 1 To l_intLoop2
                 l_strProdID = CStr(p_vntList1(l_intLoop - 1, 0))
                 l_strLookForQBProdID = CStr(p_vntList1(l_intLoop - 1, 2))
-                If InStr(r_strBadProducts & " ", " " & r_strParam(3, l_intLoop) & " ") < 1 Then
+                If InStr(r_strBadProducts & " ", " " & l_strProdID & " ") < 1 Then
                     ' Single quotes are doubled to keep the DataTable filter valid for IDs that
                     ' contain them.
                     p_rscQBProducts = p_rstQBProducts.Select("[<ListID>] = '" & Replace(l_strLookForQBProdID, "'", "''") & "'")

@@ -1254,7 +1254,7 @@ HandleErr:
                 strProdID = CStr(objDetail(j - 1, 2))
                 strX = GetDTValue(rsX, intColIsActive, j)
 
-                If InStr(r_strBadProducts & " ", " " & strParam(3, j) & " ") < 1 Then
+                If InStr(r_strBadProducts & " ", " " & strProduct & " ") < 1 Then
                     strMsg = GetDTValue(rsX, intColListID, j)
                     ' Reply rows are compared with detail rows by position. An item is missing
                     ' when QB's ListID differs from the stored ID.

@@ -82,4 +82,31 @@ Public Class QuickBooksInvoiceTests
         Assert.Equal(item, inv.Element("InvoiceLineRet").Element("ItemRef").Element("ListID").Value)
         Assert.Equal("false", Qb("<ItemQueryRq requestID=""1""><ListID>" & item & "</ListID></ItemQueryRq>").Descendants("IsActive").Single().Value)
     End Sub
+
+    ' An item QuickBooks does not hold, on two checked invoices, is named once in the list of missing items that stops the export.
+    <Fact>
+    Public Sub An_item_QuickBooks_lacks_on_two_invoices_is_listed_once_as_missing()
+        Company("h61i", "QBI_LastInvoiceExportDate", System.DateTime.Today.AddDays(-1).ToString("MM/dd/yyyy"))
+        Dim tag = "H61I" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim cust = Id("<CustomerAddRq><CustomerAdd><Name>Ida Ivy " & tag & "</Name></CustomerAdd></CustomerAddRq>")
+        Desk.Sql("DELETE FROM Results_Products WHERE ProductCode LIKE 'H61I%'")
+        Desk.Sql("INSERT INTO Results_Products (ProductCode, ProductDescription, QBI_ListID) VALUES (@a, 'Gone kit', '8000DEAD-61')", "@a", tag)
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 61301")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, QBI_ListID) VALUES (61301, 'Ida Ivy', @c)", "@c", cust)
+        Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID IN (61301, 61302)")
+        Desk.Sql("INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, InvoiceAmount, UpdatedOn) VALUES (61301, 61301, @d, 20, @now), (61302, 61301, @d, 20, @now)", "@d", System.DateTime.Today, "@now", System.DateTime.Now)
+        Desk.Sql("DELETE FROM Results_OrdersDetail WHERE InvoiceID IN (61301, 61302)")
+        Desk.Sql("INSERT INTO Results_OrdersDetail (OrdersDetailID, InvoiceID, PrintSequence, ProductCode, Description, QtyShipped, TotalPrice, DiscountRate) VALUES " &
+            "(61301, 61301, 1, @a, 'Gone kit', 1, 20, 0), (61302, 61302, 1, @a, 'Gone kit', 1, 20, 0)", "@a", tag)
+        Desk.Seen.Clear()
+
+        Dim hub = New QBIDesktopForm()
+        Run(Sub() hub.cmdExportInvoices_Click(hub.cmdExportInvoices, EventArgs.Empty), "QBIExportInvoicesForm",
+            Sub(f) Export(f, "cmdLoadInvoices", Function(r) r.SubItems(1).Text = "61301" OrElse r.SubItems(1).Text = "61302"))
+        QBIGlobals.g_blnExitClicked = False   ' the stopped export leaves the hub's exit flag set; the next test's export starts clear
+
+        Dim missing = Desk.Seen.Single(Function(s) s.Contains("QB is missing these items: "))
+        Assert.Contains("QB is missing these items: " & tag & " , ", missing)
+        Assert.DoesNotContain(tag & " , " & tag, missing)
+    End Sub
 End Class
