@@ -10,6 +10,8 @@ Public Class CombineContactsForm
 
     Private m_blnGreened As Boolean
     Private m_blnNoEvents As Boolean
+    '-- Set when the destination contact update could not be saved
+    Private m_blnUpdateFailed As Boolean
     '-- Holds a count of the number of contacts to be combined
     Private m_CountOfContacts As Int32
 
@@ -62,7 +64,9 @@ Public Class CombineContactsForm
     Private Sub cmdMerge_Click(sender As Object, e As System.EventArgs) Handles cmdMerge.Click
         If MsgBox("Are you sure you want to merge all the information into Contact ID " & cboIntoID.Text, vbYesNo) <> vbYes Then Exit Sub
         SaveAsAssociates()
+        m_blnUpdateFailed = False
         UpdateWithCheckedFields()
+        If m_blnUpdateFailed Then Exit Sub
         UpdateSoundexFieldsPlus()
         ChangeAllTheContactIDFields()
         RecalcConactInvoiceAmounts()
@@ -125,9 +129,11 @@ Public Class CombineContactsForm
         If m_CountOfContacts > Val(Sys.Configuration.MaxContactsToCombine) Then
             MsgBox("Please select at most " & Sys.Configuration.MaxContactsToCombine & " contact records to combine.")
             ExitForm()
+            Exit Sub
         ElseIf m_CountOfContacts < 2 Then
             MsgBox("Please select at least 2 contact records to combine.")
             ExitForm()
+            Exit Sub
         End If
         
         cboIntoID.Items.Clear()
@@ -632,7 +638,7 @@ Found:
 
 Err_Trap:
         MsgBox("Got error in timer: " & Err.Description)
-        Resume
+        Exit Sub
 
     End Sub
 
@@ -692,7 +698,7 @@ Err_Trap:
         Exit Sub
 Err_Trap:
         MsgBox("TCG Error " & Err.Description)
-        Resume
+        Exit Sub
 
     End Sub   '-- TurnCellGreen
 
@@ -794,6 +800,7 @@ Err_Trap:
         PrintLine(intNumberFile, strUpdate)
         FileClose(intNumberFile)
         intNumberFile = Val(InputBox("Update error. " & ErrorToString() & " SQL store in ", "Results Error", strFileName))
+        m_blnUpdateFailed = True
         Resume Next
 
     End Sub    '-- UpdateWithCheckedFields
