@@ -1,5 +1,6 @@
 Imports Infragistics.Win.UltraWinEditors
 Imports System.Globalization
+Imports System.Text.RegularExpressions
 
 Partial Friend Class ConfigOptionsForm
     Inherits System.Windows.Forms.Form
@@ -8,8 +9,8 @@ Partial Friend Class ConfigOptionsForm
         Get
             Dim ShortTimeFmt = CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern
             ' Removes the seconds token if the culture's short time pattern has one. Only the
-            ' exact text "ss" is dropped, and the separators around it stay.
-            ShortTimeFmt = ShortTimeFmt.Replace("ss", String.Empty)
+            ' exact text "ss" is dropped, together with one separator directly before it.
+            ShortTimeFmt = Regex.Replace(ShortTimeFmt, "[^\w\s]?ss", String.Empty)
             Return ShortTimeFmt
         End Get
     End Property
