@@ -219,6 +219,8 @@ Partial Friend Class ConfigOptionsForm
                 Else
                     ' The current datatable has NO records so lets create "fake" record for the user.
                     tmpDataTable = New DataTable
+                    tmpDataTable.Columns.Add("Code")
+                    tmpDataTable.Columns.Add("Description")
                     tmpDataRow = tmpDataTable.NewRow
                     tmpDataRow.Item("Code") = ""
                     tmpDataRow.Item("Description") = "<<There are No Records in the Activity Table>>"
@@ -229,6 +231,8 @@ Partial Friend Class ConfigOptionsForm
                 ' to the table so don't add any records. Supply the tool program a blank data table and a
                 ' fake data row so the user can continue on and maybe fix the problem.
                 tmpDataTable = New DataTable
+                tmpDataTable.Columns.Add("Code")
+                tmpDataTable.Columns.Add("Description")
                 tmpDataRow = tmpDataTable.NewRow
                 tmpDataRow.Item("Code") = ""
                 tmpDataRow.Item("Description") = "<<There are No Records in the Activity Table>>"
@@ -301,6 +305,8 @@ Partial Friend Class ConfigOptionsForm
                 Else
                     ' The current datatable has NO records so lets create "fake" record for the user.
                     tmpDataTable = New DataTable
+                    tmpDataTable.Columns.Add("Code")
+                    tmpDataTable.Columns.Add("Description")
                     tmpDataRow = tmpDataTable.NewRow
                     tmpDataRow.Item("Code") = ""
                     tmpDataRow.Item("Description") = "<<There are No Records in the Invoice Terms Table>>"
@@ -311,6 +317,8 @@ Partial Friend Class ConfigOptionsForm
                 ' to the table so don't add any records. Supply the tool program a blank data table and a
                 ' fake data row so the user can continue on and maybe fix the problem.
                 tmpDataTable = New DataTable
+                tmpDataTable.Columns.Add("Code")
+                tmpDataTable.Columns.Add("Description")
                 tmpDataRow = tmpDataTable.NewRow
                 tmpDataRow.Item("Code") = ""
                 tmpDataRow.Item("Description") = "<<There are No Records in the Invoice Terms Table>>"
@@ -348,6 +356,8 @@ Partial Friend Class ConfigOptionsForm
                 Else
                     ' The current datatable has NO records so lets create "fake" record for the user.
                     tmpDataTable = New DataTable
+                    tmpDataTable.Columns.Add("Code")
+                    tmpDataTable.Columns.Add("Description")
                     tmpDataRow = tmpDataTable.NewRow
                     tmpDataRow.Item("Code") = ""
                     tmpDataRow.Item("Description") = "<<There are No Records in the Project Types Table>>"
@@ -358,6 +368,8 @@ Partial Friend Class ConfigOptionsForm
                 ' to the table so don't add any records. Supply the tool program a blank data table and a
                 ' fake data row so the user can continue on and maybe fix the problem.
                 tmpDataTable = New DataTable
+                tmpDataTable.Columns.Add("Code")
+                tmpDataTable.Columns.Add("Description")
                 tmpDataRow = tmpDataTable.NewRow
                 tmpDataRow.Item("Code") = ""
                 tmpDataRow.Item("Description") = "<<There are No Records in the Project Types Table>>"
@@ -389,6 +401,8 @@ Partial Friend Class ConfigOptionsForm
                 Else
                     ' The current datatable has NO records so lets create "fake" record for the user.
                     tmpDataTable = New DataTable
+                    tmpDataTable.Columns.Add("Code")
+                    tmpDataTable.Columns.Add("Description")
                     tmpDataRow = tmpDataTable.NewRow
                     tmpDataRow.Item("Code") = ""
                     tmpDataRow.Item("Description") = "<<There are No Records in the Project Status Table>>"
@@ -399,6 +413,8 @@ Partial Friend Class ConfigOptionsForm
                 ' to the table so don't add any records. Supply the tool program a blank data table and a
                 ' fake data row so the user can continue on and maybe fix the problem.
                 tmpDataTable = New DataTable
+                tmpDataTable.Columns.Add("Code")
+                tmpDataTable.Columns.Add("Description")
                 tmpDataRow = tmpDataTable.NewRow
                 tmpDataRow.Item("Code") = ""
                 tmpDataRow.Item("Description") = "<<There are No Records in the Project Status Table>>"
@@ -430,6 +446,8 @@ Partial Friend Class ConfigOptionsForm
                 Else
                     ' The current datatable has NO records so lets create "fake" record for the user.
                     tmpDataTable = New DataTable
+                    tmpDataTable.Columns.Add("Code")
+                    tmpDataTable.Columns.Add("Description")
                     tmpDataRow = tmpDataTable.NewRow
                     tmpDataRow.Item("Code") = ""
                     tmpDataRow.Item("Description") = "<<There are No Records in the Project Stage Table>>"
@@ -440,6 +458,8 @@ Partial Friend Class ConfigOptionsForm
                 ' to the table so don't add any records. Supply the tool program a blank data table and a
                 ' fake data row so the user can continue on and maybe fix the problem.
                 tmpDataTable = New DataTable
+                tmpDataTable.Columns.Add("Code")
+                tmpDataTable.Columns.Add("Description")
                 tmpDataRow = tmpDataTable.NewRow
                 tmpDataRow.Item("Code") = ""
                 tmpDataRow.Item("Description") = "<<There are No Records in the Project Stage Table>>"
@@ -472,6 +492,8 @@ Partial Friend Class ConfigOptionsForm
                 Else
                     ' The current datatable has NO records so lets create "fake" record for the user.
                     tmpDataTable = New DataTable
+                    tmpDataTable.Columns.Add("Code")
+                    tmpDataTable.Columns.Add("Description")
                     tmpDataRow = tmpDataTable.NewRow
                     tmpDataRow.Item("Code") = ""
                     tmpDataRow.Item("Description") = "<<There are No Records in the Opportunity Types Table>>"
@@ -482,6 +504,8 @@ Partial Friend Class ConfigOptionsForm
                 ' to the table so don't add any records. Supply the tool program a blank data table and a
                 ' fake data row so the user can continue on and maybe fix the problem.
                 tmpDataTable = New DataTable
+                tmpDataTable.Columns.Add("Code")
+                tmpDataTable.Columns.Add("Description")
                 tmpDataRow = tmpDataTable.NewRow
                 tmpDataRow.Item("Code") = ""
                 tmpDataRow.Item("Description") = "<<There are No Records in the Opportunity Types Table>>"
@@ -513,6 +537,8 @@ Partial Friend Class ConfigOptionsForm
                 Else
                     ' The current datatable has NO records so lets create "fake" record for the user.
                     tmpDataTable = New DataTable
+                    tmpDataTable.Columns.Add("Code")
+                    tmpDataTable.Columns.Add("Description")
                     tmpDataRow = tmpDataTable.NewRow
                     tmpDataRow.Item("Code") = ""
                     tmpDataRow.Item("Description") = "<<There are No Records in the Opportunity Status Table>>"
@@ -523,6 +549,8 @@ Partial Friend Class ConfigOptionsForm
                 ' to the table so don't add any records. Supply the tool program a blank data table and a
                 ' fake data row so the user can continue on and maybe fix the problem.
                 tmpDataTable = New DataTable
+                tmpDataTable.Columns.Add("Code")
+                tmpDataTable.Columns.Add("Description")
                 tmpDataRow = tmpDataTable.NewRow
                 tmpDataRow.Item("Code") = ""
                 tmpDataRow.Item("Description") = "<<There are No Records in the Opportunity Status Table>>"
@@ -554,6 +582,8 @@ Partial Friend Class ConfigOptionsForm
                 Else
                     ' The current datatable has NO records so lets create "fake" record for the user.
                     tmpDataTable = New DataTable
+                    tmpDataTable.Columns.Add("Code")
+                    tmpDataTable.Columns.Add("Description")
                     tmpDataRow = tmpDataTable.NewRow
                     tmpDataRow.Item("Code") = ""
                     tmpDataRow.Item("Description") = "<<There are No Records in the Opportunity Types Table>>"
@@ -564,6 +594,8 @@ Partial Friend Class ConfigOptionsForm
                 ' to the table so don't add any records. Supply the tool program a blank data table and a
                 ' fake data row so the user can continue on and maybe fix the problem.
                 tmpDataTable = New DataTable
+                tmpDataTable.Columns.Add("Code")
+                tmpDataTable.Columns.Add("Description")
                 tmpDataRow = tmpDataTable.NewRow
                 tmpDataRow.Item("Code") = ""
                 tmpDataRow.Item("Description") = "<<There are No Records in the Opportunity Types Table>>"
