@@ -95,8 +95,8 @@ Partial Friend Class ConfigOptionsForm
              & "ServiceOrderEMailSubject, ServiceOrderEMailBody " _
              & " FROM Results_SystemConfiguration"
         ' From here to the end of the routine, a runtime error on any line moves on to the next
-        ' statement instead of leaving the routine. This also covers the file location, e-mail,
-        ' header and integration sections below.
+        ' statement instead of leaving the routine; the later sections rely on this. An error
+        ' while the e-mail settings load is reported.
         On Error Resume Next
         CommonDB.OpenArraySet(sSQL, rs)
         If rs.IsEmptySet = False Then
@@ -108,6 +108,7 @@ Partial Friend Class ConfigOptionsForm
           txtServiceOrderEmailSubject.Text = rs.Fields("ServiceOrderEmailSubject").Value
           txtServiceOrderEmailBody.Text = rs.Fields("ServiceOrderEmailBody").Value
         End If
+        If Err.Number <> 0 Then MsgBox("The e-mail settings could not be fully loaded: " & Err.Description, MsgBoxStyle.Exclamation)
       End If
 
       'Miscellaneous Options
