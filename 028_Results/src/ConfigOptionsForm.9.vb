@@ -405,9 +405,6 @@ DidserSave:
 
     Private Sub cmdIGoEMVerify_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdIGoEMVerify.Click
 
-        Program.Sys.Configuration.GOEMTRANSACCENTER = txtIGoEM_TransacCenter.Text
-        Program.Sys.Configuration.GOEMGATEWAYID = SWUtilities.xx_cryptHigh(txtIGoEM_GatewayID.Text)
-
         Dim strOldGW As String : strOldGW = Program.Sys.Configuration.GOEMGATEWAYID
         Dim strOldTC As String : strOldTC = Program.Sys.Configuration.GOEMTRANSACCENTER
 
@@ -428,6 +425,8 @@ DidserSave:
         Else
             MsgBox("Something went wrong with GoEMerchant communication?")
         End If
+        Program.Sys.Configuration.GOEMGATEWAYID = strOldGW
+        Program.Sys.Configuration.GOEMTRANSACCENTER = strOldTC
 
     End Sub
 
