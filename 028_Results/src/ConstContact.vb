@@ -165,6 +165,7 @@ Module ConstContact
                 ' Write the data 
                 Dim myStream As System.IO.Stream = myHttpWebRequest.GetRequestStream
                 myStream.Write(byteData, 0, byteData.Length)
+                myStream.Close()
 
                 Dim strContent As String = String.Empty
 
@@ -234,7 +235,7 @@ ErrorHandler:
             strURL = "https://api.constantcontact.com/ws/customers/" & CC_GetUserName() & "/contacts/" & v_intCCID & "/events/optouts"
             sr1 = SendRequestAndGetResponseStream(New Uri(strURL), "GET", "")
             'Lets get the OptOuts that the contact has
-            Dim dtOptOuts As DataTable = ParseAnyData(sr1, "<entry><id")
+            Dim dtOptOuts As DataTable = If(sr1 Is Nothing, New DataTable, ParseAnyData(sr1, "<entry><id"))
 
             'There is no Campaign ID in the opt-out events,
             'hence, lets look up the campaign name, search for this in dtEvent, and update dtEvent.
@@ -264,7 +265,7 @@ ErrorHandler:
             strURL = "https://api.constantcontact.com/ws/customers/" & CC_GetUserName() & "/contacts/" & v_intCCID
             strURL = strURL & "/events/bounces"
             sr1 = SendRequestAndGetResponseStream(New Uri(strURL), "GET", "")
-            Dim dtBounce As DataTable = ParseAnyData(sr1, "<entry><id")
+            Dim dtBounce As DataTable = If(sr1 Is Nothing, New DataTable, ParseAnyData(sr1, "<entry><id"))
             For ctr = 0 To dtBounce.Rows.Count - 1
                 QBIMain.MyDoEvents()
                 If QBIGlobals.g_blnExitClicked Then
@@ -1224,12 +1225,12 @@ ErrorHandler:
             m_strSFHttp() & "file.aspx?op=upload" & _
                 "&authid=" & m_strSFAuth
         strHTTPRequest = strHTTPRequest & _
-                         "&filename=" & v_strFileName
+                         "&filename=" & System.Web.HttpUtility.UrlEncode(v_strFileName)
         strHTTPRequest = strHTTPRequest & _
                          "&folderid=" & m_strSFFolderID
         If Len(v_strDescription) > 0 Then
             strHTTPRequest = strHTTPRequest & _
-                         "&details=" & v_strDescription
+                         "&details=" & System.Web.HttpUtility.UrlEncode(v_strDescription)
         End If
 
         ' Step 1 only asks ShareFile for an upload URL. No file data is sent yet.
@@ -1484,7 +1485,7 @@ ErrorHandler:
         GetCCIDByEMail = -1
 
         'Lets query Constant Contact for this e-mail address.
-        strURL = "https://api.constantcontact.com/ws/customers/" & CC_GetUserName() & "/contacts?email=" & v_strEMail.ToLower
+        strURL = "https://api.constantcontact.com/ws/customers/" & CC_GetUserName() & "/contacts?email=" & System.Web.HttpUtility.UrlEncode(v_strEMail.ToLower)
 
         ms1 = SendRequestAndGetResponseStream(New Uri(strURL), "GET", "")
 
@@ -1742,6 +1743,10 @@ ErrorHandler:
                 m_intLastErrorCode = status
                 m_strLastError = CType(wex.Response, System.Net.HttpWebResponse).StatusDescription
                 retval = False
+            Else
+                m_intLastErrorCode = -1
+                m_strLastError = wex.Message
+                retval = False
             End If
         Catch ex
             m_intLastErrorCode = -1
@@ -1836,7 +1841,7 @@ ErrorHandler:
             uri = m_strQBMS_Http()
             req = Net.HttpWebRequest.Create(uri)
             req.Method = "POST"
-            req.ContentLength = strBody.Length
+            req.ContentLength = System.Text.Encoding.UTF8.GetByteCount(strBody)
             req.ContentType = "application/x-qbmsxml"
             writeStream = New System.IO.StreamWriter(req.GetRequestStream)
             writeStream.Write(strBody)
@@ -1921,7 +1926,7 @@ ErrorHandler:
 150:        uri = m_strGoEM_Http
 200:        req = Net.HttpWebRequest.Create(uri)
             req.Method = "POST"
-            req.ContentLength = strBody.Length
+            req.ContentLength = System.Text.Encoding.UTF8.GetByteCount(strBody)
             req.ContentType = "application/x-qbmsxml"
 1000:       writeStream = New System.IO.StreamWriter(req.GetRequestStream)
             writeStream.Write(strBody)
