@@ -19,7 +19,7 @@ Partial Friend Class ConstantContactForm
     End Property
     ''' <summary>
     ''' Both the saved search and the temporary filter narrow the set, so they are joined with " and
-    ''' ". For example, "A=1" and "B=2" give "A=1 and B=2". When both are empty, the all-records
+    ''' ". For example, "A=1" and "B=2" give "(A=1) and (B=2)". When both are empty, the all-records
     ''' text is used instead.
     ''' </summary>
     Private ReadOnly Property CombinedAssociateExpression() As String
@@ -30,7 +30,7 @@ Partial Friend Class ConstantContactForm
             Else
                 If Len(_associateSearchExpression) > 0 Then
                     If Len(_associateTempExpression) > 0 Then
-                        Return Me._associateSearchExpression & " and " & Me._associateTempExpression
+                        Return "(" & Me._associateSearchExpression & ") and (" & Me._associateTempExpression & ")"
                     Else
                         Return Me._associateSearchExpression
                     End If
@@ -54,7 +54,7 @@ Partial Friend Class ConstantContactForm
             Else
                 If Len(_contactSearchExpression) > 0 Then
                     If Len(_contactTempExpression) > 0 Then
-                        Return Me._contactSearchExpression & " and " & Me._contactTempExpression
+                        Return "(" & Me._contactSearchExpression & ") and (" & Me._contactTempExpression & ")"
                     Else
                         Return Me._contactSearchExpression
                     End If

@@ -19,7 +19,7 @@ Friend Class OutlookForm
 
   ''' <summary>
   ''' Joins the saved-search and ad-hoc conditions with " and ". For example, "A = 1" and "B = 2"
-  ''' give "A = 1 and B = 2". When both are empty, the placeholder text is returned for display.
+  ''' give "(A = 1) and (B = 2)". When both are empty, the placeholder text is returned for display.
   ''' </summary>
   Private ReadOnly Property CombinedActivityExpression As String
     Get
@@ -30,8 +30,8 @@ Friend Class OutlookForm
 
       If Len(_activitySearchExpression) > 0 Then
         If Len(_activityTempExpression) > 0 Then
-          Return _activitySearchExpression & " and " &
-              _activityTempExpression
+          Return "(" & _activitySearchExpression & ") and (" &
+              _activityTempExpression & ")"
         Else
           Return _activitySearchExpression
         End If
@@ -53,8 +53,8 @@ Friend Class OutlookForm
 
       If Len(_associateSearchExpression) > 0 Then
         If Len(_associateTempExpression) > 0 Then
-          Return _associateSearchExpression & " and " &
-              _associateTempExpression
+          Return "(" & _associateSearchExpression & ") and (" &
+              _associateTempExpression & ")"
         Else
           Return _associateSearchExpression
         End If
@@ -76,8 +76,8 @@ Friend Class OutlookForm
 
       If Len(_contactSearchExpression) > 0 Then
         If Len(_contactTempExpression) > 0 Then
-          Return _contactSearchExpression & " and " &
-              _contactTempExpression
+          Return "(" & _contactSearchExpression & ") and (" &
+              _contactTempExpression & ")"
         Else
           Return _contactSearchExpression
         End If
