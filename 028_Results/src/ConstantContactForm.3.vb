@@ -489,10 +489,12 @@ Partial Friend Class ConstantContactForm
                                 l_strCatClause += " And (AssociateID = 0 or AssociateID is Null)"
                             End If
 
-                            ' This delete runs whether adding or removing, and only for rows in
+                            ' This delete runs only when removing, and only for rows in
                             ' the current category whose ContactID is in the batch list.
-                            l_strSQL = "DELETE from Results_ContactCategories WHERE " & l_strCatClause
-                            CommonDB.ExecuteSQL(l_strSQL)
+                            If Not v_blnAdd Then
+                                l_strSQL = "DELETE from Results_ContactCategories WHERE " & l_strCatClause
+                                CommonDB.ExecuteSQL(l_strSQL)
+                            End If
                         End If
                     End If
                     ' The counter is incremented after the batch check, so the first record always

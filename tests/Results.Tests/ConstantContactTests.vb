@@ -73,4 +73,39 @@ Public Class ConstantContactTests
             f.Close() : f.Dispose()
         End Using
     End Sub
+
+    ' "Add" puts the contacts of a saved search into the group: those already in it stay members.
+    <Fact>
+    Public Sub Adding_a_saved_searchs_contacts_keeps_the_groups_members_and_adds_the_others()
+        Desk.Begin()
+        Program.Security = New ResultsSecurity()
+        Program.Sys.Configuration.PreviewNewScreens = "N"   ' the saved searches of the query builder (QBProperties)
+        Dim t = Program.G_con_intTableContacts
+        Desk.Sql("DELETE FROM Lookup_ContactCategoryCodes WHERE Code = 'H41C'")
+        Desk.Sql("INSERT INTO Lookup_ContactCategoryCodes (Code, Description, ConstContCampaign, AddedBy, AddedOn, UpdatedBy, UpdatedOn) VALUES ('H41C', 'Autumn mailing', 'Autumn News', 'ADMIN', NOW(), 'ADMIN', NOW())")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (41101, 41102)")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, City, EMail) VALUES " &
+            "(41101, 'Gil Ho', 'Ho', 'Nimes h41c', 'gil@example.com'), (41102, 'Ida Jo', 'Jo', 'Nimes h41c', 'ida@example.com')")
+        Desk.Sql("DELETE FROM Results_ContactCategories WHERE CategoryCode = 'H41C' OR CategoryID = 41101")
+        Desk.Sql("INSERT INTO Results_ContactCategories (CategoryID, ContactID, AssociateID, CategoryCode) VALUES (41101, 41101, 0, 'H41C')")
+        Desk.Sql("DELETE FROM QBWhere WHERE QBProperties_RowID = 9841") : Desk.Sql("DELETE FROM QBProperties WHERE RowID = 9841")
+        Desk.Sql("INSERT INTO QBProperties (RowID, ScreenNum, QueryID, QueryType, QBTemp) VALUES (9841, @t, 'In Nimes h41c', 'S', 0)", "@t", t)
+        Desk.Sql("INSERT INTO QBWhere (ScreenNum, QBProperties_RowID, QueryType, FieldOrder, Tab_LinkID, Col_ID, FieldType, FieldName, Operation, Operator, BeginGroup, EndGroup, StringValue) " &
+            "VALUES (@t, 9841, 'S', 1, @t, 7, 'C', 'City', '=', '', 0, 0, 'Nimes h41c')", "@t", t)
+        Try
+            Dim f = New ConstantContactForm()
+            Desk.Run(Sub() f.Show())
+            Desk.Run(Sub() f.cboList.Value = "H41C")
+            Desk.Run(Sub() f.ExportContactsCheckBox.Checked = True)
+            Desk.Run(Sub() f.ExportContactsUltraCombo.SelectedRow = f.ExportContactsUltraCombo.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) r.Cells("QueryID").Value.ToString() = "In Nimes h41c"))
+            Desk.Run(Sub() Desk.Call(f, "cmdAdd_ClickEvent", Nothing, EventArgs.Empty))
+            Dim members = DatabaseHelper.Read("SELECT ContactID FROM Results_ContactCategories WHERE CategoryCode = 'H41C' ORDER BY ContactID", Nothing)
+            Assert.Equal({"41101", "41102"}, members.Select(Function(r) r("ContactID").ToString()).ToArray())
+            f.Close() : f.Dispose()
+        Finally
+            Desk.Sql("DELETE FROM QBWhere WHERE QBProperties_RowID = 9841") : Desk.Sql("DELETE FROM QBProperties WHERE RowID = 9841")
+            Desk.Sql("DELETE FROM Results_ContactCategories WHERE CategoryCode = 'H41C'")
+            Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (41101, 41102)")
+        End Try
+    End Sub
 End Class
