@@ -272,7 +272,7 @@ Partial Friend Class ConstantContactForm
         CC_ContactExpIDs = True
 
         If v_strTypeToDo = "C" Then
-            l_strSQL = "Select ContactID,0 as AssociateID, DisplayName, '001' & EMail as X, FirstName, LastName, CompanyName, " _
+            l_strSQL = "Select ContactID,0 as AssociateID, DisplayName, EMail, FirstName, LastName, CompanyName, " _
                     & "PhoneWork, PhoneWorkExt, PhoneHome, PhoneHomeExt, PhoneFax, PhoneFaxExt" _
                     & " From Results_Contacts where ContactID in ("
         Else
