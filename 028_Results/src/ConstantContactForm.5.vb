@@ -168,7 +168,7 @@ Partial Friend Class ConstantContactForm
 		
 		blnDetail = True
 		txtStatus.Text = "working..."
-		' False means a first-page request returned Nothing; the status text then stays visible.
+		' False means a page request returned Nothing; the status text then stays visible.
 		If CC_GetCampaignEventList(Me.cboCampaign.SelectedRow.Cells.Item("ID").Text, stWhatEvent, stNextTag, -1, Me.txtStatus, Me.lvwEvent, blnDetail) Then
 			Me.txtStatus.Visible = False
 			If blnDetail Then
@@ -239,7 +239,7 @@ On Error GoTo ErrHandler
 				If m_lngAssocID > 0 Then
 					' Territory is returned as an empty column so both queries fill the same four
 					' cells.
-					stSQL = "SELECT AssociateType as RecType, DisplayName, State, '' as Territory FROM Results_ContactAssociates WHERE ContactID = " & m_lngCtID
+					stSQL = "SELECT AssociateType as RecType, DisplayName, State, '' as Territory FROM Results_ContactAssociates WHERE AssociateID = " & m_lngAssocID
 				Else
 					stSQL = "SELECT ContactType as RecType, DisplayName, State, Territory FROM Results_Contacts WHERE ContactID = " & m_lngCtID
 				End If
@@ -481,6 +481,7 @@ ErrHandler:
 		#Region "lvwText"
 		Dim intCol As Short = lvwCol(r_lvwA, v_strColHdr)
 		lvwText = r_lvwA.Items(v_intRow).SubItems(intCol).Text
+		Exit Function
 		
 		Dim stNames As String = ""
 		Dim ctlChild As System.Windows.Forms.Control
@@ -626,6 +627,10 @@ ErrHandler:
 				End If
 				
 				dt = GetSingleCampaignEvent(v_strCampaignID, v_strWhatEvent, v_strNextRowTag, stNextChunk, intUrlIndex)
+				If dt Is Nothing Then
+					CC_GetCampaignEventList = False
+					Exit Function
+				End If
 				AddInputDataTableToListView(dt, lvwEvent, True, intPass)
 				stLastChunk = stNextChunk
 				stNextChunk = GetNextChunkID(v_strWhatEvent)
