@@ -146,6 +146,10 @@ MyError:
 100:    QBIDAO.HourGlassCursor(Me)
         QBIMain.MyDoEvents()
         GetCategoriesToSelect(p_dsCat)
+        If p_dsCat Is Nothing OrElse p_dsCat.Tables.Count = 0 Then
+            QBIDAO.NormalCursor(Me)
+            Exit Sub
+        End If
 
 200:    If p_dsCat.Tables(0).Rows.Count = 0 Then
             Windows.Forms.Cursor.Current = Cursors.Default
@@ -269,11 +273,13 @@ MyError:
         Dim N3 As UltraTreeNode
         Dim ID As Integer
         Dim blnFirst As Boolean = True
+        Dim strType As String
         On Error GoTo MyError
         ID = l_dsCat.Tables(0).Rows(l_intI - 1)("TransID")
+        strType = NullB(l_dsCat.Tables(0).Rows(l_intI - 1)("TransType"))
         ' Rows of one transaction must be adjacent, which the ORDER BY TransType, TransID
         ' guarantees. AndAlso keeps the index from running past the last row.
-        While l_intI <= l_dsCat.Tables(0).Rows.Count AndAlso ID = l_dsCat.Tables(0).Rows(l_intI - 1)("TransID")
+        While l_intI <= l_dsCat.Tables(0).Rows.Count AndAlso ID = l_dsCat.Tables(0).Rows(l_intI - 1)("TransID") AndAlso strType = NullB(l_dsCat.Tables(0).Rows(l_intI - 1)("TransType"))
             N3 = N2.Nodes.Add("", "something")
             ' Activity lines start at 0 and are editable only when m_blnAPEdit is set. Purchase
             ' order lines are pre-filled with the ordered quantity and locked.
