@@ -333,7 +333,7 @@ L0:
 
 L0:
         MsgBox("Error exporting grid to rapid add: " & Err.Number & " " & Erl() & vbCr & ErrorToString())
-        Resume
+        Resume Next
     End Sub
 
     Public Sub SetGridOrTreeEntry(ByVal v_blnTree As Boolean)
@@ -491,10 +491,15 @@ L0:
                 ElseIf optWSContains.Checked Then
                     v_strWhere = strFld & " Like " & SQLString(SQLWildCard() & v_strProdCode & SQLWildCard())
                 End If
-                ' The word filter is spliced in only where GetProductSQL emitted its "WHERE (("
-                ' clause, which it does only for a nonzero contact ID. The count of 1 limits the
+                ' The word filter is spliced in where GetProductSQL emitted its "WHERE (("
+                ' clause, which it does only for a nonzero contact ID; otherwise it becomes the
+                ' WHERE clause ahead of the sort. The count of 1 limits the
                 ' replacement to the first match.
-                strSql = Replace(strSql, "WHERE ((", "WHERE " & v_strWhere & " AND ((", 1)
+                If InStr(strSql, "WHERE ((") > 0 Then
+                    strSql = Replace(strSql, "WHERE ((", "WHERE " & v_strWhere & " AND ((", 1)
+                Else
+                    strSql = Replace(strSql, " Order By ", " WHERE " & v_strWhere & " Order By ", 1, 1)
+                End If
                 Call Program.CommonDB.OpenDataSet(strSql, v_dsProd, "MySet")
                 If fnVELRIVIATesting() Then
                     Clipboard.SetText(strSql)
