@@ -301,7 +301,7 @@ Partial Friend Class ContactMassUpdateForm
 		End If
 		Cursor = Cursors.Default
 
-		MsgBox("Activity / Service Order was successfully added to each of the selected records.")
+		If Len(strActivityIDs) > 0 Then MsgBox("Activity / Service Order was successfully added to each of the selected records.")
 	End Sub
 
 	Private Sub cmdExit_ClickEvent(sender As Object, e As EventArgs) Handles cmdExit.Click
