@@ -110,7 +110,7 @@ Partial Friend Class ContactMassUpdateForm
                 MsgBox("Please enter a value in one or more of the listed fields, to update the selected Activity records.")
             End If
         Else
-            ' Answering No leaves the result True. Only validation failures return False.
+            ' Answering No leaves the result True. Only validation and update failures return False.
             If MsgBox("WARNING: This process cannot be reversed." & vbCrLf & vbCrLf & "Are you sure that you want to update each specified field value in each selected Activity/SO record?", _
                       MsgBoxStyle.YesNo) = MsgBoxResult.No Then
                 Exit Function
@@ -211,9 +211,10 @@ Partial Friend Class ContactMassUpdateForm
 Error_Handler:
             Call MsgBox("Bad SQL " & Err.Description)
             If fnDMATesting() Then Stop
-            ' Carries on with the statement after the one that failed, so the completion message
-            ' still shows.
-            Resume Next
+            ' Stops here, so no recalculation, triggers or completion message follow a failed
+            ' update.
+            AUpdateFields = False
+            Exit Function
         End If
     End Function
 
@@ -233,6 +234,11 @@ Error_Handler:
         strSQL = strSQL & AddString(CType(cboDLocationType.Value, String), "LocationType")
         strSQL = strSQL & AddString(CType(cboDOwner.Value, String), "Owner") '#3901
         strSQL = strSQL & AddDate(dtmDDate.Text, "DocumentDate")
+        If (InStr(strSQL, "*BaD DatE*") > 0) Then
+            Call MsgBox("Please enter a valid Document Date")
+            DUpdateFields = False
+            Exit Function
+        End If
         strSQL = strSQL & AddLookup(txtDContactID.Text, "ContactID", "Results_Contacts", "ContactID", "Contact ID", True)
         strSQL = strSQL & AddLookup(txtDActivityID.Text, "ActivityID", "Results_Activities", "ActivityID", "Activity ID", True)
         strSQL = strSQL & AddLookup(txtDProject.Text, "CategoryCode", "Results_Projects", "Code", "Project Code", False)
@@ -306,7 +312,7 @@ Error_Handler:
                 ' New text goes before the existing value with two spaces between, e.g. existing
                 ' "old" and input "new" give "new  old". The column is converted to VarChar(MAX)
                 ' so + can join it; the other database type joins with &.
-                InsertString = v_strFieldName & "=(" & SQLString(v_strTx) & " + " & strComma & " + " & "Convert(VarChar(MAX),[" & v_strFieldName & "])),"
+                InsertString = v_strFieldName & "=(" & SQLString(v_strTx) & " + " & strComma & " + " & "IsNull(Convert(VarChar(MAX),[" & v_strFieldName & "]),'')),"
             Else
                 InsertString = v_strFieldName & "=(" & SQLString(v_strTx) & " & " & strComma & " & " & v_strFieldName & "),"
             End If
