@@ -24,7 +24,7 @@ Partial Friend Class ContactMassUpdateForm
         SetPOEnableds()
     End Sub
 
-    Private Sub cboAAssignedTo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboAAssignedTo.TextChanged
+    Private Sub cboAAssignedTo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboAAssignedTo.Leave
         If cboAAssignedTo.Text <> "" Then
             SetPOVendorTextbox(cboAAssignedTo.Text)
         End If
