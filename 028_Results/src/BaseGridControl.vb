@@ -1438,7 +1438,7 @@ Partial Public Class BaseGridControl
 
         If BaseGridView.ActiveRow Is Nothing Or TypeOf (BaseGridView.ActiveRow) Is UltraGridFilterRow Then
             MsgBox("Attaching a BelnoRen Document requires a record be highlighted. Please highlight a row first.", vbOKOnly, "No Highlighted Row")
-        ElseIf TypeOf (BaseGridView.ActiveRow) Is UltraGridGroupByRow Then
+        ElseIf TypeOf (BaseGridView.ActiveRow) Is UltraGridGroupByRow OrElse TypeOf (BaseGridView.ActiveRow) Is UltraGridSummaryRow Then
             MsgBox("Attaching a BelnoRen Document requires a record be highlighted. Please highlight a row first.", vbOKOnly, "No Highlighted Row")
         Else
             Dim primaryKey As String = BaseGridView.Tag.ToString
@@ -1455,7 +1455,7 @@ Partial Public Class BaseGridControl
 
         If BaseGridView.ActiveRow Is Nothing Or TypeOf (BaseGridView.ActiveRow) Is UltraGridFilterRow Then
             MsgBox("Attaching a BelnoRen Document requires a record be highlighted. Please highlight a row first.", vbOKOnly, "No Highlighted Row")
-        ElseIf TypeOf (BaseGridView.ActiveRow) Is UltraGridGroupByRow Then
+        ElseIf TypeOf (BaseGridView.ActiveRow) Is UltraGridGroupByRow OrElse TypeOf (BaseGridView.ActiveRow) Is UltraGridSummaryRow Then
             MsgBox("Attaching a BelnoRen Document requires a record be highlighted. Please highlight a row first.", vbOKOnly, "No Highlighted Row")
         Else
             Dim primaryKey As String = BaseGridView.Tag.ToString

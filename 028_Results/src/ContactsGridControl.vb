@@ -118,8 +118,9 @@ Public Class ContactsGridControl
 
     Private Sub ContactsActivateProcessItem_Click(sender As Object, e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs)
 
-        ' Unlike linking, a summary row is not excluded here.
-        If BaseGridView.ActiveRow Is Nothing OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridFilterRow OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridGroupByRow Then
+        ' As with linking, a summary row is excluded here.
+        If BaseGridView.ActiveRow Is Nothing OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridFilterRow OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridGroupByRow _
+            OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridSummaryRow Then
             MsgBox("Activate a Process requires a highlighted row. Please highlight a row first.", , "No Highlighted Row")
         Else
             BaseGridView.ActiveRow.Update()
@@ -196,8 +197,9 @@ Public Class ContactsGridControl
     End Sub
 
     Private Sub ContactLookupCCEventInfoItem_Click(sender As Object, e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs)
-        ' A summary row is not excluded here, in contrast with linking.
-        If BaseGridView.ActiveRow Is Nothing OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridFilterRow OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridGroupByRow Then
+        ' A summary row is excluded here, as with linking.
+        If BaseGridView.ActiveRow Is Nothing OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridFilterRow OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridGroupByRow _
+            OrElse TypeOf BaseGridView.ActiveRow Is Infragistics.Win.UltraWinGrid.UltraGridSummaryRow Then
             MsgBox("Constant Contact Events View requires a highlighted row. Please highlight a row first.", , "No Highlighted Row")
         Else
             ' Same commit, select and check sequence as the other single-row actions, so the event
