@@ -300,6 +300,7 @@ Public Class ContactsRENVAREL
                 frmCCInfo.m_strInfoForType = "contact"
 
                 frmCCInfo.ShowDialog()
+                frmCCInfo.Dispose()
 
             End If 'move single checked contact through
         End If ' has license
@@ -1801,7 +1802,7 @@ Public Class ContactsRENVAREL
         End If
         strSQL = selectSELECT & " FROM " & selectFROM & selectWHERE & selectORDERBY
 
-        Return String.Format(strSQL, _tableName)
+        Return strSQL.Replace("{0}", _tableName)
 
     End Function
 
