@@ -217,7 +217,7 @@ Public Class CreditCardForm
                     End If
                 End If
 
-                chkPresent.Checked = .Fields("CCTransactionMode").value = "CARDPRESENT"
+                chkPresent.Checked = UCase(.Fields("CCTransactionMode").value & "") = "CARDPRESENT"
                 txtName.Text = .Fields("CCNameOnCard").value
                 txtCompanyName.Text = .Fields("CCCompanyName").value
                 txtAddress.Text = .Fields("CCAddress").value
@@ -404,9 +404,9 @@ error_handler:
 
         'Determine status of the call, per requirements of API
         If m_CCOutput.intStatusCode = 0 Then
-            On Error GoTo X
-            ' A missing tag makes Item(0) Nothing, so .InnerText errors and jumps to X. This skips
-            ' every later field and the copy-back of screen values.
+            On Error Resume Next
+            ' A missing tag makes Item(0) Nothing, so .InnerText errors and only that field is
+            ' skipped; later fields and the copy-back of screen values still run.
             m_CCOutput.strAuthorizationCode = rdomB.GetElementsByTagName("AuthorizationCode").Item(0).InnerText
             m_CCOutput.strAVSStreet = rdomB.GetElementsByTagName("AVSStreet").Item(0).InnerText
             m_CCOutput.strAVSZip = rdomB.GetElementsByTagName("AVSZip").Item(0).InnerText
@@ -623,9 +623,11 @@ X:
 X:
         Clipboard.SetText(strSQL)
         MsgBox("error in SQL statement: " & Err.Description)
-        Stop
-        ' Resume re-runs ExecuteSQL, so after the break the same statement is tried again.
-        Resume
+        If fnVELRIVIATesting() Then
+            Stop
+        End If
+        ' Resume Next continues after ExecuteSQL, so the Sub ends without retrying the statement.
+        Resume Next
     End Sub
 
     Public Sub FillInputStructure()

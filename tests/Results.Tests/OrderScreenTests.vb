@@ -36,4 +36,32 @@ Public Class OrderScreenTests
             DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Results_Payments WHERE ContactID = 9971") : Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID = 99710") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9971")
         End Try
     End Sub
+
+    ' The payment's credit card window, opened for a saved payment as CreditCardProcessingFromPaymentScreen opens it:
+    ' a charge that went through with the card present shows the box ticked again.
+    <Fact>
+    Public Sub A_card_payment_charged_with_the_card_present_reopens_with_card_present_ticked()
+        Desk.Start()
+        Dim cfg = Program.Sys.Configuration, processor = cfg.CCPROCESSORNO, gateway = cfg.GOEMGATEWAYID
+        cfg.CCPROCESSORNO = "2"
+        cfg.GOEMGATEWAYID = CStr(GetType(MainForm).Assembly.GetType("Results.SWUtilities").GetMethod("xx_cryptHigh").Invoke(Nothing, {"GW-97211"}))
+        Desk.Sql("DELETE FROM Results_Payments WHERE PaymentID = 97211")
+        Desk.Sql("INSERT INTO Results_Payments (PaymentID, ContactID, PaymentAmount, PaymentDate, CCTransactionMode, CCTxnType, CCResultMessage) VALUES (97211, 9971, 25, CURDATE(), 'CardPresent', 'Charge', 'Status OK')")
+        Dim present As Boolean? = Nothing
+        Try
+            Using frmCC As New CreditCardForm
+                frmCC.m_CCInput.intResultsPaymentID = 97211
+                Desk.Run(Sub() frmCC.ShowDialog(), Function(f)
+                    If f IsNot frmCC Then Return False
+                    If present Is Nothing Then present = frmCC.chkPresent.Checked
+                    f.Close()
+                    Return True
+                End Function)
+            End Using
+            Assert.True(present, String.Join("; ", Desk.Seen))
+        Finally
+            cfg.CCPROCESSORNO = processor : cfg.GOEMGATEWAYID = gateway
+            Desk.Sql("DELETE FROM Results_Payments WHERE PaymentID = 97211")
+        End Try
+    End Sub
 End Class
