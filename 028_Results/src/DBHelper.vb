@@ -35,11 +35,11 @@ Friend Module DBHelper
         If value Is Nothing OrElse value.Length = 0 Then Return ""
         Dim column As String = QuoteName(param)
         If value.Length > 1 Then
-            Return String.Format("[{0}] IN ({1})", column, String.Join(", ", Quote(value)))
+            Return String.Format("[{0}] IN ({1})", column, String.Join(", ", Array.ConvertAll(value, AddressOf QuoteLiteral)))
         ElseIf value(0).Contains("%") Then
-            Return String.Format("[{0}] LIKE {1}", column, Quote(value(0)))
+            Return String.Format("[{0}] LIKE {1}", column, QuoteLiteral(value(0)))
         Else
-            Return String.Format("[{0}]={1}", column, Quote(value(0)))
+            Return String.Format("[{0}]={1}", column, QuoteLiteral(value(0)))
         End If
     End Function
 
@@ -50,6 +50,14 @@ Friend Module DBHelper
         If name Is Nothing Then Return Nothing
         ' Doubling ] keeps the name inside brackets, so a]b becomes [a]]b].
         Return name.Replace("]", "]]")
+    End Function
+
+    ''' <summary>
+    ''' Quotes a value for a query phrase, keeping an empty string as ''.
+    ''' </summary>
+    Private Function QuoteLiteral(ByVal value As String) As String
+        If value IsNot Nothing AndAlso value.Length = 0 Then Return "''"
+        Return Quote(value)
     End Function
 
     ''' <summary>
