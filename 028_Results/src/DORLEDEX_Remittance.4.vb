@@ -387,7 +387,7 @@ ErrorHandler:
         '* This appies to BOTH the contrib grid and the invoice grid
         '****************************
         Dim l_intAmtCol As Int16
-        Dim l_dblrcdAmount As Single
+        Dim l_dblrcdAmount As Double
         Dim l_strValue As String
         l_intAmtCol = IIf(InStr(l_ugA.Name.ToLower, "inv") > 0, InvAmtCol, ContribAmtCol)
         ' Only the amount column affects the totals. Any other column leaves them unchanged.
@@ -487,17 +487,18 @@ ErrorHandler:
         ' The last text looked up is kept in Tag, so leaving again with the same text does no
         ' query. Clearing Tag forces a fresh lookup.
         If l_tbxThis.Text = l_tbxThis.Tag Then Exit Sub
+        Dim l_strPrevText As String = CStr(l_tbxThis.Tag)
         l_tbxThis.Tag = l_tbxThis.Text
         ' The invoice donor list is refreshed whenever the donor text changes, even when the text
         ' is not numeric.
         If InStr(l_tbxThis.Name.ToLower, "donor") > 0 Then FillInvDonorList()
         ' Text that is not numeric is left as typed, with no lookup and no message.
         If IsNumeric(l_tbxThis.Text) Then
-            If Val(l_tbxThis.Text) > 0 Then
+            If CDbl(l_tbxThis.Text) > 0 Then
                 l_strSQL = "Select DisplayName, CompanyName, AddressLine1, AddressLine2, AddressLine3, City, State, ZipCode, Country "
                 ' The ID is put into the SQL text directly. It has already passed IsNumeric and is
                 ' greater than zero.
-                l_strSQL = l_strSQL & "From Results_Contacts WHERE ContactID = " & l_tbxThis.Text
+                l_strSQL = l_strSQL & "From Results_Contacts WHERE ContactID = " & CLng(l_tbxThis.Text)
                 If Program.CommonDB.OpenArraySet(l_strSQL, l_rsAC) Then
                     If Not l_rsAC.EOF Then
                         l_strCustAddress = l_strCustAddress & fnAddCrLf(l_rsAC, "CompanyName", vbCrLf)
@@ -521,12 +522,14 @@ ErrorHandler:
                         End If
                     Else
                         MsgBox("Contact ID " & l_tbxThis.Text & " not found")
-                        l_tbxThis.Text = l_tbxThis.Tag
+                        l_tbxThis.Text = l_strPrevText
+                        l_tbxThis.Tag = l_strPrevText
                     End If
                 End If
             Else
                 MsgBox("Please enter a valid ContactID")
-                l_tbxThis.Text = l_tbxThis.Tag
+                l_tbxThis.Text = l_strPrevText
+                l_tbxThis.Tag = l_strPrevText
             End If
         End If
 

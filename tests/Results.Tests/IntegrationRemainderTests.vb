@@ -44,4 +44,35 @@ Public Class IntegrationRemainderTests
         Assert.Equal(Of Object)("22012/22011/175.00/GIFT/CQ-22/BK-1/H22R1,22012/22011/75.00/FEE/CQ-23/BK-2/H22R1", lines)
         f.Close() : f.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub A_receipt_total_with_a_thousands_separator_keeps_its_value_when_the_total_is_left()
+        Desk.Begin()
+        Program.Security = New ResultsSecurity()
+        Dim f = New DORLEDEX_Remittance()
+        Desk.Run(Sub() f.Show())
+        f.txtTotAmt.Text = "1,250.00" : Desk.Call(f, "txtTotAmt_Leave", Nothing, EventArgs.Empty)
+        Assert.Equal("1,250.00", f.txtTotAmt.Text)
+        Assert.Equal("1,250.00", f.txtRemaining.Text)
+        f.Close() : f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub A_receipt_donor_id_that_is_not_found_goes_back_to_the_donor_shown()
+        Desk.Begin()
+        Program.Security = New ResultsSecurity()
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (22011, 22019)")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, FullName, DisplayName) VALUES (22011, 'Dora', 'Dora Donor')")
+        Dim f = New DORLEDEX_Remittance()
+        Desk.Run(Sub() f.Show())
+        f.txtIDDonor.Text = "22011" : Desk.Call(f, "txtID_Leave", f.txtIDDonor, EventArgs.Empty)
+        Assert.Equal("Dora Donor", f.txtDisplayNameDonor.Text)
+        Desk.Seen.Clear()
+        Desk.Run(Sub()
+                     f.txtIDDonor.Text = "22019" : Desk.Call(f, "txtID_Leave", f.txtIDDonor, EventArgs.Empty)
+                 End Sub)
+        Assert.Contains("Contact ID 22019 not found", Assert.Single(Desk.Seen))
+        Assert.Equal("22011", f.txtIDDonor.Text)
+        f.Close() : f.Dispose()
+    End Sub
 End Class
