@@ -40,7 +40,7 @@ ErrorHandler:
 
         ' Formats to two decimals with grouping, e.g. 1234.5 becomes "1,234.50". Remaining is
         ' total minus amount so far, e.g. 1,234.50 - 200.00 = 1,034.50.
-        Me.txtTotAmt.Text = Format(Val(Me.txtTotAmt.Text), "#,##0.00")
+        Me.txtTotAmt.Text = Format(MyUnformat(Me.txtTotAmt.Text), "#,##0.00")
         Me.txtRemaining.Text = Format(MyUnformat(Me.txtTotAmt.Text) - MyUnformat(Me.txtAmtSoFar.Text), "#,##0.00")
 
     End Sub
@@ -589,6 +589,7 @@ ErrorHandler:
         Dim f As New DORLEDEX_SplitEditor
 
         f.ShowDialog()
+        f.Dispose()
 
         ' Changes made in the split editor are not reloaded into this open form.
         MsgBox("Please exit this form and come back in to make sure any changes are loaded.")
