@@ -315,6 +315,9 @@ ClearLineError:
 
         intPaymentID = SavePmtHeader()
         SaveThisScreen = intPaymentID
+        If intPaymentID = 0 Then
+            Exit Function
+        End If
 
         SaveContributionRows(intPaymentID, 0)
         SaveInvoiceRows(intPaymentID, 0)
