@@ -61,6 +61,12 @@ Partial Public Class DORLEDEX_Remittance
             ' then written back to the detail row as ResultsPaymentID.
             lngPmtID = QBIMain.CreateAPaymentRecord(intCust, intInvID, lngAmount, CDate(dtmDate.Text), intJob,
                 CStr(cboPayMethod.Value), txtCheckNo.Text, remitClient, strAckID)
+            If lngPmtID = 0 Then
+                strSQL = "DELETE FROM DORLEDEX_PaymentsDetail WHERE PaymentDetailID = " & lngNextNumber2
+                Program.CommonDB.ExecuteSQL(strSQL)
+                SavePmtInvoiceLine = 0
+                Exit Function
+            End If
             QBIImportPaymentsForm.UpdateAncillaryTablesWithPayment(Nothing, 0, lngPmtID, 0, 0, 0)
             strSQL = "Update DORLEDEX_PaymentsDetail set ResultsPaymentID = " & lngPmtID
             strSQL = strSQL & " WHERE PaymentDetailID = " & lngNextNumber2
@@ -137,7 +143,7 @@ L0:
         ug2.ActiveCell = ug2.Rows(intRow).Cells(0)
         ' Events are suppressed while the split, type, subtype and percentage cells are set.
         IncDecNoEvents(1, "DC3 S")
-        ug2.Rows(0).Cells(0).Value = "1"
+        ug2.Rows(intRow).Cells(0).Value = "1"
         ug2.Rows(intRow).Cells(ContribSplitIDCol).Value = l_arsA.Fields("SplitID").value
         ug2.Rows(intRow).Cells(ContribTypeCol).Value = l_arsA.Fields("SplitType").value
         ug2.Rows(intRow).Cells(ContribSubTypeCol).Value = l_arsA.Fields("SubType").value
