@@ -32,6 +32,8 @@ Partial Public Class DORLEDEX_Remittance
           ' row; ResultsPaymentID then reads as 0 and that part is skipped.
           strSQL = strSQL & "Right Join DORLEDEX_PaymentsDetail On DORLEDEX_PaymentsDetail.ResultsPaymentID = Results_Payments.PaymentID"
           strSQL = strSQL & " WHERE PaymentDetailID = " & m_dsInvEdit.Tables(0).Rows(lngRowX).Item("PaymentDetailID")
+          rsPay = Nothing
+          lngPayID = 0
           Program.CommonDB.OpenArraySet(strSQL, rsPay)
           lngPayID = NullZ(rsPay.Fields("ResultsPaymentID").value)
           If lngPayID > 0 Then
@@ -166,7 +168,9 @@ PCL15:
     Dim strDept As String = "(*asdf888"
     Dim strChgBuf As String, intBuf As Integer
 
-    dteAuditDate = InputBox("Enter the date for the audit", "Audit Date Entry", VB6.Format(Now, "mm/dd/yy"))
+    Dim strAuditDate As String = InputBox("Enter the date for the audit", "Audit Date Entry", VB6.Format(Now, "mm/dd/yy"))
+    If Not IsDate(strAuditDate) Then Exit Sub
+    dteAuditDate = CDate(strAuditDate)
     strSQL = "SELECT DORLEDEX_Payments.PaymentDate, DORLEDEX_PaymentsDetail.SplitType, DORLEDEX_PaymentsDetail.PaymentID, LOOKUP_CLASS.ClassDescription, DORLEDEX_Payments.PaymentTotalAmount, DORLEDEX_PaymentsDetail.PaymentAmount, DORLEDEX_Payments.DonorID, Results_Contacts.DISPLAYNAME, Results_Contacts.CITY, Results_Contacts.STATE, DORLEDEX_Payments.PaymentMethod, DORLEDEX_Payments.PaymentReference "
     strSQL = strSQL & " FROM (LOOKUP_CLASS INNER JOIN (DORLEDEX_Payments INNER JOIN DORLEDEX_PaymentsDetail ON DORLEDEX_Payments.PaymentID = DORLEDEX_PaymentsDetail.PaymentID) ON LOOKUP_CLASS.QBI_ListID = DORLEDEX_PaymentsDetail.QBI_ClassListId) "
     strSQL = strSQL & " INNER JOIN Results_Contacts ON DORLEDEX_Payments.DonorID = Results_Contacts.CONTACTID"
@@ -213,8 +217,9 @@ PCL15:
 
 Err_rev8:
     MsgBox("SQL Err " & Err.Description)
-    ' Resume runs the failing statement again instead of skipping it.
-    Resume
+    ' The department file in use is closed and the audit stops.
+    AuditEndDepartment(strDept, intBuf)
+    Exit Sub
   End Sub
 
   Public Function AuditNewDepartment(ByVal v_strNewDept As String, ByRef r_intBuf As Integer, ByVal v_dteAuditDate As Date) As String
