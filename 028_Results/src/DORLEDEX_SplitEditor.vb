@@ -26,7 +26,6 @@ Public Class DORLEDEX_SplitEditor
         CommonDB.OpenDataSet(l_strSQL, l_dsDepts, "hi")
 
 2000:   l_strFile = Sys.Configuration.DataDirectory & "XML\PDP.XML"
-        l_strFile = "C:\Projects\Results_Web\R4W_Web\Trunk\Donations\XML\DonationTree.xml"
         ' The ini value DonationXMLFile under [FENSARO] overrides the default path above when it
         ' is set.
         l_strFile = FENSAROIni.GetIniParam("[FENSARO]", "DonationXMLFile", l_strFile)
@@ -60,8 +59,10 @@ L0:
         If fnVELRIVIATesting() Then
             Stop
         End If
-        ' Resume Next continues with the statement after the failure, so later steps still run.
-        Resume Next
+        ' The export stops here. The file is closed and the accounting program setting restored.
+        FileClose(l_intFile)
+        g_intAccountingProgram = l_intSaveAccountingProgram
+        Exit Sub
     End Sub
 
     Public Sub DonationXMLHeader(ByVal v_intFileNum As Integer)
@@ -78,7 +79,7 @@ L0:
         On Error GoTo L1
         ' Each department writes one complete Node, starting collapsed, which is closed after its
         ' funds.
-        Dim l_strOut As String = "  <Node Text=^" & v_rowDept("PortalDisplay") & "^ Expanded=^False^>"
+        Dim l_strOut As String = "  <Node Text=^" & XMLEscape(v_rowDept("PortalDisplay")) & "^ Expanded=^False^>"
         XMLOutput(v_intFileNum, l_strOut)
 
         ' The same parameter slot carries ContactID for the funds query. It is overwritten with
@@ -117,14 +118,15 @@ L0:
         If fnVELRIVIATesting() Then
             Stop
         End If
-        ' Resume runs the failing statement again rather than the next one.
-        Resume
+        ' The department node is closed and the rest of this department is skipped.
+        XMLOutput(v_intFileNum, "  </Node>")
+        Exit Sub
 L1:
         MsgBox("Error in Donation Department: " & Err.Description)
         If fnVELRIVIATesting() Then
             Stop
         End If
-        Resume
+        Resume Next
     End Sub
 
     Public Sub DonationXMLDepartmentFunds(ByVal l_dsMissionaryFunds As DataSet, ByVal l_dsDeptFunds As DataSet, ByVal v_intFileNum As Integer, ByVal v_strDeptSplitID As String, ByVal v_intDeptContactID As Integer)
@@ -154,7 +156,7 @@ L1:
             l_strOut = IIf(l_blnNested, "      ", "    ")
             ' This uses the same three-part ID as the General Fund line, with the associate taken
             ' from the row.
-            l_strOut = l_strOut & "<Node Text=^" & l_row.item("FundDisplayName") & "^ ID=^" & l_row.item("ContactID") & "," & l_row.item("AssociateID") & "," & l_row.item("SplitID") & "^ />"
+            l_strOut = l_strOut & "<Node Text=^" & XMLEscape(l_row.item("FundDisplayName")) & "^ ID=^" & l_row.item("ContactID") & "," & l_row.item("AssociateID") & "," & l_row.item("SplitID") & "^ />"
             XMLOutput(v_intFileNum, l_strOut)
         Next
 
@@ -177,10 +179,10 @@ L1:
                 ' row has nothing to close.
                 If l_strLastMissionary <> "" Then XMLOutput(v_intFileNum, "      </Node>")
                 l_strLastMissionary = l_row.item("MissionaryDisplayName")
-                XMLOutput(v_intFileNum, "      <Node Text=^" & l_strLastMissionary & "^>")
+                XMLOutput(v_intFileNum, "      <Node Text=^" & XMLEscape(l_strLastMissionary) & "^>")
             End If
             l_strOut = Space(8)
-            l_strOut = l_strOut & "<Node Text=^" & l_row.item("FundDisplayName") & "^ ID=^" & l_row.item("ContactID") & "," & l_row.item("AssociateID") & "," & l_row.item("SplitID") & "^ />"
+            l_strOut = l_strOut & "<Node Text=^" & XMLEscape(l_row.item("FundDisplayName")) & "^ ID=^" & l_row.item("ContactID") & "," & l_row.item("AssociateID") & "," & l_row.item("SplitID") & "^ />"
             XMLOutput(v_intFileNum, l_strOut)
         Next
 
@@ -196,6 +198,14 @@ L1:
         ' PrintLine ends each call with its own line break.
         PrintLine(v_intFileNum, Replace(v_strOut, "^", """"))
     End Sub
+
+    Private Function XMLEscape(ByVal v_objValue As Object) As String
+        Dim l_strValue As String = NullB(v_objValue)
+        l_strValue = Replace(l_strValue, "&", "&amp;")
+        l_strValue = Replace(l_strValue, "<", "&lt;")
+        l_strValue = Replace(l_strValue, ">", "&gt;")
+        Return Replace(l_strValue, """", "&quot;")
+    End Function
 
 #End Region
 
@@ -421,19 +431,19 @@ L1:
             txtDescriptionST.Text = ""
             chkDeactivatedST.Checked = False
 
-            cmdSave.Visible = True
-            cmdSave.Enabled = False
-            cmdCancel.Visible = True
-            cmdEdit.Visible = False
+            cmdSaveST.Visible = True
+            cmdSaveST.Enabled = True
+            cmdCancelST.Visible = True
+            cmdEditST.Visible = False
 
             txtTypeST.Visible = True
             txtTypeST.Text = ""
 
             cboTypeST.Visible = False
         End If
-        txtTypeST.ReadOnly = Not cmdSave.Visible
-        txtDescriptionST.ReadOnly = Not cmdSave.Visible
-        txtSplitID.ReadOnly = Not cmdSave.Visible
+        txtTypeST.ReadOnly = Not cmdSaveST.Visible
+        txtDescriptionST.ReadOnly = Not cmdSaveST.Visible
+        txtSplitID.ReadOnly = Not cmdSaveST.Visible
 
         LoadSplitsGrid()
     End Sub
@@ -720,7 +730,7 @@ L0:
 L0:
         Clipboard.SetText(l_strSQL)
         MsgBox("error in SQL: " & Err.Description)
-        Resume Next
+        Exit Sub
     End Sub
 
     Private Sub cmdEditST_Click(sender As System.Object, e As System.EventArgs) Handles cmdEditST.Click
@@ -763,16 +773,7 @@ L0:
                 txtSplitID.Focus()
                 Exit Sub
             End If
-            ' A new sub-type has an empty Tag and no payments to move. Otherwise, payment details
-            ' under the old split ID are repointed so they stay attached.
-            If txtSplitID.Tag <> "" Then
-                l_strSQL = "Update DORLEDEX_PaymentsDetail set SplitID = " & SQLString(txtSplitID.Text)
-                l_strSQL = l_strSQL & " WHERE SplitID = " & SQLString(txtSplitID.Tag)
-                CommonDB.ExecuteSQL(l_strSQL)
-            End If
         End If
-        ' After this, later saves compare against the ID just stored.
-        txtSplitID.Tag = l_strSplitID
 
         If txtTypeST.Visible Then
             l_strSubType = txtTypeST.Text
@@ -795,6 +796,16 @@ L0:
                 Exit Sub
             End If
         End If
+
+        ' A new sub-type has no payments to move. Otherwise, payment details
+        ' under the old split ID are repointed so they stay attached.
+        If l_strSplitID <> txtSplitID.Tag AndAlso txtSplitID.Tag <> "" AndAlso Not txtTypeST.Visible Then
+            l_strSQL = "Update DORLEDEX_PaymentsDetail set SplitID = " & SQLString(l_strSplitID)
+            l_strSQL = l_strSQL & " WHERE SplitID = " & SQLString(txtSplitID.Tag)
+            CommonDB.ExecuteSQL(l_strSQL)
+        End If
+        ' After this, later saves compare against the ID just stored.
+        txtSplitID.Tag = l_strSplitID
 
         l_strSQL = "Update DORLEDEX_SubTypesSplits Set "
         l_strSQL = l_strSQL & "SubTypeDescription = " & SQLString(txtDescriptionST.Text) & ", "

@@ -81,4 +81,25 @@ Public Class ReceiptingAndSyncTests
         Assert.Equal(Of Object)("1/60/CL-22/Y/H22MF1/Fuel,2/40/CL-22/N/H22MF1/Fuel", saved)
         f.Close() : f.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub Split_editor_saves_a_new_sub_type_and_leaves_the_payments_of_the_sub_type_viewed_before()
+        Desk.Begin()
+        Program.Security = New ResultsSecurity()
+        Desk.Sql("DELETE FROM DORLEDEX_Types WHERE SplitType = 'H22N'")
+        Desk.Sql("INSERT INTO DORLEDEX_Types (SplitType, TypeDescription, TypeDeactivated) VALUES ('H22N', 'Missions', 'N')")
+        Desk.Sql("DELETE FROM DORLEDEX_SubTypesSplits WHERE SplitType = 'H22N'")
+        Desk.Sql("INSERT INTO DORLEDEX_SubTypesSplits (SplitType, SubType, SubTypeDescription, SubTypeDeactivated, SplitID, IndexNo) VALUES ('H22N', 'FUEL', 'Fuel', 'N', 'H22NF1', 1)")
+        Desk.Sql("DELETE FROM DORLEDEX_PaymentsDetail WHERE PaymentDetailID = 22901")
+        Desk.Sql("INSERT INTO DORLEDEX_PaymentsDetail (PaymentDetailID, PaymentID, SplitID) VALUES (22901, 22901, 'H22NF1')")
+        Dim f = New DORLEDEX_SplitEditor()
+        ' The user views FUEL, then picks <New>, names the new sub-type and its split ID and clicks Save.
+        Desk.Run(Sub()
+                     f.Show() : f.cboType.Value = "H22N" : f.cboTypeST.Value = "FUEL" : f.cboTypeST.Value = "<New>"
+                     f.txtTypeST.Text = "FOOD" : f.txtSplitID.Text = "H22NF2" : f.cmdSaveST.PerformClick()
+                 End Sub)
+        Assert.Equal(Of Object)("H22NF2", DatabaseHelper.ReadScalar("SELECT SplitID FROM DORLEDEX_SubTypesSplits WHERE SplitType = 'H22N' AND SubType = 'FOOD'", Nothing))
+        Assert.Equal(Of Object)("H22NF1", DatabaseHelper.ReadScalar("SELECT SplitID FROM DORLEDEX_PaymentsDetail WHERE PaymentDetailID = 22901", Nothing))
+        f.Close() : f.Dispose()
+    End Sub
 End Class
