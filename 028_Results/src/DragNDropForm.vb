@@ -137,7 +137,7 @@ Public Class DragNDropForm
         Try
             ' Within the same second two saves of one name produce the same target, and File.Copy
             ' then throws because it does not overwrite.
-            Dim strSuffix As String = "_" & Date.Now.ToString("yyyyMMdd") & "_" & Date.Now.ToString("HHmmss")
+            Dim strSuffix As String = "_" & Date.Now.ToString("yyyyMMdd_HHmmss")
             If Directory.Exists(Path.Combine(Program.Sys.Configuration.AttachmentsDirectory, "_AutoSave")) = False Then
                 Directory.CreateDirectory(Path.Combine(Program.Sys.Configuration.AttachmentsDirectory, "_AutoSave"))
             End If
@@ -163,9 +163,9 @@ Public Class DragNDropForm
                     _msAttachment.Position = 0
                     _msAttachment.Read(data, 0, _msAttachment.Length)
                     _msAttachment.Close()
-                    Dim copy As FileStream = New FileStream(strDestinationFilePath, FileMode.OpenOrCreate, FileAccess.Write)
-                    copy.Write(data, 0, data.Length)
-                    copy.Close()
+                    Using copy As FileStream = New FileStream(strDestinationFilePath, FileMode.OpenOrCreate, FileAccess.Write)
+                        copy.Write(data, 0, data.Length)
+                    End Using
             End Select
             ' Set only after a successful save; on Cancel or any failure strSelectedFile keeps its
             ' empty value.
