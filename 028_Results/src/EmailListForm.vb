@@ -160,6 +160,9 @@ Friend Class EmailListForm
                     MsgBox("Logon Failure: " & ErrorToString())
                 Else
                     GetMailFromBasicMapiFolder(arrMail, dtmStart, dtmEnd, blnAllDates)
+                    If Err.Number Then
+                        MsgBox("Error Reading E-Mail: " & ErrorToString())
+                    End If
                 End If
             End If
 
@@ -212,6 +215,10 @@ Set_Priority:
         'init
         r_lngContactID = 0
         r_lngAssociateID = 0
+        If Len(Trim(r_strFrom)) = 0 Then
+            r_strAssignedTo = ""
+            Exit Sub
+        End If
 
         ' The display name passed in is kept for the multiple-match message. r_strDisplayName
         ' changes only when a match is found.
@@ -318,8 +325,11 @@ Set_Priority:
         ' row or message is found.
         Me.Enabled = False
         Dim m_HG As New HourGlass
-        frmEmailList_AddEmailAsActivity()
-        Me.Enabled = True
+        Try
+            frmEmailList_AddEmailAsActivity()
+        Finally
+            Me.Enabled = True
+        End Try
     End Sub
 
     Private Sub cmdExit_ClickEvent(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
@@ -617,6 +627,7 @@ Set_Priority:
         Dim blnImport As Boolean
         Dim strEmail As String
         Dim i As Short
+        Dim j As Short
         Dim colAttach As Short
         Dim strName As String
         Dim strReceived As String
@@ -660,11 +671,19 @@ Set_Priority:
                         ' This is a substring test against the upper-cased sender or recipient
                         ' address, unlike the exact comparison in the Outlook reader. It therefore
                         ' needs the row 0 addresses to be upper case.
-                        If InStr(UCase(Trim(MAPIHelper.MapiMess.MsgOrigAddress)), r_arrMail(0, i)) > 0 _
-                        Or InStr(UCase(Trim(MAPIHelper.MapiMess.RecipAddress)), r_arrMail(0, i)) > 0 Then
+                        If InStr(UCase(Trim(MAPIHelper.MapiMess.MsgOrigAddress)), r_arrMail(0, i)) > 0 Then
                             blnImport = True
-                            Exit For
+                        Else
+                            For j = 0 To MAPIHelper.MapiMess.RecipCount - 1
+                                MAPIHelper.MapiMess.RecipIndex = j
+                                If InStr(UCase(Trim(MAPIHelper.MapiMess.RecipAddress)), r_arrMail(0, i)) > 0 Then
+                                    blnImport = True
+                                    Exit For
+                                End If
+                            Next j
+                            If MAPIHelper.MapiMess.RecipCount > 0 Then MAPIHelper.MapiMess.RecipIndex = 0
                         End If
+                        If blnImport Then Exit For
                     Next i
                     If blnImport Then
                         ' After Exit For, i still indexes the matching address.

@@ -33,6 +33,7 @@ namespace MSMAPI
         public string MsgOrigDisplayName => Cur.OrigDisplayName;
         public string MsgDateReceived => Cur.DateReceived;
         public int RecipIndex { get; set; }
+        public int RecipCount => Cur.Recips.Count;
         private void EnsureRecip() { while (Cur.Recips.Count <= RecipIndex) Cur.Recips.Add((null, null)); }
         public string RecipDisplayName { get { EnsureRecip(); return Cur.Recips[RecipIndex].Name; } set { EnsureRecip(); Cur.Recips[RecipIndex] = (value, Cur.Recips[RecipIndex].Address); } }
         public string RecipAddress { get { EnsureRecip(); return Cur.Recips[RecipIndex].Address; } set { EnsureRecip(); Cur.Recips[RecipIndex] = (Cur.Recips[RecipIndex].Name, value); } }
