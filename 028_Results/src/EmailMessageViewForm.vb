@@ -5,7 +5,8 @@ Friend Class EmailMessageViewForm
 
 	Private Sub aList_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles aList.DoubleClick
 		With aList
-			' SelectedIndex is -1 when no row is selected, and that value is passed on unchanged.
+			' SelectedIndex is -1 when no row is selected, and then no attachment is opened.
+			If .SelectedIndex < 0 Then Exit Sub
 			MapiMess.AttachmentIndex = .SelectedIndex
 		End With
 
