@@ -110,7 +110,7 @@ Friend Class EmailOutForm
 		On Error Resume Next
 		MainForm.dlgMainOpen.Title = "Attach"
 		MainForm.dlgMainOpen.Filter = "All Files(*.*)|*.*|Text Files(*.txt)|*.txt"
-		MainForm.dlgMainOpen.ShowDialog()
+		If MainForm.dlgMainOpen.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 		If Err.Number = 0 Then
 			' Files are added in the same semicolon-terminated format as stored documents.
 			txtAList.Text = txtAList.Text & MainForm.dlgMainOpen.FileName & ";"
@@ -342,7 +342,7 @@ Friend Class EmailOutForm
         ' Configuration defaults come first. The caller's one-letter overrides below are applied
         ' after them, so the caller wins.
         chkCreateActivity.Checked = Program.Sys.Configuration.EmailDfltAddActivityYN = "Y"
-        chkActivityPerRecipient.Checked = Program.Sys.Configuration.EmailDfltActivityPerContactYN = "Y"
+        chkActivityPerRecipient.Checked = Program.Sys.Configuration.EmailDfltActivityPerContactYN = "Y" Or InStr(ContactIDs, ",") > 0
         ChkReadRecip.Checked = Program.Sys.Configuration.EmailDfltReadRecipYN = "Y"
         chklDeliveryRecip.Checked = Program.Sys.Configuration.EmailDfltDeliveryRecipYN = "Y"
 
@@ -474,8 +474,7 @@ Friend Class EmailOutForm
         ' This value goes to DoTheEMailing as its send-now argument, so the message is sent rather
         ' than opened.
         l_blnReadRecipReq = True
-        DoTheEMailing(l_blnReadRecipReq)
-        If chkCreateActivity.Checked Or chkSaveAsDocument.Checked Then
+        If DoTheEMailing(l_blnReadRecipReq) AndAlso (chkCreateActivity.Checked Or chkSaveAsDocument.Checked) Then
             CreateActivityRecords()
             m_strEndMsg = IIf(chkCreateActivity.Checked, "  The Activity record(s) were also created.", "  The Message was also saved.")
         End If

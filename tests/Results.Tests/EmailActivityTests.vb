@@ -47,4 +47,45 @@ Public Class EmailActivityTests
             Desk.Sql("DELETE FROM Results_Activities WHERE ContactID IN (9291, 9292)") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9291, 9292)")
         End Try
     End Sub
+
+    ' The mail helper's own send (no mail form configured) with "Add Activity" answered Yes, for an address of no
+    ' contact: there is no contact to log it for, and the mail is still sent.
+    <Fact>
+    Public Sub Mail_to_an_address_of_no_contact_is_sent_when_the_user_asks_for_an_activity()
+        Desk.Start()
+        Dim cfg = Program.Sys.Configuration
+        cfg.UseResultsEMailForm = "N" : cfg.AddActivityForEmail = "Y" : cfg.UseOutLook = "Y" : cfg.UseOutLook64 = "N"
+        Desk.Seen.Clear()
+        Desk.Run(Sub() MAPIHelper.MasterSendEMail("cy@h28c.example", "Agenda h28c", "", "", SendNow:=True))
+        Assert.Contains(Desk.Seen, Function(s) s.Contains("Do you want to add an Activity"))
+        Dim sent = New Outlook.Application().Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderSentMail).Items.Cast(Of Outlook.MailItem)()
+        Assert.Single(sent, Function(x) x.Subject = "Agenda h28c")
+    End Sub
+
+    ' The program's mail form: an address list with an empty slot asks whether to go on; answered No, nothing is sent and
+    ' no activity is logged.
+    <Fact>
+    Public Sub Mail_declined_at_the_address_check_is_not_logged_as_an_activity()
+        Desk.Start()
+        Desk.Sql("DELETE FROM Results_Activities WHERE ContactID = 9293") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9293")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, Email, AssignedTo, Private) VALUES (9293, 'Mail, Cy', 'Mail', 'cy@h28d.example', 'ADMIN', 'N')")
+        Dim cfg = Program.Sys.Configuration
+        cfg.UseResultsEMailForm = "Y" : cfg.UseOutLook = "Y" : cfg.UseOutLook64 = "N"
+        Try
+            Dim asked = False, clicked = False
+            Desk.Run(Sub() MAPIHelper.MasterSendEMail("cy@h28d.example;", "Minutes h28d", "", "9293"),
+                     Function(f)
+                         If Desk.MsgText(f).Contains("proceed anyway") Then asked = True : f.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "No").PerformClick() : Return True
+                         Dim m = TryCast(f, EmailOutForm)
+                         If m IsNot Nothing AndAlso Not clicked Then clicked = True : m.BeginInvoke(New Action(AddressOf m.cmdSend.PerformClick))
+                         Return m IsNot Nothing
+                     End Function)
+            Assert.True(asked)
+            Dim sent = New Outlook.Application().Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderSentMail).Items.Cast(Of Outlook.MailItem)()
+            Assert.DoesNotContain(sent, Function(x) x.Subject = "Minutes h28d")
+            Assert.Empty(DatabaseHelper.Read("SELECT ActivityID FROM Results_Activities WHERE ContactID = 9293", Nothing))
+        Finally
+            Desk.Sql("DELETE FROM Results_Activities WHERE ContactID = 9293") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9293")
+        End Try
+    End Sub
 End Class
