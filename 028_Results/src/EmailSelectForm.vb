@@ -203,7 +203,12 @@ Friend Class EmailSelectForm
 		intLevel = 0
 		' The store is looked up by the combo's text, so that text must match a top-level folder
 		' name.
-		frmEmailSelect_LoadSubFolders(objFolders.Folders(cboDefaultOutlookDB.Text), intLevel)
+		Dim objStore As Object = Nothing
+		Try
+			objStore = objFolders.Folders(cboDefaultOutlookDB.Text)
+		Catch ex As System.Runtime.InteropServices.COMException
+		End Try
+		If objStore IsNot Nothing Then frmEmailSelect_LoadSubFolders(objStore, intLevel)
 
 		objFolders.Logoff()
 		objFolders = Nothing
@@ -407,7 +412,7 @@ Friend Class EmailSelectForm
 				' Default folder 6 is the Inbox. The store that holds it becomes the preselected
 				' entry.
 				If intRemoteBox.Folders(intI).StoreID = intRemoteBox.GetDefaultFolder(6).Parent.StoreID Then
-					intDefaultPosition = intI
+					intDefaultPosition = cboDefaultOutlookDB.Items.Count
 				End If
 			End If
 		Next intI
