@@ -102,8 +102,7 @@ Public Class DocumentsRENVAREL
 
 	''' <summary>
 	''' Builds the grid query. Every fragment keeps {0} as the table placeholder, filled by the one
-	''' String.Format at the end, so a literal brace in criteria or restriction text would make that
-	''' call throw.
+	''' Replace at the end; other braces in criteria or restriction text are left as they are.
 	''' </summary>
 	Protected Overrides Function GetSQL(Optional ByVal mode As RENVAREL.SearchMode = RENVAREL.SearchMode.Standard) As String
 
@@ -154,7 +153,7 @@ Public Class DocumentsRENVAREL
 
 		strRetVal = strFields & strTables & strCrit & strOrderBy
 
-		Return String.Format(strRetVal, _tableName)
+		Return strRetVal.Replace("{0}", _tableName)
 	End Function
 
 	Protected Overrides Sub Initialize()

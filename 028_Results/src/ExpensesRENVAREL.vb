@@ -94,8 +94,8 @@ Public Class ExpensesRENVAREL
 
 	End Sub
 	''' <summary>
-	''' Every fragment keeps {0} as the table placeholder, filled by the one String.Format at the
-	''' end, so a literal brace in criteria or restriction text would make that call throw.
+	''' Every fragment keeps {0} as the table placeholder, filled by the one Replace at the end;
+	''' other braces in criteria or restriction text are left as they are.
 	''' </summary>
 	Protected Overrides Function GetSQL(Optional mode As RENVAREL.SearchMode = RENVAREL.SearchMode.Standard) As String
 
@@ -139,7 +139,7 @@ Public Class ExpensesRENVAREL
 
 		strRetVal = strFields & strTables & strCrit & strOrderBy
 
-		Return String.Format(strRetVal, _tableName)
+		Return strRetVal.Replace("{0}", _tableName)
 	End Function
 
 	Protected Overrides Sub Initialize()
