@@ -17,6 +17,7 @@ Friend Class ExportForm
 
     Private Sub cboSourceTable_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboSourceTable.SelectedIndexChanged
         Me.lblTargetFile_Text.Text = "<< select target file >>"
+        _targetSelectedFlag = False
         _exporter.SourceTable = Me.cboSourceTable.Text
 
     End Sub
