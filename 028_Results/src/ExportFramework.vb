@@ -79,8 +79,8 @@ Public Class ExportFramework
         Get
             'TransferList
             Dim tempList As New ArrayList
-            For i As Integer = 0 To _sourceTableList.Count - 1
-                tempList.Add(_sourceTableList.Keys(i))
+            For Each key As Object In _sourceTableList.Keys
+                tempList.Add(key)
             Next
             Return tempList
         End Get
