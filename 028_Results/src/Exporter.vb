@@ -320,6 +320,7 @@ Public Class Exporter
                 line += temp.PadRight(tempsize) & " "
             End If
             If TargetType = "Comma" Then
+                If temp.Contains(",") OrElse temp.Contains("""") Then temp = """" & temp.Replace("""", """""") & """"
                 line += temp & ""
                 If _sourceFieldLengthList.Cast(Of Integer)().Skip(i + 1).Any(Function(n) n > 0) Then line += ","
             End If

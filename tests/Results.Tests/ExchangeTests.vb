@@ -61,6 +61,7 @@ Public Class ExchangeTests
             Assert.Equal(count + 1, lines.Length)
             Assert.StartsWith("RowID,ContactID,", lines(0), StringComparison.OrdinalIgnoreCase)   ' (the framework API, once started, keys the table as contactid)
             Assert.Contains(lines, Function(l) l.Contains(",9921,") AndAlso l.Contains("Export, Eve") AndAlso l.Contains("Lyon"))
+            Assert.Contains(lines, Function(l) l.Contains("""Export, Eve"""))   ' a value holding a comma is quoted, so it stays one field
             Assert.Contains(Desk.Seen, Function(s) s.Contains("Export Complete."))
         Finally
             System.IO.File.Delete(file) : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9921")
