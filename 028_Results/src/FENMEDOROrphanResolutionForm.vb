@@ -21,6 +21,7 @@ Public Class FENMEDOROrphanResolutionForm
     Private currentSortColumn As Integer = -1
     Private previousSortColumn As Integer = -1
     Private columnClicks As Integer = 0
+    Private ReadOnly listLock As New Object
 
 
     ''' <summary>
@@ -159,8 +160,13 @@ Public Class FENMEDOROrphanResolutionForm
         ' Clear stays hidden until the worker finishes. Clicking it meanwhile would start a second
         ' thread that replaces displayedItems.
         ButtonClearFilter.Visible = False
-        currentSortColumn = e.Column
-        Dim poThread = New Thread(AddressOf AsyncSort)
+        Dim clickedColumn = e.Column
+        Dim poThread = New Thread(Sub()
+                                      SyncLock listLock
+                                          currentSortColumn = clickedColumn
+                                          AsyncSort()
+                                      End SyncLock
+                                  End Sub)
 
         poThread.IsBackground = True
 
@@ -260,22 +266,26 @@ Public Class FENMEDOROrphanResolutionForm
     Private Sub FilterThreadMethod()
 
 
-        displayedItems = New List(Of ListViewItem)
+        SyncLock listLock
+            Dim filtered = New List(Of ListViewItem)
 
-        If String.IsNullOrWhiteSpace(filterString) Then
-            'if filter string is empty then we show all items
-            For Each i In allItems
-                displayedItems.Add(i)
-            Next
-        Else
-            'if there is a filter then we iterate through the items to check the subitems to see if they match
-            For Each i In allItems
-                If itemMatches(i, filterString) Then
+            If String.IsNullOrWhiteSpace(filterString) Then
+                'if filter string is empty then we show all items
+                For Each i In allItems
+                    filtered.Add(i)
+                Next
+            Else
+                'if there is a filter then we iterate through the items to check the subitems to see if they match
+                For Each i In allItems
+                    If itemMatches(i, filterString) Then
 
-                    displayedItems.Add(i)
-                End If
-            Next
-        End If
+                        filtered.Add(i)
+                    End If
+                Next
+            End If
+
+            displayedItems = filtered
+        End SyncLock
 
 
         'Get the form to update what is shown to the user rather than just the contents of the listview.
@@ -501,7 +511,7 @@ Public Class FENMEDOROrphanResolutionForm
             ButtonNextPage.Enabled = True
         End If
 
-        If currentPage = pages Then
+        If currentPage >= pages Then
             ButtonNextPage.Enabled = False
         End If
 
