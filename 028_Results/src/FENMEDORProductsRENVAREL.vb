@@ -12,8 +12,7 @@ Public Class FENMEDORProductsRENVAREL : Inherits RENVAREL
     _dataCenterTitle = "FENMEDOR Products Data Management Center"
     _formTitle = "FENMEDOR Products"
 
-    ' Every {0} in the SQL built by GetSQL is replaced with this table name, so that text must
-    ' contain no other brace placeholders or String.Format will throw.
+    ' Every {0} in the SQL built by GetSQL is replaced with this table name.
     _tableName = "Results_FENMEDOR_ProductsOrdered"
     _primaryIdName = "ProductsOrderedID"
 
@@ -173,7 +172,7 @@ Public Class FENMEDORProductsRENVAREL : Inherits RENVAREL
 
     SQL = SQLSelect & SQLFrom & SQLWhere & SQLOrderBy
 
-    Return String.Format(SQL, _tableName)
+    Return SQL.Replace("{0}", _tableName)
 
   End Function
 
