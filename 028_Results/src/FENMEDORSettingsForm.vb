@@ -25,9 +25,12 @@ Public Class FENMEDORSettingsForm
         Dim worker As New Threading.Thread(
         Sub()
             Try
-                Invoke(cb, QuickBaseClient.CheckCredentials(TextBoxUsername.Text, TextBoxPassword.Text))
+                Invoke(cb, QuickBaseClient.CheckCredentials(username, password))
             Catch ex As Exception
-                Invoke(cb, False)
+                Try
+                    Invoke(cb, False)
+                Catch
+                End Try
             End Try
         End Sub)
         ' A background thread does not keep the process alive if the application exits during a
@@ -60,8 +63,8 @@ Public Class FENMEDORSettingsForm
         unsetUnsavedChanges()
         UpdateOrphansButton()
         DateTimePickerLastUpdateOverride.Visible = False
-        ' This is the only place that re-enables the Save button after CheckLoginAndSaveChanges
-        ' disabled it.
+        ' This re-enables the Save button after a successful check; a failed check re-enables it
+        ' in CheckLoginAndSaveChanges.
         ButtonSaveChanges.Enabled = True
     End Sub
 
@@ -133,18 +136,21 @@ Public Class FENMEDORSettingsForm
     ''' follows the check result.
     ''' </summary>
     Private Sub CheckLoginAndSaveChanges(Optional silent As Boolean = False)
-        ButtonSaveChanges.Enabled = False
+        If Not silent Then
+            ButtonSaveChanges.Enabled = False
+        End If
         Login(TextBoxUsername.Text, TextBoxPassword.Text, Sub(good)
                                                               If Not good Then
                                                                   If Not silent Then
                                                                       MessageBox.Show(Me, "The username and/or password that you entered are incorrect.", "Invalid Credentials", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                                                   End If
                                                                   ButtonSyncNow.Enabled = False
+                                                                  ButtonSaveChanges.Enabled = True
                                                               Else
                                                                   If Not silent Then
                                                                       SaveConfigurationChanges()
                                                                   Else
-                                                                      If CheckBoxEnableIntegration.Checked Then
+                                                                      If CheckBoxEnableIntegration.Checked And Not ResultsAPIController.fenmedorSyncInProgress And FENMEDORIntegration.isStable(False) Then
                                                                           ButtonSyncNow.Enabled = True
                                                                       End If
                                                                   End If
@@ -230,11 +236,10 @@ Public Class FENMEDORSettingsForm
     End Sub
 
     Private Sub UpdateOverrideDateText()
-        ' Only DayOfYear is compared. On 1 January, Date.Today.DayOfYear - 1 is 0, which no date
-        ' has, so 31 December shows as a full date rather than "Yesterday".
-        If currentConfig.lastUpdate.DayOfYear = Date.Today.DayOfYear Then
+        ' Calendar dates are compared, so a date from an earlier year shows as a full date.
+        If currentConfig.lastUpdate.Date = Date.Today Then
             LabelLastSynch.Text = "Last Synchronization: Today at " + currentConfig.lastUpdate.ToString("hh:mm tt")
-        ElseIf currentConfig.lastUpdate.DayOfYear = Date.Today.DayOfYear - 1 Then
+        ElseIf currentConfig.lastUpdate.Date = Date.Today.AddDays(-1) Then
             LabelLastSynch.Text = "Last Synchronization: Yesterday at " + currentConfig.lastUpdate.ToString("hh:mm tt")
         Else
             LabelLastSynch.Text = "Last Synchronization: " + currentConfig.lastUpdate.ToString()
@@ -414,9 +419,9 @@ Public Class FENMEDORSettingsForm
             If config.lastUpdate < Date.Now - New TimeSpan(1080, 0, 0, 0, 0) Then
                 LabelLastSynch.Text = "Last Synchronization: Never"
             Else
-                If config.lastUpdate.DayOfYear = Date.Today.DayOfYear Then
+                If config.lastUpdate.Date = Date.Today Then
                     LabelLastSynch.Text = "Last Synchronization: Today at " + config.lastUpdate.ToString("hh:mm tt")
-                ElseIf config.lastUpdate.DayOfYear = Date.Today.DayOfYear - 1 Then
+                ElseIf config.lastUpdate.Date = Date.Today.AddDays(-1) Then
                     LabelLastSynch.Text = "Last Synchronization: Yesterday at " + config.lastUpdate.ToString("hh:mm tt")
                 Else
                     LabelLastSynch.Text = "Last Synchronization: " + config.lastUpdate.ToString()

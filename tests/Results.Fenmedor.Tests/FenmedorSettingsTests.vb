@@ -87,6 +87,29 @@ Public Class FenmedorSettingsTests
         Assert.Equal(Of Object)(60, row("refresh_interval"))
     End Sub
 
+    ' The form opens with a stored, valid account whose last sync was a year ago on today's date: the sync shows as that date,
+    ' and once the form's own check of the account is done a changed setting is saved with Save Changes.
+    <Fact>
+    Public Sub Settings_show_last_years_sync_as_its_date_and_save_a_change_after_the_forms_account_check()
+        Start()
+        Account(User, Password, True)
+        Dim lastYear = New System.DateTime(System.DateTime.Today.Year - 1, 1, 1, 9, 30, 0).AddDays(System.DateTime.Today.DayOfYear - 1)
+        Desk.Sql("UPDATE results_fenmedor_configuration SET last_updated = @d", "@d", lastYear)
+        Dim [step] As Integer = 0
+        Dim label As String = Nothing
+        Dim seen = Settings(
+            Function(f)
+                If [step] = 0 AndAlso f.ButtonSyncNow.Enabled Then
+                    label = f.LabelLastSynch.Text
+                    f.NumberRefreshInterval.Value = 90 : f.ButtonSaveChanges.PerformClick() : [step] = 1
+                End If
+                Return [step] = 1 AndAlso Desk.Seen.Any(Function(s) s.Contains("All changes have been saved."))
+            End Function)
+        Assert.Equal("Last Synchronization: " & lastYear.ToString(), label)
+        Assert.True(seen.Any(Function(s) s.Contains("All changes have been saved.")), String.Join("; ", seen))
+        Assert.Equal(Of Object)(90, DatabaseHelper.ReadScalar("SELECT refresh_interval FROM results_fenmedor_configuration", Nothing))
+    End Sub
+
     ' Saves the account, puts the sales (order number, product, type, version; each with its licence) for the contact with
     ' CAN 220901 in the QuickBase stand-in, and runs Sync Now from the settings form until it has finished.
     Private Shared Sub Sync(ParamArray sales As (order As String, product As String, type As String, version As String)())
