@@ -54,6 +54,7 @@ Public Class FrameworkDisplay
             _data = ""
         End If
 
+        Dim loadingForm As LoadingScreen = Nothing
         Try
             Dim rootFolder As String = Path.GetDirectoryName(Assembly.GetEntryAssembly.Location)
 
@@ -66,7 +67,7 @@ Public Class FrameworkDisplay
 
             Dim isLoaded As EventWaitHandle = IntializeRenderer(recordID, createMode)
 
-            Dim loadingForm As New LoadingScreen(Me)
+            loadingForm = New LoadingScreen(Me)
             loadingForm.Show(Program._mainForm)
 
             ' Computed once per process and shared by all windows. It falls back to
@@ -104,6 +105,7 @@ Public Class FrameworkDisplay
 
         Catch ex As Exception
             ' Any failure is rethrown with only its message kept.
+            If loadingForm IsNot Nothing AndAlso Not loadingForm.IsDisposed Then loadingForm.Close()
             Throw New UnexpectedException("FrameworkDisplay: " & ex.Message)
         End Try
     End Sub
@@ -153,12 +155,15 @@ Public Class FrameworkDisplay
 
     Private Sub OnClose(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Unless ForceClose is set, the close is cancelled and the page's handleDesktopClose is
-        ' called instead. The close only goes ahead here if that call throws.
+        ' called instead. The close only goes ahead here if the browser does not exist yet or
+        ' that call throws.
         If Not ForceClose Then
             Try
-                CallJavascript("handleDesktopClose")
-                e.Cancel = True
-                Exit Sub
+                If Not IsNothing(_cefView.GetBrowser) Then
+                    CallJavascript("handleDesktopClose")
+                    e.Cancel = True
+                    Exit Sub
+                End If
             Catch ex As Exception
 
             End Try
@@ -243,11 +248,11 @@ Public Class FrameworkDisplay
         If Me.Height < 100 Then Me.Height = 100
 
         If Not WindowState = FormWindowState.Maximized Then
-            If Me.Left < 0 Then Me.Left = 0
-            If Me.Top < 0 Then Me.Top = 0
+            If Me.Left < screenBounds.Left Then Me.Left = screenBounds.Left
+            If Me.Top < screenBounds.Top Then Me.Top = screenBounds.Top
 
-            If Me.Top > screenBounds.Height - Me.Height Then Me.Top = screenBounds.Height - Me.Height
-            If Me.Left > screenBounds.Width - Me.Width Then Me.Left = screenBounds.Width - Me.Width
+            If Me.Top > screenBounds.Bottom - Me.Height Then Me.Top = screenBounds.Bottom - Me.Height
+            If Me.Left > screenBounds.Right - Me.Width Then Me.Left = screenBounds.Right - Me.Width
         End If
     End Sub
 
