@@ -31,31 +31,35 @@ Public Class FrameworkSW
     End Sub
 
     Public Function Fields(ByVal name As String) As FrameworkSWField
-        name = name.ToLower()
-        If Me.FieldsInternal.ContainsKey(name) Then
-            Dim field As FrameworkSWField = Me.FieldsInternal(name)
+        Dim key As String = name.ToLower()
+        If Me.FieldsInternal.ContainsKey(key) Then
+            Dim field As FrameworkSWField = Me.FieldsInternal(key)
 
             ' A JSON null arrives as a JValue whose Value is Nothing. Then names ending "id" read
             ' as 0, and names ending "code" or "by" read as "".
-            If field.Value.GetType().GetProperty("Value") IsNot Nothing AndAlso field.Value.Value Is Nothing Then
-                If name.EndsWith("id") Then
-                    Return New FrameworkSWField(name, 0, Me)
-                ElseIf (name.EndsWith("code") OrElse name.EndsWith("by")) Then
-                    Return New FrameworkSWField(name, "", Me)
+            If field.Value IsNot Nothing AndAlso field.Value.GetType().GetProperty("Value") IsNot Nothing AndAlso field.Value.Value Is Nothing Then
+                If key.EndsWith("id") Then
+                    field = New FrameworkSWField(field.Name, 0, Me)
+                    Me.FieldsInternal(key) = field
+                ElseIf (key.EndsWith("code") OrElse key.EndsWith("by")) Then
+                    field = New FrameworkSWField(field.Name, "", Me)
+                    Me.FieldsInternal(key) = field
                 End If
             End If
 
             Return field
         Else
             ' Missing names get the same defaults, and any other name gets Nothing. The new field
-            ' is never added to the dictionary, so later lookups won't see it.
+            ' is added to the dictionary, so later lookups see it.
             Dim r As Object = Nothing
-            If name.EndsWith("code") OrElse name.EndsWith("by") Then
+            If key.EndsWith("code") OrElse key.EndsWith("by") Then
                 r = ""
-            ElseIf name.EndsWith("id") Then
+            ElseIf key.EndsWith("id") Then
                 r = 0
             End If
-            Return New FrameworkSWField(name, r, Me)
+            Dim newField As New FrameworkSWField(name, r, Me)
+            Me.FieldsInternal.Add(key, newField)
+            Return newField
         End If
     End Function
 End Class
