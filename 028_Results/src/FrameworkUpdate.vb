@@ -12,8 +12,8 @@ Imports Newtonsoft.Json
 Public Class FrameworkUpdate
 
     ''' <summary>
-    ''' When True, the Closing handler skips its confirmation prompt. It is set only when the user
-    ''' cancels at the Outlook warning.
+    ''' When True, the Closing handler skips its confirmation prompt. It is set when the user
+    ''' cancels at the Outlook warning or confirms closing at the prompt.
     ''' </summary>
     Dim CloseNotif As Boolean
 
@@ -128,6 +128,7 @@ Public Class FrameworkUpdate
                 )
 
             If confirmation = Windows.Forms.DialogResult.OK Then
+                CloseNotif = True
                 Application.Exit()
             Else
                 e.Cancel = True
