@@ -483,6 +483,7 @@ Friend Class GraphForm
                 End If
                 TNBidFileOutput(v_intQuoteID, l_strLineItems)
                 TNBidCreateDocumentRecord(v_intQuoteID, l_strExcelFileName)
+                TNBidFileImport = True
                 If frmA IsNot Nothing Then
                     QBIDAO.NormalCursor(frmA)
                 End If
@@ -543,8 +544,8 @@ Friend Class GraphForm
 
         ReDim r_strLineItems(300)
 
-        ' The array holds indexes 0 to 300: up to 300 line items, leaving one slot for the notes
-        ' entry.
+        ' The array starts with indexes 0 to 300 and grows as line items are added, always leaving
+        ' one slot for the notes entry.
         Dim wsCust As Excel.Worksheet
 
         Dim l_intStartRow As Integer
@@ -614,18 +615,21 @@ Friend Class GraphForm
                         If wsCust.Cells(l_intRow, 1).font.bold = False Then
                             'line item
 4000:
+                            If l_intAddLineItemRetVal >= UBound(r_strLineItems) Then
+                                ReDim Preserve r_strLineItems(l_intAddLineItemRetVal + 1)
+                            End If
                             ' Column map: A category, B description, E units, F quantity, H total
                             ' price. Category and description are cut to their own lengths, then
                             ' joined with " - ".
                             r_strLineItems(l_intAddLineItemRetVal).Descr = Microsoft.VisualBasic.Left(wsCust.Cells(l_intRow, 1).text, l_intCatLen)
-                            r_strLineItems(l_intAddLineItemRetVal).Descr = r_strLineItems(l_intAddLineItemRetVal).Descr & " - " & _
-                                Microsoft.VisualBasic.Left(wsCust.Cells(l_intRow, 2).text, l_intDescrLen)
+                            r_strLineItems(l_intAddLineItemRetVal).Descr = Microsoft.VisualBasic.Left(r_strLineItems(l_intAddLineItemRetVal).Descr & " - " & _
+                                Microsoft.VisualBasic.Left(wsCust.Cells(l_intRow, 2).text, l_intDescrLen), l_intDescrLen)
                             r_strLineItems(l_intAddLineItemRetVal).Units = Microsoft.VisualBasic.Left(wsCust.Cells(l_intRow, 5).text, l_intUnitsLen)
                             ' Val gives 0 for a blank or non-numeric cell.
                             r_strLineItems(l_intAddLineItemRetVal).Qty = Val(wsCust.Cells(l_intRow, 6).Value)
                             r_strLineItems(l_intAddLineItemRetVal).TotalPrice = Val(wsCust.Cells(l_intRow, 8).Value)
                             r_strLineItems(l_intAddLineItemRetVal).Heading = l_strPrevPage
-                            wsCust.Cells(l_intRow, 9).FormulaR1C1 = "=VLOOKUP(R[0]C[-8],Fannie_Mae,2)"
+                            wsCust.Cells(l_intRow, 9).FormulaR1C1 = "=VLOOKUP(R[0]C[-8],Fannie_Mae,2,FALSE)"
                             QBIMain.MyDoEvents()
                             r_strLineItems(l_intAddLineItemRetVal).SKU = Microsoft.VisualBasic.Left(wsCust.Cells(l_intRow, 9).text, l_intCatLen)
                             l_intAddLineItemRetVal = l_intAddLineItemRetVal + 1
@@ -704,7 +708,7 @@ Err_02:
         Loop
 
 
-        If l_intRow > 1000 Then
+        If TNBidFindFirstRow = 0 Then
             MsgBox("Could not find start or end of bid (Bold, Size = " & v_blnFindSize & " on Customer sheet")
         Else
             TNBidFindFirstRow = l_intRow
