@@ -30,7 +30,7 @@ Friend Class GroupPropertiesForm
     End Sub
     
     Private Sub GroupPropertiesForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        ' Load resets only the stored flag and leaves the check box as it is.
-        _viewOnly = False
+        ' Load takes the stored flag from the check box so both stay in step.
+        _viewOnly = (chkViewOnly.CheckState = CheckState.Checked)
     End Sub
 End Class
