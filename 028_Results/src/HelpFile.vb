@@ -171,6 +171,7 @@ L0:
                 If .Controls(m_intControl).Visible = True Then
                     If TypeOf (.Controls(m_intControl)) Is System.Windows.Forms.Button Then
                         m_strText = ""
+                        m_strToolTip = GetFormToolTip(r_objCurrent, .Controls(m_intControl))
 
                         m_dblTop = PixelsToTwipsY(CDbl(.Controls(m_intControl).Top)) + 300
                         m_dblLeft = PixelsToTwipsX(CDbl(.Controls(m_intControl).Left)) + 50S
@@ -232,7 +233,7 @@ DoneWithControl:
                         End If
                     Next
 
-                    m_strToolTip = ""
+                    m_strToolTip = GetFormToolTip(r_objCurrent, .Controls(m_intIndex))
 
                     ' Input controls keep the matched label as their caption. Check boxes and
                     ' radio buttons use their own Text instead.
@@ -266,6 +267,29 @@ DoneWithControl:
             Next
         End With
     End Sub
+
+    Private Function GetFormToolTip(ByVal r_frmOwner As System.Windows.Forms.Form, ByVal r_ctlCurrent As System.Windows.Forms.Control) As String
+        ' Reads the control's text from any ToolTip component held in a field of the form.
+        Dim m_typCurrent As System.Type
+        Dim m_objValue As Object
+        Dim m_strResult As String
+
+        m_typCurrent = r_frmOwner.GetType()
+        Do While m_typCurrent IsNot Nothing
+            For Each m_fldCurrent As System.Reflection.FieldInfo In m_typCurrent.GetFields(System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.DeclaredOnly)
+                If GetType(System.Windows.Forms.ToolTip).IsAssignableFrom(m_fldCurrent.FieldType) Then
+                    m_objValue = m_fldCurrent.GetValue(r_frmOwner)
+                    If m_objValue IsNot Nothing Then
+                        m_strResult = CType(m_objValue, System.Windows.Forms.ToolTip).GetToolTip(r_ctlCurrent)
+                        If Len(m_strResult) > 0 Then Return m_strResult
+                    End If
+                End If
+            Next
+            m_typCurrent = m_typCurrent.BaseType
+        Loop
+
+        Return ""
+    End Function
 
     Private Function IsWindows95() As Boolean
         Dim retval As Integer
