@@ -16,6 +16,11 @@ Friend Class HomeEditForm
 	''' </summary>
 	Dim _noEvents As Boolean
 	
+	''' <summary>
+	''' Set by SaveHomePage: True only when the entry was validated and written.
+	''' </summary>
+	Dim _saved As Boolean
+	
 	
   ''' <summary>
   ''' Inserts a row holding only its ID and audit fields. SaveHomePage then fills the rest with an
@@ -182,6 +187,7 @@ Friend Class HomeEditForm
 	
   Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         SaveHomePage()
+        If _saved = False Then Exit Sub
         DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -511,6 +517,7 @@ Friend Class HomeEditForm
 
         Dim lSQL As String
 
+        _saved = False
         ' Calculation fields are optional. Only these four must be filled in.
         If NullB(cboDataCenter.Text) = "" OrElse NullB(cboNamedSearch.Value) = "" OrElse NullB(txtSearchDescr.Text) = "" OrElse NullB(cboEmployeeName.Text) = "" Then
             MsgBox("Fields cannot be left blank.", MsgBoxStyle.Exclamation, "Validation")
@@ -522,6 +529,10 @@ Friend Class HomeEditForm
             SetSequenceDefault()
 
             RecordID = AddNewHomePageRecord()
+            If RecordID = 0 Then
+                MsgBox("The Home Page record could not be saved.", MsgBoxStyle.Exclamation, "Save")
+                Exit Sub
+            End If
         End If
 
         Dim aShowCount As String
@@ -547,7 +558,10 @@ Friend Class HomeEditForm
         lSQL &= "UpdatedOn = " & SWUtilities.SQLDate(Sys.DB_Type, Now, Now) & " "
         lSQL &= "WHERE HomePageID = " & RecordID
 
-        CommonDB.ExecuteSQL(lSQL)
+        _saved = CommonDB.ExecuteSQL(lSQL)
+        If _saved = False Then
+            MsgBox("The Home Page record could not be saved.", MsgBoxStyle.Exclamation, "Save")
+        End If
     End Sub
 	
     ''' <summary>
@@ -560,7 +574,7 @@ Friend Class HomeEditForm
         Dim lRecID As Object = Nothing
         Dim lSeqNum As Integer
         Dim lEmpID As String
-        lEmpID = cboEmployeeName.Text
+        lEmpID = NullB(cboEmployeeName.Value)
         If lEmpID = "" Then
             lEmpID = cboEmployeeName.Text
         End If

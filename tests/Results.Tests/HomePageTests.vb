@@ -30,8 +30,9 @@ Public Class HomePageTests
             Dim grid = DirectCast(home.GetType().GetProperty("BaseGridView", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.Instance).GetValue(home), Infragistics.Win.UltraWinGrid.UltraGrid)
             Dim Listed = Function() DirectCast(DirectCast(grid.DataSource, BindingSource).DataSource, System.Data.DataTable).Rows.Cast(Of System.Data.DataRow)().Where(Function(r) CStr(r("HPSearchDescr")).EndsWith("h39")).Select(Function(r) r("HPSearchDescr") & "=" & r("RecordCount")).ToArray()
             Assert.Equal(New String() {"My activities h39=4"}, Listed())
-            ' The Add window: an entry left blank is refused; the follow-ups search with its count is added.
+            ' The Add window: an entry left blank is refused and the window stays open to finish it; the follow-ups search with its count is added.
             Dim handled = New HashSet(Of Form)()
+            Dim blankResult = DialogResult.Abort
             For Each search In New String() {"", "Follow-ups h39"}
                 Desk.Run(Sub() Desk.Call(home, "UltraToolbarsManager_ToolClick", Nothing, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(New Infragistics.Win.UltraWinToolbars.ButtonTool("AddHomePage"), Nothing)),
                     Function(f)
@@ -43,11 +44,13 @@ Public Class HomePageTests
                             If search = "" Then edit.txtSearchDescr.Text = "" Else edit.cboNamedSearch.Text = search
                             edit.chkShowCount.Checked = True
                             edit.cmdOK.PerformClick()
+                            If search = "" Then blankResult = edit.DialogResult : edit.cmdCancel.PerformClick()
                         End Sub))
                         Return True
                     End Function)
             Next
             Assert.Contains(Desk.Seen, Function(s) s.Contains("Fields cannot be left blank."))
+            Assert.Equal(DialogResult.None, blankResult)
             Assert.Equal(New String() {"My activities h39=4", "Follow-ups h39=1"}, Listed())
         Finally
             DataCentreTests.Close(main) : Clean()

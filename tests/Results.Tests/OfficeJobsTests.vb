@@ -47,7 +47,10 @@ Public Class OfficeJobsTests
                                                      Dim e = DirectCast(f, HomeEditForm)
                                                      If e.txtSearchDescr.Text = "Clients" Then   ' posted: the timer doesn't tick inside its own handler
                                                          e.txtSearchDescr.Text = entered
-                                                         e.BeginInvoke(New Action(AddressOf e.cmdOK.PerformClick))
+                                                         e.BeginInvoke(New Action(Sub()
+                                                                                      e.cmdOK.PerformClick()
+                                                                                      If entered = "" Then e.cmdCancel.PerformClick()   ' a blank entry is refused and the window stays open
+                                                                                  End Sub))
                                                      End If
                                                      Return True
                                                  End Function
