@@ -104,7 +104,7 @@ Public Class HomePageForm
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -297,7 +297,7 @@ Public Class HomePageForm
                                     End If
                                 End If
                             Catch ex As Exception
-
+                                sValue = ""
                             Finally
                                 ' This runs even after an exception, so a bare "|" never reaches
                                 ' the Value column.
@@ -608,7 +608,7 @@ Public Class HomePageForm
                         dcScreenNumber = .Cells("DCScreenNumber").Value
                         AssignedTo = .Cells("HPAssignedTo").Value.ToString
                         reportModule = .Cells("DCReportModule").Value.ToString
-                        nextRowToSelect = .Cells("RowID").Value
+                        If Convert.ToString(.Cells("RowID").Value) <> "" Then nextRowToSelect = .Cells("RowID").Value
 
                     End With
 
