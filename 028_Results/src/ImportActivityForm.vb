@@ -101,6 +101,7 @@ Partial Friend Class ImportActivityForm
             If Trim(strFile) <> "" Then
                 If ImportThisActivity(strFile, strSQLStart) Then
                     i = i + 1
+                    If i > ProgressBar.Maximum Then ProgressBar.Maximum = i
                     ProgressBar.Value = i
                     lblCount.Text = i.ToString()
                 End If
