@@ -146,7 +146,7 @@ Friend Class ImportForm
                     MsgBox("The import file you selected does not match" & Chr(13) & "the selected format. Please select another!")
                 Else
                     _importer.FileName = .FileName
-                    _importer.FileType = .Filter
+                    _importer.FileType = cboSourceFormat.Text()
 
                     lblSourceFile_Text.Text = DPS_FixLabelText(_importer.FileName)
                     Me.cmdSelectFields.Enabled = True
