@@ -462,6 +462,7 @@ Friend Class Importer
 
         _recordCount = 0
         _fieldCount = 0
+        _aDataExistsFlag = False
 
         Dim parser As FileIO.TextFieldParser = My.Computer.FileSystem.OpenTextFieldParser(_sourceFileName)
 
@@ -558,7 +559,7 @@ Friend Class Importer
                         ' Rows before _firstRec hold header text and do not count toward the
                         ' column widths.
                         If Not (Counter < _firstRec) Then
-                            If Len(currentField) > _aSizeData(fieldIdx) Then
+                            If Len(Trim(currentField)) > _aSizeData(fieldIdx) Then
                                 _aSizeData(fieldIdx) = Len(Trim(currentField))
                                 ' Once Data has built the table, widths are written into it so the
                                 ' shown SourceSize follows a header toggle.
