@@ -190,17 +190,17 @@ Public Class InvoiceLineItemsRENVAREL
             If b = 0 Then
                 ' The first ID is always kept, so a single selection opens that one record
                 ' directly.
-                sInvoiceID = e.PrimaryIDs(b)
+                sInvoiceID = GetInvoiceID(e.PrimaryIDs(b))
             End If
-            ' An IN list is built only for two or more IDs. For example, IDs {"12","15"} give "
+            ' An IN list is built only for two or more IDs. For example, invoice IDs {"12","15"} give "
             ' (Results_Orders.InvoiceID IN (12,15)) ".
             If c > 0 Then
                 ' Character keys are passed through ApostropheConvert and quoted, giving 'A','B'.
                 If _primaryIdIsCharacter Then
-                    buf = SWUtilities.ApostropheConvert(e.PrimaryIDs(b))
+                    buf = SWUtilities.ApostropheConvert(GetInvoiceID(e.PrimaryIDs(b)))
                     invoiceList = invoiceList & String.Format("{0}" & "'" & "{1}" & "'", IIf(b = 0, "", ","), buf)
                 Else
-                    invoiceList = invoiceList & String.Format("{0}{1}", IIf(b = 0, "", ","), e.PrimaryIDs(b))
+                    invoiceList = invoiceList & String.Format("{0}{1}", IIf(b = 0, "", ","), GetInvoiceID(e.PrimaryIDs(b)))
                 End If
             End If
         Next b
@@ -309,9 +309,9 @@ Public Class InvoiceLineItemsRENVAREL
             restrict = " WHERE " & restrict
         End If
         sql = coreSQL & joins & restrict & sort
-        ' Every { and } in the assembled text is read as a format item. A literal brace in the
-        ' criteria makes String.Format throw.
-        Return String.Format(sql, _tableName)
+        ' Every {0} in the assembled text is replaced with _tableName. Other braces are left as
+        ' they are.
+        Return sql.Replace("{0}", _tableName)
     End Function
     '----------------------------------------------------------------------------
     Protected Overrides Sub Initialize()
@@ -320,5 +320,14 @@ Public Class InvoiceLineItemsRENVAREL
     '----------------------------------------------------------------------------
     Protected Overrides Sub ShowFormTitle()
     End Sub
+    '----------------------------------------------------------------------------
+    Private Function GetInvoiceID(ByVal lineItemID As String) As String
+        Dim r As UltraGridRow = GridControl.BaseGridView.Rows.GetAllNonGroupByRows.FirstOrDefault(
+                                Function(row)
+                                    Return (row.GetCellValue(_primaryIdName).ToString = lineItemID)
+                                End Function)
+        If r Is Nothing Then Return ""
+        Return r.GetCellValue("InvoiceID").ToString
+    End Function
     '============================================================================
 End Class
