@@ -52,13 +52,13 @@ Partial Friend Class InvoiceMigrationForm
 		Program.CommonDB.ExecuteSQL(SQL)
 		
 		' This runs only for the new contact, and only for an invoice from a prior year. If the
-		' new contact has no invoice dated after this one, its year-to-date paid and billed totals
-		' are reset to zero.
+		' new contact has no invoice dated after this one, its year-to-date billed total is reset
+		' to zero.
 		If (Sign = 1) And Not (Year(CDate(txtInvoiceDate.Text)) = Year(Now)) Then
 			SQL = "Select Top 1 InvoiceDate from Results_Orders " & "WHERE ContactID = " & r_lngContactID & " and InvoiceDate > " & SWUtilities.SQLDate(Program.Sys.DB_Type, txtInvoiceDate, Nothing)
 			If Program.CommonDB.OpenSQL(SQL, rsTemp, Nothing, False) Then
 				If Not IsArray(rsTemp) Then
-					SQL = "UPDATE RESULTS_CONTACTS Set InvYTDPaid = 0 , " & "InvYTDBilled = 0 " & "Where ContactID = " & r_lngContactID
+					SQL = "UPDATE RESULTS_CONTACTS Set InvYTDBilled = 0 " & "Where ContactID = " & r_lngContactID
 					Program.CommonDB.ExecuteSQL(SQL)
 				End If
 			End If
@@ -114,8 +114,8 @@ Partial Friend Class InvoiceMigrationForm
 		Loop While (cmdSkip.Enabled = True)
 		
 		' The loop stops once the last invoice is shown but before it is moved, so this call moves
-		' it. With only one invoice (UBound 0), the loop has already moved it.
-		If UBound(m_invArry) > 0 Then
+		' it. If the loop has already moved it, cmdMoveIt is disabled and no call is made.
+		If cmdMoveIt.Enabled Then
 			MoveAnInvoice()
 		End If
 		
@@ -187,9 +187,9 @@ Partial Friend Class InvoiceMigrationForm
 				txtOutInoviceNo.Text = m_invArry(0, 0)
 				m_invRow = 0
 				
-				SetXofYCaption()
-				
 				ConfirmInvoice()
+				
+				SetXofYCaption()
 			Else
 				MsgBox("Invalid contact ID or No Invoices To Move.  Please try again.")
 				lblXofY.Visible = False

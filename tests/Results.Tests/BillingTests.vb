@@ -16,6 +16,16 @@ Public Class BillingTests
         Desk.Sql("INSERT INTO Results_OrdersDetail (OrdersDetailID, InvoiceID, ContactID) VALUES (9301, 9201, 9101)")
         Desk.Sql("INSERT INTO Results_Payments (PaymentID, InvoiceID, ContactID, PaymentAmount, PaymentDate) VALUES (9401, 9201, 9101, 30, @d)", "@d", DateTime.Today)
         Desk.Start()   ' counts the contacts, as the start does
+        MoveInvoice("9201", "9102")
+        Dim rows = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT (SELECT ContactID FROM Results_Orders WHERE InvoiceID = 9201) o, (SELECT ContactID FROM Results_OrdersDetail WHERE InvoiceID = 9201) d, (SELECT ContactID FROM Results_Payments WHERE InvoiceID = 9201) p", Nothing)(0)
+        Assert.Equal("9102 9102 9102", $"{rows("o")} {rows("d")} {rows("p")}")
+        Dim c = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT ContactID, InvYTDPaid, InvHTDPaid, InvYTDBilled, InvHTDBilled, InvBalanceDue FROM Results_Contacts WHERE ContactID IN (9101, 9102) ORDER BY ContactID", Nothing)
+        Assert.Equal("0 0 0 0 0", $"{c(0)("InvYTDPaid"):0} {c(0)("InvHTDPaid"):0} {c(0)("InvYTDBilled"):0} {c(0)("InvHTDBilled"):0} {c(0)("InvBalanceDue"):0}")
+        Assert.Equal("30 30 100 100 70", $"{c(1)("InvYTDPaid"):0} {c(1)("InvHTDPaid"):0} {c(1)("InvYTDBilled"):0} {c(1)("InvHTDBilled"):0} {c(1)("InvBalanceDue"):0}")
+    End Sub
+
+    ' Moves one invoice to another contact through the Invoice Migration screen.
+    Private Shared Sub MoveInvoice(invoice As String, newContact As String)
         ' What a passed check of a Suite licence leaves behind (License.New sets the type from the licence).
         Program.Sys.LIC_TypeCode = "PRO"
         Dim seen As Boolean = False
@@ -23,8 +33,8 @@ Public Class BillingTests
             If TypeOf f IsNot InvoiceMigrationForm OrElse seen Then Return False
             Dim m = DirectCast(f, InvoiceMigrationForm)
             seen = True
-            m.txtInvoiceNo.Text = "9201"
-            m.txtNewContactID.Text = "9102"
+            m.txtInvoiceNo.Text = invoice
+            m.txtNewContactID.Text = newContact
             m.cmdProceed_ClickEvent(m.cmdProceed, EventArgs.Empty)
             m.cmdMoveIt_ClickEvent(Nothing, EventArgs.Empty)
             m.Close()
@@ -32,11 +42,63 @@ Public Class BillingTests
         End Function)
         Program.Sys.LIC_TypeCode = Nothing
         Assert.True(seen, String.Join("; ", Desk.Seen))
-        Dim rows = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT (SELECT ContactID FROM Results_Orders WHERE InvoiceID = 9201) o, (SELECT ContactID FROM Results_OrdersDetail WHERE InvoiceID = 9201) d, (SELECT ContactID FROM Results_Payments WHERE InvoiceID = 9201) p", Nothing)(0)
-        Assert.Equal("9102 9102 9102", $"{rows("o")} {rows("d")} {rows("p")}")
-        Dim c = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT ContactID, InvYTDPaid, InvHTDPaid, InvYTDBilled, InvHTDBilled, InvBalanceDue FROM Results_Contacts WHERE ContactID IN (9101, 9102) ORDER BY ContactID", Nothing)
-        Assert.Equal("0 0 0 0 0", $"{c(0)("InvYTDPaid"):0} {c(0)("InvHTDPaid"):0} {c(0)("InvYTDBilled"):0} {c(0)("InvHTDBilled"):0} {c(0)("InvBalanceDue"):0}")
-        Assert.Equal("30 30 100 100 70", $"{c(1)("InvYTDPaid"):0} {c(1)("InvHTDPaid"):0} {c(1)("InvYTDBilled"):0} {c(1)("InvHTDBilled"):0} {c(1)("InvBalanceDue"):0}")
+    End Sub
+
+    ' Moves by contact: the user skips to the contact's last invoice and clicks Move All, which moves that invoice's totals once.
+    <Fact>
+    Public Sub Invoice_migration_move_all_from_the_last_invoice_of_a_contact_moves_its_totals_once()
+        Desk.Begin()
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9103, 9104)")
+        Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID IN (9202, 9203)")
+        Desk.Sql("DELETE FROM Results_Payments WHERE InvoiceID IN (9202, 9203)")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, InvYTDPaid, InvHTDPaid, InvYTDBilled, InvHTDBilled, InvBalanceDue) VALUES (9103, 'Old', 0, 0, 200, 200, 200), (9104, 'New', 0, 0, 0, 0, 0)")
+        Desk.Sql("INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, InvoiceAmount) VALUES (9202, 9103, @d, 100), (9203, 9103, @d, 100)", "@d", DateTime.Today)
+        Desk.Start()
+        Program.Sys.LIC_TypeCode = "PRO"
+        Dim seen As Boolean = False
+        Desk.Menu("Invoice Migration...", Function(f)
+            If TypeOf f IsNot InvoiceMigrationForm Then Return False
+            Dim m = DirectCast(f, InvoiceMigrationForm)
+            If seen Then Return True
+            seen = True
+            ' Posted, so that Move All's closing message gets the timer's answer.
+            m.BeginInvoke(CType(Sub()
+                Try
+                    m.txtInOldContactID.Text = "9103"
+                    m.txtNewContactID.Text = "9104"
+                    m.cmdProceed_ClickEvent(m.cmdProceed, EventArgs.Empty)
+                    Desk.Call(m, "cmdSkip_ClickEvent", m.cmdSkip, EventArgs.Empty)
+                    Desk.Call(m, "cmdMoveAll_ClickEvent", m.cmdMoveAll, EventArgs.Empty)
+                Catch e As Exception
+                    Desk.Seen.Add(e.ToString())
+                Finally
+                    m.Close()
+                End Try
+            End Sub, Action))
+            Return True
+        End Function)
+        Program.Sys.LIC_TypeCode = Nothing
+        Assert.True(seen, String.Join("; ", Desk.Seen))
+        Assert.Equal(1, Convert.ToInt32(LorraTia.Results.Framework.DatabaseHelper.ReadScalar("SELECT COUNT(*) FROM Results_Orders WHERE ContactID = 9104 AND InvoiceID IN (9202, 9203)", Nothing)))
+        Dim c = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT ContactID, InvYTDBilled, InvHTDBilled, InvBalanceDue FROM Results_Contacts WHERE ContactID IN (9103, 9104) ORDER BY ContactID", Nothing)
+        Assert.Equal("100 100 100", $"{c(0)("InvYTDBilled"):0} {c(0)("InvHTDBilled"):0} {c(0)("InvBalanceDue"):0}")
+        Assert.Equal("100 100 100", $"{c(1)("InvYTDBilled"):0} {c(1)("InvHTDBilled"):0} {c(1)("InvBalanceDue"):0}")
+    End Sub
+
+    ' An invoice of last year with a payment this year, moved to a contact with no later invoice: the payment counts in its year to date.
+    <Fact>
+    Public Sub Invoice_migration_of_last_years_invoice_keeps_this_years_payment_in_the_new_contacts_year_to_date()
+        Desk.Begin()
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9105, 9106)")
+        Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID = 9204 OR ContactID IN (9105, 9106)")
+        Desk.Sql("DELETE FROM Results_Payments WHERE InvoiceID = 9204")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, InvYTDPaid, InvHTDPaid, InvYTDBilled, InvHTDBilled, InvBalanceDue) VALUES (9105, 'Old', 30, 30, 0, 100, 70), (9106, 'New', 0, 0, 0, 0, 0)")
+        Desk.Sql("INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, InvoiceAmount) VALUES (9204, 9105, @d, 100)", "@d", New DateTime(DateTime.Today.Year - 1, 6, 1))
+        Desk.Sql("INSERT INTO Results_Payments (PaymentID, InvoiceID, ContactID, PaymentAmount, PaymentDate) VALUES (9402, 9204, 9105, 30, @d)", "@d", DateTime.Today)
+        Desk.Start()
+        MoveInvoice("9204", "9106")
+        Dim c = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT InvYTDPaid, InvHTDPaid, InvYTDBilled, InvHTDBilled, InvBalanceDue FROM Results_Contacts WHERE ContactID = 9106", Nothing)(0)
+        Assert.Equal("30 30 0 100 70", $"{c("InvYTDPaid"):0} {c("InvHTDPaid"):0} {c("InvYTDBilled"):0} {c("InvHTDBilled"):0} {c("InvBalanceDue"):0}")
     End Sub
 
     <Fact>
