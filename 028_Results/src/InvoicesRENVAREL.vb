@@ -128,8 +128,8 @@ Public Class InvoicesRENVAREL
                           & ", {0}.InvoiceID, {0}.InvoiceDate, "
         ' The due date is the invoice date plus the term's days; a term with Days = 30 gives a
         ' date 30 days after InvoiceDate. When the term has no Days or no lookup row matches, the
-        ' expression yields ''.
-        coreSQL = coreSQL & " CASE WHEN Lookup_InvoiceTerms.Days IS NULL THEN '' ELSE DateAdd(day,Lookup_InvoiceTerms.Days,{0}.InvoiceDate) END AS DueDate, "
+        ' expression yields NULL.
+        coreSQL = coreSQL & " CASE WHEN Lookup_InvoiceTerms.Days IS NULL THEN NULL ELSE DateAdd(day,Lookup_InvoiceTerms.Days,{0}.InvoiceDate) END AS DueDate, "
         coreSQL = coreSQL & " {0}.PurchaseOrder, {0}.ClassCode, {0}.InvoiceAmount, {0}.TaxAmount, {0}.PaymentAmount, {0}.BalanceDueAmount, {0}.SalesRep, {0}.CategoryCode, {0}.PrintedDate, {0}.Term, {0}.TaxRate, {0}.DiscountRate, {0}.Remarks, {0}.UpdatedOn, {0}.UpdatedBy, {0}.QBI_QBInvoiceNo, {0}.QBI_ExportOn, {0}.QBI_ImportOn, {0}.QBI_Match "
         ' Both joins are LEFT OUTER, so invoices without a contact or a known term are still
         ' listed.
@@ -161,9 +161,9 @@ Public Class InvoicesRENVAREL
             restrict = " WHERE " & restrict
         End If
         sql = coreSQL & joins & restrict & sort
-        ' Every { and } in the assembled text is read as a format item. A literal brace in the
-        ' criteria makes String.Format throw.
-        Return String.Format(sql, _tableName)
+        ' Each {0} in the assembled text is replaced by the table name. Other braces in the
+        ' criteria are left as they are.
+        Return sql.Replace("{0}", _tableName)
     End Function
     '----------------------------------------------------------------------------
     Protected Overrides Sub Initialize()

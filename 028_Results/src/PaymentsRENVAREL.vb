@@ -181,9 +181,8 @@ Public Class PaymentsRENVAREL
 		g = SQLSelect & SQLFrom & SQLWhere & SQLOrderBy
 
 		' Every {0} in the assembled text, including ones inside criteria fragments, becomes
-		' the table name here. Any other brace in the fragments would be read as a format
-		' item.
-		Return String.Format(g, _tableName)
+		' the table name here. Other braces are left as they are.
+		Return g.Replace("{0}", _tableName)
 	End Function
 
 	Protected Overrides Sub Initialize()

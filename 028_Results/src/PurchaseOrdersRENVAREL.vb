@@ -111,10 +111,9 @@ Public Class PurchaseOrdersRENVAREL
 
 		strsql = strsqlSelect & strsqlFrom & strsqlWhere & strsqlOrder
 
-		' The whole statement, including the criteria text, goes through String.Format. Every {0}
-		' becomes the table name, so {0}Detail becomes Results_PurchaseOrdersDetail. A literal
-		' brace in the SQL would have to be doubled.
-		Return String.Format(strsql, _tableName)
+		' Every {0} in the whole statement, including the criteria text, becomes the table name,
+		' so {0}Detail becomes Results_PurchaseOrdersDetail. Other braces are left as they are.
+		Return strsql.Replace("{0}", _tableName)
 	End Function
 
 	Protected Overrides Sub Initialize()

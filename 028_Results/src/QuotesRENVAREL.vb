@@ -140,7 +140,7 @@ Public Class QuotesRENVAREL
 		strSQL = strSELECT & strFROM & strWHERE & strORDERBY
 
 		' Every {0} becomes Results_Quotes.
-		Return String.Format(strSQL, _tableName)
+		Return strSQL.Replace("{0}", _tableName)
 	End Function
 
 	Protected Overrides Sub Initialize()

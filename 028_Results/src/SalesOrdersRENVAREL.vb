@@ -288,7 +288,7 @@ Public Class SalesOrdersRENVAREL
 
         ' Every {0} becomes the table name, so "{0}.SalesorderID" inside the subquery becomes
         ' "Results_SalesOrders.SalesorderID".
-        Return String.Format(strSql, _tableName)
+        Return strSql.Replace("{0}", _tableName)
     End Function
 
     Protected Overrides Sub Initialize()
