@@ -62,15 +62,17 @@ Public Class JavaScriptInterop
 
         ' new app component close process is not thread safe and this can lead to a collection modification exception.
         ' for now, create a copy of the array and clear the original
-        Dim queued = _swQueue.Clone()
+        Dim queued As ArrayList
+        SyncLock _swQueue
+            queued = DirectCast(_swQueue.Clone(), ArrayList)
+            _swQueue.Clear()
+        End SyncLock
 
         _parentForm.BeginInvoke(Sub()
                                     For Each callback As Action(Of FrameworkSW) In queued
                                         callback(_sw)
                                     Next
                                 End Sub)
-
-        _swQueue.Clear()
     End Sub
 
     Public Function getSW() As FrameworkSW
@@ -78,7 +80,9 @@ Public Class JavaScriptInterop
     End Function
 
     Public Sub withSW(ByVal callback As Action(Of FrameworkSW))
-        _swQueue.Add(callback)
+        SyncLock _swQueue
+            _swQueue.Add(callback)
+        End SyncLock
         updateSW()
     End Sub
 
@@ -175,13 +179,13 @@ Public Class JavaScriptInterop
         cFullPath = IO.Path.GetFullPath(IO.Directory.GetCurrentDirectory().ToString)
         destination = screen + "\data.xlsx"
 
-        workBook = x1.Workbooks.Open(cFullPath + destination)
+        workBook = x1.Workbooks.Open(IO.Path.Combine(cFullPath, destination))
 
         Dim FormName As String = screen
         workSheet = workBook.Sheets(FormName)
         x1.Visible = True
 
-        workBook = x1.Workbooks.Open(cFullPath + screen + "\data.xlsx")
+        workBook = x1.Workbooks.Open(IO.Path.Combine(cFullPath, screen + "\data.xlsx"))
 
     End Function
 
@@ -384,6 +388,9 @@ Public Class JavaScriptInterop
                 Await callback.ExecuteAsync(IO.File.ReadAllText(IO.Path.Combine(appDir, "interface", name)))
             End If
         Catch ex As Exception
+            If callback.CanExecute Then
+                callback.ExecuteAsync(CType(Nothing, String))
+            End If
         End Try
     End Sub
 
@@ -509,7 +516,11 @@ Public Class JavaScriptInterop
     End Function
 
     Private Function getDirectorySize(ByVal location As String) As Integer
-        Dim totalSize = 0
+        Return CInt(getDirectoryBytes(location) / 1024 / 1024)
+    End Function
+
+    Private Function getDirectoryBytes(ByVal location As String) As Long
+        Dim totalSize As Long = 0
         Dim files As String() = IO.Directory.GetFiles(location)
         For Each file In files
             totalSize += (New System.IO.FileInfo(file)).Length
@@ -517,7 +528,7 @@ Public Class JavaScriptInterop
 
         Dim subdirs As String() = IO.Directory.GetDirectories(location)
         For Each subDir In subdirs
-            totalSize += getDirectorySize(subDir)
+            totalSize += getDirectoryBytes(subDir)
         Next
 
         Return totalSize
@@ -558,7 +569,7 @@ Public Class JavaScriptInterop
         Dim r_strFileName As String = ""
         Dim r_strLink As String = ""
 
-        If IO.Path.IsPathRooted(location) Then
+        If Not IO.Path.IsPathRooted(location) Then
             location = IO.Path.Combine(Program.Sys.Configuration.AttachmentsDirectory, location)
         End If
 
@@ -1044,7 +1055,7 @@ Public Class JavaScriptInterop
                    If r_objSW.Fields("ConvertedToSalesOrderID").Value > 0 Then
                        r_strQuestion = "This Quote has already been converted into a Sales Order. " & vbCrLf & vbCrLf & "Do you wish to Convert this Quote into an additional Sales Order?"
                        r_strAddToQuestion = vbCrLf & vbCrLf & "(Note: Any documents linked to the quote will remain linked to the original SO, not to this one.)"
-                   ElseIf Left(r_objSW.Fields("Remarks").Value.ToString() & Space(20), 20) = "Converted to " OrElse r_objSW.Fields("ConvertedToInvoiceID").Value > 0 Then
+                   ElseIf Left(r_objSW.Fields("Remarks").Value.ToString() & Space(20), 20) = "Converted to Invoice" OrElse r_objSW.Fields("ConvertedToInvoiceID").Value > 0 Then
                        r_strQuestion = "This Quote has already been converted to an Invoice." & vbCrLf & vbCrLf & "Do you wish to Convert this Quote into a Sales Order?"
                    Else
                        r_strQuestion = "Do you want to Convert this Quote to a Sales Order?"
