@@ -106,10 +106,11 @@ Public Class LetterPropertiesForm
     Private Function AddLetterProperties(ByVal tableNumber As Integer, ByVal letterName As String, ByVal createdOn As String, ByVal modifiedOn As String, ByVal template As Boolean, _
                                          ByVal documentType As String, ByVal isPrivate As Boolean, ByVal owner As String, ByVal sysRowID As Integer) As Integer
 
+        Dim datasetObject2 As New CommonDBLayer.Arrayset
+
         Try
 
             Dim datasetObject As New CommonDBLayer.Arrayset
-            Dim datasetObject2 As New CommonDBLayer.Arrayset
             Dim returnValue As Integer = 0
 
             Dim sSql As String = ""
@@ -127,7 +128,7 @@ Public Class LetterPropertiesForm
             'Adding the record to the SWLetters table
             sSql = String.Format("SELECT * FROM SWLetters WHERE LetterID = {0}", returnValue)
             ' The row is added only when no row already holds this ID. If one does, nothing is
-            ' written, but the ID is still returned.
+            ' written and 0 is returned.
             If Program.CommonDB.OpenArraySet(sSql, datasetObject2) AndAlso datasetObject2.IsEmptySet Then
                 datasetObject2.AddNew()
                 datasetObject2.Fields("LetterID").Value = returnValue
@@ -147,13 +148,16 @@ Public Class LetterPropertiesForm
                 datasetObject2.Fields("Private").Value = isPrivate
                 datasetObject2.Fields("Owner").Value = owner
                 datasetObject2.AddToDB()
-                datasetObject2.CloseArraySet()
+            Else
+                returnValue = 0
             End If
 
             Return returnValue
 
         Catch
             Throw
+        Finally
+            datasetObject2.CloseArraySet()
         End Try
 
     End Function
@@ -217,7 +221,7 @@ Public Class LetterPropertiesForm
 
             Dim properties As DataTable = GetLetterProperties(LetterID)
 
-            If properties IsNot Nothing Then
+            If properties IsNot Nothing AndAlso properties.Rows.Count > 0 Then
 
                 DescriptionTextBox.Text = properties.Rows(0)("LetterName")
                 CreatedTextBox.Text = properties.Rows(0)("CreatedDate").ToString
@@ -325,9 +329,9 @@ Public Class LetterPropertiesForm
             Dim sSql As New Text.StringBuilder
 
             sSql.Append("UPDATE SWLetters ")
-            ' The date is embedded as quoted text, with any quotes doubled, so the database parses
-            ' it from its string form.
-            sSql.AppendFormat("SET LastModifiedDate = '{0}', ", Replace(modifiedOn, "'", "''"))
+            ' The date is embedded as quoted ISO 8601 text, so the database parses it the same
+            ' way whatever the client culture.
+            sSql.AppendFormat("SET LastModifiedDate = '{0}', ", CDate(modifiedOn).ToString("yyyy-MM-dd'T'HH:mm:ss", Globalization.CultureInfo.InvariantCulture))
             ' The Boolean flags are written as 1 or 0.
             sSql.AppendFormat("Template = {0}, ", IIf(template, 1, 0))
             sSql.AppendFormat("DPSCode = '{0}', ", Replace(documentType, "'", "''"))
