@@ -209,6 +209,7 @@ Public Class LettersForm
                 End With
             End Using
         End If
+        If Not copyLetterToActivity Then letterBody = ""
 
         ' When neither sendEMail nor sendToPrinter is set, no activity is written but True is
         ' still returned.
@@ -311,7 +312,7 @@ Public Class LettersForm
                         "AND RefColumn.Tab_LinkID = RefParent.Tab_LinkID " & _
                         "AND Not RefColumn.CType In ('U','T','F') " & _
                         "AND RefColumn.Reference <> 'Y' " & _
-                        "AND RefColumn.QBField = 'N' " & _
+                        "AND (RefColumn.QBField = 'N' OR RefColumn.QBField IS NULL) " & _
                         "AND RefColumn.Reference <> 'Y' " & _
                         "AND (RefColumn.QBField = 'N' OR RefColumn.QBField IS NULL) " & _
                         "AND (RefColumn.Flags IS NULL OR RefColumn.Flags = '' OR RefColumn.Flags = '" & IIf(showFieldTypes = "FA", "FA", "FULL") & "') " & _
@@ -1067,6 +1068,8 @@ Public Class LettersForm
         Dim arsParent As New CommonDBLayer.Arrayset
         Dim strSQLWhere As String = ""
         Dim isMoveTextDataField As Boolean = False
+        Dim linkedFound As New System.Collections.Generic.List(Of Boolean)
+        Dim intLinkedItem As Integer = 0
 
         Dim doc As New Document
 
@@ -1124,6 +1127,7 @@ Public Class LettersForm
                 ' All four key parts must match; a key whose field is not in the merge-field list
                 ' returns -1 and adds no column.
                 intFieldPos = GetFieldID(ars, intTabLinkID, intColID, intParentTab_LinkID, intParentCol_ID)
+                linkedFound.Add(Not intFieldPos < 0)
                 If Not intFieldPos < 0 Then
                     ars.AbsolutePosition = intFieldPos
                     wclsSelect = New ValvoTo.clsSelect
@@ -1187,18 +1191,22 @@ Public Class LettersForm
                         ar.MoveFirst()
                         Do Until ar.EOF
                             intCurrentItem = 1
+                            intLinkedItem = 0
                             intBMK = doc.FieldNext(0)
                             Do While intBMK <> 0
                                 doc.FieldCurrent = intBMK
                                 If Val(doc.FieldData(intBMK)) > 0 Then
-                                    If intCurrentItem <= ar.Fields.Count + 1 Then
+                                    If intLinkedItem < linkedFound.Count AndAlso linkedFound(intLinkedItem) AndAlso intCurrentItem <= ar.Fields.Count Then
                                         ' Query columns are handed out by position: the first
-                                        ' linked field in the document gets column 1, the next
-                                        ' column 2, and so on. The select list built from colF
-                                        ' must keep document order.
+                                        ' linked field found in the merge-field list gets column 1,
+                                        ' the next column 2, and so on. The select list built from
+                                        ' colF must keep document order.
                                         doc.FieldText = ar.Fields(intCurrentItem).Value
                                         intCurrentItem = intCurrentItem + 1
+                                    Else
+                                        doc.FieldText = ""
                                     End If
+                                    intLinkedItem = intLinkedItem + 1
                                 Else
                                     strVals = doc.FieldData(intBMK)
                                     ' The WHERE built for the merge query is also passed to
@@ -1706,8 +1714,8 @@ ehError:
     End Sub
 
     ''' <summary>
-    ''' Returns False only when the user cancels, leaving the editor open. Yes saves only when
-    ''' letterID is not 0; both Yes and No clear the editor and restore the grid.
+    ''' Returns False when the user cancels or the save fails, leaving the editor open. Yes saves
+    ''' only when letterID is not 0; otherwise both Yes and No clear the editor and restore the grid.
     ''' </summary>
     Public Function CloseTheEditor(letterID As Integer) As Boolean
         'Without changes the editor closes as if the user had answered No.
@@ -1719,7 +1727,10 @@ ehError:
         End If
 
         If result = MsgBoxResult.Yes Then
-            If letterID <> 0 Then SaveLetter(letterID, PinEditWinFormControl1.Text)
+            If letterID <> 0 AndAlso Not SaveLetter(letterID, PinEditWinFormControl1.Text) Then
+                MsgBox("Unable to save the document.", MsgBoxStyle.Exclamation, "Save Failed")
+                Return False
+            End If
             SetTitle()
             PinEditWinFormControl1.Hide()
             EditorToolbar.Visible = False
@@ -1799,6 +1810,9 @@ ehError:
 
         For currentItem = 0 To upperBound
             currentID = Me.IDs(currentItem)
+            contactID = 0
+            associateEmail = ""
+            strToEmail = ""
 
 1300:
             ' Progress shows in the button caption, e.g. "3 of 10 - 42" for the third of ten IDs.
@@ -1923,12 +1937,12 @@ ehError:
                 ' remaining IDs are still sent.
                 If isFirstTime Then
                     SetEmailSelectedCaption()
-                    boolOK2Merge = AddActivity(letterID, currentID, subject, sb.ToString.Trim, copyLetterToActivity, activityType, contactCategoryCode, False, True, True)
+                    boolOK2Merge = AddActivity(letterID, currentID, subject, sb.ToString.Trim, copyLetterToActivity, activityType, contactCategoryCode, True, False, True)
                     isFirstTime = False
                 Else
                     'If the first merge is cancelled then all following merges are cancelled also
                     If boolOK2Merge Then
-                        AddActivity(letterID, currentID, subject, sb.ToString.Trim, copyLetterToActivity, activityType, contactCategoryCode, False, True, False)
+                        AddActivity(letterID, currentID, subject, sb.ToString.Trim, copyLetterToActivity, activityType, contactCategoryCode, True, False, False)
                     End If
                 End If
 

@@ -134,6 +134,30 @@ Public Class OfficeJobsTests
     End Sub
 
     <Fact>
+    Public Sub Merge_blanks_a_merge_field_no_longer_in_the_list_and_fills_the_next_with_its_own_value()
+        Dim main = Desk.Start()
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9963")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, FirstName, AssignedTo, Private, UpdatedOn) VALUES (9963, 'Gone, Ida', 'Gone', 'Ida', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
+        Desk.Sql("DELETE FROM SWLetters WHERE LetterID = 9963")
+        ' the first field's column (9999) is not among the merge fields
+        Desk.Sql("INSERT INTO SWLetters (LetterID, Tab_LinkID, LetterName, CreatedDate, LastModifiedDate, Template, Private, Owner, Document) VALUES (9963, @t, 'Gone h21e', '2020-01-01', '2020-01-02', 0, 0, 'ADMIN', @d)",
+            "@t", Program.G_con_intTableContacts, "@d", "<P>Dear <INPUT TYPE='BUTTON' VALUE='{Old}' TITLE=' SW*" & Program.G_con_intTableContacts & "|9999|0|0*' NAME='f0'><INPUT TYPE='BUTTON' VALUE='{First Name}' TITLE=' SW*" & Program.G_con_intTableContacts & "|1|0|0*' NAME='f1'>,</P>")
+        Try
+            Dim letters = OpenLetters(main, 9963)
+            letters.BaseGridView.ActiveRow = letters.BaseGridView.Rows.Cast(Of UltraGridRow)().Single(Function(r) Convert.ToString(r.Cells("LetterID").Value) = "9963")
+            Desk.Seen.Clear()
+            Desk.Run(Sub() Click(letters, "Merge & Preview Current"))
+            Dim editor = DirectCast(GetType(LettersForm).GetField("_PinEditWinFormControl1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(letters), Solberix.Components.Desktop.pinEdit.pinEditWinFormControl)
+            Assert.Contains("Dear Ida,", editor.Text)
+            Assert.DoesNotContain("SW*", editor.Text)
+        Finally
+            DataCentreTests.Close(main)
+            Desk.Sql("DELETE FROM SWLetters WHERE LetterID = 9963")
+            Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9963")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub A_new_letter_gets_its_properties_and_a_merge_field_picked_from_the_list()
         Dim main = Desk.Start()
         Dim table As Integer = Program.G_con_intTableContacts
