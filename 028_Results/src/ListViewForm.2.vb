@@ -202,7 +202,7 @@ Partial Public Class ListViewForm
         SetProductLabel(lblPLProduct)
         SetContactLabel(lblPLContact, strNeeded)
         Dim ret As Boolean = LoadPriceLevel()
-        ' Highlighting only happens when a contact is set. The first row is highlighted even when
+        ' Highlighting only happens when a contact is set. The first row is highlighted only when
         ' no row matches.
         If m_intContactID <> 0 Then
             Dim i As Integer
@@ -213,7 +213,7 @@ Partial Public Class ListViewForm
                     Exit For
                 End If
             Next i
-            If lvwPriceLevels.Items.Count > 0 Then
+            If i <> -9999 AndAlso lvwPriceLevels.Items.Count > 0 Then
                 lvwPriceLevels.Items(0).BackColor = Color.GreenYellow
             End If
         End If
@@ -413,7 +413,7 @@ Partial Public Class ListViewForm
         Dim uaa As String
         Dim intL As Integer
 
-        lvwAny_ColumnClick(lvwPickTSSynch, Nothing)
+        lvwAny_ColumnClick(lvwPickTSNotify, Nothing)
 
         HourGlassCursor(Me)
 
