@@ -87,7 +87,7 @@ Partial Public Class ListViewForm
         End If
         l_strSql = l_strSql & " ORDER BY Results_OrdersDetail.OrderedDate DESC "
         ' The error trap covers only the query. After the message and copying the SQL to the
-        ' clipboard, Resume runs the failing statement again.
+        ' clipboard, the function returns False.
         On Error GoTo LoadHistory_ErrorHandler
         ' If the open returns False, no rows are loaded, no message is shown and the function
         ' returns False.
@@ -112,8 +112,8 @@ Partial Public Class ListViewForm
 LoadHistory_ErrorHandler:
         MsgBox("Sql error " & Err.Description)
         Clipboard.SetText(l_strSql)
-        Stop
-        Resume
+        LoadHistory = False
+        Exit Function
     End Function
     ''' <summary>
     ''' Fills lvwSV with the split for m_strSVType/m_strSVSubType, or with the stored payment lines
@@ -199,8 +199,8 @@ LoadHistory_ErrorHandler:
 LoadSplitView_ErrorHandler:
         MsgBox("Sql error " & Err.Description)
         Clipboard.SetText(l_strSql)
-        Stop
-        Resume
+        LoadSplitView = False
+        Exit Function
 
     End Function
     ''' <summary>
@@ -235,8 +235,8 @@ LoadSplitView_ErrorHandler:
 LoadPriceLevel_ErrorHandler:
         MsgBox("PL Sql error " & Err.Description)
         Clipboard.SetText(l_strSql)
-        Stop
-        Resume
+        LoadPriceLevel = False
+        Exit Function
     End Function
     Public Function LoadDORLEDEXRemit() As Boolean
         Dim l_strSql As String, l_rs As DataSet, l_lngContactID As Integer, l_lngReceiptID As Integer
@@ -288,8 +288,8 @@ LoadPriceLevel_ErrorHandler:
 LoadDORLEDEXRemit_ErrorHandler:
         MsgBox("Sql error " & Err.Description)
         Clipboard.SetText(l_strSql)
-        Stop
-        Resume
+        LoadDORLEDEXRemit = False
+        Exit Function
     End Function
     Private Sub lvwAny_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvwHistory.ColumnClick, lvwPriceLevels.ColumnClick, lvwRemit.ColumnClick
         ' One static sort state is shared by every list routed through this handler.
