@@ -428,6 +428,8 @@ Bypass:
                 dtbActType.Rows.InsertAt(drw, 0)
             Else
                 dtbActType = New DataTable
+                dtbActType.Columns.Add("Code")
+                dtbActType.Columns.Add("Description")
                 drw2 = dtbActType.NewRow
                 drw2("Code") = ""
                 drw2("Description") = "<<There are No Records in the Activity Table>>"
@@ -435,6 +437,8 @@ Bypass:
             End If
         Else
             dtbActType = New DataTable
+            dtbActType.Columns.Add("Code")
+            dtbActType.Columns.Add("Description")
             drw3 = dtbActType.NewRow
             drw3("Code") = ""
             drw3("Description") = "<<There are No Records in the Activity Table>>"
