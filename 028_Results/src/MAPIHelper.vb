@@ -54,8 +54,8 @@ Module MAPIHelper
             If Results.Program.Sys.Configuration.AddActivityForEmail = "Y" Then
                 If MsgBox("Do you want to add an Activity to reflect sending an email message?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Add Activity") = MsgBoxResult.Yes Then
                     ' Each comma-separated piece must be a whole number. CInt throws on anything
-                    ' else, including the single empty piece that an empty contactIDs produces.
-                    Dim contacts() As String = contactIDs.Split(","c)
+                    ' else. Empty pieces, such as the one an empty contactIDs gives, are dropped by the split.
+                    Dim contacts() As String = contactIDs.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
 
                     For Each contact In contacts
                         SWResults.LoadActivityRecord("ADD_EMAIL_SENT", 0, Nothing, "", Nothing, CInt(contact), "", "", 0, 0, "", "", "", 0, "", 0, 0, 0, "", "", "", 0, "", "", "", "", -9999, "", "", 0, "", "")
@@ -257,10 +257,14 @@ GTFFErr:
                     Dim l_strTemp5 As String = v_strAttach
                     ' Attachments are a semicolon-separated list. Adding ";" to the end makes sure
                     ' the last entry has a terminator, so "a.pdf;b.doc" adds a.pdf and then b.doc.
-                    ' The first Add that throws stops the remaining attachments.
+                    ' An Add that throws is reported and the remaining attachments are still added.
                     Do While Len(l_strTemp5) > 0
                         intTemp = InStr(l_strTemp5 & ";", ";")
-                        varMapi.Attachments.Add(Trim(Left(l_strTemp5, intTemp - 1)))
+                        Try
+                            varMapi.Attachments.Add(Trim(Left(l_strTemp5, intTemp - 1)))
+                        Catch fa As Exception
+                            MsgBox("Could not attach:" & Trim(Left(l_strTemp5, intTemp - 1)) & vbNewLine & vbNewLine & "Reason: " & fa.Message.ToString, MsgBoxStyle.Exclamation, "File could not be attached.")
+                        End Try
                         l_strTemp5 = Mid(l_strTemp5, intTemp + 1)
                     Loop
                 Catch f As Exception
@@ -763,7 +767,7 @@ GTFFErr:
                 SendAndFlushOutlookMailQueue = False
             End If
 
-            SendAndFlushOutlookMailQueue = fdSentItems.Items.Count < (intSentBox)
+            SendAndFlushOutlookMailQueue = fdSentItems.Items.Count <> (intSentBox)
         End If
 
 
@@ -865,7 +869,7 @@ SASAFMQ4:
         Loop
         strTempX2 = strTempX.ReadLine
         '- Skip past all of the blank lines.
-        Do While Trim(strTempX2) = ""
+        Do While strTempX2 IsNot Nothing AndAlso Trim(strTempX2) = ""
             strTempX2 = strTempX.ReadLine
         Loop
 
