@@ -29,7 +29,7 @@ Partial Class MainForm
 
     Dim strFrom As String = " FROM ({0} LEFT OUTER JOIN {1} ON {0}.ContactID = {1}.ContactID) "
     Dim strRestrictions As String = "WHERE (" & _
-                                    IIf(IsNumeric(searchValue), _
+                                    IIf(System.Text.RegularExpressions.Regex.IsMatch(Trim(searchValue), "^-?[0-9]+(\.[0-9]+)?$"), _
                                     "( {0}.ContactID = {2} OR {1}.AssociateID = {2}) OR ", _
                                     "") & _
                                    "({0}.SoundexFirstName = '{3}' OR {1}.SoundexFirstName = '{3}') OR " & _
