@@ -45,6 +45,8 @@ Friend Class MassInvoicingForm
     Private Sub chkInvPerActivity_CheckedChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles chkInvPerActivity.CheckedChanged
         If chkInvPerActivity.Checked Then
             chkInvPerProj.Checked = False
+        ElseIf Not m_blnNoUserInterface Then
+            m_intOnlyThisActivityID = 0
         End If
     End Sub
 
@@ -238,7 +240,7 @@ Friend Class MassInvoicingForm
 		
 Login_Error: 
 		MsgBox("Failed add " & Err.Number & " " & ErrorToString() & vbCr & l_strsql)
-		CreateOrderHeader = l_lngInvoiceID
+		CreateOrderHeader = 0
 	End Function
 	
 	Sub DoMassInvoicing()
@@ -297,6 +299,7 @@ Login_Error:
                 'Create the Order Header
 
                 lngInvoiceID = CreateOrderHeader(objSDFs, dtmInvoiceDate.Value)
+                If lngInvoiceID = 0 Then Continue For
                 ' Holds the ID of the last invoice created, for callers of this form.
                 m_intLastInvoiceID = lngInvoiceID
                 ' The detail form is modal, so the invoice lines exist before the totals are read
@@ -316,7 +319,7 @@ Login_Error:
 
 Login_Error:
         MsgBox("Error in Do Mass invoicing: " & Err.Number & " " & Erl() & vbCr & ErrorToString())
-        Resume
+        Exit Sub
     End Sub
 	
 	Private Sub EnsureValidCell(ByVal v_blnToggleCheckbox As Boolean)
@@ -783,10 +786,10 @@ Login_Error:
 		
 Default_Error: 
         MsgBox("Got error getting default orders " & Err.Description)
-        Resume
+        Exit Sub
 Insert_Error: 
         MsgBox("Got error creating order details " & Err.Description)
-        Resume
+        Exit Sub
 		
     End Sub
 	
@@ -854,7 +857,8 @@ Insert_Error:
 Check_Error:
 		
 		MsgBox("Got error in timer: " & Err.Description)
-		Resume
+		m_blnNoEvents = False
+		Exit Sub
 		
 	End Sub
 	
