@@ -45,6 +45,11 @@ Partial Public Class MassRenewalForm
         'get the contacts to select
         GetContactsToSelect(Cont_Arry)
 
+        If Cont_Arry Is Nothing Then
+            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            Exit Sub
+        End If
+
         If Cont_Arry.EOF Then
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             MyDoEvents()
@@ -75,8 +80,8 @@ Partial Public Class MassRenewalForm
         System.Windows.Forms.Application.DoEvents()
 
         Call DoMassRenewal()
-        ' Runs after invoicing and covers every checked row, including any whose invoice could not
-        ' be created, since it looks only at the Select cell.
+        ' Runs after invoicing and covers every row still checked. DoMassRenewal unchecks any row
+        ' whose invoice could not be created, since this looks only at the Select cell.
         Call ExtendExpirationDates()
 
         NormalCursor(Me)
@@ -159,8 +164,8 @@ AddFailed:
 
                 lngInvoiceID = CreateOrderHeader(objSW)
 
-                ' Zero means the header insert failed. The row is skipped with a message and gets
-                ' no line item, link or grid update.
+                ' Zero means the header insert failed. The row is skipped with a message, gets
+                ' no line item, link or invoice columns, and is unchecked.
                 If lngInvoiceID > 0 Then
                     lngCatID = NullZ(ug2.Rows(lngRow).Cells(m_intCategoryIDCol).Value)
                     strCode = Trim(CStr(ug2.Rows(lngRow).Cells(m_intProductCodeCol).Value))
@@ -178,6 +183,7 @@ AddFailed:
                     ug2.Rows(lngRow).Cells(m_intInvoiceIDcol + 1).Value = picView.Image
                 Else
                     MsgBox("The Renewal Invoice for " & ug2.Rows(lngRow).Cells(m_intDisplayNameCol).Value & " could not be created and will be skipped.")
+                    ug2.Rows(lngRow).Cells(0).Value = False
                 End If
                 objSW = Nothing
             End If
