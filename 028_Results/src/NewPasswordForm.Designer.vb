@@ -56,15 +56,15 @@ Partial Class NewPasswordForm
 		Me.txtPassword1.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
 		Me.txtPassword1.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.txtPassword1.Size = New System.Drawing.Size(155, 20)
-		Me.txtPassword1.TabIndex = 4
-		Me.txtPassword1.TabStop = False
+		Me.txtPassword1.TabIndex = 0
+		Me.txtPassword1.TabStop = True
 		'
 		'cmdOK
 		'
 		Me.cmdOK.Location = New System.Drawing.Point(90, 68)
 		Me.cmdOK.Name = "cmdOK"
 		Me.cmdOK.Size = New System.Drawing.Size(75, 23)
-		Me.cmdOK.TabIndex = 1
+		Me.cmdOK.TabIndex = 2
 		Me.cmdOK.Text = "OK"
 		'
 		'cmdCancel
@@ -73,7 +73,7 @@ Partial Class NewPasswordForm
 		Me.cmdCancel.Location = New System.Drawing.Point(173, 68)
 		Me.cmdCancel.Name = "cmdCancel"
 		Me.cmdCancel.Size = New System.Drawing.Size(75, 23)
-		Me.cmdCancel.TabIndex = 2
+		Me.cmdCancel.TabIndex = 3
 		Me.cmdCancel.Text = "Cancel"
 		'
 		'txtPassword2
@@ -90,7 +90,7 @@ Partial Class NewPasswordForm
 		Me.txtPassword2.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
 		Me.txtPassword2.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.txtPassword2.Size = New System.Drawing.Size(155, 20)
-		Me.txtPassword2.TabIndex = 0
+		Me.txtPassword2.TabIndex = 1
 		'
 		'_lblLabels_0
 		'
@@ -103,7 +103,7 @@ Partial Class NewPasswordForm
 		Me._lblLabels_0.Name = "_lblLabels_0"
 		Me._lblLabels_0.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me._lblLabels_0.Size = New System.Drawing.Size(86, 18)
-		Me._lblLabels_0.TabIndex = 3
+		Me._lblLabels_0.TabIndex = 4
 		Me._lblLabels_0.Text = "New Password:"
 		Me._lblLabels_0.TextAlign = System.Drawing.ContentAlignment.TopRight
 		'
