@@ -38,7 +38,7 @@ Friend Class NewPasswordForm
 				End If
 			Else
 				MsgBox("Please enter a Verification Password!", MsgBoxStyle.Exclamation, "Password Error")
-				txtPassword1.Focus()
+				txtPassword2.Focus()
 				SendKeys.Send("{Home}+{End}")
 			End If
 		Else
