@@ -29,6 +29,7 @@ Friend Class NotesForm
         ' --- if we are adding to a note and not saving the note exit without the txtnotes data
         If Not cmdSave.Enabled And m_blnAddToExistingNote Then
             txtNotes.Text = ""
+            cmdSave.Enabled = False
         End If
         ' --- Close
         Me.Close()
@@ -113,6 +114,9 @@ Friend Class NotesForm
         strNotes = Notes
         ' The editor takes HTML, so line breaks and spaces are converted to survive display. For
         ' example, "a" CR LF "  b" becomes "a<BR>&nbsp;&nbsp;b".
+        strNotes = Replace(strNotes, "&", "&amp;")
+        strNotes = Replace(strNotes, "<", "&lt;")
+        strNotes = Replace(strNotes, ">", "&gt;")
         strNotes = Replace(strNotes, Chr(13), "")
         strNotes = Replace(strNotes, Chr(10), "<BR>")
         strNotes = Replace(strNotes, Chr(32), "&nbsp;")
