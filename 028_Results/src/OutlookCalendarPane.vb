@@ -470,11 +470,11 @@ Public Class OutlookCalendarPane
             ' don't allow day selection when a week is in the pivotItem
             '
 
-            If TypeOf pivotItem Is UltraWinSchedule.Day AndAlso TypeOf item Is UltraWinSchedule.Week Then
+            If TypeOf pivotItem Is UltraWinSchedule.Day AndAlso (TypeOf item Is UltraWinSchedule.Week OrElse TypeOf item Is UltraWinSchedule.WeekSelectableItemProxy) Then
                 Return False
             End If
 
-            If TypeOf pivotItem Is UltraWinSchedule.Week AndAlso TypeOf item Is UltraWinSchedule.Day Then
+            If TypeOf pivotItem Is UltraWinSchedule.Week AndAlso (TypeOf item Is UltraWinSchedule.Day OrElse TypeOf item Is UltraWinSchedule.DaySelectableItemProxy) Then
                 Return False
             End If
 
@@ -558,11 +558,11 @@ Public Class OutlookCalendarPane
             '
             If (day IsNot Nothing OrElse week IsNot Nothing) Then
                 ' restriction on selecting more than 2 weeks
-                If (day IsNot Nothing) AndAlso (CType(Me.SelectedDateRanges, UltraWinSchedule.SelectedDateRanges).SelectedDaysCount = 14) Then
+                If (day IsNot Nothing) AndAlso (CType(Me.SelectedDateRanges, UltraWinSchedule.SelectedDateRanges).SelectedDaysCount >= 14) Then
                     Return False
                 End If
                 ' restriction on selecting more than 6 weeks
-                If (week IsNot Nothing) AndAlso (CType(Me.SelectedDateRanges, UltraWinSchedule.SelectedDateRanges).SelectedDaysCount = 42) Then
+                If (week IsNot Nothing) AndAlso (CType(Me.SelectedDateRanges, UltraWinSchedule.SelectedDateRanges).SelectedDaysCount >= 42) Then
                     Return False
                 End If
 
@@ -649,9 +649,11 @@ Public Class OutlookCalendarPane
                 ' Clamp the end to the pivot start plus the limit. Example: a day drag from the
                 ' 1st to the 20th gives 19 > 14, so the end becomes the 15th. With a week or
                 ' translation limit of 42, a span from the 1st is cut to end on the 1st plus 42
-                ' days. An end before the start gives a negative span, which is never clamped.
+                ' days. An end before the start is clamped to the pivot start minus the limit.
                 If CInt(diff.TotalDays) > last Then
                     endDate = startDate.AddDays(last)
+                ElseIf CInt(diff.TotalDays) < -last Then
+                    endDate = startDate.AddDays(-last)
                 End If
 
                 Me.SelectedDateRanges.Add(startDate, endDate)
