@@ -207,7 +207,7 @@ Partial Class OutlookForm
     Me.lblProcess.Cursor = System.Windows.Forms.Cursors.Default
     Me.lblProcess.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
     Me.lblProcess.ForeColor = System.Drawing.Color.Red
-    Me.lblProcess.Location = New System.Drawing.Point(6, -29)
+    Me.lblProcess.Location = New System.Drawing.Point(6, 0)
     Me.lblProcess.Name = "lblProcess"
     Me.lblProcess.RightToLeft = System.Windows.Forms.RightToLeft.No
     Me.lblProcess.Size = New System.Drawing.Size(673, 21)
