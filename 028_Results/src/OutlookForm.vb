@@ -182,8 +182,11 @@ Friend Class OutlookForm
         Expression = ""
       End If
 
-      ' Contacts are sent with the combo's selected RowID, not with Expression.
-      oOutlook.SendContacts("Results_Contacts", ExportContactsUltraCombo.Value)
+      ' The combined condition goes through GetRecordRestrictions for the contacts table before
+      ' it is sent.
+      Expression = SWResults.GetRecordRestrictions(G_con_intTableContacts, Expression)
+
+      oOutlook.SendContacts("Results_Contacts", 0, Expression)
     End If
 
     If ExportAssociatesCheckBox.Checked Then

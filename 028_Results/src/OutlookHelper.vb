@@ -383,7 +383,7 @@ End Sub
 ''' The numeric labels feed Err.Erl in the message at L0. Any error ends the export there with no
 ''' resume.
 ''' </summary>
-Public Sub SendContacts(ByRef v_strFrom As String, ByRef v_intNamedSearchID As Integer)
+Public Sub SendContacts(ByRef v_strFrom As String, ByRef v_intNamedSearchID As Integer, Optional ByVal v_strWhere As String = "")
     ' SendContacts: exports contacts to MS Outlook.
     
     Dim l_strSQL As String
@@ -407,7 +407,9 @@ Public Sub SendContacts(ByRef v_strFrom As String, ByRef v_intNamedSearchID As I
         End If
     Else
         'Fetch a subset of contacts unrestricted by any specific named search.
-1400:   l_strSQL = SWResults.GetRecordRestrictions(Program.G_con_intTableContacts, "")
+1400:   l_strSQL = v_strWhere
+        ' Record restrictions apply only when no WHERE is given.
+        If Len(l_strSQL) = 0 Then l_strSQL = SWResults.GetRecordRestrictions(Program.G_con_intTableContacts, "")
 1420:   If Len(l_strSQL) > 0 Then
             l_strSQL = "Select * from Results_Contacts WHERE " & l_strSQL
         Else    'give all contacts
