@@ -152,7 +152,7 @@ Public Sub SendAppointments(Optional ByRef v_strFrom As String = "", Optional By
             l_objOlApp.Categories = .Fields("Description").Value & " (" & .Fields("ActivityType").Value & ")"
             l_objOlApp.Subject = .Fields("Subject").Value
             l_strLocation = ""
-            l_strNotes = CStr(.Fields("Notes").Value)
+            l_strNotes = CStr(QBIGlobals.NullB(.Fields("Notes").Value))
             l_lngNotesStartPosition = 0
             l_lngLocationTagPosition = InStr(l_strNotes, "Location: ")
             If l_lngLocationTagPosition <> 0 Then
@@ -166,7 +166,7 @@ Public Sub SendAppointments(Optional ByRef v_strFrom As String = "", Optional By
                 ' The body keeps only the text after the first ". -" that follows "Label"; the
                 ' three characters of that marker are skipped.
                 l_lngNotesStartPosition = InStr(l_lngNotesStartPosition, l_strNotes, ". -")
-                l_strNotes = Trim(Mid(l_strNotes, (l_lngNotesStartPosition) + 3))
+                If l_lngNotesStartPosition > 0 Then l_strNotes = Trim(Mid(l_strNotes, (l_lngNotesStartPosition) + 3))
                 l_objOlApp.Location = l_strLocation
             End If
             ' A non-empty Location column wins over any location parsed from the notes.
@@ -222,7 +222,7 @@ Public Sub SendAppointments(Optional ByRef v_strFrom As String = "", Optional By
                 Dim l_strAddress As String
                 Dim l_strDispName As String
                 Dim l_strLocForSubject As String
-                l_strCity = QBIGlobals.NullB(l_rstReturnSet.DefField("City").Value) & " "
+                l_strCity = QBIGlobals.NullB(l_rstReturnSet.DefField("City").Value)
                 l_strCity = IIf(l_strCity = "", "", "}") & l_strCity & " "
 
                 l_strAddress = QBIGlobals.NullB(l_rstReturnSet.DefField("AddressLine1").Value) & " "
@@ -268,7 +268,7 @@ L1:
 ' Errors outside the link and save steps land here, and Resume Next carries on with the statement
 ' after the one that failed.
 L2:
-    MsgBox("1.1 Problem sending appointments to Outlook " & Err.Description & vbNewLine & Err.Erl & " [" & l_strSearch & "]" & l_objOlApp.Start)
+    MsgBox("1.1 Problem sending appointments to Outlook " & Err.Description & vbNewLine & Err.Erl & " [" & l_strSearch & "]" & If(l_objOlApp Is Nothing, "", l_objOlApp.Start))
     Resume Next
 End Sub
 
@@ -346,9 +346,8 @@ Public Sub SendAssociates(Optional ByRef v_strFrom As String = "", Optional ByRe
             l_objOlCont.FileAs = .Fields("DisplayName").Value
             l_objOlCont.JobTitle = .Fields("JobTitle").Value
             l_objOlCont.companyname = .Fields("companyname").Value
-            ' Associates get only AddressLine1, in BusinessAddress; contacts get both lines in
-            ' BusinessAddressStreet.
-            l_objOlCont.BusinessAddress = SWUtilities.CharacterCheck(.Fields("AddressLine1").Value)
+            ' Associates, like contacts, get both lines in BusinessAddressStreet.
+            l_objOlCont.BusinessAddressStreet = SWUtilities.CharacterCheck(.Fields("AddressLine1").Value) & Chr(13) & SWUtilities.CharacterCheck(.Fields("AddressLine2").Value)
             l_objOlCont.BusinessAddressCity = .Fields("City").Value
             l_objOlCont.BusinessAddressState = .Fields("State").Value
             l_objOlCont.BusinessAddressPostalCode = .Fields("zipCode").Value
