@@ -35,7 +35,7 @@ Partial Class PasswordReset
         Me.TextBoxPassword1.Location = New System.Drawing.Point(115, 12)
         Me.TextBoxPassword1.Name = "TextBoxPassword1"
         Me.TextBoxPassword1.Size = New System.Drawing.Size(238, 20)
-        Me.TextBoxPassword1.TabIndex = 3
+        Me.TextBoxPassword1.TabIndex = 0
         Me.TextBoxPassword1.UseSystemPasswordChar = True
         '
         'Label1
