@@ -158,9 +158,9 @@ Public Class ProductsRENVAREL
 
 		g = SQLSelect & SQLFrom & SQLWhere & SQLOrderBy
 
-		' Every {0}, including those inside criteria fragments, becomes the table name, so no
-		' other brace may appear in the fragments.
-		Return String.Format(g, _tableName)
+		' Every {0}, including those inside criteria fragments, becomes the table name. Other
+		' braces are left as they are.
+		Return g.Replace("{0}", _tableName)
 	End Function
 
 	Protected Overrides Sub Initialize()
