@@ -158,7 +158,7 @@ Partial Module Program
                     System.Threading.Thread.Sleep(86400000)
                     Dim resultsUpdate = False
                     For Each frm As Form In Application.OpenForms
-                        If frm.Name Is "Results Update" Then
+                        If TypeOf frm Is FrameworkOptionalUpdate OrElse TypeOf frm Is FrameworkUpdate Then
                             resultsUpdate = True
                         End If
                     Next
@@ -169,6 +169,7 @@ Partial Module Program
                 Loop
             End Sub)
 
+        t.IsBackground = True
         t.Start()
 
         _mainForm.LoadStartups()
@@ -359,14 +360,16 @@ Partial Module Program
     End Sub
 
     Public Sub ShowOptionalUpdate()
-        Dim frm As New FrameworkOptionalUpdate
-        ResultsAPIController._apiInitialized.WaitOne(-1)
-        frm.ShowDialog(_mainForm)
+        Using frm As New FrameworkOptionalUpdate
+            ResultsAPIController._apiInitialized.WaitOne(-1)
+            frm.ShowDialog(_mainForm)
+        End Using
     End Sub
     Public Sub ShowUpdate()
-        Dim frm As New FrameworkUpdate
-        ResultsAPIController._apiInitialized.WaitOne(-1)
-        frm.ShowDialog(_mainForm)
+        Using frm As New FrameworkUpdate
+            ResultsAPIController._apiInitialized.WaitOne(-1)
+            frm.ShowDialog(_mainForm)
+        End Using
     End Sub
 
 #End Region
@@ -389,10 +392,12 @@ Partial Module Program
     Function endpointAccess() As String
         Dim ep As String = ResultsAppSettingsReader.GetValue("OverrideEndpoint", GetType(String), "https://updates.example/endpoint/latest.json")
         Dim request As HttpWebRequest = WebRequest.Create(ep)
-        Dim response As HttpWebResponse = request.GetResponse()
-        Dim sr As New StreamReader(response.GetResponseStream(), Encoding.UTF8)
-        Dim webAddress As String = sr.ReadToEnd()
-        Return webAddress
+        Using response As HttpWebResponse = request.GetResponse()
+            Using sr As New StreamReader(response.GetResponseStream(), Encoding.UTF8)
+                Dim webAddress As String = sr.ReadToEnd()
+                Return webAddress
+            End Using
+        End Using
     End Function
 
     Public Sub UpdateWithEndpoint()
@@ -419,8 +424,9 @@ Partial Module Program
             autoUpdateDownloaded = True
             Dim result = MessageBox.Show("Results needs to be closed in order to install the latest version", "Critical Update", MessageBoxButtons.OK)
             If result = DialogResult.OK Then
-                FrameworkOptionalUpdate.Close()
-                FrameworkUpdate.Close()
+                For frmIndex As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+                    If TypeOf Application.OpenForms(frmIndex) Is FrameworkOptionalUpdate OrElse TypeOf Application.OpenForms(frmIndex) Is FrameworkUpdate Then Application.OpenForms(frmIndex).Close()
+                Next
                 Dim closeResults As Boolean = False
 
                 chooseToUpdate = True
@@ -481,7 +487,9 @@ Partial Module Program
         Try
             Dim critResult As DialogResult = MessageBox.Show("Results needs to be closed in order to install the latest version", "Close now?", MessageBoxButtons.OK)
             If critResult = DialogResult.OK Then
-                FrameworkUpdate.Close()
+                For frmIndex As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+                    If TypeOf Application.OpenForms(frmIndex) Is FrameworkOptionalUpdate OrElse TypeOf Application.OpenForms(frmIndex) Is FrameworkUpdate Then Application.OpenForms(frmIndex).Close()
+                Next
                 Dim closeResults As Boolean
 
                 chooseToUpdate = True
