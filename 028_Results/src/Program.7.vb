@@ -201,7 +201,8 @@ Partial Module Program
                                                      "Once the Data Conversion window disappears, Results will be ready to be restarted.", MsgBoxStyle.OkOnly, "Data Convert/Update has been Started")
 
                     Catch ex As Exception
-
+                        MsgBox("The Results Data Conversion and Structure Update could not be started." & vbCrLf & vbCrLf &
+                               ex.Message, MsgBoxStyle.OkOnly, "Data Convert/Update was not Started")
                     Finally
                         'Close the system
                         SystemExit(True, Program.SystemExitType.NORMAL)
