@@ -402,6 +402,7 @@ exit_while:
       End If
 
       'Exit the application and close the database connection
+      Dim keepRunning As Boolean = False
       Try
          If exitType = SystemExitType.CONFIG_RESTART Then
 
@@ -471,6 +472,7 @@ exit_while:
          ' non-forced shutdown stops here and the application keeps running.
          If Not SystemCloseAllForms() Then
             If Not forcedShutdown Then
+               keepRunning = True
                Exit Sub
             End If
          End If
@@ -518,9 +520,10 @@ exit_while:
             iniPath = """" & iniPath.Replace("""", "\""") & """"
             startInfo.Arguments = s & " " & d & " " & su & " " & sp & " " & w & " " & exd & " " & dad & " " & iniPath
             ' The arguments this process was started with are passed on after the fixed ones,
-            ' unquoted and unchanged.
+            ' each wrapped in double quotes; trailing backslashes are doubled so they do not escape
+            ' the closing quote.
             For Each arg In Environment.GetCommandLineArgs.Skip(1).ToArray
-               startInfo.Arguments = startInfo.Arguments & " " & arg
+               startInfo.Arguments = startInfo.Arguments & " """ & System.Text.RegularExpressions.Regex.Replace(arg.Replace("""", "\"""), "(\\+)$", "$1$1") & """"
             Next
 
             Process.Start(startInfo)
@@ -550,10 +553,11 @@ exit_while:
       Catch ex As Exception
 
       Finally
+         If Not keepRunning Then
          Try
-            ' BeginInvoke queues the CEF shutdown on the main form's thread instead of running it
-            ' here.
-            _mainForm.BeginInvoke(
+            ' Invoke runs the CEF shutdown on the main form's thread and waits for it to
+            ' finish.
+            _mainForm.Invoke(
                Sub()
                   Try
                      CefSharp.Cef.Shutdown()
@@ -572,6 +576,7 @@ exit_while:
             If Not _mainForm.IsDisposed Then
                _mainForm.Dispose()
             End If
+         End If
          End If
       End Try
 
