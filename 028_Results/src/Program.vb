@@ -508,7 +508,7 @@ Partial Module Program
         'getting ALL the main directories right at application startup, the rest of the 
         'results folder tree is automatically generated based on the root directory
 
-        If Not Sys.Configuration.DataDirectory.EndsWith("\") Then
+        If Not String.IsNullOrWhiteSpace(Sys.Configuration.DataDirectory) AndAlso Not Sys.Configuration.DataDirectory.EndsWith("\") Then
             Sys.Configuration.DataDirectory &= "\"
         End If
 
