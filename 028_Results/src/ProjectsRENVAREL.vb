@@ -289,7 +289,7 @@ Public Class ProjectsRENVAREL
 		strSQL = strSelect & strFrom & strWhere & strOrderBy
 		' Every {0} in the select list, joins, criteria and ORDER BY is filled here, so any text
 		' added earlier must use {0} and not hard-code the table.
-		strSQL = String.Format(strSQL, _tableName)
+		strSQL = strSQL.Replace("{0}", _tableName)
 
 		Return strSQL
 	End Function

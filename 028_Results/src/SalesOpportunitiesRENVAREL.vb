@@ -239,7 +239,7 @@ Public Class SalesOpportunitiesRENVAREL
 
 
         ' Every {0} becomes the table name, so "{0}.Code" becomes "Results_Projects.Code".
-        Return String.Format(strSql, _tableName)
+        Return strSql.Replace("{0}", _tableName)
     End Function
 
     Protected Overrides Sub Initialize()
