@@ -179,7 +179,7 @@ Partial Friend Class QBICompareForm
         strDateRange = g_strImportWhat
         hd = QBIDataTable.Get25QBRecs3(strDateRange, "", r_dteStartDate, r_tblA, 1, "", VB6.Format(r_dteEndDate, "yyyy-mm-dd"), "", "", "ZZZY", "ZZZY", "")
 200:
-        If QBIDataTable.GetDTValue(r_tblA, 1, 0) < "*LAST*BADS" Then
+        If QBIDataTable.GetDTValue(r_tblA, 1, 0) <> "*LAST*BADS" Then
             g_lngImpExpProc = g_lngImpExpProc + 1
             Dim dteQBModTime As Date = NullD(Strings.Left(QBIDataTable.GetDTValue(r_tblA, "<TimeModified>", 1), 10))
 
@@ -204,7 +204,7 @@ MyError:
         ' Erl gives the last numbered label passed (100, 200, 230, 250 or 300), so the message
         ' shows which step failed.
         MsgBox("Please report error in Payment Validation: " & Err.Erl & " " & Err.Description)
-        Resume Next
+        Exit Sub
 
     End Sub
     '========================================================
@@ -317,9 +317,9 @@ MyError:
 
         ' Scan array and find the highest sort string.
         '---------------------------------------------------------------------------------------------
-        For lngSortCtr = 1 To 5
+        For lngSortCtr = 1 To UBound(Obj, 1)
             Dim strSort As String = UCase(Replace(Obj(lngSortCtr, 1), "_", "-"))
-            If strSort > r_strSortMax Then
+            If strSort > UCase(Replace(r_strSortMax, "_", "-")) Then
                 r_strSortMax = Obj(lngSortCtr, 1)
             End If
         Next
@@ -371,6 +371,7 @@ MyError:
 
         txtProgress.Text = "QB Notes Data has been updated "
         System.Windows.Forms.Application.DoEvents()
+        QBIChangeCustomers = True
 
     End Function
 
@@ -473,6 +474,7 @@ MyError:
         PrintLine(r_intOutBuf, "")
         txtProcessing.Text = "Customer Report Completed"
         System.Windows.Forms.Application.DoEvents()
+        QBICompareCustomers = True
 
     End Function
 
