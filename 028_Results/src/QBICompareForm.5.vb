@@ -135,7 +135,6 @@ L1:
             l_curAmount = Val(GetDTValue(l_tblThis, "<TotalAmount>", l_lngRow))
             l_strQBRefNo = GetDTValue(l_tblThis, "<RefNumber>", l_lngRow)
             l_strQBTxnId = GetDTValue(l_tblThis, "<TxnID>", l_lngRow)
-            l_strRec = l_strCustomer & " on " & l_dtePayDate & " for $" & l_curAmount
 
             ' Rows with no TxnDate of their own use the date from row 1.
             If GetDTValue(l_tblThis, "<TxnDate>", l_lngRow) <> "" Then                                          'Get the transaction date (might be from the line item)
@@ -143,6 +142,7 @@ L1:
             Else
                 l_dtePayDate = GetDTValue(l_tblThis, "<TxnDate>", 1)
             End If
+            l_strRec = l_strCustomer & " on " & l_dtePayDate & " for $" & l_curAmount
 
             txtProcessing.Text = ProcDisplay() & Strings.Left(r_strImportWhat, 1) & " From: " & l_strCustomer & " on " & VB6.Format(l_dtePayDate, "Short Date") & " for $" & l_curAmount
             ' Lets the form repaint the progress text during a long loop.
@@ -270,6 +270,7 @@ L1:
                 GetQBInfo3("BillQueryByInfo.Txt", l_strCriteriaDTArray, l_tblThis)
             Else
                 l_strRet = ""
+                l_tblThis = New DataTable
             End If
             l_strRet = GetDTValue(l_tblThis, "<FullName>", 1)                                       'Just to see if there is something there
             If l_strRet = "" Then                                                                   'There is no matching Bill in QB...
