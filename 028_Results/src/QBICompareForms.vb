@@ -38,12 +38,11 @@ Partial Friend Class QBICompareForm
             PrintLine(v_intOutBuf, "Project Rename " & Now)
             hldFNum = FreeFile()
             ' Each line holds two comma-separated fields, the old and the new project name.
-            ' LineInput discards the rest of the line, so every record is exactly one line.
+            ' Reading the second field also consumes the line end, so every record is exactly one line.
             FileOpen(hldFNum, "C:\RenameProj.txt", OpenMode.Input)
             Do While Not EOF(hldFNum)
                 Input(hldFNum, strHoldCustomerID)
                 Input(hldFNum, strHoldContact)
-                strUnused = LineInput(hldFNum)
                 ' Renames run before the link check, so the check below sees the new codes.
                 Call RenameAProject(strHoldCustomerID, strHoldContact, G_con_intTableProjects, False)
                 PrintLine(v_intOutBuf, "From: " & strHoldCustomerID & " :to: " & strHoldContact)
@@ -189,6 +188,7 @@ PROC_ERR:
 		On Error Resume Next
 		objValidateForm.ShowDialog()
 		On Error GoTo 0
+		objValidateForm.Dispose()
 		GetMissingTransactions(var_delList, CDate(dtmInvStart.Text), CDate(dtmInvEnd.Text), "PurchaseOrder")
 		' var_delList is an array only when orders are missing. Otherwise the whole section is
 		' left out of the report.
@@ -329,7 +329,7 @@ PROC_ERR:
                 If intBestPos = -1 Then
                     intBestPos = intIStart
                     strProjCode = .Rows(intBestPos).Item("Code")
-                    PrintLine(v_intOutBuf, "  renaming 1st project " & I & ": [" & strProjCode & "] | [" & strNewCode & "]")
+                    PrintLine(v_intOutBuf, "  renaming 1st project " & intBestPos & ": [" & strProjCode & "] | [" & strNewCode & "]")
                     RenameAProject(strProjCode, strNewCode, G_con_intTableProjects, False)
                 End If
                 PrintLine(v_intOutBuf, "  removing all except " & intBestPos)
