@@ -52,7 +52,7 @@ Partial Friend Class QBIConfigOptionsForm
 		intSecondUL = InStr(intFirstUL, strList, "|")
 		' The value is written only when a pipe follows the ID, so the last pair in Tag also needs
 		' a trailing pipe.
-		If intSecondUL > 0 Then
+		If intSecondUL > 0 AndAlso InStr(strList, "|" & cboARAccount.SelectedIndex & "|") > 0 Then
 			intLenToGet = intSecondUL - intFirstUL
 			strListID = Mid(strList, intFirstUL, intLenToGet)
 			WriteIniParam("[QBI]", "QBI_ARAccountListID", strListID, "")
@@ -424,8 +424,8 @@ Partial Friend Class QBIConfigOptionsForm
 
 		'When misery loves company, more misery.  I added logic to NewMatch that will unhighlight the selectedIndex
 		'So, here I have to check to see if the selected index is gone before the MN( NewMatch) call
-		If lstOptions.SelectedIndex = -1 And fnDMATesting() Then
-			MsgBox("Why did the selection disappear")
+		If lstOptions.SelectedIndex = -1 Then
+			If fnDMATesting() Then MsgBox("Why did the selection disappear")
 			Exit Sub
 		End If
 		strOptions = lstOptions.Text
@@ -442,6 +442,7 @@ Partial Friend Class QBIConfigOptionsForm
 		NewMatch(lstResults, strID, lstOptions.Text)
 		' After a match the options list stays locked until the unmatch button unlocks it.
 		lstOptions.Enabled = False
+		cmdUnmatch.Enabled = True
 
 	End Sub
 	Private Sub cmdUnmatch_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdQBITaxUnmatch.Click, cmdQbiTermUnmatch.Click, cmdQbiSRUnmatch.Click, cmdQbiPEUnmatch.Click, cmdQbiPayTypeUnmatch.Click, cmdUnmatchProjType.Click, cmdUnmatchProjStatus.Click, cmdUnmatchContType.Click
