@@ -407,7 +407,7 @@ get_records_to_select_error:
         l_strSQL = ""
         ' The comparison ignores case. Only the orders table has real payment and balance columns.
         ' Other tables return 0 for both.
-        If v_strWhatTable.ToLower = "results_orders" Then
+        If v_strWhatTable.ToLower = "results_orders" Or v_strWhatTable.ToLower = "invoice" Then
             l_strSQL = "Select InvoiceID, InvoiceAmount, TaxAmount, PaymentAmount, BalanceDueAmount"
             l_strSQL = l_strSQL & " From Results_Orders where QBI_TxnID = '" & ApostropheConvert(r_strTxnID) & "'"
         Else
