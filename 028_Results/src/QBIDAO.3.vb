@@ -269,9 +269,9 @@ Partial Module QBIDAO
                     Else
                         ReplaceOccurrencesOf(strCurVal, "&apos;", "'")
                         ReplaceOccurrencesOf(strCurVal, "&quot;", Chr(34))
-                        ReplaceOccurrencesOf(strCurVal, "&amp;", "&")
                         ReplaceOccurrencesOf(strCurVal, "&lt;", "<")
                         ReplaceOccurrencesOf(strCurVal, "&gt;", ">")
+                        ReplaceOccurrencesOf(strCurVal, "&amp;", "&")
 
                         If Len(strCurVal) > intFieldLen And intFieldLen <> 222 And intFieldLen <> 0 Then
                             strError = "For " & RTrim(GetDTValue(r_tblA, "Name>", intHdrCol)) & ", "
@@ -448,6 +448,9 @@ Partial Module QBIDAO
                         Else
                             strCurVal = Replace(strCurVal, "#", "")
                         End If
+                    ElseIf strCurVal = "" Then
+                        strDelim = ""
+                        strCurVal = "Null"
                     End If
                 ElseIf intFieldLen = -4 Then
                     strCurVal = IIf(UCase(strCurVal) = "TRUE", "Y", "N")
@@ -456,9 +459,9 @@ Partial Module QBIDAO
                 Else
                     ReplaceOccurrencesOf(strCurVal, "&apos;", "'")
                     ReplaceOccurrencesOf(strCurVal, "&quot;", Chr(34))
-                    ReplaceOccurrencesOf(strCurVal, "&amp;", "&")
                     ReplaceOccurrencesOf(strCurVal, "&lt;", "<")
                     ReplaceOccurrencesOf(strCurVal, "&gt;", ">")
+                    ReplaceOccurrencesOf(strCurVal, "&amp;", "&")
 
                     If Len(strCurVal) > intFieldLen And intFieldLen <> 222 And intFieldLen <> 0 Then
                         strError = "For " & RTrim(r_strTbl(WhatCol(r_strTbl, "Name>", 0, False, ""), intHdrCol)) & ", "
