@@ -327,7 +327,7 @@ L0:
                                      Optional ByRef r_lngContactID As Integer = 0, _
                                      Optional ByRef r_strQBIExportBy As String = "", _
                                      Optional ByRef r_strQBIExportOn As String = "", _
-                                     Optional ByVal r_strSalesRep As String = "") As Integer
+                                     Optional ByRef r_strSalesRep As String = "") As Integer
         Dim strSQL As String
         Dim varArray As Object = Nothing
         Dim intRow As Short
