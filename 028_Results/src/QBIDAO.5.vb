@@ -157,7 +157,7 @@ Errorhandler:
                     strSQL = "Update Results_Projects SET QBI_ListID = " & SQLString(r_strQBListID)
                     ' This keys on Code, so every project row with this code gets the new list id.
                     strSQL = strSQL & " WHERE Code = " & SQLString(v_strQBJobName)  'careful!
-                    Program.CommonDB.Equals(strSQL)
+                    Program.CommonDB.ExecuteSQL(strSQL)
                 End If
             End If
 
