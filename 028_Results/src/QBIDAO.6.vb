@@ -27,7 +27,7 @@ Partial Module QBIDAO
         ' instead when there is no "<", or when a double space found from position 5 on comes
         ' before the "<".
         intFirst = InStr(r_strLine, "<")
-        If intFirst = 0 Or intFirst > InStr(5, r_strLine, "  ") Then
+        If intFirst = 0 Or (InStr(5, r_strLine, "  ") > 0 And intFirst > InStr(5, r_strLine, "  ")) Then
             intFirst = InStr(r_strLine, "  ")
         End If
         ' Appending "|" stops InStr from returning 0. An earlier "|" therefore cuts the first
@@ -62,7 +62,7 @@ Partial Module QBIDAO
 
 ErrorHandler:
         MsgBox("Error in MatchLineIntoArray" & vbCr & ErrorToString())
-        Resume
+        Exit Sub
 
     End Sub
 
@@ -117,7 +117,7 @@ ErrorHandler:
         ' 		|Bob|aaaa|Sue|bbb|
         '---------------------------------------------------------------------------------
         Dim i As Short
-        Dim intUBound As Short
+        Dim intUBound As Short = -1
         Dim strSalesReps As Object
 
         GetSalesReps(strSalesReps)
@@ -199,10 +199,12 @@ ErrorHandler:
             SQL = SQL & "AddedBy , AddedOn, UpdatedBy, UpdatedOn) VALUES ("
             SQL = SQL & "'" & ApostropheConvert(strQBID) & "', "
             SQL = SQL & "'" & ApostropheConvert(strProdCode) & "', "
-            SQL = SQL & curSalePrice & ", "
+            SQL = SQL & curSalePrice.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", "
             SQL = SQL & "'" & Security.ProperUserID & "'," & SQLDate(Sys.DB_Type, Now, Now) & ", "
             SQL = SQL & "'" & Security.ProperUserID & "'," & SQLDate(Sys.DB_Type, Now, Now) & ") "
-            CommonDB.ExecuteSQL(SQL)
+            If Not CommonDB.ExecuteSQL(SQL) Then
+                MsgBox("SQL Failed Adding Price Level Detail " & SQL)
+            End If
         Next i
 
     End Sub
