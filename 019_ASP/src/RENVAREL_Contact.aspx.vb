@@ -35,7 +35,7 @@ Partial Class RENVAREL_Contacts
 
         ' The security check comes before any use of Sys.objSecurity, because every later step
         ' reads the user ID, row ID or user string from it.
-        If Not SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        If Not SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then
             XRedirect("Results.aspx?activity=security", True)
             Exit Sub
         End If
@@ -133,7 +133,9 @@ Partial Class RENVAREL_Contacts
                 SetAdvancedSearchParams()
             ElseIf QueryID.Trim.Length > 0 Then
 
-                Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CType(QueryID, Integer))
+                Dim nQueryID As Integer
+                Dim oQBItem As ListItem = Nothing
+                If Integer.TryParse(QueryID, nQueryID) Then oQBItem = ddlNamedSearch.Items.FindByValue(nQueryID.ToString)
                 If Not oQBItem Is Nothing Then
                     oQBItem.Selected = True
                     SaveAdvancedSearchParams()
@@ -246,7 +248,8 @@ Partial Class RENVAREL_Contacts
         ' The presence of the advanced-search session key decides the mode, even if basic fields
         ' still hold text.
         If (Session("ContactsAdvancedSearch") IsNot Nothing) Then
-            Dim lngQueryID As Long = CType(ddlNamedSearch.SelectedValue, Long)
+            Dim lngQueryID As Long = 0
+            Long.TryParse(ddlNamedSearch.SelectedValue, lngQueryID)
             ' Only a positive query ID runs a saved search. Otherwise SQLWhere stays empty and
             ' only the restrictions filter the rows.
             If lngQueryID > 0 Then

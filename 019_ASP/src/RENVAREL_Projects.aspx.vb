@@ -186,7 +186,8 @@ Partial Class RENVAREL_Projects
 
         If Session.Item("ProjectsAdvancedSearch") IsNot Nothing Then
 
-            Dim lngSearchNum As Long = CLng(ddlNamedSearch.SelectedValue)
+            Dim lngSearchNum As Long = 0
+            Long.TryParse(ddlNamedSearch.SelectedValue, lngSearchNum)
 
             If lngSearchNum > 0 Then
                 CommonQuery.AdvancedFindAuto(Sys, lngSearchNum, m_lngTableNumber, False, False, strWhere, strFromClause, True)

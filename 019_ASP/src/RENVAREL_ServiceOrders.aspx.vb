@@ -121,8 +121,10 @@ Partial Class RENVAREL_ServiceOrders
             ElseIf Me.Session("ServiceOrdersAdvancedSearch") IsNot Nothing Then
                 SetAdvancedSearchParams()
             ElseIf strQueryName.Trim.Length > 0 Then
-                ' The query ID must be numeric; one no longer in ddlNamedSearch is passed over.
-                Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CInt(strQueryName))
+                ' A query ID that is not numeric or no longer in ddlNamedSearch is passed over.
+                Dim intQueryID As Integer
+                Dim oQBItem As ListItem = Nothing
+                If Integer.TryParse(strQueryName, intQueryID) Then oQBItem = ddlNamedSearch.Items.FindByValue(CStr(intQueryID))
                 If Not oQBItem Is Nothing Then
                     oQBItem.Selected = True
                     SaveAdvancedSearchParams()

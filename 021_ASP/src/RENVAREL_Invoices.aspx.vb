@@ -119,9 +119,11 @@ Partial Class RENVAREL_Invoices
             ElseIf Session("InvoicesAdvancedSearch") IsNot Nothing Then
                 SetAdvancedSearchParams()
             ElseIf strQueryID.Trim.Length > 0 Then
-                ' CInt normalises the id (for example "007" becomes "7") to match the list values.
-                ' It throws if the id is not numeric.
-                Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CStr(CInt(strQueryID)))
+                ' Parsing normalises the id (for example "007" becomes "7") to match the list values.
+                ' An id that is not numeric is passed over.
+                Dim intQueryID As Integer
+                Dim oQBItem As ListItem = Nothing
+                If Integer.TryParse(strQueryID, intQueryID) Then oQBItem = ddlNamedSearch.Items.FindByValue(CStr(intQueryID))
                 If Not oQBItem Is Nothing Then
                     oQBItem.Selected = True
                     SaveAdvancedSearchParams()
@@ -197,7 +199,8 @@ Partial Class RENVAREL_Invoices
         ' The named search is used only while its session key exists; otherwise the basic fields
         ' build the filter. A selected value of 0 or less adds no search filter.
         If Session("InvoicesAdvancedSearch") IsNot Nothing Then
-            Dim queryID As Long = ddlNamedSearch.SelectedValue
+            Dim queryID As Long = 0
+            Long.TryParse(ddlNamedSearch.SelectedValue, queryID)
             If queryID > 0 Then
                 CommonQuery.AdvancedFindAuto(Sys, queryID, m_lngTableNumber, False, False, Where, Join, True)
             End If

@@ -94,7 +94,9 @@ Partial Class RENVAREL_SalesOrders
                     ElseIf Session("SalesOrdersAdvancedSearch") IsNot Nothing Then
                         SetAdvancedSearchParams()
                     ElseIf strQueryID.Trim().Length > 0 Then
-                        Dim oQBItem As ListItem = Me.ddlNamedSearch.Items.FindByValue(CInt(strQueryID))
+                        Dim intQueryID As Integer
+                        Dim oQBItem As ListItem = Nothing
+                        If Integer.TryParse(strQueryID, intQueryID) Then oQBItem = Me.ddlNamedSearch.Items.FindByValue(CStr(intQueryID))
                         If Not oQBItem Is Nothing Then
                             oQBItem.Selected = True
                             SaveAdvancedSearchParams()

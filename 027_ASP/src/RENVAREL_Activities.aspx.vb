@@ -248,7 +248,8 @@ Partial Public Class RENVAREL_Activities
 
         'if we are returning from an advanced search, processing should start there
         If Not Session("ActivitiesAdvancedSearch") Is Nothing Then
-            Dim lngQueryID As Int64 = CType(ddlNamedSearch.SelectedValue, Long)
+            Dim lngQueryID As Int64 = 0
+            Long.TryParse(ddlNamedSearch.SelectedValue, lngQueryID)
             ' With no query chosen, strWhere stays empty and only the administrator restrictions
             ' apply.
             If lngQueryID > 0 Then
