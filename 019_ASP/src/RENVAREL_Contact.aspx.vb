@@ -119,7 +119,9 @@ Partial Class RENVAREL_Contacts
 
             ddAssignedTo.DataBind()
             If Request.QueryString("viewmode") = "my" Then
-                ddAssignedTo.Items.FindByValue(Sys.objSecurity.ProperUserID).Selected = True
+                If ddAssignedTo.Items.FindByValue(Sys.objSecurity.ProperUserID) IsNot Nothing Then
+                    ddAssignedTo.Items.FindByValue(Sys.objSecurity.ProperUserID).Selected = True
+                End If
                 ' The owner filter is saved to the session here so the first grid bind already
                 ' filters by the current user.
                 SaveBasicSearchParams()

@@ -97,7 +97,9 @@ Partial Class RENVAREL_Projects
             End If
 
             If Request.QueryString("viewmode") = "my" Then
-                Me.cboSalesRep.Items.FindByValue(Sys.objSecurity.ProperUserID).Selected = True
+                If Me.cboSalesRep.Items.FindByValue(Sys.objSecurity.ProperUserID) IsNot Nothing Then
+                    Me.cboSalesRep.Items.FindByValue(Sys.objSecurity.ProperUserID).Selected = True
+                End If
                 Me.chkIncludeActiveProjOnly.Checked = True
                 SaveBasicSearchParams()
             End If
@@ -108,7 +110,9 @@ Partial Class RENVAREL_Projects
             ElseIf Session.Item("ProjectsAdvancedSearch") IsNot Nothing Then
                 SetAdvancedSearchParams()
             ElseIf strQueryID.Trim.Length > 0 Then
-                Dim oQBItem As ListItem = Me.ddlNamedSearch.Items.FindByValue(CInt(strQueryID))
+                Dim intQueryID As Integer
+                Dim oQBItem As ListItem = Nothing
+                If Integer.TryParse(strQueryID, intQueryID) Then oQBItem = Me.ddlNamedSearch.Items.FindByValue(CStr(intQueryID))
                 If Not oQBItem Is Nothing Then
                     oQBItem.Selected = True
                     SaveAdvancedSearchParams()
@@ -341,6 +345,7 @@ Partial Class RENVAREL_Projects
     End Sub
     Protected Sub cmdSearchBasic_Click(sender As Object, e As EventArgs) Handles cmdSearchBasic.Click
 
+        ClearAdvancedSearchParams()
         SaveBasicSearchParams()
         PopulateGrid()
 

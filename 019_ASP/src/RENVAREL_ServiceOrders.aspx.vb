@@ -106,9 +106,10 @@ Partial Class RENVAREL_ServiceOrders
             End If
             ddlAssignedTo.DataBind()
             If Me.Request.QueryString("viewmode") = "my" Then
-                ' The user's ProperUserID must be one of the list's values; FindByValue returns
-                ' Nothing for an unknown value.
-                ddlAssignedTo.Items.FindByValue(Sys.objSecurity.ProperUserID).Selected = True
+                ' A ProperUserID that is not one of the list's values is passed over.
+                If ddlAssignedTo.Items.FindByValue(Sys.objSecurity.ProperUserID) IsNot Nothing Then
+                    ddlAssignedTo.Items.FindByValue(Sys.objSecurity.ProperUserID).Selected = True
+                End If
                 ChkToday.Checked = True
                 SaveBasicSearchParams()
             End If

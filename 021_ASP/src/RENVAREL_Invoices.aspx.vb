@@ -105,10 +105,11 @@ Partial Class RENVAREL_Invoices
 
             SqlAssignedTo.ConnectionString = connectionString
             ddlAssignedTo.DataBind()
-            ' The list must contain the user's ProperUserID, or FindByValue returns Nothing and
-            ' the selection throws.
+            ' A ProperUserID that the list does not contain is passed over.
             If Request.QueryString("viewmode") = "my" Then
-                ddlAssignedTo.Items.FindByValue(Sys.objSecurity.ProperUserID).Selected = True
+                If ddlAssignedTo.Items.FindByValue(Sys.objSecurity.ProperUserID) IsNot Nothing Then
+                    ddlAssignedTo.Items.FindByValue(Sys.objSecurity.ProperUserID).Selected = True
+                End If
                 SaveBasicSearchParams()
             End If
 

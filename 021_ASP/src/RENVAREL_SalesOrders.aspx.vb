@@ -85,7 +85,9 @@ Partial Class RENVAREL_SalesOrders
                     cboSalesRep.DataBind()
 
                     If (Request.QueryString("viewmode") = "my") Then
-                        cboSalesRep.Items.FindByValue(Sys.objSecurity.ProperUserID).Selected = True
+                        If cboSalesRep.Items.FindByValue(Sys.objSecurity.ProperUserID) IsNot Nothing Then
+                            cboSalesRep.Items.FindByValue(Sys.objSecurity.ProperUserID).Selected = True
+                        End If
                         SaveBasicSearchParams()
                     End If
 

@@ -117,9 +117,10 @@ Partial Public Class RENVAREL_Activities
                     ddlAssignedTo.DataBind()
 
                     If Request.QueryString("viewmode") = "my" Then
-                        ' If the user is not in the list, FindByValue returns Nothing and this
-                        ' line fails.
-                        ddlAssignedTo.Items.FindByValue(Sys.objSecurity.ProperUserID).Selected = True
+                        ' A user who is not in the list is passed over.
+                        If ddlAssignedTo.Items.FindByValue(Sys.objSecurity.ProperUserID) IsNot Nothing Then
+                            ddlAssignedTo.Items.FindByValue(Sys.objSecurity.ProperUserID).Selected = True
+                        End If
                         ' With this box checked, only rows with Completed = 'N' are shown.
                         chkCompleted.Checked = True
                         ' Saving here makes the restore branch below reapply these choices.
