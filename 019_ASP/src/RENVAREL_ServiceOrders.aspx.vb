@@ -197,8 +197,8 @@ Partial Class RENVAREL_ServiceOrders
         strRestrictions = SecurityHTML.GetRecordRestrictions(Sys, 112, "", "")
 
         'First check if there is a filter defined.
-        If Me.Session("ServiceOrdersAdvancedSearch") IsNot Nothing Then
-            ' The selected value must be numeric; CLng of the blank first row throws.
+        If Me.Session("ServiceOrdersAdvancedSearch") IsNot Nothing AndAlso Me.ddlNamedSearch.SelectedValue.Length > 0 Then
+            ' The selected value must be numeric; the blank first row uses the basic filter instead.
             Dim lngQueryID As Long = CLng(Me.ddlNamedSearch.SelectedValue)
             If lngQueryID > 0 Then
                 CommonQuery.AdvancedFindAuto(Sys, lngQueryID, m_lngTableNumber, False, False, strSearchWhere, strTables, True)
@@ -361,6 +361,7 @@ Partial Class RENVAREL_ServiceOrders
             End If
         End If
         If bValid Then
+            ClearAdvancedSearchParams()
             SaveBasicSearchParams()
             PopulateGrid()
             lblErrors.Visible = False
@@ -432,7 +433,7 @@ Partial Class RENVAREL_ServiceOrders
         ' starting today or later are kept.
         If Not Me.ChkToday.Checked Then
             strWhere = strWhere & IIf(strWhere.Length > 0, " AND ", "")
-            strWhere = strWhere & "Results_Activities.StartDate >= '" & String.Format(CStr(Now.Date), "MM/dd/yyyy") & "'"
+            strWhere = strWhere & "Results_Activities.StartDate >= '" & Now.Date.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "'"
         End If
 
         ' For example, 7 gives "EndDate <= DateAdd(day,7,'<today>')". Non-numeric text becomes
@@ -442,7 +443,7 @@ Partial Class RENVAREL_ServiceOrders
             strCriteria = ResultsCommon.sqlEncode(strCriteria.Trim)
             strCriteria = SqlNumber(strCriteria)
             strWhere = strWhere & IIf(strWhere.Length > 0, " And ", "")
-            strWhere = strWhere & "EndDate <= DateAdd(day," & strCriteria & ",'" & String.Format(Now.Date, "MM/dd/yyyy") & "')"
+            strWhere = strWhere & "EndDate <= DateAdd(day," & strCriteria & ",'" & Now.Date.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "')"
         End If
 
         ' The start bound is inclusive and the end bound strict: StartDate must be on or after the
