@@ -446,8 +446,8 @@ Partial Class RENVAREL_ServiceOrders
             strWhere = strWhere & "EndDate <= DateAdd(day," & strCriteria & ",'" & Now.Date.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "')"
         End If
 
-        ' The start bound is inclusive and the end bound strict: StartDate must be on or after the
-        ' start date and before the end date.
+        ' Both bounds are inclusive: StartDate must be on or after the start date and before the
+        ' day after the end date.
         If dpDateStart.SelectedDate IsNot Nothing Then
             Dim strSD As String = Utility.CC(dpDateStart.SelectedDate.Value)
             If strSD.Length > 0 Then
@@ -462,7 +462,7 @@ Partial Class RENVAREL_ServiceOrders
             If strED.Length > 0 Then
                 strED = ResultsCommon.sqlEncode(strED.Trim)
                 strWhere = strWhere & IIf(strWhere.Length > 0, " AND ", "")
-                strWhere = strWhere & "Results_Activities.StartDate < '" & strED & "'"
+                strWhere = strWhere & "Results_Activities.StartDate < DATEADD(day, 1, '" & strED & "')"
             End If
         End If
 

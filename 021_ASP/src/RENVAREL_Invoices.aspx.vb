@@ -408,8 +408,7 @@ Partial Class RENVAREL_Invoices
             If DateStart.Length > 0 Then
                 DateStart = ResultsCommon.sqlEncode(DateStart.Trim)
                 sWhere = sWhere & CStr(IIf(sWhere.Length > 0, " AND ", "")) 'add to prev. criteria
-                ' The start bound is inclusive and the end bound strict, so an invoice whose
-                ' InvoiceDate equals the end value exactly is not returned.
+                ' Both bounds are inclusive, so an invoice dated on the end day is returned.
                 sWhere = sWhere & "InvoiceDate >= '" & DateStart & "'"
             End If
         End If
@@ -419,7 +418,7 @@ Partial Class RENVAREL_Invoices
             If DateEnd.Length > 0 Then
                 DateEnd = ResultsCommon.sqlEncode(DateEnd.Trim)
                 sWhere = sWhere & CStr(IIf(sWhere.Length > 0, " AND ", "")) 'add to prev. criteria
-                sWhere = sWhere & "InvoiceDate < '" & DateEnd & "'"
+                sWhere = sWhere & "InvoiceDate < DATEADD(day, 1, '" & DateEnd & "')"
             End If
         End If
         Dim qbInvoiceID As String = Utility.CC(txtIvQBInvID.Text)

@@ -318,6 +318,7 @@ Partial Class RENVAREL_SalesOrders
         End If
 
         If isValid Then
+            ClearAdvancedSearchParams()
             SaveBasicSearchParams()
             PopulateGrid()
 
@@ -373,7 +374,7 @@ Partial Class RENVAREL_SalesOrders
             sEndDate = CC(dpDateEnd.SelectedDate.Value)
             If sEndDate.Length > 0 Then
                 sEndDate = sqlEncode(sEndDate.Trim)
-                strWhere = strWhere & IIf(Len(Trim(strWhere)) > 0, " AND ", "") & "Results_SalesOrders.OrderDate < '" & sEndDate & "'"
+                strWhere = strWhere & IIf(Len(Trim(strWhere)) > 0, " AND ", "") & "Results_SalesOrders.OrderDate < DATEADD(day, 1, '" & sEndDate & "')"
             End If
         End If
 

@@ -383,8 +383,7 @@ Partial Public Class RENVAREL_Payments
             Dim strDBValueds As String = Utility.CC(Me.dpDateStart.SelectedDate.Value)
             If strDBValueds.Length > 0 Then
                 strDBValueds = ResultsCommon.sqlEncode(strDBValueds.Trim)
-                ' The start bound is inclusive and the end bound exclusive. A payment whose date
-                ' equals the end value is not returned.
+                ' Both bounds are inclusive. A payment dated on the end day is returned.
                 sWherePart = sWherePart & IIf(sWherePart.Length > 0, " AND ", "") & "PaymentDate >= '" & strDBValueds & "'"
             End If
         End If
@@ -392,7 +391,7 @@ Partial Public Class RENVAREL_Payments
             Dim strDBValueDe As String = Utility.CC(Me.dpDateEnd.SelectedDate.Value)
             If strDBValueDe.Length > 0 Then
                 strDBValueDe = ResultsCommon.sqlEncode(strDBValueDe.Trim)
-                sWherePart = sWherePart & IIf(sWherePart.Length > 0, " AND ", "") & "PaymentDate < '" & strDBValueDe & "'"
+                sWherePart = sWherePart & IIf(sWherePart.Length > 0, " AND ", "") & "PaymentDate < DATEADD(day, 1, '" & strDBValueDe & "')"
             End If
         End If
         Return sWherePart

@@ -269,14 +269,30 @@ Public Class SitePagesTests
     <InlineData("RENVAREL_Payments.aspx", ">99014<")>
     <InlineData("RENVAREL_Expenses.aspx", ">Taxi to the hall<")>
     Public Sub ADataCentersBasicSearchFromTheDayOfARowListsIt(page As String, row As String)
+        Assert.Contains(row, BasicSearch(page, "dpDateStart", "2026-12-01"))
+    End Sub
+
+    ' A data centre's basic search to the day of its row (from that day too) lists that row.
+    <Theory>
+    <InlineData("RENVAREL_Invoices.aspx", ">99011<")>
+    <InlineData("RENVAREL_SalesOrders.aspx", ">99012<")>
+    <InlineData("RENVAREL_Payments.aspx", ">99014<")>
+    Public Sub ADataCentersBasicSearchToTheDayOfARowListsIt(page As String, row As String)
+        Assert.Contains(row, BasicSearch(page, "dpDateStart", "2026-12-01", "dpDateEnd", "2026-12-01"))
+    End Sub
+
+    ' A data centre's basic search (lists on their first choice) with the date boxes given as name ends and values, in pairs;
+    ' returns the page that comes back.
+    Private Function BasicSearch(page As String, ParamArray dates As String()) As String
         DataCenterRows()
         page &= "?" & UserString("admin", "results")
         Dim html = [Get](page, "")
         Dim search = Regex.Match(html, "<input[^>]*name=""([^""]*cmdSearchBasic)""[^>]*value=""([^""]*)""")
-        Dim fields = AllFields(html, Regex.Match(html, "name=""([^""]*dpDateStart)""").Groups(1).Value, "2026-12-01", search.Groups(1).Value, search.Groups(2).Value)
+        Dim named = dates.Select(Function(d, i) If(i Mod 2 = 0, Regex.Match(html, "name=""([^""]*" & d & ")""").Groups(1).Value, d))
+        Dim fields = AllFields(html, named.Concat({search.Groups(1).Value, search.Groups(2).Value}).ToArray())
         For Each m As Match In Regex.Matches(html, "<select[^>]*name=""([^""]*)""[^>]*>\s*<option[^>]*value=""([^""]*)""") : fields(m.Groups(1).Value) = m.Groups(2).Value : Next
-        Assert.Contains(row, Post(page, fields))
-    End Sub
+        Return Post(page, fields)
+    End Function
 
     ' Posts a record screen's fields as the browser does, with those typed in ("SW3=...&SW5=..."), as the toolbar's onSave
     ' submits them unless typed otherwise; returns the page that comes back.
