@@ -138,9 +138,11 @@ Partial Public Class RENVAREL_Activities
 
                     Else
                         If strQueryParams.Trim.Length > 0 Then
-                            ' The value goes through CInt, so "007" becomes "7" and matches the
-                            ' item value. Text that is not numeric makes this line fail.
-                            Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CStr(CInt(strQueryParams)))
+                            ' The value is parsed as an integer, so "007" becomes "7" and matches the
+                            ' item value. Text that is not numeric is ignored.
+                            Dim intQueryID As Integer
+                            Dim oQBItem As ListItem = Nothing
+                            If Integer.TryParse(strQueryParams, intQueryID) Then oQBItem = ddlNamedSearch.Items.FindByValue(CStr(intQueryID))
                             If Not oQBItem Is Nothing Then
                                 oQBItem.Selected = True
                                 SaveAdvancedSearchParams()
@@ -499,7 +501,7 @@ Partial Public Class RENVAREL_Activities
         If ChkToday.Checked Then
         Else
             strAdvWhere = String.Concat(strAdvWhere, IIf(strAdvWhere.Length > 0, " AND ", ""))
-            strAdvWhere = String.Concat(strAdvWhere, "Results_Activities.StartDate = '", String.Format(CStr(Now.Date), "MM/dd/yyyy"), "'")
+            strAdvWhere = String.Concat(strAdvWhere, "Results_Activities.StartDate = '", Now.Date.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture), "'")
         End If
 
         strNextDays = Utility.CC((TxtNextDays.Text))
@@ -509,7 +511,7 @@ Partial Public Class RENVAREL_Activities
             strAdvWhere = String.Concat(strAdvWhere, IIf(strAdvWhere.Length > 0, " And ", ""))
             ' An EndDate up to N days from today is included; with 7, anything ending within the
             ' next week.
-            strAdvWhere = String.Concat(strAdvWhere, "EndDate <= DateAdd(day,", strNextDays, ",'", String.Format(CStr(Now.Date), "MM/dd/yyyy"), "')")
+            strAdvWhere = String.Concat(strAdvWhere, "EndDate <= DateAdd(day,", strNextDays, ",'", Now.Date.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture), "')")
         End If
 
         If dpDateStart.SelectedDate.HasValue Then
