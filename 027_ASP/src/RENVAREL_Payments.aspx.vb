@@ -174,7 +174,8 @@ Partial Public Class RENVAREL_Payments
         ' A named search in the session takes priority over the basic fields. The record
         ' restrictions from GetRecordRestrictions are ANDed onto whichever WHERE clause is built.
         If Session.Item("PaymentsAdvancedSearch") IsNot Nothing Then
-            Dim lQueryID As Long = CLng(Me.ddlNamedSearch.SelectedValue)
+            Dim lQueryID As Long = 0
+            Long.TryParse(Me.ddlNamedSearch.SelectedValue, lQueryID)
             ' An ID of 0 or less adds no criteria, so only the security restriction filters the
             ' rows.
             If lQueryID > 0 Then

@@ -294,6 +294,21 @@ Public Class SitePagesTests
         Return Post(page, fields)
     End Function
 
+    ' A data centre's named search run with its blank first entry lists the rows (the restrictions alone filter them).
+    <Theory>
+    <InlineData("RENVAREL_Contacts.aspx", ">Hall Church<")>
+    <InlineData("RENVAREL_Payments.aspx", ">99014<")>
+    <InlineData("RENVAREL_Invoices.aspx", ">99011<")>
+    <InlineData("RENVAREL_Activities.aspx", ">Visit the hall<")>
+    <InlineData("RENVAREL_Projects.aspx", ">New hall roof<")>
+    Public Sub ADataCentersNamedSearchWithTheBlankEntryListsItsRows(page As String, row As String)
+        DataCenterRows()
+        page &= "?" & UserString("admin", "results")
+        Dim html = [Get](page, "")
+        Dim search = Regex.Match(html, "<input[^>]*name=""([^""]*cmdSearchNamed)""[^>]*value=""([^""]*)""")
+        Assert.Contains(row, Post(page, AllFields(html, search.Groups(1).Value, search.Groups(2).Value)))
+    End Sub
+
     ' Posts a record screen's fields as the browser does, with those typed in ("SW3=...&SW5=..."), as the toolbar's onSave
     ' submits them unless typed otherwise; returns the page that comes back.
     Private Function SaveRecord(html As String, typed As String) As String
