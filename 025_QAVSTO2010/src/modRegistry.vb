@@ -45,14 +45,14 @@ Module modRegistry
     Public Declare Function RegCloseKey Lib "advapi32.dll" (ByVal hKey As Long) As Long
     Public Declare Function RegCreateKeyEx Lib "advapi32.dll" Alias "RegCreateKeyExA" (ByVal hKey As Long, ByVal lpSubKey As String, ByVal Reserved As Long, ByVal lpClass As String, ByVal dwOptions As Long, ByVal samDesired As Long, ByVal lpSecurityAttributes As Long, ByVal phkResult As Long, ByVal lpdwDisposition As Long) As Long
     Public Declare Function RegOpenKeyEx Lib "advapi32.dll" Alias "RegOpenKeyExA" (ByVal hKey As Long, ByVal lpSubKey As String, ByVal ulOptions As Long, ByVal samDesired As Long, ByVal phkResult As Long) As Long
-    Public Declare Function RegQueryValueExString Lib "advapi32.dll" Alias "RegQueryValueExA" (ByVal hKey As Long, ByVal lpValueName As String, ByVal lpReserved As Long, ByVal lpType As Long, ByVal lpData As String, ByVal lpcbData As Long) As Long
-    Public Declare Function RegQueryValueExLong Lib "advapi32.dll" Alias "RegQueryValueExA" (ByVal hKey As Long, ByVal lpValueName As String, ByVal lpReserved As Long, ByVal lpType As Long, ByVal lpData As Long, ByVal lpcbData As Long) As Long
-    Public Declare Function RegQueryValueExNULL Lib "advapi32.dll" Alias "RegQueryValueExA" (ByVal hKey As Long, ByVal lpValueName As String, ByVal lpReserved As Long, ByVal lpType As Long, ByVal lpData As Long, ByVal lpcbData As Long) As Long
+    Public Declare Function RegQueryValueExString Lib "advapi32.dll" Alias "RegQueryValueExA" (ByVal hKey As Long, ByVal lpValueName As String, ByVal lpReserved As Long, ByRef lpType As Long, ByVal lpData As String, ByRef lpcbData As Long) As Long
+    Public Declare Function RegQueryValueExLong Lib "advapi32.dll" Alias "RegQueryValueExA" (ByVal hKey As Long, ByVal lpValueName As String, ByVal lpReserved As Long, ByRef lpType As Long, ByRef lpData As Long, ByRef lpcbData As Long) As Long
+    Public Declare Function RegQueryValueExNULL Lib "advapi32.dll" Alias "RegQueryValueExA" (ByVal hKey As Long, ByVal lpValueName As String, ByVal lpReserved As Long, ByRef lpType As Long, ByVal lpData As Long, ByRef lpcbData As Long) As Long
     Public Declare Function RegSetValueExString Lib "advapi32.dll" Alias "RegSetValueExA" (ByVal hKey As Long, ByVal lpValueName As String, ByVal Reserved As Long, ByVal dwType As Long, ByVal lpValue As String, ByVal cbData As Long) As Long
-    Public Declare Function RegSetValueExLong Lib "advapi32.dll" Alias "RegSetValueExA" (ByVal hKey As Long, ByVal lpValueName As String, ByVal Reserved As Long, ByVal dwType As Long, ByVal lpValue As Long, ByVal cbData As Long) As Long
+    Public Declare Function RegSetValueExLong Lib "advapi32.dll" Alias "RegSetValueExA" (ByVal hKey As Long, ByVal lpValueName As String, ByVal Reserved As Long, ByVal dwType As Long, ByRef lpValue As Long, ByVal cbData As Long) As Long
 
-    Public Declare Function OSRegOpenKey Lib "advapi32" Alias "RegOpenKeyA" (ByVal hKey As Long, ByVal lpszSubKey As String, ByVal phkResult As Long) As Long
-    Public Declare Function OSRegCreateKey Lib "advapi32" Alias "RegCreateKeyA" (ByVal hKey As Long, ByVal lpszSubKey As String, ByVal phkResult As Long) As Long
+    Public Declare Function OSRegOpenKey Lib "advapi32" Alias "RegOpenKeyA" (ByVal hKey As Long, ByVal lpszSubKey As String, ByRef phkResult As Long) As Long
+    Public Declare Function OSRegCreateKey Lib "advapi32" Alias "RegCreateKeyA" (ByVal hKey As Long, ByVal lpszSubKey As String, ByRef phkResult As Long) As Long
 
     Public Function SetValueEx(ByVal hKey As Long, _
                 ByVal sValueName As String, _
@@ -78,7 +78,7 @@ Module modRegistry
 
     End Function
 
-    Public Function QueryValueEx(ByVal lhKey As Long, ByVal szValueName As String, ByVal vValue As Object) As Long
+    Public Function QueryValueEx(ByVal lhKey As Long, ByVal szValueName As String, ByRef vValue As Object) As Long
         Dim cch As Long
         Dim lrc As Long
         Dim lType As Long
@@ -94,7 +94,7 @@ Module modRegistry
 
         Select Case lType
             Case REG_SZ
-                sValue = StrDup(0, CStr(cch))
+                sValue = StrDup(CInt(cch), Chr(0))
                 lrc = RegQueryValueExString(lhKey, szValueName, 0&, lType, sValue, cch)
                 If lrc = ERROR_NONE Then
                     vValue = Left$(sValue, CInt(CStr(cch)))
@@ -172,10 +172,11 @@ GetKeyValueEx_Error:
 
         '// Open the Key passed in and return the Handle to Open Key
         lRetval = OSRegCreateKey(lKey, sKeyName, lhKey)
+        If lRetval <> ERROR_NONE Then Return False
 
         lRetval = SetValueEx(lhKey, sValueName, lValueType, vValueSetting)
 
-        SetKeyValue = True
+        SetKeyValue = (lRetval = ERROR_NONE)
 
         '//Close the handle by calling the API function RegCloseKey()
         lRetval = RegCloseKey(lhKey)
