@@ -22,7 +22,7 @@ Module MyIniCon
                          ByVal v_strVlu As String)
         Dim iStrLength As Short
         iStrLength = WritePrivateProfileString(v_strSection, v_strParam, v_strVlu, v_strIniFile)
-        
+        If iStrLength = 0 Then Throw New System.ComponentModel.Win32Exception()
     End Sub
     Public Function MyGetSetting(ByRef v_strSectionName As String, ByRef v_strSection As String, ByRef v_strKey As String, _
        ByRef v_strDefault As String, ByVal v_strIniFile As String, Optional ByVal v_blnDebug As Boolean = False) As String
