@@ -186,7 +186,8 @@ Partial Public Class RENVAREL_Expenses
         ' A stored named search takes over from the basic fields; the two session keys are kept
         ' mutually exclusive by the search handlers.
         If Session("ExpensesAdvancedSearch") IsNot Nothing Then
-            Dim lQueryID As Long = CLng(ddlNamedSearch.SelectedValue)
+            Dim lQueryID As Long = 0
+            Long.TryParse(ddlNamedSearch.SelectedValue, lQueryID)
             If lQueryID > 0 Then
                 CommonQuery.AdvancedFindAuto(Sys, lQueryID, m_lngTableNumber, False, False, sWhere, FromClause, True)
             End If
@@ -380,7 +381,7 @@ Partial Public Class RENVAREL_Expenses
             If dVerbiage.Length > 0 Then
                 dVerbiage = ResultsCommon.sqlEncode(dVerbiage.Trim)
                 myWhere = myWhere & IIf(myWhere.Length > 0, " AND ", "")
-                myWhere = myWhere & "ExpenseDate < '" & dVerbiage & "'"
+                myWhere = myWhere & "ExpenseDate < DATEADD(day, 1, '" & dVerbiage & "')"
             End If
         End If
 
