@@ -183,7 +183,8 @@ Partial Public Class RENVAREL_Quotes
         If (Session("QuotesAdvancedSearch") Is Nothing) Then
             strWhere = GetBasicSearchWhere()
         Else
-            Dim lngSearchID As Long = ddlNamedSearch.SelectedValue
+            Dim lngSearchID As Long = 0
+            Long.TryParse(ddlNamedSearch.SelectedValue, lngSearchID)
             If (lngSearchID > 0) Then
                 CommonQuery.AdvancedFindAuto(Sys, lngSearchID, m_lngTableNumber, False, False, strWhere, strFromClause, True)
             End If
@@ -387,7 +388,7 @@ Partial Public Class RENVAREL_Quotes
             If strDateStart.Length > 0 Then
                 strDateStart = sqlEncode(strDateStart.Trim)
                 strRestriction += IIf(strRestriction.Length > 0, " AND ", "")
-                ' The start bound is inclusive and the end bound exclusive: QuoteDate >= start and QuoteDate < end.
+                ' Both bounds are inclusive: QuoteDate >= start and QuoteDate < the day after end.
                 strRestriction += "QuoteDate >= '" & strDateStart & "'"
             End If
         End If
@@ -398,7 +399,7 @@ Partial Public Class RENVAREL_Quotes
             If strDateEnd.Length > 0 Then
                 strDateEnd = sqlEncode(strDateEnd.Trim)
                 strRestriction += IIf(strRestriction.Length > 0, " AND ", "")
-                strRestriction += "QuoteDate < '" & strDateEnd & "'"
+                strRestriction += "QuoteDate < DATEADD(day, 1, '" & strDateEnd & "')"
             End If
         End If
 
