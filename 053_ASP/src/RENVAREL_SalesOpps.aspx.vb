@@ -241,7 +241,8 @@ Partial Public Class RENVAREL_SalesOpps
         ' A named search takes precedence over the basic fields whenever its session key is set. A
         ' selected value of 0 or less applies no search conditions.
         If Not Session.Item("SalesOppsAdvancedSearch") Is Nothing Then
-            Dim lngNamedSearchInstance As Long = Me.ddlNamedSearch.SelectedValue
+            Dim lngNamedSearchInstance As Long = 0
+            Long.TryParse(Me.ddlNamedSearch.SelectedValue, lngNamedSearchInstance)
 
             If lngNamedSearchInstance > 0 Then
                 Dim bIsNamedSearch As Boolean = True
@@ -556,8 +557,8 @@ Partial Public Class RENVAREL_SalesOpps
             If CType(sDate1, String).Length > 0 Then
                 sDate1 = ResultsCommon.sqlEncode(sDate1.Trim)
                 sFilter &= IIf(sFilter.Length > 0, " AND ", "")
-                ' Both date bounds are exclusive: a close date equal to the start or end date is
-                ' not returned.
+                ' The start bound is exclusive: a close date equal to the start date is not
+                ' returned, while one on the end date is.
                 sFilter &= "Opp_CloseBy > '" & CType(sDate1, String) & "'"
             End If
         End If
@@ -567,7 +568,7 @@ Partial Public Class RENVAREL_SalesOpps
             If CType(sDate2, String).Length > 0 Then
                 sDate2 = ResultsCommon.sqlEncode(sDate2.Trim)
                 sFilter &= IIf(sFilter.Length > 0, " AND ", "")
-                sFilter &= "Opp_CloseBy < '" & CType(sDate2, String) & "'"
+                sFilter &= "Opp_CloseBy < DATEADD(day, 1, '" & CType(sDate2, String) & "')"
             End If
         End If
 
