@@ -264,10 +264,10 @@ Public Class RENVAREL_PurchaseOrders
     sRest = GetRecordRestrictions(Sys, 126, "", "")
     Dim sWhere As String = ""
     Dim lngQBTemp As Long
-    ' Only the presence of the advanced key matters, not its value. The selected saved search must
-    ' parse as a Long, and a value of 0 or less adds no filter.
+    ' Only the presence of the advanced key matters, not its value. A selected saved search that
+    ' does not parse as a Long, or a value of 0 or less, adds no filter.
     If Session("PurchaseOrderAdvancedSearch") IsNot Nothing Then
-      lngQBTemp = CLng(ddlNamedSearch.SelectedValue)
+      Long.TryParse(ddlNamedSearch.SelectedValue, lngQBTemp)
       If lngQBTemp > 0 Then
         Dim bKeyInFrom As Boolean = False
         Dim bTopOK As Boolean = False
@@ -497,7 +497,7 @@ Public Class RENVAREL_PurchaseOrders
       sStartDate = CC(dpDateStart.SelectedDate.Value)
       If sStartDate.Length > 0 Then
         sStartDate = sqlEncode(sStartDate.Trim)
-        ' The start bound is inclusive; the end bound is exclusive.
+        ' Both bounds are inclusive.
         sWhere = sWhere & IIf(Len(Trim(sWhere)) > 0, " AND ", "") & "Results_PurchaseOrders.OrderDate >= '" & sStartDate & "'"
       End If
     End If
@@ -506,7 +506,7 @@ Public Class RENVAREL_PurchaseOrders
       sEndDate = CC(dpDateEnd.SelectedDate.Value)
       If sEndDate.Length > 0 Then
         sEndDate = sqlEncode(sEndDate.Trim)
-        sWhere = sWhere & IIf(Len(Trim(sWhere)) > 0, " AND ", "") & "Results_PurchaseOrders.OrderDate < '" & sEndDate & "'"
+        sWhere = sWhere & IIf(Len(Trim(sWhere)) > 0, " AND ", "") & "Results_PurchaseOrders.OrderDate < DATEADD(day, 1, '" & sEndDate & "')"
       End If
     End If
 
