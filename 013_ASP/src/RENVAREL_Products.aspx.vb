@@ -131,7 +131,8 @@ Partial Class RENVAREL_Products
         secWhere = SecurityHTML.GetRecordRestrictions(Sys, 60, "", "")
 
         If Not Session("ProductsAdvancedSearch") Is Nothing Then
-            Dim nQBIDtoTry As Long = CLng(Me.ddlNamedSearch.SelectedValue)
+            Dim nQBIDtoTry As Long = 0
+            Long.TryParse(Me.ddlNamedSearch.SelectedValue, nQBIDtoTry)
             If nQBIDtoTry > 0 Then
                 AdvancedFindAuto(Sys, nQBIDtoTry, m_lngTableNumber, False, False, pWhere, pFrom, True)
             End If
