@@ -49,6 +49,7 @@ Partial Module QBIDAO
         QBIMain.MyDoEvents()
         QBIMain.MyDoEvents()
 
+        Try
         strResultsSQL = "SELECT ContactID, DisplayName, Territory From Results_Contacts order by ContactID"
         If Not CommonDB.OpenDataSet(strResultsSQL, resultsData, "Contacts") Then
             MsgBox("Failed to open Contact table and return any rows")
@@ -98,7 +99,9 @@ Partial Module QBIDAO
                 CommonDB.ExecuteSQL(strResultsSQL)
             End If
         Next
-        MessageLoadingForm.Close()
+        Finally
+            MessageLoadingForm.Close()
+        End Try
         msg = "Updating Territory code based on Activity keywords Completed on"
         l_logtry = 560
         QBIGlobals.LogMe(msg, l_logtry)
@@ -180,7 +183,7 @@ Partial Module QBIDAO
 1000:   intRowIndex = 1
         ' Row 0, column 0 holds the data row count, and data rows start at index 1.
         intRowCount = r_tblA.Rows(0).Item(0)
-2000:   While intRowIndex < intRowCount
+2000:   While intRowIndex <= intRowCount
             g_lngImpExpCount = g_lngImpExpCount + 1
             lngNextProductGroupID = NewSeqID(CommonDB, "Results_ProductGroups", "ProductGroupID", "SeqNumbers", "Results_ProductGroups", False)
             strListID = QBIGlobals.NullB(r_tblA.Rows(intRowIndex).Item("<ListID>"))
