@@ -254,6 +254,7 @@ hell:
         Dim lngRecordNum As Long
         Dim dt1 As DateTime
         Dim blnHadSorter As Boolean
+        Dim objSorter As System.Collections.IComparer = Nothing
         Dim lng As Long
         Dim li As System.Windows.Forms.ListViewItem
         Dim lngCount As Long
@@ -277,6 +278,7 @@ hell:
         If lvwA.ListViewItemSorter Is Nothing Then
         Else
             blnHadSorter = True
+            objSorter = lvwA.ListViewItemSorter
             ' With a sorter set, every added item would re-sort the list.
             lvwA.ListViewItemSorter = Nothing
         End If
@@ -317,8 +319,8 @@ hell:
                             End If
                             strTempValue = Mid(strTempValue, 3)
                             intlistIndex = CInt(Val(strTempValue))
-                            intlistIndex = intCol - intlistIndex
                             strTempValue = Mid(strTempValue, Len(Trim(Str(intlistIndex))) + 1)
+                            intlistIndex = intCol - intlistIndex
                             'FILLS in the cells of totals
                             dblValue = dblValue + MyVal(li.SubItems.Item(intlistIndex).Text) * intSign
                         Loop
@@ -340,6 +342,7 @@ hell:
                                 End If
                             End If
                         Catch excep As Exception
+                            strFieldValue = ""
                             ' Extraction errors are reported only on the first row. Messages
                             ' containing "13", "ContactType" or "TableA" are suppressed.
                             If lng = 0 Then
@@ -391,6 +394,9 @@ hell:
 
             li = Nothing
         Next
+        If blnHadSorter Then
+            lvwA.ListViewItemSorter = objSorter
+        End If
         lvwA.ResumeLayout()
         lvwA.ResumeLayout()
 
@@ -533,7 +539,7 @@ hell:
         Exit Sub
 hell:
         MsgBox(Err.Description)
-        Stop
+        If System.Diagnostics.Debugger.IsAttached Then Stop
         Resume Next
     End Sub
 
