@@ -34,11 +34,11 @@ Partial Friend Class QBIExportCustomersVendorsForm
 		cmdLoadContacts_Click(cmdLoadContacts_0, New System.EventArgs())
 
 		'-- read listview item - if C, check it and process
-		strAccType = lvwPick.Items.Item(0).SubItems(m_QBCustVendCol).Text
+		If lvwPick.Items.Count > 0 Then strAccType = lvwPick.Items.Item(0).SubItems(m_QBCustVendCol).Text
 
 		' Only a type found within "CVE" is exported; any other type reports an invalid contact
 		' type.
-		If InStr("CVE", strAccType) > 0 Then
+		If lvwPick.Items.Count > 0 AndAlso InStr("CVE", strAccType) > 0 Then
 			lvwPick.Items(0).Checked = True
 			cmdProcess_Click(cmdProcess, New System.EventArgs())
 
@@ -221,7 +221,7 @@ Partial Friend Class QBIExportCustomersVendorsForm
 		End If
 900:
 		' Associates load only on a first set and never for an auto-added contact.
-		If m_blnDoAssociates And Not cmdLoadContacts_1.Visible And g_lngAutoAddContactID = 0 Then
+		If m_blnDoAssociates And idx = 0 And g_lngAutoAddContactID = 0 Then
 			Call QBIDAO.GetContactsToSelect(strCriteriaValues, rstTemp, True)
 			If rstTemp.Tables(0).Rows.Count > 0 Then
                 '-- put marker in grid for associates - in this case "J"
