@@ -27,6 +27,10 @@ Partial Friend Class QBIExportCustomersVendorsForm
                 LogMe("not performing export due to duplicate ListIDs in the Project table", 0)
                 LogMe("not performing export due to duplicate ListIDs in the Project table", 7)
                 MsgBox("not performing export due to duplicate ListIDs in the Project table")
+                Cursor.Current = Cursors.Default
+                fraGUI.Visible = True
+                fraGUI.BringToFront()
+                cmdProcess.Enabled = True
                 Exit Sub
             End If
         End If
@@ -274,6 +278,8 @@ Partial Friend Class QBIExportCustomersVendorsForm
 
 5500:               If response Is Nothing Then
                         MsgBox("Get Contacts to Export returned Nothing: [" & strContactIDs & "] " & CStr(intType <> 0))
+                        intCountInXML = intCountInXML - 1
+                        GoTo 8900
                     End If
 
 5505:               For intExpCheck = 1 To UBound(IDValue) + 1
@@ -299,10 +305,10 @@ Partial Friend Class QBIExportCustomersVendorsForm
                     temp(44, intCountInXML) = Trim(Replace(temp(44, intCountInXML), "</Notes>", " " & temp(25, intCountInXML) & "</Notes>"))
 
                     '-----Remove previous log entries from memo field when exporting new items to QB.
-6500:               If intType > 0 Or GetIniCheckboxBoolean("QBI_QBWriteBack", False) = False Then
+6500:               If (intType > 0 Or GetIniCheckboxBoolean("QBI_QBWriteBack", False) = False) And InStr(temp(44, intCountInXML), ")") > 0 Then
                         ' Keeps the text after the first ")" and skips one more character. For
-                        ' example "<Notes>(log) text</Notes>" becomes "<Notes>text</Notes>". If
-                        ' there is no ")", InStr gives 0 and only the first character is dropped.
+                        ' example "<Notes>(log) text</Notes>" becomes "<Notes>text</Notes>". Notes
+                        ' with no ")" are left as they are.
                         temp(44, intCountInXML) = "<Notes>" & Mid(temp(44, intCountInXML), InStr(temp(44, intCountInXML), ")") + 2)
                     End If
 

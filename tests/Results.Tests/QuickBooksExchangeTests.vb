@@ -111,6 +111,24 @@ Public Class QuickBooksExchangeTests
         Assert.Equal("Dover", bob.Element("BillAddress").Element("City").Value)
     End Sub
     <Fact>
+    Public Sub An_export_refused_for_projects_sharing_a_ListID_leaves_the_window_ready_to_export_again()
+        Company("h63q", "QBI_LastCustVendExportDate", "1980/01/01", "ImportJobsAsProjects", "1")
+        Desk.Sql("DELETE FROM Results_Projects WHERE Code LIKE 'H63Q%'")
+        Desk.Sql("INSERT INTO Results_Projects (Code, QBI_ListID) VALUES ('H63QA', '8000H63Q-1'), ('H63QB', '8000H63Q-1')")
+
+        Dim ready As Boolean
+        Dim hub = New QBIDesktopForm()
+        Run(Sub() hub.cmdExportCustVend_Click(hub.cmdExportCustVend, EventArgs.Empty), "QBIExportCustomersVendorsForm", Sub(f)
+            Export(f, "cmdLoadContacts", Function(r) False)
+            ready = DirectCast([Get](f, "cmdProcess"), Button).Enabled AndAlso DirectCast([Get](f, "fraGUI"), Control).Visible
+        End Sub)
+        ' The shared database and INI are left as the other tests expect them.
+        Desk.Sql("DELETE FROM Results_Projects WHERE Code LIKE 'H63Q%'")
+        QBIIni.WriteIniParam("[QBI]", "ImportJobsAsProjects", "0")
+        Assert.Contains(Desk.Seen, Function(s) s.Contains("duplicate ListIDs in the Project table"))
+        Assert.True(ready)
+    End Sub
+    <Fact>
     Public Sub Products_are_exported_as_service_items_once_their_accounts_are_set()
         Company("h22q", "QBI_LastProductExportDate", "1980/01/01", "QBI_ServiceIncomeAcct", "", "QBI_ServiceExpenseAcct", "")
         Dim code = "H22Q" & Guid.NewGuid().ToString("N").Substring(0, 6)
