@@ -177,7 +177,7 @@ Partial Friend Class QBIExportCustomersVendorsForm
         Next
         LogMe("FixBads out of loop for 'The name'", 2)
 
-61010:  tempStr = g_strXmlResponse
+61010:  tempStr = m_strResults2Str
         'Look for specific EditID error
         'For registered modifying or deleting
 61040:  lngRetVal = InStr(tempStr, "modifying or deleting")
