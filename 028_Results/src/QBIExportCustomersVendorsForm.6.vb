@@ -205,6 +205,7 @@ Partial Friend Class QBIExportCustomersVendorsForm
         l_intPtr3 = 1
         l_intLoadedCtr = 0
         For l_intCtr = 1 To r_intOutCnt
+            l_strEditSeq = ""
 
             ' Each record's status is found by searching forward from the previous match, so
             ' responses are matched to request slots purely by order. Adding 12 skips the 11
@@ -229,7 +230,7 @@ Partial Friend Class QBIExportCustomersVendorsForm
                     ' parsed table instead of a text scan.
                     If g_intAccountingProgram = 1 Then
 
-                        If l_rsTemp.Rows.Count > 0 AndAlso l_rsTemp.Columns.Count > 3 Then
+                        If l_rsTemp.Rows.Count > 1 AndAlso l_rsTemp.Columns.Count > 3 Then
                             l_strEditSeq = l_rsTemp.Rows(1)("<SyncToken>")
                         Else
                             l_strEditSeq = ""
@@ -336,7 +337,6 @@ ValidateAndSaveResultsX:
             lvwARow = r
             lvwACol = m_QBDispNameCol
 
-            lvwACol = 0
             If lvwA.Items(r).Checked() Then
 
                 txtProgress.Text = "Get Edit Seq: " & r & " " & MyLvTextMatrix(lvwA, r, lvwACol)
@@ -491,7 +491,7 @@ ValidateAndSaveResultsX:
         GetQBIDsAndEditSeq(l_strArrayX, "")
         ' The old edit sequence is read before it is overwritten, because the Replace on the
         ' request below needs it to find the value to swap.
-        Dim l_strSaveEditSeq = Me.lvwPick.Items(v_intGridRow).SubItems(m_QBEditSeqCol).Text
+        Dim l_strSaveEditSeq = Split(Me.lvwPick.Items(v_intGridRow).SubItems(m_QBEditSeqCol).Text, "|")(0)
 
         ' Only one record was requested, so the first EditSequence in the response is the one for
         ' this record.
