@@ -65,7 +65,7 @@ Partial Friend Class QBIExportCustomersVendorsForm
         End If
 
         Me.lvwPickProj.Visible = True
-        Me.cmdLoadContacts_1.Visible = Me.lvwPickProj.Items.Count > intMaxRecs
+        Me.cmdLoadContacts_1.Visible = Me.lvwPickProj.Items.Count >= intMaxRecs
         Me.cmdLoadContacts_1.Text = "Load Next Set of " & intMaxRecs & " Projects"
 
         NormalCursor(Me)
@@ -387,6 +387,7 @@ PROC_ERROR:
         Dim rsSV As DataSet = Nothing
         Dim strCurrID As String
         Dim strOldId As String
+        Dim blnSwapped As Boolean = False
 
         On Error GoTo PROC_ERR
 100:    For I = 0 To lvwPick.Items.Count - 1
@@ -407,14 +408,16 @@ PROC_ERROR:
                     strSQL = strSQL & "OldListID = " & SQLString(strCurrID)
                     strSQL = strSQL & " Where ContactID = " & strID
                     Program.CommonDB.ExecuteSQL(strSQL)
+                    blnSwapped = True
 
                     ' This runs while the record temporarily holds the old ID as current. The next
-                    ' update then swaps the two IDs back.
-                    BelnoRen.BelnoRen_NewQBRecord("Contacts", strID, strCurrID, Nothing)
-500:                strSQL = "Update Results_Contacts set QBI_ListID = " & SQLString(strCurrID) & ", "
+                    ' update then swaps the two IDs back, also when an error stops the run.
+                    strSQL = "Update Results_Contacts set QBI_ListID = " & SQLString(strCurrID) & ", "
                     strSQL = strSQL & "OldListID = " & SQLString(strOldId)
                     strSQL = strSQL & " Where ContactID = " & strID
-                    Program.CommonDB.ExecuteSQL(strSQL)
+                    BelnoRen.BelnoRen_NewQBRecord("Contacts", strID, strCurrID, Nothing)
+500:                Program.CommonDB.ExecuteSQL(strSQL)
+                    blnSwapped = False
 
                 End If
             End If
@@ -423,6 +426,7 @@ PROC_ERROR:
         Exit Sub
 PROC_ERR:
         MsgBox("Error in RSV " & Erl() & " " & Err.Description)
+        If blnSwapped Then Program.CommonDB.ExecuteSQL(strSQL)
     End Sub
     Private Sub cmdCancel_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles cmdCancel.Click
         ' The button is disabled so it cannot be clicked twice. The shared flag records the cancel
