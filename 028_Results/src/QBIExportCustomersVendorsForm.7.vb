@@ -287,7 +287,7 @@ PROC_ERR:
 1000:   shtCols = rsCustom.Fields.Count
 
         strOutputs(2, 1) = strMyTarget
-        strOutputs(3, 1) = Format(g_strMaxXMLVersion, Format(Val(g_strMaxXMLVersion), "#.0"))
+        strOutputs(3, 1) = Format(Val(g_strMaxXMLVersion), "#.0")
 
 
 2000:   For X = 1 To shtCols - 2

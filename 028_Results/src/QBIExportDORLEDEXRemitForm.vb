@@ -161,7 +161,7 @@ Partial Public Class QBIExportDORLEDEXRemitForm
         intGVRecCnt = CInt(GetIniParam("[QBI]", "QBI_MaxGridRecords", "1000"))
         cmdLoadRemittances_Click(cmdLoadPayments, New System.EventArgs())
 
-        If lvwPick.Items.Count > 1 Then
+        If lvwPick.Items.Count > 0 Then
             cmdProcess_Click(cmdProcess, New System.EventArgs())
             ' This repeats while the grid holds more than QBI_MaxGridRecords rows (default 1000).
             ' chkExclude is forced on, so each reload skips rows that now have a QBI_TxnID.
@@ -231,7 +231,7 @@ Partial Public Class QBIExportDORLEDEXRemitForm
                 ' quote, so intStart lands on the first character of the message. intEnd is then
                 ' the closing quote.
                 intStart = InStr(g_strXmlResponse, "statusMessage=") + 15
-                If intStart Then
+                If intStart > 15 Then
                     intEnd = InStr(intStart, g_strXmlResponse, Chr(34))
                     strProblem = Mid(g_strXmlResponse, intStart, intEnd - intStart)
                     DecodeSpecialCharacters(strProblem)
@@ -262,7 +262,10 @@ Partial Public Class QBIExportDORLEDEXRemitForm
                     Else
                         ' Clearing this flag makes RemittanceExport mark the payment 'Partial'.
                         m_blnWholeScreenExported = False
+                        LogMe("ADD PROBLEM - requested:", 0) : LogMe(g_strXmlRequest, 0)
+                        LogMe("---- response: ----", 0) : LogMe(g_strXmlResponse, 0)
                         strMsg = "  Remittance ID " & strPayID & " had a problem: " & strProblem
+                        LogMe(strMsg, 7)
                         If g_blnDoingAll = False And sblnShowMsgBox_AndContinue = False Then
                             sblnShowMsgBox_AndContinue = MsgBox("Add Remittance failed.  Continue showing this message?: " & strMsg & ".  Check the the Log under 'ADD PROBLEM' for the error.  Please call Results Software if you need help." & vbCr & g_strXmlResponse, MsgBoxStyle.YesNo) = MsgBoxResult.No
                         End If
@@ -302,7 +305,7 @@ Partial Public Class QBIExportDORLEDEXRemitForm
                 Dim intEnd As Integer
                 Dim strProb As String
                 intStart = InStr(g_strXmlResponse, "statusMessage=") + 15
-                If intStart Then
+                If intStart > 15 Then
                     intEnd = InStr(intStart, g_strXmlResponse, Chr(34))
                     strProblem = Mid(g_strXmlResponse, intStart, intEnd - intStart)
                     DecodeSpecialCharacters(strProblem)
@@ -524,11 +527,10 @@ Partial Public Class QBIExportDORLEDEXRemitForm
 1600:           intOutCount = 0
                 strDTTxnID = GetDTValue(tblA, "<TxnID>", 1)
                 If strDTTxnID <> "" Then
-                    ' lngLineCount equals intBatchCount, so the last row passed is one less than
-                    ' the first. The detail loop in UpdateThisDTLine then runs zero times, and
-                    ' only the DORLEDEX_Payments header is stamped 'Various'. For example, with
-                    ' intBatchCount = 0 the rows run from 0 to -1.
-                    UpdateThisDTLine(tblA, l_dtRemit, lngLineCount, intBatchCount - 1, False)
+                    ' lngLineCount equals intBatchCount, so the first and last row passed are the
+                    ' same. Exactly one detail row gets this receipt's TxnID, and the
+                    ' DORLEDEX_Payments header is stamped 'Various'.
+                    UpdateThisDTLine(tblA, l_dtRemit, lngLineCount, intBatchCount, False)
                     ' A credit memo is only built when there is a positive designation amount.
                     If dblDesAmt > 0 Then
                         ' The credit memo parameters go in column 1, the same slot
@@ -540,7 +542,7 @@ Partial Public Class QBIExportDORLEDEXRemitForm
                         ExportASetAndSaveResultsCreditMemo(strParam, blnResultsHasMatchingErrCust, tblA)
                         strDTTxnID = GetDTValue(tblA, "<TxnID>", 1)
 2600:                   If strDTTxnID <> "" Then
-                            UpdateThisDTLineCM(tblA, l_dtRemit, lngLineCount, intBatchCount - 1)
+                            UpdateThisDTLineCM(tblA, l_dtRemit, lngLineCount, intBatchCount)
                         End If
                     End If
                 End If
@@ -549,6 +551,7 @@ Partial Public Class QBIExportDORLEDEXRemitForm
             ' happens while fewer than three mismatches have been counted for this grid row. After
             ' that, blnContrSquaredUp stays False and the loop moves on.
             If blnContrSquaredUp Then GoTo 1100
+            intBatchCount = intBatchCount + 1
         Loop
         Exit Sub
 
@@ -691,7 +694,7 @@ LocalError:
         On Error GoTo LocalError
         ' This is reset so that only a transfer item found in this call sets it.
         r_blnWasDES = False
-        r_strParam(57, r_intOutCnt) = Format(g_strMaxXMLVersion, Format(Val(g_strMaxXMLVersion), "#.0"))	'QBI_XMLVersion - version of Maximum XML version in use
+        r_strParam(57, r_intOutCnt) = Format(Val(g_strMaxXMLVersion), "#.0")	'QBI_XMLVersion - version of Maximum XML version in use
 10:     r_strParam(43, r_intOutCnt) = r_lngRemittanceID
         If v_strTxnID = "" Then
             r_strParam(48, r_intOutCnt) = "Add"

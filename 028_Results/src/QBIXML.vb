@@ -472,7 +472,7 @@ L100:
         Dim strParams(12, 2) As String
         Dim r_strXMLFile As String = ""
 
-        If g_strMaxXMLVersion <> "" Then strParams(7, 1) = Format(g_strMaxXMLVersion, Format(Val(g_strMaxXMLVersion), "#.0"))
+        If g_strMaxXMLVersion <> "" Then strParams(7, 1) = Format(Val(g_strMaxXMLVersion), "#.0")
 
         r_strXMLFile = g_strThisPath & GetACI("XMLPath") & "PaymentMethodQry.txt"
         LoadFileIntoRequest(r_strXMLFile, strParams)
@@ -2042,7 +2042,7 @@ L0:
 
         On Error GoTo L0
 1000:   CreateQBGroup = True
-        If g_strMaxXMLVersion <> "" Then strParams(1, 1) = Format(g_strMaxXMLVersion, Format(Val(g_strMaxXMLVersion), "#.0"))
+        If g_strMaxXMLVersion <> "" Then strParams(1, 1) = Format(Val(g_strMaxXMLVersion), "#.0")
 2000:   strParams(0, 0) = v_intGroupEndAt - v_intGroupStartAt + 1
         strParams(2, 1) = v_strGroupName
         ' Any existing group with this name is emptied first, so the Mod template refills it
