@@ -262,7 +262,7 @@ Friend Class QBIExportPaymentsForm
                 ' received a  "is of the wrong type" error -- bad customer
                 r_blnBadCust = True
                 lvwACol = m_QBCustIDCol
-                lvwPick.Text = ""
+                lvwPick.Items(lvwARow).SubItems(lvwACol).Text = ""
             Else
                 ' The +15 skips statusMessage= (14 characters) plus the opening quote. When the
                 ' tag is missing, InStr gives 0 and intK is 15, so the test below skips the parse.
@@ -441,6 +441,7 @@ HandleErrors:
 
                         lvwACol = m_QBCustIDCol
                         lvwA.Items(lvwARow).SubItems(lvwACol).Text = strListID
+                        intOutCnt = 0
                     Else        ' we got a qb cust id or it was ok to proceed
 1450:
                         SetPaymentParams(lvwA, intOutCnt, strParam, blnLinkToJob)

@@ -77,6 +77,31 @@ Public Class QuickBooksMoreTests
         Assert.Contains(Desk.Seen, Function(s) s.Contains("Add Payment failed") AndAlso s.Contains("8000FFFF-1"))
     End Sub
     <Fact>
+    Public Sub A_payment_after_one_whose_customer_is_not_in_QuickBooks_keeps_its_own_transaction()
+        Company("h63p", "QBI_LastPaymentExportDate", "1980/01/01")
+        Dim tag = Guid.NewGuid().ToString("N").Substring(0, 6)
+        QBIIni.WriteIniParam("[QBI]", "QBI_ARAccountListID", Id("<AccountAddRq><AccountAdd><Name>AR " & tag & "</Name><AccountType>AccountsReceivable</AccountType></AccountAdd></AccountAddRq>"))
+        Dim method = Id("<PaymentMethodAddRq><PaymentMethodAdd><Name>Cheque " & tag & "</Name></PaymentMethodAdd></PaymentMethodAddRq>")
+        Desk.Sql("DELETE FROM Lookup_PaymentTypes WHERE Code = 'H63PCHK'")
+        Desk.Sql("INSERT INTO Lookup_PaymentTypes (Code, Description, QBI_QBTypeListID) VALUES ('H63PCHK', 'Cheque', @m)", "@m", method)
+        Dim cust = Id("<CustomerAddRq><CustomerAdd><Name>Eve East " & tag & "</Name></CustomerAdd></CustomerAddRq>")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (22205, 22206)")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, QBI_ListID) VALUES (22205, 'Fay Few', ''), (22206, 'Eve East', @c)", "@c", cust)
+        Desk.Sql("DELETE FROM Results_Payments WHERE PaymentID IN (22205, 22206)")
+        Desk.Sql("INSERT INTO Results_Payments (PaymentID, ContactID, PaymentAmount, PaymentDate, PaymentType, PaymentReference, UpdatedOn) VALUES " &
+            "(22205, 22205, 40, @d, 'H63PCHK', '3001', @now), (22206, 22206, 25, @d, 'H63PCHK', '3002', @now)", "@d", System.DateTime.Today, "@now", System.DateTime.Now)
+
+        Dim hub = New QBIDesktopForm()
+        Run(Sub() hub.cmdExportPayments_Click(hub.cmdExportPayments, EventArgs.Empty), "QBIExportPaymentsForm",
+            Sub(f) Export(f, "cmdLoadPayments", Function(r) r.SubItems(2).Text = "22205" OrElse r.SubItems(2).Text = "22206"))
+
+        ' Fay's payment is held back, as her customer is not in QuickBooks; Eve's is received and Results keeps its TxnID.
+        Dim rows = DatabaseHelper.Read("SELECT PaymentID, QBI_TxnID FROM Results_Payments WHERE PaymentID IN (22205, 22206) ORDER BY PaymentID", Nothing)
+        Assert.Equal("", Convert.ToString(rows(0)("QBI_TxnID")))
+        Dim pay = Qb("<ReceivePaymentQueryRq requestID=""1""></ReceivePaymentQueryRq>").Descendants("ReceivePaymentRet").Single(Function(p) p.Element("TxnID").Value = Convert.ToString(rows(1)("QBI_TxnID")))
+        Assert.Equal(cust, pay.Element("CustomerRef").Element("ListID").Value)
+    End Sub
+    <Fact>
     Public Sub A_card_payment_is_exported_with_its_card_transaction_when_QBI_AddCCPmtInfo_is_ticked()
         Company("h36c", "QBI_LastPaymentExportDate", "1980/01/01", "QBI_AddCCPmtInfo", "1")
         Dim tag = Guid.NewGuid().ToString("N").Substring(0, 6)
