@@ -474,6 +474,7 @@ ErrHand:
 60200:
 60210:
 60220:     Call SetGridRowToProd(l_strList)
+            If lvwARow < 0 Then Exit Function
 
             '   Get the stuff from the grid
 60320:      lvwACol = m_ProductIDcol
@@ -916,8 +917,8 @@ ErrHand:
 	
 	''' <summary>
 	''' Leaves lvwARow on the first row whose trimmed Product/Item starts with r_strName, ignoring
-	''' case; "BOLT" matches "BOLTS" if that row comes first. With no match it reports and calls
-	''' CloseQBIForm.
+	''' case; "BOLT" matches "BOLTS" if that row comes first. With no match it reports, calls
+	''' CloseQBIForm and leaves lvwARow at -1.
 	''' </summary>
 	Sub SetGridRowToProd(ByVal r_strName As String)
 		r_strName = r_strName.ToUpper()
@@ -930,6 +931,8 @@ ErrHand:
 				Call LogMe("Can't find match for bad name [" & r_strName & "] in grid col " & m_ProductIDcol & ".  Terminating", 0)
 				MsgBox("Can't find match for bad name [" & r_strName & "] in grid col " & m_ProductIDcol & ".  Terminating")
 				Call CloseQBIForm(Nothing)
+				lvwARow = -1
+				Exit Sub
 			End If
 		End While
 	End Sub
