@@ -351,7 +351,7 @@ Friend Class QBIExportSalesOrdersForm
         cmdRedispGrid.Visible = True
         cmdLoadSalesOrders_0.Visible = True
         If Not g_blnDoingAll Then
-            g_intDoingWhat = CInt(IIf(g_strImportWhat = "ExportQuotes", 20, IIf(g_strImportWhat = "ExportPOs", 21, 19)))
+            g_intDoingWhat = CInt(IIf(g_strImportWhat = "ExportQuotes", 20, IIf(g_strImportWhat = "ExportPOs", 21, IIf(g_strImportWhat = "ExportDisburse", 23, 19))))
             strMsg = CStr(400 + g_intDoingWhat)
             ShowTheLog(strMsg)
             If g_blnImportantMsg Then ShowImportantMessage()
@@ -1010,7 +1010,7 @@ HandleErr:
         If Len(strErrProd) > 0 Then
             HourGlassCursor(Me)
             ValidateModifiesGetEditSeq = False
-            MsgBox("NO " & UCase(m_strLogWhat) & "S EXPORTED until these errors are fixed: " & vbCr & strErrProd)
+            If Not g_blnDoingAll Then MsgBox("NO " & UCase(m_strLogWhat) & "S EXPORTED until these errors are fixed: " & vbCr & strErrProd)
             strX = "NO " & UCase(m_strLogWhat) & "S EXPORTED until these errors are fixed: " & vbCr & strErrProd
             LogMe(strX, 0)
         End If
