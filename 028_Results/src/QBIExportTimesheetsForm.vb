@@ -50,6 +50,7 @@ Partial Friend Class QBIExportTimesheetsForm
     Dim m_blnNoEvent As Boolean
 
     Private m_blnGridLoadedByButton As Boolean
+    Private m_blnTimesheetExportFailed As Boolean
 
     Private Const c_intExpTimeLogNo As Integer = 416
 
@@ -179,6 +180,11 @@ Partial Friend Class QBIExportTimesheetsForm
             ' TimesheetExport reads only the rows in lvwPick.
             If Not m_blnGridLoadedByButton Then LoadEmployeeTimesheets()
             TimesheetExport(lvwPick)
+            If m_blnTimesheetExportFailed Then
+                System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+                cmdRedispGrid.Visible = True
+                Exit Sub
+            End If
         End If
 
         If cbDoVendors.CheckState Then
@@ -608,7 +614,7 @@ ExportASetAndSave_Error:
                 lvwPick.Items(lvwARow).SubItems(lvwACol).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(245, 138, 133))
                 'red if no EmpListID
                 lvwACol = m_AsgnNameCol
-                If lvwPick.Text = "" Then
+                If lvwPick.Items(lvwARow).SubItems(lvwACol).Text = "" Then
                     lvwPick.Items(lvwARow).SubItems(lvwACol).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 152, 120))
                     blnNoSales = True
                 Else
@@ -629,7 +635,7 @@ ExportASetAndSave_Error:
                 End If
                 If lvwPick.Items(lvwARow).SubItems(m_CustQBIDCol).Text = "" Then
                     lvwACol = 0
-                    lvwPick.Text = "-"
+                    lvwPick.Items(lvwARow).SubItems(lvwACol).Text = "-"
                     lvwPick.Items(lvwARow).SubItems(lvwACol).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 152, 120))
 
                     lvwACol = m_CustQBIDCol
@@ -940,6 +946,7 @@ ExportASetAndSave_Error:
         Dim strSQL As String
         Dim strLDate As String
 
+        m_blnTimesheetExportFailed = False
         On Error GoTo Exp_14_Act_Error
 
         ' The ini values are read with Val, so any non-zero number turns these options on and a
@@ -1076,6 +1083,7 @@ ExportASetAndSave_Error:
 Exp_14_Act_Error:
 
         MsgBox("Error exporting Timesheets: " & Err.Number & " " & Erl() & Chr(13) & ErrorToString())
+        m_blnTimesheetExportFailed = True
         QBIGlobals.CloseQBIForm(Nothing)
 
     End Sub
@@ -1244,7 +1252,7 @@ Error_GetCustomerFull:
 12:     l_strParam(48, 1) = "Add"
 14:     l_strParam(35, 1) = dtmEndDate.Value
 
-16:     l_bkEndDate = CDate(VB6.Format(dtmEndDate.Value, "mm/01/yy"))
+16:     l_bkEndDate = New Date(dtmEndDate.Value.Year, dtmEndDate.Value.Month, 1)
 18:     l_bkEndDate = DateAdd(Microsoft.VisualBasic.DateInterval.Month, 2, l_bkEndDate)
 20:     l_strParam(36, 1) = Format(l_bkEndDate, "d")
 
