@@ -110,21 +110,22 @@ Partial Module QBIGlobals
         v_strFieldList = Left(v_strFieldList, Len(v_strFieldList) - 1)
         v_strSQL = "Insert into " & v_strTableName & "(" & v_strFieldList & ") " & vbCrLf
         ' Leading comma and upper case let the key column be matched as a whole name regardless of
-        ' case. For example, "ID,NAME" becomes ",ID,NAME", then ",42 as xxxxyy,NAME", then "42 as
+        ' case. For example, "ID,NAME" becomes ",ID,NAME,", then ",42 as xxxxyy,NAME,", then "42 as
         ' xxxxyy,NAME".
-        v_strFieldList = "," & UCase(v_strFieldList)
+        v_strFieldList = "," & UCase(v_strFieldList) & ","
         ' The alias is irrelevant because INSERT ... SELECT maps columns by position.
         v_strFieldList = Replace(v_strFieldList, "," & UCase(v_strKeyFieldName) & ",", "," & v_intNewRecID & " as xxxxyy,")
-        v_strFieldList = Mid(v_strFieldList, 2)
+        v_strFieldList = Mid(v_strFieldList, 2, Len(v_strFieldList) - 2)
         v_strSQL = v_strSQL & "Select " & v_strFieldList & vbCrLf
         v_strSQL = v_strSQL & "From " & v_strTableName & " Where " & v_strKeyFieldName & " = " & v_intCurRecID
 
         On Error GoTo Bad_SQL
-        CommonDB.ExecuteSQL(v_strSQL)
+        CopyARecordNumericKey = CommonDB.ExecuteSQL(v_strSQL)
         Exit Function
 ' Puts the failing SQL on the clipboard and shows the error, then Resume Next continues at Exit
 ' Function.
 Bad_SQL:
+        CopyARecordNumericKey = False
         Clipboard.SetText(v_strSQL)
         MsgBox("Bad SQL: " & Err.Description)
         Resume Next
@@ -217,7 +218,7 @@ Bad_SQL:
         v_table.Columns.Add("EditSeq", Type.GetType("System.String"))
         v_table.Columns.Add("LineIDList", Type.GetType("System.String"))
 
-        Dim key(1) As DataColumn
+        Dim key(0) As DataColumn
         key(0) = v_table.Columns("TransID")
         ' TransID is the primary key, so a duplicate transaction ID in the response makes Rows.Add
         ' throw.
