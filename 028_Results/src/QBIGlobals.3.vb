@@ -277,8 +277,10 @@ L0:
         Dim l_counter As Integer
         Dim l_strParentProject As String
         Dim l_blnMatched As Boolean
+        Dim l_strCacheKey As String
 
-        p = InStr(l_strReverse, "^" & v_strTopListID & v_strProjCode & "^")
+        l_strCacheKey = v_strTopListID & v_strProjCode
+        p = InStr(l_strReverse, "^" & l_strCacheKey & "^")
         If p > 0 Then
             p = p + Len(v_strTopListID & v_strProjCode) + 2
             m = InStr(p, l_strReverse, "^")
@@ -307,7 +309,7 @@ L0:
             If m > 0 Then
                 l_strParentProject = Mid(v_strProjCode, m + 1)
 
-                ' The truncated value is also what goes into the cache key below.
+                ' The cache key below still uses the value as it was passed in.
                 v_strProjCode = Trim(Left(v_strProjCode, m - 1))
 
                 'Now... we have a project=customer:parentproject
@@ -359,7 +361,7 @@ L0:
 
 
         If Len(l_strReverse) < 8000 Then
-            l_strReverse = l_strReverse & "^" & v_strTopListID & v_strProjCode & "^" & GetCustJobListID_OLD & "^" & r_strFullName & "^"
+            l_strReverse = l_strReverse & "^" & l_strCacheKey & "^" & GetCustJobListID_OLD & "^" & r_strFullName & "^"
         End If
 
 
