@@ -329,6 +329,8 @@ Partial Module QBIGlobals
                 End If
             Loop
 
+            r_dteStartDate = r_dteNextDate
+
         Loop
 
     End Sub
