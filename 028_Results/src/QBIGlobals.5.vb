@@ -102,7 +102,7 @@ Partial Module QBIGlobals
                         ElseIf J = (v_intEncryptNameAt + 1) Then
                             strTemp = strTemp & xx_uncrypt(dtLookup.Rows(i).Item(J))
                             dtLookup.Rows(i).Item(J - 1) = strTemp
-                            dtLookup.Rows(i).Item(J - 1) = ""
+                            dtLookup.Rows(i).Item(J) = ""
 
                         End If
                     Next
@@ -123,7 +123,7 @@ Partial Module QBIGlobals
                 SetDefaultBackColor(r_cboA)
                 .DisplayLayout.Bands(0).ColHeadersVisible = False
                 'When we switch to using datasets
-                .DisplayMember = rsLook.Tables("Lookup").Columns(1).ToString()
+                .DisplayMember = rsLook.Tables("Lookup").Columns(Math.Min(1, rsLook.Tables("Lookup").Columns.Count - 1)).ToString()
                 .ValueMember = rsLook.Tables("Lookup").Columns(0).ToString()
 
                 .DisplayLayout.Bands(0).PerformAutoResizeColumns(True, PerformAutoSizeType.VisibleRows)
@@ -188,6 +188,7 @@ LoadComboSQL_Err2:
         ' Retry logging up to 10 times if initial attempt to write to the log file fails.
         Dim intCount As Integer
         Static nf As String
+        Dim objLogFile As System.IO.StreamWriter = Nothing
 
         Deprecated_LogMe = ""
 
@@ -265,7 +266,7 @@ LoadComboSQL_Err2:
                     ' 5559:
                 End If
                 ' 5580:
-                Dim objLogFile As New System.IO.StreamWriter(strFileName, True)
+                objLogFile = New System.IO.StreamWriter(strFileName, True)
 
                 ' 5585:
                 objLogFile.WriteLine(r_strTx & " " & Format(Now, "mm:ss:ffff"))
@@ -347,10 +348,19 @@ LogMe_Err:
                 QBIMain.MyDoEvents()
                 Resume
             End If
+            CloseLogWriter(objLogFile)
 
         End If
 
     End Function
+
+    Private Sub CloseLogWriter(ByVal v_objWriter As System.IO.StreamWriter)
+        If v_objWriter Is Nothing Then Exit Sub
+        Try
+            v_objWriter.Close()
+        Catch
+        End Try
+    End Sub
 
     Public Sub MatchSalesRepToQB(ByRef lvwA As ListView, ByVal v_intGridRow As Int32, ByVal v_SalesRepCol As Int32, ByRef r_strQBStrings() As String, ByRef r_strBadData As String)
         Dim strMatchTo As String
@@ -595,7 +605,7 @@ MoveMsgAddToDocs_KillTempMsgFile_Err:
                 If l_strChar.Value = " " And l_strA <> "" Then
                     ' Handle cases where a space may in the middle of the number that
                     ' is like a 1000 separator like the (1 0 0 0) = 1000 in France
-                    Exit For
+                    Continue For
                 End If
             End If
         Next
