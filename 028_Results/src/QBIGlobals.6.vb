@@ -180,6 +180,7 @@ LogDirErr:
         If l_lngNl = 0 And Len(r_strTx) <> 0 And r_strTx <> "</feed>" And r_strTx <> "</entry>" And r_strTx <> "</ShareFileResponse>" Then
             LogMe("#87126" & vbCrLf & g_strXmlResponse, 0) 'temp!
             NextLine = ""
+            r_strTx = ""
             Dim l_lngAnswer As Integer
             l_lngAnswer = MsgBox("Data Exception #87126 reading QB Response.  Try again?" & ": " & vbCrLf & g_strXmlResponse, vbYesNoCancel)
             If l_lngAnswer = vbNo Then
