@@ -216,7 +216,7 @@ ShowTheLog_Error:
       If Left$(l_strLine, 11) = "Response on" Then
         ' the next line is the XML response
         ' write it to a text file and parse it.
-        FileOpen(8, "C:\killme8.xml", OpenMode.Output)
+        FileOpen(8, "C:\Killme2.xml", OpenMode.Output)
         Do
           l_strLine = LineInput(7)
           PrintLine(8, l_strLine)
@@ -244,7 +244,7 @@ ShowTheLog_Error:
       If Not EOF(14) Then
         l_strLine = LineInput(14)
         ' at this point, the txt file has the response in it -- enough to parse
-        FileOpen(6, IO.Path.Combine(Program.Sys.Configuration.DataDirectory, "QbiResponse.xml"), OpenMode.Output)
+        FileOpen(6, "C:\Killme2.xml", OpenMode.Output)
         ' Each response must end with a "**EndResponse**" line, or reading runs past the end of
         ' the file.
         Do While l_strLine <> "**EndResponse**"
