@@ -425,7 +425,7 @@ Partial Module QBIGlobals
             If Not r_ShiftColumns Is Nothing Then
                 l_blnNormalClick = True
                 For l_intCol = 0 To r_ShiftColumns.Length - 1
-                    If Math.Abs(r_ShiftColumns(l_intCol)) <> 9999 Then lvwA.Columns(r_ShiftColumns(l_intCol)).TextAlign = lvwA.Columns(r_ShiftColumns(l_intCol)).TextAlign
+                    If Math.Abs(r_ShiftColumns(l_intCol)) <> 9999 Then lvwA.Columns(Math.Abs(r_ShiftColumns(l_intCol))).TextAlign = lvwA.Columns(Math.Abs(r_ShiftColumns(l_intCol))).TextAlign
                 Next
                 r_ShiftColumns = Nothing
             End If
