@@ -22,7 +22,7 @@ Partial Module QBIGlobals
 
         'SORTING BOTH FIXED COLUMNS SO THAT IT LOOKS GOOD
         Dim intA As Integer
-        For intA = 0 To r_grdA.DisplayLayout.Bands(0).Columns.Count = 1
+        For intA = 0 To Math.Min(1, r_grdA.DisplayLayout.Bands(0).Columns.Count - 1)
             r_grdA.DisplayLayout.Bands(0).Columns(intA).Header.Fixed = True
         Next
         For intA = 0 To r_grdA.DisplayLayout.ColScrollRegions.Count - 2
@@ -197,6 +197,7 @@ L0:     MsgBox("Something went wrong with reporting of a payment problem: " & Er
 
         On Error GoTo L0
         CommonDB.OpenDataSet(strSQL, rsA, "X")
+        If rsA.Tables(0).Rows.Count > 0 Then
         With rsA.Tables(0).Rows(0)
             strMsg = "Results Pmt : ID, " & .Item("PID") & ",Detail ID, " & v_intPaymentDetailID & ", Amt, " & .Item("PmtAmt") & ", Date, " & .Item("PmtDate")
             strMsg = strMsg & ", Reference, " & .Item("PmtRef") & ", TxnID, " & .Item("ResPmtTxnID") & vbCrLf
@@ -230,6 +231,7 @@ L0:     MsgBox("Something went wrong with reporting of a payment problem: " & Er
                 g_strXmlResponse = r_strXMLResponseCpy
             End If
         End With
+        End If
         LogMe(strMsg, intLogNum1)
         LogMe(strMsg, intLogNum2)
         Exit Sub
@@ -258,6 +260,7 @@ L0:     MsgBox("Error " & Err.Description)
         Dim strSearch As String
         Dim intA As Integer
         Dim dtbA As DataTable = New DataTable
+        FileClose(145)
         FileOpen(145, "c:\killme\ResultsQBI_Log_IO.txt", OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
 
         strSearch = "<InvoiceLineRet><TxnLineID>"
@@ -279,11 +282,13 @@ L0:     MsgBox("Error " & Err.Description)
             ' If the file ends while looking for a heading, nothing more is parsed.
             If Not EOF(145) Then
                 g_strXmlResponse = LineInput(145)
-                strRec = LineInput(145)
+                strRec = "**EndResponse**"
+                If Not EOF(145) Then strRec = LineInput(145)
                 Do Until Left(strRec, 15) = "**EndResponse**"
                     ' Response lines are joined with vbLf because LineInput drops the line
                     ' endings.
                     g_strXmlResponse = g_strXmlResponse & vbLf & strRec
+                    If EOF(145) Then Exit Do
                     strRec = LineInput(145)
                 Loop
                 ' Sales tax code query responses are not parsed.
@@ -298,6 +303,7 @@ L0:     MsgBox("Error " & Err.Description)
                 End If
             End If
         Loop
+        FileClose(145)
         MsgBox("All Done")
 
     End Sub
