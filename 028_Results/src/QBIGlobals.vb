@@ -139,6 +139,7 @@ Partial Module QBIGlobals
         ' Keep one connection open for the read and the updates, then restore the caller's setting
         ' at the end.
         Results.CommonDB.ContinuousConnection = True
+        Try
 
         strColumns = "Prefix, FirstName, SoundExFirstName, SoundExLastName, LastName," & _
                      " MiddleName, Suffix, AssociateID, CompanyName," & _
@@ -203,7 +204,9 @@ Partial Module QBIGlobals
                 End If
             End With
         End If
-        Results.CommonDB.ContinuousConnection = blnKeepConn
+        Finally
+            Results.CommonDB.ContinuousConnection = blnKeepConn
+        End Try
     End Sub
 
     Public Function IfNotBlankElse(ByVal r_field1, ByVal r_field2)
