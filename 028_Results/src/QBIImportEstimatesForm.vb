@@ -458,7 +458,7 @@ L0:
             End If
 
             l_intRow = 1
-            While l_intRow < Val(GetDTValue(l_tblA, 0, 0))
+            While l_intRow <= Val(GetDTValue(l_tblA, 0, 0))
 
                 l_strQBEstimateNo = GetDTValue(l_tblA, "<RefNumber>", l_intRow)
 
@@ -1187,6 +1187,7 @@ L2:
             If l_intResults = 0 Then
 
                 l_lngPOID = AddResultsQuoteHeader(r_tblA, r_intRow, v_strImportWhat)
+                If l_lngPOID < 0 Then Exit Sub
                 l_blnContinueIL = True
 
                 LogMe("  Added header Results ID: " & l_lngPOID, 6)
@@ -1306,7 +1307,7 @@ L2:
                 ' tag shaped like <ItemServiceRet> leaves SERVICE.
                 l_strX = Mid(l_strX, 6)
                 l_strX = UCase(VB.Left(l_strX, Len(l_strX) - 4))
-                l_bln2 = InStr("SERVICE NONINVENTORY OTHERCHARGE DISCOUNT PAYMENT SALESTAX ", l_strX) > 0
+                l_bln2 = InStr(" SERVICE NONINVENTORY OTHERCHARGE DISCOUNT PAYMENT SALESTAX ", " " & l_strX & " ") > 0
 
             End If
         End If
@@ -1342,7 +1343,7 @@ L2:
 
         l_lngLine = l_lngLine + 1
 
-        l_intTxnID = WhatCol3(r_tblA, "<LinkedTxn><TxnType>", True)
+        l_intTxnID = WhatCol3(r_tblTxnID, "<LinkedTxn><TxnType>", True)
 
         If l_intTxnID > 0 Then
             While (GetDTValue(r_tblTxnID, l_intTxnID, l_lngLine) <> "SalesOrder") And (GetDTValue(r_tblTxnID, l_intTxnID,

@@ -113,4 +113,32 @@ Public Class QuickBooksImportTests
         Assert.Equal(80D, Convert.ToDecimal(d("TotalPrice")))
         Assert.Equal(0, Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT COUNT(*) FROM Results_Quotes WHERE QBI_TxnID = @t", Desk.P("@t", forHal))))
     End Sub
+
+    <Fact>
+    Public Sub The_last_estimate_QuickBooks_returns_is_imported_and_one_for_a_customer_Results_lacks_leaves_no_lines()
+        Company("h22m", "QBI_LastEstimateImportDate", "1980/01/01")
+        Dim tag = "H22W" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        ' In QuickBooks: Hal, whom Results lacks, Ida, whose contact 22304 is linked to her, and an item its product is
+        ' linked to; an estimate for Hal with a line of the item, then one for Ida with no lines.
+        Dim hal = Id("<CustomerAddRq><CustomerAdd><Name>Hal Hunt " & tag & "</Name></CustomerAdd></CustomerAddRq>")
+        Dim ida = Id("<CustomerAddRq><CustomerAdd><Name>Ida Ives " & tag & "</Name></CustomerAdd></CustomerAddRq>")
+        Dim item = Id("<ItemServiceAddRq><ItemServiceAdd><Name>" & tag & "E</Name></ItemServiceAdd></ItemServiceAddRq>")
+        Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 22304")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, ContactType, QBI_ListID) VALUES (22304, @n, 'H22WCUST', @id)", "@n", "Ida Ives " & tag, "@id", ida)
+        Desk.Sql("DELETE FROM Results_Products WHERE ProductCode LIKE 'H22W%'")
+        Desk.Sql("INSERT INTO Results_Products (ProductCode, QBProductCode, ProductDescription, Price, QBI_ListID) VALUES (@c, @c, 'Porch repair', 40, @id)", "@c", tag & "E", "@id", item)
+        Dim Estimate As Func(Of String, String, String, String) = Function(customer, name, line) Id("<EstimateAddRq><EstimateAdd><CustomerRef><ListID>" & customer & "</ListID><FullName>" & name & " " & tag &
+            "</FullName></CustomerRef><TxnDate>" & System.DateTime.Today.ToString("yyyy-MM-dd") & "</TxnDate>" & line & "</EstimateAdd></EstimateAddRq>", "TxnID")
+        Estimate(hal, "Hal Hunt", "<EstimateLineAdd><ItemRef><ListID>" & item & "</ListID><FullName>" & tag & "E</FullName></ItemRef><Desc>Porch repair</Desc>" &
+            "<Quantity>2</Quantity><Rate>40.00</Rate><Amount>80.00</Amount></EstimateLineAdd>")
+        Dim forIda = Estimate(ida, "Ida Ives", "")
+
+        Dim hub = New QBIDesktopForm()
+        Run(Sub() hub.cmdImportEstimates_Click(hub.cmdImportEstimates, EventArgs.Empty), "QBIImportEstimatesForm",
+            Sub(f) Desk.Call(f, "cmdBegin_Click", [Get](f, "cmdBegin"), EventArgs.Empty))
+
+        ' Ida's estimate becomes her quote; Hal's line is not stored under any quote.
+        Assert.Equal(22304, Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT ContactID FROM Results_Quotes WHERE QBI_TxnID = @t", Desk.P("@t", forIda))))
+        Assert.Equal(0, Convert.ToInt32(DatabaseHelper.ReadScalar("SELECT COUNT(*) FROM Results_QuotesDetail WHERE ProductCode = @c", Desk.P("@c", tag & "E"))))
+    End Sub
 End Class
