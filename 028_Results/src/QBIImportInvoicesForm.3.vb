@@ -60,7 +60,7 @@ ErrHandler:
         LogMe("ADD FAILED: " & Err.Description & " " & l_strSQL, 451)
         LogMe("ADD FAILED: " & Err.Description & " " & l_strSQL, 1)
         MsgBox("ADD FAILED: " & Err.Description & " " & l_strSQL)
-        Resume Next
+        Exit Function
     End Function
     Public Function AddResultsCheckHeader(ByRef r_tblA As DataTable, ByVal r_intRow As Int16) As Integer
         Dim l_lngResultsID As Integer
@@ -103,7 +103,7 @@ ErrHandler:
         LogMe("Check Hdr ADD FAILED: " & Err.Description & " " & l_strSQL, 451)
         LogMe("Check Hdr ADD FAILED: " & Err.Description & " " & l_strSQL, 1)
         MsgBox("Check Hdr ADD FAILED: " & Err.Description & " " & l_strSQL)
-        Resume Next
+        Exit Function
     End Function
 
     Public Function AddInvoiceLine(ByVal r_lngInvoiceID As Integer, ByRef r_tblA As DataTable, ByVal r_intRow As Int16, ByVal r_intHdrRow As Int16, ByVal v_strImportWhat As String, Optional ByRef r_lngDetailid As Integer = 0, Optional ByRef r_curTaxOverride As Decimal = Nothing, Optional ByVal r_blnNoHeaderUpdate As Boolean = False) As Decimal
@@ -238,6 +238,8 @@ ErrHandler:
                 dtmLastImport.Value = "01/01/1980"
                 ImportInvoicesStart()
             Loop
+            m_intAutoContactID = 0
+            m_strAutoContactListID = ""
         Else
             ImportInvoicesStart()
         End If
