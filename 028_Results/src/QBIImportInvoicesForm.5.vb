@@ -245,7 +245,8 @@ Partial Friend Class QBIImportInvoicesForm
         Exit Function
 L2:
         MsgBox("Please report GIH Err: " & Erl() & " " & ErrorToString())
-        Resume Next
+        GenerateInvoiceHeaderFields = False
+        Exit Function
 
     End Function
 End Class
