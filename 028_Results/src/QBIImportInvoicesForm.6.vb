@@ -65,6 +65,8 @@ Partial Friend Class QBIImportInvoicesForm
                 DoFastInvoiceImport(dtmLastImport.Value, "SalesOrder", "", dtmEndDate.Value, cbUseTransacDate.Checked)
             ElseIf m_strDoWhat = "PurchaseOrder" Then
                 DoFastInvoiceImport(dtmLastImport.Value, "PurchaseOrder", "", dtmEndDate.Value, cbUseTransacDate.Checked)
+            ElseIf m_strDoWhat = "DORLEDEXDisb" Then
+                DoFastInvoiceImport(dtmLastImport.Value, "DORLEDEXDisb", "", dtmEndDate.Value, cbUseTransacDate.Checked)
             Else
                 DoFastInvoiceImport(dtmLastImport.Value, "SalesReceipt", "", dtmEndDate.Value, cbUseTransacDate.Checked)
                 DoFastInvoiceImport(dtmLastImport.Value, "Invoice", "", dtmEndDate.Value, cbUseTransacDate.Checked)
@@ -77,6 +79,9 @@ Partial Friend Class QBIImportInvoicesForm
                 If MsgBox("Preprocessing found errors. Click Yes to see the file containing: " & Chr(13) & m_strWhatsWrong, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     NotepadString((m_strWhatsWrong))
                 End If
+                Me.cmdViewLog.Visible = True
+                Me.cmdDetailLog.Visible = True
+                Me.cmdBegin.Enabled = True
                 Exit Sub
             End If
         End If
