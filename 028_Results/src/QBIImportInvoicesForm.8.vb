@@ -76,15 +76,14 @@ Partial Friend Class QBIImportInvoicesForm
 					' "ServiceRet>", then "Service", then "SERVICE".
 					v_strLogMsg = Mid(v_strLogMsg, 6)
                v_strLogMsg = UCase(VB.Left(v_strLogMsg, Len(v_strLogMsg) - 4))
-               ' Each type name in the list ends in a space so that adjoining names do not run
-               ' together. An empty type name also passes, because InStr returns 1 for an empty
-               ' search string.
-               IsValidInvoiceLine = InStr("SERVICE " & _
+               ' Each type name in the list is bounded by spaces and is matched whole, so a name
+               ' that sits inside another name does not match. An empty type name also passes.
+               IsValidInvoiceLine = v_strLogMsg = "" Or InStr(" SERVICE " & _
                                           "NONINVENTORY " & _
                                           "OTHERCHARGE " & _
                                           "DISCOUNT " & _
                                           "PAYMENT " & _
-                                          "SALESTAX ", v_strLogMsg) > 0
+                                          "SALESTAX ", " " & v_strLogMsg & " ") > 0
 				End If
 			End If
         End If
@@ -120,7 +119,7 @@ Partial Friend Class QBIImportInvoicesForm
       ' the next row.
       v_intTxnRow = v_intTxnRow + 1
 
-      v_intColNo = WhatCol3(r_tblA, "<LinkedTxn><TxnType>", True)
+      v_intColNo = WhatCol3(r_tblTxnID, "<LinkedTxn><TxnType>", True)
       If v_intColNo > 0 Then
          ' An empty type cell ends the linked rows. Only the first SalesOrder link is used.
          Do While GetDTValue(r_tblTxnID, v_intColNo, v_intTxnRow) <> "SalesOrder" And GetDTValue(r_tblTxnID, v_intColNo, v_intTxnRow) <> ""
