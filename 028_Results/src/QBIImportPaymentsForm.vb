@@ -190,7 +190,7 @@ AddCredInvoiceDetLine_bad:
                 l_strTxnMemo = "QB Payment applied to QB " & l_strAppliedToType & " " & l_strAppliedToRefNo
             End If
         End If
-        StoreInDT(IIf(r_intRow <> -1, r_intRow, r_intHdrRow), GetACI("PmtAppliedToRefNo"), l_strTxnMemo, r_tblA, False)
+        StoreInDT(IIf(r_intRow <> -1, r_intRow, r_intHdrRow), GetACI("TransMemoTag"), l_strTxnMemo, r_tblA, False)
         StoreInDT(IIf(r_intRow <> -1, r_intRow, r_intHdrRow), "<GenResultsPayNo>", CStr(r_lngPaymentId) & "", r_tblA, False) 'Special fields
         If r_intRow <> -1 Then  'Add payment detail fields
             Call GeneratePaymentDetailFields(r_lngPaymentId, r_tblA, r_intRow, _
@@ -330,6 +330,8 @@ AddResultsPayment_bad:
                 txtLastImport.Value = CDate("01/01/1980")
                 ImportPaymentsStart()
             Loop
+            m_intAutoContactID = 0
+            m_strAutoContactListID = ""
         Else
             ImportPaymentsStart()
         End If
@@ -573,7 +575,7 @@ GeneratePaymentDetailFields_bad:
             l_lngContactID = GetDTValue(r_tblA, "<GenResultsContactID>", 1)
             StoreInDT(r_intRow, "<GenResultsContactID>", l_lngContactID, r_tblA, False)
         End If
-        If r_intRow = 1 Then MsgBox("Unexpected error encountered in Payment Import.  Please report to Contoso Support: r_introw = 1")
+        If r_intRow < 1 Then MsgBox("Unexpected error encountered in Payment Import.  Please report to Contoso Support: r_introw = " & r_intRow)
 
     End Sub
     Public Sub GenerateQBPayHeadingInfo(ByRef r_tblA As DataTable, ByRef r_intRow As Short, _
@@ -619,6 +621,7 @@ GeneratePaymentDetailFields_bad:
                 l_strSubLine = Trim(Strings.Left(l_strSubLine, l_byLoc - 1))
             Else
                 If Not l_blnICalledIt Then
+                    l_blnICalledIt = True
                     If g_blnDoingAll = False Then
                         MsgBox("Please specify the Default QB Payment Type in the QBI Configuration screen - for now 'Check' will be used.")
                     Else
@@ -886,7 +889,7 @@ GeneratePaymentDetailFields_bad:
             ' Whatever is left of the memo total is posted with invoice ID 0, as credit not tied
             ' to an invoice. In the example above that is 40.00. This is skipped for skipped memos
             ' and when g_intAccountingProgram is 1.
-            If l_currCreditTotal <> 0 And l_blnNoInvItems = False And g_intAccountingProgram <> 1 Then
+            If l_currCreditTotal <> 0 And l_blnNoInvItems = False And g_intAccountingProgram <> 1 And lngPayContactId > 0 Then
                 l_strAlreadyDone = "Payment from contact for remaing amount not invoiced: $" & Format(l_currCreditTotal, "#,##0.00")
                 l_av(l_lngCredItems) = l_av(l_lngCredItems) & l_strAlreadyDone & vbNewLine
                 Call CreditTheResultsInvoice(0, lngPayContactId, r_tblA, l_intHdrRow, CDec(l_currCreditTotal), "")
@@ -1157,11 +1160,11 @@ ImportTheQBCrItems_bad:
         Loop 'End of the payments loop
         Exit Sub
 ImportTheQBPayArray_bad:
-        ' The raw QB response goes to the clipboard before Resume runs the failing statement
-        ' again.
+        ' The raw QB response goes to the clipboard before Resume Next continues with the
+        ' following statement.
         MsgBox("Pay Array Error " & Err.Erl & " " & Err.Description & " Copying xml response to the clipboard")
         Clipboard.SetText(g_strXmlResponse)
-        Resume
+        Resume Next
     End Sub
     ''' <summary>
     ''' Pays a credit-memo order for its current balance due and returns that amount. The sixth
@@ -1453,7 +1456,7 @@ ImportTheQBPayArray_bad:
                 LogMe(l_strTempStr, 7)
                 Do
                     l_intSubRow = l_intSubRow + 1
-                Loop Until StoreInDT(l_intSubRow, GetACI("CreditMemoLineTag"), "", r_tblA, False)
+                Loop Until GetDTValue(r_tblA, GetACI("CreditMemoLineTag"), l_intSubRow) = ""
             Else
                 l_intStoreIt = l_intSubRow
                 LogMe(" Restock: " & l_strCheck, 7)
@@ -1594,7 +1597,7 @@ ImportTheQBPayArray_bad:
         Call ZeroOldDetailsArraySet(o_SW)
         Call SWJustAfterSave(45, o_SW, "CREDIT", True)
 
-        UpdateProductsNewCreditMemo = Not IsDBNull(o_SW.Fields("ordereddate"))
+        UpdateProductsNewCreditMemo = Not IsDBNull(o_SW.Fields("ordereddate").Value)
 
     End Function
     Public Sub UpdateProductsNewDetail(ByVal l_lngNewDetailID As Integer)
