@@ -72,7 +72,7 @@ Module QBIIni
     End Function
     Function WriteIniParam(r_strSection As String, r_strLine As String, r_strValue As String, Optional r_strIniFileName As String = "") As Int16
         If DisableQBIOptimization Then
-            Return Deprecated_WriteIniParam(r_strSection, r_strLine, r_strValue, "")
+            Return Deprecated_WriteIniParam(r_strSection, r_strLine, r_strValue, r_strIniFileName)
         Else
             ' A non-blank file name routes to the Win32 writer; otherwise the optimized writer is
             ' used and 50 is returned.
@@ -80,7 +80,7 @@ Module QBIIni
                 WriteINIParameter(r_strSection, r_strLine, r_strValue)
                 Return 50
             Else
-                Return Deprecated_WriteIniParam(r_strSection, r_strLine, r_strValue, "")
+                Return Deprecated_WriteIniParam(r_strSection, r_strLine, r_strValue, r_strIniFileName)
             End If
         End If
     End Function

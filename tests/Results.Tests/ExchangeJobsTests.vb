@@ -99,9 +99,24 @@ Public Class ExchangeJobsTests
         End Try
     End Sub
 
-    ' With no company file set, the connection check brings up the settings screen, where the user types one and tabs on;
-    ' gives the QuickBooks INI file. (Mono runs QBIGlobals' initializer when a method that reads it is compiled: not before the start.)
-    Private Shared Function TypeCompanyFile(company As String) As String
+    <Fact>
+    Public Sub The_country_chosen_on_the_QuickBooks_settings_screen_is_saved_in_the_program_INI_file()
+        Desk.Start()
+        Dim ini = Program.Sys.INIPath
+        Dim country = Program.Sys.Configuration.Country
+        Program.Sys.INIPath = Path.GetTempFileName()
+        Try
+            TypeCompanyFile(Path.Combine(Path.GetTempPath(), "d28a-company.qbw"), "UK or Canada")
+            Assert.Contains("CFG_COUNTRY=UK", File.ReadAllText(Program.Sys.INIPath))
+        Finally
+            File.Delete(Program.Sys.INIPath) : Program.Sys.INIPath = ini : Program.Sys.Configuration.Country = country
+        End Try
+    End Sub
+
+    ' With no company file set, the connection check brings up the settings screen, where the user types one (and a
+    ' country, if given) and tabs on; gives the QuickBooks INI file. (Mono runs QBIGlobals' initializer when a method that
+    ' reads it is compiled: not before the start.)
+    Private Shared Function TypeCompanyFile(company As String, Optional country As String = Nothing) As String
         QBIXML.SetQBIMainVariables()
         QBIGlobals.g_strQBDataFile = ""
         Dim ver = ""
@@ -115,6 +130,7 @@ Public Class ExchangeJobsTests
                     Steps(c, Sub()
                                  c.txtChgQBCompFile.Text = company
                                  Desk.Call(c, "txtChgQBCompFile_Leave", c.txtChgQBCompFile, EventArgs.Empty)
+                                 If country IsNot Nothing Then c.cboCountry.Text = country : Desk.Call(c, "cboCountry_Leave", c.cboCountry, EventArgs.Empty)
                                  c.Close()
                              End Sub)
                 End If
