@@ -35,7 +35,7 @@ Partial Module QBIMain
 
         ' Which fields get updated is decided from row 1 only, and the resulting SET list is
         ' applied to every row.
-        If l_strJobs(cJob, 1) <> "" Then
+        If l_strJobs(cLabor, 1) <> "" Then
             l_strSQL = l_strSQL & "CostLabor = *Labor*, "
         End If
 
@@ -343,12 +343,12 @@ ErrorHandler:
 
         LogMe("Removing existing product groups", 7)
         ' Existing product groups are removed before a full re-pull from 1980, so groups deleted
-        ' in QB do not remain. If removal fails, End terminates the whole application.
+        ' in QB do not remain. If removal fails, the import stops and returns False.
         If Not QBIDAO.DeleteAllPriceLevels("ProductGroup", " WHERE PGQBListID>'' ", " WHERE PGDetailQBListID>'' ") Then
             LogMe("Removal failed", 7)
             MsgBox("Failed to remove existing product groups prior to import")
             ImportProductGroups = False
-            End
+            Exit Function
         End If
         l_intRecCount = QBIDataTable.Get25QBRecs3(QBIGlobals.g_strImportWhat & "5", "Start", CDate("1980-01-01"), l_tbla, GetQBMaxRecRead(), l_strSearchFor, l_strActiveFilter, "", "", "ZZZY", "ZZZY", "")
         l_blnKeepGoing = True

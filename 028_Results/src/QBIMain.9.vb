@@ -399,6 +399,10 @@ L0:
             End If
         Next
 
+        ' Rows 3 and 4 of column 1 still hold request filters; they are cleared so that only a
+        ' set account fills job 1's material and labor costs.
+        l_strJobs(cMaterial, 1) = ""
+        l_strJobs(cLabor, 1) = ""
         JobPnlFillColsOfData("QBI_LaborJobCostAcct", l_strJobs, cLabor)
         JobPnlFillColsOfData("QBI_MaterialJobCostAcct", l_strJobs, cMaterial)
         JobPnlFillColsOfData("QBI_OtherJobCostAcct", l_strJobs, cOther)
