@@ -114,6 +114,7 @@ Partial Module QBIMain
     l_strPayDate = VB6.Format(l_dtmPayDate, "mm/dd/yyyy hh:nn AMPM")
     If Year(CDate(l_strDate)) = "1980" Then
       l_strPayDate = VB6.Format(Now(), "mm/dd/yyyy hh:nn AMPM")
+      l_dtmPayDate = Now()
     End If
 
 
@@ -128,7 +129,7 @@ Partial Module QBIMain
     l_lngEndPos = InStr(l_lngX + 2, Command() & " ", " ")
     l_strCheck = Trim(Mid(Command(), l_lngX, l_lngEndPos - l_lngX))
 
-    l_strSQL = "Select * from Utils_CreateInvoices where CreatedInvoiceID = 0 or CreatedInvoiceID is null "
+    l_strSQL = "Select * from Utils_CreateInvoices where (CreatedInvoiceID = 0 or CreatedInvoiceID is null) "
     l_strSQL = l_strSQL & " AND UnitPrice < 0 " 'Payments have negative amounts
     Program.CommonDB.OpenDataSet(l_strSQL, l_rstCreate, "InputInv")
 
@@ -141,7 +142,7 @@ Partial Module QBIMain
       ' The row's UnitPrice is negative, so the amount is taken as a positive total. For example,
       ' UnitPrice -25 with Quantity 2 gives 50.
       l_sngReceived = Math.Abs(l_rstCreate.Tables(0).Rows(i).Item("UnitPrice") * l_rstCreate.Tables(0).Rows(i).Item("Quantity"))
-      l_dtmInvDate = l_rstCreate.Tables(0).Rows(i).Item("InvoiceDate")
+      l_dtmInvDate = l_dtmPayDate
 
       'Get balance-due invoices for contact
       l_strSQL = "Select ContactID, InvoiceID, BalanceDueAmount, InvoiceDate from Results_Orders WHERE "
@@ -163,8 +164,9 @@ Partial Module QBIMain
         If l_sngPmtAmount > l_sngBalance Then
           l_sngPmtAmount = l_sngBalance
         End If
-        ' The payment is dated with the row's InvoiceDate, not the -ON: date.
+        ' The payment is dated with the -ON: date.
         l_lngReceiptID = CreateAPaymentRecord(lngContactID, l_lngInvoiceID, l_sngPmtAmount, l_dtmInvDate)
+        If l_lngReceiptID = 0 Then Exit Do
         Call QBIImportPaymentsForm.UpdateAncillaryTablesWithPayment(Nothing, 0, l_lngReceiptID, 0, 0, 0)
 
         ' Only the first receipt ID is written back to the row. A contact with no open invoices
@@ -201,8 +203,8 @@ UtilInvoiceCreate_Error:
     Dim X As Integer
     On Error GoTo CreatePayment_Error
 
-    ' The ID is taken before the insert. Because the error handler resumes, this ID is returned
-    ' even when the insert fails.
+    ' The ID is taken before the insert. If the insert fails, the error handler returns 0
+    ' instead.
     X = NewSeqID(Program.CommonDB, "Results_Payments", "PaymentID", "SeqNumbers", "Results_Payments", False)
     CreateAPaymentRecord = X
 
@@ -231,6 +233,7 @@ CreatePayment_Error:
       Resume
     End If
 
+    CreateAPaymentRecord = 0
     Resume Next
 
   End Function
@@ -313,7 +316,8 @@ CreatePayment_Error:
 
 CreateOrderDetail_Error:
     MsgBox("Error in Create Order Det Util: " & Err.Description)
-    ' Resume Next carries on after a failed step, so later steps can still run on partial data.
+    ' The error is passed on to the caller, so no later step runs on partial data.
+    Err.Raise(Err.Number, Err.Source, Err.Description)
     Resume Next
 
   End Sub
@@ -354,9 +358,9 @@ CreateOrderDetail_Error:
     Dim l_astrParams(0 To 5, 0 To 1) As String
     ' For example, a g_strMaxXMLVersion of "13" is passed as "13.0".
     l_astrParams(2, 1) = Format(Val(g_strMaxXMLVersion), "#.0")
-    ' The flag is "1" when v_intViewInQB is 2 or 3 or the KeepQBReportOpen setting is on, and "0"
+    ' The flag is "-1" when v_intViewInQB is 2 or 3 or the KeepQBReportOpen setting is on, and "0"
     ' otherwise. The other parameter slots are left empty.
-    l_astrParams(4, 1) = IIf(v_intViewInQB = 2 Or v_intViewInQB = 3 Or GetIniCheckboxBoolean("KeepQBReportOpen", False), "1", "0")
+    l_astrParams(3, 1) = IIf(v_intViewInQB = 2 Or v_intViewInQB = 3 Or GetIniCheckboxBoolean("KeepQBReportOpen", False), "-1", "0")
     If v_txtDisplay IsNot Nothing Then
       v_txtDisplay.Text = "Running QB report in file: " & v_strXMLName
       MyDoEvents()
