@@ -115,7 +115,7 @@ Partial Module QBIMain
             l_lngStartPosition = InStr(l_lngEndPosition, g_strXmlResponse, "<DataRow")
         End While
 
-        If v_txtDisplay IsNot Nothing And l_lngCount = 12 Then
+        If v_txtDisplay IsNot Nothing Then
             v_txtDisplay.Text = "Report Data Loaded " & l_lngCount
             MyDoEvents()
             l_lngCount = 0
