@@ -64,6 +64,7 @@ Partial Module QBIMain
         LogMe(strMsg1, 7)
 
         g_lngImpExpCount = 0
+        If r_txtDisplay Is Nothing Then r_txtDisplay = New Label
         r_txtDisplay.Text = ProcDisplay() & "Detecting " & g_strImportWhat & " modifications in QB..."
         MyDoEvents()
 
@@ -120,7 +121,7 @@ Partial Module QBIMain
                 LogMe(strLogString, 7)
                 Call MsgBox("Failed to remove existing locations prior to import")
                 ImportLocations = False
-                End
+                Exit Function
             End If
 
             ' The second pull starts from 1/1/1980, so it fetches the full location list rather
@@ -140,7 +141,7 @@ Partial Module QBIMain
                 strSql = strSql & "WHERE QBI_ListID = '" & Replace(rsExistingLocations.Fields("QBI_ListID").value & "", "'", "''") & "'"
                 Program.CommonDB.OpenArraySet(strSql, rsNewLocation)
 
-                If NullB(rsNewLocation.Fields("Code").Value) <> rsExistingLocations.Fields("Code").Value Then
+                If rsNewLocation IsNot Nothing AndAlso Not rsNewLocation.EOF AndAlso NullB(rsNewLocation.Fields("Code").Value) <> rsExistingLocations.Fields("Code").Value Then
                     ChangeFieldInAllDetailTransactions(rsExistingLocations.Fields("Code").Value, rsNewLocation.Fields("Code").Value, "ProductLocation")
                 End If
                 rsExistingLocations.MoveNext()
