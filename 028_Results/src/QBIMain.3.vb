@@ -34,7 +34,7 @@ Partial Module QBIMain
         Dim l_intColListID As Integer
         Dim l_strListID As String = ""
 
-        ' This is never set False, so every path, including the early stops, returns True.
+        ' This is set False only when the export stops for a sub-class whose parent is missing.
         l_blnOK = True
         If g_strThisPath = "" Then SetQBIMainVariables()
 
@@ -60,6 +60,7 @@ Partial Module QBIMain
                 l_arsClasses.Fields("P06_UsedForParentID").value = QBIDAO.IsQbClassInResults("", l_strSubItemName)
                 If l_arsClasses.Fields("P06_UsedForParentID").value = "NotInResults" Then
                     MsgBox("Cannot export classes because the sub-item: """ & l_arsClasses.Fields("P02_Code").value & """'s parent, """ & l_strSubItemName & """ does not exist in Results.  The class export was not successful -- please fix it and try again.")
+                    l_blnOK = False
                     GoTo Timeout
                 End If
                 ' This replaces the lookup result with the parent's name, so the written row
@@ -91,6 +92,7 @@ Partial Module QBIMain
             If InStr(GetDTValue(l_tblResponseBlkA, l_intColError, l_intI), "is already in use") > 4 Then
                 l_strListID = ClassAlreadyInUse(l_aryCriteriaFields(2, l_intI))
             ElseIf Len(GetDTValue(l_tblResponseBlkA, l_intColError, l_intI)) > 4 Then
+                l_strListID = ""
                 If g_blnDoingAll Then
                     LogMe("Unknown error adding class: " & GetDTValue(l_tblResponseBlkA, l_intColError, l_intI), 0)
                 Else
@@ -152,8 +154,8 @@ Timeout:
         Dim l_strExtFromPE As String
 
         l_strExt = r_arsRec.Fields(v_strExtFld).Value
-        ' Nothing changes unless an extension is already stored.
-        If Len(l_strExt) > 0 Then
+        ' Nothing changes unless a phone number is stored.
+        If Len(r_arsRec.Fields(v_strPhoneFld).Value) > 0 Then
             l_strPh = r_arsRec.Fields(v_strPhoneFld).Value
             l_intI = InStr(LCase(l_strPh), "x")
             If l_intI > 0 Then
@@ -321,6 +323,14 @@ Timeout:
         ' The first three characters of the import kind are dropped, so "OneCustomer" looks up the
         ' "Customer" default.
         l_strDefContactType = GetDefaultContactType(Mid(g_strImportWhat, 4), l_strErrMsg)
+        If l_strErrMsg <> "" Then
+            If g_blnDoingAll Then
+                LogMe(l_strErrMsg, 0)
+            Else
+                MsgBox(l_strErrMsg)
+            End If
+            Return False
+        End If
         ' The inactive default is looked up only for a single customer import.
         If UCase(g_strImportWhat) = "ONECUSTOMER" Then l_strDefInactiveContactType = GetDefaultContactType("InactiveCust", l_strInactiveMsg)
 
