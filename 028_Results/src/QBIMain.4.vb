@@ -188,25 +188,26 @@ Partial Module QBIMain
             strMyStatement = "SELECT ClassCode, ClassDescription, QBI_ListID from Lookup_Class "
             strMyStatement = strMyStatement & "WHERE QBI_ListID = " & SQLString(NullB(aryBank.Fields("QBI_ListID").value))
 
-            Program.CommonDB.OpenArraySet(strMyStatement, aryAll)
-            If aryAll.Fields("ClassCode").Value <> aryBank.Fields("ClassCode").Value Then
-                ChangeClassCodeInAllTransactions(aryBank.Fields("ClassCode").Value, aryAll.Fields("ClassCode").Value)
-            End If
-
-            ' The insert set the description equal to the code, so the earlier description is
-            ' written back whenever it differs. With bank accounts on, a non-empty BankListID is
-            ' also restored.
-            Dim blnUpdate As Boolean = aryAll.Fields("ClassDescription").value <> aryBank.Fields("ClassDescription").value
-            If GetIniCheckboxBoolean("QBI_UseBankAccounts", False) Then
-                blnUpdate = blnUpdate Or (NullB(aryBank.Fields("BankListID").value) <> "")
-            End If
-            If blnUpdate Then
-                strMyStatement = "Update Lookup_Class set ClassDescription = " & SQLString(aryBank.Fields("ClassDescription").value)
-                If GetIniCheckboxBoolean("QBI_UseBankAccounts", False) Then
-                    strMyStatement = strMyStatement & ", BankListID = " & SQLString(aryBank.Fields("BankListID").value)
+            If Program.CommonDB.OpenArraySet(strMyStatement, aryAll) AndAlso Not aryAll.EOF Then
+                If aryAll.Fields("ClassCode").Value <> aryBank.Fields("ClassCode").Value Then
+                    ChangeClassCodeInAllTransactions(aryBank.Fields("ClassCode").Value, aryAll.Fields("ClassCode").Value)
                 End If
-                strMyStatement = strMyStatement & " WHERE QBI_ListID = " & SQLString(aryBank.Fields("QBI_ListID").value)
-                Program.CommonDB.ExecuteSQL(strMyStatement)
+
+                ' The insert set the description equal to the code, so the earlier description is
+                ' written back whenever it differs. With bank accounts on, a non-empty BankListID is
+                ' also restored.
+                Dim blnUpdate As Boolean = aryAll.Fields("ClassDescription").value <> aryBank.Fields("ClassDescription").value
+                If GetIniCheckboxBoolean("QBI_UseBankAccounts", False) Then
+                    blnUpdate = blnUpdate Or (NullB(aryBank.Fields("BankListID").value) <> "")
+                End If
+                If blnUpdate Then
+                    strMyStatement = "Update Lookup_Class set ClassDescription = " & SQLString(aryBank.Fields("ClassDescription").value)
+                    If GetIniCheckboxBoolean("QBI_UseBankAccounts", False) Then
+                        strMyStatement = strMyStatement & ", BankListID = " & SQLString(aryBank.Fields("BankListID").value)
+                    End If
+                    strMyStatement = strMyStatement & " WHERE QBI_ListID = " & SQLString(aryBank.Fields("QBI_ListID").value)
+                    Program.CommonDB.ExecuteSQL(strMyStatement)
+                End If
             End If
 
             aryBank.MoveNext()
