@@ -43,7 +43,7 @@ Partial Module QBIMain
                 l_strCC = QBIDataTable.GetDTValue(r_tblA, "<CreditCardNumber>", l_intRow)
                 If l_strCC <> "" Then
                     l_strTemp = QBIDataTable.GetDTValue(r_tblA, "<PreferredPaymentMethodRef><FullName>", l_intRow)
-                    l_strCC = Mid("x3456", InStr("AVMD", Left(l_strTemp, 1).ToUpper) + 1, 1) & "-xxxx-" & Right(l_strCC, 4) & " "
+                    l_strCC = Mid("x3456", InStr("AVMD", Left(l_strTemp & " ", 1).ToUpper) + 1, 1) & "-xxxx-" & Right(l_strCC, 4) & " "
                     l_strCC = l_strCC & Format(Val(QBIDataTable.GetDTValue(r_tblA, "<ExpirationMonth>", l_intRow)), "00") & "/"
                     l_strCC = l_strCC & Format(Val(QBIDataTable.GetDTValue(r_tblA, "<ExpirationYear>", l_intRow)), "0000")
                     QBIDataTable.StoreInDT(l_intRow, "<GenCC1>", l_strCC, r_tblA, False)
@@ -104,6 +104,7 @@ Partial Module QBIMain
         Dim l_tblA As New DataTable
         Dim l_ans As Short
         Dim l_intColumn As Short
+        Dim l_intNameColumn As Short
         Dim l_strTemp As String = ""
         Dim l_tblZ As New DataTable
 
@@ -137,23 +138,24 @@ Partial Module QBIMain
             Exit Function
         End If
 
+        If Val(QBIGlobals.g_strMaxXMLVersion) < 4.0 Then
+            MsgBox("Quickbooks version too old for Price Levels.  XML version does not support price level imports: " & QBIGlobals.g_strMaxXMLVersion)
+            ImportPriceLevels = False
+            Exit Function
+        End If
+
         QBIGlobals.LogMe("Removing existing price levels", 7)
         If Not QBIDAO.DeleteAllPriceLevels("PriceLevel", "", "") Then
             QBIGlobals.LogMe("Removal failed", 7)
             MsgBox("Failed to remove existing price levels prior to import")
             ImportPriceLevels = False
-            End
+            Exit Function
         End If
 
         QBIGlobals.g_lngImpExpCount = 0
         QBIGlobals.g_lngImpExpProc = 0
 
         r_txtDisplay.Text = QBIGlobals.ProcDisplay & "Retrieving Price Level data from QB..." : Application.DoEvents()
-        If Val(QBIGlobals.g_strMaxXMLVersion) < 4.0 Then
-            MsgBox("Quickbooks version too old for Price Levels.  XML version does not support price level imports: " & QBIGlobals.g_strMaxXMLVersion)
-            ImportPriceLevels = False
-            Exit Function
-        End If
 
         l_ans = QBIDataTable.Get25QBRecs3(QBIGlobals.g_strImportWhat & "5", l_strLastLevelDone, CDate("01/01/1980"), l_tblZ, 1, l_strAns, "", "", "", "ZZZY", "ZZZY", "") 'This pulled the # of levels
         l_intColumn = QBIDataTable.WhatCol3(l_tblZ, "<ListID>", False)
@@ -167,13 +169,13 @@ Partial Module QBIMain
             r_txtDisplay.Text = intLevel & " Retrieving Price Level data from QB ID " & strQBListID & "..."
             MyDoEvents()
             l_ans = QBIDataTable.Get25QBRecs3("PriceLevelByIDQry.txt", l_strLastLevelDone, v_dteLastImport, l_tblA, 1, l_strAns, strQBListID, "", "", "ZZZY", "ZZZY", "")
-            l_intColumn = QBIDataTable.WhatCol3(l_tblA, "<Name>", False) 'First name from l_tbla is the price level
+            l_intNameColumn = QBIDataTable.WhatCol3(l_tblA, "<Name>", False) 'First name from l_tbla is the price level
             QBIGlobals.g_lngImpExpProc = QBIGlobals.g_lngImpExpProc + 1
             QBIGlobals.g_lngImpExpCount += 1
-            r_txtDisplay.Text = QBIGlobals.ProcDisplay & "Saving data for level " & QBIDataTable.GetDTValue(l_tblA, l_intColumn, 1)
+            r_txtDisplay.Text = QBIGlobals.ProcDisplay & "Saving data for level " & QBIDataTable.GetDTValue(l_tblA, l_intNameColumn, 1)
             QBIGlobals.LogMe((r_txtDisplay.Text), 417)
             QBIDAO.SaveAPriceLevel(l_tblA, r_txtDisplay) 'Now save it
-            l_strLastLevelDone = QBIDataTable.GetDTValue(l_tblA, l_intColumn, 1) & "!"
+            l_strLastLevelDone = QBIDataTable.GetDTValue(l_tblA, l_intNameColumn, 1) & "!"
         Next
 
         r_txtDisplay.Text = "Price Level Import Completed (" & QBIGlobals.g_lngImpExpCount & " levels imported)" : Application.DoEvents()
