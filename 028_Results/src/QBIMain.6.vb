@@ -143,7 +143,7 @@ Partial Module QBIMain
                ' Case-sensitive check so the state is not appended twice. For example, City
                ' "Leeds" with State "Yorkshire" becomes "Leeds, Yorkshire", and State is then
                ' cleared.
-               If InStr(strQBCity, " " & strState & " ", CompareMethod.Binary) = 0 Then
+               If InStr(strQBCity & " ", " " & strState & " ", CompareMethod.Binary) = 0 Then
                   QBIDataTable.StoreInDT(i, "<City>", strQBCity & ", " & strState, r_Tbla, False)
                End If
                QBIDataTable.StoreInDT(i, "<State>", "", r_Tbla, False)
@@ -201,7 +201,7 @@ Partial Module QBIMain
                      ' Card type letter maps by position: A→3, V→4, M→5, D→6, anything else (or
                      ' blank) → x. For example "Visa" gives InStr = 2, so character 3 of "x3456"
                      ' is "4".
-                     strNoShowTitle = Mid("x3456", InStr("AVMD", Left(strNoShowTitle, 1).ToUpper(), CompareMethod.Binary) + 1, 1)
+                     strNoShowTitle = Mid("x3456", InStr("AVMD", Left(strNoShowTitle & " ", 1).ToUpper(), CompareMethod.Binary) + 1, 1)
 
                      ' Masked form is "<digit>-xxxx-<last 4> MM/YYYY"; month is zero-padded to two
                      ' digits and year to four.
@@ -302,11 +302,13 @@ Partial Module QBIMain
                      End If
                      LogMe("  Do insert [" & strSQL & "]", 9)
 
-                     ' Insert errors go to PROC_CONTINUE_ADD, which resumes the same statement.
+                     ' Insert errors go to PROC_CONTINUE_ADD, which resumes at the next statement.
                      ' The normal handler is restored straight after.
                      On Error GoTo PROC_CONTINUE_ADD
 
-                     If Not Program.CommonDB.ExecuteSQL(strSQL) Then
+                     Dim blnInserted As Boolean = False
+                     blnInserted = Program.CommonDB.ExecuteSQL(strSQL)
+                     If Not blnInserted Then
                         LogMe("Insert failed for QB Person " & strFullName _
                               & " was added, at Results contact ID " & mColNum,
                               7)
@@ -314,13 +316,15 @@ Partial Module QBIMain
                      On Error GoTo vbErrorHandler
 
 4400:
-                     g_lngImpExpCount += 1
+                     If blnInserted Then
+                        g_lngImpExpCount += 1
 
-                     LogMe("QB Person " & strFullName _
-                           & " was added, at Results contact ID " & mColNum,
-                           7)
+                        LogMe("QB Person " & strFullName _
+                              & " was added, at Results contact ID " & mColNum,
+                              7)
 
-                     FixData(mColNum, "Imp")
+                        FixData(mColNum, "Imp")
+                     End If
                   End If
 
 4600:
@@ -471,7 +475,7 @@ Partial Module QBIMain
       Exit Sub
 
 PROC_CONTINUE_ADD:
-      Resume
+      Resume Next
 
 vbErrorHandler:
       ' OK resumes at the next statement; Cancel ends the whole program.
