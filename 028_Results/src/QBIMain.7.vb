@@ -177,7 +177,7 @@ Partial Module QBIMain
                 strSQL = strSQL & "'" & SWUtilities.ApostropheConvert(Program.Security.ProperUserID) & "'," & SWUtilities.SQLDate(Program.Sys.DB_Type, Now, Now) & ", "
                 strSQL = strSQL & "'" & SWUtilities.ApostropheConvert(Program.Security.ProperUserID) & "'," & SWUtilities.SQLDate(Program.Sys.DB_Type, Now, Now) & ", "
 
-                strSQL = strSQL & WinAPIUtilities.SQLString(QBIDataTable.GetDTValue(tblA, "ListID", l_tblRow))
+                strSQL = strSQL & WinAPIUtilities.SQLString(QBIDataTable.GetDTValue(tblA, "<ListID>", l_tblRow))
                 strSQL = strSQL & ") "
 
                 On Error GoTo ImportVATs_Error
