@@ -173,6 +173,7 @@ Sub SolsanexRugsFixTrans(ByVal v_strTable As String, _
         ' Takes the text after "#" and the one character following it, drops the last character,
         ' and keeps six. For example, "Job # 123456]" gives "123456]", then "123456".
         v_strJobCode = Mid(v_strRemarks, v_lngPos + 2)
+        If Len(v_strJobCode) = 0 Then GoTo NextRec
         v_strJobCode = Left(v_strJobCode, Len(v_strJobCode) - 1)
         v_strJobCode = Left(v_strJobCode, 6)
         ' The category is updated before the project insert, so it is set even when the project
@@ -271,6 +272,7 @@ Function QBIExportCustVend() As Boolean
     Else
         form = New QBIExportCustomersVendorsForm()
         form.ShowDialog()
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -284,6 +286,7 @@ Function QBIExportInvoices() As Boolean
     Else
         form = New QBIExportInvoicesForm()
         form.ShowDialog()
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -297,6 +300,7 @@ Function QBIExportPayments() As Boolean
     Else
         form = New QBIExportPaymentsForm()
         form.ShowDialog()
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -310,6 +314,7 @@ Function QBIExportRemittances() As Boolean
     Else
         form = New QBIExportDORLEDEXRemitForm()
         form.ShowDialog()
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -326,6 +331,7 @@ Function QBIExportDisburse() As Boolean
         g_strImportWhat = "ExportDisburse"
         form = New QBIExportSalesOrdersForm()
         form.ShowDialog()
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -340,6 +346,7 @@ Function QBIExportQuotes() As Boolean
         g_strImportWhat = "ExportQuotes"
         form = New QBIExportSalesOrdersForm()
         form.ShowDialog()
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -353,6 +360,7 @@ Function QBIExportProducts() As Boolean
     Else
         form = New QBIExportProductsForm()
         form.ShowDialog()
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -367,6 +375,7 @@ Function QBIExportSalesOrders() As Boolean
         g_strImportWhat = "ExportSalesOrders"
         form = New QBIExportSalesOrdersForm()
         form.ShowDialog()
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -381,6 +390,7 @@ Function QBIExportPurchaseOrders() As Boolean
         g_strImportWhat = "ExportPOs"
         form = New QBIExportSalesOrdersForm()
         form.ShowDialog()
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -394,6 +404,7 @@ Function QBIExportTimesheets() As Boolean
     Else
         form = New QBIExportTimesheetsForm()
         form.ShowDialog()
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -414,6 +425,7 @@ Function QbiImportCustomers() As Boolean
         On Error Resume Next
         form.ShowDialog()
         On Error Resume Next
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -431,6 +443,7 @@ Function QbiImportEmployees() As Boolean
         On Error Resume Next
         form.ShowDialog()
         On Error GoTo 0
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -448,6 +461,7 @@ Function QbiImportEstimates() As Boolean
         On Error Resume Next
         form.ShowDialog()
         On Error Resume Next
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -465,6 +479,7 @@ Function QbiImportPriceLevels() As Boolean
         On Error Resume Next
         form.ShowDialog()
         On Error Resume Next
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -493,6 +508,7 @@ Function QbiImportUnbilledJobAndTimeCosts() As Boolean
         On Error Resume Next
         form.ShowDialog()
         On Error Resume Next
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -508,6 +524,7 @@ Function QbiImportProductGroups() As Boolean
         g_strImportWhat = "ProductGroup"
         On Error Resume Next
         form.ShowDialog()
+        form.Dispose()
         form = Nothing
     End If
 End Function
@@ -525,6 +542,7 @@ Function QbiImportVendors() As Boolean
         On Error Resume Next
         form.ShowDialog()
         On Error GoTo 0
+        form.Dispose()
         form = Nothing
     End If
 End Function

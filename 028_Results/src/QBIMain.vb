@@ -38,6 +38,7 @@ Partial Module QBIMain
 
             Dim L_QBIImportProductsForm As New QBIImportProductsForm
             L_QBIImportProductsForm.ShowDialog()
+            L_QBIImportProductsForm.Dispose()
             L_QBIImportProductsForm = Nothing
 
         ElseIf r_strImpWhat = "Invoice" Or r_strImpWhat = "DORLEDEXDisb" Then
@@ -45,17 +46,20 @@ Partial Module QBIMain
             Dim L_QBIImportInvoicesForm As New QBIImportInvoicesForm
             L_QBIImportInvoicesForm.m_strDoWhat = r_strImpWhat
             L_QBIImportInvoicesForm.ShowDialog()
+            L_QBIImportInvoicesForm.Dispose()
             L_QBIImportInvoicesForm = Nothing
 
         ElseIf r_strImpWhat = "SalesOrder" OrElse r_strImpWhat = "PurchaseOrder" Then
             Dim L_QBIImportInvoicesForm As New QBIImportInvoicesForm
             L_QBIImportInvoicesForm.m_strDoWhat = r_strImpWhat
             L_QBIImportInvoicesForm.ShowDialog()
+            L_QBIImportInvoicesForm.Dispose()
             L_QBIImportInvoicesForm = Nothing
 
         ElseIf r_strImpWhat = "Payment" Then
             Dim L_QBIImportPaymentsForm As New QBIImportPaymentsForm
             L_QBIImportPaymentsForm.ShowDialog()
+            L_QBIImportPaymentsForm.Dispose()
             L_QBIImportPaymentsForm = Nothing
 
         ElseIf r_strImpWhat = "Item Synch" OrElse r_strImpWhat = "Product Synch" Then
@@ -64,20 +68,24 @@ Partial Module QBIMain
             g_blnProdSynch = True
             Dim L_QBIImportProductsForm As New QBIImportProductsForm
             L_QBIImportProductsForm.ShowDialog()
+            L_QBIImportProductsForm.Dispose()
             L_QBIImportProductsForm = Nothing
             g_blnAllItems = False
         ElseIf r_strImpWhat = "Validate" Then
             Dim L_QBIValidateForm As New QBIValidateForm
             L_QBIValidateForm.ShowDialog()
+            L_QBIValidateForm.Dispose()
             L_QBIValidateForm = Nothing
         ElseIf r_strImpWhat = "ProjectCost" Or r_strImpWhat = "ProjCost" Then
             Dim L_QBIImportProjectCostsForm As New QBIImportProjectCostsForm
             L_QBIImportProjectCostsForm.ShowDialog()
+            L_QBIImportProjectCostsForm.Dispose()
             L_QBIImportProjectCostsForm = Nothing
         ElseIf r_strImpWhat = "DORLEDEXDisb" Then
             Dim L_QBIImportInvoicesForm As New QBIImportInvoicesForm
             L_QBIImportInvoicesForm.m_strDoWhat = r_strImpWhat
             L_QBIImportInvoicesForm.ShowDialog()
+            L_QBIImportInvoicesForm.Dispose()
             L_QBIImportInvoicesForm = Nothing
 
         Else
