@@ -336,7 +336,10 @@ Out:
         ' P1 carries on from the previous job's value. So the column IDs in row 0 must rise in job
         ' order, or a search runs into later rows.
         For X = 1 To l_strJobs(0, 0)
-            If P1 > 0 Then
+            If Val(l_strJobs(cColIDinReport, X)) = -1 Then
+                ' A job with no column in the report loads 0 and leaves P1 where it was.
+                l_strJobs(cJobsCol, X) = 0
+            ElseIf P1 > 0 Then
 2000:
                 strSearchFor = "colID=" & Chr(34) & Val(l_strJobs(0, X)) & Chr(34)
 3000:
@@ -393,9 +396,8 @@ L0:
                 Else
                     LogMe("The job named: " & strFullName & " has no costs yet", 400 + g_intDoingWhat)
                 End If
-                ' A job with no cost column ends the whole set before any cost is loaded or
-                ' written.
-                Exit Sub
+                ' A job with no cost column is reported, and its costs load as 0 while the
+                ' other jobs in the set are still loaded and written.
             End If
         Next
 
