@@ -456,9 +456,8 @@ Partial Module QBIMain
                 L_strStartListID = GetDTValue(L_Tbl, L_strSortCol, (L_Tbl.Rows.Count - 1)) & "!"
                 r_txtDisplay.Text = ProcDisplay() & "Retrieving data from QB starting with " & L_strStartListID & "..."
                 MyDoEvents()
-                ' Unlike the first fetch, employees only take the page-by-name path here when
-                ' g_intAccountingProgram is 0.
-                If Val(g_strMaxXMLVersion) < 5 Or r_strQAListID <> "" Or ((g_strImportWhat = "Employee") And g_intAccountingProgram = 0) Then
+                ' As in the first fetch, employees always take the page-by-name path here.
+                If Val(g_strMaxXMLVersion) < 5 Or r_strQAListID <> "" Or (g_strImportWhat = "Employee") Then
                     L_int = Get25QBRecs3(g_strImportWhat, L_strStartListID, r_dteLastImport, L_Tbl, GetQBMaxRecRead(), , L_strActiveStatus)
                 Else
                     ' An iterator count of 0 means no rows remain; the Reset then ends the loop.
