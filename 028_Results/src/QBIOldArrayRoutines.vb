@@ -546,13 +546,12 @@ UhOh:
 				If o_intRow = 0 Then
 					l_blnContinue = False
 				Else
-					If r_strTbl(CInt(WhatCol), o_intRow) <> "" Then
-						If o_strMatchThis = "" Or r_strTbl(CInt(WhatCol), o_intRow) = o_strMatchThis Then
-							l_blnContinue = False
-						End If
+					If r_strTbl(CInt(WhatCol), o_intRow) <> "" AndAlso (o_strMatchThis = "" Or r_strTbl(CInt(WhatCol), o_intRow) = o_strMatchThis) Then
+						l_blnContinue = False
 					Else
 						l_intCol = InStr(l_intCol, l_strLine, r_strTag, vbBinaryCompare)
 						If l_intCol = 0 Then
+							WhatCol = 0
 							l_blnContinue = False
 						End If
 					End If
