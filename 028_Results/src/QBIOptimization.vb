@@ -53,27 +53,27 @@ Public Class QBIOptimization
 		DisableQBIOptimization = True
 
 		Try
-			_cacheBuildThread.Abort()
+			If _cacheBuildThread IsNot Threading.Thread.CurrentThread Then _cacheBuildThread.Abort()
 		Catch ex As Exception
 
 		End Try
 		Try
-			_cacheDumpThread.Abort()
+			If _cacheDumpThread IsNot Threading.Thread.CurrentThread Then _cacheDumpThread.Abort()
 		Catch ex As Exception
 
 		End Try
 		Try
-			_logThread.Abort()
+			If _logThread IsNot Threading.Thread.CurrentThread Then _logThread.Abort()
 		Catch ex As Exception
 
 		End Try
 		Try
-			_recycleThread.Abort()
+			If _recycleThread IsNot Threading.Thread.CurrentThread Then _recycleThread.Abort()
 		Catch ex As Exception
 
 		End Try
 		Try
-			_xmlCacheThread.Abort()
+			If _xmlCacheThread IsNot Threading.Thread.CurrentThread Then _xmlCacheThread.Abort()
 		Catch ex As Exception
 
 		End Try
@@ -112,11 +112,12 @@ Public Class QBIOptimization
 	Private Shared Sub BuildCacheThread()
 		Try
 			BuildINICache()
-			' Set only after a complete read. On failure the handle stays reset and the
-			' optimization is disabled.
+			' Set after a complete read. On failure the optimization is disabled and the handle
+			' is set so waiting callers are not left blocked.
 			_cacheBuiltHandle.Set()
 		Catch ex As Exception
 			Disable()
+			_cacheBuiltHandle.Set()
 		End Try
 	End Sub
 
@@ -176,6 +177,8 @@ Public Class QBIOptimization
 
 	Public Shared Function GetINIParameter(ByVal section As String, ByVal parameter As String, ByVal defaultValue As String) As String
 		WaitForCache()
+		' A failed build leaves only part of the file in the cache, so it is read from the file instead.
+		If DisableQBIOptimization Then Return QBIIni.Deprecated_GetIniParamFromFile(section, parameter, defaultValue)
 
 		' "[QBI]", " qbi " and "QBI" all name the same section.
 		section = section.Trim.TrimStart("["c).TrimEnd("]"c).Trim
@@ -303,8 +306,8 @@ Public Class QBIOptimization
 		Dim result As String
 		Dim startTime As DateTime = DateTime.Now
 
-		' Makes retryCount + 1 attempts with no pause between them; the defaults give 16 attempts
-		' within a 10000 ms limit.
+		' Makes retryCount + 1 attempts, pausing between them so they spread across the timeout;
+		' the defaults give 16 attempts within a 10000 ms limit.
 		For i As Integer = 0 To retryCount
 			Try
 				result = File.ReadAllText(filename)
@@ -316,6 +319,7 @@ Public Class QBIOptimization
 					Catch ex2 As Exception
 						' A failed stub write skips the time check, so in that case only the
 						' attempt count ends the loop.
+						Threading.Thread.Sleep(timeout \ Math.Max(retryCount, 1))
 						Continue For
 					End Try
 				End If
@@ -325,6 +329,7 @@ Public Class QBIOptimization
 					Throw New Exception("The system was unable to load the file """ & filename & """. The attempt to load the file timed out. Please contact Results Support.")
 				End If
 
+				Threading.Thread.Sleep(timeout \ Math.Max(retryCount, 1))
 				Continue For
 			End Try
 			' Leaves the loop on the first successful read.
@@ -400,11 +405,12 @@ FileLoadSuccessful:
 			_xmlCacheReady.Set()
 		Catch ex As Exception
 			Disable()
+			_xmlCacheReady.Set()
 		End Try
 	End Sub
 
 	Private Shared Sub WaitForXMLCache()
-		' No timeout; the handle is set only when every file has loaded.
+		' No timeout; the handle is set once the build ends, whether or not every file loaded.
 		_xmlCacheReady.WaitOne()
 	End Sub
 
@@ -543,11 +549,13 @@ FileLoadSuccessful:
 
 	Public Shared Sub ReleaseFile(ByVal logFile As String)
 		Dim writer As LogWriter = Nothing
-		If _logHandles.TryGetValue(logFile, writer) Then
-			writer.Flush()
-			writer.Close()
-			_logHandles.Remove(logFile)
-		End If
+		SyncLock _logHandles
+			If _logHandles.TryGetValue(logFile, writer) Then
+				writer.Flush()
+				writer.Close()
+				_logHandles.Remove(logFile)
+			End If
+		End SyncLock
 	End Sub
 
 	Public Shared Function LogTextData(ByVal name As String, ByVal data As String) As String
@@ -575,12 +583,14 @@ FileLoadSuccessful:
 				_logText.WaitOne()
 
 				Dim item As Tuple(Of String, String) = Nothing
-				While _logQueue.TryDequeue(item)
-					' Both arguments are strings, so under Option Strict this resolves to the
-					' private LogText(String, String) that writes the file, not the routing
-					' overload.
-					LogText(item.Item1, item.Item2)
-				End While
+				SyncLock _logHandles
+					While _logQueue.TryDequeue(item)
+						' Both arguments are strings, so under Option Strict this resolves to the
+						' private LogText(String, String) that writes the file, not the routing
+						' overload.
+						LogText(item.Item1, item.Item2)
+					End While
+				End SyncLock
 			End While
 		Catch ex As Exception
 			Disable()
@@ -612,14 +622,21 @@ FileLoadSuccessful:
 
 	Private Shared Sub AppendLog(ByVal inputLog As String, ByVal outputLog As String)
 		Try
-			' Flushes and closes the export log's cached writer first so its buffered lines are on
-			' disk before reading.
-			ReleaseFile(outputLog)
-			Using sr As New StreamReader(outputLog)
-				While Not sr.EndOfStream
-					LogText(inputLog, sr.ReadLine)
+			SyncLock _logHandles
+				' Writes any lines still queued for the log thread so the export log is complete.
+				Dim item As Tuple(Of String, String) = Nothing
+				While _logQueue.TryDequeue(item)
+					LogText(item.Item1, item.Item2)
 				End While
-			End Using
+				' Flushes and closes the export log's cached writer first so its buffered lines are on
+				' disk before reading.
+				ReleaseFile(outputLog)
+				Using sr As New StreamReader(outputLog)
+					While Not sr.EndOfStream
+						LogText(inputLog, sr.ReadLine)
+					End While
+				End Using
+			End SyncLock
 		Catch ex As Exception
 
 		End Try
