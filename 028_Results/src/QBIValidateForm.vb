@@ -144,10 +144,12 @@ Friend Class QBIValidateForm
         End If
 
         v_lngPkId = 0
-        ' Counts restart on every call, so after an Invoice run the totals shown cover only the
-        ' SalesReceipt pass.
-        m_lngGoodCnt = 0
-        m_lngBadCnt = 0
+        ' Counts restart on the main pass only, so after an Invoice run the totals shown cover
+        ' both the Invoice and SalesReceipt passes.
+        If v_strTransactionType = m_strTransacType Then
+            m_lngGoodCnt = 0
+            m_lngBadCnt = 0
+        End If
         QBIMain.MyDoEvents()
         m_txtProgress.Text = "Get first set of " & v_strTransactionType & " data from QB..."
         QBIMain.MyDoEvents()
@@ -236,7 +238,7 @@ Friend Class QBIValidateForm
                         ' records; otherwise it is reported as missing from Results.
                         If v_lngInvoiceID > 0 Then
 
-                            PrintLine(m_blnAutoBuff, "  QB/Results Discrepancy: " & Mid(v_strTemp, 6) & ", last modified " & ModifiedDate(v_dtblData, v_intRows))
+                            PrintLine(m_blnAutoBuff, "  QB/Results Discrepancy: " & Mid(v_strTemp, 4) & ", last modified " & ModifiedDate(v_dtblData, v_intRows))
                             PrintLine(m_blnAutoBuff, "     " & v_strDetail)
                             ' The stored match status holds at most 250 characters of the detail.
                             UpdateQBIMatch("Results_Orders", "InvoiceID", v_lngInvoiceID, (Microsoft.VisualBasic.Left((v_strDetail), 250)))
@@ -246,7 +248,7 @@ Friend Class QBIValidateForm
                             If Microsoft.VisualBasic.Left(v_strTransactionType, 1) = "I" And v_strQBNum2 = "" And GetDTValue(v_dtblData, "<TermsRef><FullName>", v_intRows) = "" Then
                                 'don't output
                             Else
-                                PrintLine(m_blnAutoBuff, "  QB not in Results: " & Mid(v_strTemp, 6) & ", last modified " & ModifiedDate(v_dtblData, v_intRows))
+                                PrintLine(m_blnAutoBuff, "  QB not in Results: " & Mid(v_strTemp, 4) & ", last modified " & ModifiedDate(v_dtblData, v_intRows))
                             End If
                         End If
                     End If
