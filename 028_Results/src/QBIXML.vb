@@ -151,6 +151,7 @@ L100:
         Dim MyRepairInvoiceXML As Boolean
         Dim lngStart As Integer
         Dim strXMLTag As String = ""
+        Dim strPatched As String = ""
 
         strXMLFile = g_strThisPath & GetACI("XMLPath") & "InvoiceAddMod.txt"
         If o_strXMLFile <> "" Then strXMLFile = g_strThisPath & GetACI("XMLPath") & o_strXMLFile
@@ -194,8 +195,9 @@ L100:
                 strNewEdit = "<EditSequence>" & strNewEdit & "</EditSequence>"
                 ' Parameter 46 is replaced by a complete EditSequence element, so it must hold the
                 ' exact text of that element as it appears in the request.
-                g_strXmlRequest = Replace(g_strXmlRequest, r_strParams(46, 1), strNewEdit)
-                blnDone = True
+                strPatched = Replace(g_strXmlRequest, r_strParams(46, 1), strNewEdit)
+                blnDone = (strPatched <> g_strXmlRequest)
+                g_strXmlRequest = strPatched
             Else
                 lngStart = InStr(g_strXmlResponse, "<EditSequence>") + 14
                 ' A grouped add that returned an EditSequence (found past position 20) gets a
@@ -300,7 +302,7 @@ L100:
 
 L0:
         MsgBox("Please report error EXPT: " & Erl() & " " & ErrorToString())
-        Resume
+        Resume Next
 
     End Sub
 
@@ -555,7 +557,7 @@ L100:
                     g_strXmlResponse = Mid(g_strXmlResponse, lngA)
 
                     lngA = InStr(g_strXmlResponse, "<")
-                    g_strQBFileMode = Mid(g_strXmlResponse, lngA)
+                    g_strQBFileMode = Left(g_strXmlResponse, lngA - 1)
                 Else
                     blnA = False
                 End If
@@ -955,7 +957,7 @@ L0:
                 If blnNoBlank And strReplace = "" Then
                     lngStart = InStrRev(InsertParams, vbCrLf, lngStart) + 2
                     lngA = InStr(lngStart, InsertParams, vbCrLf) + 2
-                    InsertParams = Left(InsertParams, lngStart) & Mid(InsertParams, lngA)
+                    InsertParams = Left(InsertParams, lngStart - 1) & Mid(InsertParams, lngA)
                 End If
                 lngStart = InStr(InsertParams, strFind)
             Loop
@@ -1003,6 +1005,10 @@ L0:
             ' added since the cache was filled.
             strTaxCodes = LoadTaxCodes(Nothing, True)
             intA = InStr(strTaxCodes, "|" & v_strTaxCode & "|")
+            If intA = 0 Then
+                IsTaxCodeTaxable = ""
+                Exit Function
+            End If
         End If
         intA = intA + Len(v_strTaxCode) + 2
         IsTaxCodeTaxable = Mid(strTaxCodes, intA, 1)
@@ -1153,7 +1159,7 @@ L0:
                 If Val(lvwA.Items(intD).Text) = 2 Then
                     strA = GetDTValue(r_tblA, intC, intA)
                     DecodeSpecialCharacters(strA)
-                    strOut = "    ERROR: " & GetDTValue(r_tblA, intC, intA)
+                    strOut = "    ERROR: " & strA
                     LogMe(strOut, 7)
                 End If
             Else
@@ -1165,7 +1171,6 @@ L0:
         Exit Sub
 L0:
         MsgBox("Got Export What Happened error " & Err.Description)
-        Resume
         Resume Next
     End Sub
 
@@ -1301,6 +1306,7 @@ L0:
         Exit Function
 L0:
         MsgBox("Report Error in PXC: " & Erl() & " " & ErrorToString() & vbCr & strA & v_strOut)
+        ProcessXMLConditions = v_strOut
         Exit Function
 
     End Function
@@ -1361,6 +1367,7 @@ L0:
 
         If Program.g_intAccountingProgram = 0 Then
             If Not a_blnFileOpen Then
+                If a_my_Req_Qbxmlrp2 IsNot Nothing Then EndQBConnectionQuietly(a_my_Req_Qbxmlrp2, a_strQBTicket)
                 a_my_Req_Qbxmlrp2 = New QBXMLRP2Lib.RequestProcessor2Class
                 LogMe("PXR: Open connection on", 1)
 
@@ -1498,6 +1505,7 @@ L0:
             If Program.g_intAccountingProgram = 0 Then
                 a_my_Req_Qbxmlrp2.EndSession(a_strQBTicket)
                 a_my_Req_Qbxmlrp2.CloseConnection()
+                a_my_Req_Qbxmlrp2 = Nothing
             End If
             a_blnFileOpen = False
         End If
@@ -1654,6 +1662,12 @@ L4:
 
     End Function
 
+    Private Sub EndQBConnectionQuietly(ByVal v_objReq As QBXMLRP2Lib.RequestProcessor2, ByVal v_strTicket As String)
+        On Error Resume Next
+        v_objReq.EndSession(v_strTicket)
+        v_objReq.CloseConnection()
+    End Sub
+
     ''' <summary>
     ''' Builds "|v1|v2|...|". r_strWhatCols is a run of tags, up to 10. "&lt;*noblanks*&gt;" repeats
     ''' the previous column's value with spaces removed and "*nb*" in front: "Net 30" gives "|Net
@@ -1765,6 +1779,7 @@ L4:
                     strC = Left(strC, 1) & "/" & Mid(strC, 2)
                     If Left(strXMLReq, Len(strC)) = strC Then
                         blnRemoveIt = True
+                        blnA = True
                         strB = NextLine(strXMLReq, "", "")
                     End If
                 End If
@@ -1832,7 +1847,7 @@ L0:
             Else
                 For intB = 1 To intA
                     strNewLine = InsertParams(strRepeat, strParams, intB)
-                    strXML = Left(strXML, lngRepeatPos) & strNewLine & Mid(strXML, lngRepeatPos + 1)
+                    strXML = Left(strXML, lngRepeatPos - 1) & strNewLine & Mid(strXML, lngRepeatPos)
                     lngRepeatPos = lngRepeatPos + Len(strNewLine)
                 Next intB
             End If

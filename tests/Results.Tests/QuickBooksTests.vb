@@ -20,6 +20,7 @@ Public Class QuickBooksTests
         Dim ver As String = ""
         Assert.True(QBIMain.CheckQBConnection(ver))
         Assert.Equal("13.0", QBIGlobals.g_strMaxXMLVersion)
+        Assert.Equal("MultiUser", QBIGlobals.g_strQBFileMode)
         Assert.Equal("1", QBIIni.GetIniParam("[QBI]", "QBI_QB13orHigher"))
 
         ' With no company file configured nothing is asked of QuickBooks, and the check fails.
