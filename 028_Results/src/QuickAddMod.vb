@@ -298,9 +298,9 @@ Module QuickAddMod
         Dim dtGenEndDate As Date
         Dim strGenEndTime As String = ""
         Dim dtGenEndDateTime As Date
-        Dim intDurationDays As Integer
-        Dim intDurationHours As Integer
-        Dim intDurationMinutes As Integer
+        Dim intDurationDays As Short
+        Dim intDurationHours As Short
+        Dim intDurationMinutes As Short
 
         Call ParseXMLQuery2(Tbl)
         g_strImportWhat = "QuickApptTask"
@@ -426,7 +426,7 @@ Module QuickAddMod
                 dtGenStartDate = CDate(VB6.Format(strStartDate, "yyyy-mm-dd"))
                 strGenStartTime = VB6.Format(strStartDate, "hh:nn:ss")
 
-                Call SWResults.DetermineActivityDateTimeValues(dtGenStartDate, strGenStartTime, CDbl(lngDuration), dtGenDate, dtGenEndDate, strGenEndTime, dtGenEndDateTime, CShort(intDurationDays), CShort(intDurationHours), CShort(intDurationMinutes))
+                Call SWResults.DetermineActivityDateTimeValues(dtGenStartDate, strGenStartTime, CDbl(lngDuration), dtGenDate, dtGenEndDate, strGenEndTime, dtGenEndDateTime, intDurationDays, intDurationHours, intDurationMinutes)
 
                 StoreInArray((I), "<GenStartDate>", VB6.Format(dtGenStartDate, "yyyy-mm-dd"), Tbl)
                 StoreInArray((I), "<GenStartTime>", strGenStartTime, Tbl)
@@ -894,6 +894,7 @@ Module QuickAddMod
 
 3000:   For I = 1 To Val(Tbl(0, 0))
             sByNumberList = ""
+            lngDocumentID = 0
 
             sDoWhat = Tbl(WhatCol(Tbl, "<DoWhat>"), I)
             strBody = Tbl(WhatCol(Tbl, "<Body>"), I)
@@ -982,8 +983,9 @@ Module QuickAddMod
 13000:          If noActivity = "Y" Then
                     lngActivityID = 0
                 Else
+                    lngActivityID = 0
                     lngActivityID = SWResults.LoadActivityRecord("INSERT_DOC_LTR_OUT", , , strAssignedTo, CDate(strTime), lngContactID, strSubject, strBody, lngBy, lngAssociateID, , v_strNotUsed, strActivityType, lngDocumentID, , , parentActivity, , , , , , , strComplete, , , , , , , strDelimResult, strLastUVECode)
-                    sByNumberList = sByNumberList & Trim(Str(lngActivityID)) & ","
+                    If lngActivityID > 0 Then sByNumberList = sByNumberList & Trim(Str(lngActivityID)) & ","
                     ' Each activity created takes the next tab-separated value from ProjectCode.
                     ' The value left in strDelimResult afterwards becomes the document's
                     ' CategoryCode.
@@ -1174,7 +1176,7 @@ ErrorHandler:
             If CommonDB.ExecuteSQL(sSQL) = False Then
                 MsgBox("Could not complete Stay In Touch update: " & vbCrLf & sSQL)
             Else
-                lOut.UpdateActivityID(strEntryID, strStoreID, lngContactID)
+                lOut.UpdateContactID(strEntryID, strStoreID, lngContactID, 0)
                 ' FixData takes a Long, so the ID passes through tempLong and is copied back.
                 Dim tempLong As Long = lngContactID
                 SWUtilities.FixData(tempLong, "Nada")
