@@ -29,7 +29,7 @@ Public Class QuotesGridControl
         If ids.Length > 0 Then
             Me.OnOpenLinkedItem(New BaseGridControl.GridLinkedContactEventArgs(e.Tool.Key, ids))
         Else
-            MsgBox("This Quote does not currently have a Linked Contact.", vbOK And vbExclamation, "No Linked Contact")
+            MsgBox("This Quote does not currently have a Linked Contact.", vbOKOnly Or vbExclamation, "No Linked Contact")
         End If
     End Sub
 
@@ -40,7 +40,7 @@ Public Class QuotesGridControl
         If ids.Length > 0 Then
             Me.OnSendEmailItem(New BaseGridControl.GridLinkedContactEventArgs(e.Tool.Key, ids))
         Else
-            MsgBox("Please select a row.", vbOK And vbExclamation, "No Rows Selected")
+            MsgBox("Please select a row.", vbOKOnly Or vbExclamation, "No Rows Selected")
         End If
     End Sub
 
