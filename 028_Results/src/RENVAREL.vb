@@ -3,6 +3,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports Infragistics.Win.UltraWinGrid.DocumentExport
 Imports Infragistics.Win.UltraWinGrid.ExcelExport
 Imports Infragistics.Win.UltraWinDock
+Imports System.Collections.Generic
 Imports System.ComponentModel
 Imports System.Windows.Forms
 
@@ -574,6 +575,7 @@ Public MustInherit Class RENVAREL
           End If
         Catch
           Program.CommonDB.RollBack()
+          MsgBox("Table " & _tableName & " is inaccessable! Unable to delete!", MsgBoxStyle.Exclamation, "Deletion Error")
         End Try
 
       End If
@@ -711,9 +713,9 @@ Public MustInherit Class RENVAREL
         ' criteria is " (Results_Contacts.ContactID IN (12,15)) ".
         If e.PrimaryIDs(i) <> "" Then
           If idIsCharacter Then
-            primaryIDList += String.Format("{0}'{1}'", IIf(i = 0, "", ","), e.PrimaryIDs(i))
+            primaryIDList += String.Format("{0}'{1}'", IIf(primaryIDList = "", "", ","), e.PrimaryIDs(i))
           Else
-            primaryIDList += String.Format("{0}{1}", IIf(i = 0, "", ","), e.PrimaryIDs(i))
+            primaryIDList += String.Format("{0}{1}", IIf(primaryIDList = "", "", ","), e.PrimaryIDs(i))
           End If
         End If
       End If
@@ -753,6 +755,7 @@ Public MustInherit Class RENVAREL
     Dim n As Integer = UBound(e.PrimaryIDs)
     Dim notSelectedIDs As String = String.Empty
     Dim cNoMail As Integer = 0
+    Dim mailedIdx As New List(Of Integer)
 
     'Support Code as the grid key
     Dim colIndex As Integer
@@ -780,8 +783,9 @@ Public MustInherit Class RENVAREL
       Dim sMail As String = SWResults.GetContactEmail(cID, False)
 
       If sMail <> "" Then
-        emailTo += String.Format("{0}{1}", IIf(idx = 0, "", ";"), sMail)
-        selectedIDs += String.Format("{0}{1}", IIf(idx = 0, "", ","), cID)
+        emailTo += String.Format("{0}{1}", IIf(emailTo = "", "", ";"), sMail)
+        selectedIDs += String.Format("{0}{1}", IIf(selectedIDs = "", "", ","), cID)
+        mailedIdx.Add(idx)
       Else
         cNoMail += 1
         notSelectedIDs += String.Format("{0}{1}", IIf(idx = 0, "", ","), cID)
@@ -825,7 +829,7 @@ Public MustInherit Class RENVAREL
             codes = ""
             For Each contactID As String In arrContactIDs
               If asIDs IsNot Nothing Then
-                codes = asIDs(cCounter)
+                codes = asIDs(mailedIdx(cCounter))
               End If
               SWResults.LoadActivityRecord("ADD_EMAIL_SENT", 0, Nothing, "", Nothing, CType(contactID, Integer), "", "", 0, 0, "", "", "", 0, "", 0, e.ActivityID, 0, "", "", "", 0, "", "", "", "", -9999, "", "", 0, codes, "")
               cCounter = cCounter + 1
@@ -1027,7 +1031,7 @@ Public MustInherit Class RENVAREL
           ' "OR Results_ContactAssociates.City".
           result += String.Format(" {0} LIKE '{1}{2}{1}'", Replace(fieldName, "{0}", "OR Results_ContactAssociates"), wildcard, SWUtilities.ApostropheConvert(fieldValue))
         Else
-          result += String.Format("( {0} = '' OR {0} IS NULL ", Replace(fieldName, "{0}", "OR Results_ContactAssociates"))
+          result += String.Format(" OR {0} = '' OR {0} IS NULL ", Replace(fieldName, "{0}", "Results_ContactAssociates"))
         End If
       End If
 

@@ -86,6 +86,21 @@ Public Class DataCentreSearchTests
         End Try
     End Sub
 
+    ' "<Empty>" in the State box, associates included: the contacts with no state (and no associate's state).
+    <Fact>
+    Public Sub Contacts_standard_search_for_an_empty_state_includes_the_associates_state()
+        Dim main = StartWithContacts()
+        Try
+            Dim dc = DataCentreTests.Open(main, "Standard Search...")
+            Dim search = DirectCast(dc.StandardSearchControl, ContactsSearchControl)
+            search.LastNameTextBox.Text = "Srch" : search.StateTextBox.Text = "<Empty>" : search.ExAssociatesCheckBox.Checked = False
+            Desk.Run(AddressOf dc.StandardSearchControl.FindButton.PerformClick)
+            Assert.Equal(New String() {"9801"}, ContactIds(dc))
+        Finally
+            DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9801, 9802, 9803)")
+        End Try
+    End Sub
+
     ' "Advanced / Named Search...": the advanced pane offers the contacts' saved searches (QBProperties); the one picked
     ' runs its saved condition (QBWhere, through the query builder's field list of the contacts screen) within the
     ' user's record restrictions.
