@@ -237,10 +237,15 @@ Public Class RENVARELForm
             ' dock panes.
             Dim t As New Threading.Thread(Sub()
                                               Thread.Sleep(50)
-                                              Me.Invoke(Sub()
-                                                            _dcpAdvancedSearch.Activate()
-                                                            CType(_dcpAdvancedSearch, Infragistics.Win.UltraWinDock.DockablePaneBase).Show()
-                                                        End Sub)
+                                              Try
+                                                  Me.Invoke(Sub()
+                                                                If Me.IsDisposed Then Return
+                                                                _dcpAdvancedSearch.Activate()
+                                                                CType(_dcpAdvancedSearch, Infragistics.Win.UltraWinDock.DockablePaneBase).Show()
+                                                            End Sub)
+                                              Catch ex As ObjectDisposedException
+                                              Catch ex As InvalidOperationException
+                                              End Try
                                           End Sub)
             t.Start()
         End If
