@@ -572,14 +572,15 @@ Public Class RecurringAppointmentsSetup
                                 'while pos is less than the total number of entries and the date isn't Monday
                                 While iCurrPos <= UBound(datStartDates) _
                                 And Weekday(datCurrent, FirstDayOfWeek.Monday) <> 1
-                                    'add one day to the date
-                                    datCurrent = datCurrent.AddDays(1)
-
                                     'if the workweek variable for the date in question is 1 (checked)
                                     If Parameter1.Substring((2 + Weekday(datCurrent, FirstDayOfWeek.Monday)), 1) = "1" Then
                                         'set the next start date in the array as the date in question
                                         datStartDates(iCurrPos) = datCurrent
+                                        iCurrPos = iCurrPos + 1
                                     End If
+
+                                    'add one day to the date
+                                    datCurrent = datCurrent.AddDays(1)
                                 End While
                             Else  'otherwise, it should be a Sunday
 
@@ -902,7 +903,7 @@ Public Class RecurringAppointmentsSetup
                             .Fields("UpdatedOn").value = Now
                             .Fields("UpdatedBy").value = Program.Security.ProperUserID
                             .Fields("NextAlarm").value = DateAdd(DateInterval.Minute,
-                                -.Fields("Durationtotal").value, .Fields("StartDateTime").value)
+                                -.Fields("AlarmRemindBefore").value, .Fields("StartDateTime").value)
                             .AddToDB()
                         End With
                     Next iCounter
@@ -943,7 +944,7 @@ Public Class RecurringAppointmentsSetup
         Dim strSQL As String
         Dim lrdoActions As Arrayset = Nothing
 
-        If RecurrenceID = 0 Then
+        If v_lngRecurID = 0 Then
             Return False
         Else
             strSQL = "SELECT ActivityID, StartDate FROM Results_Activities WHERE RecurrenceID = " & v_lngRecurID
@@ -953,7 +954,7 @@ Public Class RecurringAppointmentsSetup
                 If lrdoActions.ArrayCount > 0 Then
                     Return False
                 Else
-                    Return False
+                    Return True
                 End If
             End If
         End If
@@ -1034,12 +1035,12 @@ Public Class RecurringAppointmentsSetup
         ' form is disposed.
         If RecurrenceID <> 0 Then
             Action = ActionType.Remove
-            If Not _jsCallback Is Nothing Then
-                If _jsCallback.CanExecute Then
+            If Not _jsRemoveCallback Is Nothing Then
+                If _jsRemoveCallback.CanExecute Then
                     _jsRemoveCallback.ExecuteAsync()
-                    SetupForm.Dispose()
                 End If
             End If
+            SetupForm.Dispose()
 
         Else
             SetupForm.Dispose()

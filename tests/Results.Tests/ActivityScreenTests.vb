@@ -138,6 +138,32 @@ Public Class ActivityScreenTests
         End Try
     End Sub
 
+    ' A weekly series from Wednesday 4 March 2026 on Wednesdays and Fridays: that week's Friday is the second.
+    <Fact>
+    Public Sub A_weekly_series_keeps_the_checked_days_later_in_its_first_week()
+        Dim main = Begin()
+        Try
+            OnScreen(ActivityScreenTests.Calendar(main), "Add Appointment", Sub(ctl)
+                Field(ctl, "Description").Text = "Twice weekly h21f"
+                DirectCast(Field(ctl, "cmd_recurring"), Button).PerformClick()
+                Press(ctl, "cmdSave_Click")
+            End Sub, Function(f)
+                If TypeOf f IsNot RecurringAppointmentsSetupForm Then Return False
+                Dim setup = DirectCast(f, RecurringAppointmentsSetupForm)
+                setup.StartDateUCC.Value = #3/4/2026#
+                setup.chkWkDay(3).Checked = True : setup.chkWkDay(5).Checked = True
+                For Each d In {1, 2, 4, 6, 7} : setup.chkWkDay(d).Checked = False : Next
+                setup.RangeOccurencesNUD.Value = 3
+                setup.cmdGenerate.PerformClick()
+                Return True
+            End Function)
+            Dim rows = DatabaseHelper.Read("SELECT StartDate FROM Results_Activities WHERE Description LIKE 'Twice weekly h21f%' ORDER BY StartDate", Nothing)
+            Assert.Equal({#3/4/2026#, #3/6/2026#, #3/11/2026#}, rows.Select(Function(r) Convert.ToDateTime(r("StartDate")).Date).ToArray())
+        Finally
+            DataCentreTests.Close(main) : Clean()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Users_maintenance_adds_a_user_with_the_login_fields_enciphered()
         Dim main = Desk.Start()
