@@ -530,12 +530,12 @@ Public Class RecurringAppointmentsSetupForm
                         End If
 
                         ' Each full pass through the checked days moves 7 * WkWeeksNUD days ahead.
-                        ' Example: three days checked, every 2 weeks, 6 remaining: 6 \ 3 = 2
+                        ' Example: three days checked, every 2 weeks, 6 remaining: (6 - 1) \ 3 + 1 = 2
                         ' passes, 28 days.
-                        occurencesInStartWeek += (days \ daysList.Count) * (7 * weeks) '7days * weeks per cycle * times 
-                        days = days Mod daysList.Count
                         If days > 0 Then
-                            occurencesInStartWeek += daysList(days - 1)
+                            occurencesInStartWeek += ((days - 1) \ daysList.Count + 1) * (7 * weeks) '7days * weeks per cycle * times 
+                            days = (days - 1) Mod daysList.Count
+                            occurencesInStartWeek += daysList(days) - currentDay
                         End If
 
                         'Assign the date
@@ -641,7 +641,7 @@ Public Class RecurringAppointmentsSetupForm
                         ElseIf optYearly(1).Checked Then 'Yearly On The Xth Y of Month X of Every Z Year
 
                             'First Determine our current year
-                            tempDate = DateSerial(tempDate.Year + occurences, Me.cboYrOccMonth.SelectedIndex + 1, tempDate.Day)
+                            tempDate = DateSerial(tempDate.Year + occurences, Me.cboYrOccMonth.SelectedIndex + 1, 1)
 
                             ' Same day search as the monthly branch, applied to the chosen month
                             ' of the target year.
