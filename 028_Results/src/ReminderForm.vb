@@ -139,11 +139,13 @@ Friend Class ReminderForm
 
         item = New ListViewItem
         SetListItemValuesFromAppointment(item, appt)
+        If item.Tag Is Nothing Then Return
 
         ' Every handler attached here is detached in InternalRemoveItem, so rows must leave the
         ' list through that method to keep the pairing.
         AddHandler appt.SubObjectDisposed, AddressOf Me.OnSubObjectDisposedChanged
         Me.lvwAppointments.Items.Add(item)
+        Me.tmrDueTime.Start()
 
         If Me.lvwAppointments.SelectedItems.Count = 0 AndAlso Me.lvwAppointments.Items.Count = 1 Then
             item.Selected = True
@@ -214,19 +216,23 @@ Friend Class ReminderForm
             e.Cancel = True
             If Not Me.lvwAppointments Is Nothing AndAlso Not Me.lvwAppointments.Items Is Nothing Then
 
-                For Each itemTemp As ListViewItem In Me.lvwAppointments.Items
+                For nIndex As Integer = Me.lvwAppointments.Items.Count - 1 To 0 Step -1
+                    Dim itemTemp As ListViewItem = Me.lvwAppointments.Items(nIndex)
                     If Not itemTemp.Tag Is Nothing Then
                         Dim apptTemp As Appointment = TryCast(itemTemp.Tag, Appointment)
                         If Not apptTemp Is Nothing AndAlso Not apptTemp.Disposed Then
 
                             If Not apptTemp.Reminder Is Nothing AndAlso apptTemp.Reminder.Enabled Then
-                                apptTemp.Reminder.Snooze(SnoozeIntervalUnits.Minutes, 5)
+                                Me.SnoozeItem(itemTemp, New SnoozeTimeItem(SnoozeIntervalUnits.Minutes, 5))
                             End If
 
                         End If
                     End If
                 Next
-                Me.lvwAppointments.Items.Clear()
+                For nIndex As Integer = Me.lvwAppointments.Items.Count - 1 To 0 Step -1
+                    Dim itemTemp As ListViewItem = Me.lvwAppointments.Items(nIndex)
+                    Me.InternalRemoveItem(TryCast(itemTemp.Tag, Appointment), itemTemp, False)
+                Next
             End If
             Me.Hide()
         End If
@@ -294,6 +300,7 @@ Friend Class ReminderForm
                 SWResults.OpenDataGridForm(Me, "Activities", "", strFilter, False, True, InStr(strFilter, ",") = 0, 0, True)
             End If
         End If
+        Me.tmrDueTime.Start()
         Exit Sub
 
 ErrHandler:
@@ -316,11 +323,13 @@ ErrHandler:
             MessageBox.Show(Me, Infragistics.Win.UltraWinSchedule.Resources.GetString("ReminderDialogSnoozeTimeInvalid"), Infragistics.Win.UltraWinSchedule.Resources.GetString("ReminderDialogMessageTitle"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         End Try
-        ' With several rows selected, every row is snoozed, not only the selected ones. The loop
+        ' With several rows selected, each selected row is snoozed. The loop
         ' runs backwards because SnoozeItem removes each row.
         If Me.lvwAppointments.SelectedItems.Count > 1 Then
             For nIndex As Integer = Me.lvwAppointments.Items.Count - 1 To 0 Step -1
-                Me.SnoozeItem(Me.lvwAppointments.Items(nIndex), sti)
+                If Me.lvwAppointments.Items(nIndex).Selected Then
+                    Me.SnoozeItem(Me.lvwAppointments.Items(nIndex), sti)
+                End If
             Next
         ElseIf Me.lvwAppointments.SelectedItems.Count = 0 Then
             ' Without a selection, the focused row is used, then the first row. This assumes the
@@ -545,7 +554,7 @@ ErrHandler:
 
         'Set the accessible properties.
         cmdDismiss.AccessibleName = cmdDismiss.Text
-        cmdDismiss.AccessibleDescription = Infragistics.Win.UltraWinSchedule.Resources.GetString("ReminderDismissAll_AccessibleDescription")
+        cmdDismiss.AccessibleDescription = Infragistics.Win.UltraWinSchedule.Resources.GetString("ReminderDismiss_AccessibleDescription")
         cmdOpenItem.AccessibleName = cmdOpenItem.Text
         cmdOpenItem.AccessibleDescription = Infragistics.Win.UltraWinSchedule.Resources.GetString("ReminderOpenItem_AccessibleDescription")
         cmdSnooze.AccessibleName = cmdSnooze.Text
@@ -553,7 +562,7 @@ ErrHandler:
         Me.cboSnoozeIntervals.AccessibleName = cmdSnooze.Text
         Me.cboSnoozeIntervals.AccessibleDescription = Infragistics.Win.UltraWinSchedule.Resources.GetString("ReminderSnooze_AccessibleDescription")
         cmdDismissAll.AccessibleName = cmdDismissAll.Text
-        cmdDismissAll.AccessibleDescription = Infragistics.Win.UltraWinSchedule.Resources.GetString("ReminderDismiss_AccessibleDescription")
+        cmdDismissAll.AccessibleDescription = Infragistics.Win.UltraWinSchedule.Resources.GetString("ReminderDismissAll_AccessibleDescription")
 
     End Sub
 
@@ -599,7 +608,7 @@ ErrHandler:
     End Sub
 
     Private Sub SetListItemValuesFromAppointment(ByVal item As ListViewItem, ByVal appt As Infragistics.Win.UltraWinSchedule.Appointment)
-        ' A disposed or disabled appointment drops its row, and the dialog closes once the list is
+        ' A disposed or disabled appointment drops its row, and the dialog is hidden once the list is
         ' empty.
         If appt Is Nothing OrElse appt.Disposed OrElse Not appt.Reminder.Enabled Then
             If Not item Is Nothing AndAlso Me.lvwAppointments.Items.Contains(item) Then
@@ -612,8 +621,9 @@ ErrHandler:
             End If
 
             If Me.lvwAppointments.Items.Count = 0 Then
-                Me.Close()
+                Me.Hide()
             End If
+            Exit Sub
         End If
         item.Text = appt.Subject
 
@@ -646,7 +656,14 @@ ErrHandler:
 
             ' The stored NextAlarm is what AddAppointmentReminder compares with Now, so a future
             ' value here keeps the appointment out of the list until it passes.
-            dtSnoozeTime = DateAdd(DateInterval.Minute, sti.Interval, Now())
+            Select Case sti.IntervalUnits
+                Case SnoozeIntervalUnits.Hours
+                    dtSnoozeTime = DateAdd(DateInterval.Hour, sti.Interval, Now())
+                Case SnoozeIntervalUnits.Days
+                    dtSnoozeTime = DateAdd(DateInterval.Day, sti.Interval, Now())
+                Case Else
+                    dtSnoozeTime = DateAdd(DateInterval.Minute, sti.Interval, Now())
+            End Select
             If Integer.TryParse(Convert.ToString(appt.DataKey), intActivityID) Then
                 strSQL = String.Format("UPDATE Results_Activities SET NextAlarm = {0} WHERE ActivityID = {1}", _
                        SQLDate(Program.Sys.DB_Type, dtSnoozeTime, dtSnoozeTime), intActivityID)

@@ -133,6 +133,25 @@ Public Class CalendarJobsTests
     End Sub
 
     <Fact>
+    Public Sub Snoozing_a_reminder_for_an_hour_stores_its_next_alarm_an_hour_ahead()
+        Dim main = Begin()
+        Add(9968, "Call snooze h21c", System.DateTime.Now.AddMinutes(10), more:=", AlarmIsSet, AlarmRemindBefore", values:=", 'Y', 15")
+        Try
+            Dim calendar = Open(main, "Daily View")
+            Desk.Run(Sub() Desk.Call(calendar, "AppointmentRemindersTimer_Tick", Nothing, EventArgs.Empty))
+            Dim reminders = Application.OpenForms.OfType(Of ReminderForm)().Single(Function(f) f.Visible)
+            Dim item = reminders.lvwAppointments.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Call snooze h21c")
+            Desk.Run(Sub()
+                         item.Selected = True : reminders.cboSnoozeIntervals.SelectedIndex = 8   ' 1 hour
+                         reminders.cmdSnooze.PerformClick()
+                     End Sub)
+            Assert.True(Convert.ToDateTime(Value("SELECT NextAlarm FROM Results_Activities WHERE ActivityID = @i", 9968)) > System.DateTime.Now.AddMinutes(50))
+        Finally
+            [End](main)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Reschedule_to_tomorrow_moves_the_selected_appointment()
         Dim main = Begin()
         Add(9961, "Standup h21c", Today.AddHours(9))
