@@ -756,7 +756,14 @@ Public Class ReportsForm
                 LoadHeaderFooter(reportObject, Microsoft.VisualBasic.Left(fileName, Len(fileName) - 4) & "_Footer.TXT", False, Microsoft.VisualBasic.Left(reportName, 2))
             End If
 
+            Dim previousReport As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
+
             CrystalReportViewer1.ReportSource = reportObject
+
+            If previousReport IsNot Nothing Then
+                previousReport.Close()
+                previousReport.Dispose()
+            End If
 
             returnValue = True
 
@@ -795,8 +802,8 @@ Public Class ReportsForm
         reportModuleDataTable = Nothing
 
         resultsSQL = "SELECT ReportID, ReportModule, ReportName, ReportNumber, ReportDescription, ReportLayout, ReportFilter, ReportSort, ReportTitle, " & _
-                     "ShowGroupingTree FROM Results_Reports WHERE ReportName > '' AND " & _
-                     _reportsWhere & " ORDER BY ReportName"
+                     "ShowGroupingTree FROM Results_Reports WHERE ReportName > '' AND (" & _
+                     _reportsWhere & ") ORDER BY ReportName"
 
         If CommonDB.OpenArraySet(resultsSQL, reportRecords) Then
             If reportRecords.IsEmptySet() = False Then
@@ -855,7 +862,8 @@ Public Class ReportsForm
 
     Private Sub PrintLoadedReport(ByVal reportName As String)
         Dim strSQL As String = ""
-        Dim reportFilterExpression As String = CrystalReportViewer1.SelectionFormula
+        Dim loadedReport As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
+        Dim reportFilterExpression As String = If(loadedReport Is Nothing, "", loadedReport.RecordSelectionFormula)
 
         CrystalReportViewer1.PrintReport()
 
@@ -1091,6 +1099,17 @@ Public Class ReportsForm
         End If
     End Sub
 
+    Private Sub ReportsForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        Dim loadedReport As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
+
+        CrystalReportViewer1.ReportSource = Nothing
+
+        If loadedReport IsNot Nothing Then
+            loadedReport.Close()
+            loadedReport.Dispose()
+        End If
+    End Sub
+
     Private Sub SetColumn(ByVal fieldName As String, ByVal headerText As String, ByVal columnType As BaseGridControl.ColumnType, ByVal width As Integer, Optional ByVal textHAlign As Infragistics.Win.HAlign = Nothing, Optional ByVal hide As Boolean = False)
         Dim ultraGridColumn As UltraGridColumn
 
@@ -1206,7 +1225,14 @@ Public Class ReportsForm
     End Sub
 
     Private Sub UltraToolbarsManager_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles UltraToolbarsManager1.ToolClick
-        If Not BaseGridView.ActiveRow Is Nothing Then
+        If BaseGridView.ActiveRow Is Nothing Then
+            Select Case e.Tool.Key
+                Case "AddFilter"
+                    AddCustomFilter()
+                Case "Exit"
+                    Me.Close()
+            End Select
+        Else
             Dim activeRow As UltraGridRow = BaseGridView.ActiveRow
             Dim reportID As Integer = activeRow.Cells("ReportID").Value
             Dim reportName As String = activeRow.Cells("ReportName").Value.ToString
