@@ -7,13 +7,14 @@ Friend Class ResetContactsForm
     Inherits System.Windows.Forms.Form
     ''' <summary>
     ''' Runs every contact through the recalculation, then every associate. The connection mode is
-    ''' forced on for the whole run and put back only after both passes.
+    ''' forced on for the whole run and put back when the run ends, whether or not it succeeds.
     ''' </summary>
     Public Sub ResetContacts()
 
         Dim l_blnContinuousConnection As Boolean
         l_blnContinuousConnection = Program.CommonDB.ContinuousConnection
         Program.CommonDB.ContinuousConnection = True
+        Try
         Dim l_strSQL As String
         l_strSQL = "SELECT CONTACTID, PREFIX, FIRSTNAME, MIDDLENAME, LASTNAME, SUFFIX, FULLNAME, JOBTITLE, COMPANYNAME, SALUTATION, DISPLAYNAME, SOUNDEXFIRSTNAME, SOUNDEXLASTNAME, SOUNDEXCOMPANYNAME, "
 
@@ -111,7 +112,9 @@ Friend Class ResetContactsForm
 
         ResetAssociates()
 
-        Program.CommonDB.ContinuousConnection = l_blnContinuousConnection
+        Finally
+            Program.CommonDB.ContinuousConnection = l_blnContinuousConnection
+        End Try
         MsgBox("Reset Contacts and Associates has Completed")
     End Sub
 
