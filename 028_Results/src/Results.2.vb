@@ -275,7 +275,7 @@ Public Class SetImage4ListView
             hWndListView = SendMessage(ListView1.Handle, LVM_GETHEADER, 0, 0)
             ' ImageList1 must be supplied on this branch, because its handle becomes the header's
             ' image list.
-            ret = SendMessage(hWndListView, HDM_SETIMAGELIST, 0, ImageList1.Handle.ToInt32())
+            ret = SendMessage(hWndListView, HDM_SETIMAGELIST, IntPtr.Zero, ImageList1.Handle)
 
             Dim A As LVCOLUMN
 
@@ -283,6 +283,7 @@ Public Class SetImage4ListView
             ' the column.
             A.mask = LVCF_FMT Or LVCF_IMAGE
             A.fmt = LVCFMT_IMAGE + ImageAlignment
+            A.fmt += IIf(ListView1.Columns(Column).TextAlign = HorizontalAlignment.Center, LVCFMT_CENTER, IIf(ListView1.Columns(Column).TextAlign = HorizontalAlignment.Right, LVCFMT_RIGHT, LVCFMT_LEFT))
             A.iImage = ImageIndex
             A.cchTextMax = 0
             A.cx = 0
@@ -315,6 +316,14 @@ Public Class SetImage4ListView
     <DllImport("User32.dll", EntryPoint:="SendMessage")> _
     Public Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal Msg As Integer, _
     ByVal wParam As Integer, ByVal lParam As Int32) As IntPtr
+    End Function
+
+    ''' <summary>
+    ''' Passes pointer-sized arguments, such as handles, at their full width.
+    ''' </summary>
+    <DllImport("User32.dll", EntryPoint:="SendMessage")> _
+    Private Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal Msg As Integer, _
+    ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
     End Function
 
     ''' <summary>
