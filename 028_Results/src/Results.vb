@@ -218,12 +218,12 @@ Friend Class ResultsSystem
                 CommonDB.OpenArraySet(strSql, arsSecurity)
 
                 ' Lines are split on CRLF. For "A=1" & vbCrLf & "B=2" & vbCrLf, p2 is 4 and then
-                ' 9, giving "A=1" and "B=2". Text after the last CRLF is not read, and text that
-                ' starts with CRLF yields no lines.
+                ' 9, giving "A=1" and "B=2". Text after the last CRLF is not read, and a blank
+                ' line yields an empty line, which is skipped.
                 configStr = arsSecurity.Fields(1).value
                 P1 = 1
                 p2 = InStr(configStr, vbCrLf)
-                Do While p2 > 1
+                Do While p2 > 0
                     line = Mid(configStr, P1, p2 - P1)
                     ProcessIniLine(line)
                     P1 = p2 + 2
@@ -270,13 +270,12 @@ Friend Class ResultsSystem
 		End If
 		
 		
-		' Splits at the first "=", so a value may itself contain "=". Only the value is trimmed.
-		' "DIR_DATA = x" gives the key "DIR_DATA " with a trailing space, which matches no stored
-		' key.
+		' Splits at the first "=", so a value may itself contain "=". Key and value are both
+		' trimmed, so "DIR_DATA = x" gives the key "DIR_DATA".
 		eqpos = InStr(1, line, "=", CompareMethod.Text)
 		If eqpos > 0 Then
 			
-			key = UCase(Left(line, eqpos - 1))
+			key = UCase(Trim(Left(line, eqpos - 1)))
 			Value = Trim(Mid(line, eqpos + 1))
 			
 			' These two switches act as soon as their line is read, before the known-key check
