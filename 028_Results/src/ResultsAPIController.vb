@@ -281,7 +281,7 @@ Public Class ResultsAPIController
     Public Shared Function LoginAPI(username As String, password As String) As Boolean
         ' Waits at most one second for the background setup.
         _apiInitialized.WaitOne(1000)
-        If Not _apiInitialized.Set() Then
+        If Not _apiInitialized.WaitOne(0) Then
             InformAndDisable()
             Return False
         End If
@@ -331,15 +331,17 @@ Public Class ResultsAPIController
         ' BeginInvoke moves form creation to the main form's UI thread and does not block the
         ' caller.
         Program.MainForm.BeginInvoke(Sub()
-                                         Dim resolutionForm = New FENMEDOROrphanResolutionForm()
-                                         resolutionForm.ShowDialog(Program.MainForm)
+                                         Using resolutionForm = New FENMEDOROrphanResolutionForm()
+                                             resolutionForm.ShowDialog(Program.MainForm)
+                                         End Using
                                      End Sub)
     End Sub
 
     Public Shared Sub IntegrationFailureNotificationClicked(arg As Object)
         Program.MainForm.BeginInvoke(Sub()
-                                         Dim settingsForm = New FENMEDORSettingsForm()
-                                         settingsForm.ShowDialog(Program.MainForm)
+                                         Using settingsForm = New FENMEDORSettingsForm()
+                                             settingsForm.ShowDialog(Program.MainForm)
+                                         End Using
                                      End Sub)
     End Sub
 
@@ -462,7 +464,8 @@ Public Class ResultsFrameworkInterfaceControl
             Return
         End If
 
-        display.ShowDialog()
+        display.ShowDialog(parent)
+        display.Dispose()
     End Sub
 
     Public Shared Function openScreen(ByVal parent As Form, ByVal interfacePath As String, _
@@ -543,7 +546,7 @@ Public Class ResultsFrameworkInterfaceControl
         If Not _screenNames.ContainsKey(name) Then
             Throw New ArgumentException("The supplied screen name (" & name & ") does not exist.")
         Else
-            If name IsNot "projects" AndAlso name IsNot "salesopportunities" Then
+            If name <> "projects" AndAlso name <> "salesopportunities" Then
                 Dim tmpID As Integer
                 ' Numeric record IDs become Integers, so "42" becomes 42, while "P-7" stays a
                 ' string.
