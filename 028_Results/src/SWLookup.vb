@@ -220,7 +220,7 @@ Module SWLookup
             laReferenceData(lintDesc, pDEFCUCASE) = "N"
             laReferenceData(lintDesc, pDEFDEFAULT) = DBNull.Value
             laReferenceData(lintDesc, pDEFORDER) = "N"
-            laReferenceData(lintCode, pDEFBRANCHCOL) = "N"
+            laReferenceData(lintDesc, pDEFBRANCHCOL) = "N"
             lstrSourceTable = "RefUDFCombo"
 
             ' This keeps RefUDFCombo rows to those belonging to this table and column.
