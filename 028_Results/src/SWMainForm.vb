@@ -430,7 +430,7 @@ Partial Friend Class SWMainForm
         End Select
     End Sub
     Private Sub ctlSWRefMain_JustBeforeCancel(ByVal lngTableNumber As Integer, ByRef r_objSW As TorviLin.clsSW, ByVal strActivity As String) Handles ctlSWRefMain.JustBeforeCancel
-        If lngTableNumber = G_con_intTableActivities Then
+        If lngTableNumber = G_con_intTableActivities Or lngTableNumber = G_con_intTableActivityServices Then
             ' Cancelling an activity drops pending recurrence settings and re-enables the button
             ' that BeforeEdit may have disabled.
             m_clsRecurrence = Nothing
