@@ -209,7 +209,7 @@ Partial Module SWResults
                     End If
                 End If
                 If Len(CharacterCheck(v_varValue)) > 0 Then
-                    strSet.Fields("DefaultDescription").Value = ApostropheConvert(v_varValue)
+                    strSet.Fields("DefaultDescription").Value = v_varValue
                 End If
                 dtmDefaultStartDate = strSet.Fields("DefaultStartDate").Value
                 strDefaultStartTime = strSet.Fields("DefaultStartTime").Value
@@ -255,7 +255,7 @@ Partial Module SWResults
             If v_strStartMode = "INSERT_APPT" Then strSet.Fields("DefaultShowInCalendar").Value = "Y"
             If v_strStartMode = "INSERT_TASK" Then strSet.Fields("DefaultShowInTaskPad").Value = "Y"
             If Len(v_varValue) > 0 Then
-                strSet.Fields("DefaultDescription").Value = ApostropheConvert(Left(v_varValue, 254))
+                strSet.Fields("DefaultDescription").Value = Left(v_varValue, 254)
             End If
             ' This runs after the v_varValue step, so v_strDescription wins when both are given.
             ' Both are cut to 254 characters.
@@ -314,7 +314,7 @@ Partial Module SWResults
             End If
             GetDefaultsForActivities(strActivityType, strSet)
             useDefaults = True
-            strSet.Fields("DefaultDescription").Value = ApostropheConvert(Left(v_strEMailSubject, 254))
+            strSet.Fields("DefaultDescription").Value = Left(v_strEMailSubject, 254)
             'FOR DEFAULT START DATE
             If v_dtmStartDate <> #12:00:00 AM# Then
                 strSet.Fields("DefaultStartDate").Value = WinAPIUtilities.DPS_Date(v_dtmStartDate, "SHORT")
@@ -357,7 +357,7 @@ Partial Module SWResults
             If strSet.Fields("DefaultPrivate").Value <> "Y" Then strSet.Fields("DefaultPrivate").Value = "N"
             ' The "{unassigned_owner}" marker stores an empty AssignedTo.
             If Len(Trim(v_strUserID)) > 0 Then strSet.Fields("DefaultAssignedTo").Value = IIf(v_strUserID = "{unassigned_owner}", "", v_strUserID)
-            If Len(Trim(v_strEMailBody)) > 0 Then strSet.Fields("DefaultNotes").Value = ApostropheConvert(v_strEMailBody)
+            If Len(Trim(v_strEMailBody)) > 0 Then strSet.Fields("DefaultNotes").Value = v_strEMailBody
             If v_lngDocumentID > 0 Then strSet.Fields("DocumentID").Value = v_lngDocumentID
             ' The project code is stored as CategoryCode only when no contact category code was
             ' passed.

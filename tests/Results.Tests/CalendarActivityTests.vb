@@ -82,4 +82,18 @@ Public Class CalendarActivityTests
             Desk.Sql("DELETE FROM Results_Activities WHERE Description LIKE '% h28a'") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9281")
         End Try
     End Sub
+
+    ' An appointment typed into the calendar is inserted with its subject as typed, apostrophe and all.
+    <Fact>
+    Public Sub An_appointment_typed_in_the_calendar_keeps_the_apostrophe_of_its_subject()
+        Desk.Start()
+        Desk.Sql("DELETE FROM Results_Activities WHERE Description LIKE '% h63a'")
+        Try
+            AppointmentItem.AddAppointment(0, "ADMIN", Date.Today.AddDays(1).AddHours(9), "Call O'Brien h63a")
+            Dim rows = DatabaseHelper.Read("SELECT Description FROM Results_Activities WHERE Description LIKE '% h63a'")
+            Assert.Equal("Call O'Brien h63a", rows.Single()("Description"))
+        Finally
+            Desk.Sql("DELETE FROM Results_Activities WHERE Description LIKE '% h63a'")
+        End Try
+    End Sub
 End Class
