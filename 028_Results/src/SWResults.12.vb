@@ -107,10 +107,9 @@ Partial Module SWResults
         ' Check if we should use a new limongrid screen?
         If ResultsFrameworkInterfaceControl.frameworkHasInterface(tableNumber) Then
             ResultsFrameworkInterfaceControl.openScreen(parentForm, tableNumber, recordToShowID, isAddMode, Nothing, False)
-            ' Exit Function leaves the Boolean result at its default, so callers get False even
-            ' though a screen was opened. No access check, fields defaults or where condition
-            ' apply on this path.
-            Exit Function
+            ' True is returned because a screen was opened. No access check, fields defaults or
+            ' where condition apply on this path.
+            Return True
         End If
 
         Dim newDefaults As TorviLin.DefFields = New TorviLin.DefFields
@@ -457,7 +456,7 @@ Partial Module SWResults
                         ' The message always refers to the Contact record and the Contacts Tab,
                         ' whatever dataCenter opened the form.
                         MsgBox("The Named Search criteria '" & _
-                               SWUtilities.ApostropheConvert(advancedSearchName) & _
+                               advancedSearchName & _
                                "' that is configured to automatically execute when the Contact record is opened, is no longer valid." & vbCr & _
                                vbCr & "Please use the Tools | Configuration Options module to change the Named Search criteria from the Contacts Tab.", vbOKOnly, "Invalid Named Search Criteria")
                     Else
