@@ -142,7 +142,7 @@ Partial Module SWResults
         .DBType = Program.Sys.DB_Type
         .TableNumber = tableNumber
         .LoadRecordRestriction = True
-        .LevelToShow = (ValvoTo.CommonQuery.LevelType.Medium)
+        .LevelToShow = levelToShow
         .SearchOnly = searchOnly
         .SearchOnlyAndHideApplyFilter = True
         ' An empty tableName leaves SQLFrom unset, so the query builder relies on TableNumber
