@@ -195,7 +195,7 @@ Partial Module SWResults
         If v_lngTableNumber = -977 Then Program.SkipRestrictedToAssigned = False
 4000:
         'PMCS 4435
-        If ((IsNumeric(varSelect)) And (varSelect <> -1)) Or (v_lngTableNumber = -987) Or v_lngTableNumber = -977 Then
+        If ((IsNumeric(varSelect)) AndAlso (varSelect <> -1)) Or (Not IsNumeric(varSelect) AndAlso Not IsNothing(varSelect)) Or (v_lngTableNumber = -987) Or v_lngTableNumber = -977 Then
 
 4100:
             'Timeslips Fault 6372
