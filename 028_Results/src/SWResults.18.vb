@@ -161,7 +161,7 @@ Partial Module SWResults
 		SWCheckForLookup = Sys.LIC_GenericLookup
 
 	End Function
-	Public Sub SWFillingOfGrid(ByVal v_lngTableNumber As Integer, ByVal v_strGridName As String, ByVal v_strFieldName As String, ByVal r_objItem As Object, ByVal r_varValue As Object) 'adding of row to grid
+	Public Sub SWFillingOfGrid(ByVal v_lngTableNumber As Integer, ByVal v_strGridName As String, ByVal v_strFieldName As String, ByVal r_objItem As Object, ByRef r_varValue As Object) 'adding of row to grid
 
 		Select Case v_lngTableNumber
 			Case Program.G_con_intTableContacts, 130, 127, G_con_intTableContactAssociates
