@@ -100,7 +100,7 @@ Partial Module SWResults
 
             Case 137
                 If v_strActivity = "ADD" OrElse v_strActivity = "COPY" Then
-                    If Len(Trim(CStr(r_objSW.Fields("RELATIONTYPEREVERSE").Value))) > 0 Then
+                    If Not IsDBNull(r_objSW.Fields("RELATIONTYPEREVERSE").Value) AndAlso Len(Trim(CStr(r_objSW.Fields("RELATIONTYPEREVERSE").Value))) > 0 Then
                         ' Creates the mirror of the saved relation by swapping the two sides: the
                         ' saved RelationWith and RelationWithAssociate become ContactID and
                         ' AssociateID, and the reverse. This happens only on ADD or COPY with a
