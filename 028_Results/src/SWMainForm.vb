@@ -449,8 +449,6 @@ Partial Friend Class SWMainForm
     End Sub
     Private Sub ctlSWRefMain_JustBeforeLock(ByVal lngTableNumber As Integer, ByRef r_objSW As TorviLin.clsSW, ByVal strActivity As String, ByRef r_blnLock As Boolean) Handles ctlSWRefMain.JustBeforeLock
         Call SWResults.SWJustBeforeLock(lngTableNumber, r_objSW, strActivity, r_blnLock)
-        ' The lock is always requested, whatever SWJustBeforeLock set.
-        r_blnLock = True
     End Sub
 
     Private Sub ctlSWRefMain_JustBeforeMerge(ByVal lngTableNumber As Integer, ByVal strFieldKey As String, ByVal strKey As String, ByVal OriginalValue As Object, ByVal NewValue As Object, ByRef OK2Merge As Boolean) Handles ctlSWRefMain.JustBeforeMerge

@@ -124,7 +124,6 @@ Partial Module SWResults
             Case G_con_intTableOrders
                 r_blnLock = Not QBIGlobals.IsTransacInClosedPeriod(r_objSW.Fields("InvoiceDate").Value, False,
                                                                    QBIGlobals.PeriodLockLevel_Enum.Invoices_AR)
-                r_blnLock = True
 
                 ' With isAVI and LimitToAssigned both set, the record opens view-only and
                 ' r_blnLock ends False.
@@ -155,6 +154,8 @@ Partial Module SWResults
                         End If
                     End If
                 End If
+
+                r_blnLock = Not blnClosedPeriod
 
                 ' This is where we issue a warning. This is done not based on the current closed state,
                 ' but instead on whether or not it was "canned" from a prior import. Tricky.
