@@ -974,6 +974,7 @@ Partial Module SWResults
 
 
                 r_objSW.Fields("CMD_CONVERTORDER2INVOICE").Enabled = (Security.ValidUser("&Invoices Management", l_booAccess) And IsModuleInstalled("PRO"))
+                r_objSW.Fields("CMD_CONVERTORDER2INVOICE").Changed = True
                 If Sys.Configuration.Country = "UK" Then
                     r_objSW.Fields("TaxableAmount").Visible = False
                     r_objSW.Fields("TaxableAmount").Changed = True
