@@ -61,7 +61,7 @@ Partial Module SWResults
         End If
 
         If v_strColumnName = "DURATIONHOURS" Then
-          r_objSW.Fields("DurationHours").Value = VB.IIf(r_objSW.Fields("DurationHours").Value < 0, 24, VB.IIf(r_objSW.Fields("DurationHours").Value > 24, 0, r_objSW.Fields("DurationHours").Value))
+          r_objSW.Fields("DurationHours").Value = VB.IIf(r_objSW.Fields("DurationHours").Value < 0, 0, VB.IIf(r_objSW.Fields("DurationHours").Value > 24, 0, r_objSW.Fields("DurationHours").Value))
           r_objSW.Fields("DurationHours").Changed = True
 
           ' A value of 24 carries over into one more day. Example: 23 hours spun up gives 24,
