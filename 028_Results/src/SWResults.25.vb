@@ -46,7 +46,7 @@ Partial Module SWResults
                 End If
 
                 If v_blnCheckAll OrElse v_strColumnName = "RELATIONWITHASSOCIATE" Then
-                    r_blnValid = IsThisIDValid(r_objSW.Fields("RelationWithAssociate").Value, "Associate ID", "AssociateID", "Results_ContactAssociates")
+                    r_blnValid = IsThisIDValid(r_objSW.Fields("RelationWithAssociate").Value, "Associate ID", "AssociateID", "Results_ContactAssociates") AndAlso (r_blnValid OrElse Not v_blnCheckAll)
                 End If
 
                 ' 11584 - Expiration date can't be less than effective date, for Contact's Relations screen.
@@ -270,7 +270,7 @@ Partial Module SWResults
         SWValidInput = r_blnValid
 
         'This is suppose to be called just before saving
-        If v_blnCheckAll And v_strColumnName = "" And (v_strActivity.ToUpper = "ADD" Or v_strActivity.ToUpper = "EDIT") Then
+        If r_blnValid And v_blnCheckAll And v_strColumnName = "" And (v_strActivity.ToUpper = "ADD" Or v_strActivity.ToUpper = "EDIT") Then
             SWJustBeforeSave(v_lngTableNumber, r_objSW, v_strActivity)
         End If
     End Function
