@@ -47,37 +47,37 @@ Partial Module SWResults
             ' The appended space makes an empty value pass this test as well, so empty fields are
             ' rewritten and flagged too, not only those with leading spaces.
             If VB.Left(.Fields.Item("firstname").Value & " ", 1) = " " Or IsDBNull(.Fields.Item("firstname").Value) Then
-                .Fields.Item("firstname").Value = LTrim(.Fields.Item("firstname").Value)
+                .Fields.Item("firstname").Value = LTrim(.Fields.Item("firstname").Value & "")
                 If v_blnFromSW = True Then
                     .Fields.Item("firstname").Changed = True
                 End If
             End If
             If VB.Left(.Fields.Item("lastname").Value & " ", 1) = " " Or IsDBNull(.Fields.Item("lastname").Value) Then
-                .Fields.Item("lastname").Value = LTrim(.Fields.Item("lastname").Value)
+                .Fields.Item("lastname").Value = LTrim(.Fields.Item("lastname").Value & "")
                 If v_blnFromSW = True Then
                     .Fields.Item("lastname").Changed = True
                 End If
             End If
             If VB.Left(.Fields.Item("companyname").Value & " ", 1) = " " Or IsDBNull(.Fields.Item("companyname").Value) Then
-                .Fields.Item("companyname").Value = LTrim(.Fields.Item("companyname").Value)
+                .Fields.Item("companyname").Value = LTrim(.Fields.Item("companyname").Value & "")
                 If v_blnFromSW = True Then
                     .Fields.Item("companyname").Changed = True
                 End If
             End If
             If VB.Left(.Fields.Item("FullName").Value & " ", 1) = " " Or IsDBNull(.Fields.Item("FullName").Value) Then
-                .Fields.Item("FullName").Value = LTrim(.Fields.Item("FullName").Value)
+                .Fields.Item("FullName").Value = LTrim(.Fields.Item("FullName").Value & "")
                 If v_blnFromSW = True Then
                     .Fields.Item("FullName").Changed = True
                 End If
             End If
             If VB.Left(.Fields.Item("DisplayName").Value & " ", 1) = " " Or IsDBNull(.Fields.Item("DisplayName").Value) Then
-                .Fields.Item("DisplayName").Value = LTrim(.Fields.Item("DisplayName").Value)
+                .Fields.Item("DisplayName").Value = LTrim(.Fields.Item("DisplayName").Value & "")
                 If v_blnFromSW = True Then
                     .Fields.Item("DisplayName").Changed = True
                 End If
             End If
             If VB.Left(.Fields.Item("Salutation").Value & " ", 1) = " " Or IsDBNull(.Fields.Item("Salutation").Value) Then
-                .Fields.Item("Salutation").Value = LTrim(.Fields.Item("Salutation").Value)
+                .Fields.Item("Salutation").Value = LTrim(.Fields.Item("Salutation").Value & "")
                 If v_blnFromSW = True Then
                     .Fields.Item("Salutation").Changed = True
                 End If
@@ -92,11 +92,11 @@ Partial Module SWResults
             ElseIf Len(Trim(.Fields.Item("firstname").Value)) = 0 And Len(Trim(.Fields.Item("lastname").Value)) = 0 Then
                 ' Locals are seeded from the current fields, so any part ParseName leaves
                 ' untouched is written back unchanged.
-                lV_strPrefix = .Fields.Item("Prefix").Value
+                lV_strPrefix = .Fields.Item("Prefix").Value & ""
                 lV_strFirstName = .Fields.Item("firstname").Value
-                lV_strMiddleName = .Fields.Item("MiddleName").Value
+                lV_strMiddleName = .Fields.Item("MiddleName").Value & ""
                 lV_strLastName = .Fields.Item("lastname").Value
-                lV_strSuffix = .Fields.Item("Suffix").Value
+                lV_strSuffix = .Fields.Item("Suffix").Value & ""
                 lV_strSalutation = .Fields.Item("Salutation").Value
                 ParseName(.Fields.Item("FullName").Value, lV_strPrefix, lV_strFirstName, lV_strMiddleName, lV_strLastName, lV_strSuffix, lV_strSalutation, "", "")
                 .Fields.Item("Prefix").Value = lV_strPrefix
