@@ -20,7 +20,7 @@ Partial Module SWResults
             ' Appending a space makes an empty value start with a space too, so empty values also
             ' enter this branch.
             If Left$(CStr(rsArrset.Fields("firstname").Value & " "), 1) = " " Or IsDBNull(rsArrset.Fields("firstname").Value) Then
-                rsArrset.Fields("firstname").Value = LTrim$(CStr(rsArrset.Fields("firstname").Value))
+                rsArrset.Fields("firstname").Value = LTrim$(CStr(rsArrset.Fields("firstname").Value & ""))
                 If v_blnFromSW Then
                     ' Fields are flagged as changed only when called with v_blnFromSW.
                     rsArrset.Fields("firstname").Changed = True
@@ -28,27 +28,27 @@ Partial Module SWResults
             End If
 
             If Left$(CStr(rsArrset.Fields("lastname").Value & " "), 1) = " " Or IsDBNull(rsArrset.Fields("lastname").Value) Then
-                rsArrset.Fields("lastname").Value = LTrim$(CStr(rsArrset.Fields("lastname").Value))
+                rsArrset.Fields("lastname").Value = LTrim$(CStr(rsArrset.Fields("lastname").Value & ""))
                 If v_blnFromSW Then rsArrset.Fields("lastname").Changed = True
             End If
 
             If Left$(CStr(rsArrset.Fields("companyname").Value & " "), 1) = " " Or IsDBNull(rsArrset.Fields("companyname").Value) Then
-                rsArrset.Fields("companyname").Value = LTrim$(CStr(rsArrset.Fields("companyname").Value))
+                rsArrset.Fields("companyname").Value = LTrim$(CStr(rsArrset.Fields("companyname").Value & ""))
                 If v_blnFromSW Then rsArrset.Fields("companyname").Changed = True
             End If
 
             If Left$(CStr(rsArrset.Fields("FullName").Value & " "), 1) = " " Or IsDBNull(rsArrset.Fields("FullName").Value) Then
-                rsArrset.Fields("FullName").Value = LTrim$(CStr(rsArrset.Fields("FullName").Value))
+                rsArrset.Fields("FullName").Value = LTrim$(CStr(rsArrset.Fields("FullName").Value & ""))
                 If v_blnFromSW Then rsArrset.Fields("FullName").Changed = True
             End If
 
             If Left$(CStr(rsArrset.Fields("DisplayName").Value & " "), 1) = " " Or IsDBNull(rsArrset.Fields("DisplayName").Value) Then
-                rsArrset.Fields("DisplayName").Value = LTrim$(CStr(rsArrset.Fields("DisplayName").Value))
+                rsArrset.Fields("DisplayName").Value = LTrim$(CStr(rsArrset.Fields("DisplayName").Value & ""))
                 If v_blnFromSW Then rsArrset.Fields("DisplayName").Changed = True
             End If
 
             If Left$(CStr(rsArrset.Fields("Salutation").Value & " "), 1) = " " Or IsDBNull(rsArrset.Fields("Salutation").Value) Then
-                rsArrset.Fields("Salutation").Value = LTrim$(CStr(rsArrset.Fields("Salutation").Value))
+                rsArrset.Fields("Salutation").Value = LTrim$(CStr(rsArrset.Fields("Salutation").Value & ""))
                 If v_blnFromSW Then rsArrset.Fields("Salutation").Changed = True
             End If
 
@@ -70,11 +70,11 @@ Partial Module SWResults
                 Dim p_strSuffix As String
                 Dim p_strSalutation As String
 
-                p_strPrefix = rsArrset.Fields("Prefix").Value
+                p_strPrefix = rsArrset.Fields("Prefix").Value & ""
                 p_strFirst = rsArrset.Fields("firstname").Value
-                p_strMiddle = rsArrset.Fields("MiddleName").Value
+                p_strMiddle = rsArrset.Fields("MiddleName").Value & ""
                 p_strLast = rsArrset.Fields("lastname").Value
-                p_strSuffix = rsArrset.Fields("Suffix").Value
+                p_strSuffix = rsArrset.Fields("Suffix").Value & ""
                 p_strSalutation = rsArrset.Fields("Salutation").Value
 
                 'give the person a ParseName if there is a FullName
