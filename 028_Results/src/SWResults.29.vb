@@ -151,6 +151,7 @@ Partial Module SWResults
                 Dim openScreenResponse As FrameworkDisplay = ResultsFrameworkInterfaceControl.openScreen(mainForm, screenName & ".html", topLevelEntityId, topLevelEntityId Is Nothing, activeEntityId, True)
 
                 v_varSysRowID = openScreenResponse.primaryKey
+                v_blnExitSub = (Len(Trim(v_varSysRowID)) = 0)
             End If
 
         Else
@@ -556,10 +557,10 @@ Partial Module SWResults
 
 PROC_ERR:
         ' Err.Erl gives the last numbered label reached, so the message shows roughly where the
-        ' failure happened. Resume Next then carries on with the statement after the failing one,
-        ' which can run the rest of the procedure.
+        ' failure happened. The procedure then leaves without writing anything back to the
+        ' parent record.
         MsgBox("a1 Error In AddEditLR: " & Err.Description & vbNewLine & "Keyword: [" & v_strKeyword & "]" & vbNewLine & Err.Erl)
-        Resume Next
+        Exit Sub
 
     End Sub
 
