@@ -79,7 +79,7 @@ Partial Module SWResults
 		If v_lngContactID = 0 And v_lngAssociateID > 0 Then
 			v_strSQL = "SELECT ContactID, DisplayName, Addressline1, Addressline2, City, State, Zipcode, Country, Remarks FROM Results_ContactAssociates WHERE AssociateID = " & v_lngAssociateID
 			'NON-NLS
-			If Program.CommonDB.OpenArraySet(v_strSQL, rsTemp) Then
+			If Program.CommonDB.OpenArraySet(v_strSQL, rsTemp) AndAlso Not rsTemp.IsEmptySet Then
 				v_lngContactID = NullZ(rsTemp.Fields("ContactID").Value)
 				r_objSW.Fields("ContactID").Value = v_lngContactID
 				r_objSW.Fields("ContactID").Changed = True
