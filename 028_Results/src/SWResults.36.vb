@@ -78,8 +78,8 @@ Partial Module SWResults
         End If
         v_strOriginalFileName = .FileName
         .RestoreDirectory = True
-        .ShowDialog()
-        ' The dialog result is not checked, so only a path containing a backslash is written back;
+        If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        ' Only a path containing a backslash is written back;
         ' an empty or bare name ends here.
         If InStr(1, .FileName, "\", CompareMethod.Text) = 0 Then Exit Sub
         If v_strCurrLocationType = "D" Then
@@ -196,7 +196,7 @@ Partial Module SWResults
 
           ' Only the last three characters are compared, so "TML" matches ".html" files.
           Select Case UCase(Right(v_strFilePlusPath, 3))
-            Case "TXM", "r_D", "r_T"
+            Case "TXM", "R_D", "R_T"
               v_blnUseWordProcessor = True
             Case "DOC", "RTF", "HTM", "TML", "TXT", "BAT", "LOG"
               ' These types go to the internal editor only when the options pack is licensed and
