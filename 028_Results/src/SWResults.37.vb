@@ -103,9 +103,9 @@ Partial Module SWResults
 
         r_arrGridData = Nothing
 
-        ' There is no DISTINCT here, and CategoryCode is selected, so a document linked to several
-        ' activities in the project appears once per activity.
-        strSQL = "SELECT Results_Documents.DocumentID, Results_Documents.DocumentType, Results_Documents.Description, Results_Documents.Owner, Results_Activities.CategoryCode" _
+        ' DISTINCT is needed because the join yields one row per activity. A document linked to several
+        ' activities in the project would otherwise appear once per activity.
+        strSQL = "SELECT DISTINCT Results_Documents.DocumentID, Results_Documents.DocumentType, Results_Documents.Description, Results_Documents.Owner, Results_Activities.CategoryCode" _
                 & " FROM Results_Documents" _
                 & " INNER JOIN Results_Activities ON Results_Documents.DocumentID = Results_Activities.DocumentID" _
                 & " WHERE Results_Activities.CategoryCode = " & WinAPIUtilities.SQLString(r_objSW.Fields("Code").Value) & " ORDER BY Results_Documents.Description"
@@ -278,7 +278,7 @@ Partial Module SWResults
         End If
     End Function
 
-    Public Function GetProjectNameFromCode(v_strCode As String, ByVal r_strProjAssocName As Object, Optional ByRef r_arsProj As Arrayset = Nothing, Optional ByRef o_strOtherFields As String = "") As String
+    Public Function GetProjectNameFromCode(v_strCode As String, ByRef r_strProjAssocName As Object, Optional ByRef r_arsProj As Arrayset = Nothing, Optional ByRef o_strOtherFields As String = "") As String
         Dim arsProj As CommonDBLayer.Arrayset = Nothing
         Dim strSql As String
         Dim blnOk As Boolean
