@@ -408,6 +408,7 @@ Partial Module SWResults
         End With
 
 Processing_Error:
+        InvoiceLoadHeaderFooter = False
         Call FileClose(i)
     End Function
 
