@@ -158,6 +158,8 @@ Partial Module SWResults
 
         End If
         rsFrmID.CloseArraySet()
+        rpt.Close()
+        rpt.Dispose()
 
     End Sub
 
@@ -363,9 +365,10 @@ Partial Module SWResults
 
                 End If
             Catch ex As Exception
-                ' Activator.CreateInstance wraps constructor failures, so the inner exception is
-                ' the one passed on.
-                Throw ex.InnerException
+                ' Activator.CreateInstance wraps constructor failures, so the inner exception, when
+                ' present, is the one passed on.
+                If ex.InnerException IsNot Nothing Then Throw ex.InnerException
+                Throw
             End Try
 
         Finally
