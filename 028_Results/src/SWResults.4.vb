@@ -50,8 +50,7 @@ Partial Module SWResults
         l_strClassCode = ""
         l_strTrackQtyOnHand = ""
 
-        ' Any error shows a message and resumes at the next statement, so later steps still run
-        ' with whatever values were set before the failure.
+        ' Any error shows a message and leaves the sub without adding the line.
         On Error GoTo Service_Err1
 
         l_strSQL = "SELECT ContactID, CategoryCode, DiscountRate, TaxRate, SalesRep, ClassCode" &
@@ -159,7 +158,7 @@ Partial Module SWResults
         End If
         If CommonDB.OpenArraySet(l_strSQL, rstSeq) = True Then
             If rstSeq.IsEmptySet Then
-            Else
+            ElseIf Not IsDBNull(rstSeq.Fields("MaxOfPrintSequence").Value) Then
                 l_snpMaxSequence = rstSeq.Fields("MaxOfPrintSequence").Value
             End If
         End If
@@ -257,7 +256,7 @@ Partial Module SWResults
 
 Service_Err1:
         MsgBox("Please report error: " & Err.Description)
-        Resume Next
+        Exit Sub
 
     End Sub
 
