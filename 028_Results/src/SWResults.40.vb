@@ -128,6 +128,18 @@ Partial Module SWResults
         End If
 
     End Sub
+    Private Function NextMailKey() As Integer
+
+        Dim j As Integer
+        Dim lngKey As Integer = 0
+
+        ' The last row is the one just added, so it is skipped.
+        For j = 0 To UBound(G_arrMailData) - 1
+            If G_arrMailData(j, 0) >= lngKey Then lngKey = G_arrMailData(j, 0) + 1
+        Next j
+        Return lngKey
+
+    End Function
     Private Sub MailForward(ByRef r_objSW As clsSW)
 
         Dim i As Integer
@@ -155,11 +167,11 @@ Partial Module SWResults
 
         If blnOK Then
 
-            ' Appends a six-column row. Column 0 gets the new row's own index, and MailDelete
-            ' matches on that key. If rows 0–4 exist, the new row is 5 and its key is 5.
+            ' Appends a six-column row. Column 0 gets a key one above the highest existing key, and
+            ' MailDelete matches on that key.
             G_arrMailData = AddRow(G_arrMailData, 6)
             i = UBound(G_arrMailData)
-            G_arrMailData(i, 0) = i
+            G_arrMailData(i, 0) = NextMailKey()
             G_arrMailData(i, 1) = IIf(MapiMess.AttachmentCount > 0, "A", "")
             ' A blank display name falls back to the raw address. The same rule applies to the
             ' recipient.
@@ -202,7 +214,7 @@ Partial Module SWResults
 
             G_arrMailData = AddRow(G_arrMailData, 6)
             i = UBound(G_arrMailData)
-            G_arrMailData(i, 0) = i
+            G_arrMailData(i, 0) = NextMailKey()
             G_arrMailData(i, 1) = IIf(MapiMess.AttachmentCount > 0, "A", "")
             G_arrMailData(i, 2) = IIf(Len(Trim(MapiMess.MsgOrigDisplayName)) = 0, MapiMess.MsgOrigAddress, MapiMess.MsgOrigDisplayName)
             G_arrMailData(i, 5) = IIf(Len(Trim(MapiMess.RecipDisplayName)) = 0, MapiMess.RecipAddress, MapiMess.RecipDisplayName)
@@ -243,7 +255,7 @@ Partial Module SWResults
 
             G_arrMailData = AddRow(G_arrMailData, 6)
             i = UBound(G_arrMailData)
-            G_arrMailData(i, 0) = i
+            G_arrMailData(i, 0) = NextMailKey()
             G_arrMailData(i, 1) = IIf(MapiMess.AttachmentCount > 0, "A", "")
             G_arrMailData(i, 2) = IIf(Len(Trim(MapiMess.MsgOrigDisplayName)) = 0, MapiMess.MsgOrigAddress, MapiMess.MsgOrigDisplayName)
             G_arrMailData(i, 5) = IIf(Len(Trim(MapiMess.RecipDisplayName)) = 0, MapiMess.RecipAddress, MapiMess.RecipDisplayName)
