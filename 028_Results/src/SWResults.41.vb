@@ -109,9 +109,9 @@ Partial Module SWResults
 		
 		' Any setting other than "GOOGLE" uses the second map URL.
 		If Program.Sys.Configuration.DefaultMAPLookup = "GOOGLE" Then
-			l_strAddress = "http://maps.google.com/maps?f=q&hl=en&q=" & l_strAddressLine1 & "+" & l_strCity & ",+" & l_strState & "+" & l_strZipCode
+			l_strAddress = "http://maps.google.com/maps?f=q&hl=en&q=" & System.Net.WebUtility.UrlEncode(Replace(l_strAddressLine1, "+", " ")) & "+" & System.Net.WebUtility.UrlEncode(l_strCity) & ",+" & System.Net.WebUtility.UrlEncode(l_strState) & "+" & System.Net.WebUtility.UrlEncode(l_strZipCode)
 		Else
-			l_strAddress = "http://www.mapquest.com/maps/map.adp?country=US&countryid=250" & "&address=" & l_strAddressLine1 & "&city=" & l_strCity & "&state=" & l_strState & "&zipcode=" & l_strZipCode & "&submit=Get+Map"
+			l_strAddress = "http://www.mapquest.com/maps/map.adp?country=US&countryid=250" & "&address=" & System.Net.WebUtility.UrlEncode(Replace(l_strAddressLine1, "+", " ")) & "&city=" & System.Net.WebUtility.UrlEncode(l_strCity) & "&state=" & System.Net.WebUtility.UrlEncode(l_strState) & "&zipcode=" & System.Net.WebUtility.UrlEncode(l_strZipCode) & "&submit=Get+Map"
 		End If
 		WinAPIUtilities.ShowWebSite(l_strAddress)
 	End Sub
@@ -157,6 +157,7 @@ Partial Module SWResults
 		' get file loading to go for where template is
 		l_intFF = FreeFile()
 		FileOpen(l_intFF, v_strTemplateFile, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+		Try
 		' The first line is used as the subject even without a prefix. "Subject:  Your invoice"
 		' gives "Your invoice".
 		If r_strSubject = "SUBJ" Then 'get out subject...if it is there
@@ -182,10 +183,10 @@ Partial Module SWResults
 				For i = 1 To Len(l_strData)
 					l_strDebug = l_strDebug & Asc(Mid(l_strData, i, 1)) & " "
 				Next i
-				' Every copy of this placeholder on the line is replaced at once, then the scan
-				' starts again from the beginning of the line.
-				l_strTemp = Replace(l_strTemp, "{" & l_strField & "}", l_strData)
-				l_intPosStart = InStr(l_strTemp, "{")
+				' This placeholder is replaced, then the scan continues after the inserted
+				' data.
+				l_strTemp = Left(l_strTemp, l_intPosStart - 1) & l_strData & Mid(l_strTemp, l_intPosEnd + 1)
+				l_intPosStart = InStr(l_intPosStart + Len(l_strData), l_strTemp, "{")
 			Loop 
 			If Right(l_strTemp, 1) = "_" Then
 				MergeFileWithArraySet = MergeFileWithArraySet & Left(l_strTemp, Len(l_strTemp) - 1)
@@ -193,7 +194,9 @@ Partial Module SWResults
 				MergeFileWithArraySet = MergeFileWithArraySet & l_strTemp & vbCrLf
 			End If
 		Loop 
-		FileClose(l_intFF)
+		Finally
+			FileClose(l_intFF)
+		End Try
 	End Function
 	
 	Private Sub OpenAttachment(ByVal v_lngDocumentID As Integer)

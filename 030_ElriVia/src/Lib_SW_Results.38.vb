@@ -44,10 +44,10 @@ Partial Module Lib_SW_Results
         
         If sys.objCommonDB.OpenArraySet(l_strSQL, l_arsAT) = True Then
             If l_arsAT.IsEmptySet() = False Then
-                lp_strAddressLine1 = Replace(CType(l_arsAT.DefField("AddressLine1").Value(0), String), " ", "+")
-                lp_strCity = CType(l_arsAT.DefField("City").Value(0), String)
-                lp_strState = CType(l_arsAT.DefField("State").Value(0), String)
-                lp_strZipCode = CType(l_arsAT.DefField("zipCode").Value(0), String)
+                lp_strAddressLine1 = System.Web.HttpUtility.UrlEncode(CType(l_arsAT.DefField("AddressLine1").Value(0), String))
+                lp_strCity = System.Web.HttpUtility.UrlEncode(CType(l_arsAT.DefField("City").Value(0), String))
+                lp_strState = System.Web.HttpUtility.UrlEncode(CType(l_arsAT.DefField("State").Value(0), String))
+                lp_strZipCode = System.Web.HttpUtility.UrlEncode(CType(l_arsAT.DefField("zipCode").Value(0), String))
                 If sys.GetValue("CFG_DefaultMAPLookup") = "GOOGLE" Then
                     l_strError = "http://www.mapquest.com/maps/map.adp?country=US&countryid=250&address=" & lp_strAddressLine1 & "&city=" & lp_strCity & "&state=" & lp_strState & "&zipcode=" & lp_strZipCode & "&submit=Get+Map"
                 Else

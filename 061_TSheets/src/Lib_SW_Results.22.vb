@@ -68,12 +68,12 @@ Partial Public Module Lib_SW_Results
                             g_strAction = "javascript:alert('Please Enter a Website address, before using this button.')"
                         End If
                     Case "CMD_MAP_ADDR" 'GOOGLE MAPS
-                        g_strAction = "http://maps.google.com/maps?saddr=" & _
+                        g_strAction = "http://maps.google.com/maps?saddr=" & HttpUtility.UrlEncode( _
                             R_objSW.DefField("AddressLine1").Value.ToString & " " & _
                             R_objSW.DefField("AddressLine2").Value.ToString & "," & _
                             R_objSW.DefField("city").Value.ToString & "," & _
                             R_objSW.DefField("State").Value.ToString & " " & _
-                            HttpUtility.UrlEncode(R_objSW.DefField("zipCode").Value)
+                            R_objSW.DefField("zipCode").Value.ToString)
                         g_strAction = "javascript:window.open('" & HttpUtility.JavaScriptStringEncode(Replace(g_strAction, " ", "%20")) & "');"
                     Case "CMDCONTACT"
                         If R_objSW.DefField("ContactID").Value > 0 Then

@@ -115,12 +115,12 @@ Partial Public Module Lib_SW_Results
                 End If
 
             Case "CMD_MAP_ADDR"
-                g_strAction = "http://maps.google.com/maps?saddr=" & _
+                g_strAction = "http://maps.google.com/maps?saddr=" & HttpUtility.UrlEncode( _
                 R_objSW.DefField("AddressLine1").Value.ToString & " " & _
                 R_objSW.DefField("AddressLine2").Value.ToString & "," & _
                 R_objSW.DefField("city").Value.ToString & "," & _
                 R_objSW.DefField("State").Value.ToString & " " + _
-                HttpUtility.UrlEncode(R_objSW.DefField("zipCode").Value)
+                R_objSW.DefField("zipCode").Value.ToString)
                 g_strAction = "javascript:window.open('" & HttpUtility.JavaScriptStringEncode(Replace(g_strAction, Chr(32), "%20")) & "');"
             Case "CMDPRINT"
                 g_strAction = "javascript:window.print()"

@@ -69,7 +69,7 @@ Partial Public Module Lib_SW_Results
                     state = rsAddress.DefField("State").Value(-1)
                     zipCode = rsAddress.DefField("zipCode").Value(-1)
 
-                    MapAddress = "javascript:window.open('http://maps.google.com/maps?saddr=" & rsAddress.DefField("AddressLine1").Value(-1).ToString & " " & rsAddress.DefField("AddressLine2").Value(-1).ToString & "," & city & "," & state & " " & zipCode & "');"
+                    MapAddress = "javascript:window.open('http://maps.google.com/maps?saddr=" & HttpUtility.UrlEncode(rsAddress.DefField("AddressLine1").Value(-1).ToString & " " & rsAddress.DefField("AddressLine2").Value(-1).ToString & "," & city & "," & state & " " & zipCode) & "');"
                 End If
             Else
                 MapAddress = "javascript:alert('Linked address not found for " & IIf(V_strKeyword = "FROM_ACTIVITY_CONTACT", "contact", "associate") & ".')"
