@@ -29,6 +29,7 @@ Partial Module SWResults
         l_frmQBI.cmdRecalcGo_Click(Nothing, Nothing)
         l_frmQBI.cmdUpdateInv_Click(Nothing, Nothing)
         l_frmQBI.cmdUpdateContact_Click(Nothing, Nothing)
+        l_frmQBI.Dispose()
         l_frmQBI = Nothing
 
     End Sub
