@@ -78,13 +78,13 @@ Partial Module SWResults
 			l_blnValidUser = Program.Security.ValidUser("&Invoices Management", False)
 
 			r_objSW.Fields("SUBCONTRACTAMOUNT").Enabled = l_blnValidUser
-			' The amount is masked for every user. Only invoice managers also get the field
-			' enabled.
-			r_objSW.Fields("SUBCONTRACTAMOUNT").PasswordChar = "*"
+			' The amount is masked for users without invoice management rights. Invoice managers
+			' get the field enabled and unmasked.
+			r_objSW.Fields("SUBCONTRACTAMOUNT").PasswordChar = IIf(l_blnValidUser, "", "*")
 			r_objSW.Fields("SUBCONTRACTAMOUNT").Changed = True
 
 			r_objSW.Fields("CLIENTAMOUNT").Enabled = l_blnValidUser
-			r_objSW.Fields("CLIENTAMOUNT").PasswordChar = "*"
+			r_objSW.Fields("CLIENTAMOUNT").PasswordChar = IIf(l_blnValidUser, "", "*")
 			r_objSW.Fields("CLIENTAMOUNT").Changed = True
 
 		End If
