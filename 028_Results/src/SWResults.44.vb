@@ -148,9 +148,11 @@ Partial Module SWResults
 
                 ' Tax rate, discount and contact stay editable only while the order has no detail
                 ' lines; COUNT(*) always returns one row, so a zero count means no lines.
-                r_objSW.Fields("TaxRate").Enabled = (setOrdersDetail.Fields("CountOfRecords").Value = 0)
-                r_objSW.Fields("discountrate").Enabled = (setOrdersDetail.Fields("CountOfRecords").Value = 0)
-                r_objSW.Fields("ContactID").Enabled = (setOrdersDetail.Fields("CountOfRecords").Value = 0)
+                If Not setOrdersDetail.IsEmptySet Then
+                    r_objSW.Fields("TaxRate").Enabled = (setOrdersDetail.Fields("CountOfRecords").Value = 0)
+                    r_objSW.Fields("discountrate").Enabled = (setOrdersDetail.Fields("CountOfRecords").Value = 0)
+                    r_objSW.Fields("ContactID").Enabled = (setOrdersDetail.Fields("CountOfRecords").Value = 0)
+                End If
                 r_objSW.Fields("ContactID").Changed = True
                 r_objSW.Fields("CMD_FIND_CONTACT").Enabled = r_objSW.Fields("ContactID").Enabled
                 r_objSW.Fields("CMD_FIND_CONTACT").Changed = True
