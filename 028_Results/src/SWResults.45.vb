@@ -26,9 +26,9 @@ Partial Module SWResults
         Dim rstPayment As Arrayset = Nothing
 
         'Make the Tracking Qty back to N if in Add mode
-        If v_strActivity = "ADD" OrElse v_strActivity = "COPY" Then
-            ' This runs on every ADD or COPY call, so TrackQty stays N unless the product lookup
-            ' below sets it.
+        If (v_strActivity = "ADD" OrElse v_strActivity = "COPY") AndAlso (v_blnCheckAll OrElse v_strColumnName = "PRODUCTCODE") Then
+            ' This runs on an ADD or COPY full refresh or product change, so TrackQty stays N unless
+            ' the product lookup below sets it.
             r_objSW.Fields("Str_TrackQty").Value = "N"
             r_objSW.Fields("Str_TrackQty").Changed = True
         End If
