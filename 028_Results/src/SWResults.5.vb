@@ -102,7 +102,7 @@ Partial Module SWResults
                             ' assignedto, so callers that read r_dfltArrySet see the final choice.
                             .Fields("assignedto").Value = .Fields("ContactSalesRep").Value
                         Else
-                            AddSWField(r_objSW, .Fields("assignedto").Value, "SalesRep")
+                            AddSWField(r_objSW, IIf(Len(Trim$(.Fields("assignedto").Value)) > 0, .Fields("assignedto").Value, Security.ProperUserID), "SalesRep")
                             .Fields("assignedto").Value = IIf(Len(Trim$(.Fields("assignedto").Value)) > 0, .Fields("assignedto").Value, Security.ProperUserID) ' SalesMan/AssignedTo
                         End If
 
@@ -200,6 +200,7 @@ Partial Module SWResults
             r_intDurationMinutes = r_dblDurationTotal
             r_intDurationDays = r_intDurationMinutes \ 1440
             r_intDurationMinutes = r_intDurationMinutes - (r_intDurationDays * 1440)
+            r_intDurationHours = 0
             If r_intDurationMinutes <> 0 Then
                 r_intDurationHours = r_intDurationMinutes \ 60
                 r_intDurationMinutes = r_intDurationMinutes - (r_intDurationHours * 60)
@@ -321,7 +322,7 @@ ErrHand:
 
         If CommonDB.OpenArraySet(l_strSQL, l_arsEmails) Then
             If Not l_arsEmails.IsEmptySet Then
-                l_strEmail = l_arsEmails.Fields("Email").Value
+                l_strEmail = Trim$(NullB(l_arsEmails.Fields("Email").Value))
                 l_strEmail2 = Trim$(NullB(l_arsEmails.Fields("Email2").Value))
 
                 If l_strEmail2 <> "" Then
