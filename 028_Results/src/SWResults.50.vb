@@ -178,8 +178,8 @@ Partial Module SWResults
         Dim v_strSQL As String
 
 
-        ' Order matters: each check below assigns the result outright rather than combining with
-        ' earlier ones. When several checks run, the last one decides.
+        ' Each check below combines its result with the earlier ones, so when several checks run,
+        ' any one that fails decides.
         ValidateOrders = True
 
         ' Fails when the invoice date falls in a closed period.
@@ -195,12 +195,12 @@ Partial Module SWResults
         ' ContactID column changes.
         If (v_blnCheckAll OrElse v_strColumnName = "CONTACTID") Or (v_strColumnName = "CMD_LINK_CONTACT") Then
 
-            ValidateOrders = QBIGlobals.QBI_IsContactCorrectQBList(CInt(r_objSW.Fields("ContactID").value), "C", "Customer", "Invoice", "Invoice")
+            ValidateOrders = CBool(ValidateOrders) And CBool(QBIGlobals.QBI_IsContactCorrectQBList(CInt(r_objSW.Fields("ContactID").value), "C", "Customer", "Invoice", "Invoice"))
         End If
 
         ' This runs only on a full check and only for these program variants.
         If v_blnCheckAll And (Program.isDradaVio Or Program.isDORNEVO Or Program.isDORLEDEX) Then
-            ValidateOrders = CheckForClassAndProject(r_objSW, "invoice")
+            ValidateOrders = CBool(ValidateOrders) And CBool(CheckForClassAndProject(r_objSW, "invoice"))
         End If
         ' The function returns Object, so the result is converted before it is tested.
         If CBool(ValidateOrders) = True Then
