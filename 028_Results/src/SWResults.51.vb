@@ -149,8 +149,8 @@ Partial Module SWResults
                     ' the user is asked. Answering Yes accepts the overpayment.
                     If Round(v_rstTmp.Fields("InvoiceAmount").Value, 2) < _
                         Round(v_rstTmp.Fields("PaymentAmount").Value + r_objSW.Fields("PaymentAmount").Value, 2) Then
-                        v_blnCheckField = MsgBox("Payment Amount exceeds Invoice Balance Due!" & vbCrLf & vbCrLf & _
-                                "Continue?", vbCritical Or vbExclamation Or vbYesNo, "Results") = vbYes
+                        v_blnCheckField = v_blnCheckField And (MsgBox("Payment Amount exceeds Invoice Balance Due!" & vbCrLf & vbCrLf & _
+                                "Continue?", vbCritical Or vbExclamation Or vbYesNo, "Results") = vbYes)
 
                     End If
                     '-----------------------------------------------------------------------------------------------------------
@@ -158,8 +158,8 @@ Partial Module SWResults
                     '-----------------------------------------------------------------------------------------------------------
                     If Program.Sys.Configuration.WarnOfSuspiciousDate = "Y" Then
                         If r_objSW.Fields("PaymentDate").Value < v_rstTmp.Fields("InvoiceDate").Value Then
-                            v_blnCheckField = MsgBox("Payment Date is earlier than the Invoice Date!" & vbCrLf & vbCrLf & _
-                                    "Continue?", vbCritical Or vbExclamation Or vbYesNo, "Results") = vbYes
+                            v_blnCheckField = v_blnCheckField And (MsgBox("Payment Date is earlier than the Invoice Date!" & vbCrLf & vbCrLf & _
+                                    "Continue?", vbCritical Or vbExclamation Or vbYesNo, "Results") = vbYes)
                         End If
                     End If
                 End If
@@ -172,8 +172,8 @@ Partial Module SWResults
                 ' Warns whenever the on-hand quantity is below 1. Answering Yes lets the save
                 ' continue.
                 If NumericCheck(r_objSW.Fields("Dbl_QtyOnHand").Value) < 1 Then
-                    v_blnCheckField = MsgBox("Quantity Shipped exceeds Quantity On-Hand!" & vbCrLf & vbCrLf & _
-                            "Continue?", vbCritical Or vbExclamation Or vbYesNo, "Results") = vbYes
+                    v_blnCheckField = v_blnCheckField And (MsgBox("Quantity Shipped exceeds Quantity On-Hand!" & vbCrLf & vbCrLf & _
+                            "Continue?", vbCritical Or vbExclamation Or vbYesNo, "Results") = vbYes)
                 End If
             End If
 
