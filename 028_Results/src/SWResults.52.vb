@@ -14,14 +14,14 @@ Partial Module SWResults
         Dim objRS As ArraySet = Nothing
         ValidateQuotesDetail = True
 
-        ' Each check below assigns the result directly rather than combining it with earlier
+        ' Each check below combines its result with earlier
         ' results.
         If (v_blnCheckAll = True) OrElse (v_strColumnName = "CATEGORYCODE") Then
             ValidateQuotesDetail = IsThisProjectCodeValid(r_objSW.Fields("CategoryCode").Value)
         End If
 
         If v_blnCheckAll And (isDradaVio Or isDORNEVO Or isDORLEDEX) Then
-            ValidateQuotesDetail = CheckForClassAndProject(r_objSW, "Quote detail line")
+            ValidateQuotesDetail = ValidateQuotesDetail And CheckForClassAndProject(r_objSW, "Quote detail line")
         End If
 
         If ValidateQuotesDetail = True Then
@@ -129,11 +129,11 @@ JustLeave:
         ' Linking a contact through the command column triggers the same customer-list check as
         ' editing ContactID.
         If (v_blnCheckAll = True OrElse v_strColumnName = "CONTACTID") Or v_strColumnName = "CMD_LINK_CONTACT" Then
-            ValidateSalesOrders = QBI_IsContactCorrectQBList(r_objSW.Fields("ContactID").value, "C", "Customer", "SalesOrder", "SalesOrder")
+            ValidateSalesOrders = ValidateSalesOrders And QBI_IsContactCorrectQBList(r_objSW.Fields("ContactID").value, "C", "Customer", "SalesOrder", "SalesOrder")
         End If
 
         If v_blnCheckAll And (isDradaVio Or isDORNEVO Or isDORLEDEX) Then
-            ValidateSalesOrders = CheckForClassAndProject(r_objSW, "quote")
+            ValidateSalesOrders = ValidateSalesOrders And CheckForClassAndProject(r_objSW, "quote")
         End If
 
         If ValidateSalesOrders = True Then

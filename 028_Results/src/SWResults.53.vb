@@ -25,7 +25,7 @@ Partial Module SWResults
     Private Function ValidateSalesOrdersDetail(v_blnCheckAll As Boolean, ByVal v_strColumnName As String, ByRef r_objSW As clsSW, v_strActivity As String, v_lngTableNumber As Integer) As Boolean
         Dim objExtra As Arrayset = Nothing
 
-        ' Starts as True. Each check that applies then assigns its own result.
+        ' Starts as True. Each check that applies combines its result with the earlier ones.
         ValidateSalesOrdersDetail = True
 
         If v_blnCheckAll OrElse v_strColumnName = "CATEGORYCODE" Then
@@ -33,7 +33,7 @@ Partial Module SWResults
         End If
 
         If v_blnCheckAll And (isDradaVio Or isDORNEVO Or isDORLEDEX) Then
-            ValidateSalesOrdersDetail = CheckForClassAndProject(r_objSW, "P.O. detail line")
+            ValidateSalesOrdersDetail = ValidateSalesOrdersDetail And CheckForClassAndProject(r_objSW, "P.O. detail line")
         End If
 
         ' The price checks and rounding run only when the project and class checks passed.
@@ -136,11 +136,11 @@ Partial Module SWResults
         ' The contact must be in the vendor ("V") list. This is also checked when the contact is
         ' linked through the CMD_LINK_CONTACT command.
         If (v_blnCheckAll OrElse v_strColumnName = "CONTACTID") Or v_strColumnName = "CMD_LINK_CONTACT" Then
-            ValidatePurchaseOrders = QBI_IsContactCorrectQBList(r_objSW.Fields("ContactID").value, "V", "Vendor", "PurchaseOrder", "PurchaseOrder")
+            ValidatePurchaseOrders = ValidatePurchaseOrders And QBI_IsContactCorrectQBList(r_objSW.Fields("ContactID").value, "V", "Vendor", "PurchaseOrder", "PurchaseOrder")
         End If
 
         If v_blnCheckAll And (isDradaVio Or isDORNEVO Or isDORLEDEX) Then
-            ValidatePurchaseOrders = CheckForClassAndProject(r_objSW, "purchase order")
+            ValidatePurchaseOrders = ValidatePurchaseOrders And CheckForClassAndProject(r_objSW, "purchase order")
         End If
 
         If ValidatePurchaseOrders Then

@@ -24,10 +24,10 @@ Partial Module SWResults
         End If
 
 
-        ' For these systems a full check sets the result from the class-and-project check.
+        ' For these systems a full check also needs the class-and-project check to pass.
         If v_blnCheckAll And (isDradaVio Or isDORNEVO Or isDORLEDEX) Then
             '-These systems use Classes and Projects!
-            ValidatePurchaseOrdersDetail = CheckForClassAndProject(r_objSW, "P.O. detail line")
+            ValidatePurchaseOrdersDetail = ValidatePurchaseOrdersDetail And CheckForClassAndProject(r_objSW, "P.O. detail line")
         End If
 
 

@@ -29,6 +29,25 @@ Public Class SalesOrderScreenTests
         End Try
     End Sub
 
+    ' A failed project code check stands even though the contact check after it passes.
+    <Fact>
+    Public Sub A_sales_order_with_an_unknown_project_code_is_not_saved()
+        Dim main = Desk.Start()
+        Desk.Sql("DELETE FROM Results_SalesOrders WHERE ContactID = 12403") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 12403")
+        Desk.Sql("INSERT INTO Results_Contacts (ContactID, DisplayName, LastName, AssignedTo, Private, UpdatedOn) VALUES (12403, 'Coder, Cal', 'Coder', 'ADMIN', 'N', NOW() + INTERVAL 1 DAY)")
+        Try
+            AddForContact(main, 12403, "Sales Order", Sub(ctl)
+                [Set](ctl, "OrderDate", DateTime.Today)
+                [Set](ctl, "CategoryCode", "H52NONE")
+                Press(ctl, "cmdSave_Click")
+            End Sub)
+            Assert.Contains(Desk.Seen, Function(s) s.Contains("The Project Code 'H52NONE' is not Valid."))
+            Assert.Empty(LorraTia.Results.Framework.DatabaseHelper.Read("SELECT SalesOrderID FROM Results_SalesOrders WHERE ContactID = 12403", Nothing))
+        Finally
+            DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Results_SalesOrders WHERE ContactID = 12403") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 12403")
+        End Try
+    End Sub
+
     Private Shared Function [Call](o As Object, method As String, ParamArray args As Object()) As Object
         Return o.GetType().GetMethod(method, Any).Invoke(o, args)
     End Function
