@@ -229,12 +229,12 @@ Partial Module SWResults
         ' tables change.
         If Not v_blnJustTransacs Then
             'ticket 5706 -- 'Let's remove the duplicate code from the Results_Projects table
-            l_strSQL = "Select Code from Results_Projects where Code=" & SQLString(NewValue)
+            l_strSQL = "Select Code from Results_Projects where Code=" & SQLString(NewValue) & " AND Code <> " & SQLString(OriginalValue)
             ' A project row that already uses NewValue is deleted before the update, so only one
             ' row ends up with that Code; its other columns are not merged into the renamed row.
             If CommonDB.OpenArraySet(l_strSQL, l_recDupe) Then
                 If Not l_recDupe.EOF Then
-                    l_strSQL = "Delete From Results_Projects WHERE Code = " & SQLString(NewValue)
+                    l_strSQL = "Delete From Results_Projects WHERE Code = " & SQLString(NewValue) & " AND Code <> " & SQLString(OriginalValue)
                     CommonDB.ExecuteSQL(l_strSQL)
                     LogMe("Duplicate project removed: " & NewValue, 1)
                     LogMe("Duplicate project removed: " & NewValue)

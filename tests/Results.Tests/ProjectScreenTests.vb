@@ -68,6 +68,16 @@ Public Class ProjectScreenTests
         End Sub)
     End Sub
 
+    ' Only the case of the code changes, so the row that already holds the new code is the project itself.
+    <Fact>
+    Public Sub A_project_renamed_to_its_own_code_in_capitals_keeps_its_row()
+        WithContact(9976, "DELETE FROM Results_Projects WHERE ContactID = 9976", Sub(main)
+            Desk.Sql("INSERT INTO Results_Projects (Code, ProjectName, ContactID, AssignedTo, IsOpportunity, IsComplete) VALUES ('h56prj', 'Porch', 9976, 'ADMIN', 'N', 'N')")
+            SWResults.RenameAProject("h56prj", "H56PRJ", Program.G_con_intTableProjects)
+            Assert.Equal(New Object() {"H56PRJ", "Porch"}, Row("SELECT Code, ProjectName FROM Results_Projects WHERE ContactID = 9976"))
+        End Sub)
+    End Sub
+
     <Fact>
     Public Sub A_sales_opportunity_added_for_a_contact_needs_its_probability_within_0_to_100()
         WithContact(9972, "DELETE FROM Results_Projects WHERE ContactID = 9972 OR Code = 'H21OPP'", Sub(main)
