@@ -244,6 +244,7 @@ EH2:
 		If fnVELRIVIATesting() Then
 			Debugger.Break()
 		End If
+		intID = intID - 1
 		Resume Next
 EH3:
 		Clipboard.SetText(strSQL)
