@@ -219,7 +219,7 @@ Partial Module SWResults
                          "AddedBy, AddedOn, UpdatedBy, UpdatedOn, ConvertedFromQuoteID, ConvertedFromQuoteOn, ConvertedFromQuoteBy ) " & _
                          "VALUES (" & loc_NewPurchaseOrderID & ", 'Y', " & intVendorID & ", " & _
                                   SQLDate(Sys.DB_Type, Today) & ", " & WinAPIUtilities.SQLString(r_objSW.Fields("CategoryCode").Value) & ", " & _
-                                  WinAPIUtilities.SQLString(r_objSW.Fields("SalesRep").Value) & ", '', " & _
+                                  WinAPIUtilities.SQLString(r_objSW.Fields("SalesRep").Value) & ", " & WinAPIUtilities.SQLString(r_objSW.Fields("Term").Value) & ", " & _
                                   WinAPIUtilities.SQLString(r_objSW.Fields("ShipVia").Value) & ", " & _
                                   WinAPIUtilities.SQLString(r_objSW.Fields("FOB").Value) & ", " & _
                                   singlePrice & ", " & _
