@@ -93,8 +93,8 @@ Partial Module SWResults
 Err_Trap:
         MsgBox("Unexpected error in Set Updated Info: " & Err.Description)
         If fnDMATesting() Then Stop : Resume
-Exit_Sub:
         Resume Exit_Sub
+Exit_Sub:
         Exit Sub
     End Sub
 
