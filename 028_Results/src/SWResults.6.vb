@@ -22,7 +22,7 @@ Partial Module SWResults
 				GoTo FillActivityTypeArraySet
 			End If
 			' Only "F" and "B" are special here. Every other code falls to the Else branch.
-			Select Case l_arsActivityTypes.Fields("DefaultStartDateCode").Value
+			Select Case Convert.ToString(l_arsActivityTypes.Fields("DefaultStartDateCode").Value)
 				Case "F"
 					l_arsActivityTypes.Fields("DefaultStartDate").Value = WinAPIUtilities.DPS_Date(l_arsActivityTypes.Fields("DefaultStartDate").Value, "SHORT")
 				Case "B"
@@ -30,7 +30,7 @@ Partial Module SWResults
 				Case Else
 					l_arsActivityTypes.Fields("DefaultStartDate").Value = WinAPIUtilities.DPS_Date(Nothing, "SHORT")
 			End Select
-			Select Case l_arsActivityTypes.Fields("DefaultStartTimeCode").Value
+			Select Case Convert.ToString(l_arsActivityTypes.Fields("DefaultStartTimeCode").Value)
 				Case "F"
 					l_arsActivityTypes.Fields("DefaultStartTime").Value = WinAPIUtilities.DPS_AMPM(l_arsActivityTypes.Fields("DefaultStartTime").Value.ToString, "AM/PM")
 				Case "B"
@@ -40,7 +40,7 @@ Partial Module SWResults
 			End Select
 			' DefaultAssignedTo arrives as a code and is replaced in place by the resolved user.
 			' "F" copies DefaultAssignedToFixed, and "B" becomes a single space.
-			Select Case l_arsActivityTypes.Fields("DefaultAssignedTo").Value
+			Select Case Convert.ToString(l_arsActivityTypes.Fields("DefaultAssignedTo").Value)
 				Case "F"
 					l_arsActivityTypes.Fields("DefaultAssignedTo").Value = l_arsActivityTypes.Fields("DefaultAssignedToFixed").Value
 				Case "B"
@@ -52,24 +52,24 @@ Partial Module SWResults
 			l_arsActivityTypes.Fields("DefaultPrivate").Value = "N"
 
 			' Yes/no flags keep "Y" only. Anything else, including null, becomes "N".
-			If IsDBNull(l_arsActivityTypes.Fields("DefaultCompleted").Value) Or l_arsActivityTypes.Fields("DefaultCompleted").Value <> "Y" Then
+			If IsDBNull(l_arsActivityTypes.Fields("DefaultCompleted").Value) OrElse l_arsActivityTypes.Fields("DefaultCompleted").Value <> "Y" Then
 				l_arsActivityTypes.Fields("DefaultCompleted").Value = "N"
 			End If
 			' Priority is kept only when it is "H" or "L". Every other value becomes "N".
-			If IsDBNull(l_arsActivityTypes.Fields("DefaultPriority").Value) Or (l_arsActivityTypes.Fields("DefaultPriority").Value <> "H") And (l_arsActivityTypes.Fields("DefaultPriority").Value <> "L") Then
+			If IsDBNull(l_arsActivityTypes.Fields("DefaultPriority").Value) OrElse (l_arsActivityTypes.Fields("DefaultPriority").Value <> "H") And (l_arsActivityTypes.Fields("DefaultPriority").Value <> "L") Then
 				l_arsActivityTypes.Fields("DefaultPriority").Value = "N"
 			End If
 			' A null or non-numeric duration becomes 15, the same value the default row uses.
 			If IsDBNull(l_arsActivityTypes.Fields("Defaultdurationtotal").Value) Or Not IsNumeric(l_arsActivityTypes.Fields("Defaultdurationtotal").Value) Then
 				l_arsActivityTypes.Fields("Defaultdurationtotal").Value = 15
 			End If
-			If IsDBNull(l_arsActivityTypes.Fields("DefaultAllDayActivity").Value) Or l_arsActivityTypes.Fields("DefaultAllDayActivity").Value <> "Y" Then
+			If IsDBNull(l_arsActivityTypes.Fields("DefaultAllDayActivity").Value) OrElse l_arsActivityTypes.Fields("DefaultAllDayActivity").Value <> "Y" Then
 				l_arsActivityTypes.Fields("DefaultAllDayActivity").Value = "N"
 			End If
 			If IsDBNull(l_arsActivityTypes.Fields("DefaultDescription").Value) Then
 				l_arsActivityTypes.Fields("DefaultDescription").Value = ""
 			End If
-			If IsDBNull(l_arsActivityTypes.Fields("DefaultBillable").Value) Or l_arsActivityTypes.Fields("DefaultBillable").Value <> "Y" Then
+			If IsDBNull(l_arsActivityTypes.Fields("DefaultBillable").Value) OrElse l_arsActivityTypes.Fields("DefaultBillable").Value <> "Y" Then
 				l_arsActivityTypes.Fields("DefaultBillable").Value = "N"
 			End If
 			If IsDBNull(l_arsActivityTypes.Fields("DefaultBillQuantity").Value) Or Not IsNumeric(l_arsActivityTypes.Fields("DefaultBillQuantity").Value) Then
@@ -78,25 +78,25 @@ Partial Module SWResults
 			If IsDBNull(l_arsActivityTypes.Fields("DefaultProductCode").Value) Then
 				l_arsActivityTypes.Fields("DefaultProductCode").Value = ""
 			End If
-			If IsDBNull(l_arsActivityTypes.Fields("DefaultOverrideProductPrice").Value) Or l_arsActivityTypes.Fields("DefaultOverrideProductPrice").Value <> "Y" Then
+			If IsDBNull(l_arsActivityTypes.Fields("DefaultOverrideProductPrice").Value) OrElse l_arsActivityTypes.Fields("DefaultOverrideProductPrice").Value <> "Y" Then
 				l_arsActivityTypes.Fields("DefaultOverrideProductPrice").Value = "N"
 			End If
 			If IsDBNull(l_arsActivityTypes.Fields("DefaultBillUnitPrice").Value) Or Not IsNumeric(l_arsActivityTypes.Fields("DefaultBillUnitPrice").Value) Then
 				l_arsActivityTypes.Fields("DefaultBillUnitPrice").Value = 0
 			End If
-			If IsDBNull(l_arsActivityTypes.Fields("DefaultShowInCalendar").Value) Or l_arsActivityTypes.Fields("DefaultShowInCalendar").Value <> "Y" Then
+			If IsDBNull(l_arsActivityTypes.Fields("DefaultShowInCalendar").Value) OrElse l_arsActivityTypes.Fields("DefaultShowInCalendar").Value <> "Y" Then
 				l_arsActivityTypes.Fields("DefaultShowInCalendar").Value = "N"
 			End If
-			If IsDBNull(l_arsActivityTypes.Fields("DefaultShowInTaskPad").Value) Or l_arsActivityTypes.Fields("DefaultShowInTaskPad").Value <> "Y" Then
+			If IsDBNull(l_arsActivityTypes.Fields("DefaultShowInTaskPad").Value) OrElse l_arsActivityTypes.Fields("DefaultShowInTaskPad").Value <> "Y" Then
 				l_arsActivityTypes.Fields("DefaultShowInTaskPad").Value = "N"
 			End If
-			If IsDBNull(l_arsActivityTypes.Fields("DefaultShowLinkedInfo").Value) Or l_arsActivityTypes.Fields("DefaultShowLinkedInfo").Value <> "Y" Then
+			If IsDBNull(l_arsActivityTypes.Fields("DefaultShowLinkedInfo").Value) OrElse l_arsActivityTypes.Fields("DefaultShowLinkedInfo").Value <> "Y" Then
 				l_arsActivityTypes.Fields("DefaultShowLinkedInfo").Value = "N"
 			End If
 			If IsDBNull(l_arsActivityTypes.Fields("DefaultColorInCalendar").Value) Or Not IsNumeric(l_arsActivityTypes.Fields("DefaultColorInCalendar").Value) Then
 				l_arsActivityTypes.Fields("DefaultColorInCalendar").Value = 0
 			End If
-			If IsDBNull(l_arsActivityTypes.Fields("DefaultAlarmIsSet").Value) Or l_arsActivityTypes.Fields("DefaultAlarmIsSet").Value <> "Y" Then
+			If IsDBNull(l_arsActivityTypes.Fields("DefaultAlarmIsSet").Value) OrElse l_arsActivityTypes.Fields("DefaultAlarmIsSet").Value <> "Y" Then
 				l_arsActivityTypes.Fields("DefaultAlarmIsSet").Value = "N"
 			End If
 			If IsDBNull(l_arsActivityTypes.Fields("DefaultNotes").Value) Then
