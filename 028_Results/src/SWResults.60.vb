@@ -87,7 +87,7 @@ Partial Module SWResults
                 Dim blnUsedRef As Boolean
                 ' An empty batch number is filled from the transaction ID. The flag telling
                 ' SaveCCData this happened is passed along.
-                blnUsedRef = (r_objSW.Fields("BatchNumber").value = "")
+                blnUsedRef = (NullB(r_objSW.Fields("BatchNumber").value) = "")
                 If blnUsedRef Then
                     r_objSW.Fields("BatchNumber").Value = .m_CCOutput.strTransID
                     r_objSW.Fields("BatchNumber").Changed = True
@@ -102,6 +102,7 @@ Partial Module SWResults
 
             End If
         End With
+        frmCC.Dispose()
         frmCC = Nothing
     End Sub
     Public Sub AddToNotes(r_objSw As clsSW)
@@ -369,7 +370,7 @@ PROC_ERR:
         If isZALBEVIO Then
             ' A code is needed when the current one is "ROLL-A-SHADE" in any case, or is shorter
             ' than 2 characters.
-            blnNeedsProjectCode = (UCase(r_objSW.Fields("Code").Value) = "ROLL-A-SHADE") Or
+            blnNeedsProjectCode = (UCase(NullB(r_objSW.Fields("Code").Value)) = "ROLL-A-SHADE") Or
                                   (Len(NullB(r_objSW.Fields("Code").Value)) < 2)
         Else
             blnNeedsProjectCode = False
