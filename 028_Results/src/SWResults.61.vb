@@ -100,6 +100,7 @@ Partial Module SWResults
                 ' only whole names at the start of a line match, ignoring case.
                 If InStr(l_strFieldList, vbCrLf & l_strFieldName & "^", CompareMethod.Text) > 0 Then
                     ' It's one of the fields, so see what type it is to see if its changed...
+                    l_bolChanged = False
                     Select Case r_objSW.DefField(l_intPos).FieldType
                         Case "C", "B", "M"
                             ' Trailing spaces are ignored on both sides, so padding alone is not a
@@ -262,7 +263,7 @@ LogChanges_Error:
             l_intWhere = InStr(l_intWhere, r_strFields, "^")
             ' A blank or space right after the caret means no list label, so the earlier choice is
             ' kept.
-            If Mid(r_strFields, l_intWhere + 1, 1) > " " Then
+            If Mid(r_strFields, l_intWhere + 1, 1) > " " And Mid(r_strFields, l_intWhere + 1, 1) <> l_strATSIGN Then
                 Return TextBetween(r_strFields, "^", l_strATSIGN, False, l_intWhere - 1)
             End If
         End If
