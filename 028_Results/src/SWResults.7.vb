@@ -21,13 +21,14 @@ Partial Module SWResults
 
         'initialize the return value
         If Len(Trim(v_strWhereClause)) > 0 Then
-            ' This parenthesised form is kept only when no case below adds a restriction. Each
-            ' restriction branch rebuilds the result from the unwrapped v_strWhereClause.
+            ' This parenthesised form is kept when no case below adds a restriction. Every
+            ' restriction branch builds on it, held in v_strWhereClause.
             v_strSQL = "(" & v_strWhereClause & ")"
         Else
             ' A blank or whitespace-only clause counts as no caller clause.
             v_strSQL = ""
         End If
+        v_strWhereClause = v_strSQL
 
         'Only add the appropriate join & criteria if the
         ' user is limited to assigned & cannot view other private contacts only Contact Assignment/Ownership can override Private flag restrictions
@@ -36,7 +37,7 @@ Partial Module SWResults
             ' the user or has Private = 'E'. OverridePrivateFlag is never consulted here. When
             ' SkipRestrictedToAssigned is set, the private-flag branch below applies instead.
             Select Case v_lngTableNumber
-                Case G_con_intTableContacts, 130, 127, 41, 37
+                Case G_con_intTableContacts, 130, 127, 41, 46
                     ' Every user ID literal goes through ApostropheConvert before it is embedded
                     ' in the SQL. Any new comparison built here needs the same treatment.
                     v_strSQL = v_strWhereClause & IIf(Len(v_strWhereClause) > 0, " AND ", "") _
@@ -135,8 +136,6 @@ Partial Module SWResults
                 ' assigned to or the owner. Projects and table 89 have no case here, so they are
                 ' not filtered in this branch.
                 Select Case v_lngTableNumber
-                    ' Table 46 is in this list and 37 is not; the assigned-only list above is the
-                    ' other way round.
                     Case G_con_intTableContacts, 130, 127, 41, 46
                         If Not isLANLERA Then
                             v_strSQL = v_strWhereClause & IIf(Len(v_strWhereClause) > 0, " AND ", "") _

@@ -302,6 +302,7 @@ Public Module SecurityHTML
         Else
             l_strWhere = ""
         End If
+        v_strWhereClause = l_strWhere
 
         '.. Where Clause
         If Sys.objSecurity.LimitToAssigned Then
@@ -529,6 +530,7 @@ Public Module SecurityHTML
         Else
             l_strWhere = ""
         End If
+        v_strWhereClause = l_strWhere
 
         '.. Where Clause
         If Sys.objSecurity.LimitToAssigned() And Sys.objSecurity.OverridePrivateFlag() Then
@@ -806,6 +808,7 @@ Public Module SecurityHTML
         Else
             l_strWhere = ""
         End If
+        v_strWhereClause = l_strWhere
 
         '.. Where Clause
         If Sys.objSecurity.LimitToAssigned() Then

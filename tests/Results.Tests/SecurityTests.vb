@@ -159,6 +159,25 @@ Public Class SecurityTests
         DatabaseHelper.Command("DELETE FROM SecUsers WHERE UserID = 'TCONF'", Nothing)
     End Sub
 
+    ' A user limited to assigned records who searches with an OR still sees none of another user's contacts.
+    <Fact>
+    Public Sub A_search_with_or_keeps_a_limited_user_to_the_assigned_contacts()
+        Start()
+        AddUser("TLIMIT", "PW", 81, 0)
+        DatabaseHelper.Command("UPDATE SecUsers SET LimitToAssigned = 'Y', OverRidePrivateFlag = 'N' WHERE UserID = 'TLIMIT'", Nothing)
+        DatabaseHelper.Command("DELETE FROM Results_Contacts WHERE ContactID IN (9631, 9632)", Nothing)
+        DatabaseHelper.Command("INSERT INTO Results_Contacts (ContactID, AssignedTo, Private) VALUES (9631, 'TLIMIT', 'N'), (9632, 'TOTHER', 'N')", Nothing)
+        Try
+            Assert.True(Login("TLIMIT", "pw"))
+            Dim where = SWResults.GetRecordRestrictions(Program.G_con_intTableContacts, "ContactID = 9632 OR ContactID = 9631")
+            Dim rows = DatabaseHelper.Read("SELECT ContactID FROM Results_Contacts WHERE " & where)
+            Assert.Equal(New Integer() {9631}, rows.Select(Function(r) Convert.ToInt32(r("ContactID"))).ToArray())
+        Finally
+            DatabaseHelper.Command("DELETE FROM Results_Contacts WHERE ContactID IN (9631, 9632)", Nothing)
+            DatabaseHelper.Command("DELETE FROM SecUsers WHERE UserID = 'TLIMIT'", Nothing)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub A_user_whose_login_is_not_allowed_is_refused()
         Start()
