@@ -16,14 +16,15 @@ Partial Module SWResults
 
         Dim strReturnValue As String
 
-        ' A clause of only spaces counts as empty here. This parenthesized copy is returned only
-        ' when no Case below matches the table number. Every matching Case rebuilds the text from
-        ' the raw v_strWhereClause instead.
+        ' A clause of only spaces counts as empty here. This parenthesized copy is returned as is
+        ' when no Case below matches the table number. Every matching Case builds on the same
+        ' parenthesized copy, held in v_strWhereClause.
         If Len(Trim(v_strWhereClause)) > 0 Then
             strReturnValue = "(" & v_strWhereClause & ")"
         Else
             strReturnValue = ""
         End If
+        v_strWhereClause = strReturnValue
 
         ' There are four rights combinations. Limit plus override filters on assignment only.
         ' Limit without override allows records that are assigned or not private. No limit and no
@@ -31,8 +32,8 @@ Partial Module SWResults
         ' security text is added.
         If Program.Security.LimitToAssigned And Program.Security.OverridePrivateFlag Then
             Select Case v_lngTableNumber
-                Case Program.G_con_intTableContacts, 130, 127, 41, 37
-                    ' Example: with clause "City = 'X'" and user u1, this yields "City = 'X' AND
+                Case Program.G_con_intTableContacts, 130, 127, 41, 46
+                    ' Example: with clause "City = 'X'" and user u1, this yields "(City = 'X') AND
                     ' Results_Contacts.AssignedTo = 'u1'". The user ID is embedded inside SQL
                     ' quotes, so it always goes through ApostropheConvert first.
                     strReturnValue = v_strWhereClause & IIf(Len(v_strWhereClause) > 0, " AND ", "") & _
