@@ -49,7 +49,7 @@ Partial Module SWResults
             l_strEmailTo = ""
         Else
 
-            l_strEmailTo = l_rsCont.Fields("Email").Value
+            l_strEmailTo = NullB(l_rsCont.Fields("Email").Value)
             If NullB(l_rsCont.Fields("Email2").Value) <> "" Then
                 If l_strEmailTo = "" Then
                     l_strEmailTo = l_rsCont.Fields("Email2").Value
@@ -80,7 +80,7 @@ Partial Module SWResults
 
                 ' The comma is added only when CustRef2 has non-blank text. For example, "A1" and
                 ' "B2" give "Your ref: A1, B2", and a blank CustRef2 gives "Your ref: A1".
-                l_strBody = l_strBody & vbCrLf & "Your ref: " & .Fields("CustRef1").Value & IIf(Len(Trim(.Fields("CustRef2").Value)) > 0, ", ", "") & .Fields("CustRef2").Value
+                l_strBody = l_strBody & vbCrLf & "Your ref: " & .Fields("CustRef1").Value & IIf(Len(Trim(NullB(.Fields("CustRef2").Value))) > 0, ", ", "") & .Fields("CustRef2").Value
                 l_strBody = l_strBody & vbCrLf
 
                 l_strBody = l_strBody & vbCrLf & "Dear Valued Customer,"
