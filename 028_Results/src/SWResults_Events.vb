@@ -226,17 +226,17 @@ Partial Module SWResults
                 End If
             End If
         End If
-        ' This block sits outside the confirmation check, so contract and unbilled amounts are
-        ' recalculated even when the prompt is declined, using whatever ACTUALBILLED and
-        ' ACTUALPAYMENTS already hold.
-        If isSolreRio Then
+        ' Contract and unbilled amounts are recalculated only when the prompt is accepted, using
+        ' whatever ACTUALBILLED and ACTUALPAYMENTS hold at this point.
+        If l_blnContinue And isSolreRio Then
             'We can get the Contract Amount by doing a Sum on Quotes that were get converted to Sales Orders
             'and reducing the Actual Billed by the Payments.
 
             l_strSQL = "SELECT Results_Quotes.CATEGORYCODE, Sum(Results_Quotes.QUOTEAMOUNT) AS TotalQuoteAmount " &
                 "FROM Results_Quotes " &
-                "GROUP BY Results_Quotes.CATEGORYCODE, Results_Quotes.ConvertedToSalesOrderBy " &
-                "HAVING Results_Quotes.CATEGORYCODE = " & SQLString(r_objSW.Fields("Code").Value) & " AND (NOT Results_Quotes.ConvertedToSalesOrderBy = '')"
+                "WHERE (NOT Results_Quotes.ConvertedToSalesOrderBy = '') " &
+                "GROUP BY Results_Quotes.CATEGORYCODE " &
+                "HAVING Results_Quotes.CATEGORYCODE = " & SQLString(r_objSW.Fields("Code").Value)
 
             ' Reset first so that a failed query or no converted quotes leaves the contract amount
             ' at 0 rather than a stale value.
