@@ -155,7 +155,7 @@ Module SWUtilities
 		For v_intRow1 = v_intDim1LBound To v_intDim1UBound
 			For v_intRow2 = v_intDim1LBound To v_intRow1
 				If (r_arrSort(v_intRow2, v_intCol2Sort) > r_arrSort(v_intRow1, v_intCol2Sort) And v_blnAscending) Or (r_arrSort(v_intRow2, v_intCol2Sort) <= r_arrSort(v_intRow1, v_intCol2Sort) And Not v_blnAscending) Then
-					For v_intColc = v_intCol2Sort To v_intDim2UBound
+					For v_intColc = LBound(r_arrSort, 2) To v_intDim2UBound
 						v_varTemp = r_arrSort(v_intRow2, v_intColc)
 						r_arrSort(v_intRow2, v_intColc) = r_arrSort(v_intRow1, v_intColc)
 						r_arrSort(v_intRow1, v_intColc) = v_varTemp
@@ -202,7 +202,7 @@ Module SWUtilities
 					   & vbCrLf _
 					   & "Do you want to proceed with clearing/releasing all record locks for the current User ID '" & Program.Security.ProperUserID & "'?"
 		End If
-		If MsgBox(str_Prompt, vbQuestion + vbYesNo + vbCritical, "Clear Record Locks") = vbYes Then
+		If MsgBox(str_Prompt, vbQuestion + vbYesNo, "Clear Record Locks") = vbYes Then
 			Dim str_SQL As String
 			If allLocks Then
 				str_SQL = "DELETE FROM LockTable"
@@ -251,15 +251,15 @@ Module SWUtilities
 						Application.DoEvents()
 
 
-						If Len(Trim(.Fields!firstname.Value)) Then
+						If Len(Trim(.Fields!firstname.Value.ToString)) Then
 							.Fields("SoundExFirstName").Value = Soundex(.Fields("firstname").value)
 							v_strUpd &= "SoundExFirstName = " & SQLString(.Fields("SoundExFirstName").Value) & ", "
 						End If
-						If Len(Trim(.Fields!lastname.Value)) Then
+						If Len(Trim(.Fields!lastname.Value.ToString)) Then
 							.Fields("SoundExLastName").Value = Soundex(.Fields("lastname").value)
 							v_strUpd &= "SoundExLastName = " & SQLString(.Fields("SoundExLastName").Value) & ", "
 						End If
-						If Len(Trim(.Fields!companyname.Value)) Then
+						If Len(Trim(.Fields!companyname.Value.ToString)) Then
 							.Fields("SoundExCompanyName").Value = Soundex(.Fields("companyname").value)
 							v_strUpd &= "SoundExCompanyName = " & SQLString(.Fields("SoundExCompanyName").Value) & ", "
 						End If
@@ -741,7 +741,7 @@ Module SWUtilities
 		Dim iPos As Integer
 
 		iPos = Len(sfile)
-		Do While iPos > 1
+		Do While iPos > 0
 			If Mid(sfile, iPos, 1) = "\" Then
 				Exit Do
 			End If
@@ -760,7 +760,7 @@ Module SWUtilities
 		Dim v_strNum As String
 		Dim v_intPos As Integer
 
-		v_strNum = VB6.Format(v_dblNumber, "#.###################")
+		v_strNum = v_dblNumber.ToString("#.###################", System.Globalization.CultureInfo.InvariantCulture)
 		v_intPos = InStr(1, v_strNum, ".", CompareMethod.Text)
 		If v_intPos > 0 Then v_strNum = Mid(v_strNum, 1, v_intPos) & Mid(v_strNum, v_intPos + 1, v_intDecPos)
 		Return Val(v_strNum)
@@ -1013,7 +1013,7 @@ Module SWUtilities
 		If IsDBNull(v_objRstActivity.Fields!EndDateTime.Value) Then
 			PrintLine(v_intFile, "DTEND:19000101T000000Z")
 		Else
-			PrintLine(v_intFile, "DTEND:" & VB6.Format(QBIGlobals.LocalTimeToUTC(CDate(v_objRstActivity.Fields!EndDateTime.Value)), "yyyymmddThhnnss; ") & "Z")
+			PrintLine(v_intFile, "DTEND:" & VB6.Format(QBIGlobals.LocalTimeToUTC(CDate(v_objRstActivity.Fields!EndDateTime.Value)), "yyyymmddThhnnss") & "Z")
 		End If
 
 		If Program.isSYNOLIA Then
@@ -1084,8 +1084,8 @@ Module SWUtilities
 			PrintLine(v_intFile, "TEL;WORK;FAX:" & .Fields!PhoneFax.Value & IIf(Len(.Fields!PhoneFaxExt.Value) > 0, " x" & .Fields!PhoneFaxExt.Value, ""))
 			PrintLine(v_intFile, "TEL;HOME;VOICE:" & .Fields!PhoneHome.Value & IIf(Len(.Fields!PhoneHomeExt.Value) > 0, " x" & .Fields!PhoneHomeExt.Value, ""))
 			PrintLine(v_intFile, "TEL;CELL;VOICE:" & .Fields!PhoneMobile.Value & IIf(Len(.Fields!PhoneMobileExt.Value) > 0, " x" & .Fields!PhoneMobileExt.Value, ""))
-			Print(v_intFile, "ADR;WORK:;;" & Trim(.Fields!AddressLine1.Value) & " " & Trim(.Fields!AddressLine2.Value) & ";")
-			Print(v_intFile, Trim(.Fields!City.Value) & ";" & .Fields!State.Value & ";" & .Fields!zipCode.Value & ";")
+			Print(v_intFile, "ADR;WORK:;;" & Trim(.Fields!AddressLine1.Value.ToString) & " " & Trim(.Fields!AddressLine2.Value.ToString) & ";")
+			Print(v_intFile, Trim(.Fields!City.Value.ToString) & ";" & .Fields!State.Value & ";" & .Fields!zipCode.Value & ";")
 			PrintLine(v_intFile, .Fields!Country.Value)
 			PrintLine(v_intFile, "URL;WORK:" & .Fields!WebSite.Value)
 			PrintLine(v_intFile, "EMAIL;PREF;INTERNET:" & .Fields!email.Value)

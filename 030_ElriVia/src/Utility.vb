@@ -530,7 +530,7 @@ End Function
 	Function Truncate(ByVal dblNumber As Double, ByVal intDecPos As Integer) As Double
 		'------------------------------------------------------------
 		Dim lc_strDum As String, lc_intPos As Integer
-		lc_strDum = Format(dblNumber, "#.###################")
+		lc_strDum = dblNumber.ToString("#.###################", System.Globalization.CultureInfo.InvariantCulture)
 		lc_intPos = InStr(lc_strDum, ".")
 		If lc_intPos > 0 Then
 			lc_strDum = Mid(lc_strDum, 1, lc_intPos) & Mid(lc_strDum, lc_intPos + 1, intDecPos)

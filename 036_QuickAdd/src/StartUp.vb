@@ -234,7 +234,7 @@ Public Module StartUp
         Dim intSlash As Integer
 
         intSlash = Len(strFile)
-        While intSlash > 1 And Mid(strFile, intSlash, 1) <> "\"
+        While intSlash > 0 AndAlso Mid(strFile, intSlash, 1) <> "\"
             intSlash -= 1
         End While
         StripPath = strFile.Substring(intSlash)

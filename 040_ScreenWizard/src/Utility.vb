@@ -571,7 +571,7 @@ Module Utility
         For I = intFirstRow To intLastRow
             For j = intFirstRow To I
                 If arrSort(j, intFirstCol) > arrSort(I, intFirstCol) Then
-                    For k = intFirstCol To intLastCol
+                    For k = LBound(arrSort, 2) To intLastCol
                         temp = arrSort(j, k)
                         arrSort(j, k) = arrSort(I, k)
                         arrSort(I, k) = temp
@@ -584,7 +584,7 @@ Module Utility
     Public Function Truncate(ByVal dblNumber As Double, ByVal intDecPos As Integer) As Double
         Dim intTmp As Integer
         Dim strNum As String
-        strNum = Format(dblNumber, "#.###################")
+        strNum = dblNumber.ToString("#.###################", System.Globalization.CultureInfo.InvariantCulture)
         intTmp = InStr(strNum, ".")
         If intTmp > 0 Then
             strNum = Mid(strNum, 1, intTmp) & Mid(strNum, intTmp + 1, intDecPos)

@@ -732,7 +732,7 @@ Public Module Utility
 		Dim l_strTemp As String
 		Dim l_intDecPos As Integer
 
-		l_strTemp = Format(dblNumber, "#.###################")
+		l_strTemp = dblNumber.ToString("#.###################", System.Globalization.CultureInfo.InvariantCulture)
 
 		l_intDecPos = InStr(l_strTemp, ".")
 		If l_intDecPos > 0 Then

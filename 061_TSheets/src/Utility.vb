@@ -508,7 +508,7 @@ Public Module Utility
         ' Used to truncate a number to a certain # of decimal places.
         Dim v_strNumber As String
         Dim v_intPos As Integer
-        v_strNumber = Format(dblNumber, "#.###################")
+        v_strNumber = dblNumber.ToString("#.###################", System.Globalization.CultureInfo.InvariantCulture)
         v_intPos = InStr(v_strNumber, ".")
         If v_intPos > 0 Then
             v_strNumber = Mid(v_strNumber, 1, v_intPos) & Mid(v_strNumber, v_intPos + 1, intDecPos)

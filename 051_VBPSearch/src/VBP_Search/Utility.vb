@@ -579,7 +579,7 @@ Public Module Utility
 		Dim strAmount As String
 		Dim intPos As Integer
 
-		strAmount = Format(dblNumber, "#.###################")
+		strAmount = dblNumber.ToString("#.###################", System.Globalization.CultureInfo.InvariantCulture)
 		intPos = InStr(strAmount, ".")
 		If intPos > 0 Then
 			strAmount = Mid(strAmount, 1, intPos) & Mid(strAmount, intPos + 1, intDecPos)
