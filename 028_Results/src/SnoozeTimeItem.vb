@@ -194,9 +194,9 @@ Friend Structure SnoozeTimeItem
     Private Shared ReadOnly Property Pattern() As String
         Get
             Dim builder As New System.Text.StringBuilder()
-            ' The pattern is unanchored and takes digits only, so the first number followed by a
-            ' unit anywhere in the text is used and the rest is ignored.
-            builder.Append("(?<interval>([0-9]([0-9])*))(\s)*")
+            ' The pattern is unanchored and takes digits with an optional decimal part, so the first
+            ' number followed by a unit anywhere in the text is used and the rest is ignored.
+            builder.Append("(?<interval>([0-9]([0-9])*(" & System.Text.RegularExpressions.Regex.Escape(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator) & "[0-9]+)?))(\s)*")
             builder.Append("(?<unittype>")
             builder.Append(MinuteUnit)
             builder.Append("|"c)
@@ -274,9 +274,9 @@ Friend Structure SnoozeTimeItem
 
         'Default these things in case the string passed doesn't identify types that can be represented in the enum
         Dim snoozeIntervalUnits As Infragistics.Win.UltraWinSchedule.SnoozeIntervalUnits = Infragistics.Win.UltraWinSchedule.SnoozeIntervalUnits.Minutes
-        ' Int32.Parse throws OverflowException for a digit run beyond Int32.MaxValue, and that is
+        ' CInt throws OverflowException for a number beyond Int32.MaxValue, and that is
         ' not turned into InvalidCastException.
-        Dim interval As Int32 = Int32.Parse(match.Groups("interval").Value)
+        Dim interval As Int32 = CInt(Double.Parse(match.Groups("interval").Value))
         Dim beforeAfter As Boolean = match.Groups("beforeafter").Length > 0
         Dim unitType As String = match.Groups("unittype").Value
 
@@ -379,12 +379,12 @@ Friend Structure SnoozeTimeItem
                     interval = CInt(interval / 30)
                 ElseIf (interval >= 7) Then
                     ' Days 7 to 10 round to one week (10 / 7 is about 1.43) and use the singular
-                    ' text. From 11 days on, the plural text receives interval / 7 as an unrounded
-                    ' Double, so 15 days passes 2.142857.
+                    ' text. From 11 days on, the plural text receives interval / 7 rounded to a
+                    ' whole count, so 15 days passes 2.
                     If (Math.Round(interval / 7) < 1.5) Then
                         Return String.Format(If(before, WeekBeforeStart, WeekAfterStart), 1)
                     Else
-                        Return String.Format(If(before, WeeksBeforeStart, WeeksAfterStart), interval / 7)
+                        Return String.Format(If(before, WeeksBeforeStart, WeeksAfterStart), CInt(interval / 7))
                     End If
                 End If
             End If
