@@ -204,8 +204,10 @@ MyErrorTrap:
     End Function
     Public Sub PutInUserNamePW(ByVal v_strUserName As String, ByVal v_strPassword As String)
         Dim x As Integer = 0
-        WB1.Document.GetElementById("username").InnerText = v_strUserName
-        WB1.Document.GetElementById("password").InnerText = v_strPassword
+        Dim elUser As HtmlElement = WB1.Document.GetElementById("username")
+        If elUser IsNot Nothing Then elUser.InnerText = v_strUserName
+        Dim elPassword As HtmlElement = WB1.Document.GetElementById("password")
+        If elPassword IsNot Nothing Then elPassword.InnerText = v_strPassword
 
     End Sub
 
@@ -344,6 +346,7 @@ MyErrorTrap:
         Exit Sub
 No_Doc_Err:
         Me.PutInListBox("TMR No Doc Err")
+        m_tmrTickCount = m_tmrTickCount + 1
         Exit Sub
     End Sub
 
@@ -391,7 +394,8 @@ Later_Error:
         Me.PutInListBox("Logging Out")
         ' The login fields are cleared before logging out.
         Me.PutInUserNamePW("", "")
-        WB1.Document.GetElementById("tgadget_app_logout_button").InvokeMember("click")
+        Dim elLogout As HtmlElement = WB1.Document.GetElementById("tgadget_app_logout_button")
+        If elLogout IsNot Nothing Then elLogout.InvokeMember("click")
         MyDoEvents()
     End Sub
 
@@ -459,8 +463,8 @@ Later_Error:
         ElseIf Not String.IsNullOrWhiteSpace(queryString("error")) Then
             ' A cancel or deny is told apart from other errors only by the start of
             ' error_description.
-            If queryString("error_description").StartsWith(CStr("The user canceled")) OrElse _
-              queryString("error_description").StartsWith(CStr("The user denied")) Then
+            If If(queryString("error_description"), "").StartsWith(CStr("The user canceled")) OrElse _
+              If(queryString("error_description"), "").StartsWith(CStr("The user denied")) Then
                 MsgBox("You did not give Results permission to use your TSheets data.")
             Else
                 MsgBox("Error getting OAuth code " + v_strURLQuery + " 200 " + queryString("error_description") + " " + queryString("error"))
