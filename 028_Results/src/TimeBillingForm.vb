@@ -347,11 +347,10 @@ bye:
         For l_int_rows = 0 To ug2.Rows.Count - 1
             l_int_article = 0
             If ug2.Rows(l_int_rows).Cells("Select").Value Then
-                ' Grid row i is used as record position i in m_arsActivities. This holds only
-                ' while the grid rows stay in the order LoadGrid added them, one per record from
-                ' MoveFirst. Anything that reorders, filters or skips rows breaks the pairing, and
-                ' the wrong activity gets billed.
-                m_arsActivities.Move(l_int_rows, 0)
+                ' The grid row's ListIndex, its position in m_dataTable, is used as record position
+                ' in m_arsActivities. LoadGrid added the table rows in load order, one per record from
+                ' MoveFirst, so sorting the grid does not break the pairing.
+                m_arsActivities.Move(ug2.Rows(l_int_rows).ListIndex, 0)
                 l_int_processed = l_int_processed + 1
                 ' A non-empty return replaces ProductCode on the loaded record. The product
                 ' lookup, the invoice line and the QtyUnbilled update below then all use the new
@@ -501,11 +500,12 @@ bye:
                                         End If
                                     End If
                                     l_strSQL = "INSERT INTO Results_OrdersDetail (OrdersDetailID, ContactID, InvoiceID, ActivityID, CategoryCode, ProductCode, PrintSequence, OrderedDate, Description, QtyOrdered, QtyShipped, UnitPrice, CostAtPOS, DiscountRate, TotalPrice, Taxable, TaxAmount, UnitOfMeasure, TotalWeight, SalesRep, AddedBy, AddedOn, UpdatedBy, UpdatedOn) " & "VALUES (" & l_lng_ordersdetailid & ", " & ContactID & ", " & InvoiceID & ", " & l_ars_detailproducts("ActivityID").value & ", " & "'" & SWUtilities.ApostropheConvert(l_ars_detailproducts("CategoryCode").value) & "', " & "'" & SWUtilities.ApostropheConvert(l_ars_detailproducts("ProductCode").value) & "', " & l_ars_detailproducts("PrintSequence").value & ", " & SWUtilities.SQLDate(Program.Sys.DB_Type, l_ars_detailproducts("ordereddate").value, Nothing) & ", " & "'" & SWUtilities.ApostropheConvert(l_ars_detailproducts("Description").value) & "', " & l_dblQtyOrd & ", " & l_ars_detailproducts("QtyShipped").value & ", " & l_ars_detailproducts("UnitPrice").value & ", " & l_ars_detailproducts("CostAtPOS").value & ", " & l_ars_detailproducts("discountrate").value & ", " & l_ars_detailproducts("TotalPrice").value & ", " & "'" & l_ars_detailproducts("Taxable").value & "', " & l_ars_detailproducts("TaxAmount").value & ", " & "'" & l_str_uofm & "', " & l_ars_detailproducts("TotalWeight").value & ", " & "'" & SWUtilities.ApostropheConvert(.Fields("assignedto").Value) & "', " & "'" & Program.Security.ProperUserID & "', " & SWUtilities.SQLDate(Program.Sys.DB_Type, VB.Now, Nothing) & ", " & "'" & Program.Security.ProperUserID & "', " & SWUtilities.SQLDate(Program.Sys.DB_Type, VB.Now, Nothing) & ")"
-                                    Program.CommonDB.ExecuteSQL(l_strSQL)
-                                    ' The activity product is linked to this invoice once its line
-                                    ' has been inserted.
-                                    l_strSQL = "UPDATE Results_ActivitiesProducts SET InvoiceID = " & InvoiceID & " WHERE ActivitiesProductsID = " & l_ars_detailproducts("ActivitiesProductsID").value
-                                    Program.CommonDB.ExecuteSQL(l_strSQL)
+                                    If Program.CommonDB.ExecuteSQL(l_strSQL) Then
+                                        ' The activity product is linked to this invoice once its line
+                                        ' has been inserted.
+                                        l_strSQL = "UPDATE Results_ActivitiesProducts SET InvoiceID = " & InvoiceID & " WHERE ActivitiesProductsID = " & l_ars_detailproducts("ActivitiesProductsID").value
+                                        Program.CommonDB.ExecuteSQL(l_strSQL)
+                                    End If
 
                                     ' Append to the queue
                                     l_strSQL = "SELECT OrdersDetailID, ContactID, InvoiceID, ProductCode, QtyOrdered, QtyShipped, Taxable, FromSalesOrdersDetailID, " & " 0 AS Dbl_OldQtyOrdered, 0 AS Dbl_OldQtyShipped, " & "TotalPrice, 0 as Dbl_OldTotalPrice, " & "TaxAmount, 0 AS Dbl_OldTaxAmount, '" & l_str_trackqty & "' AS Str_TrackQty " & "FROM Results_OrdersDetail WHERE OrdersDetailID = " & l_lng_ordersdetailid

@@ -172,4 +172,45 @@ Public Class BillingTests
         Assert.True(line.Count = 1, String.Join("; ", Desk.Seen))
         Assert.Equal("9131 1.5 120", $"{line(0)("ContactID")} {line(0)("QtyOrdered")} {line(0)("TotalPrice"):0.##}")
     End Sub
+
+    ' Time billing after the grid is sorted by a column header: the activity left ticked is the one billed.
+    <Fact>
+    Public Sub Time_billing_a_sorted_grid_bills_the_activity_left_ticked()
+        Dim day = DateTime.Today.AddDays(-3)
+        Desk.Start()
+        Desk.Sql("DELETE FROM Results_Activities WHERE ActivityID IN (9161, 9162)")
+        Desk.Sql("DELETE FROM Results_OrdersDetail WHERE InvoiceID = 9171")
+        Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID = 9171")
+        Desk.Sql("DELETE FROM Results_Products WHERE ProductCode = 'TBHOUR'")
+        Desk.Sql("INSERT INTO Results_Products (ProductCode, ProductDescription, Price, Taxable) VALUES ('TBHOUR', 'Consulting hour', 80, 'N')")
+        Desk.Sql("INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, InvoiceAmount) VALUES (9171, 9151, @d, 0)", "@d", DateTime.Today)
+        Desk.Sql("INSERT INTO Results_Activities (ActivityID, ContactID, BillableActivity, BilledInvoiceID, Completed, StartDate, StartDateTime, EndDateTime, ProductCode, DurationTotal, BillQuantity, Description, AssignedTo, CategoryCode) " &
+            "VALUES (9161, 9151, 'Y', 0, 'Y', @d, @d, @e, 'TBHOUR', 60, 1, 'Alpha', 'ADMIN', ''), (9162, 9151, 'Y', 0, 'Y', @d, @e, @f, 'TBHOUR', 60, 1, 'Bravo', 'ADMIN', '')",
+            "@d", day, "@e", day.AddHours(2), "@f", day.AddHours(3))
+        Dim handled = False
+        Using form = New TimeBillingForm With {.ContactID = 9151, .InvoiceID = 9171}
+            Desk.Run(Sub() form.ShowDialog(), Function(f)
+                If f IsNot form Then Return False
+                If handled Then Return True
+                handled = True
+                form.BeginInvoke(CType(Sub()
+                    Try
+                        form.dtmStartDate.Value = day.AddDays(-7)
+                        form.dtmEndDate.Value = DateTime.Today
+                        Desk.Call(form, "cmdLoadActivities_ClickEvent", Nothing, EventArgs.Empty)
+                        form.ug2.DisplayLayout.Bands(0).Columns("Description").SortIndicator = Infragistics.Win.UltraWinGrid.SortIndicator.Descending
+                        form.ug2.Rows(0).Cells("Select").Value = False   ' Bravo, now on top
+                        Desk.Call(form, "cmdProcess_ClickEvent", Nothing, EventArgs.Empty)
+                    Catch e As Exception
+                        Desk.Seen.Add(e.ToString())
+                    Finally
+                        form.Close()
+                    End Try
+                End Sub, Action))
+                Return True
+            End Function)
+        End Using
+        Dim billed = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT ActivityID FROM Results_Activities WHERE BilledInvoiceID = 9171", Nothing)
+        Assert.Equal("9161", String.Join(" ", billed.Select(Function(r) CStr(r("ActivityID")))))
+    End Sub
 End Class
