@@ -38,7 +38,7 @@ Partial Friend Class TimesheetForm
             ' Errors are ignored per control so one failure does not stop the loop.
             On Error Resume Next
             v_DoGotoWithoutEvent_Ctrl.TabStop = False
-            On Error GoTo 0
+            On Error GoTo ErrLabel
         Next
 
 	   If IsDate((Program.Sys.Configuration.TimeSheetStartDate)) Then
@@ -51,7 +51,7 @@ Partial Friend Class TimesheetForm
 
         On Error Resume Next
         cboDuration.Text = Program.Sys.Configuration.TimeSheetDuration
-        On Error GoTo 0
+        On Error GoTo ErrLabel
 
         ' A last period saved for the user overrides the configured start date.
         If IsDate(m_objSecurity_TS_LastPeriodStartingDate) Then
@@ -61,7 +61,7 @@ Partial Friend Class TimesheetForm
             cboDuration.SelectedIndex = 0
             On Error Resume Next
             cboDuration.Text = m_objSecurity_TS_PeriodDuration
-            On Error GoTo 0
+            On Error GoTo ErrLabel
          End If
 
          ' Events are briefly enabled so the duration handler runs for the restored period.
@@ -72,7 +72,7 @@ Partial Friend Class TimesheetForm
 
         On Error Resume Next
         MyBase.Show()
-        On Error GoTo 0
+        On Error GoTo ErrLabel
 
         m_blnNoEvent = True
 
@@ -92,7 +92,7 @@ Partial Friend Class TimesheetForm
         ' so the main form's icon is not copied.
         On Error GoTo JustContinue
         v_length = Len(Trim(Program.Sys.Configuration.SplashImageFile))
-        On Error GoTo 0
+        On Error GoTo ErrLabel
         If Not v_found_picture Then Me.Icon = MainForm.Icon
 
         SetSortITems(cboSort)
@@ -140,7 +140,7 @@ Partial Friend Class TimesheetForm
 
         On Error Resume Next
         MyBase.Show()
-        On Error GoTo 0
+        On Error GoTo ErrLabel
 
         MyDoEvents()
 
@@ -286,7 +286,7 @@ JustContinue:
     Public Sub AddRowForDataEntry(Optional ByVal v_blnLoading As Boolean = False)
 
       Dim l_intCol As Integer
-      Dim l_intLastActiveRow As Integer, l_intLastActiveCol As Integer
+      Dim l_intLastActiveRow As Integer = -1, l_intLastActiveCol As Integer
       Dim l_intRow As Integer
       Dim r_blnIsDateInTheFuture As Boolean
       Dim l_intTempCol As Integer
@@ -335,7 +335,7 @@ JustContinue:
         End If
 
 
-        If l_intLastActiveRow > 0 Then
+        If l_intLastActiveRow >= 0 Then
             ug2.ActiveCell = ug2.Rows(l_intLastActiveRow).Cells(l_intLastActiveCol)
         End If
 
