@@ -116,7 +116,7 @@ Partial Friend Class TimesheetForm
         ' Half month: a start day before the 12th ends on the 15th; any later start ends on the
         ' last day of the month.
         If DateAndTime.Day(dtmStartDate.Value) < 12 Then
-          dtmEndDate.Value = CDate(Year(dtmStartDate.Value) & "/" & Month(dtmEndDate.Value) & "/15")
+          dtmEndDate.Value = CDate(Year(dtmStartDate.Value) & "/" & Month(dtmStartDate.Value) & "/15")
         Else
           dtmEndDate.Value = WinAPIUtilities.LastDayOfMonth(dtmStartDate.Value)
         End If
@@ -558,7 +558,7 @@ QuickEditErr:
 
   Private Sub cmdNotes_ClickEvent(eventSender As System.Object, eventArgs As System.EventArgs) Handles cmdNotes.Click
     ' A cell whose text is empty or zero counts as holding no data.
-    If QBIGlobals.NullZ(ug2.ActiveCell.Text) = 0 Then
+    If ug2.ActiveCell Is Nothing OrElse QBIGlobals.NullZ(ug2.ActiveCell.Text) = 0 Then
       MsgBox("Please click on a cell with data in it, then click this button again")
     Else
       Dim intForm As Integer = 0

@@ -37,4 +37,27 @@ Public Class TimesheetPeriodTests
             Desk.Sql("DELETE FROM Results_Activities WHERE ActivityID = 9381")
         End Try
     End Sub
+
+    ' Notes on the timesheet of a period that holds no activity, so no cell is active: the user is asked to click a cell with data.
+    <Fact>
+    Public Sub Notes_on_a_period_without_activities_asks_for_a_cell_with_data()
+        Desk.Start()
+        Desk.Sql("UPDATE SecUsers SET TSPERIODDURATION = 'Weekly', TSLASTPERIODSTARTINGDATE = @d WHERE UserID = 'ADMIN'", "@d", New Date(2001, 1, 1))
+        Dim handled As New HashSet(Of Form)
+        Desk.Seen.Clear()
+        Desk.Menu("Timesheets...", Function(f)
+                                       Dim t = TryCast(f, TimesheetForm)
+                                       If t Is Nothing OrElse handled.Contains(f) Then Return t IsNot Nothing
+                                       handled.Add(f)
+                                       t.BeginInvoke(New Action(Sub()
+                                                                    Try
+                                                                        t.cmdNotes.PerformClick()
+                                                                    Finally
+                                                                        t.Close()
+                                                                    End Try
+                                                                End Sub))
+                                       Return True
+                                   End Function)
+        Assert.Contains(Desk.Seen, Function(s) s.Contains("Please click on a cell with data"))
+    End Sub
 End Class
