@@ -366,7 +366,7 @@ L0:
                 'Select the project (product code) from a combo for the contact id selected
                 If l_strCode = "" Then
                     'doubleclicked on a blank cell, choose the product code
-                    l_lngProductCode = Val(l_strCode)
+                    l_lngProductCode = Val(QBIGlobals.NullB(ug2.Rows(l_intTempRow).Cells(m_ContactIDcol).Value))
                     l_strCode = SelectProjectCode(l_lngProductCode, False)
                     l_strTemp = QBIGlobals.GetCellValue(ug2, m_intGridFirstClickRow, m_ProjectCodeCol)
 
