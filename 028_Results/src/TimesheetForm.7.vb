@@ -380,7 +380,7 @@ ErrorHandlerX:
 		End If
 		' A failure to set focus is ignored.
 		On Error Resume Next
-		v_ctrNextControl.SetFocus()
+		v_ctrNextControl.Focus()
 		On Error GoTo 0
 	End Sub
 	
