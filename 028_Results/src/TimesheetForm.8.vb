@@ -198,7 +198,7 @@ Partial Friend Class TimesheetForm
 				" Description = '" + ApostropheConvert(.strDescription(intRec)) + "'," + _
 				" StartTime = '" + ApostropheConvert(.strStartTime(intRec)) + "'," + _
 				" BILLABLEACTIVITY = '" + ApostropheConvert(.strBillable(intRec)) + "'," + _
-				" BillQuantity = " + CStr(dblQBI_BillQuantity) + "," + _
+				" BillQuantity = " + dblQBI_BillQuantity.ToString(System.Globalization.CultureInfo.InvariantCulture) + "," + _
 				" Notes = '" + ApostropheConvert(.strNotes(intRec)) + "'," + _
 				" ProductCode = '" + ApostropheConvert(GetCellValue(ug2, r_intRow, m_ProductCodeCol)) + "'," +
 				" QBI_WageType = '" + ApostropheConvert(.strQBWageType(intRec)) + "'"
@@ -450,7 +450,7 @@ ErrHandler:
 
 ErrorHandler:
 		MsgBox("Got error in timer: " + Err.Description)
-		Resume
+		Resume Next
 	End Sub
 
 	Private Sub EnsureValidCell(ByVal Button As Integer, ByVal Shift As Integer)
@@ -575,7 +575,7 @@ ErrorHandler:
 		Exit Sub
 ErrHandler:
 		MsgBox("error in grid key press " + Err.Description)
-		Resume
+		Resume Next
 	End Sub
 
 	Private Sub MoveToNextCell(ByVal v_strDirection As String)
