@@ -161,7 +161,7 @@ Friend Class TimesheetLineEditForm
         _activityGotFocus = CStr(cboActivityType.Value)
     End Sub
 	
-    Private Sub cboActivityType_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub cboActivityType_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboActivityType.Leave
         Dim v_strDescription As String = ""
         Dim v_strProductCode As String = ""
 
