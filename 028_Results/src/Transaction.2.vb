@@ -72,13 +72,14 @@ Partial Public Class Transaction
         NewContactIDGiven = 0
 
         'check if valid # given
-        If IsNumeric(v_strContactID) = True AndAlso Val(v_strContactID) > 0 Then
-            ' Val returns a Double and Option Strict Off lets it round into the Integer, so "12.7"
-            ' becomes contact 13.
+        If IsNumeric(v_strContactID) = True AndAlso Val(v_strContactID) > 0 AndAlso Val(v_strContactID) <= Integer.MaxValue AndAlso Val(v_strContactID) = Int(Val(v_strContactID)) Then
+            ' Val returns a Double; only whole numbers within the Integer range reach this
+            ' assignment.
             intContactID = Val(v_strContactID)
-            lblContactInfo.Text = Trim(LookupLabelInfo("CONTACT", "NAME_ADDRESS", intContactID))
+            Dim strContactInfo As String = Trim(LookupLabelInfo("CONTACT", "NAME_ADDRESS", intContactID))
             ' An empty name and address is taken to mean the contact does not exist.
-            If lblContactInfo.Text <> "" Then
+            If strContactInfo <> "" Then
+                lblContactInfo.Text = strContactInfo
                 txtAddressBillTo.Text = LookupLabelInfo("CONTACT", "NAME_FULL_ADDRESS", intContactID)
                 ' Ship-to starts as a copy of bill-to and can then be edited separately.
                 txtAddressShipTo.Text = txtAddressBillTo.Text
