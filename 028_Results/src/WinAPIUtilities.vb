@@ -90,12 +90,13 @@ Module WinAPIUtilities
   Private Structure MEMORYSTATUS
     Dim memLength As Integer
     Dim memMemoryLoad As Integer
-    Dim memTotalPhys As Integer
-    Dim memAvailPhys As Integer
-    Dim memTotalPageFile As Integer
-    Dim memAvailPageFile As Integer
-    Dim memTotalVirtual As Integer
-    Dim memAvailVirtual As Integer
+    Dim memTotalPhys As ULong
+    Dim memAvailPhys As ULong
+    Dim memTotalPageFile As ULong
+    Dim memAvailPageFile As ULong
+    Dim memTotalVirtual As ULong
+    Dim memAvailVirtual As ULong
+    Dim memAvailExtendedVirtual As ULong
   End Structure
 
   Public Declare Function HtmlHelp Lib "hhctrl.ocx" Alias "HtmlHelpA" (ByVal hwndCaller As Integer,
@@ -136,7 +137,7 @@ Module WinAPIUtilities
                                                                             ByVal lpBuffer As String) As Integer
   Private Declare Function GetWindowRect Lib "user32" (ByVal hWnd As Integer,
                                                        ByRef lpRect As RECT) As Integer
-  Private Declare Sub GlobalMemoryStatus Lib "kernel32" (ByRef lpBuffer As MEMORYSTATUS)
+  Private Declare Sub GlobalMemoryStatus Lib "kernel32" Alias "GlobalMemoryStatusEx" (ByRef lpBuffer As MEMORYSTATUS)
   Private Declare Function RegCloseKey Lib "advapi32" (ByVal hKey As Integer) As Integer
   Private Declare Function RegOpenKeyEx Lib "advapi32" Alias "RegOpenKeyExA" (ByVal hKey As Integer,
                                                                               ByVal lpSubKey As String,
@@ -204,7 +205,9 @@ Module WinAPIUtilities
           DPS_AddMinutes = VB6.Format(v_dtmTime, "Hh:Nn")
           If V_strKeyword = "AM/PM" Or V_strKeyword = " AM/PM" Then
             If Val(VB.Left(DPS_AddMinutes, 2)) < 12 Then
-              DPS_AddMinutes = DPS_AddMinutes & VB.IIf(V_strKeyword = "AM/PM", "", " ") & "AM"
+              DPS_AddMinutes = Replace(DPS_AddMinutes,
+                                       "00:",
+                                       "12:") & VB.IIf(V_strKeyword = "AM/PM", "", " ") & "AM"
             Else
               If Val(VB.Left(DPS_AddMinutes, 2)) = 12 Then
                 DPS_AddMinutes = DPS_AddMinutes & VB.IIf(V_strKeyword = "AM/PM", "", " ") & "PM"
@@ -465,14 +468,15 @@ Module WinAPIUtilities
     Dim v_rctWorkArea As New RECT
     SystemParametersInfo(WinAPIUtilities.SPI_GETWORKAREA, 0, v_rctWorkArea, 0)
     If IsNothing(r_frmMDIForm) Then
-      v_Width = v_DeskTop.Right * VB6.TwipsPerPixelX
-      v_Height = v_DeskTop.Bottom * VB6.TwipsPerPixelY
+      v_Width = v_rctWorkArea.Right * VB6.TwipsPerPixelX
+      v_Height = v_rctWorkArea.Bottom * VB6.TwipsPerPixelY
     Else
       If Not GetBorders(r_frmMDIForm.Handle, v_lngVertBorder, v_lngHorzBorder) Then
         v_lngVertBorder = 120
         v_lngHorzBorder = 405
       End If
-      v_Width = r_frmMDIForm.Width - v_lngVertBorder
+      v_Width = VB6.PixelsToTwipsX(r_frmMDIForm.Width) - v_lngVertBorder
+      v_Height = VB6.PixelsToTwipsY(r_frmMDIForm.Height) - v_lngHorzBorder
     End If
     With r_frmForm2Maximize
       .Top = 0
@@ -608,6 +612,10 @@ Module WinAPIUtilities
     Exit Function
 L0:
     DPS_Set_MDB_Password = False
+    On Error GoTo -1
+    On Error Resume Next
+    If v_dbsPath IsNot Nothing Then v_dbsPath.Close()
+    v_dbsPath = Nothing
   End Function
 
 
@@ -916,7 +924,7 @@ L0:
     v_intReturnValue = RegOpenKeyEx(KeyRoot,
                                     KeyName,
                                     0,
-                                    KEY_ALl_ACCESS,
+                                    KEY_QUERY_VALUE,
                                     v_intKeyHandle)
     If v_intReturnValue = ERROR_SUCCESS Then
       Dim v_strBuffer As String
@@ -938,8 +946,9 @@ L0:
           Case REG_SZ
             KeyVal = v_strBuffer
           Case REG_DWORD
+            KeyVal = ""
             For v_intC = Len(v_strBuffer) To 1 Step -1
-              KeyVal = KeyVal & Hex(Asc(Mid(v_strBuffer, v_intC, 1)))
+              KeyVal = KeyVal & VB.Right("0" & Hex(Asc(Mid(v_strBuffer, v_intC, 1))), 2)
             Next
             KeyVal = VB6.Format("&h" & KeyVal)
         End Select
@@ -1103,7 +1112,7 @@ L0:
     '-------------------------------------------------------------------------------------------------------
     Dim v_strUserGuide As String
 
-    v_strUserGuide = IO.Directory.GetCurrentDirectory() & "Results.pdf"
+    v_strUserGuide = FS_FixPath(IO.Directory.GetCurrentDirectory()) & "Results.pdf"
     If Len(Trim(Dir(v_strUserGuide))) = 0 Then
       v_strUserGuide = Program.Sys.Dir_EXE & "Results.pdf"
     End If
@@ -1221,7 +1230,7 @@ L0:
     '------------------------------------------------------------------------------------------------------
     Dim v_udtMemoryStat As MEMORYSTATUS
 
-    v_udtMemoryStat.memLength = Len(v_udtMemoryStat)
+    v_udtMemoryStat.memLength = System.Runtime.InteropServices.Marshal.SizeOf(v_udtMemoryStat)
     GlobalMemoryStatus(v_udtMemoryStat)
     Select Case lType
       Case 1
