@@ -242,7 +242,8 @@ Public Class clsTSheets
 
             Else
                 Dim activityID As Integer = GetActivityID(timeSheetID)
-                ActivityStop(activityID, timeSheetID, endDateTime, clockinDefault)
+                ActivityStop(activityID, timeSheetID, endDateTime, False)
+                If clockinDefault Then Me.ClockIn(strUserID)
 
             End If
         End If
@@ -772,7 +773,7 @@ ErrorHandler:
         Dict.Add("name", v_strCustomText)
         strReturn = _tsheetsApi.Get(ObjectType.CustomFieldItems, Dict)
         Dim TSheetsResults = JObject.Parse(strReturn)
-        For Each user In TSheetsResults.SelectTokens("results.customs.*")
+        For Each user In TSheetsResults.SelectTokens("results.customfielditems.*")
             returnNumber = user("id")
         Next
         GetTSheetsCustomIDFromTSheets = returnNumber
@@ -887,6 +888,7 @@ ErrorHandler:
                 intStatusCode = QBIGlobals.NullZ(status("_status_code"))
                 If intStatusCode = 200 Or intStatusCode = 202 Then 'Note that TSheets can return duplicate - Custom Field must be unique
                     SaveStringKeyExportInfo(v_strShortCode(intNum), intTSheetsID, "Results_Projects", "Code")
+                    CreateOrUpdateSubJobFromProject = True
                 ElseIf intStatusCode = 417 And v_intInitialTSheetID(1) > 0 Then 'Not found
                     'If we thought it was there, assume it was disabled in TSheets.
                     strSQL = "Update Results_Projects set TSheetsID = 0 where Code = " & WinAPIUtilities.SQLString(v_strShortCode(intNum))
@@ -911,6 +913,7 @@ ErrorHandler:
         Dim userArray = users.ToArray()
         For Each user In users
             Dim strSQL = String.Format("INSERT INTO Results_TSheets_UsersMapping (Results_UserID, TSheets_UserID) VALUES('{0}',{1})", user("username"), user("id"))
+            _objCommonDB.ExecuteSQL(strSQL)
         Next
     End Sub
 
@@ -923,7 +926,7 @@ ErrorHandler:
         If Left(v_strOneUser, 2) = "U:" Or Left(v_strOneUser, 2) = "I:" Then 'Single user requested
             Dim userDict As New Dictionary(Of String, String)
             If Left(v_strOneUser, 2) = "U:" Then
-                userDict.Add("username", Chr(34) & Trim(Mid(v_strOneUser, 3)) & Chr(34))
+                userDict.Add("usernames", Trim(Mid(v_strOneUser, 3)))
             Else
                 'This branch will never execute as RAto.AssignedTo contains a Results_UserID, not a TSheet_UserID
                 userDict.Add("id", Trim(Mid(v_strOneUser, 3)))

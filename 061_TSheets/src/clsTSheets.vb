@@ -287,7 +287,8 @@ Public Class clsTSheets
             Else
                 Dim activityID = GetActivityID(timesheetID)
 
-                ActivityStop(activityID, timesheetID, endDateTime, clockinDefault)
+                ActivityStop(activityID, timesheetID, endDateTime, False)
+                If clockinDefault Then ClockIn(strUserID)
 
             End If
         End If
@@ -926,7 +927,7 @@ ErrorHandler:
 
         Dim customFieldID As Integer
         Dim ResultsObject As JObject = JObject.Parse(oneCustomResults)
-        For Each singleResults As JToken In ResultsObject.SelectTokens("results.customs.*")
+        For Each singleResults As JToken In ResultsObject.SelectTokens("results.customfielditems.*")
             customFieldID = singleResults("id")
         Next
 
@@ -1060,6 +1061,7 @@ ErrorHandler:
 
                 If successCode = 200 Or successCode = 202 Then
                     SaveStringKeyExportInfo(v_strShortCode(x), tsJobcodeID, "Results_Projects", "Code")
+                    AllSuccessSaveInfo = True
 
                 Else
                     If successCode = 417 And v_intInitialTSheetID(1) > 0 Then
@@ -1088,6 +1090,7 @@ ErrorHandler:
         For Each singleResults As JToken In ResultsList
             Dim sql As String
             sql = String.Format("INSERT INTO Results_TSheets_UsersMapping (Results_UserID, TSheets_UserID) VALUES('{0}',{1})", singleResults("username"), singleResults("id"))
+            _objCommonDB.ExecuteSQL(sql)
 
         Next
 
@@ -1100,7 +1103,7 @@ ErrorHandler:
         If Left(v_strOneUser, 2) = "U:" Or Left(v_strOneUser, 2) = "I:" Then
             paramsAdd = New Dictionary(Of String, String)
             If Left(v_strOneUser, 2) = "U:" Then
-                paramsAdd.Add("username", Chr(34) & Trim(Mid(v_strOneUser, 3)) & Chr(34))
+                paramsAdd.Add("usernames", Trim(Mid(v_strOneUser, 3)))
             Else
                 paramsAdd.Add("id", Trim(Mid(v_strOneUser, 3)))
             End If
