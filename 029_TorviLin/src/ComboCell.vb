@@ -79,7 +79,7 @@ Public Class ComboCell
         End If
 
         'Select the row for what was clicked on
-        objComboEditControl.Value(UCase(objComboEditControl.TableName) <> "REFUDFCOMBO") = CStr(Me.Value)
+        objComboEditControl.Value(UCase(objComboEditControl.TableName) <> "REFUDFCOMBO") = If(IsDBNull(Me.Value), "", CStr(Me.Value))
 
     End Sub
     Public Overrides ReadOnly Property EditType() As Type

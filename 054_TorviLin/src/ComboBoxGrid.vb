@@ -66,7 +66,7 @@ Public Class ComboCell
 
         ' The first argument is False only when TableName is REFUDFCOMBO, ignoring case. The
         ' getters below use the same test.
-        SWComboEditControl.Value((UCase(SWComboEditControl.TableName) <> "REFUDFCOMBO"), CStr(Me.Value))
+        SWComboEditControl.Value((UCase(SWComboEditControl.TableName) <> "REFUDFCOMBO"), If(IsDBNull(Me.Value), "", CStr(Me.Value)))
     End Sub
 
     Public Overrides ReadOnly Property EditType() As System.Type
