@@ -15,14 +15,16 @@ Public Module CommonQuery2
 
       ' Only the first INCLUDEINLOOKUPLIST row is changed. Column 7 was left blank by SetupLookup
       ' so it could be set here.
-      For i = 0 To UBound(l_cmcMovementColumns)
-        If l_cmcMovementColumns(i, 0) = "INCLUDEINLOOKUPLIST" Then
-          l_cmcMovementColumns(i, 7) = "Y" 'dataset (current or all)
-          Exit For
-        End If
-      Next i
+      If Not IsNothing(l_cmcMovementColumns) Then
+        For i = 0 To UBound(l_cmcMovementColumns)
+          If l_cmcMovementColumns(i, 0) = "INCLUDEINLOOKUPLIST" Then
+            l_cmcMovementColumns(i, 7) = "Y" 'dataset (current or all)
+            Exit For
+          End If
+        Next i
 
-      r_objLookup.arrDefinitions() = l_cmcMovementColumns
+        r_objLookup.arrDefinitions() = l_cmcMovementColumns
+      End If
 
       If v_lngTableNumber = 30 Then
         'If the current table is the Projects table then only show projects not excluded from the list
@@ -66,14 +68,16 @@ Public Module CommonQuery2
       Dim l_cmcMovementColumns As Object
       l_cmcMovementColumns = r_objLookup.arrDefinitions
 
-      For i = 0 To UBound(l_cmcMovementColumns)
-        If l_cmcMovementColumns(i, 0) = "INCLUDEINLOOKUPLIST" Then
-          l_cmcMovementColumns(i, 7) = "Y" 'dataset
-          Exit For
-        End If
-      Next i
+      If Not IsNothing(l_cmcMovementColumns) Then
+        For i = 0 To UBound(l_cmcMovementColumns)
+          If l_cmcMovementColumns(i, 0) = "INCLUDEINLOOKUPLIST" Then
+            l_cmcMovementColumns(i, 7) = "Y" 'dataset
+            Exit For
+          End If
+        Next i
 
-      r_objLookup.arrDefinitions() = l_cmcMovementColumns
+        r_objLookup.arrDefinitions() = l_cmcMovementColumns
+      End If
 
     End Select
 
@@ -298,7 +302,7 @@ Public Module CommonQuery2
       arrColDefinitions(l_intDescRow, 6) = "N"
       arrColDefinitions(l_intDescRow, 7) = Nothing
       arrColDefinitions(l_intDescRow, 8) = "N"
-      arrColDefinitions(l_intCodeRow, 10) = "N"
+      arrColDefinitions(l_intDescRow, 10) = "N"
 
       'rest of table info
       l_strTableName = "RefUDFCombo"

@@ -183,4 +183,16 @@ Public Class QueryBuilderTests
         Dim rows = DirectCast(data, Object(,))
         Assert.Equal(New Object() {"Ann", "Cy"}, Enumerable.Range(0, rows.GetLength(0)).Select(Function(r) rows(r, 0)).ToArray())
     End Sub
+
+    ' On a DPS site, a lookup of the Actions screen (27) whose combo has no definition rows is set up
+    ' with no columns instead of stopping.
+    <Fact>
+    Public Sub ADpsLookupWithoutComboRowsIsSetUp()
+        Dim db = QueryBuilderTests.Db()
+        Exec(db, "DELETE FROM RefCombo WHERE Tab_LinkID = 27 AND Col_ID = 2701", "DELETE FROM RefUDFCombo WHERE Tab_LinkID = 27 AND Col_ID = 2701")
+        Dim lookup = New VBP_Lookup.ctlLookup()
+        CommonQuery2.SetupLookup(db, db, 2, lookup, 27, 2701, "C", 100, "%", "DPS")
+        Assert.Null(lookup.arrDefinitions)
+        Assert.Equal("", lookup.TableName)
+    End Sub
 End Class
