@@ -660,6 +660,8 @@ Public Module CommonRef
                         ' bracketed so the user's text matches literally. Example for type 0:
                         ' "A-1?" becomes "A[-]1[?]".
                         If intDBType = 2 Then
+                            strSearch = Replace(strSearch, "[", "[[]")
+                            strSearch = Replace(strSearch, "%", "[%]")
                             strSearch = Replace(strSearch, "_", "[_]")
                         ElseIf intDBType = 0 Then
                             strSearch = Replace(strSearch, "*", "[*]")
@@ -673,6 +675,8 @@ Public Module CommonRef
                 ElseIf arrSearch(intRow, pSRCHTYPE) = "A" Then
                     strSearch = arrSearch(intRow, pSRCHTEXT)
                     If intDBType = 2 Then
+                        strSearch = Replace(strSearch, "[", "[[]")
+                        strSearch = Replace(strSearch, "%", "[%]")
                         strSearch = Replace(strSearch, "_", "[_]")
                     ElseIf intDBType = 0 Then
                         strSearch = Replace(strSearch, "*", "[*]")
@@ -692,6 +696,8 @@ Public Module CommonRef
                 ElseIf arrSearch(intRow, pSRCHFIELDTYPE) = "D" And arrSearch(intRow, pSRCHINCLTIME) = "Y" Then
                     If intDBType = 0 Then
                         strWhere = strWhere & "DateDiff('d'," & arrSearch(intRow, pSRCHTABLENAME) & "." & arrSearch(intRow, pSRCHFIELDNAME) & ", " & SQLFieldType(arrSearch(intRow, pSRCHTEXT), arrSearch(intRow, pSRCHFIELDTYPE), arrSearch(intRow, pSRCHENCRYPT), "N", intDBType, , arrSearch(intRow, pSRCHCHECKTYPE)) & ") = 0" & strAndOr
+                    ElseIf intDBType = 1 Then
+                        strWhere = strWhere & "TRUNC(" & arrSearch(intRow, pSRCHTABLENAME) & "." & arrSearch(intRow, pSRCHFIELDNAME) & ") = " & SQLFieldType(arrSearch(intRow, pSRCHTEXT), arrSearch(intRow, pSRCHFIELDTYPE), arrSearch(intRow, pSRCHENCRYPT), "N", intDBType, , arrSearch(intRow, pSRCHCHECKTYPE)) & strAndOr
                     Else
                         strWhere = strWhere & "DateDiff(dd," & arrSearch(intRow, pSRCHTABLENAME) & "." & arrSearch(intRow, pSRCHFIELDNAME) & "," & SQLFieldType(arrSearch(intRow, pSRCHTEXT), arrSearch(intRow, pSRCHFIELDTYPE), arrSearch(intRow, pSRCHENCRYPT), "N", intDBType, , arrSearch(intRow, pSRCHCHECKTYPE)) & ") = 0" & strAndOr
                     End If
@@ -806,6 +812,7 @@ Public Module CommonRef
                 Next
             End If
 
+            strChildTable = arrRef(0, 0)
             strSQL = "SELECT RefParent.TableName, RefColumn.CName FROM RefParent, RefColumn WHERE RefParent.Tab_LinkID = " & Utility.NC(arrColumn(intRow, pLINK_TAB_LINKID)) & " AND RefColumn.Tab_LinkID = RefParent.Tab_LinkID AND RefColumn.Col_ID = " & Utility.NC(arrColumn(intRow, pLINK_DISP_COL_ID))
             If objRefCommonDB.OpenSQL(strSQL, arrRef, Nothing, False) AndAlso Not IsNothing(arrRef) Then
                 arrFieldProp(intRow, pFIELDLINKDISPCOLNAME) = Utility.CC(arrRef(0, 1))
@@ -978,6 +985,7 @@ Public Module CommonRef
         bolNoPharen = IIf(Not IsNothing(bolNoPharen), bolNoPharen, False)
         ' Trailing spaces are removed before encryption and formatting.
         varText = CheckEncrypt(strFieldEncrypt, RTrim(varText), bolEncrypted)
+        bolEncrypted = (strFieldEncrypt = "Y")
 
         Select Case strFieldType
             Case "C", "M"

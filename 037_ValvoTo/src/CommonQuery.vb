@@ -273,6 +273,8 @@ Partial Public Module CommonQuery
                             And Trim(colWhere(l_lngCounter).Operation) = "=" Then
                                 If v_intDBType = 0 Then
                                     l_strCriteria2 = l_strCriteria2 & l_strDateIdent & "DateDiff('d'," & l_strFieldFromAlias & ", " & SQLFieldType(v_intDBType, colWhere(l_lngCounter).Value, colWhere(l_lngCounter).FieldType, colWhere(l_lngCounter).CheckType, colWhere(l_lngCounter).CurrDatePlus) & ") = 0" & IIf(Len(Trim(l_strDateIdent)) > 0, ")", "")
+                                ElseIf v_intDBType = 1 Then
+                                    l_strCriteria2 = l_strCriteria2 & l_strDateIdent & "TRUNC(" & l_strFieldFromAlias & ") = " & SQLFieldType(v_intDBType, colWhere(l_lngCounter).Value, colWhere(l_lngCounter).FieldType, colWhere(l_lngCounter).CheckType, colWhere(l_lngCounter).CurrDatePlus) & IIf(Len(Trim(l_strDateIdent)) > 0, ")", "")
                                 Else
                                     l_strCriteria2 = l_strCriteria2 & l_strDateIdent & "DateDiff(dd," & l_strFieldFromAlias & "," & SQLFieldType(v_intDBType, colWhere(l_lngCounter).Value, colWhere(l_lngCounter).FieldType, colWhere(l_lngCounter).CheckType, colWhere(l_lngCounter).CurrDatePlus) & ") = 0" & IIf(Len(Trim(l_strDateIdent)) > 0, ")", "")
                                 End If

@@ -261,6 +261,8 @@ Partial Public Module CommonQuery
                                 strWhere = strWhere & strWhereRef & _
                                     "DateDiff('d'," & strField2Display & ", " & SQLFieldType(v_intDBType, colWhere.Item(l).Value, colWhere.Item(l).FieldType, colWhere.Item(l).CheckType, colWhere.Item(l).CurrDatePlus) & ") = 0" & _
                                     IIf(Len(Trim(strWhereRef)) > 0, ")", "")
+                            ElseIf v_intDBType = 1 Then
+                                strWhere = strWhere & strWhereRef & "TRUNC(" & strField2Display & ") = " & SQLFieldType(v_intDBType, colWhere.Item(l).Value, colWhere.Item(l).FieldType, colWhere.Item(l).CheckType, colWhere.Item(l).CurrDatePlus) & IIf(Len(Trim(strWhereRef)) > 0, ")", "")
                             Else
                                 strWhere = strWhere & strWhereRef & _
                                     "DateDiff(dd," & strField2Display & "," & SQLFieldType(v_intDBType, colWhere.Item(l).Value, colWhere.Item(l).FieldType, colWhere.Item(l).CheckType, colWhere.Item(l).CurrDatePlus) & ") = 0" & _

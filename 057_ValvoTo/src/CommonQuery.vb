@@ -266,6 +266,8 @@ Partial Public Module CommonQuery
                         And Trim(colWhere(intLoop1).Operation) = "=" Then
 							If (v_intDBType = 0) Then
 								strWhere = strWhere & strAddCommand & "DateDiff('d'," & strSelectField & ", " & SQLFieldType(v_intDBType, colWhere(intLoop1).Value, colWhere(intLoop1).FieldType, colWhere(intLoop1).CheckType, colWhere(intLoop1).CurrDatePlus) & ")" & " = 0" & IIf(Len(Trim(strAddCommand)) > 0, ")", "")
+							ElseIf (v_intDBType = 1) Then
+								strWhere = strWhere & strAddCommand & "TRUNC(" & strSelectField & ") = " & SQLFieldType(v_intDBType, colWhere(intLoop1).Value, colWhere(intLoop1).FieldType, colWhere(intLoop1).CheckType, colWhere(intLoop1).CurrDatePlus) & IIf(Len(Trim(strAddCommand)) > 0, ")", "")
 							Else
 								strWhere = strWhere & strAddCommand & "DateDiff(dd," & strSelectField & "," & SQLFieldType(v_intDBType, colWhere(intLoop1).Value, colWhere(intLoop1).FieldType, colWhere(intLoop1).CheckType, colWhere(intLoop1).CurrDatePlus) & ")" & " = 0" & IIf(Len(Trim(strAddCommand)) > 0, ")", "")
 							End If

@@ -367,6 +367,8 @@ Public Module CommonRef
                         ' "AB" gives Like 'AB%'.
                         Select Case intDBType
                             Case 2
+                                strTmp = Replace(strTmp, "[", "[[]")
+                                strTmp = Replace(strTmp, "%", "[%]")
                                 strTmp = Replace(strTmp, "_", "[_]")
                             Case 0
                                 strTmp = Replace(strTmp, "*", "[*]")
@@ -386,6 +388,8 @@ Public Module CommonRef
 
                     Select Case intDBType
                         Case 2
+                            strTmp = Replace(strTmp, "[", "[[]")
+                            strTmp = Replace(strTmp, "%", "[%]")
                             strTmp = Replace(strTmp, "_", "[_]")
                         Case 0
                             strTmp = Replace(strTmp, "*", "[*]")
@@ -407,6 +411,8 @@ Public Module CommonRef
                     ' that day.
                     If intDBType = 0 Then
                         strWhere = strWhere & "DateDiff('d'," & arrSearch(lngCounter, pSRCHTABLENAME) & "." & arrSearch(lngCounter, pSRCHFIELDNAME) & ", " & SQLFieldType(arrSearch(lngCounter, pSRCHTEXT), arrSearch(lngCounter, pSRCHFIELDTYPE), arrSearch(lngCounter, pSRCHENCRYPT), "N", intDBType, , arrSearch(lngCounter, pSRCHCHECKTYPE), "") & ") = 0" & strAndOR
+                    ElseIf intDBType = 1 Then
+                        strWhere = strWhere & "TRUNC(" & arrSearch(lngCounter, pSRCHTABLENAME) & "." & arrSearch(lngCounter, pSRCHFIELDNAME) & ") = " & SQLFieldType(arrSearch(lngCounter, pSRCHTEXT), arrSearch(lngCounter, pSRCHFIELDTYPE), arrSearch(lngCounter, pSRCHENCRYPT), "N", intDBType, , arrSearch(lngCounter, pSRCHCHECKTYPE), "") & strAndOR
                     Else
                         strWhere = strWhere & "DateDiff(dd," & arrSearch(lngCounter, pSRCHTABLENAME) & "." & arrSearch(lngCounter, pSRCHFIELDNAME) & "," & SQLFieldType(arrSearch(lngCounter, pSRCHTEXT), arrSearch(lngCounter, pSRCHFIELDTYPE), arrSearch(lngCounter, pSRCHENCRYPT), "N", intDBType, , arrSearch(lngCounter, pSRCHCHECKTYPE), "") & ") = 0" & strAndOR
                     End If
@@ -786,6 +792,7 @@ Exit_Function:
         bolNoPharen = IIf(Not IsNothing(bolNoPharen), bolNoPharen, False)
 
         varText = CheckEncrypt(strFieldEncrypt, RTrim(varText), bolEncrypted)
+        bolEncrypted = (strFieldEncrypt = "Y")
 
         Select Case strFieldType
             Case "C", "M"
