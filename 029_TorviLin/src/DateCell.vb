@@ -37,7 +37,7 @@ Public Class DateCell
         End If
         ' Set the value of the editing control to the current cell value.
 
-        objEditControlCalendar.Text = Me.Value.ToString()
+        objEditControlCalendar.Text = Convert.ToString(Me.Value)
     End Sub
 
     Public Overrides ReadOnly Property EditType() As Type

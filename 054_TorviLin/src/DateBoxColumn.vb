@@ -67,7 +67,7 @@ Public Class DateCell
         End If
 
         ' The date box is filled through Text with the cell value's string form.
-        SWDateEditControl.Text = CStr(Me.Value.ToString)
+        SWDateEditControl.Text = Convert.ToString(Me.Value)
     End Sub
 
     Public Overrides ReadOnly Property EditType() As System.Type
