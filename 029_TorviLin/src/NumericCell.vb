@@ -37,7 +37,7 @@ Public Class NumericCell
             ctl.CustomFormat = objNumBox.CustomFormat
         End If
         ' Text is loaded only after the box settings are applied.
-        ctl.Text = CType(Me.Value, String)
+        ctl.Text = If(Convert.IsDBNull(Me.Value), Nothing, CType(Me.Value, String))
     End Sub
 
 

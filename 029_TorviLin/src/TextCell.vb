@@ -38,7 +38,7 @@ Public Class TextCell
             ctl.MaxCharacters = objTextBox.MaxCharacters
         End If
         ' Text is set after the settings are copied. A Nothing cell value passes Nothing to Text.
-        ctl.Text = CType(Me.Value, String)
+        ctl.Text = If(Convert.IsDBNull(Me.Value), Nothing, CType(Me.Value, String))
     End Sub
 
 
