@@ -104,10 +104,13 @@ Public Class TextEditingControl
 
 
     Protected Overrides Sub OnTextChanged(ByVal eventargs As EventArgs)
-        ' Every text change marks the cell dirty, so the grid treats the edit as pending.
-        ' EditingControlDataGridView must already be assigned, or the next line throws.
-        valueIsChanged = True
-        EditingControlDataGridView.NotifyCurrentCellDirty(True)
+        ' A text change made while the box has focus marks the cell dirty, so the grid treats the edit as pending.
+        ' Text assigned while the grid sets up the control, before it has focus, leaves the cell clean.
+        ' EditingControlDataGridView must already be assigned when the box has focus.
+        If Me.Focused Then
+            valueIsChanged = True
+            EditingControlDataGridView.NotifyCurrentCellDirty(True)
+        End If
         MyBase.OnTextChanged(eventargs)
     End Sub
 
