@@ -396,6 +396,8 @@ Public Module Utility
 				l_strTemp = l_strTemp & "<option value=""" & l_intCounter & """" & IIf(l_intCounter = l_intDay, " selected", "") & ">" & PadLeft(l_intCounter, 2, "0") & "</option>" & vbCr
 			Next l_intCounter
 			l_strTemp = l_strTemp & "</select>"
+		Else
+			l_strTemp = l_strTemp & "<input type=""hidden"" name=""SW" & v_intRow & "D"" value=""1"">"
 		End If
 
 		' Year
@@ -519,7 +521,7 @@ Public Module Utility
 		End If
 	End Function
 
-	Public Sub ArrayCopy(ByVal arrFrom As Object, ByVal arrTo As Object)
+	Public Sub ArrayCopy(ByVal arrFrom As Object, ByRef arrTo As Object)
 
 		Dim l_lngNumRows As Integer, l_lngNumCols As Integer
 		Dim l_lngRowCounter As Integer, l_lngColCounter As Integer
