@@ -28,7 +28,7 @@ Module UtilityData
         '----------------------------------------------------------------------------------
         ' Now tell the db layer to execute the sql that deletes records
         '----------------------------------------------------------------------------------
-        objSWCommonDB.ExecuteSQL(strSQL)
+        RowUnLock = objSWCommonDB.ExecuteSQL(strSQL)
 
     End Function
 

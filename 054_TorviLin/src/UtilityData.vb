@@ -12,9 +12,7 @@ Module UtilityData
         strLockKey = Trim(UCase(strLockKey))
         strSQL = "DELETE FROM LockTable WHERE TableName = '" & Replace(strTableName, "'", "''") & "' AND LockID = '" & ApConv(strLockKey) & "'"
 
-        objSWCommonDB.ExecuteSQL(strSQL)
-
-        Return False
+        Return objSWCommonDB.ExecuteSQL(strSQL)
 
     End Function
     Function RowLock(ByVal objSWCommonDB As CommonDBLayer.clsCommonDBLayer, ByVal strTableName As String, ByVal strLockKey As String, ByVal strFirstName As String, ByVal strLastName As String, ByVal strStationID As String) As Boolean
