@@ -66,7 +66,7 @@ Partial Public Class clsReference
 
             Dim intCount As Integer
 
-            intCount = UBound(arrDetails)
+            intCount = If(IsNothing(arrDetails), -1, UBound(arrDetails))
             i = -1
 
             ' Rows match arrDetails, so arrSearch(x, ...) lines up with the query row x.
@@ -167,7 +167,7 @@ Partial Public Class clsReference
                                 ' is joined.
                                 For Z = 0 To UBound(arrFieldProp)
                                     If arrFieldProp(Z, 10) = arrAddDetails(y, 0) Then
-                                        CommonRef.Add2Joins(intDBType, WF2(strTableName, intDBType), WF2(arrFieldProp(Z, 0), intDBType), DefTableName, WF2(UCase(arrAddDetails(y, 2)), intDBType), strFrom, strJoin, False, "", "")
+                                        CommonRef.Add2Joins(intDBType, WF2(strTableName, intDBType), WF2(arrFieldProp(Z, 0), intDBType), WF2(arrAddDetails(y, 1), intDBType), WF2(UCase(arrAddDetails(y, 2)), intDBType), strFrom, strJoin, False, "", "")
                                         Exit For
                                     End If
                                 Next
