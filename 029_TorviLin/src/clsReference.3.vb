@@ -197,12 +197,11 @@ Partial Public Class clsReference
                 'Number of rows of UDF tabs
                 arrFieldProp(lngCount, 47) = 1
                 ' Columns 69 and 70 come from the joined container row. Rows are the tab count
-                ' divided by tabs per row, plus 0.5, then rounded. Example: 7 tabs at 3 per row
-                ' gives 2.83, rounded to 3. At exactly 6 and 3 it gives 2.5, and Math.Round's
-                ' banker's rounding makes that 2. When tabs do not exceed tabs per row, the value
-                ' stays 1.
+                ' divided by tabs per row, rounded up. Example: 7 tabs at 3 per row
+                ' gives 2.33, rounded up to 3. At exactly 6 and 3 it gives 2. When tabs do not
+                ' exceed tabs per row, the value stays 1.
                 If NC(rstColumns(lngCount, 69)) > NC(rstColumns(lngCount, 70)) Then
-                    arrFieldProp(lngCount, 47) = Math.Round(NC(rstColumns(lngCount, 69)) / NC(rstColumns(lngCount, 70)) + 0.5)
+                    arrFieldProp(lngCount, 47) = Math.Ceiling(CDbl(NC(rstColumns(lngCount, 69))) / CDbl(NC(rstColumns(lngCount, 70))))
                 End If
                 'Numeric format
                 arrFieldProp(lngCount, 27) = ""
