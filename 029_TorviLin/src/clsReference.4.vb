@@ -181,7 +181,7 @@ Partial Public Class clsReference
 		' Editing is switched on before SetupLookup runs, so the setup sees an editable lookup.
 		ctlLook.AllowEdit = True
 		CommonQuery2.SetupLookup(objRefCommonDB, objSWCommonDB, intDBType, ctlLook, TableNumber, arrColumns(intRow, 15), arrColumns(intRow, 7), MaxRows, WildChar, m_strFlags, bolAllowEdit, lngCRC)
-		ctlLook.AllowEdit = bolEditable
+		ctlLook.AllowEdit = bolAllowEdit
 		
 		With ctlLook
 			.Tag = intRow
