@@ -868,7 +868,8 @@ Partial Public Class clsReference
       ' Nothing reaches a control unless the handler set Changed. A changed field writes back all
       ' of its properties, not just the one the handler altered. Negative Index values are
       ' skipped.
-      If sField.Changed And sField.Index >= 0 Then
+      If sField.Changed And sField.Index >= 0 AndAlso sField.Index <= UBound(arrFieldProp) AndAlso _
+         arrFieldProp(sField.Index, 0) = sField.Name Then
         Select Case arrFieldProp(sField.Index, 1)
 
           Case "F"
@@ -928,7 +929,8 @@ Partial Public Class clsReference
               TabStrip.TabPages.Item(intTabIDX).Text = sField.TabCaption(intTabIDX + 1).Value
             Next
 
-            If sField.Value < (TabStrip.TabPages.Count() - 1) Then
+            If TypeOf sField.Value Is System.Windows.Forms.TabPage AndAlso _
+               TabStrip.TabPages.Contains(CType(sField.Value, System.Windows.Forms.TabPage)) Then
               TabStrip.SelectedTab = CType(sField.Value, System.Windows.Forms.TabPage)
             End If
 
@@ -1250,7 +1252,7 @@ Partial Public Class clsReference
 
             objMemo = CType(arrFieldProp(sField.Index, 44), VALROTIA_Controls.ctlMemo)
             objMemo.Text = sField.Value
-            objMemo.Locked = sField.Enabled
+            objMemo.Locked = Not sField.Enabled
             arrFieldProp(objMemo.Tag, 30) = sField.Enabled
             objMemo.BackColor = sField.ColColor
             objMemo.BackColor = sField.BackColor
