@@ -166,7 +166,7 @@ Partial Public Class clsReference
                             Case "M"
                                 Dim tb As VALROTIA_Controls.ctlMemo = CType(arrFieldProp(i, 44), VALROTIA_Controls.ctlMemo)
                                 If Len(tb.Text) <= 100000 Then
-                                    If Trim(tb.Text) <> "" And tb.Text <> arrFieldProp(i, 19) Then
+                                    If arrFieldProp(i, 20) = "Y" Or (Trim(tb.Text) <> "" And tb.Text <> arrFieldProp(i, 19)) Then
                                         strSQL = strSQL & arrFieldProp(i, 0) & " = " & CommonRef.SQLFieldType(tb.Text, arrFieldProp(i, 1), arrFieldProp(i, 12), arrFieldProp(i, 26), intDBType, , "N") & ", "
                                     Else
                                         If intDBType = 2 Then
