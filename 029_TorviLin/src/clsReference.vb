@@ -135,7 +135,7 @@ Partial Public Class clsReference
         End If
         ' GET REFERENCE PROPERTIES FROM DATABASE
         strSQL = "SELECT * FROM RefParent WHERE Tab_Linkid = " & TableNumber
-        If Not objRefCommonDB.OpenArraySet(strSQL, objSet) Then
+        If Not objRefCommonDB.OpenArraySet(strSQL, objSet) OrElse objSet.IsEmptySet Then
             InitReference = False
             Exit Function
         End If
