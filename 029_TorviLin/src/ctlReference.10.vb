@@ -54,12 +54,12 @@ Partial Public Class ctlReference
 
         ' Do not allow the option for the user to edit the record if they have insuffiecient rights on the Scattered table
         If Not objSWCommonDB.OpenArraySet(strSQLString, rs) Then
+            Scatter = False
             strActivity = "NOACT"
             Exit Function
         End If
 
-        ' Only an empty result returns False; when the open itself fails the function exits with
-        ' its return value still True.
+        ' An empty result returns False, as does a failed open.
         If rs.IsEmptySet() Then
             Scatter = False
             strActivity = NOACT
@@ -137,11 +137,10 @@ Partial Public Class ctlReference
                             ' The raw value is kept in column 46 even when the picture is then
                             ' shown blank.
                             arrFieldProp(lngControlIndex, 46) = rs.Fields(lngCount + 1).Value
-                            ' AndAlso binds tighter than OrElse, so the picture is cleared for an
-                            ' empty string or for an array whose upper bound is 0, such as a
-                            ' one-element byte array.
-                            If VarType(rs.Fields(lngCount + 1).Value) = VariantType.String AndAlso Len(rs.Fields(lngCount + 1).Value) = 0 _
-                                    OrElse UBound(rs.Fields(lngCount + 1).Value) = 0 Then
+                            ' The picture is cleared for any value that is not an array, and for
+                            ' an array of fewer than two bytes.
+                            If Not IsArray(rs.Fields(lngCount + 1).Value) _
+                                    OrElse UBound(rs.Fields(lngCount + 1).Value) < 1 Then
                                 picTemp.Image = Nothing
                             Else
                                 picTemp.Image = ByteArray2Image(rs.Fields(lngCount + 1).Value)
