@@ -64,7 +64,7 @@ Partial Public Class ctlReference
         strSQLCommand = strSQLCommand & _
                         "ORDER BY RefGrid.Grid_Ref"
 
-        If Not objRefCommonDB.OpenSQL(strSQLCommand, arr_Result, Nothing, False) Then
+        If Not objRefCommonDB.OpenSQL(strSQLCommand, arr_Result, Nothing, False) OrElse IsNothing(arr_Result) Then
             SetupGrid = False
             Exit Function
         End If
@@ -184,9 +184,8 @@ Partial Public Class ctlReference
                     For intLinkRow = 0 To UBound(arrResult3)
                         For intFieldRow = 0 To UBound(arrFieldProp)
                             If arrFieldProp(intFieldRow, 10) = arrResult3(intLinkRow, 0) Then
-                                ' Joins use strTemp, the parent table name last set by the lookup
-                                ' above.
-                                Call CommonRef.Add2Joins(intDBType, WF2(strTableName, intDBType), WF2(arrFieldProp(intFieldRow, 0), intDBType), strTemp, WF2(UCase(arrResult3(intLinkRow, 2)), intDBType), strFrom, strJoin, False, "", "")
+                                ' Joins use the parent table name returned for this link.
+                                Call CommonRef.Add2Joins(intDBType, WF2(strTableName, intDBType), WF2(arrFieldProp(intFieldRow, 0), intDBType), WF2(arrResult3(intLinkRow, 1), intDBType), WF2(UCase(arrResult3(intLinkRow, 2)), intDBType), strFrom, strJoin, False, "", "")
                                 ' Only the first field whose entry 10 matches the link's parent
                                 ' column is joined.
                                 Exit For
