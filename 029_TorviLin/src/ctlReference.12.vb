@@ -30,7 +30,14 @@ Partial Public Class ctlReference
         Dim tab As TabPage
 
         ' Clear first so repeated calls rebuild the tabs rather than adding to them.
+        Dim oldTabs(tabReference.TabPages.Count - 1) As TabPage
+        For i As Integer = 0 To oldTabs.Length - 1
+            oldTabs(i) = tabReference.TabPages(i)
+        Next
         tabReference.TabPages.Clear()
+        For Each oldTab As TabPage In oldTabs
+            oldTab.Dispose()
+        Next
 
         strSQL = "SELECT TabDescription " & _
         "FROM RefTab " & _
