@@ -104,7 +104,7 @@ Partial Public Class ctlReference
             arrFieldProp(intIdx, 9) = IIf(CC(arrRowData(intIdx, 16)) = "Y", "Y", "N")
             arrFieldProp(intIdx, 10) = arrRowData(intIdx, 15)
             ' A null ENCRYPT is read as "N". Any other value is upper-cased as it stands.
-            arrFieldProp(intIdx, 12) = IIf(Not IsDBNull(arrRowData(intIdx, 17)), UCase(arrRowData(intIdx, 17)), "N")
+            arrFieldProp(intIdx, 12) = IIf(Not IsDBNull(arrRowData(intIdx, 17)), UCase(CC(arrRowData(intIdx, 17))), "N")
             arrFieldProp(intIdx, 13) = Trim(CC(arrRowData(intIdx, 21)))
             arrFieldProp(intIdx, 14) = Trim(CC(arrRowData(intIdx, 22)))
             arrFieldProp(intIdx, 15) = IIf(CC(arrRowData(intIdx, pGRIDTABADJUST)) = "Y", "Y", "N")
@@ -118,9 +118,9 @@ Partial Public Class ctlReference
             End If
             arrFieldProp(intIdx, 16) = IIf(CC(arrRowData(intIdx, 25)) = "Y", "Y", "N")
             ' Kept zero-based to match the tab page index. Null or 0 maps to the first tab.
-            arrFieldProp(intIdx, 17) = IIf(NC(arrRowData(intIdx, 20)) <> 0, NC(arrRowData(intIdx, 20)) - 1, 0)
             'Make sure that the container value isn't too high, this can mess up the delete function
-            If CInt(arrRowData(intIdx, 20)) > tabReference.TabCount Then arrRowData(intIdx, 20) = tabReference.TabCount
+            If NC(arrRowData(intIdx, 20)) > tabReference.TabCount Then arrRowData(intIdx, 20) = tabReference.TabCount
+            arrFieldProp(intIdx, 17) = IIf(NC(arrRowData(intIdx, 20)) <> 0, NC(arrRowData(intIdx, 20)) - 1, 0)
             arrFieldProp(intIdx, 20) = IIf(CC(arrRowData(intIdx, 30)) = "Y", "Y", "N")
             arrFieldProp(intIdx, 26) = IIf(CC(arrRowData(intIdx, 31)) = "Y", "Y", "N")
             arrFieldProp(intIdx, 28) = IIf(CC(arrRowData(intIdx, 45)) = "Y", "Y", "N")
@@ -144,10 +144,10 @@ Partial Public Class ctlReference
             arrFieldProp(intIdx, 50) = arrRowData(intIdx, 3)
             arrFieldProp(intIdx, 47) = 1
             If NC(arrRowData(intIdx, 69)) > NC(arrRowData(intIdx, 70)) Then
-                ' Rows of UDF tabs for the container, rounded up: 7 tabs at 3 per row gives 7/3 +
-                ' 0.5 = 2.83, rounded to 3. It stays 1 unless the tab count is above the per-row
+                ' Rows of UDF tabs for the container, rounded up: 7 tabs at 3 per row gives 7/3
+                ' = 2.33, rounded up to 3. It stays 1 unless the tab count is above the per-row
                 ' count.
-                arrFieldProp(intIdx, 47) = Math.Round((NC(arrRowData(intIdx, 69)) / NC(arrRowData(intIdx, 70))) + 0.5)
+                arrFieldProp(intIdx, 47) = Math.Ceiling(NC(arrRowData(intIdx, 69)) / NC(arrRowData(intIdx, 70)))
             End If
 
             arrFieldProp(intIdx, 27) = ""
