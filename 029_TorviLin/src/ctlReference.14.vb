@@ -19,7 +19,7 @@ Partial Public Class ctlReference
 		For lngTab = 0 To r_objTab.TabPages.Count - 1
 			clsTab = r_objTab.TabPages.Item(lngTab)
 
-			For lngIndex = 0 To clsTab.Controls.Count - 1
+			For lngIndex = clsTab.Controls.Count - 1 To 0 Step -1
 
 				' TypeName matches the exact type name only, so classes derived from Label keep
 				' their place.
@@ -38,7 +38,7 @@ Partial Public Class ctlReference
 		Dim objLabel As Label
 		Dim lngIndex As Integer
 
-		For lngIndex = 0 To r_objFrame.Controls.Count - 1
+		For lngIndex = r_objFrame.Controls.Count - 1 To 0 Step -1
 
 			' As in SetLabels2Back, only controls whose type name is exactly "Label" are moved to
 			' the end of the collection, behind their siblings.
