@@ -52,6 +52,7 @@ Partial Public Class ctlReference
         AddHandler objNewControl.MouseUp, AddressOf PASS_MouseUp
 
         arrFieldProp(intRow, 44) = objNewControl
+        Return objNewControl
     End Function
 
     Private Function SetFrameProperties(arrColumns As Object, intRow As Integer) As Control
