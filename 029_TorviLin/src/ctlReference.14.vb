@@ -54,7 +54,7 @@ Partial Public Class ctlReference
 		Dim objToolTip As System.Windows.Forms.ToolTip
 		Dim clsPicture As clsPicture
 
-		objToolTip = New System.Windows.Forms.ToolTip
+		objToolTip = m_FieldTip
 		clsPicture = New clsPicture
 
 		With objControl
@@ -95,7 +95,7 @@ Partial Public Class ctlReference
 	End Function
 	Private Function SetOptionProperties(ByVal arrColumns As Object, ByVal intRow As Integer) As RadioButton
 		Dim objControl As New System.Windows.Forms.RadioButton
-		Dim objToolTip As New System.Windows.Forms.ToolTip
+		Dim objToolTip As System.Windows.Forms.ToolTip = m_FieldTip
 
 		With objControl
 			.ContextMenuStrip = FieldAttr
@@ -134,7 +134,7 @@ Partial Public Class ctlReference
 	End Function
 	Private Function SetUDFCheckBoxProperties(ByVal arrColumns As Object, ByVal intRow As Integer) As CheckBox
 		Dim objControl As CheckBox = New System.Windows.Forms.CheckBox
-		Dim objToolTip As System.Windows.Forms.ToolTip = New System.Windows.Forms.ToolTip
+		Dim objToolTip As System.Windows.Forms.ToolTip = m_FieldTip
 
 		With objControl
 			tabReference.TabPages(CInt(arrColumns(intRow, Enum_ctl_Columns.c_siTABPAGE))).Controls.Add(objControl)

@@ -9,7 +9,7 @@ Partial Public Class ctlReference
 
     Private Function SetLineProperties(arrColumns As Object, intRow As Integer) As PictureBox
         Dim objNewControl As New PictureBox
-        Dim objNewToolTip As New ToolTip
+        Dim objNewToolTip As ToolTip = m_FieldTip
 
         With objNewControl
             .ContextMenuStrip = FieldAttr
@@ -57,7 +57,7 @@ Partial Public Class ctlReference
 
     Private Function SetFrameProperties(arrColumns As Object, intRow As Integer) As Control
         Dim objNewControl As New Control
-        Dim objNewToolTip As New ToolTip
+        Dim objNewToolTip As ToolTip = m_FieldTip
 
         ' A "Y" in column 68 makes the frame a Panel; anything else makes a GroupBox. The plain
         ' Control created above is always replaced.

@@ -7,6 +7,7 @@ Partial Public Class ctlReference
     Inherits System.Windows.Forms.UserControl
 
 #Region " Declarations "
+    Private m_FieldTip As New ToolTip
 
 #End Region
 
@@ -145,7 +146,7 @@ Partial Public Class ctlReference
         ' this function takes a row of FIELD_PROPERTIES information and applies the cell values
         ' to a label. It returns the reference of the newly created label.
         Dim ctlNew As New System.Windows.Forms.Label
-        Dim Tip As New ToolTip
+        Dim Tip As ToolTip = m_FieldTip
 
         With ctlNew
             .ContextMenuStrip = FieldAttr
@@ -234,7 +235,7 @@ Partial Public Class ctlReference
         ' this function takes a row of FIELD_PROPERTIES information and applies the cell values
         ' to a checkbox. It returns the reference of the newly created checkbox.
         Dim ctlNew As New System.Windows.Forms.CheckBox
-        Dim Tip As New ToolTip
+        Dim Tip As ToolTip = m_FieldTip
 
         With ctlNew
             .ContextMenuStrip = FieldAttr

@@ -10,7 +10,7 @@ Partial Public Class ctlReference
     Private Function SetTabProperties(ByVal arrColumns As Object, ByVal intRow As Integer) As TabControl
 
         Dim tblTab As New TabControl
-        Dim tt As New ToolTip
+        Dim tt As ToolTip = m_FieldTip
         Dim intCt, intHyphen, intStartPt As Integer
         Dim pgCtl As TabPage
         Dim intNumColumns, tabCtlLeft As Integer

@@ -252,7 +252,7 @@ Partial Public Class ctlReference
                 strSQL = strSQL & ", Description = '" & ApConv(v_strDesc) & "'"
 
                 ' Set on control or during run time in a tooltip
-                SetTip = New ToolTip
+                SetTip = m_FieldTip
                 Select Case arrFieldProp(v_intPropRow, 1)
                     Case "D", "C", "N", "S", "A" 'Datebox, Constant, Numeric, String, Autonumber
                         ' These field types are late-bound and must expose a ToolTip member.
