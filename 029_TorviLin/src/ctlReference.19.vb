@@ -37,6 +37,8 @@ Partial Public Class ctlReference
         Else
             e.Graphics.DrawString(tp.TabPages(e.Index).Text, drawFont, SystemBrushes.ControlText, rInside, sf)
         End If
+        sf.Dispose()
+        drawFont.Dispose()
 
     End Sub
 
@@ -71,7 +73,13 @@ Partial Public Class ctlReference
         SW_KeyDown(sender.tag, e)
     End Sub
     Private Sub PASS_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        SW_KeyPress(sender.tag, Asc(e.KeyChar))
+        Dim intKey As Integer = Asc(e.KeyChar)
+        SW_KeyPress(sender.tag, intKey)
+        If intKey = 0 Then
+            e.Handled = True
+        ElseIf intKey <> Asc(e.KeyChar) Then
+            e.KeyChar = Chr(intKey)
+        End If
     End Sub
     Private Sub PASS_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         SW_MouseDown(sender.tag, e.Button, e.X, e.Y)
@@ -200,10 +208,12 @@ Partial Public Class ctlReference
                     ' On failure focus goes back to the previous control, and the exit leaves
                     ' ctlCheck and the status text unchanged.
                     ctlCheck.Focus()
+                    bolControlChanged = True
                     Exit Sub
                 End If
                 If Not ValidCombo(ctlCheck.Tag) Then
                     ctlCheck.Focus()
+                    bolControlChanged = True
                     Exit Sub
                 End If
 
@@ -226,7 +236,6 @@ Partial Public Class ctlReference
             Case Else
                 bolCheckControl = True
         End Select
-        bolCheckControl = True
         ctlCheck = arrFieldProp(UniqueID, 44)
 
         ' "&" is doubled so the status label shows it as text and not as a mnemonic prefix.
