@@ -180,7 +180,7 @@ Partial Public Class ctlReference
                             If arrFieldProp(v_intPropRow, ePropArrayMembers.eDefaultTime) = "Y" Then
                                 ' Time is only appended to computed "DATE" defaults, and only when
                                 ' the time flag is "Y".
-                                NewDefault = NewDefault + Format(Now, " hh:mm:ss")
+                                NewDefault = NewDefault + Format(Now, " HH:mm:ss")
                             End If
                         End If
                 End Select
