@@ -227,6 +227,7 @@ Partial Public Class ctlReference
         objQB.UseWhereForJoins = Me.UseWhereForJoins
 
         Call objQB.ShowDialog(Me)
+        objQB.Dispose()
 
     End Sub
 
@@ -412,6 +413,7 @@ Partial Public Class ctlReference
                             objForm.objRefCommonDB = Nothing
                             objForm.objParent = Nothing
                             objForm.objNewDefaults = Nothing
+                            objForm.Dispose()
 
                             ' The lookup is reloaded first so a value added in the modal form can
                             ' be selected again.
@@ -541,6 +543,7 @@ ValidCombo_Exit:
                     If bolGo = False Then Call CancelReference(True)
                 Else
                     MsgBox("This is a view only form!" & vbCr & "Editing is not allowed!")
+                    If bolBusLock = True Then UtilityData.RowUnLock(objSWCommonDB, strTableName, CType(lstRecord.Tag, String))
                     bolGo = False
                 End If
             End If
