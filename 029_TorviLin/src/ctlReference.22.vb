@@ -166,7 +166,8 @@ Partial Public Class ctlReference
                 ' prepended after this call.
                 .objNewDefaults = GetNewDefaults(arrMasterGrids(Index, 6), arrMasterGrids(Index, 1), strWhere)
                 If Len(arrMasterGrids(Index, 10)) > 0 Then
-                    strWhere = arrMasterGrids(Index, 10) & " AND " & strWhere
+                    If strWhere <> "" Then strWhere = " AND " & strWhere
+                    strWhere = arrMasterGrids(Index, 10) & strWhere
                 End If
                 .WhereClause = strWhere
                 .ExitLeft = ExitLeft
@@ -213,6 +214,7 @@ Partial Public Class ctlReference
                 .objNewDefaults = Nothing
             End With
 
+            objChildRef.Dispose()
             objChildRef = Nothing
 
             ' Re-read the selected parent row so its fields and grid show any changes made in the
@@ -272,7 +274,8 @@ Partial Public Class ctlReference
                         .ViewOnly = CBool(ViewOnly)
 
                         If Len(arrMasterGrids(Index, 10)) > 0 Then
-                            strWhere = arrMasterGrids(Index, 10) & " AND " & strWhere
+                            If strWhere <> "" Then strWhere = " AND " & strWhere
+                            strWhere = arrMasterGrids(Index, 10) & strWhere
                         End If
                         .WhereClause = strWhere
                         .ExitLeft = ExitLeft
@@ -320,6 +323,7 @@ Partial Public Class ctlReference
                         .objNewDefaults = Nothing
                     End With
 
+                    objchildRef.Dispose()
                     objchildRef = Nothing
 
                     If IsSelected(grdReference, item, False) Then

@@ -309,7 +309,8 @@ Partial Public Class ctlReference
 				objChildRef.ViewOnly = CBool(ViewOnly)
 
 				If Len(arrMasterGrids(intGridPos, 10)) > 0 Then
-					strInitWhere = arrMasterGrids(intGridPos, 10) & " AND " & strInitWhere
+					If strInitWhere <> "" Then strInitWhere = " AND " & strInitWhere
+					strInitWhere = arrMasterGrids(intGridPos, 10) & strInitWhere
 				End If
 				objChildRef.WhereClause = strInitWhere
 
