@@ -198,7 +198,7 @@ Partial Public Class ctlReference
 
         printDlg.PrinterSettings.DefaultPageSettings.Landscape = False
 
-        Dim pPaper As New PaperSize("Custom Paper size", 0, 0)
+        Dim pPaper As New PaperSize("Letter", 850, 1100)
 
         printDlg.PrinterSettings.DefaultPageSettings.PaperSize = pPaper
         printDlg.PrinterSettings.DefaultPageSettings.PaperSize.PaperName = "Letter"
@@ -242,7 +242,7 @@ Partial Public Class ctlReference
 
         printDlg.PrinterSettings.DefaultPageSettings.Landscape = False
 
-        Dim pPaper As New PaperSize("Custom Paper size", 0, 0)
+        Dim pPaper As New PaperSize("Letter", 850, 1100)
 
         printDlg.PrinterSettings.DefaultPageSettings.PaperSize = pPaper
         printDlg.PrinterSettings.DefaultPageSettings.PaperSize.PaperName = "Letter"
