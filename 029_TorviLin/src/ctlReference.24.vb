@@ -122,6 +122,7 @@ Partial Public Class ctlReference
             '
             strOrderBy = ""
             arrFieldList = Nothing
+            arrRefCol = Nothing
             '
             strParentTable = arrGrids(intUDFLoop, 9)
             ' strParentTable stays the bare grid table, while strTableJoin grows into the FROM
@@ -517,6 +518,7 @@ Partial Public Class ctlReference
                         For intColLoop = 0 To intLoop
                             '
                             blnSub = True
+                            alnColumn = DataGridViewContentAlignment.MiddleLeft
                             '
                             If CC(arrColList(intColLoop, 6)) = "Y" Then ' LINKHARD
                                 ' is lookup
@@ -783,8 +785,8 @@ Partial Public Class ctlReference
             arrMasterGrids(intUDFLoop, 7) = strFDLabel  ' DISPLAY LABEL
             arrMasterGrids(intUDFLoop, 8) = strFDWidth  ' DISPLAY WIDTH
             arrMasterGrids(intUDFLoop, 0) = arrGrids(intUDFLoop, 2) ' GRIDS WITH
-            ' This stores a reference to the array, not a copy. arrRefCol is not cleared between
-            ' grids.
+            ' This stores a reference to the array, not a copy. arrRefCol is cleared at the start
+            ' of each grid.
             arrMasterGrids(intUDFLoop, 9) = arrRefCol  ' UDF FIELDS
             arrMasterGrids(intUDFLoop, 11) = arrGrids(intUDFLoop, 7) ' UDF TAB
             arrMasterGrids(intUDFLoop, 12) = arrGrids(intUDFLoop, 13) ' VIRTUAL TABLE
