@@ -43,8 +43,8 @@ Partial Public Class ctlReference
             'Determine MasterGrid information
             For intCounter2 = 0 To UBound(arrMasterGrids)
                 If arrMasterGrids(intCounter2, 15) = arrGrids(intCounter, 0) Then
-                    arrMasterGrids(intCounter, 11) = arrGrids(intCounter, 7)
-                    arrMasterGrids(intCounter, 12) = arrGrids(intCounter, 13)
+                    arrMasterGrids(intCounter2, 11) = arrGrids(intCounter, 7)
+                    arrMasterGrids(intCounter2, 12) = arrGrids(intCounter, 13)
                     Exit For
                 End If
             Next intCounter2
