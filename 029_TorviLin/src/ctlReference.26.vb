@@ -73,7 +73,7 @@ Partial Public Class ctlReference
                         If arrFieldProp(intCount, 1) = "M" Then
                             If arrFieldProp(intCount, 29) <> "Y" Then
                                 If IsNothing(objUDFNamePlace) = False Then objUDFNamePlace.Top = ((Utility.Twips2Pixel(arrFieldProp(intCount, 41)) - intRTAdjust))
-                                objUDFContents.Top = (objUDFNamePlace.Top + objUDFNamePlace.Height)
+                                If IsNothing(objUDFNamePlace) = False Then objUDFContents.Top = (objUDFNamePlace.Top + objUDFNamePlace.Height)
                             Else
                                 objUDFContents.Top = ((Utility.Twips2Pixel(arrFieldProp(intCount, 41)) - intRTAdjust))
                                 If IsNothing(objUDFNamePlace) = False Then objUDFNamePlace.Top = (Utility.Twips2Pixel(arrFieldProp(intCount, 41)) - intRTAdjust + 3)
