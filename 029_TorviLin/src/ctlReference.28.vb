@@ -864,7 +864,7 @@ Partial Public Class ctlReference
 						Next
 						arrFieldProp(tabCtl.Tag, constcTabEnabledCollection) = objSWField.TabEnabled
 						arrFieldProp(tabCtl.Tag, constcTabVisibleCollection) = objSWField.TabVisible
-						If objSWField.Value < tabCtl.TabPages.Count - 1 Then
+						If objSWField.Value <= tabCtl.TabPages.Count Then
 							tabCtl.SelectedIndex = objSWField.Value - 1
 						End If
 						tabCtl.Top = objSWField.Top
