@@ -62,9 +62,11 @@ Partial Public Class ctlReference
 				      And arrFieldProp(ctlCheck.Tag, 1) <> "B" Then
 				If Not ValidCol(arrFieldProp(ctlCheck.Tag, 0), 7, False, 0, Nothing, False) Then
 					ctlCheck.Focus()
+					Exit Sub
 					' revalidate the control if necessary
 				ElseIf Not ValidCombo(ctlCheck.Tag, False) Then
 					ctlCheck.Focus()
+					Exit Sub
 				End If
 			End If
 		End If
@@ -187,6 +189,7 @@ Partial Public Class ctlReference
 		For Each objRow In dgThis.Rows
 			objRow.DefaultCellStyle.BackColor = SystemColors.Window
 		Next
+		objRow = Nothing
 		' Changing SelectionMode below clears the grid's selection, so the row of the first
 		' selected cell is kept here and reselected afterwards.
 		If dgThis.SelectedCells.Count > 0 Then

@@ -177,8 +177,10 @@ Partial Public Class ctlReference
 			If ((strActivity <> "NOACT" And strActivity <> "LOAD") And (arrFieldProp(ctlCheck.Tag, 1) <> "B")) Then
 				If Not ValidCol(arrFieldProp(ctlCheck.Tag, 0), 7, False, 0, Nothing, False) Then
 					ctlCheck.Focus()
+					Exit Sub
 				ElseIf Not ValidCombo(ctlCheck.Tag, False) Then
 					ctlCheck.Focus()
+					Exit Sub
 				End If
 			End If
 		End If
@@ -192,7 +194,7 @@ Partial Public Class ctlReference
 			On Error GoTo 0
 		End If
 
-		' These flags are cleared even when validation sent focus back.
+		' These flags are cleared only when no check sent focus back.
 		bolControlChanged = False
 		bolCheckControl = False
 		lblDetailStatus.Text = ""
