@@ -152,8 +152,8 @@ Partial Public Class ctlReference
 
 	''' <summary>
 	''' Carries a value change into every column that is bound to this field through RefCombo with
-	''' Col2Bind = 'Y'. Columns that have RefUDFCombo entries are skipped. blnOK is never cleared,
-	''' so this always returns True.
+	''' Col2Bind = 'Y'. Columns that have RefUDFCombo entries are skipped. blnOK is cleared when a
+	''' linked update fails, so the caller rolls the transaction back.
 	''' </summary>
 	Private Function ReplaceMergeDoIt(ByVal v_intFieldCol_ID As Integer, ByVal v_strFieldType As String, ByVal v_varOldValue As Object, ByVal v_varNewValue As Object) As Boolean
 		Dim blnOK As Boolean
@@ -210,6 +210,7 @@ Partial Public Class ctlReference
 							' whatever the field type.
 							strSQL = "DELETE FROM " & .DefField("TableName").Value(-1) & " WHERE " & .DefField("CNAME").Value(-1) & " = '" & Utility.ApConv(CommonRef.CheckEncrypt(rsRef.DefField("Encrypt").Value(-1), v_varOldValue, False)) & "'"
 							objSWCommonDB.ExecuteSQL(strSQL)
+							blnOK = False
 						End If
 					End If
 					.MoveNext()
