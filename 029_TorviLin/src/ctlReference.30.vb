@@ -282,11 +282,11 @@ Partial Public Class ctlReference
 				bolOK2Exit = True
 			End If
 
-			OK2Exit = bolOK2Exit
 			If bolOK2Exit Then
 				If IsSelected(grdReference, lvwItem, False) Then SysRowID = lvwItem.Tag
 				Call WrapCommandExit()
 			End If
+			OK2Exit = bolOK2Exit
 		Else
 			' Once exit has been allowed, later calls succeed without prompting again.
 			OK2Exit = True

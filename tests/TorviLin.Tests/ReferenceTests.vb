@@ -332,6 +332,21 @@ Public Class ReferenceTests
         host.Close()
     End Sub
 
+    Private Shared Sub Refuse(table As Long, ByRef sw As clsSW, ByRef go As Boolean)
+        go = False
+    End Sub
+
+    ' The host refuses to unload; OK2Exit then reports that the screen may not close.
+    <Fact>
+    Public Sub TheHostsUnloadRefusalKeepsTheScreenOpen()
+        Dim db = Seed()
+        Dim host As Form = Nothing
+        Dim reference = Open(db, host)
+        AddHandler reference.UnLoad, AddressOf Refuse
+        Assert.False(reference.OK2Exit())
+        host.Close()
+    End Sub
+
     <Fact>
     Public Sub TheGridMenuReplicatesTheSelectedRow()
         Dim db As clsCommonDBLayer = Nothing, reference As ctlReference = Nothing, host As Form = Nothing
