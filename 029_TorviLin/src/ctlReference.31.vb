@@ -45,9 +45,9 @@ Partial Public Class ctlReference
             ' Column 47 holds the tab row count and defaults to a single row.
             arrFieldProp(intRow, 47) = 1
 
-            If NC(arrColumns(intRow, 40)) > NC(arrColumns(intRow, 41)) Then
+            If NC(arrColumns(intRow, 40)) > intNumColumns Then
                 'If value is given for number of tabs then display 1 line for each tab (even if they overflow the edge of control)
-                arrFieldProp(intRow, 47) = Math.Round(NC(arrColumns(intRow, 40)) / NC(arrColumns(intRow, 41)) + 0.5)
+                arrFieldProp(intRow, 47) = Math.Ceiling(NC(arrColumns(intRow, 40)) / intNumColumns)
 
                 .Multiline = True
             End If
