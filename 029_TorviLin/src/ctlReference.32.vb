@@ -225,7 +225,7 @@ Partial Public Class ctlReference
 								End If
 							Next intLoop
 
-							tmpCriteria = Strings.Left(tmpCriteria, Len(tmpCriteria) - 5)
+							If Len(tmpCriteria) > 0 Then tmpCriteria = " AND " & Strings.Left(tmpCriteria, Len(tmpCriteria) - 5)
 
 							If intDBType = 0 Or intDBType = 2 Then
 								strSQLStmt = "SELECT " & strGridTable & "." & strParentRecord & " AS SysRowID, " & strFieldList & " FROM " & strFixedSQL
@@ -233,7 +233,7 @@ Partial Public Class ctlReference
 								strSQLStmt = "SELECT " & strGridTable & "." & strParentRecord & " AS SysRowID, " & strFieldList & " FROM " & strFixedSQL & ", " & strTableName
 							End If
 
-							strSQLStmt = strSQLStmt & " WHERE " & ConvertSysRowID(strTableName, strSysRowID) & " = " & SQLSysRowIDType(intDBType, lvwSelected.Tag, strSysRowIDType, "") & IIf(Len(strWhereClause) > 0, " AND " & strWhereClause, "") & " AND " & tmpCriteria
+							strSQLStmt = strSQLStmt & " WHERE " & ConvertSysRowID(strTableName, strSysRowID) & " = " & SQLSysRowIDType(intDBType, lvwSelected.Tag, strSysRowIDType, "") & IIf(Len(strWhereClause) > 0, " AND " & strWhereClause, "") & tmpCriteria
 
 							If Len(v_strSQLWhere) > 0 Then
 								strSQLStmt = strSQLStmt & " AND " & v_strSQLWhere
