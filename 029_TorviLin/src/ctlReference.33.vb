@@ -49,7 +49,7 @@ Partial Public Class ctlReference
 	Public Sub WrapBeforeNew(ByVal lngTableNumber As Object, ByVal r_objSW As clsSW, ByVal v_blnReplicate As Boolean)
 		RaiseEvent BeforeNew(lngTableNumber, r_objSW, v_blnReplicate)
 	End Sub
-	Public Sub WrapBeforeEdit(ByVal lngTableNumber As Long, ByVal r_objSW As clsSW, ByVal r_blnContinueWithEdit As Boolean)
+	Public Sub WrapBeforeEdit(ByVal lngTableNumber As Long, ByVal r_objSW As clsSW, ByRef r_blnContinueWithEdit As Boolean)
 		RaiseEvent BeforeEdit(lngTableNumber, r_objSW, r_blnContinueWithEdit)
 	End Sub
 	Public Sub WrapDefaultSearch(ByVal lngTableNumber As Long, ByVal arrSearch As Object)
@@ -232,6 +232,7 @@ StartSearch: 'needed a jumping off point that leaves the form running
 
 					UpdateControls(False)
 					' Each retry opens a fresh dialog, seeded from the cleared arrSearch.
+					l_frmSearch.Dispose()
 					l_frmSearch = Nothing
 
 					l_frmSearch = New frmSearch
@@ -254,6 +255,7 @@ StartSearch: 'needed a jumping off point that leaves the form running
 
 		UpdateControls(False)
 ExitSearch:
+		l_frmSearch.Dispose()
 		l_frmSearch = Nothing
 		On Error Resume Next 'enabled added in case an access violation has occurred
 		Me.Enabled = True
@@ -352,7 +354,7 @@ ExitSearch:
 			' For an "M" field whose column 29 is "N", the reported top is raised to include the
 			' label above it plus a 3-pixel gap. Example: field top 120 with label height 13 gives
 			' 120 - 13 - 3 = 104.
-			If arrFieldProp(v_intPropRow, 1) = "M" Then
+			If Not v_blnIsGrid AndAlso arrFieldProp(v_intPropRow, 1) = "M" Then
 				If arrFieldProp(v_intPropRow, 29) = "N" Then
 					lblLabel = arrFieldProp(v_intPropRow, 45)
 
@@ -370,12 +372,12 @@ ExitSearch:
 			.lngHeight = Field.Height()
 			.lngTabIndex = Field.TabIndex()
 			Dim strSelSQL As String
-			strSelSQL = "SELECT LabelWidth FROM RefColumn WHERE Tab_LinkID = " & Me.TableNumber & " AND Col_ID = " & arrFieldProp(v_intPropRow, 10)
+			If Not v_blnIsGrid Then strSelSQL = "SELECT LabelWidth FROM RefColumn WHERE Tab_LinkID = " & Me.TableNumber & " AND Col_ID = " & arrFieldProp(v_intPropRow, 10)
 
 			Dim arrData As CommonDBLayer.Arrayset = Nothing
-			' LabelWidth is set only when the query returns a row; otherwise the dialog keeps its
-			' own value.
-			If objRefCommonDB.OpenArraySet(strSelSQL, arrData) Then
+			' LabelWidth is set only for a field whose query returns a row; otherwise the dialog
+			' keeps its own value.
+			If Not v_blnIsGrid AndAlso objRefCommonDB.OpenArraySet(strSelSQL, arrData) Then
 				If Not arrData.IsEmptySet Then
 					.LabelWidth = arrData.DefField("LabelWidth").Value
 				End If
@@ -386,6 +388,7 @@ ExitSearch:
 			.ShowDialog(Me) 'form is modal
 
 		End With
+		frmAttributes.Dispose()
 		frmAttributes = Nothing
 	End Sub
 End Class

@@ -336,6 +336,25 @@ Public Class ReferenceTests
         go = False
     End Sub
 
+    ' The host refuses the edit in its BeforeEdit; a row opened in the child screen stays unedited.
+    <Fact>
+    Public Sub TheHostsBeforeEditRefusalHoldsInTheChildScreen()
+        Dim db As clsCommonDBLayer = Nothing, reference As ctlReference = Nothing, host As Form = Nothing
+        Dim grid = SeedNotes(db, reference, host)
+        AddHandler reference.BeforeEdit, AddressOf Refuse
+        [Set](reference, "ctlCheck", grid)
+        grid.CurrentCell = grid.Rows(0).Cells(1)
+        Dim seen = New List(Of String)()
+        WhileModal(Of frmRefModal)(Sub() [Call](reference, "GridAttr_Open_Click", Nothing, EventArgs.Empty),
+            Sub(f)
+                Dim child = DirectCast([Get](f, "ctlReference1"), ctlReference)
+                seen.Add([Call](child, "RefreshControls") & " " & child.strActivity)
+                If child.strActivity = "EDIT" Then [Call](child, "CancelReference", False) ' else closing asks to save
+            End Sub)
+        Assert.Equal(New String() {"False NOACT"}, seen)
+        host.Close()
+    End Sub
+
     ' The host refuses to unload; OK2Exit then reports that the screen may not close.
     <Fact>
     Public Sub TheHostsUnloadRefusalKeepsTheScreenOpen()
