@@ -90,8 +90,8 @@ Partial Public Class ctlReference
                     Dim intStandardTabAdj As Integer = 1
                     If NC(arrGridProp(v_intPropRow, 20)) > NC(arrGridProp(v_intPropRow, 21)) Then
                         ' Ceiling-style row count when column 20 exceeds column 21. For example,
-                        ' 7/3 + 0.5 = 2.83 rounds to 3.
-                        intStandardTabAdj = Round(NC(arrGridProp(v_intPropRow, 20)) / NC(arrGridProp(v_intPropRow, 21)) + 0.5)
+                        ' 7/3 = 2.33 rounds up to 3.
+                        intStandardTabAdj = Ceiling(NC(arrGridProp(v_intPropRow, 20)) / NC(arrGridProp(v_intPropRow, 21)))
                     End If
                     ' This shifts only the stored GridTop, because the grid was already placed at
                     ' the unshifted top. For example, with 3 tab rows the top grows by 24*3 - 3*3
