@@ -41,7 +41,7 @@ Partial Public Class ctlReference
                     'Check that the record isn't in use as a combo box by another table record
                     blnDelete = RecordNotInUseAsCombo()
                     If blnDelete = True Then
-                        strSelectSQL = "SELECT RefDelete.Tab_LinkID, RefColumn.CName, RefDelete.XRef_TableName, RefDelete.XRef_CName " & _
+                        strSelectSQL = "SELECT RefDelete.Tab_LinkID, RefColumn.CName, RefDelete.XRef_TableName, RefDelete.XRef_CName, RefDelete.Col_ID " & _
                                         "FROM RefDelete, RefColumn " & _
                                         "WHERE RefDelete.Tab_LinkID = RefColumn.Tab_LinkID " & _
                                         "AND RefDelete.Col_ID = RefColumn.Col_ID " & _
@@ -61,11 +61,10 @@ Partial Public Class ctlReference
                                 For lngDeleteFld = 0 To UBound(rsDeleteFld, 1)
                                     strDeleteFld = ""
                                     For intFieldLoop = 0 To UBound(arrFieldProp, 1)
-                                        ' Only fields whose column 16 is "N" supply a value. Each
-                                        ' match overwrites strDeleteFld, so the last such field in
-                                        ' arrFieldProp is the one compared. The choice does not
-                                        ' depend on which RefDelete row is being checked.
-                                        If arrFieldProp(intFieldLoop, 16) = "N" Then
+                                        ' Only fields whose column 16 is "N" supply a value, and
+                                        ' only the field whose Col_ID (column 10) matches the
+                                        ' RefDelete row being checked (index 4).
+                                        If arrFieldProp(intFieldLoop, 16) = "N" AndAlso CStr(arrFieldProp(intFieldLoop, 10)) = CStr(rsDeleteFld(lngDeleteFld, 4)) Then
                                             varValue = arrFieldProp(intFieldLoop, 1)
                                             ' Column 1 holds the field type code and column 44 the
                                             ' control holding the scattered value. The type

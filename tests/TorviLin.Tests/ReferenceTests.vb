@@ -34,7 +34,7 @@ Public Class ReferenceTests
         Exec(db, "DROP TABLE IF EXISTS TVTCONTACT", "CREATE TABLE TVTCONTACT (ROWID Int AUTO_INCREMENT PRIMARY KEY, NAME VarChar(50), AMOUNT Double)",
             "INSERT INTO TVTCONTACT (NAME, AMOUNT) VALUES ('Ann', 10), ('Bob', 3)",
             "DELETE FROM RefParent WHERE Tab_LinkID = 902", "DELETE FROM RefColumn WHERE Tab_LinkID = 902", "DELETE FROM RefGrid WHERE Tab_LinkID = 902",
-            "DELETE FROM RefTab WHERE Tab_LinkID = 902", "DELETE FROM RefDBSpecific WHERE Tab_LinkID = 902", "DELETE FROM LockTable",
+            "DELETE FROM RefTab WHERE Tab_LinkID = 902", "DELETE FROM RefDBSpecific WHERE Tab_LinkID = 902", "DELETE FROM RefDelete WHERE Tab_LinkID = 902", "DELETE FROM LockTable",
             "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, Default2Search) VALUES (902, 'TVTCONTACT', 'Contacts', 'N')",
             "INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (902, -1, 'N', 'ROWID')",
             "INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (902, 0, 'General')",
@@ -231,6 +231,19 @@ Public Class ReferenceTests
         Assert.StartsWith("frmDeleteQuestion", shown(0))
         Assert.True(exited)
         Assert.Empty(unexpected)
+        host.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ARecordStillNamedInAnotherTableOfRefDeleteIsNotDeleted()
+        Dim db = Seed()
+        Exec(db, "DROP TABLE IF EXISTS TVTORDER", "CREATE TABLE TVTORDER (CUSTNAME VarChar(50))", "INSERT INTO TVTORDER VALUES ('Ann')",
+            "INSERT INTO RefDelete (Tab_LinkID, Col_ID, XRef_TableName, XRef_CName) VALUES (902, 90201, 'TVTORDER', 'CUSTNAME')")
+        Dim host As Form = Nothing
+        Dim reference = Open(db, host)
+        [Select](reference, "Ann")
+        WhileModal(Of Form)(Sub() [Call](reference, "cmdDelete_Click", Nothing, EventArgs.Empty), Click("Yes"))
+        Assert.Equal(New String() {"Ann=10", "Bob=3"}, Table(db))
         host.Close()
     End Sub
 
