@@ -47,7 +47,7 @@ Partial Public Class ctlReference
             If (strActivity <> "NOACT" And strActivity <> "LOAD") And arrFieldProp(ctlCheck.Tag, 1) <> "B" Then
                 If Not ValidCol(arrFieldProp(ctlCheck.Tag, 0), 7, False, 0, Nothing, False) Then
                     ctlCheck.Focus()
-                    Return SaveReference
+                    Return False
                 End If
 
                 If ValidCombo(ctlCheck.Tag, False) = False Then
@@ -92,8 +92,10 @@ Partial Public Class ctlReference
                 ' executed; this strSQL is not.
                 If (strActivity = "ADD") Or m_blnAuditTable Then
 
-                    m_lngTotalRecords = m_lngTotalRecords + 1
-                    SetStatusBar(m_lngTotalRecords, -1, -1, 1, 0)
+                    If strActivity = "ADD" Then
+                        m_lngTotalRecords = m_lngTotalRecords + 1
+                        SetStatusBar(m_lngTotalRecords, -1, -1, 1, 0)
+                    End If
 
                     strSQL = "INSERT INTO " & strTableName & " ("
                     ' Audit table name is the base table name with "_audit" added.

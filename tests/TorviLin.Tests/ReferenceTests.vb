@@ -247,6 +247,27 @@ Public Class ReferenceTests
         host.Close()
     End Sub
 
+    Private Shared Sub Reject(table As Long, all As Boolean, column As String, ByRef sw As clsSW, ByRef valid As Boolean, activity As String)
+        valid = False
+    End Sub
+
+    <Fact>
+    Public Sub ASaveOfAFieldTheHostRejectsReportsFailureAndWritesNothing()
+        Dim db = Seed()
+        Dim host As Form = Nothing
+        Dim reference = Open(db, host)
+        [Select](reference, "Bob")
+        Field(reference, 0).Text = "Bo"
+        reference.strActivity = "EDIT"
+        [Set](reference, "ctlCheck", Field(reference, 0)) : [Set](reference, "bolControlChanged", True) : [Set](reference, "bolCheckControl", True)
+        AddHandler reference.ValidInput, AddressOf Reject
+        Dim saved As Boolean = True
+        WhileModal(Of Form)(Sub() saved = reference.SaveReference(), Click("OK"))
+        Assert.False(saved)
+        Assert.Equal(New String() {"Ann=10", "Bob=3"}, Table(db))
+        host.Close()
+    End Sub
+
     <Fact>
     Public Sub TheGridMenuSavesTheListWidthAndColumnSizes()
         Dim db = Seed()
