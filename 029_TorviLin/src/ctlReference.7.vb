@@ -408,6 +408,7 @@ Partial Public Class ctlReference
             End If
 
         End With
+        l_ImportData.Dispose()
 
     End Sub
 
@@ -421,7 +422,7 @@ Partial Public Class ctlReference
                                 TableNumber, v_strQueryID, ValvoTo.CommonQuery.LevelType.lvlWizard,
                                 m_strQBFROM, l_strDummy, False, CustomHiddenFlags, UseWhereForJoins)
 
-        m_strQBWhere = "(" & l_strDummy & ")"
+        m_strQBWhere = IIf(Len(Trim(l_strDummy)) > 0, "(" & l_strDummy & ")", "")
         AdvancedFindAuto = (Len(Trim(m_strQBWhere)) > 0)
 
         If Len(Trim(m_strQBWhere)) > 0 Then
