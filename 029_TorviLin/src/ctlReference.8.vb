@@ -168,6 +168,7 @@ Partial Public Class ctlReference
 
 						lngRecCount = LookupDlg.MaxRows
 						LookupDlg.Close()
+						LookupDlg.Dispose()
 					End If
 
 					SetStatusBar(m_lngTotalRecords, lngRecCount, lngRecordCount, 0, 0)
@@ -182,7 +183,7 @@ Partial Public Class ctlReference
 									strSelect &= " " & strSort
 								Else
 									Dim SortDecision As MsgBoxResult
-									SortDecision = MsgBox("You have asked to sort a large number of records.  Continue with Sort?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, "Performance Warning")
+									SortDecision = MsgBox("You have asked to sort a large number of records.  Continue with Sort?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Performance Warning")
 									If SortDecision = MsgBoxResult.Yes Then
 										strSelect &= " " & strSort
 									End If
@@ -191,7 +192,7 @@ Partial Public Class ctlReference
 						Case Else
 							objSWCommonDB.MaxRecords = lngRecCount
 
-							strSelect = strReadOnlySelect & "TOP " & lngRecCount & " " & CommonRef.ConvertSysRowID(strTableName, strSysRowID) & " AS SysRowID, " & strColumns & " FROM " & strFrom2 & " " & strWhere & " " & strSort
+							strSelect = strReadOnlySelect & CommonRef.ConvertSysRowID(strTableName, strSysRowID) & " AS SysRowID, " & strColumns & " FROM " & strFrom2 & " " & strWhere & " " & strSort
 					End Select
 				Else
 
@@ -296,7 +297,7 @@ Partial Public Class ctlReference
 									If dblSubTotal(intCount) <> 0 Then
 										varData = dblSubTotal(intCount)
 										intRetCode = CommonRef.FindPropRow(CStr(arrSearch(intCount, 0)), arrFieldProp, -1)
-										If intRetCode > 0 Then
+										If intRetCode >= 0 Then
 											If Len(arrFieldProp(intRetCode, 27)) > 0 Then
 												varData = Format(varData, arrFieldProp(intRetCode, 27))
 											End If
