@@ -86,6 +86,8 @@ Public Class frmError
 
         e.Graphics.DrawString(Mid(txtError.Text, stringStart + 1), printFont, System.Drawing.Brushes.Black, _
             marginBounds, measuredStringFormat)
+        printFont.Dispose()
+        measuredStringFormat.Dispose()
 
         ' stringStart is a 0-based count of characters already printed, which is why the Mid calls
         ' add 1.
