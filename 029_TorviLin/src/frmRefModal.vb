@@ -131,6 +131,7 @@ Public Class frmRefModal
 
             .UseSWFields = UseSWFields
             .SilentCount = SilentCount
+            .SilentSort = SilentSort
             .Flags = Flags
 
             .CustomTabs = CustomTabs 'OK - 2/13/2015
