@@ -21,7 +21,7 @@ Public Class frmReplaceMerge
 	Public DBType As Integer
 
 	Private Sub cmdCancel_ClientSizeChanged(ByVal sender As Object,
-	                                        ByVal e As System.EventArgs) Handles cmdCancel.ClientSizeChanged
+	                                        ByVal e As System.EventArgs) Handles cmdCancel.Click
 
 		Me.Close()
 
