@@ -16,7 +16,7 @@ Public Class frmRetrieve
             varAns = MsgBox("Retrieving " & NC(lngMaxRows.Text) & " records may cause system errors depending on your hardware configuration!" & vbCr & _
                     "Any errors you experience will not be the result of the current application!" & vbCr & _
                     "If you experience errors please contact your hardware vendor!" & vbCr & _
-                    vbCr & "CONTINUE?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question)
+                    vbCr & "CONTINUE?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical)
         End If
         If varAns = 6 Then
             ' Hide keeps the instance, so MaxRows can still be read afterwards.
