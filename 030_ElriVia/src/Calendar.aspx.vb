@@ -85,10 +85,12 @@ Partial Public Class Calendar
             If Page.IsPostBack = False Or CalendarActivities.CalendarIsParent = True Then
                 If CalendarActivities.CalendarIsParent = True Then
                     CalendarActivities.CalendarIsParent = False
-                    strWhereClause = CalendarActivities.GetUserListFilter(True, ddlUsers.SelectedItem.Text)
-                    LoadTasks(strWhereClause)
-                    LoadActivities(strWhereClause)
-                    ResultsWebPlanner.DataBind()
+                    If Page.IsPostBack = True Then
+                        strWhereClause = CalendarActivities.GetUserListFilter(True, ddlUsers.SelectedItem.Text)
+                        LoadTasks(strWhereClause)
+                        LoadActivities(strWhereClause)
+                        ResultsWebPlanner.DataBind()
+                    End If
                 End If
                 ' SetUserDisplay must run before GetUserListFilter on a first request, because the
                 ' filter reads ddlUsers.SelectedItem, which is empty until the list is bound.

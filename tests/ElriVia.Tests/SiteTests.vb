@@ -120,6 +120,16 @@ Public Class SiteTests
         Assert.Contains("id=""IR6C0""", html)                           ' at 09:00, the 7th half hour of the day from 06:00
     End Sub
 
+    ' A link back from a pop-up form carries its flag (CIP) into the calendar's first request.
+    <Fact>
+    Public Sub CalendarOpenedWithThePopUpFlagStillSetShowsTheUsersActivities()
+        Dim user = LoggedIn()
+        Dim today = DateTime.Today.ToString("yyyy-MM-dd")
+        Exec("DELETE FROM Results_Activities", "INSERT INTO Results_Activities (ActivityID, Description, StartDate, EndDate, StartTime, DurationTotal, AssignedTo, ShowInCalendar, Completed) VALUES " &
+            $"(502, 'Visit the site', '{today}', '{today}', '10:00 AM', 30, 'JDoe', 'Y', 'N')")
+        Assert.Contains("Visit the site", [Get]("Calendar.aspx", user & "&XS1=CIP--True"))
+    End Sub
+
     ' The activity type CALL with its defaults, and no activities.
     Shared ReadOnly CallType As String() = {"DELETE FROM Results_Activities", "DELETE FROM Lookup_ActivityTypes",
         "INSERT INTO Lookup_ActivityTypes (Code, Description, DefaultCompleted, DefaultPriority, DefaultStartTimeCode, DefaultStartTime, DefaultDurationTotal, DefaultBillQuantity, DefaultBillUnitPrice, DefaultColorInCalendar, DocumentID, EventID) " &
