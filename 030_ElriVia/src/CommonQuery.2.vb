@@ -299,14 +299,14 @@ Partial Module CommonQuery
 		End If
 		If Len(strGroupBy) > 0 And blnUseAggregateOption Then
 			strSQL = strSQL & " GROUP BY " & strGroupBy
-			r_strSQLCount = r_strSQLCount & " GROUP BY " & strGroupBy
+			r_strSQLCount = "SELECT Count(*) FROM (" & strSQL & ") AS GroupedRows"
 		End If
 		If Len(strOrderBy) > 0 Then
 			strSQL = strSQL & " ORDER BY " & strOrderBy
 		End If
 
 		r_strFrom = strFrom
-		r_strWhere = strWhere & IIf(Len(strSQLGrid) > 0, " AND " & strSQLGrid, "")
+		r_strWhere = strWhere & IIf(Len(strWhere) > 0 And Len(strSQLGrid) > 0, " AND ", "") & strSQLGrid
 
 		Return strSQL
 
