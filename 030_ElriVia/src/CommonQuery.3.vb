@@ -130,7 +130,7 @@ Partial Module CommonQuery
                                                                 l_arsData.DefField("Tab_LinkID").Value() = l_arsTempFields.DefField("Tab_LinkID").Value
                                                                 l_arsData.DefField("Col_ID").Value() = l_arsTempFields.DefField("Col_ID").Value
                                                                 l_arsData.DefField("Category").Value() = l_arsTempFields.DefField("Category").Value
-                                                                l_arsData.DefField("FieldDesc").Value() = l_arsTempFields.DefField("Description").Value
+                                                                l_arsData.DefField("FieldDesc").Value() = l_arsTempFields.DefField("FieldDesc").Value
                                                                 l_arsData.DefField("Description").Value() = l_arsTempFields.DefField("Description").Value
                                                                 l_arsData.DefField("CCombo").Value() = l_arsTempFields.DefField("CCombo").Value
                                                                 l_arsData.DefField("FieldType").Value() = l_arsTempFields.DefField("FieldType").Value
@@ -260,7 +260,8 @@ Partial Module CommonQuery
                                     Do While Not .EOF
                                         ' don't duplicate fields already chosen
                                         If .DefField("Tab_LinkID").Value = v_lngTableNumber Then
-                                            Exit Do
+                                            .MoveNext()
+                                            Continue Do
                                         End If
 
                                         l_arsData.AddNew()
