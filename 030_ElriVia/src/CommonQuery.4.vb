@@ -264,7 +264,7 @@ Partial Module CommonQuery
 					objSelect.FmtIntDigits = CInt(NC(varSelect(i, 10)))
 					objSelect.FmtDecDigits = CInt(NC(varSelect(i, 11)))
 					' Any nonzero value counts as true.
-					objSelect.LeadingZeros = varSelect(i, 12) <> 0
+					objSelect.LeadingZeros = NC(varSelect(i, 12)) <> 0
 					objSelect.FieldOrder = CInt(NC(varSelect(i, 13)))
 
 					r_colSelect.Add(objSelect)

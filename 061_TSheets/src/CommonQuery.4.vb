@@ -187,7 +187,7 @@ Partial Public Module CommonQuery
 						objSelect.NumChars = NC(varResult(i, 9))
 						objSelect.FmtIntDigits = NC(varResult(i, 10))
 						objSelect.FmtDecDigits = NC(varResult(i, 11))
-						objSelect.LeadingZeros = varResult(i, 12) <> 0
+						objSelect.LeadingZeros = NC(varResult(i, 12)) <> 0
 						objSelect.FieldOrder = NC(varResult(i, 13))
 						r_colSelect.Add(objSelect)
 						objSelect = Nothing
