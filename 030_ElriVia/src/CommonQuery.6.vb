@@ -76,7 +76,7 @@ Partial Module CommonQuery
 
                         ' This matches any join of the child table, whatever its field or alias,
                         ' so a table joined only on another field still takes the Else branch.
-                        intPos = InStr(r_strFrom, "LEFT JOIN " & r_strChildTable)
+                        intPos = InStr(r_strFrom, "LEFT JOIN " & r_strChildTable & " ")
                         If intPos = 0 Then
                             ' Add the join table as part of the outer parcel of brackets
                             r_strFrom = "(" & r_strFrom & " LEFT JOIN " & r_strChildTable & " ON " & r_strChildTable & "." & v_strChildField & " = " & v_strParentTable & "." & v_strParentField & ")"
@@ -199,9 +199,9 @@ Partial Module CommonQuery
                             End If
                             If colSelect(intCol + 1).FmtIntDigits > 0 Then
                                 If CBool(colSelect(intCol + 1).LeadingZeros) Then
-                                    strNumFormat = strNumFormat & Utility.MyString(CLng(colSelect(intCol + 1).FmtIntDigits), "0")
+                                    strNumFormat = Utility.MyString(CLng(colSelect(intCol + 1).FmtIntDigits), "0") & strNumFormat
                                 Else
-                                    strNumFormat = strNumFormat & Utility.MyString(CLng(colSelect(intCol + 1).FmtIntDigits), " ")
+                                    strNumFormat = Utility.MyString(CLng(colSelect(intCol + 1).FmtIntDigits), " ") & strNumFormat
                                 End If
                             End If
                             ' This formats the text from the step above, so a FieldFormat result
@@ -214,6 +214,7 @@ Partial Module CommonQuery
                                 strData = Right(strData, CInt(colSelect(intCol + 1).NumChars))
                             End If
                     End Select
+                    If v_strFileType = "C" Then strData = Replace(strData, """", """""")
                     strLine = strLine & strData
 
                     If v_strFileType = "C" And intCol < intNumCols Then strLine = strLine & ""","""

@@ -190,7 +190,7 @@ Partial Public Module CommonQuery
                         strChildTableAlias = r_strChildTable & lngCount
                         intFirstPos = InStr(r_strFrom, "LEFT JOIN " & r_strChildTable & " " & strChildTableAlias & " ON " & strChildTableAlias & "." & v_strChildField)
                     Loop
-                    intFirstPos = InStr(r_strFrom, "LEFT JOIN " & r_strChildTable)
+                    intFirstPos = InStr(r_strFrom, "LEFT JOIN " & r_strChildTable & " ")
                     If intFirstPos = 0 Then
                         ' For example, FROM "A" becomes "(A LEFT JOIN B ON B.X = A.X)". Each new
                         ' join wraps the previous FROM in parentheses.
