@@ -238,7 +238,7 @@ Optional ByRef strSysRowID As String = "" _
 						End If
 
 						If InStr(strTablesInvolved, strTempFrom) = 0 Then
-							strTablesInvolved = strTablesInvolved & strTempFrom
+							strTablesInvolved = IIf(Len(Trim(strTablesInvolved)) > 0, strTablesInvolved & ", ", "") & strTempFrom
 						End If
 
 						If Len(strToReplace) = 0 Then
@@ -341,7 +341,7 @@ Optional ByRef strSysRowID As String = "" _
                         End If
                     End If
 					If InStr(strTablesInvolved, strTempFrom) = 0 Then
-						strTablesInvolved = strTablesInvolved & strTempFrom
+						strTablesInvolved = IIf(Len(Trim(strTablesInvolved)) > 0, strTablesInvolved & ", ", "") & strTempFrom
 					End If
 					If colWhere(intLoop1).BeginGroup Then
 						strLevelExpression = strLevelExpression & "("
@@ -393,11 +393,12 @@ Optional ByRef strSysRowID As String = "" _
 								Case "Is Not Null"
 									strLevelExpression = strLevelExpression & "Date(" & strTempExpression & ")<>Date(0,0,0)"
 								Case Else
+									Dim objDateValue As Object = colWhere(intLoop1).Value
 									If colWhere(intLoop1).CurrDatePlus Then
-										colWhere(intLoop1).Value = DateAdd("d", colWhere(intLoop1).Value, Now)
+										objDateValue = DateAdd("d", colWhere(intLoop1).Value, Now)
 									End If
 									strLevelExpression = strLevelExpression & strTempExpression & " " & Trim(colWhere(intLoop1).Operation)
-									strLevelExpression = strLevelExpression & " DateTime(" & Year(colWhere(intLoop1).Value) & ", " & Month(colWhere(intLoop1).Value) & ", " & Day(colWhere(intLoop1).Value) & ")"
+									strLevelExpression = strLevelExpression & " DateTime(" & Year(objDateValue) & ", " & Month(objDateValue) & ", " & Day(objDateValue) & ")"
 							End Select
 						Else
 							Select Case Trim(colWhere(intLoop1).Operation)
@@ -484,7 +485,7 @@ Optional ByRef strSysRowID As String = "" _
 		End If
 
 		r_strFrom = strTablesInvolved
-		r_strWhere = strLevelExpression & IIf(Len(strWhereConditions) > 0, " AND " & strWhereConditions, "")
+		r_strWhere = strLevelExpression & IIf(Len(strLevelExpression) > 0 And Len(strWhereConditions) > 0, " AND ", "") & strWhereConditions
 
 		Return strQuery
 		End Function

@@ -177,7 +177,7 @@ Partial Public Module CommonQuery
                         End If
 
                         If InStr(strFrom.ToString, strGroupName) = 0 Then
-                            strFrom = strFrom & strGroupName
+                            strFrom = IIf(Len(Trim(strFrom)) > 0, strFrom & ", ", "") & strGroupName
                         End If
 
                         If Len(strTabulationType) = 0 Then
@@ -264,7 +264,7 @@ Partial Public Module CommonQuery
 
                     If InStr(strFrom, strGroupName) = 0 Then
                         ' Add table to from list.
-                        strFrom = strFrom & strGroupName
+                        strFrom = IIf(Len(Trim(strFrom)) > 0, strFrom & ", ", "") & strGroupName
                     End If
 
                     If colWhere.Item(intField).BeginGroup Then strWhere = strWhere & "("
@@ -411,7 +411,7 @@ Partial Public Module CommonQuery
         End If
 
         r_strFrom = strFrom
-        r_strWhere = strWhere & IIf(Len(strWhereWithAlias) > 0, " AND " & strWhereWithAlias, "")
+        r_strWhere = strWhere & IIf(Len(strWhere) > 0 And Len(strWhereWithAlias) > 0, " AND ", "") & strWhereWithAlias
 
         BuildSQLString = strSQL
 
