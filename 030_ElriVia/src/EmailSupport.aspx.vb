@@ -93,7 +93,7 @@ Public Class EmailSupport
 #End Region
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Not SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then Response.Redirect("Results.aspx?activity=security") : Exit Sub
+        If Not SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then Response.Redirect("Results.aspx?activity=security") : Exit Sub
 
         SetLicensingValues(Sys)
         Sys.BannerHTML = BannerString(Sys, Sys.BannerHeight, True)
@@ -328,7 +328,7 @@ Public Class EmailSupport
     Private Function BindControls() As Boolean
         If BindControls Then
             If EmailActivities.MailFolder IsNot Nothing Then Me.GetSelectedIndex(ddlFolderSelected, EmailActivities.MailFolder)
-            If EmailActivities.EmailAddresses IsNot Nothing Then txtbEmailAddress.Text = EmailActivities.EmailAddresses
+            If EmailActivities.EmailAddresses IsNot Nothing Then txtbAddlEmail.Text = EmailActivities.EmailAddresses
             If EmailActivities.EmailStartDate IsNot Nothing Then txtbStartDate.Text = EmailActivities.EmailStartDate
             If EmailActivities.EmailEndDate IsNot Nothing Then txtbEndDate.Text = EmailActivities.EmailEndDate
             If EmailActivities.EMailPageSize <> 0 Then txtbPageSize.Text = EmailActivities.EMailPageSize
@@ -663,7 +663,8 @@ Public Class EmailSupport
         strWhereClause = ""
 
         strWhereClause = EmailActivities.FormatWhereClause(txtbAddlEmail.Text, ddlFolderSelected.SelectedItem.Text, txtbStartDate.Text, txtbEndDate.Text)
-        If EmailActivities.EmailWhereClause = "InvalidEmail" Then
+        If strWhereClause = "InvalidEmail" Then
+            strWhereClause = ""
             EmailActivities.EmailWhereClause = ""
             lblErrors.Text = "You have entered an invalid Email address."
             lblErrors.Visible = True
@@ -694,7 +695,7 @@ Public Class EmailSupport
         If EmailActivities.txtbSrchEMLReceived <> Nothing Then
             If EmailActivities.txtbSrchEMLReceived <> "" Then
                 strValue = EmailActivities.txtbSrchEMLReceived
-                strWhereClause &= IIf(strWhereClause.Length = 0, "", " AND ") & "Received = " & strValue
+                strWhereClause &= IIf(strWhereClause.Length = 0, "", " AND ") & "Received = #" & Replace(strValue, "#", "") & "#"
             End If
         End If
 
@@ -733,7 +734,7 @@ Public Class EmailSupport
     Private Sub ddlFolderDefault_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ddlFolderDefault.SelectedIndexChanged
         Validate()
         If Me.IsValid Then
-            ddlFolderDefault.SelectedIndex = ddlFolderSelected.SelectedIndex
+            ddlFolderSelected.SelectedIndex = ddlFolderDefault.SelectedIndex
         End If
     End Sub
 End Class
