@@ -46,13 +46,17 @@ Public Class ErrorLog
           objEventLog.WriteEntry(ErrorMessage, System.Diagnostics.EventLogEntryType.Error)
      End Sub
 
+     Private Shared ReadOnly LogFileLock As New Object()
+
      Public Shared Sub WriteText(ByVal ErrorMessage As String)
           ' Appends under the application's temp folder, which must already exist.
           Dim fileName As String = HttpContext.Current.Request.ServerVariables("APPL_PHYSICAL_PATH") & "temp/WebErrorLog.log"
           Dim myStream As StreamWriter
-          myStream = File.AppendText(fileName)
-          myStream.WriteLine(ErrorMessage)
-          myStream.Close()
+          SyncLock LogFileLock
+               myStream = File.AppendText(fileName)
+               myStream.WriteLine(ErrorMessage)
+               myStream.Close()
+          End SyncLock
      End Sub
 
      Public Shared Sub SendEmail(ByVal ErrorMessage As String)
@@ -64,6 +68,7 @@ Public Class ErrorLog
 
           Dim SmtpClient As New SmtpClient("localhost")
           SmtpClient.Send(msg)
+          SmtpClient.Dispose()
           msg.Dispose()
           msg = Nothing
 

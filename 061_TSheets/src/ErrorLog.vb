@@ -52,6 +52,8 @@ EventLogEntryType.Error)    'Write the entries.
 
     End Sub
 
+    Private Shared ReadOnly LogFileLock As New Object()
+
     ''' <summary>
     ''' Needs a current HTTP request. The file sits under the application's temp folder, which must
     ''' already exist. AppendText creates the file if it is missing.
@@ -60,9 +62,11 @@ EventLogEntryType.Error)    'Write the entries.
         Dim i As String
         i = Web.HttpContext.Current.Request("APPL_PHYSICAL_PATH") & "temp/WebErrorLog.log"
 
-        Dim sw As StreamWriter = File.AppendText(i)
-        sw.WriteLine(ErrorMessage)
-        sw.Close()
+        SyncLock LogFileLock
+            Dim sw As StreamWriter = File.AppendText(i)
+            sw.WriteLine(ErrorMessage)
+            sw.Close()
+        End SyncLock
 
     End Sub
 
