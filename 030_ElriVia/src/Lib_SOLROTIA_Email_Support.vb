@@ -182,14 +182,20 @@ Public Module Lib_SOLROTIA_Email_Support
                 POP.EnableCaching = True
                 POP.DisableExceptions = False
                 If ConnectToPopServer(Sys, Server, User, PW, POP) Then
-                    newDT = GetPOPEmails(Sys, POP, StartDate, EndDate, EmailList)
-                    POP.Disconnect()
+                    Try
+                        newDT = GetPOPEmails(Sys, POP, StartDate, EndDate, EmailList)
+                    Finally
+                        POP.Disconnect()
+                    End Try
                 End If
             Case "IMAP4"
                 Dim IMAP As New IMAP4
                 If ConnectToIMAPServer(Sys, Server, User, PW, IMAP) Then
-                    newDT = GetIMAPEmails(Sys, IMAP, Folder, StartDate, EndDate, EmailList)
-                    IMAP.Disconnect()
+                    Try
+                        newDT = GetIMAPEmails(Sys, IMAP, Folder, StartDate, EndDate, EmailList)
+                    Finally
+                        IMAP.Disconnect()
+                    End Try
                 End If
             Case "LOCAL"
         End Select
@@ -208,16 +214,22 @@ Public Module Lib_SOLROTIA_Email_Support
                 Pop.EnableCaching = True
                 Pop.DisableExceptions = False
                 If ConnectToPopServer(Sys, Server, User, PW, Pop) Then
-                    Message = Pop.DownloadMessage(EmailID, True)
-                    Pop.Disconnect()
+                    Try
+                        Message = Pop.DownloadMessage(EmailID, True)
+                    Finally
+                        Pop.Disconnect()
+                    End Try
                 End If
             Case "IMAP4"
                 Dim IMAP As New IMAP4
                 If ConnectToIMAPServer(Sys, Server, User, PW, IMAP) Then
-                    IMAP.SelectMailbox(Folder)
-                    Message = IMAP.FetchSingle(EmailID, devBiz.Net.Mail.Imap.MessageAccessMode.ReadOnly, _
-                                               devBiz.Net.Mail.Imap.MessagePart.BodyAndHeader, True, Nothing).ToMailMessage
-                    IMAP.Disconnect()
+                    Try
+                        IMAP.SelectMailbox(Folder)
+                        Message = IMAP.FetchSingle(EmailID, devBiz.Net.Mail.Imap.MessageAccessMode.ReadOnly, _
+                                                   devBiz.Net.Mail.Imap.MessagePart.BodyAndHeader, True, Nothing).ToMailMessage
+                    Finally
+                        IMAP.Disconnect()
+                    End Try
                 End If
             Case "LOCAL"
         End Select
@@ -437,6 +449,10 @@ Public Module Lib_SOLROTIA_Email_Support
                     Imap.LastException.GetBaseException.Message
             WriteEvent(System.Web.HttpContext.Current.Request.Path, ex.Message, _
                     ex.StackTrace, ex.GetBaseException.ToString())
+            Try
+                Imap.Disconnect()
+            Catch
+            End Try
             Exit Function
         End Try
 
@@ -610,7 +626,7 @@ Public Module Lib_SOLROTIA_Email_Support
 
         Dim Emails() As MailMessage
 
-        Emails = IMAP.FetchMessages("1:*", devBiz.Net.Mail.Imap.MessageAccessMode.ReadWrite, _
+        Emails = IMAP.FetchMessages("1:*", devBiz.Net.Mail.Imap.MessageAccessMode.ReadOnly, _
                         devBiz.Net.Mail.Imap.MessagePart.BodyAndHeader, True, New String() {})
         If Not Emails Is Nothing Then
             Dim Message As MailMessage
@@ -709,7 +725,7 @@ Public Module Lib_SOLROTIA_Email_Support
                                 ByVal EmailList As String) As Boolean
 
         If CC(EmailList).Length > 0 Then
-            If InStr(EmailList.ToUpper, EmailAddress.ToUpper.Trim) > 0 Then
+            If EmailAddress.Trim.Length > 0 AndAlso InStr("," & EmailList.Replace(vbCr & vbLf, "").Replace(" ", "").ToUpper & ",", "," & EmailAddress.ToUpper.Trim & ",") > 0 Then
                 Return True
             Else
                 Return False
@@ -828,7 +844,7 @@ Public Module Lib_SOLROTIA_Email_Support
                 EmailAddressesString &= IIf(EmailAddressesString.Length = 0, "'", ", '") & sqlEncode(currAdd.EMail) & "'"
             Next
             sSQL &= EmailAddressesString & ")"
-            If Sys.objCommonDB.OpenArraySet(sSQL, Data) Then
+            If EmailAddressesString.Length > 0 AndAlso Sys.objCommonDB.OpenArraySet(sSQL, Data) Then
                 If Not Data.IsEmptySet Then
                     ContactID = Data.DefField("ContactID").Value(0)
                     AssociateID = Data.DefField("AssociateID").Value(0)
@@ -947,7 +963,7 @@ Public Module Lib_SOLROTIA_Email_Support
         Dim len As Integer = 0
 
         startPos = EmailAddress.IndexOf("@") + 1
-        len = EmailAddress.LastIndexOf(".") - 1 - startPos
+        len = EmailAddress.LastIndexOf(".") - startPos
         Return EmailAddress.Substring(startPos, len)
     End Function
 
