@@ -59,6 +59,7 @@ Partial Module Lib_SW_Results
                 R_objSW("PrintSequence").Value = V_objRecordSet1.DefField("MaxPrintSequence").Value(0) + 10
                 R_objSW("PrintSequence").Changed = True
             End If
+            V_objRecordSet1.CloseArraySet()
         End If
 
     End Sub

@@ -426,6 +426,7 @@ Partial Public Module Lib_SW_Results
                 R_objSW.DefField("PrintSequence").Value = v_objRowset.DefField("MaxPrintSequence").Value + 10
                 R_objSW.DefField("PrintSequence").Changed = True
             End If
+            v_objRowset.CloseArraySet()
         End If
 
     End Sub
