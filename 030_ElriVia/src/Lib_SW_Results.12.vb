@@ -37,9 +37,13 @@ Partial Module Lib_SW_Results
                 V_strSQLString = "SELECT Sum(DurationTotal) As TotalDuration, Sum(BillQuantity) As TotalBill FROM Results_Activities " & "WHERE CategoryCode = '" & Replace(CStr(R_objSW!Code.Value), "'", "''") & "'"
                 If Sys.objCommonDB.OpenArraySet(V_strSQLString, V_objRS_Work) Then
                     If Not V_objRS_Work.IsEmptySet Then
+                        Dim V_dblDuration As Double = 0
+                        If Not IsDBNull(V_objRS_Work.DefField("TotalDuration").Value(0)) Then
+                            V_dblDuration = CDbl(V_objRS_Work.DefField("TotalDuration").Value(0))
+                        End If
                         ' DurationTotal is divided by 60 for the hours label, so 150 shows as
                         ' 2.50. The billable sum is shown without conversion.
-                        R_objSW!LBL_TOTAL_HOURS.Value = "Total Hours: " & Format(CDbl(V_objRS_Work.DefField("TotalDuration").Value(0)) / 60, "#,##0.00") & "&nbsp;&nbsp;&nbsp;&nbsp;Billable: " & Format(V_objRS_Work.DefField("TotalBill").Value(0), "#,##0.00")
+                        R_objSW!LBL_TOTAL_HOURS.Value = "Total Hours: " & Format(V_dblDuration / 60, "#,##0.00") & "&nbsp;&nbsp;&nbsp;&nbsp;Billable: " & Format(V_objRS_Work.DefField("TotalBill").Value(0), "#,##0.00")
                         R_objSW!LBL_TOTAL_HOURS.Changed = True
                     End If
                 End If
