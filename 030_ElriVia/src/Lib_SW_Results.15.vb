@@ -126,7 +126,7 @@ Module Lib_SW_Results
 				With v_ASTemp
 					If Not .IsEmptySet Then
 						' "N" when the description matches the product's or is blank. After the
-						' product lookup, Str_DescChgd is set to "Y" on every pass.
+						' product lookup, other passes set Str_DescChgd to "Y".
 						R_objSW("Str_DescChgd").Value = IIf(R_objSW("Description").Value = .DefField("ProductDescription").Value(0) _
 								 Or R_objSW("Description").Value = "", "N", "Y") 'Product Description
 						R_objSW("Str_DescChgd").Changed = True
@@ -266,7 +266,9 @@ Module Lib_SW_Results
 		End If
 
 		'anytime
-		R_objSW("Str_DescChgd").Value = "Y"
+		If Not (V_strActivity = "LOAD" And V_blnCheckAll) Then
+			R_objSW("Str_DescChgd").Value = "Y"
+		End If
 		R_objSW("Str_DescChgd").Changed = True
 
 		'if we DO track QtyOnHand
