@@ -24,10 +24,12 @@ Partial Module Lib_SW_Results
         Dim v_blnProtectInvoice As Boolean = False
         Dim v_blnUserHasOrderEntryProduct As Boolean = False
 
-        ' This session flag is only ever set to True here, never cleared, so it stays on for the
-        ' rest of the session once a request carries PrivateContact=Y.
+        ' This session flag is set when a request carries PrivateContact=Y and is cleared when
+        ' an activity is loaded without it.
         If Sys.WebParent.Request.QueryString("PrivateContact") = "Y" Then
             Sys.WebParent.Session("PrivateContact") = True
+        ElseIf V_strActivity = "LOAD" Then
+            Sys.WebParent.Session("PrivateContact") = False
         End If
 
         If V_blnCheckAll = True Then
@@ -151,8 +153,8 @@ Partial Module Lib_SW_Results
             If Sys.objCommonDB.OpenArraySet(v_strSQL, v_ResultsProducts_Info) Then
                 If Not v_ResultsProducts_Info.IsEmptySet Then
                     R_objSW("ProductsCount").Value = v_ResultsProducts_Info.DefField("Products_Qty").Value(0)
-                    R_objSW("ProductsTaxAmount").Value = v_ResultsProducts_Info.DefField("Products_TaxAmount").Value(0)
-                    R_objSW("ProductsTotalPrice").Value = v_ResultsProducts_Info.DefField("Products_Total").Value(0)
+                    R_objSW("ProductsTaxAmount").Value = NullToZero(v_ResultsProducts_Info.DefField("Products_TaxAmount").Value(0))
+                    R_objSW("ProductsTotalPrice").Value = NullToZero(v_ResultsProducts_Info.DefField("Products_Total").Value(0))
                 End If
             End If
 
@@ -386,5 +388,10 @@ Partial Module Lib_SW_Results
         End If
 
     End Sub
+
+    Private Function NullToZero(ByVal V_objValue As Object) As Object
+        If V_objValue Is Nothing OrElse IsDBNull(V_objValue) Then Return 0
+        Return V_objValue
+    End Function
 #End Region
 End Module

@@ -21,10 +21,12 @@ Public Partial Module Lib_SW_Results
 		blnInvoiceManager = False
 		blnTransNoChange = False
 
-		' This method only ever sets the session flag to True, so a later request without
-		' PrivateContact=Y does not clear it here.
+		' The session flag is set when a request carries PrivateContact=Y and is cleared when
+		' an activity is loaded or opened with PrivateContact=N.
 		If Sys.WebParent.Request.QueryString("PrivateContact") = "Y" Then
 			Sys.WebParent.XSession()("PrivateContact") = True
+		ElseIf V_strActivity = "LOAD" Or Sys.WebParent.Request.QueryString("PrivateContact") = "N" Then
+			Sys.WebParent.XSession()("PrivateContact") = False
 		End If
 
 		If V_blnCheckAll Then
