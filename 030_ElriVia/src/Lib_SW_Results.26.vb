@@ -7,7 +7,7 @@ Partial Module Lib_SW_Results
         Dim L_strSQL As String = ""
         Dim L_rec1 As New CommonDBLayer.Arrayset
 
-        If V_strActivity = "ADD" Or V_strActivity = "COPY" Then
+        If (V_strActivity = "ADD" Or V_strActivity = "COPY") And V_blnCheckAll Then
             ' New and copied entries start untracked. Picking a product replaces this with its
             ' TrackQtyOnHand.
             R_objSW("Str_TrackQty").Value = "N"
@@ -108,7 +108,7 @@ Partial Module Lib_SW_Results
                 ' while adding. A full refresh leaves the amount as it is.
                 If V_strActivity = "ADD" And V_blnCheckAll = False Then
                     L_strSQL = "SELECT Price, TrackQtyOnHand FROM Results_Products WHERE ProductCode = '" & ApConv(R_objSW("ProductCode").Value) & "'"
-                    If Sys.objCommonDB.OpenArraySet(L_strSQL, L_rec1) Then
+                    If Sys.objCommonDB.OpenArraySet(L_strSQL, L_rec1) AndAlso Not L_rec1.IsEmptySet Then
                         With L_rec1
                             R_objSW("PaymentAmount").Value = .DefField("Price").Value(0)
                             R_objSW("PaymentAmount").Changed = True

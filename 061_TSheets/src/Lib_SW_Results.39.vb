@@ -111,7 +111,7 @@ Partial Public Module Lib_SW_Results
         Dim l_strSQL As String = ""
         Dim l_rstTemp As New CommonDBLayer.Arrayset
 
-        If V_strActivity = "ADD" Or V_strActivity = "COPY" Or V_strActivity = "NEW" Then
+        If (V_strActivity = "ADD" Or V_strActivity = "COPY" Or V_strActivity = "NEW") And V_blnCheckAll Then
             R_objSW.DefField("Str_TrackQty").Value = "N"
             R_objSW.DefField("Str_TrackQty").Changed = True
         End If
