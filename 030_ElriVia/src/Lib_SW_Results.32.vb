@@ -163,7 +163,9 @@ Partial Module Lib_SW_Results
     Else
       If (CC(GetCgiValue(Sys, "Activity")) = "NEW" And _
           Sys.WebParent.Session("TaskActivityType") <> "TASK") Then
-        R_objSW("AssignedTo").Value = R_objRecordSet.DefField("DefaultAssignedTo").Value(0)
+        R_objSW("AssignedTo").Value = IIf(R_objRecordSet.DefField("DefaultAssignedTo").Value(0) = "F", _
+                                          R_objRecordSet.DefField("DefaultAssignedToFixed").Value(0), _
+                                          Sys.objSecurity.UserID)
         R_objSW("AssignedTo").Changed = True
       End If
     End If

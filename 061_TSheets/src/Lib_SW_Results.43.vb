@@ -152,7 +152,9 @@ Partial Public Module Lib_SW_Results
             R_objSW.DefField("ShowInCalendar").Changed = True
         Else
             If strActivityType = "NEW" And Sys.WebParent.XSession("TaskActivityType") <> "TASK" Then
-                R_objSW.DefField("AssignedTo").Value = actDefaults.DefField("DefaultAssignedTo").Value(-1)
+                R_objSW.DefField("AssignedTo").Value = IIf(actDefaults.DefField("DefaultAssignedTo").Value(-1) = "F", _
+                                                           actDefaults.DefField("DefaultAssignedToFixed").Value(-1), _
+                                                           Sys.objSecurity.UserID)
                 R_objSW.DefField("AssignedTo").Changed = True
             End If
         End If
