@@ -37,7 +37,7 @@ Partial Module Lib_SW_Results
 		ElseIf v_strContactID.Length > 0 Then
 			v_strButtonLink = Sys.SWServerName & Sys.WebForm & "?TableNumber=57&SysRowID=" & GetCgiValue(Sys, "SysRowID") & "&WhereClause=" & GetRecordRestrictions(Sys, 57, "", "Results_Activities.ContactID=N'" & v_strContactID & "'", "") & "&Search4=" & GetCgiValue(Sys, "SEARCH4") & "&UserString=" & Sys.objSecurity.UserString & "&UDFTab=1"
 		Else
-			v_strButtonLink = Sys.SWServerName & Sys.WebForm & "?TableNumber=57&SysRowID=" & GetCgiValue(Sys, "SysRowID") & "&WhereClause=" & GetRecordRestrictions(Sys, 57, R_objSW("ContactID").Value & "'", "", "") & "&Search4=" & GetCgiValue(Sys, "SEARCH4") & "&UserString=" & Sys.objSecurity.UserString & "&UDFTab=1"
+			v_strButtonLink = Sys.SWServerName & Sys.WebForm & "?TableNumber=57&SysRowID=" & GetCgiValue(Sys, "SysRowID") & "&WhereClause=" & GetRecordRestrictions(Sys, 57, R_objSW("ContactID").Value, "", "") & "&Search4=" & GetCgiValue(Sys, "SEARCH4") & "&UserString=" & Sys.objSecurity.UserString & "&UDFTab=1"
 		End If
 
 		r_strScript = r_strScript & "if (window.confirm(""Remove the Follow-Up Activity Link for Activity ID?"")) {window.open(""" & HttpUtility.JavaScriptStringEncode(v_strButtonLink & "&ActType=REMOVELINK&ActivityID=") & """+rowid,""_top"");}"
