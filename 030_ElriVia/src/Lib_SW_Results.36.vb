@@ -27,6 +27,7 @@ Partial Module Lib_SW_Results
 		Dim L_strSQL As String = ""
 		Dim L_FindHres As New Arrayset
         Dim L_bln2Days As Boolean
+        Dim L_strStoredCompleted As String = ""
 
         ' Cleared first so a message from an earlier call does not carry over.
         Sys.m_strErrors = ""
@@ -145,6 +146,7 @@ Partial Module Lib_SW_Results
             '********* Handle the Associate FIELDS:
             L_strSQL = "SELECT ContactID, Completed FROM Results_Activities WHERE ActivityID = " & CLng(Val(R_objSW("ActivityID").Value))
             If Sys.objCommonDB.OpenArraySet(L_strSQL, L_FindHres) AndAlso Not L_FindHres.IsEmptySet Then
+                L_strStoredCompleted = L_FindHres.DefField("Completed").Value(0)
                 ' If the stored contact differs from the new one, links tied to the old contact
                 ' are cleared.
                 If L_FindHres.DefField("ContactID").Value(0) <> R_objSW("ContactID").Value Then
@@ -159,7 +161,7 @@ Partial Module Lib_SW_Results
 
             ' Fires only when the record moves from not completed to completed. Saving an already
             ' completed record does not create the follow-up again.
-            If R_objSW("Completed").Value = "Y" AndAlso L_FindHres.DefField("Completed").Value(0) <> "Y" Then
+            If R_objSW("Completed").Value = "Y" AndAlso L_strStoredCompleted <> "Y" Then
                 CheckAutoActivity(Sys, R_objSW("ActivityID").Value, R_objSW("ActivityType").Value, R_objSW("Completed").Value = "Y", _
                  R_objSW("ContactID").Value, R_objSW("Notes").Value, R_objSW("CategoryCode").Value)
             End If
