@@ -375,6 +375,7 @@ Partial Module Lib_SW_Results
             ' minutes.
             r_intDurationDays = r_intDurationMinutes \ 1440
             r_intDurationMinutes = r_intDurationMinutes - (r_intDurationDays * 1440)
+            r_intDurationHours = 0
             If r_intDurationMinutes <> 0 Then
                 r_intDurationHours = r_intDurationMinutes \ 60
                 r_intDurationMinutes = r_intDurationMinutes - (r_intDurationHours * 60)
@@ -464,7 +465,7 @@ Partial Module Lib_SW_Results
                 strRelLoc = strRelLoc.Replace("\", "/")
                 strReturn = Sys.SWServerName & "_Attachments/" & strRelLoc
             End If
-            strReturn = "javascript:window.open('" & strReturn & "');"
+            strReturn = "javascript:window.open('" & strReturn.Replace("\", "\\").Replace("'", "\'").Replace("""", "\x22") & "');"
         Else
             strReturn = "javascript:alert('Cannot open file from web.')"
         End If

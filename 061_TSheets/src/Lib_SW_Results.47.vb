@@ -334,8 +334,7 @@ Partial Public Module Lib_SW_Results
             ' leaving 5 minutes.
             r_intDurationDays = r_intDurationMinutes \ 1440
             r_intDurationMinutes = r_intDurationMinutes - (r_intDurationDays * 1440)
-            ' When no minutes remain after whole days, r_intDurationHours is not assigned and
-            ' keeps the value the caller passed in.
+            r_intDurationHours = 0
             If r_intDurationMinutes <> 0 Then
                 r_intDurationHours = r_intDurationMinutes \ 60
                 r_intDurationMinutes = r_intDurationMinutes - (r_intDurationHours * 60)
@@ -420,7 +419,7 @@ Partial Public Module Lib_SW_Results
                 str = str.Replace("\", "/")
                 strJavScript = Sys.SWServerName & "/_Attachments/" & str
             End If
-            strJavScript = "javascript:window.open('" & strJavScript & "');"
+            strJavScript = "javascript:window.open('" & strJavScript.Replace("\", "\\").Replace("'", "\'").Replace("""", "\x22") & "');"
         Else
             ' Other location types produce an alert instead of a link.
             strJavScript = "javascript:alert('Cannot open file from web.')"
