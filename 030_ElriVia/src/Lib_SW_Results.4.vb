@@ -288,13 +288,13 @@ Partial Module Lib_SW_Results
                     If Not IsEmptyDate(objArray.DefField("QBI_ImportOn").Value(0)) Then
                         Sys.Title = "* Orders Detail owned by QuickBooks *"
                     End If
-                End If
 
-                ' The contact comes from the order row read above, and DefWhereClause narrows the
-                ' ContactID field to that one contact.
-                R_objSW!ContactID.Value = objArray.DefField("ContactID").Value(0)
-                R_objSW!ContactID.DefWhereClause = "ContactID = " & R_objSW!ContactID.Value
-                R_objSW!ContactID.Changed = True
+                    ' The contact comes from the order row read above, and DefWhereClause narrows the
+                    ' ContactID field to that one contact.
+                    R_objSW!ContactID.Value = objArray.DefField("ContactID").Value(0)
+                    R_objSW!ContactID.DefWhereClause = "ContactID = " & R_objSW!ContactID.Value
+                    R_objSW!ContactID.Changed = True
+                End If
 
         End Select
     End Sub

@@ -162,14 +162,14 @@ Partial Public Module Lib_SW_Results
                         If Not IsEmptyDate(objARS.DefField("QBI_ImportOn").Value(-1)) Then
                             Sys.Title = "* Invoice line item owned by QuickBooks *"
                         End If
+
+                        ' ContactID comes from the order query just above, so the line shows the invoice's
+                        ' contact.
+                        R_objSW.DefField("ContactID").Value = objARS.DefField("ContactID").Value(-1)
+                        R_objSW.DefField("ContactID").DefWhereClause = "ContactID = " & SqlNumber(R_objSW.DefField("ContactID").Value)
+                        R_objSW.DefField("ContactID").Changed = True
                     End If
                 End If
-
-                ' ContactID comes from the order query just above, so the line shows the invoice's
-                ' contact.
-                R_objSW.DefField("ContactID").Value = objARS.DefField("ContactID").Value(-1)
-                R_objSW.DefField("ContactID").DefWhereClause = "ContactID = " & SqlNumber(R_objSW.DefField("ContactID").Value)
-                R_objSW.DefField("ContactID").Changed = True
             Case 109
 
                 Dim objQuoteARS As New Arrayset
