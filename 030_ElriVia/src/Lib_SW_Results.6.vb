@@ -125,7 +125,7 @@ Partial Module Lib_SW_Results
         strx = "SELECT Sum(TotalPrice) As TaxableAmount FROM Results_OrdersDetail WHERE InvoiceID = " & r_arsValues("InvoiceID").Value & " AND Taxable = 'Y'"
         If Sys.objCommonDB.OpenArraySet(strx, arsInv) Then
             If Not arsInv.IsEmptySet() Then
-                DblTaxablAmount = CDbl(arsInv.DefField("TaxableAmount").Value(0))
+                DblTaxablAmount = CDbl(NC(arsInv.DefField("TaxableAmount").Value(0)))
             End If
         End If
         ' On delete, the line is still counted by the sum above, so its own taxable price is
@@ -134,7 +134,7 @@ Partial Module Lib_SW_Results
             strx = "SELECT Sum(TotalPrice) As TaxableAmount FROM Results_OrdersDetail WHERE OrdersDetailID = " & r_arsValues("OrdersDetailID").Value & " AND Taxable = 'Y'"
             If Sys.objCommonDB.OpenArraySet(strx, arsInv) Then
                 If Not arsInv.IsEmptySet() Then
-                    DblTaxablAmount = DblTaxablAmount - CDbl(arsInv.DefField("TaxableAmount").Value(0))
+                    DblTaxablAmount = DblTaxablAmount - CDbl(NC(arsInv.DefField("TaxableAmount").Value(0)))
                 End If
             End If
         End If
@@ -213,7 +213,7 @@ Partial Module Lib_SW_Results
 
             If Sys.objCommonDB.OpenArraySet(strx, arsEv) Then
                 If Not arsEv.IsEmptySet() Then
-                    strx = "UPDATE Results_Products SET Results_Products.QtyUnbilled = " & arsEv.DefField("SumOfBill").Value(0) & " WHERE ProductCode = '" & ApConv(CType(R_objSW("ProductCode").Value, String)) & "'"
+                    strx = "UPDATE Results_Products SET Results_Products.QtyUnbilled = " & NC(arsEv.DefField("SumOfBill").Value(0)) & " WHERE ProductCode = '" & ApConv(CType(R_objSW("ProductCode").Value, String)) & "'"
                     Sys.objCommonDB.ExecuteSQL(strx)
                 End If
             End If
