@@ -82,14 +82,14 @@ Partial Friend Module Lib_SW_Results
                      & "InvHTDBilled = InvHTDBilled + " & CDbl(R_objSW("PaymentAmount").Value) & ", " _
                      & "InvBalanceDue = InvBalanceDue + " & CDbl(NC(R_objSW("Dbl_oldPaymentAmount").Value))
                 Else
-                    ' With only an old code, the old amount comes off billed and balance only for
-                    ' the same contact. A different contact is reversed in the
+                    ' With only an old code, the old amount comes off billed and the new amount off
+                    ' balance only for the same contact. A different contact is reversed in the
                     ' move-to-another-contact block.
                     If Trim(R_objSW("Str_OldProductCode").Value) > "" _
                         And NC(R_objSW("Lng_OldContactID").Value) = R_objSW("ContactID").Value Then
                         V_strExtraSQL = ", InvYTDBilled = InvYTDBilled - " & CDbl(NC(R_objSW("Dbl_oldPaymentAmount").Value)) _
                         & ", InvHTDBilled = InvHTDBilled - " & CDbl(NC(R_objSW("Dbl_oldPaymentAmount").Value)) _
-                        & ", InvBalanceDue = InvBalanceDue - " & Math.Round(NC(R_objSW("Dbl_oldPaymentAmount").Value), 2)
+                        & ", InvBalanceDue = InvBalanceDue - " & Math.Round(CDbl(R_objSW("PaymentAmount").Value), 2)
                     End If
                 End If
             End If
