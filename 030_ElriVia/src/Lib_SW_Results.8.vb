@@ -16,7 +16,7 @@ Imports devBiz.Net.Mail.Imap
 
 Partial Module Lib_SW_Results
 
-	Public Sub SWJustBeforeDelete(ByRef Sys As clsSystem, ByVal lngTableNumber As Long, ByVal strFieldKey As Object, ByVal strKey As String, ByVal bolOK2Delete As Boolean)
+	Public Sub SWJustBeforeDelete(ByRef Sys As clsSystem, ByVal lngTableNumber As Long, ByVal strFieldKey As Object, ByVal strKey As String, ByRef bolOK2Delete As Boolean)
 		Dim sql As String = ""
 		Dim arsForDeleting As New Arrayset
 		Dim lngKey As Long
@@ -36,7 +36,7 @@ Partial Module Lib_SW_Results
 					End If
 
 					sql = "SELECT * FROM Results_Activities WHERE " & strFieldKey & " = " & lngKey.ToString(System.Globalization.CultureInfo.InvariantCulture)
-					If Sys.objCommonDB.OpenArraySet(sql, arsForDeleting) Then
+					If bolOK2Delete AndAlso Sys.objCommonDB.OpenArraySet(sql, arsForDeleting) Then
 						SaveActivities(Sys, arsForDeleting, "DEL")
 					End If
 				End If

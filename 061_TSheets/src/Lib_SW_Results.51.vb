@@ -24,7 +24,7 @@ Partial Public Module Lib_SW_Results
 					End If
 
 					sql = "SELECT * FROM Results_Activities WHERE " & strFieldKey & " = " & lngKey.ToString(System.Globalization.CultureInfo.InvariantCulture)
-					If Sys.objCommonDB.OpenArraySet(sql, arsForDeleting) Then
+					If bolOK2Delete AndAlso Sys.objCommonDB.OpenArraySet(sql, arsForDeleting) Then
 						SaveActivities(Sys, arsForDeleting, "DEL")
 					End If
 				End If
