@@ -118,7 +118,7 @@ Inherits XForm
 
 		'Recurrence ID-- the user has gone through the choice dialog and made choice
 		'ie. 0, this activity is no longer linked to the recurrence
-		If ((hiddenRecurID.Value = 0 AndAlso (Utility.NC(UtilityWeb.GetCgiValue(Sys, "RecurID")) > 0))) Then
+		If ((hiddenRecurID.Value = "0" AndAlso (Utility.NC(UtilityWeb.GetCgiValue(Sys, "RecurID")) > 0))) Then
 			' The ID comes from an Integer, so the statement holds only digits.
 			strSQL = "UPDATE  Results_Activities SET RecurrenceID = 0 WHERE ActivityID = " & strActivityID
 			Sys.objCommonDB.ExecuteSQL(strSQL)
@@ -209,6 +209,7 @@ Inherits XForm
 	End Sub
 
     Protected Sub btnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSave.Click
+		If chkbBillable.Checked AndAlso Page.IsValid = False Then Exit Sub
 		pnlBillable.Visible = False
 		pnlCompleted.Visible = True
 

@@ -235,6 +235,18 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub RapidCompleteKeepsTheBillingFormWhenTheBilledHoursAreMissing()
+        Dim user = LoggedIn()
+        Exec(CallType.Concat({"INSERT INTO Results_Activities (ActivityID, Description, ActivityType, AssignedTo, Completed, BillableActivity) VALUES (702, 'Call back', 'CALL', 'JDoe', 'N', 'Y')"}).ToArray())
+        Dim query = user & "&ActivityID=702&Completed=Y&Billable=Y"
+        Dim html = Post("RapidComplete.aspx", query, [Get]("RapidComplete.aspx", query), "chkbBillable", "on", "txtbBilledHours", "", "txtbBillCode", "ACME", "btnSave", "Confirm")
+        Assert.Contains("Please enter billable hours.", html)
+        Dim ds = New System.Data.DataSet()
+        Assert.True(Db().OpenDataSet("SELECT Completed FROM Results_Activities WHERE ActivityID = 702", ds, "a"))
+        Assert.Equal("N", ds.Tables(0).Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub ViewEmailShowsAMessageFromTheUsersPop3MailboxAndTellsAWrongPassword()
         Dim user = LoggedIn()
         Dim box = Path.Combine(Dir, "mailbox")
