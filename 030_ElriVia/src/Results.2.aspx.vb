@@ -59,15 +59,6 @@ Public Class ResultsWeb
         strActivity = UCase(UtilityWeb.GetCgiValue(objSystem, "Activity"))
         If Len(Trim(strActivity)) = 0 Then strActivity = "NOACT"
 
-        strTemp = UtilityWeb.GetCgiValue(objSystem, "ActType")
-        Select Case strTemp
-            Case "REMOVELINK"
-                lngActivityID = Utility.NC(UtilityWeb.GetCgiValue(objSystem, "ActivityID"))
-                If lngActivityID > 0 Then
-                    strSQL = "UPDATE Results_Activities SET Followup_ActivityID = 0 WHERE ActivityID = " & lngActivityID
-                    objSystem.objCommonDB.ExecuteSQL(strSQL)
-                End If
-        End Select
         Select Case strActivity
             Case "GETREPORT" : objSystem.WebParentContext = Me.Context : MainWeb.GetReport(objSystem)
             Case "SECURITY"
@@ -123,6 +114,15 @@ Public Class ResultsWeb
                     SecurityHTML.GetUserID(objSystem, "Invalid UserID/Password!  Please Enter your UserID/Password.")
 
                 Else 'Valid userid & password now show form
+                    strTemp = UtilityWeb.GetCgiValue(objSystem, "ActType")
+                    Select Case strTemp
+                        Case "REMOVELINK"
+                            lngActivityID = Utility.NC(UtilityWeb.GetCgiValue(objSystem, "ActivityID"))
+                            If lngActivityID > 0 Then
+                                strSQL = "UPDATE Results_Activities SET Followup_ActivityID = 0 WHERE ActivityID = " & lngActivityID
+                                objSystem.objCommonDB.ExecuteSQL(strSQL)
+                            End If
+                    End Select
                     Select Case strActivity
                         Case "MENU" : SecurityHTML.DisplayMainMenu(objSystem)
                         Case "QBUILD" : objSWCustom.ShowQueryBuilder(objSystem, objSystem.DBType)

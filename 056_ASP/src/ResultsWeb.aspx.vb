@@ -77,17 +77,6 @@ Partial Class ResultsWeb
             Activity = "NOACT"
         End If
 
-        Dim ActivityType As String = GetCgiValue(objSystem, "ActType")
-
-        Select Case ActivityType
-            Case "REMOVELINK"
-                ActivityID = NC(GetCgiValue(objSystem, "ActivityID"))
-                If ActivityID > 0 Then
-                    Dim Sql As String = "UPDATE Results_Activities SET Followup_ActivityID = 0 WHERE ActivityID = " & ActivityID
-                    objSystem.objCommonDB.ExecuteSQL(Sql)
-                End If
-        End Select
-
         Select Case Activity
             Case "TIMEOUT"
                 GetUserID(objSystem, "Your session has timed out!  Please enter your UserID/Password.")
@@ -166,6 +155,16 @@ Partial Class ResultsWeb
                     Me.Session.Abandon()
                 Else
                     '--- Success!
+                    Dim ActivityType As String = GetCgiValue(objSystem, "ActType")
+
+                    Select Case ActivityType
+                        Case "REMOVELINK"
+                            ActivityID = NC(GetCgiValue(objSystem, "ActivityID"))
+                            If ActivityID > 0 Then
+                                Dim Sql As String = "UPDATE Results_Activities SET Followup_ActivityID = 0 WHERE ActivityID = " & ActivityID
+                                objSystem.objCommonDB.ExecuteSQL(Sql)
+                            End If
+                    End Select
                     Select Case Activity
                         Case "QBUILD"
                             '--- Show the query builder
