@@ -175,7 +175,7 @@ Partial Class Reports
                             strWhere = "Results_Activities.CATEGORYCODE=N'" & strProjectCode & "'"
                         End If
                         If strContactID.Length > 0 Then
-                            strWhere = "Results_Activities.ContactID=N'" & strContactID & "'"
+                            strWhere &= IIf(strWhere.Length > 0, " AND ", "") & "Results_Activities.ContactID=N'" & strContactID & "'"
                         End If
                         i = 7
                         intPageSize = 8
@@ -336,12 +336,12 @@ Partial Class Reports
         Dim strSearchURL As String = ""
         Dim strFilterURL As String = ""
 
-        strReportsURL = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & M_lngTableNumber & "&SysRowID=" & ReportModule.ReportsSysRow & "&UserString=" & Sys.objSecurity.UserString
+        strReportsURL = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & M_lngTableNumber & "&SysRowID=" & HttpUtility.UrlEncode(CC(ReportModule.ReportsSysRow)) & "&UserString=" & Sys.objSecurity.UserString
         If CC(ReportModule.ReportsProjectCode).Length > 0 Then
-            strReportsURL &= "&NDFCATEGORYCODE=" & ReportModule.ReportsProjectCode
+            strReportsURL &= "&NDFCATEGORYCODE=" & HttpUtility.UrlEncode(ReportModule.ReportsProjectCode)
 
             If M_lngTableNumber = 57 Then
-                strReportsURL &= "&WHERECLAUSE=" & GetRecordRestrictions(Sys, M_lngTableNumber, "", "Results_Activities.CategoryCode='" & ReportModule.ReportsProjectCode & "'", "")
+                strReportsURL &= "&WHERECLAUSE=" & GetRecordRestrictions(Sys, M_lngTableNumber, "", "Results_Activities.CategoryCode='" & HttpUtility.UrlEncode(ReportModule.ReportsProjectCode) & "'", "")
             End If
         ElseIf CC(ReportModule.ReportsContactID).Length > 0 Then
             strReportsURL &= "&NDFCONTACTID=" & ReportModule.ReportsContactID
@@ -411,7 +411,7 @@ Partial Class Reports
                 strtring = New System.IO.StringWriter
                 Server.UrlEncode(m_strReportName, strtring)
                 'Replace all instances of '%' with '*'; the report filter uses '*' as the wildcard character.
-                strURL = Sys.SWServerName & "CRPreview.aspx?REPORTNAME=" & strtring.ToString & "&SF=" & m_strReportFilterCrystal.Replace("%", "*") & "&UserString=" & Sys.objSecurity.UserString
+                strURL = Sys.SWServerName & "CRPreview.aspx?REPORTNAME=" & strtring.ToString & "&SF=" & HttpUtility.UrlEncode(m_strReportFilterCrystal.Replace("%", "*")) & "&UserString=" & Sys.objSecurity.UserString
             Else
                 strURL = Sys.SWServerName & "CRError.htm"
             End If
