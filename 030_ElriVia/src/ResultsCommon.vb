@@ -63,7 +63,7 @@ Module ResultsCommon
             strResultsVersion = "O"
         End If
         blnGetMainSQLInfo = False
-        If Not IsNothing(System.Configuration.ConfigurationManager.AppSettings.Get("ResultsRefSQL")) And CC(System.Configuration.ConfigurationManager.AppSettings.Get("ResultsRefSQL").ToUpper().Trim()) = "TRUE" Then
+        If Not IsNothing(System.Configuration.ConfigurationManager.AppSettings.Get("ResultsRefSQL")) AndAlso CC(System.Configuration.ConfigurationManager.AppSettings.Get("ResultsRefSQL").ToUpper().Trim()) = "TRUE" Then
             blnGetMainSQLInfo = True
         End If
         If strResultsVersion = "O" Then
@@ -261,10 +261,12 @@ Module ResultsCommon
         Dim strValues As String = ""
         For k = 1 To j
             If r_objSW.Fields(k).Name.ToUpper.Trim <> "ROWID" Then
+                If strFields > "" Then
+                    strFields = strFields & ", "
+                    strValues = strValues & ", "
+                End If
                 strFields = strFields & r_objSW.Fields(k).Name
-                If k <> j Then strFields = strFields & ", "
                 strValues = strValues & SQLStr(r_objSW.Fields(k).FieldType, r_objSW.Fields(k).Value)
-                If k <> j Then strValues = strValues & ", "
             End If
         Next
         strSQL = "INSERT INTO RESULTS_CONTACTS (" & strFields & ") VALUES (" & strValues & ")"
@@ -292,6 +294,9 @@ Module ResultsCommon
                 If i <> j Then strSQL = strSQL & ", "
             End If
         Next
+        If Right(strSQL.Trim, 1) = "," Then
+            strSQL = strSQL.Trim.Substring(0, strSQL.Trim.Length - 1)
+        End If
         Dim lngContactID As Long
         If Not Long.TryParse(Convert.ToString(r_objSW.DefField("ContactID").Value), lngContactID) Then
             Return 0
@@ -495,7 +500,7 @@ Module ResultsCommon
 
         If Not blnRunQuery Then
 
-            MsgBox("You do not have Access Rights to " & strMsgBoxError & vbCrLf & vbCrLf & "Contact your System Administrator.", MsgBoxStyle.OkOnly, "No Access Rights")
+            System.Web.HttpContext.Current.Session("ErrorMessage") = "You do not have Access Rights to " & strMsgBoxError & vbCrLf & vbCrLf & "Contact your System Administrator."
 
         Else
 
@@ -587,7 +592,7 @@ Module ResultsCommon
             'This is now the point to set the values for a new Results_Activities record all stored in the rstDefaults record set
 
 
-            If Not rstDefaults Is Nothing Then
+            If Not rstDefaults.IsEmptySet Then
 
                 strSQL = "INSERT INTO Results_Activities " & _
                     "(ActivityID, " & _
@@ -804,22 +809,19 @@ Module ResultsCommon
     Public Function ProperCase(ByVal UserID As String) As String
         'Used to properly format the Owner variable/field from Results_Activities
         'using users name which is stored as full in Results_Activities
-        ProperCase = Left(UserID, 1).ToUpper & Right(UserID, UserID.Length - 1).ToLower
+        ProperCase = Left(UserID, 1).ToUpper & Mid(UserID, 2).ToLower
     End Function
     Public Function WrapField(ByVal FieldValue As String) As String
         Dim Wrapped As String = ""
         Dim i As Integer
         Dim Total As Integer = FieldValue.Length
 
-        For i = 0 To Total
-            Wrapped = Wrapped & FieldValue.Substring(i, i + FieldValue.IndexOf(" "))
-            If (Wrapped.Length - 1) >= 80 Then
+        For i = 0 To Total - 1
+            Wrapped = Wrapped & FieldValue.Chars(i)
+            If FieldValue.Chars(i) = " "c AndAlso (Wrapped.Length - Wrapped.LastIndexOf(vbLf, StringComparison.Ordinal) - 1) >= 80 Then
                 Wrapped = Wrapped & vbLf
 
             End If
-
-            i = Wrapped.Length
-            i += 1
 
         Next
 

@@ -1044,7 +1044,7 @@ Public Module ResultsCommon
     End Function
 
     Public Function ProperCase(ByVal UserID As String) As String
-        ProperCase = Left(UserID, 1).ToUpper & Right(UserID, UserID.Length - 1).ToLower
+        ProperCase = Left(UserID, 1).ToUpper & Mid(UserID, 2).ToLower
     End Function
 
     Public Function WrapField(ByVal FieldValue As String) As String
