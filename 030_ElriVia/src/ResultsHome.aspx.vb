@@ -171,7 +171,7 @@ Public Class ResultsHome
 
         intMax = ddlCalcValue.Items.Count - 1
         For intCounter = 0 To intMax
-            If ddlCalcValue.Items(intCounter).Text = strCalcValue Then
+            If ddlCalcValue.Items(intCounter).Value = strCalcValue Then
                 ddlCalcValue.Items(intCounter).Selected = True
             End If
         Next
@@ -231,6 +231,7 @@ Public Class ResultsHome
                     LoadDataCenterGrid(ddlUsers.SelectedValue)
                 Else
                     lblErrors.Text = "Could not delete record. Please try again."
+                    lblErrors.Visible = True
                 End If
             Case "REPORT"
                 dtReport = New DataTable
@@ -256,7 +257,7 @@ Public Class ResultsHome
         End If
         LoadNamedSearches(intScreenNum)
         LoadCalcFields(strFieldList)
-        dt.Dispose()
+        If Not IsNothing(dt) Then dt.Dispose()
     End Sub
 
     Protected Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
