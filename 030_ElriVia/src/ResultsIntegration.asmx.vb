@@ -79,6 +79,7 @@ Public Class ResultsIntegration
                 strPW = UserPW
             End If
         Catch ex As Exception
+            ErrorLog.WriteEvent(ex.Source, ex.Message, ex.StackTrace, ex.GetBaseException.ToString())
             GoTo EndStep
         End Try
         If Auth.WSSetSys(Sys) = True Then
@@ -160,8 +161,8 @@ EndStep:
     End Function
 
     ''' <summary>
-    ''' Checks credentials only. Returns -1 when decryption fails or ValidUser rejects them, and 0
-    ''' in every other case, since iCount never changes from 0.
+    ''' Checks credentials only. Returns -1 when decryption fails, the system cannot be set up or
+    ''' ValidUser rejects them, and 0 otherwise, since iCount never changes from 0.
     ''' </summary>
     <WebMethod()> _
     Public Function PushNewContacts(ByVal UserName As String, ByVal UserPW As String, ByVal iType As Integer, ByVal MsgXML As System.Xml.XmlDocument) As Integer
@@ -195,7 +196,7 @@ EndStep:
                 Return iCount
             End If
         Else
-            Return iCount
+            Return -1
         End If
     End Function
 
