@@ -818,6 +818,7 @@ Public Class SWDocument
 	End Sub
 
 	Protected Sub btnGrid_Click(sender As Object, e As EventArgs) Handles btnGrid.Click
+		If Not Page.IsValid Then Exit Sub
 		If MailMerge.UpdateProperties(LetterID, txtbDocDesc.Text, lblModifiedOn.Text, cbTemplate.Checked, ddlDocType.SelectedValue, cbPrivate.Checked, ddlUsers.SelectedItem.Text) Then
 			Dim LetterFormPath As String = Sys.SWServerName & "SWLetters.aspx?UserString=" & Sys.objSecurity.UserString & "&TableNumber=" & TableNumber & "&SysRowID=" & SysRowID & "&Return=Y" & MailMerge.GetParentID(ConvertToWeb(TableNumber))
 			LetterFormPath = Replace(LetterFormPath, " ", "%20")

@@ -223,7 +223,7 @@ Public Class SWDocument
         TableNumber = NC(MailMerge.LettersTableNumber)
 
         If Len(UtilityWeb.GetCgiValue(Sys, "SysRowID")) > 0 Then MailMerge.LettersSysRowID = CC(UtilityWeb.GetCgiValue(Sys, "SysRowID"))
-        SysRowID = NC(MailMerge.LettersSysRowID)
+        SysRowID = CC(MailMerge.LettersSysRowID)
 
         If NC(UtilityWeb.GetCgiValue(Sys, "LetterID")) > 0 Then MailMerge.LetterID = CType(NC(UtilityWeb.GetCgiValue(Sys, "LetterID")), String)
         LetterID = CType(MailMerge.LetterID, Long)
@@ -360,7 +360,7 @@ Public Class SWDocument
 
             Case Else
 
-                If Me.Page.IsPostBack And MailMerge.DocText.Length > 0 Then
+                If Me.Page.IsPostBack AndAlso MailMerge.DocText IsNot Nothing AndAlso MailMerge.DocText.Length > 0 Then
 
                     cmdSave_Click()
                 End If
@@ -616,7 +616,9 @@ Public Class SWDocument
 
     End Sub
     Private Sub btnGrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGrid.Click
-
+        If Not Me.Page.IsValid Then
+            Exit Sub
+        End If
 
         ' When the update returns False, the page stays put and no message is shown.
         If MailMerge.UpdateProperties(CType(LetterID, Integer), txtbDocDesc.Text, lblModifiedOn.Text, cbTemplate.Checked, ddlDocType.SelectedValue, cbPrivate.Checked, ddlUsers.SelectedItem.Text) Then
