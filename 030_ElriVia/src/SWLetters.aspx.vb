@@ -413,7 +413,7 @@ Public Class SWLetters
                 Dim bSuccess As Boolean = MailMerge.SearchForRecord(txtbSrchLetterName.Text.Trim, txtbSrchOwner.Text.Trim, txtbSrchCreatedDate.Text.Trim, txtbSrchSOLROTIACode.Text.Trim, txtbSrchLastModifiedDate.Text.Trim, _
                     ddlSrchTemplate.SelectedIndex, ddlSrchPrivate.SelectedIndex)
                 If bSuccess Then
-                    MailMerge.DocsWhereClause = FormatSearchCriteria()
+                    MailMerge.DocsWhereClause = MailMerge.FormatWhereClause(MailMerge.Template, MailMerge.WebOnly) & FormatSearchCriteria()
                     LoadLetters()
                 End If
             End If
