@@ -210,7 +210,7 @@ Public Class SWPreview
 
         ' With no contact found, including for unmapped tables, no activity is added.
         If lngContactID = 0 Then
-            Response.Write("javascript:alert('No contact is assigned!')")
+            ClientScript.RegisterStartupScript(Me.GetType(), "NoContact", "alert('No contact is assigned!');", True)
         Else
             ResultsCommon.AddActivity(MailMerge.Sys, v_strActivityType, 0, "", "", Now().ToString, lngContactID, Me.title.InnerHtml, Me.document.InnerHtml, m_lngTableNumber, lngAssociateID, "", "", "", 0, "", 0, 0, 0D, "")
         End If
@@ -251,12 +251,11 @@ Public Class SWPreview
             ResultsCommon.RetrieveSMTPValues(Sys, sSmtpServer, "", "", "")
 
             Dim objMail As New Net.Mail.MailMessage
-            Dim objAddressTO As New Net.Mail.MailAddress(v_strEMailTo)
             Dim objAddressFrom As New Net.Mail.MailAddress(strEmailFrom)
             Dim objAddressBCC As Net.Mail.MailAddress
 
             objMail.From = objAddressFrom
-            objMail.To.Add(objAddressTO)
+            objMail.To.Add(Replace(v_strEMailTo, ";", ","))
 
             ' When checked, the sender's own address is added as BCC.
             If cbBCC.Checked = True Then
@@ -297,12 +296,14 @@ Public Class SWPreview
         Dim strError As String = ""
 
         ' Response.Redirect ends the response, so the lines after this If run only when sending
-        ' fails. Quotes are stripped from the error text.
+        ' fails or no activity could be added. Quotes are stripped from the error text.
         If Me.SendEMail(Me.Sys, Me.SelectedEmailAddresses(), Me.title.InnerHtml, strError) = True Then
             If Me.cbAddActivity.Checked Then
                 Me.AddMergeActivity("EMAIL_OUT")
             End If
-            Response.Redirect(GetURL())
+            If Not ClientScript.IsStartupScriptRegistered(Me.GetType(), "NoContact") Then
+                Response.Redirect(GetURL())
+            End If
         Else
             strError = "Email was not sent and no activity was added:  " & strError.Replace("'", "")
         End If
@@ -320,7 +321,9 @@ Public Class SWPreview
             Me.AddMergeActivity("DOC_LTR_OUT")
         End If
 
-        Response.Redirect(GetURL())
+        If Not ClientScript.IsStartupScriptRegistered(Me.GetType(), "NoContact") Then
+            Response.Redirect(GetURL())
+        End If
     End Sub
     ''' <summary>
     ''' Builds the return URL to the letters list. Only spaces are encoded, so other special
@@ -388,6 +391,8 @@ Public Class SWPreview
 
     
     Private Sub returntoletters_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles returntoletters.ServerClick
-        Response.Redirect(Me.GetURL())
+        If Not ClientScript.IsStartupScriptRegistered(Me.GetType(), "NoContact") Then
+            Response.Redirect(Me.GetURL())
+        End If
     End Sub
 End Class

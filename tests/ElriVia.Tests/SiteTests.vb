@@ -305,6 +305,13 @@ Public Class SiteTests
         Assert.Equal("DOC_LTR_OUT", ds.Tables(0).Rows(0)(0))
         Assert.Contains("Dear First Bank, thank you.", ds.Tables(0).Rows(0)(1).ToString())   ' the merged letter
     End Sub
+
+    <Fact>
+    Public Sub SWPreviewsPrintTellsThatNoActivityWasLoggedForARecordWithoutAContact()
+        Dim query = Letter() & "&SysRowID=99"   ' no contact has this row
+        Dim html = Post("SWPreview.aspx", query, [Get]("SWPreview.aspx", query), "cbAddActivity", "on", "print", "Print")
+        Assert.Contains("alert('No contact is assigned!');", html)
+    End Sub
 End Class
 
 ' The laid-out site (web/layout), for 030's pages that the *_ASP parts' pages open.
