@@ -44,7 +44,7 @@ Public Class TimeBilling
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Put user code to initialize the page here
-        If SetSys(Me, Sys) = False Or Sys.objSecurity Is Nothing Then Response.Redirect("Results.aspx?activity=security") : Exit Sub
+        If SetSys(Me, Sys) = False OrElse Sys.objSecurity Is Nothing Then Response.Redirect("Results.aspx?activity=security") : Exit Sub
         SetLicensingValues(Sys)
         Sys.BannerHTML = BannerString(Sys, Sys.BannerHeight, True)
 
@@ -106,6 +106,9 @@ Public Class TimeBilling
             dgBillableActivities.DataSource = dstTBData
             dgBillableActivities.DataBind()
         Else
+            btnLoadtoInvoice.Enabled = False
+            dgBillableActivities.DataSource = Nothing
+            dgBillableActivities.DataBind()
             lblErrors.Text = "No billable activities for Contact ID " & HttpUtility.HtmlEncode(m_strContactID) & " match this criteria."
             lblErrors.Visible = True
         End If

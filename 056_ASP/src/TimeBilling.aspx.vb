@@ -100,6 +100,9 @@ Partial Public Class TimeBilling
             dgBillableActivities.DataSource = ds
             dgBillableActivities.DataBind()
         Else
+            btnLoadtoInvoice.Enabled = False
+            dgBillableActivities.DataSource = Nothing
+            dgBillableActivities.DataBind()
             lblErrors.Text = "No billable activities for Contact ID " & System.Web.HttpUtility.HtmlEncode(m_strContactID) & " match this criteria."
             lblErrors.Visible = True
         End If
