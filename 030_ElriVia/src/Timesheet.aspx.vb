@@ -270,7 +270,7 @@ Public Class Timesheet
                         dateFirstSunday = ResultsCommon.CalculateDate(1, dtmStart)
                 End Select
 
-                If dateFirstSunday.Day + 14 >= Today.Day Then
+                If dateFirstSunday.Day + 14 > Today.Day Then
                     dtmResult = dateFirstSunday
                 Else
                     dtmResult = ResultsCommon.CalculateDate(14, dateFirstSunday)
@@ -511,6 +511,7 @@ Public Class Timesheet
             End If
             If Utility.CC(txtbDescription.Text).Length = 0 Then
                 strAddActivity = Utility.CC(objTimeSheetModule.GetDescription(Sys, ResultsCommon.sqlEncode(txtbActivityType.Text)))
+                txtbDescription.Text = strAddActivity
             End If
 
             For intCounter1 = 7 To 37
@@ -652,6 +653,7 @@ Public Class Timesheet
                     End If
                 Else
                     hidActivityType.Value = Sys.Value("CFG_ACTIVITY_TYPE")
+                    txtbActivityType.Text = hidActivityType.Value
                 End If
 
                 If Utility.CC(txtbDescription.Text).Length > 0 Then
