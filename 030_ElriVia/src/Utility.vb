@@ -159,7 +159,7 @@ Module Utility
 				lc_strText &= "</select>"
 			End If
 		End If
-		lc_strText &= "<A HREF=""#"" onClick=""SWGetDate(" & v_strFormName & ".SW" & v_intRow & "Y," & v_strFormName & ".SW" & v_intRow & "M," & v_strFormName & ".SW" & v_intRow & "D,'ADate" & v_intRow & "')"" NAME=""ADate" & v_intRow & """ ID=""ADate" & v_intRow & """>"
+		lc_strText &= "<A HREF=""#"" onClick=""SWGetDate(" & v_strFormName & ".SW" & v_intRow & "Y," & v_strFormName & ".SW" & v_intRow & "M," & IIf(v_blnNoDay, "{value:1}", v_strFormName & ".SW" & v_intRow & "D") & ",'ADate" & v_intRow & "')"" NAME=""ADate" & v_intRow & """ ID=""ADate" & v_intRow & """>"
 		lc_strText &= "<IMG title=""View Calendar"" border=0 src=""" & v_strServerName & "Images/Calendar.gif"">"
 		lc_strText &= "</A>" & vbCr
 		Return lc_strText
@@ -304,7 +304,7 @@ Function Divz(ByVal lnTop As Object, ByVal lnBottom As Object, Optional ByVal ln
 	Return (lnTop / lnBottom)
 End Function
 
-	Sub ArrayCopy(ByVal arrFrom As object, ByVal arrTo As object)
+	Sub ArrayCopy(ByVal arrFrom As object, ByRef arrTo As object)
 		'-----------------------------------
 		if not IsNothing(arrFrom) then
 			Dim lc_intRow As Integer, lc_intCol As Integer
