@@ -119,9 +119,21 @@ Module UtilityDB
                 End If
 
             Else
+                If Not v_blnForceSequence Then
+                    v_strSql = "SELECT Max(" & v_strFieldName & ") " & _
+                              "FROM " & v_strTableName
+                    If r_objCommonDB.OpenSQL(v_strSql, v_objMaxValue) Then
+                        If Not IsNothing(v_objMaxValue) Then
+                            If Val(NC(v_objMaxValue(0, 0))) > 0 Then
+                                v_lngSeqID = NC(v_objMaxValue(0, 0)) + 1
+                            End If
+                        End If
+                    End If
+                End If
+
                 r_objCommonDB.ExecuteSQL("INSERT INTO " & v_strSeqTableName & " " & _
                      "(" & v_strSeqFieldName & ") " & _
-                      "VALUES " & "(1)")
+                      "VALUES " & "(" & v_lngSeqID & ")")
             End If
         Else
             Exit Function

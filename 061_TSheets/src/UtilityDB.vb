@@ -41,7 +41,13 @@ Public Module UtilityDB
 
             Else
 
-                strSQL = "INSERT INTO " & v_strSeqTableName & " (" & v_strSeqFieldName & ") VALUES (1)"
+                If Not v_blnForceSequence Then
+                    strSQL = "SELECT Max(" & v_strFieldName & ") FROM " & v_strTableName
+                    If r_objCommonDB.OpenSQL(strSQL, Max, Nothing, False) AndAlso Not IsNothing(Max) Then
+                        If Val(NC(Max(0, 0))) > 0 Then lngNewSeq = NC(Max(0, 0)) + 1
+                    End If
+                End If
+                strSQL = "INSERT INTO " & v_strSeqTableName & " (" & v_strSeqFieldName & ") VALUES (" & lngNewSeq & ")"
                 r_objCommonDB.ExecuteSQL(strSQL)
             End If
 
