@@ -23,7 +23,7 @@ Module UtilityWeb
             v_intPreDelMinutes = 10
         End If
 
-        v_strRemote = Replace(Sys.RemoteAddr, ".", "-")
+        v_strRemote = Replace(Replace(Sys.RemoteAddr, ".", "-"), ":", "-")
 
         v_dteDate = Now
         v_strOne = v_strBeg & "*." & v_strExt
@@ -131,7 +131,7 @@ Module UtilityWeb
 
 
             Sys.WebParent.Response.Write("  </frameset>")
-        ElseIf Len(Trim(v_strDetailFile)) > 0 Then
+        ElseIf Len(Trim(v_strDetailFile)) > 0 And (Len(Trim(v_strBannerFile)) > 0 Or Len(Trim(v_strMainFile)) > 0) Then
             Sys.WebParent.Response.Write("    <frame name=""main"" scrolling=""yes"" src=""" & Sys.SWServerName & "Temp/" & v_strDetailFile & """>")
         End If
 
@@ -346,7 +346,7 @@ Module UtilityWeb
         If Len(v_strWhereClause) > 0 Then
             'Need to replace spaces with %20 so CGI strings work.  It scans spaces as
             'the end of a CGI string.
-            WriteWhere = "&WHERECLAUSE=" & Replace(v_strWhereClause, " ", "%20")
+            WriteWhere = "&WHERECLAUSE=" & Uri.EscapeDataString(v_strWhereClause)
         End If
 
     End Function
