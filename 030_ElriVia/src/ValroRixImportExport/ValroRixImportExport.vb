@@ -40,6 +40,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetContacts"
             cmd.CommandType = CommandType.StoredProcedure
             cmd.Parameters.AddWithValue("@pstrContactType", ContactType)
@@ -52,8 +53,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetContacts = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -70,6 +73,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetAssociates"
             cmd.CommandType = CommandType.StoredProcedure
             cmd.Parameters.AddWithValue("@pstrContactType", ContactType)
@@ -82,8 +86,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetAssociates = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -100,6 +106,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetContactTypes"
             cmd.CommandType = CommandType.StoredProcedure
 
@@ -107,8 +114,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetContactTypes = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -125,6 +134,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetSecUsers"
             cmd.CommandType = CommandType.StoredProcedure
 
@@ -132,8 +142,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetSecUsers = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -150,6 +162,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetGroupCodes"
             cmd.CommandType = CommandType.StoredProcedure
 
@@ -157,8 +170,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetGroupCodes = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -175,6 +190,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetProjectCodes"
             cmd.CommandType = CommandType.StoredProcedure
 
@@ -182,8 +198,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetProjectCodes = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -200,6 +218,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetActivityTypes"
             cmd.CommandType = CommandType.StoredProcedure
 
@@ -207,8 +226,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetActivityTypes = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 

@@ -18,6 +18,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetContacts"
             cmd.CommandType = CommandType.StoredProcedure
             cmd.Parameters.AddWithValue("@pstrContactType", ContactType)
@@ -30,8 +31,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetContacts = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -48,6 +51,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetAssociates"
             cmd.CommandType = CommandType.StoredProcedure
             cmd.Parameters.AddWithValue("@pstrContactType", ContactType)
@@ -60,8 +64,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetAssociates = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -78,6 +84,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetContactTypes"
             cmd.CommandType = CommandType.StoredProcedure
 
@@ -85,8 +92,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetContactTypes = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -103,6 +112,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetSecUsers"
             cmd.CommandType = CommandType.StoredProcedure
 
@@ -110,8 +120,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetSecUsers = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -128,6 +140,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetGroupCodes"
             cmd.CommandType = CommandType.StoredProcedure
 
@@ -135,8 +148,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetGroupCodes = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -153,6 +168,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetProjectCodes"
             cmd.CommandType = CommandType.StoredProcedure
 
@@ -160,8 +176,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetProjectCodes = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -178,6 +196,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetActivityTypes"
             cmd.CommandType = CommandType.StoredProcedure
 
@@ -185,8 +204,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds)
 
             GetActivityTypes = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
@@ -204,6 +225,7 @@ Namespace ValroRixImportExport
             cmd = New SqlCommand
             cmd.Connection = conn
             cmd.Connection.Open()
+            Try
             cmd.CommandText = "usp_GetActivities"
             cmd.CommandType = CommandType.StoredProcedure
             cmd.Parameters.AddWithValue("@pstrAssignedTo", Sys.objSecurity.UserID)
@@ -212,8 +234,10 @@ Namespace ValroRixImportExport
             dataAdpts.Fill(ds, "Activities")
 
             GetActivities = ds
+            Finally
             cmd.Connection.Close()
             cmd.Dispose()
+            End Try
 
         End Function
 
