@@ -198,7 +198,7 @@ Public Class clsImportExport
                                     SW.DefField("AssignedTo").Value = Username
                                     SW.DefField("Private").Value = "N"
                                     SW.DefField("InvDiscountRate").Value = 0
-                                    SW.DefField("InvTaxRate").Value = 0
+                                    SW.DefField("InvTaxRate").Value = Utility.NC(Sys.Value("CFG_Finance_Tax"))
                                     SW.DefField("InvDiscountRate").Value = 0
                                     SW.DefField("InvYTDPaid").Value = 0
                                     SW.DefField("InvYTDBilled").Value = 0
@@ -243,6 +243,7 @@ Public Class clsImportExport
                                     ' All values are cleared so the next contact starts empty.
                                     ' Without this, values from the previous contact would carry
                                     ' over.
+                                    Inserting = True
                                     NumFields = SW.Fields.Count
                                     For Index = 1 To NumFields
                                         SW.Fields.Item(Index).Value = Nothing
@@ -388,6 +389,8 @@ Public Class clsImportExport
                                 oBeginAt = 65
                             ElseIf oRecNumIsAssociate > 0 Then
                                 oBeginAt = 64
+                            Else
+                                oBeginAt = 0
                             End If
 
                             ' Any direction other than the two known activity names is stored as
@@ -657,6 +660,10 @@ Public Class clsImportExport
 
                                         returnStat += UpdateResultsActivities(Sys, SW)
                                     End If
+                                    Inserting = True
+                                    sLabel = ""
+                                    sLocation = ""
+                                    sCatagories = ""
                                     NumFields = SW.Fields.Count
                                     For Index = 1 To NumFields
                                         SW.Fields.Item(Index).Value = Nothing
@@ -766,6 +773,8 @@ Public Class clsImportExport
                             beginAt = 65
                         ElseIf RListCont > 0 Then
                             beginAt = 64
+                        Else
+                            beginAt = 0
                         End If
                         Try
                             If AddActivity(Sys, sqlEncode(ActivityType), 0, sqlEncode(Description), sqlEncode(AssignedTo), sqlEncode(StartDate), RListCont, sqlEncode(Description), sqlEncode(Notes), beginAt, RListAssoc, "", sqlEncode(ProjectCDE), sqlEncode(ActivityType), 0, sqlEncode(Username), 0, 0, 0, "") = 0 Then

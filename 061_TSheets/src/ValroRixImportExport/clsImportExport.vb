@@ -204,7 +204,7 @@ Public Class clsImportExport
                                 SWtemp.DefField("AssignedTo").Value = Username
                                 SWtemp.DefField("Private").Value = "N"
                                 SWtemp.DefField("InvDiscountRate").Value = 0
-                                SWtemp.DefField("InvTaxRate").Value = 0
+                                SWtemp.DefField("InvTaxRate").Value = NC(Sys.Value("CFG_Finance_Tax"))
                                 SWtemp.DefField("InvDiscountRate").Value = 0
 
                                 SWtemp.DefField("InvYTDPaid").Value = 0
@@ -245,7 +245,7 @@ Public Class clsImportExport
                                 Else
                                     Result += ResultsCommon.UpdateResultsContact(Sys, SWTemp)
                                 End If
-
+                                bAdd = True
 
                                 NumOfFields = SWtemp.Fields.Count
                                 For cntr = 1 To NumOfFields
@@ -382,6 +382,8 @@ Public Class clsImportExport
                                 ActivityType = &H41
                             ElseIf Contacts > 0 Then
                                 ActivityType = &H40
+                            Else
+                                ActivityType = 0
                             End If
 
                             Dim strDoWhat As String = DoWhat.ToUpper.Trim
@@ -628,6 +630,10 @@ Public Class clsImportExport
 
                                     Result += ResultsCommon.UpdateResultsActivities(Sys, SWtemp)
                                 End If
+                                bAddActivity = True
+                                Label = ""
+                                Location = ""
+                                Cats = ""
 
                                 NumOfFields = SWtemp.Fields.Count
                                 For cntr = 1 To NumOfFields
@@ -752,6 +758,8 @@ Public Class clsImportExport
                             AddEmail = &H41
                         ElseIf ContactID > 0 Then
                             AddEmail = &H40
+                        Else
+                            AddEmail = 0
                         End If
 
                         Try
