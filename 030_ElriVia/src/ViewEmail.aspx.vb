@@ -58,7 +58,7 @@ Public Class ViewEmail
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Without a system object and its security object, the request goes to the results page
         ' and nothing else on this page runs.
-        If Not SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        If Not SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then
             Response.Redirect("Results.aspx?activity=security")
             Exit Sub
         End If
