@@ -703,7 +703,7 @@ Partial Public Class WAMActivities
         ' contains "check".
         Dim strCheckFor As String = IIf(btnComplete.ImageUrl.IndexOf("check") >= 0, "Y", "N")
 
-        btnComplete.Attributes.Add("OnClick", "return confirm('Are you sure you want to change the status of this activity to " & IIf(strCheckFor <> "Y", "Pending", "Complete") & " ?');")
+        btnComplete.Attributes.Add("OnClick", "return confirm('Are you sure you want to change the status of this activity to " & IIf(strCheckFor = "Y", "Pending", "Complete") & " ?');")
 
     End Sub
 
