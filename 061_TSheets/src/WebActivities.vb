@@ -249,7 +249,7 @@ Public Class WebActivities
     ''' </summary>
     Public Function GetPageCount(ByVal RecordCount As Decimal, ByVal PageSize As Decimal) As Integer
         Dim TotalPages As Integer = 0
-        If RecordCount <> PageSize Then
+        If RecordCount <> 0 Then
             If (RecordCount Mod PageSize) > 0 Then
                 TotalPages = (Int(RecordCount / PageSize) + 1)
             Else

@@ -88,7 +88,7 @@ Public Class WebActivities
 
         Dim blnHideContact As Boolean = False
 
-        If AssignedTo.ToUpper() <> Sys.objSecurity.UserID Then
+        If AssignedTo.ToUpper() <> Sys.objSecurity.UserID.ToUpper() Then
             If Not Sys.objSecurity.OverridePrivateFlag Then
                 If PrivateFlag = "Y" Or Sys.objSecurity.LimitToAssigned Then
                     blnHideContact = True
@@ -244,13 +244,13 @@ Public Class WebActivities
 
     ''' <summary>
     ''' With a page size of 10, 25 records give 3 pages, 20 give 2, and 0 give 0. Exactly 10 records
-    ''' also returns 0, because equal values skip the calculation. PageSize must not be 0 unless
+    ''' gives 1, and a zero record count skips the calculation. PageSize must not be 0 unless
     ''' RecordCount is 0 too.
     ''' </summary>
     Function GetPageCount(ByVal RecordCount As Decimal, ByVal PageSize As Decimal) As Integer
 
         GetPageCount = 0
-        If RecordCount <> PageSize Then
+        If RecordCount <> 0 Then
             If RecordCount Mod PageSize > 0 Then
                 GetPageCount = CInt(((RecordCount) \ PageSize) + 1)
             Else
