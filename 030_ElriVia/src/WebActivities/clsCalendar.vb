@@ -227,7 +227,7 @@ Namespace WebActivities
 
                     ' When HideContactInfo is true, Notes stays empty and no linked contact,
                     ' associate or document details are shown.
-                    If HideContactInfo(rsTemp.DefField("ContactAssignedTo").Value(0).ToUpper(), rsTemp.DefField("Private").Value(0).ToUpper()) Then
+                    If HideContactInfo(Convert.ToString(rsTemp.DefField("ContactAssignedTo").Value(0)).ToUpper(), Convert.ToString(rsTemp.DefField("Private").Value(0)).ToUpper()) Then
                         ' duh...do nothin
                     Else
                         With rsTemp
