@@ -300,7 +300,7 @@ Public Class clsEmails
         PropertyList.Add("EmailSortOrder")
         PropertyList.Add("EmailSortField")
         PropertyList.Add("ScreenWidth")
-        PropertyList.Add("EmailAddress")
+        PropertyList.Add("EmailAddresses")
         PropertyList.Add("MailFolder")
         PropertyList.Add("EmailStartDate")
         PropertyList.Add("EmailEndDate")
