@@ -491,7 +491,7 @@ Partial Public Class clsHomePage
         End If
 
         strSQL = "Select Max(HPSequence) From Results_HomePages Where HPAssignedTo = '" & strUser & "'"
-        If Sys.objCommonDB.OpenSQL(strSQL, objrs, Nothing, False) Then
+        If Sys.objCommonDB.OpenSQL(strSQL, objrs, Nothing, False) AndAlso Utility.NC(objrs(0, 0)) > 0 Then
             newSeq = Utility.NC(objrs(0, 0)) + 10
         End If
 

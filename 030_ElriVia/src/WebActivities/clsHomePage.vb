@@ -162,6 +162,7 @@ Partial Public Class clsHomePage
                 ' value.
                 If CC(objArray.DefField("QueryID").Value(0)).Length = 0 Then
                     strCalcValue = "--"
+                    strShowCount = ""
                     strNamedSearchDesc = "Named Search does not exist for '" & objArray.DefField("HPSearchDescr").Value(0) & "'."
                 Else
                     Dim strQBWhere As String = ""
@@ -265,7 +266,7 @@ Partial Public Class clsHomePage
         sSQL = sSQL & " Where " & QBWhere & ")"
 
         If Sys.objCommonDB.OpenArraySet(sSQL, objArray) = True Then
-            CalcValue = objArray.DefField("CalcValue").Value(0)
+            CalcValue = NC(objArray.DefField("CalcValue").Value(0))
         End If
         objArray.CloseArraySet()
         Return CalcValue
@@ -494,10 +495,10 @@ Partial Public Class clsHomePage
         If SelectedUser = "<All Users>" Then startSequence = 1000000
 
         Dim sSql As String = "Select Max(HPSequence) From Results_HomePages Where HPAssignedTo = '" & SelectedUser & "'"
-        If Sys.objCommonDB.OpenSQL(sSql, returnValue, Nothing, False) = True Then
+        If Sys.objCommonDB.OpenSQL(sSql, returnValue, Nothing, False) = True AndAlso NC(returnValue(0, 0)) > 0 Then
             ' When the query opens, the default is the current highest sequence plus 10, so 30
             ' gives 40 and 1000020 gives 1001030 is wrong; 1000020 gives 1000030. The starting
-            ' values of 10 and 1000000 are kept only when the query fails to open.
+            ' values of 10 and 1000000 are kept when the query fails to open or finds no entries.
             startSequence = Math.Floor(NC(returnValue(0, 0)) + 10)
         End If
 
