@@ -12,6 +12,7 @@ Imports CommonDBLayer
 
 Public Class clsMailMerge
     Inherits WebActivities
+    Private Shared ReadOnly SaveLock As New Object
 
 
     Public Function LoadData(ByVal m_lngSWLetterTableNumber As Integer, ByVal m_strFlags As String) As DataTable
@@ -365,6 +366,7 @@ Public Class clsMailMerge
         Dim m_strSQL As String = ""
 
         ' Retrieve the latest SWLetter RowID
+        SyncLock SaveLock
         m_strSQL = "SELECT MAX(LetterID) AS LetterID FROM SWLetters"
         If Sys.objCommonDB.OpenArraySet(m_strSQL, rsGetMax) Then
             If rsGetMax.IsEmptySet = False Then
@@ -395,6 +397,7 @@ Public Class clsMailMerge
             rsLetters.AddToDB()
 
         End If
+        End SyncLock
         SaveProperties = m_lngSWLetterRowID
         rsLetters.CloseArraySet()
     End Function

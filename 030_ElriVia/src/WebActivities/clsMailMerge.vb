@@ -12,6 +12,7 @@ Namespace WebActivities
         Inherits WebActivities
 
 #Region " Local Variables "
+        Private Shared ReadOnly SaveLock As New Object
 #End Region
 
 #Region " Public Methods "
@@ -377,6 +378,7 @@ Namespace WebActivities
             Dim mstrSQL As String = ""
 
             ' The new ID is one above the current maximum.
+            SyncLock SaveLock
             mstrSQL = "SELECT MAX(LetterID) AS LetterID FROM SWLetters"
             If Sys.objCommonDB.OpenArraySet(mstrSQL, rsTemp) AndAlso Not rsTemp.IsEmptySet Then
                 lngMaxID = rsTemp.DefField("LetterID").Value + 1
@@ -406,6 +408,7 @@ Namespace WebActivities
                 DocText = Nothing
                 rsSave.AddToDB()
             End If
+            End SyncLock
             SaveProperties = lngMaxID
             rsSave.CloseArraySet()
 
