@@ -232,6 +232,7 @@ Public Class clsReports
             End If
         End If
 
+        colReportsData.CloseArraySet()
         Return strReportFormat
     End Function
 

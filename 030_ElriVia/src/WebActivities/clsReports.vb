@@ -230,7 +230,7 @@ Public Class clsReports
 			Case "ORDERSDETAIL"
 				SQL = SQL & "Results_Reports.ReportModule LIKE 'ORDERSDETAIL" & Lib_SOLROTIA_Utilities.SQL_WildCard(Sys.DBType, True) & ""
 			Case "ORDERS"
-				SQL = SQL & "Results_Reports.ReportModule = '" & "ORDERS-REPORTS" & "' OR " & "Results_Reports.ReportModule = '" & "ORDERS-SUMMARY" & "'"
+				SQL = SQL & "(Results_Reports.ReportModule = '" & "ORDERS-REPORTS" & "' OR " & "Results_Reports.ReportModule = '" & "ORDERS-SUMMARY" & "')"
 			Case "PROJECTS"
 				SQL = SQL & "Results_Reports.ReportModule LIKE 'PROJECTS" & Lib_SOLROTIA_Utilities.SQL_WildCard(Sys.DBType, True) & ""
 			Case "ORDERS-INVOICES"
@@ -284,6 +284,7 @@ Public Class clsReports
 			End If
 		End If
 
+		rstData.CloseArraySet()
 		Return ReportFormat
 
 
