@@ -34,8 +34,8 @@ Public Function GetActivitiesToDisplay(ByVal Sys As CommonSystem.clsSystem, _
 	Dim dtEndDate As Date
 
 	billableActivities = New Arrayset
-	dtStartDate = CDate(StartDate)
-	dtEndDate = CDate(EndDate)
+	dtStartDate = If(CC(StartDate).Length > 0, CDate(StartDate), Date.MinValue)
+	dtEndDate = If(CC(EndDate).Length > 0, CDate(EndDate), Date.MinValue)
 	DisplayActivities = New DataSet
 	' This replaces the empty DataSet with one holding the column layout that the rows below rely
 	' on.
@@ -181,6 +181,12 @@ Public Function AddActivitiesToInvoice(ByVal Sys As CommonSystem.clsSystem, _
 	' filled by GetActivitiesToDisplay.
 	For i = 0 To BillableActivity.Tables(0).Rows.Count - 1
 		lngActivityID = CLng(BillableActivity.Tables(0).Rows(i).Item("ActivityID"))
+		strTaxable = "N"
+		dblPrice = 0
+		dblCost = 0
+		strUnitOfMeasure = ""
+		dblWeight = 0
+		strTrackQtyOnHand = "N"
 	
 		strSQL = "SELECT Price, Taxable, UnitOfMeasure, Weight, TrackQtyOnHand, Cost FROM Results_Products WHERE ProductCode = '" & ApConv(BillableActivity.Tables(0).Rows(i).Item("ProductCode")) & "'"
 		If Sys.objCommonDB.OpenArraySet(strSQL, tbProducts) Then
@@ -231,9 +237,9 @@ Public Function AddActivitiesToInvoice(ByVal Sys As CommonSystem.clsSystem, _
 				SQLDate(Sys.DBType, BillableActivity.Tables(0).Rows(i).Item("StartDate")) & ", '" & ApConv(BillableActivity.Tables(0).Rows(i).Item("Description")) & _
 				"', " & dblQuantity & ", " & dblQuantity & ", " & CStr(dblPrice) & ", " & CStr(dblCost) & _
 				", " & sqlEncode(DiscountRate.ToString) & ", " & CStr(dblAmount) & ", '" & strTaxable & "', " & _
-				IIf(strTaxable = "Y", FormatNumber(dblAmount * ((CDbl(TaxRate) * 0.01)), 2), 0) & _
+				IIf(strTaxable = "Y", FormatNumber(dblAmount * ((CDbl(TaxRate) * 0.01)), 2, , , TriState.False), 0) & _
 				", '" & strUnitOfMeasure & "', " & _
-				FormatNumber(dblWeight * dblQuantity, 2) & ", '" & ApConv(BillableActivity.Tables(0).Rows(i).Item("AssignedTo")) & "', '" & ApConv(Sys.objSecurity.ProperUserID) & "', " & _
+				FormatNumber(dblWeight * dblQuantity, 2, , , TriState.False) & ", '" & ApConv(BillableActivity.Tables(0).Rows(i).Item("AssignedTo")) & "', '" & ApConv(Sys.objSecurity.ProperUserID) & "', " & _
 				SQLDate(Sys.DBType, Now()) & ", '" & ApConv(Sys.objSecurity.ProperUserID) & "', " & SQLDate(Sys.DBType, Now()) & ")"
 		
 		' Marking the activity billed, lowering QtyUnbilled and copying its products happen only
@@ -306,12 +312,13 @@ Public Function AddActivitiesToInvoice(ByVal Sys As CommonSystem.clsSystem, _
 								", '" & ApConv(BillableActivity.Tables(0).Rows(i).Item("AssignedTo")) & "', '" & ApConv(Sys.objSecurity.ProperUserID) & "', " & _
 								SQLDate(Sys.DBType, Now()) & ", '" & ApConv(Sys.objSecurity.ProperUserID) & "', " & SQLDate(Sys.DBType, Now()) & ")"
 						
-						Call Sys.objCommonDB.ExecuteSQL(strSQL)
+						If Sys.objCommonDB.ExecuteSQL(strSQL) Then
 						
 						' Storing the invoice ID on the attached product links it to the invoice
 						' it was copied into.
 						strSQL = "UPDATE Results_ActivitiesProducts SET InvoiceID = " & CStr(InvoiceID) & " WHERE ActivitiesProductsID = " & TBActProdsSet.DefField("ActivitiesProductsID").Value()
 						Call Sys.objCommonDB.ExecuteSQL(strSQL)
+						End If
 						
 						strSQL = "SELECT OrdersDetailID, ContactID, InvoiceID, ProductCode, QtyOrdered, QtyShipped, Taxable, 0 AS Dbl_OldQtyOrdered, 0 AS Dbl_OldQtyShipped, TotalPrice, 0 as Dbl_OldTotalPrice, TaxAmount, 0 AS Dbl_OldTaxAmount, '" & strTrackQtyOnHand & "' AS Str_TrackQty FROM Results_OrdersDetail WHERE OrdersDetailID = " & CStr(lngSeqID)
 						If Sys.objCommonDB.OpenArraySet(strSQL, activityProducts) Then

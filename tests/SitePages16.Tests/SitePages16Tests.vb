@@ -443,6 +443,19 @@ Public Class SitePages16Tests
     End Sub
 
     <Fact>
+    Public Sub TimeBillingAddsAnActivityWhoseTaxIsAThousandOrMore()
+        AddActivities()
+        Sql("DELETE FROM Results_Orders", "DELETE FROM Results_OrdersDetail", "DELETE FROM Results_Products", "INSERT INTO Results_Orders (InvoiceID, ContactID, PaymentAmount) VALUES (100, 5, 0)",
+            "INSERT INTO Results_Products (ProductCode, Price, Cost, Taxable, TrackQtyOnHand, QtyUnbilled, SoldQtyToDate) VALUES ('CONSULT', 8000, 30, 'Y', 'N', 5, 0)")
+        Dim page = "TimeBilling.aspx?ContactID=5&InvoiceID=100&TaxRate=10&UserString=" & LogIn()
+        Dim html = [Get](page)
+        Dim today = Regex.Match(html, "value=""([^""]*)""[^>]*name=""txtbTBStartDate""").Groups(1).Value
+        html = Post(page, html, New Dictionary(Of String, String) From {{"txtbTBStartDate", today}, {"txtbTBEndDate", today}, {"chkbCompletedOnly", "on"}, {"btnLoadGrid", "Load"}}).Content.ReadAsStringAsync().Result
+        Post(page, html, New Dictionary(Of String, String) From {{Regex.Match(html, "name=""([^""]*chkbAddtoInvoice)""").Groups(1).Value, "on"}, {"btnLoadtoInvoice", "Add Selected Activities To Invoice"}})
+        Assert.Equal("21 12000.0000 1200.0000", Sql("SELECT CONCAT_WS(' ', ActivityID, TotalPrice, TaxAmount) FROM Results_OrdersDetail WHERE InvoiceID = 100")) ' 1.5 hours at 8000, 10% tax
+    End Sub
+
+    <Fact>
     Public Sub AutoEventAddsTheEventsActivitiesToTheContact()
         Sql("DELETE FROM Results_Activities", "DELETE FROM Results_Events", "DELETE FROM Results_EventsDetail", "INSERT INTO Results_Events (EventID, EventName) VALUES (1, 'Onboarding')",
             "INSERT INTO Results_EventsDetail (EventsDetailID, EventID, ActivityType, PrintSequence, DaysFromTrigger) VALUES (4, 1, 'CALL', 10, 3), (5, 1, 'VISIT', 20, 7)")

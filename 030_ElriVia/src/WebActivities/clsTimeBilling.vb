@@ -9,8 +9,8 @@ Public Class clsTimeBilling
 		Dim oArraySet As New CommonDBLayer.Arrayset
 		Dim strSql As String = ""
 		Dim strCurrentSql As String = ""
-		Dim dtStartDate As Date = CDate(StartDate)
-		Dim dtEndDate As Date = CDate(EndDate)
+		Dim dtStartDate As Date = If(CC(StartDate).Length > 0, CDate(StartDate), Date.MinValue)
+		Dim dtEndDate As Date = If(CC(EndDate).Length > 0, CDate(EndDate), Date.MinValue)
 		Dim MyDataset As DataSet
 		Dim bIsCompleted As Boolean = False
 		Dim dcDuration As Decimal = DC(0)
@@ -97,13 +97,19 @@ Public Class clsTimeBilling
 
         If Sys.objCommonDB.OpenArraySet(strSql, oArraySet_OrderMax) Then
             If Not oArraySet_OrderMax.IsEmptySet Then
-                OrderMaxSequence = oArraySet_OrderMax.DefField("MaxOfPrintSequence").Value(0)
+                OrderMaxSequence = NC(oArraySet_OrderMax.DefField("MaxOfPrintSequence").Value(0))
             End If
         End If
 
         For ix = 0 To BillableActivity.Tables(0).Rows.Count - 1
 
             lngActivityID = CLng(BillableActivity.Tables(0).Rows(ix).Item("ActivityID"))
+            strTaxable = "N"
+            dblUnitPrice = 0
+            dblCost = 0
+            strUnitOfMeasure = ""
+            dblWeight = 0
+            strTrackQty = "N"
 
             strSql = "SELECT Price, Taxable, UnitOfMeasure, Weight, TrackQtyOnHand, Cost " &
                     "FROM Results_Products WHERE ProductCode = '" & Utility.ApConv(CStr(BillableActivity.Tables(0).Rows(ix).Item("ProductCode"))) & "'"
@@ -145,8 +151,8 @@ Public Class clsTimeBilling
                     SQLDate(Sys.DBType, CDate(BillableActivity.Tables(0).Rows(ix).Item("StartDate"))) & ", " & _
                     "'" & Utility.ApConv((CStr(BillableActivity.Tables(0).Rows(ix).Item("Description")))) & "', " & dblQty & ", " & _
                     dblQty & ", " & dblUnitPrice & ", " & dblCost & ", " & sqlEncode(DiscountRate.ToString) & ", " & dblNetPrice & _
-                    ", '" & strTaxable & "', " & IIf(strTaxable = "Y", FormatNumber(dblNetPrice * (TaxRate * 0.01), 2), 0) & _
-                    ", '" & Utility.ApConv(strUnitOfMeasure) & "', " & FormatNumber(dblWeight * dblQty, 2) & ", " & "'" & _
+                    ", '" & strTaxable & "', " & IIf(strTaxable = "Y", FormatNumber(dblNetPrice * (TaxRate * 0.01), 2, , , TriState.False), 0) & _
+                    ", '" & Utility.ApConv(strUnitOfMeasure) & "', " & FormatNumber(dblWeight * dblQty, 2, , , TriState.False) & ", " & "'" & _
                     Utility.ApConv("" & BillableActivity.Tables(0).Rows(ix).Item("AssignedTo")) & "', " & "'" & Sys.objSecurity.ProperUserID & "', " & _
                     SQLDate(Sys.DBType, Now) & ", " & "'" & Sys.objSecurity.ProperUserID & "', " & _
                     SQLDate(Sys.DBType, Now) & ")"
@@ -217,11 +223,12 @@ Public Class clsTimeBilling
                                     SQLDate(Sys.DBType, Now) & ", " & "'" & Sys.objSecurity.ProperUserID & "', " & _
                                     SQLDate(Sys.DBType, Now) & ")"
 
-                            Sys.objCommonDB.ExecuteSQL(strSql)
+                            If Sys.objCommonDB.ExecuteSQL(strSql) Then
 
                             strSql = "UPDATE Results_ActivitiesProducts SET InvoiceID = " & InvoiceID & " WHERE ActivitiesProductsID = " & oArraySet_ActivitiesProducts.DefField("ActivitiesProductsID").Value(0)
 
                             Sys.objCommonDB.ExecuteSQL(strSql)
+                            End If
 
                             strSql = "SELECT OrdersDetailID, ContactID, InvoiceID, ProductCode, QtyOrdered, QtyShipped, Taxable, 0 AS Dbl_OldQtyOrdered, " &
                                         "0 AS Dbl_OldQtyShipped, TotalPrice, 0 as Dbl_OldTotalPrice, TaxAmount, 0 AS Dbl_OldTaxAmount, '" & strTrackQty & "' AS Str_TrackQty " &
