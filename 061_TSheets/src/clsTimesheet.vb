@@ -131,6 +131,9 @@ Public Class clsTimesheet
         ' BuildTSWhereClause.
         strSQL = "SELECT SUM(DurationTotal/60) As Duration FROM Results_Activities INNER JOIN Lookup_ActivityTypes ON Results_Activities.ActivityType = Lookup_ActivityTypes.Code WHERE " & _
             BuildTSWhereClause(Sys, strUserID, strStartDate, strEndDate, strContactID, strProjectCode, blnExclPrivate, blnExclCompleted, False, strActivityType, strProductCode)
+        If CC(strContactID).Length = 0 OrElse CC(strContactID) = "0" Then strSQL = strSQL & " AND ISNULL(Results_Activities.ContactID, 0) = 0"
+        If CC(strProjectCode).Length = 0 Then strSQL = strSQL & " AND ISNULL(Results_Activities.CategoryCode, '') = ''"
+        If CC(strProductCode).Length = 0 Then strSQL = strSQL & " AND ISNULL(Results_Activities.ProductCode, '') = ''"
         strSQL = strSQL & " GROUP BY ActivityType, ContactID, CategoryCode, DefaultDescription, AssignedTo, ActivityType, ProductCode"
 
         If Sys.objCommonDB.OpenArraySet(strSQL, arsRowTotal) AndAlso Not arsRowTotal.IsEmptySet() Then

@@ -125,6 +125,12 @@ Public Class clsTimesheet
         BuildTSWhereClause(Sys, strUserID, strStartDate, strEndDate, strContactID, _
         strProjectCode, blnExclPrivate, blnExclCompleted, False, strActivityType)
         ' Passing False for blnExcl keeps the same exclusion meaning as the grid rows.
+        If CC(strContactID).Length = 0 OrElse CC(strContactID) = "0" Then
+            sqlCmd &= " AND (Results_Activities.ContactID = 0 OR Results_Activities.ContactID Is Null)"
+        End If
+        If CC(strProjectCode).Length = 0 Then
+            sqlCmd &= " AND (Results_Activities.CategoryCode = '' OR Results_Activities.CategoryCode Is Null)"
+        End If
         sqlCmd &= " GROUP BY ActivityType, ContactID, CategoryCode, DefaultDescription, AssignedTo, ActivityType"
 
         If Sys.objCommonDB.OpenArraySet(sqlCmd, RS) = False OrElse RS.IsEmptySet Then
