@@ -26,9 +26,11 @@ Public Class XForm
 
         While Not IsNothing(FormCollection)
             v_strFull = FormCollection(0)
-            strKey = Mid(v_strFull, 1, InStr(v_strFull, "--") - 1)
-            strVal = Mid(v_strFull, InStr(v_strFull, "--") + 2)
-            XSession(strKey) = strVal
+            If InStr(v_strFull, "--") > 0 Then
+                strKey = Mid(v_strFull, 1, InStr(v_strFull, "--") - 1)
+                strVal = Mid(v_strFull, InStr(v_strFull, "--") + 2)
+                XSession(strKey) = strVal
+            End If
             iControl += 1
             If Not IsPostBack Then
                 FormCollection = Request.QueryString.GetValues("XSession" & iControl)

@@ -31,7 +31,7 @@ Public Class XForm
         End If
         While Not IsNothing(Token)
             Dim Data As String = Token(0)
-            If Len(Trim(Data)) > 0 Then
+            If Len(Trim(Data)) > 0 AndAlso InStr(Data, "--") > 0 Then
                 Dim K As String = Mid(Data, 1, InStr(Data, "--") - 1)
                 Dim V As String = Mid(Data, InStr(Data, "--") + 2)
                 XSession(K) = V
