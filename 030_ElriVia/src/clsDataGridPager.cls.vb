@@ -22,6 +22,7 @@ Public Class clsDataGridPager
 
      '' The datagrid that we are going to bind the pager to
      Protected WithEvents dg As DataGrid
+     Private _dg As DataGrid
 
      '' The name of the DataGrid the pager links to
      Private _DataGridID As String
@@ -43,6 +44,7 @@ Public Class clsDataGridPager
      End Sub
 
      Protected Overrides Sub OnInit(ByVal e As System.EventArgs)
+          MyBase.OnInit(e)
           Try
                ' The grid is looked up in this control's parent only, so it must sit in the same
                ' naming container. Any lookup error is swallowed and leaves the grid unset.
