@@ -252,7 +252,7 @@ Partial Module Lib_SW_Results
                             g_strAction = "javascript:alert('You do not have Access Rights. \n\nContact your System Administrator.')"
                         Else
                             SWDocumentsCode.SetLettersFilter(Sys, ConvertToCS(eTable.ContactAssociates), R_objSW("AssociateID").Value)
-                            g_strAction = Sys.SWServerName & "SWLetters.aspx?TableNumber=" & ConvertToCS(eTable.ContactAssociates) & "&SysRowID=" & GetContactsRowID(Sys, R_objSW("AssociateID").Value) & "&UserString=" & Sys.objSecurity.UserString
+                            g_strAction = Sys.SWServerName & "SWLetters.aspx?TableNumber=" & ConvertToCS(eTable.ContactAssociates) & "&SysRowID=" & R_objSW("AssociateID").Value & "&UserString=" & Sys.objSecurity.UserString
                             If Utility.CC(UtilityWeb.GetCgiValue(Sys, "NDFCONTACTID")).Length > 0 Then
                                 g_strAction &= "&ContactID=" & Utility.CC(UtilityWeb.GetCgiValue(Sys, "NDFCONTACTID"))
                             End If
@@ -485,7 +485,7 @@ Partial Module Lib_SW_Results
                     Case "CMD_ADDEDIT_ASSOCIATE"
                         If Sys.objSecurity.ValidUser(eFunction.CONTACTS_ADDEDIT_CONTACT, blnViewOnly) Then
                             g_strAction = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & eTable.ContactAssociates & "&SysRowID=" & R_objSW("AssociateID").Value & "&WhereClause=Results_ContactAssociates.ContactID=" & R_objSW("ContactID").Value & "&UserString=" & Sys.objSecurity.UserString & "&NDFContactID=" & R_objSW("ContactID").Value & "&FormOnly=Y"
-                            If R_objSW("ContactID").Value = 0 Then g_strAction &= "&Activity=NEW"
+                            If R_objSW("AssociateID").Value = 0 Then g_strAction &= "&Activity=NEW"
                             If blnViewOnly Then g_strAction &= "&ViewOnly=Y"
                         Else
                             g_strAction = "javascript:alert('You do not have Access Rights. \n\nContact your System Administrator.')"
@@ -493,7 +493,7 @@ Partial Module Lib_SW_Results
                     Case "CMD_ADDEDIT_ATTACHMENT"
                         If Sys.objSecurity.ValidUser(eFunction.CONTACTS_ADDEDIT_CONTACT, blnViewOnly) Then
                             g_strAction = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & eTable.Attachments & "&SysRowID=" & R_objSW("DocumentID").Value & "&WhereClause=Results_Documents.ContactID=" & R_objSW("ContactID").Value & "&UserString=" & Sys.objSecurity.UserString & "&NDFContactID=" & R_objSW("ContactID").Value & "&FormOnly=Y"
-                            If R_objSW("ContactID").Value = 0 Then g_strAction &= "&Activity=NEW"
+                            If R_objSW("DocumentID").Value = 0 Then g_strAction &= "&Activity=NEW"
                             If blnViewOnly Then g_strAction &= "&ViewOnly=Y"
                         Else
                             g_strAction = "javascript:alert('You do not have Access Rights. \n\nContact your System Administrator.')"
@@ -585,11 +585,11 @@ Partial Module Lib_SW_Results
                     Case "CMDRETURN"
                         Dim strReturnWhere As String = ""
                         If Utility.CC(UtilityWeb.GetCgiValue(Sys, "NDFCONTACTID")).Length > 0 Then
-                            strReturnWhere &= "&WHERECLAUSE=Results_Activities.CONTACTID=" & CLng(Val(Utility.CC(UtilityWeb.GetCgiValue(Sys, "NDFCONTACTID"))))
+                            strReturnWhere &= "Results_Activities.CONTACTID=" & CLng(Val(Utility.CC(UtilityWeb.GetCgiValue(Sys, "NDFCONTACTID"))))
                         ElseIf Utility.CC(UtilityWeb.GetCgiValue(Sys, "NDFCATEGORYCODE")).Length > 0 Then
-                            strReturnWhere &= "&WHERECLAUSE=Results_Activities.CategoryCode='" & Utility.CC(UtilityWeb.GetCgiValue(Sys, "NDFCATEGORYCODE")).Replace("'", "''") & "'"
+                            strReturnWhere &= "Results_Activities.CategoryCode='" & Utility.CC(UtilityWeb.GetCgiValue(Sys, "NDFCATEGORYCODE")).Replace("'", "''") & "'"
                         End If
-                        g_strAction = CustomMenus(Sys, "", 47, UtilityWeb.GetCgiValue(Sys, "NDFACTIVITYID"), "") & "&" & GetRecordRestrictions(Sys, eTable.Activities, "", strReturnWhere, "") & "&UDFTab=4"
+                        g_strAction = CustomMenus(Sys, "", 47, UtilityWeb.GetCgiValue(Sys, "NDFACTIVITYID"), "") & "&WHERECLAUSE=" & GetRecordRestrictions(Sys, eTable.Activities, "", strReturnWhere, "") & "&UDFTab=4"
                         g_strAction = Replace(g_strAction, " ", "%20")
                 End Select
 

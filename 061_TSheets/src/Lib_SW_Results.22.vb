@@ -84,7 +84,7 @@ Partial Public Module Lib_SW_Results
 
                     Case "CMDLETTERS" 'All Letters
                         SetLettersFilter(Sys, ConvertToCS(65), R_objSW.DefField("AssociateID").Value)
-                        g_strAction = Sys.SWServerName & "SWLetters.aspx?TableNumber=" & ConvertToCS(65) & "&SysRowID=" & GetContactsRowID(Sys, R_objSW.DefField("AssociateID").Value) & "&UserString=" & Sys.objSecurity.UserString & ""
+                        g_strAction = Sys.SWServerName & "SWLetters.aspx?TableNumber=" & ConvertToCS(65) & "&SysRowID=" & R_objSW.DefField("AssociateID").Value & "&UserString=" & Sys.objSecurity.UserString & ""
 
                         If R_objSW.DefField("ContactID").Value > 0 Then
                             g_strAction = g_strAction & "&ContactID=" & R_objSW.DefField("ContactID").Value
