@@ -340,6 +340,7 @@ Public Module pinToolbarInterface
         l_strJavaScript += "  var retVal; " & vbCr
         l_strJavaScript += "  var l_strValue = '';" & vbCr
         l_strJavaScript += "  var l_strTitle = '';" & vbCr
+        l_strJavaScript += "  var editor = document.getElementById('" & l_strEditorID & "').contentWindow;" & vbCr
         ' SWServerName is put directly in front of the page name, so it must end with a path
         ' separator. The dialog blocks until it is closed, and its return value drives the
         ' rest of the handler.
