@@ -76,7 +76,7 @@ Partial Class RequestCustomForm
     ''' <summary>
     ''' Hides the form and shows divInvalidSetup unless each of the four ids configured in
     ''' RequestCustom.xml matches exactly one row. If the query call itself fails, the exception is
-    ''' logged by the Catch below and both divs keep their markup visibility.
+    ''' logged by the Catch below and the form is hidden in the same way.
     ''' </summary>
     Private Sub PullXMLData()
         ' Declare variables
@@ -132,6 +132,8 @@ Partial Class RequestCustomForm
 
         Catch ex As Exception
             ErrorLog.WriteEvent(ex.Source, ex.Message, ex.StackTrace, ex.GetBaseException.ToString, Nothing)
+            divInvalidSetup.Visible = True
+            divValidSetup.Visible = False
         End Try
     End Sub
 
