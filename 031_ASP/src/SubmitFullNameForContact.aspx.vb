@@ -135,7 +135,6 @@ Partial Class SubmitFullNameforContact
                     End If
                     ddisplayName.Items.Add(txtCompany.Text)
                     ddisplayName.Items.Add(txtCompany.Text & "(" & txtLast.Text & ")")
-                    ddisplayName.Items.Add(txtLast.Text)
                 End If
             ElseIf Len(Trim(txtFirst.Text)) > 0 And Len(Trim(txtMiddle.Text)) > 0 Then 'middle name
                 'First,Middle and companyName
@@ -198,7 +197,6 @@ Partial Class SubmitFullNameforContact
                     If Len(Trim(txtSuffix.Text)) > 0 Then
                         ddisplayName.Items.Add(txtLast.Text & " " & txtSuffix.Text)
                     End If
-                    ddisplayName.Items.Add(txtLast.Text)
                 End If
             ElseIf Len(Trim(txtFirst.Text)) > 0 And Len(Trim(txtMiddle.Text)) > 0 Then 'middle name
                 ddisplayName.Items.Add(txtFirst.Text & " " & txtMiddle.Text)

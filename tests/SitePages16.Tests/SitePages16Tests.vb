@@ -244,6 +244,11 @@ Public Class SitePages16Tests
     End Sub
 
     <Fact>
+    Public Sub SubmitFullNameforContactOffersALoneLastNameOnce()
+        Assert.Single(Regex.Matches([Get]("SubmitFullNameforContact.aspx?LastName=Lee"), ">Lee</option>"))
+    End Sub
+
+    <Fact>
     Public Sub RequestCustomFormShowsItsFormOnlyWhenItsSettingsNameKnownCodes()
         Sql("DELETE FROM Lookup_ContactTypes", "DELETE FROM Lookup_ActivityTypes", "INSERT INTO SecUsers (UserID) VALUES ('ADMIN')",
             "INSERT INTO Lookup_ContactTypes (Code) VALUES ('PROSPECT')", "INSERT INTO Lookup_ActivityTypes (Code, DefaultStartDateCode, DefaultStartTimeCode) VALUES ('REQUEST', 'T', 'T')", ' the request's activity starts now
