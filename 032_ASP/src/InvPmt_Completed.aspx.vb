@@ -96,7 +96,7 @@ Partial Public Class InvPmt_Completed
             ' to the same URL.
             Response.AddHeader("REFRESH", "15;URL=" & m_strPortalHomePageURL & "?UserString=" & m_strUserString)
         Else
-            CmdGo.ViewStateMode = System.Web.UI.ViewStateMode.Inherit
+            CmdGo.Visible = False
         End If
     End Sub
 
@@ -137,7 +137,7 @@ Partial Public Class InvPmt_Completed
             sngPaidAmount = sngPaidAmount + UpdatePmtAndInv(arrPaymentID(i), arrInvoices(i))
 
         Next
-        r_intLastPaymentID = arrInvoices(arrInvoices.Count - 1)
+        r_intLastPaymentID = arrPaymentID(arrInvoices.Count - 1)
 
         UpdatePaymentAndInvoiceRecords = sngPaidAmount
     End Function
@@ -231,9 +231,9 @@ Partial Public Class InvPmt_Completed
         Dim objRS As DataSet
         Dim intLastPmtID As Integer
 
-        Dim NotificationMail As New System.Net.Mail.MailMessage
+        Using NotificationMail As New System.Net.Mail.MailMessage
         'The SMTP server settings are read from the web.config file.
-        Dim NotificationMailClient As New System.Net.Mail.SmtpClient
+        Using NotificationMailClient As New System.Net.Mail.SmtpClient
 
         intLastPmtID = 0
 
@@ -310,6 +310,8 @@ Partial Public Class InvPmt_Completed
         ' state flag, a reload will not resend the receipt.
         NotificationMailClient.Send(NotificationMail)
 
+        End Using
+        End Using
     End Sub
 
     Public Function StringOfConfirmationNumbers() As String
