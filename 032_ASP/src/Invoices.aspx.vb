@@ -144,7 +144,7 @@ Partial Public Class InvPmt_Invoices
         ' This assumes the contact exists. Rows(0) throws when the query returns no row.
         customerName = qDs.Tables(0).Rows(0).Item("FullName")
 
-        lblWelcome.Text = customerName & ": " & lblWelcome.Text
+        lblWelcome.Text = Server.HtmlEncode(customerName) & ": " & lblWelcome.Text
 
         ' Now, the customer name is followed by all information from the invoices:
         strItem = "Select InvoiceID, InvoiceDate, BalanceDueAmount, InvoiceAmount "
@@ -264,6 +264,7 @@ Partial Public Class InvPmt_Invoices
         sCB = New System.Collections.SortedList()
 
         If Session("PayTheseInvoices") IsNot Nothing Then
+            sCB = CType(Session("PayTheseInvoices"), System.Collections.SortedList)
             For Inv2 = 1 To tblInvoiceList.Rows.Count() - 1
                 ' Keys look like "C<GuestNo>_I0007" for row 7. Only the last four digits are kept.
                 strItem = "C" & Session("GuestNo") & "_I" & Right("000" & Trim(Inv2), 4)
