@@ -85,6 +85,7 @@ Public Class GridandMenuTest
         ' The count uses its own connection, opened here and closed once the scalar is read.
         Dim myConnection As New SqlClient.SqlConnection(ConfigurationManager.ConnectionStrings("results_developmentConnectionString").ToString())
         myConnection.Open()
+        Try
         ' Uses the same joins and WHERE as the grid query, without ORDER BY; a filter change must
         ' be made in both strings.
         Dim myCommad As New SqlClient.SqlCommand("SELECT count(*) as countNumber FROM Results_Activities LEFT JOIN  Results_Contacts  ON  Results_Activities.ContactID =  Results_Contacts.ContactID " & _
@@ -99,7 +100,9 @@ Public Class GridandMenuTest
         ' COUNT(*) always yields one row, so ExecuteScalar returns 0 rather than Nothing when no
         ' activity matches.
         Label1.Text = myCommad.ExecuteScalar.ToString()
+        Finally
         myConnection.Close()
+        End Try
 
         ' Binds explicitly so the grid runs the select command assigned above on this request.
         gvRenvarelMain.DataBind()
