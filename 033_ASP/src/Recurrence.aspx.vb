@@ -509,7 +509,7 @@ Partial Class Recurrence
         Do Until blnFinSet
             'move the date forward one day and if it's Sunday, move forward to the end of the weekend
             If optEveryDay.Checked Then
-                dtmCalculatedDate = DateAdd("d", CInt(intDailyDays.Text), dtmCalculatedDate)
+                dtmCalculatedDate = DateAdd("d", Math.Max(1, CInt(Val(intDailyDays.Text))), dtmCalculatedDate)
             Else
                 dtmCalculatedDate = DateAdd("d", 1, dtmCalculatedDate)
                 If Weekday(dtmCalculatedDate, FirstDayOfWeek.Sunday) = 7 Then
@@ -612,7 +612,7 @@ Partial Class Recurrence
                 'activity is on sunday so add weeks-1
                 'The Add 1 day code below will add the last week day to 1
                 'i.e. first weekday of next week (if week is not 1)
-                dtmCalculatedDate = DateAdd("ww", (CInt(intWkWeeks.Text) - 1), dtmCalculatedDate)
+                dtmCalculatedDate = DateAdd("ww", Math.Max(0, CInt(intWkWeeks.Text) - 1), dtmCalculatedDate)
             End If
 
             dtmCalculatedDate = DateAdd("d", 1, dtmCalculatedDate)
@@ -692,7 +692,7 @@ Partial Class Recurrence
                 ' to next months as begin 30th
 
                 ' to move the date forward we add required No. of months
-                dtmCalculatedDate = DateAdd("m", CInt(intMthMonths.Text), dtmTransferVariable)
+                dtmCalculatedDate = DateAdd("m", Math.Max(1, CInt(intMthMonths.Text)), dtmTransferVariable)
 
                 ' Now if date is not as selected we make it that date
                 intChange = CInt(intMthDays.Text) - Day(dtmCalculatedDate)
@@ -706,7 +706,7 @@ Partial Class Recurrence
                 ' In this case date will be something like first tuesday
 
                 'set the date forward to the  correct month
-                dtmCalculatedDate = DateAdd("m", CInt(intMthMonths2.Text), dtmTransferVariable)
+                dtmCalculatedDate = DateAdd("m", Math.Max(1, CInt(intMthMonths2.Text)), dtmTransferVariable)
 
                 ' we put it to beg of month for calculating incase it is not
                 ' put to this in selecte section
@@ -776,7 +776,7 @@ Partial Class Recurrence
                             dtmCalculatedDate = DateAdd("d", intChange, dtmCalculatedDate)
                         Else
                             intChange = (CInt(cboMthOccOn.SelectedValue) - 2) - Weekday(dtmCalculatedDate, FirstDayOfWeek.Sunday)
-                            If intChange <= 0 Then
+                            If intChange < 0 Then
                                 intChange = intChange + 7       'Roll forward to next weekday.
                             End If
                             dtmCalculatedDate = DateAdd("d", intChange, dtmCalculatedDate)
@@ -945,7 +945,7 @@ Partial Class Recurrence
                         Else
                             intDOW = (CInt(cboYrOccOn.SelectedValue) - 2) - _
                                         Weekday(dtmCalculatedDate, FirstDayOfWeek.Sunday)
-                            If intDOW <= 0 Then
+                            If intDOW < 0 Then
                                 intDOW = intDOW + 7       'Roll forward to next weekday.
                             End If
                             dtmCalculatedDate = DateAdd("d", intDOW, dtmCalculatedDate)
@@ -1209,7 +1209,7 @@ Partial Class Recurrence
                 rsOther.DefField("UpdatedBy").Value(-1) = Sys.objSecurity.ProperUserID
 
                 'set the next alarm
-                rsOther.DefField("NextAlarm").Value(-1) = DateAdd("n", CDbl(rsOther.DefField("AlarmRemindBefore").Value(-1)), rsOther.DefField("StartDate").Value(-1))
+                rsOther.DefField("NextAlarm").Value(-1) = DateAdd("n", -CDbl(rsOther.DefField("AlarmRemindBefore").Value(-1)), rsOther.DefField("StartDateTime").Value(-1))
 
                 'add this one in
                 rsOther.AddToDB()

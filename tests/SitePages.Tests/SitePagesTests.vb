@@ -634,6 +634,22 @@ Public Class SitePagesTests
     End Sub
 
     <Fact>
+    Public Sub RecurrenceGeneratesTheFirstMondayOfEachMonthWithItsReminder()
+        DataCenterRows()
+        ' February and March 2027 both begin on a Monday; the reminder is 15 minutes before the start.
+        Sql("UPDATE Results_Activities SET StartDate = '2027-02-01', StartDateTime = '2027-02-01 09:00', StartTime = '9:00 AM', AlarmRemindBefore = 15 WHERE ActivityID = 99001")
+        Dim page = "Recurrence.aspx?ActivityID=99001&" & UserString("admin", "results")
+        Dim html = Post(page, AllFields([Get](page, ""), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$optMonthly", "ctl00$ContentPlaceHolder1$PICK", "optMonthly"))
+        Post(page, AllFields(html, "ctl00$ContentPlaceHolder1$MONTHLY", "optMonthlyFirst", "ctl00$ContentPlaceHolder1$cboMthOcc", "0", "ctl00$ContentPlaceHolder1$cboMthOccOn", "4", "ctl00$ContentPlaceHolder1$END", "optEndAfter",
+            "ctl00$ContentPlaceHolder1$intRangeOccurences", "2", "ctl00$ContentPlaceHolder1$btnGenerate", "Generate"))
+        Using db = New OdbcConnection("DSN=Results;UID=results;PWD=results")
+            db.Open()
+            Assert.Equal("2027-03-01 08:45:00", New OdbcCommand("SELECT GROUP_CONCAT(NextAlarm) FROM Results_Activities WHERE ActivityID <> 99001 AND RecurrenceID > 0 AND RecurrenceID = " &
+                "(SELECT RecurrenceID FROM Results_Activities WHERE ActivityID = 99001)", db).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GeocodingCountsTheContactsByStatus()
         Sql("DELETE FROM Results_Contacts", "DELETE FROM Results_ContactAssociates", "DELETE FROM Lookup_GeocodeStatus", "DELETE FROM Results_SystemConfiguration",
             "INSERT INTO Results_SystemConfiguration (GeocodingKey) VALUES ('')",
