@@ -835,7 +835,7 @@ Partial Public Class Reports
             Else
                 count = sender.datasource.rows.count + 3
             End If
-            buttonID = "dgReportList:_ctl" & count.ToString & ":bSearch"
+            buttonID = "' + this.id.replace(/[^_]*$/, '') + 'bSearch"
 
             Dim txtbSearchReportName As TextBox
             txtbSearchReportName = CType(e.Item.FindControl("txtbSrchRptModule"), TextBox)

@@ -654,7 +654,7 @@ Partial Class Reports
                 intIndex = sender.datasource.rows.count + 3
             End If
 
-            strButtonName = "dgReportList:_ctl" & intIndex.ToString & ":bSearch"
+            strButtonName = "' + this.id.replace(/[^_]*$/, '') + 'bSearch"
 
             'set the onkeydown event for each of the search filter text boxes
             'when the key pressed is enter, it will click the search button in the footer of the datagrid

@@ -520,7 +520,7 @@ Public Class SWLetters
             Else
                 iRowCount = sender.datasource.table.rows.count + 3
             End If
-            Dim sButtonName As String = "dgSWLetters:_ctl" & iRowCount.ToString & ":bSearch"
+            Dim sButtonName As String = "' + this.id.replace(/[^_]*$/, '') + 'bSearch"
 
             Dim txtbSrchLetterName As TextBox = e.Item.FindControl("txtbSrchLetterName")
             txtbSrchLetterName.Attributes.Add("onkeydown", "if(event.which || event.keyCode){if ((event.which == 13) || (event.keyCode == 13)) {document.getElementById('" & sButtonName & "').click();return false;}} else {return true}; ")

@@ -469,7 +469,8 @@ Partial Class SWLetters
 
                 'Reload the DataGrid with public search varibales
                 If blnSrch = True Then
-                    MailMerge.DocsWhereClause = FormatSearchCriteria()
+                    MailMerge.DocsWhereClause = MailMerge.FormatWhereClause(MailMerge.Template, MailMerge.WebOnly) &
+                                                FormatSearchCriteria()
                     LoadLetters()
                 End If
 
@@ -606,7 +607,7 @@ Partial Class SWLetters
             End If
 
             'Sets the default search button for each text box.
-            strDefaultButtonID = "dgSWLetters:_ctl" & intRecCount.ToString & ":bSearch"
+            strDefaultButtonID = "' + this.id.replace(/[^_]*$/, '') + 'bSearch"
 
             Dim txtbSrchLetterName As TextBox = CType(e.Item.FindControl("txtbSrchLetterName"), TextBox)
             txtbSrchLetterName.Attributes.Add("onkeydown", "if(event.which || event.keyCode){if ((event.which == 13) || (event.keyCode == 13)) {document.getElementById('" & _
