@@ -31,11 +31,15 @@ Public Class Mobile_mAssociateAdd
         Dim arrSet As Arrayset = New Arrayset()
 
         If (objSystem.objCommonDB.OpenArraySet(strSQL.ToString, arrSet) = True) Then
-            If (arrSet.IsEmptySet = False) Then
-                If (Not arrSet.DefField("recordCount").Value(-1) > 0) Then
-                    Throw New DataException("Invalid ContactID")
+            Try
+                If (arrSet.IsEmptySet = False) Then
+                    If (Not arrSet.DefField("recordCount").Value(-1) > 0) Then
+                        Throw New DataException("Invalid ContactID")
+                    End If
                 End If
-            End If
+            Finally
+                arrSet.CloseArraySet()
+            End Try
         End If
 
         Try
