@@ -54,7 +54,7 @@ Public Class FileUploadHandler
                 '   Determine Target/Destination Dir.
                 '**************************************************/
                 DirectoryTarget = System.IO.Path.Combine(CStr(objSystem.value("DIR_ATTACHMENTS")), String.Concat(strModule, ModuleID))
-                If Not IsInsideFolder(CStr(objSystem.value("DIR_ATTACHMENTS")), DirectoryTarget) Then
+                If Not IsInsideFolder(CStr(objSystem.value("DIR_ATTACHMENTS")), DirectoryTarget) OrElse Not (strModule = "Q" OrElse strModule = "A" OrElse strModule = "I") Then
                     Throw New ArgumentException("Invalid module for attachment.")
                 End If
                 If Not Directory.Exists(DirectoryTarget) Then
@@ -83,7 +83,7 @@ Public Class FileUploadHandler
                 fileName = targetFileName
 
                 FileDestination = System.IO.Path.Combine(DirectoryTarget, fileName)
-                If Not IsInsideFolder(DirectoryTarget, FileDestination) Then
+                If Not IsInsideFolder(DirectoryTarget, FileDestination) OrElse IsBlockedFileType(fileName) Then
                     Throw New ArgumentException("Invalid file name for attachment.")
                 End If
         
@@ -163,6 +163,13 @@ Public Class FileUploadHandler
         Dim basePath As String = Path.GetFullPath(baseFolder).TrimEnd(Path.DirectorySeparatorChar, Path.AltDirectorySeparatorChar) & Path.DirectorySeparatorChar
         Dim fullTarget As String = Path.GetFullPath(targetPath)
         Return fullTarget.StartsWith(basePath, StringComparison.OrdinalIgnoreCase)
+    End Function
+
+    'check for script or page file types that the web server may run or serve
+    Private Function IsBlockedFileType(ByVal fileName As String) As Boolean
+        Dim blocked As String() = {".asp", ".aspx", ".ashx", ".asmx", ".asax", ".ascx", ".axd", ".config", ".cshtml", ".vbhtml", ".svc", ".soap", ".rem", ".php", ".cer", ".asa", ".htm", ".html", ".xhtml", ".shtml", ".stm", ".js"}
+        Dim ext As String = Path.GetExtension(fileName.TrimEnd("."c, " "c)).ToLowerInvariant()
+        Return Array.IndexOf(blocked, ext) >= 0
     End Function
 
     'check image file
