@@ -43,6 +43,8 @@ Public Class Mobile_mAssociateDetails
                     If blnReadOnly = True Then
                         btnSaveAssociate.Disabled = True
                     End If
+                Else
+                    Response.Redirect("../Results.aspx?activity=security")
                 End If
             End If
         End If
@@ -111,6 +113,11 @@ Public Class Mobile_mAssociateDetails
         If SetSysMobile(userString, objSystem, ErrorString) = False Or objSystem.objSecurity Is Nothing Then
             throw new UnauthorizedAccessException(ErrorString)
         end if
+
+        Dim blnReadOnly As Boolean
+        If objSystem.objSecurity.ValidUser(1020, blnReadOnly) = False OrElse blnReadOnly = True Then
+            Throw New UnauthorizedAccessException("Insufficient permission - UpdateAssociate")
+        End If
 
         Try
 
