@@ -101,6 +101,7 @@ Public Class Mobile_mContactSearch
             If Not IsNumeric(contactID) Then
                 Throw New ArgumentException("Contact ID must be numeric")
             End If
+            contactID = CDbl(contactID).ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
         Try
             Dim resultXML As String = String.Empty
@@ -182,8 +183,9 @@ Public Class Mobile_mContactSearch
             Dim maxResults As Integer
             Dim recordCount As Integer = 0
             Dim strSQL As New StringBuilder
-            strSQL.Append("SELECT Count(Results_Contacts.ContactID) as recordCount")
+            strSQL.Append("SELECT Count(*) as recordCount FROM (SELECT DISTINCT Results_Contacts.ContactID, Results_Contacts.LastName, Results_Contacts.FirstName, Results_Contacts.CompanyName, Results_Contacts.AddressLine1, Results_Contacts.AddressLine2, Results_Contacts.CityStateZip, Results_Contacts.Country, Results_Contacts.PhoneWork, Results_Contacts.Email")
             strSQL.Append(strFrom.ToString)
+            strSQL.Append(") AS DistinctContacts")
             Dim objArray As New Arrayset
             If objSystem.objCommonDB.OpenArraySet(strSQL.ToString, objArray) Then
                 If Not objArray.IsEmptySet Then
