@@ -206,7 +206,7 @@ Imports ScreenWizard
                     End If
                 End If
 
-                If Not String.IsNullOrEmpty(unitPrice) Then
+                If objSystem.objSecurity.IsEmployee AndAlso Not String.IsNullOrEmpty(unitPrice) Then
                     If Not objSW.DefField("UnitPrice").Value.Equals(decUnitPrice) Then
                         If NC(decUnitPrice) > 0.0 Then
                             objSW.DefField("UnitPrice").Value = decUnitPrice
@@ -214,7 +214,7 @@ Imports ScreenWizard
                         End If
                     End If
                 End If
-                If Not String.IsNullOrEmpty(discount) Then
+                If objSystem.objSecurity.IsEmployee AndAlso Not String.IsNullOrEmpty(discount) Then
                     If Not objSW.DefField("DiscountRate").Value.Equals(decDiscount) Then
                         If decDiscount = 0 Then
                             objSW.DefField("DiscountRate").Value = String.Empty

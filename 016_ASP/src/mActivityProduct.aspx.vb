@@ -208,12 +208,12 @@ Partial Public Class Mobile_mActivityProduct
                 MyActiviy.DefField("QTYOrdered").Changed = True
             End If
 
-            If Not String.IsNullOrEmpty(unitPrice) AndAlso MyActiviy.DefField("UnitPrice").Value.Equals(unitPriceNum) = False AndAlso Utility.NC(unitPriceNum) > 0 Then
+            If MySys.objSecurity.IsEmployee AndAlso Not String.IsNullOrEmpty(unitPrice) AndAlso MyActiviy.DefField("UnitPrice").Value.Equals(unitPriceNum) = False AndAlso Utility.NC(unitPriceNum) > 0 Then
                 MyActiviy.DefField("UnitPrice").Value = unitPriceNum
                 MyActiviy.DefField("UnitPrice").Changed = True
             End If
 
-            If (Not String.IsNullOrEmpty(discount)) AndAlso MyActiviy.DefField("DiscountRate").Value.Equals(discountNum) = False Then
+            If MySys.objSecurity.IsEmployee AndAlso (Not String.IsNullOrEmpty(discount)) AndAlso MyActiviy.DefField("DiscountRate").Value.Equals(discountNum) = False Then
                 If discountNum = 0 Then
                     MyActiviy.DefField("DiscountRate").Value = String.Empty
                     MyActiviy.DefField("DiscountRate").Changed = True

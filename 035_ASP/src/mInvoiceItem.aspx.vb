@@ -196,12 +196,12 @@ Public Class Mobile_mInvoiceItem
                 End If
             End If
 
-            If String.IsNullOrEmpty(unitPrice) = False AndAlso Not objSW.DefField("UnitPrice").Value.Equals(dblUnitPrice) AndAlso Utility.NC(dblUnitPrice) > 0 Then
+            If objSystem.objSecurity.IsEmployee AndAlso String.IsNullOrEmpty(unitPrice) = False AndAlso Not objSW.DefField("UnitPrice").Value.Equals(dblUnitPrice) AndAlso Utility.NC(dblUnitPrice) > 0 Then
                 objSW.DefField("UnitPrice").Value = dblUnitPrice
                 objSW.DefField("UnitPrice").Changed = True
             End If
 
-            If String.IsNullOrEmpty(discount) = False AndAlso Not objSW.DefField("DiscountRate").Value.Equals(dblDiscount) Then
+            If objSystem.objSecurity.IsEmployee AndAlso String.IsNullOrEmpty(discount) = False AndAlso Not objSW.DefField("DiscountRate").Value.Equals(dblDiscount) Then
                 If dblDiscount = 0 Then
                     objSW.DefField("DiscountRate").Value = String.Empty
                     objSW.DefField("DiscountRate").Changed = True
