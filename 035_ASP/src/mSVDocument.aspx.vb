@@ -73,7 +73,7 @@ Partial Class Mobile_mSVDocument
             End While
             Return
         Catch ex As Exception
-
+            Throw
         Finally
             HttpContext.Current.Response.Flush()
             HttpContext.Current.Response.SuppressContent = True
