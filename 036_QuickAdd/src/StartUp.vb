@@ -31,9 +31,13 @@ Public Module StartUp
             Exit Sub
         End If
 
-        m_strPW = GetParamValue(sArgs(1).ToUpper, "/PW:", True)
+        If sArgs.Length > 1 Then m_strPW = GetParamValue(sArgs(1).ToUpper, "/PW:", True)
         m_strUser = GetParamValue(sArgs(0).ToUpper, "/USERID:", True)
-        m_strINIFile = GetParamValue(sArgs(3), "-INI=", True)
+        If sArgs.Length > 3 Then
+            m_strINIFile = GetParamValue(sArgs(3), "-INI=", True)
+        Else
+            m_strINIFile = GetParamValue("", "-INI=", True)
+        End If
 
         'If INI contains a space, ie. This PC, it messes up the parsing of the command line. 
         'We can only count on a maximum of 5 because at that point the parsing of the SP gets utterly insane
@@ -307,6 +311,7 @@ Public Module StartUp
 
         XMLReader = New XmlTextReader(strXMLFile)
         XMLReader.WhitespaceHandling = WhitespaceHandling.None
+        Try
 
         While Not XMLReader.EOF
             XMLReader.Read()
@@ -332,7 +337,7 @@ Public Module StartUp
                 Case cSubject, "TIME", "FROM", cDoWhat
                     If intXMLRecordCntr > 0 Then
                         strLine = CleanString(XMLReader.ReadString)
-                        strLine.Replace(vbCrLf, "")
+                        strLine = strLine.Replace(vbCrLf, "")
                         strLine = "<" & xElementName.ToUpper & ">" & strLine & "</" & xElementName.ToUpper & ">" & vbCrLf
                         strGoodMessage &= strLine
                     End If
@@ -348,7 +353,9 @@ Public Module StartUp
             End Select
         End While
 
-        XMLReader.Close()
+        Finally
+            XMLReader.Close()
+        End Try
 
         strXML = "<XML>" & vbCrLf & strXML & vbCrLf & "</XML>"
         Dim sw As New StreamWriter(strXMLFile)
