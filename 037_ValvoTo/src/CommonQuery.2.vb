@@ -26,6 +26,8 @@ Partial Public Module CommonQuery
         Dim strTabOrder As String
         Dim lngParentGrid_Tab_LinkID As Long
         Dim lngParentGrid_Col_ID As Long
+        Dim lngChildGrid_Tab_LinkID As Long
+        Dim lngChildGrid_Col_ID As Long
         Dim NodeRoot As TreeNode = Nothing
         Dim NodeParent As TreeNode = Nothing
         Dim NodeParent2 As TreeNode
@@ -114,10 +116,14 @@ Partial Public Module CommonQuery
                             ' grid fields either.
                             strSQL = "SELECT RefParent.Tab_LinkID, RefColumn.Col_ID, " & "RefParent.User_Reference As Category, " & "RefColumn.SLabel As FieldDesc, RefColumn.Description, " & "RefColumn.CCombo, RefColumn.CType as FieldType, " & "0 As Parent_Tab_LinkID, " & "0 As Parent_Col_ID, " & "0 As ParentGrid_Tab_LinkID, " & "0 As ParentGrid_Col_ID, RefColumn.CheckType, " & "0 As Grid_ID, " & "RefColumn.Encrypt, RefColumn.SuperEncrypt, RefColumn.CCNo " & "FROM RefParent INNER JOIN RefColumn ON " & "RefColumn.Tab_LinkID = RefParent.Tab_LinkID " & "WHERE RefParent.Tab_LinkID = " & objArraySet2.DefField("Child_Tab_LinkID").Value & " AND " & "Not RefColumn.CType In ('U','T','F') AND " & "RefColumn.Reference <> 'Y' AND RefColumn.QBField = 'N' AND " & "(RefColumn.Flags Is Null OR RefColumn.Flags = '' OR RefColumn.Flags = '" & Replace(v_strCustomHiddenFlags, "'", "''") & "') " & "ORDER BY " & strTabOrder
 
+                            lngChildGrid_Tab_LinkID = 0
+                            lngChildGrid_Col_ID = 0
                             If objRefCommonDB.OpenArraySet(strSQL, objArraySetChildGridCombo) Then
                                 If Not objArraySetChildGridCombo.IsEmptySet Then
                                     objArraySetChildGridCombo.MoveFirst()
                                     Do Until objArraySetChildGridCombo.EOF = True
+                                        lngChildGrid_Tab_LinkID = CLng(objArraySetChildGridCombo.DefField("Tab_LinkID").Value)
+                                        lngChildGrid_Col_ID = CLng(objArraySetChildGridCombo.DefField("Col_ID").Value)
                                         objQBField = New clsQBField
                                         objQBField.Tab_LinkID = CLng(objArraySetChildGridCombo.DefField("Tab_LinkID").Value)
                                         objQBField.Col_ID = CLng(objArraySetChildGridCombo.DefField("Col_ID").Value)
@@ -183,15 +189,15 @@ Partial Public Module CommonQuery
                                                             ' child with the same User_Reference; level 2 uses "
                                                             ' (2)".
                                                             objQBField.Category = CStr(objRecordSet2.DefField("Category").Value & " (1)")
-                                                            objQBField.FieldDesc = CStr(objRecordSet2.DefField("Description").Value)
+                                                            objQBField.FieldDesc = CStr(objRecordSet2.DefField("FieldDesc").Value)
                                                             objQBField.Description = CStr(objRecordSet2.DefField("Description").Value)
                                                             objQBField.CCombo = CStr(objRecordSet2.DefField("CCombo").Value)
                                                             objQBField.FieldType = CStr(objRecordSet2.DefField("FieldType").Value)
                                                             objQBField.ScreenType = "G"
                                                             objQBField.Parent_Tab_LinkID = CLng(objRecordSet2.DefField("Parent_Tab_LinkID").Value)
                                                             objQBField.Parent_Col_ID = CLng(objRecordSet2.DefField("Parent_Col_ID").Value)
-                                                            objQBField.ParentGrid_Tab_LinkID = CLng(objArraySetChildGridCombo.DefField("Tab_LinkID").Value)
-                                                            objQBField.ParentGrid_Col_ID = CLng(objArraySetChildGridCombo.DefField("Col_ID").Value)
+                                                            objQBField.ParentGrid_Tab_LinkID = lngChildGrid_Tab_LinkID
+                                                            objQBField.ParentGrid_Col_ID = lngChildGrid_Col_ID
                                                             objQBField.CheckType = IIf(CC(objRecordSet2.DefField("CheckType").Value) = "Y", "Y", "N")
                                                             objQBField.Grid_ID = CLng(objRecordSet1.DefField("Grid_ID").Value)
                                                             objQBField.Encrypt = CStr(objRecordSet2.DefField("Encrypt").Value)
@@ -229,8 +235,8 @@ Partial Public Module CommonQuery
                                                                             objQBField.ScreenType = "G"
                                                                             objQBField.Parent_Tab_LinkID = CLng(objRecordSet2.DefField("Parent_Tab_LinkID").Value)
                                                                             objQBField.Parent_Col_ID = CLng(objRecordSet2.DefField("Parent_Col_ID").Value)
-                                                                            objQBField.ParentGrid_Tab_LinkID = CLng(objArraySetChildGridCombo.DefField("Tab_LinkID").Value)
-                                                                            objQBField.ParentGrid_Col_ID = CLng(objArraySetChildGridCombo.DefField("Col_ID").Value)
+                                                                            objQBField.ParentGrid_Tab_LinkID = lngChildGrid_Tab_LinkID
+                                                                            objQBField.ParentGrid_Col_ID = lngChildGrid_Col_ID
                                                                             objQBField.CheckType = IIf(CC(objRecordSet2.DefField("CheckType").Value) = "Y", "Y", "N")
                                                                             objQBField.Grid_ID = CLng(objRecordSet3.DefField("Grid_ID").Value)
                                                                             objQBField.ParentGrid_Tab_LinkID2 = lngParentGrid_Tab_LinkID

@@ -242,7 +242,7 @@ Partial Public Module CommonQuery
                                   ' at other levels. For example, "Orders" becomes "Orders (1)";
                                   ' level 4 uses " (2)".
                                   fldField.Category = .DefField("Category").Value & " (1)"
-                                  fldField.FieldDesc = .DefField("Description").Value()
+                                  fldField.FieldDesc = .DefField("FieldDesc").Value()
                                   fldField.Description = .DefField("Description").Value()
                                   fldField.CCombo = .DefField("CCombo").Value()
                                   fldField.FieldType = .DefField("FieldType").Value()
