@@ -235,7 +235,7 @@ End Sub
 			lngCurrCount = UBound(varRstResults, 1)
 			For lngIndex = 0 To lngCurrCount
 				objSelect = New clsSelect
-				intFieldID = GetFieldID(r_objQBFields, varRstResults(lngIndex, 0), varRstResults(lngIndex, 1), varRstResults(lngIndex, 14), varRstResults(lngIndex, 15), NC(varRstResults(lngIndex, 16)), NC(varRstResults(lngIndex, 17)))
+				intFieldID = GetFieldID(r_objQBFields, varRstResults(lngIndex, 0), varRstResults(lngIndex, 1), NC(varRstResults(lngIndex, 14)), NC(varRstResults(lngIndex, 15)), NC(varRstResults(lngIndex, 16)), NC(varRstResults(lngIndex, 17)))
 				' GetFieldID returns -1 when the saved field has no match in r_objQBFields, and
 				' such saved columns are skipped.
 				If intFieldID >= 0 Then
