@@ -182,7 +182,7 @@ Partial Public Module CommonQuery
                             ' Add the other table
                             If Not v_blnUseWhereForJoins Then
                                 If InStr(r_strParentFrom, Utility.WF(UCase(VarArrayColInfo.DefField("TableName").Value(-1)), v_intDBType, v_blnCrystalReportsFormatted)) = 0 Then
-                                    r_strParentFrom = r_strParentFrom & Utility.WF(UCase(VarArrayColInfo.DefField("TableName").Value(-1)), v_intDBType, v_blnCrystalReportsFormatted)
+                                    r_strParentFrom = r_strParentFrom & IIf(Len(r_strParentFrom) > 0, ", ", "") & Utility.WF(UCase(VarArrayColInfo.DefField("TableName").Value(-1)), v_intDBType, v_blnCrystalReportsFormatted)
                                 End If
                             End If
                             ' Overwritten on every matching row, so the last binding processed

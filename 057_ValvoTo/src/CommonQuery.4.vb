@@ -172,7 +172,7 @@ Partial Public Module CommonQuery
                                 ' untouched.
                                 If Not v_blnUseWhereForJoins Then
                                     If InStr(r_strParentFrom, Wf(UCase(arsTemp1.DefField("TableName").Value(-1)), v_intDBType, v_blnCrystalReportsFormatted)) = 0 Then
-                                        r_strParentFrom = r_strParentFrom & Wf(UCase(arsTemp1.DefField("TableName").Value(-1)), v_intDBType, v_blnCrystalReportsFormatted)
+                                        r_strParentFrom = r_strParentFrom & IIf(Len(r_strParentFrom) > 0, ", ", "") & Wf(UCase(arsTemp1.DefField("TableName").Value(-1)), v_intDBType, v_blnCrystalReportsFormatted)
                                     End If
                                 End If
 
