@@ -118,6 +118,9 @@ Partial Public Module CommonQuery
 								strString = Right(strString, colSelect.Item(intFld + 1).NumChars)
 							End If
 					End Select
+					If v_strFileType = "C" Then
+						strString = Replace(strString, """", """""")
+					End If
 					strDta = strDta & strString
 					If (v_strFileType = "C") And (intFld < intFlds) Then
 						strDta = strDta & ""","""

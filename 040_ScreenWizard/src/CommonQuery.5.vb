@@ -204,6 +204,7 @@ Partial Public Module CommonQuery
                             End If
 
                     End Select
+                    If v_strFileType = "C" Then l_strDataFormat = Replace(l_strDataFormat, Chr(34), Chr(34) & Chr(34))
                     l_strData = l_strData & l_strDataFormat
                     ' Separators go only between columns, never after the last one.
                     If v_strFileType = "C" And l_lngJ < l_lngCols Then

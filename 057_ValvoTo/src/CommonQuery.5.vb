@@ -176,6 +176,7 @@ Partial Public Module CommonQuery
 
                     End Select
 
+                    If v_strFileType = "C" Then strFieldValue = VB.Replace(strFieldValue, """", """""")
                     strLine = strLine & strFieldValue
 
                     If v_strFileType = "C" And intFieldIndex < intFieldCount Then strLine = strLine & strDELIMITER_END

@@ -146,6 +146,22 @@ Public Class QueryBuilderTests
         where.Operation = operation : where.Value = value : where.BeginGroup = begin : where.EndGroup = [end] : where.Operator_ = link
     End Sub
 
+    ' A name holding double quotes is exported to a comma-separated file with the quotes doubled.
+    <Fact>
+    Public Sub ACsvExportDoublesTheQuotesInAValue()
+        Dim db = Seed()
+        Exec(db, "DELETE FROM QBTCUST", "INSERT INTO QBTCUST VALUES ('Al ""Big"" Co', 1)")
+        Dim host As Form = Nothing
+        Dim qb = QueryBuilderTests.Host(db, False, host)
+        Dim tree = DirectCast([Get](qb, "treeFields"), TreeView)
+        tree.SelectedNode = tree.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).First(Function(n) n.Text = "Name")
+        [Call](qb, "Add2Select")
+        Dim file = Path.GetTempFileName()
+        Assert.True(CommonQuery.WriteTextFile(2, db, db, 901, DirectCast([Get](qb, "colSelect"), Collection), DirectCast([Get](qb, "colWhere"), Collection), DirectCast([Get](qb, "objQBFields"), Collection), file, False, "C", "", True))
+        Assert.Equal(New String() {"""Al """"Big"""" Co"""}, System.IO.File.ReadAllLines(file))
+        host.Close()
+    End Sub
+
     <Fact>
     Public Sub AGroupOpenedTwiceStopsTheRunWithAMessage()
         Dim db = Seed()
