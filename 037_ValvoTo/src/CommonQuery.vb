@@ -393,7 +393,7 @@ Partial Public Module CommonQuery
 
         If Len(l_strFieldGroupBy) > 0 And l_blnHasAggregates Then
             l_strSQL = l_strSQL & " GROUP BY " & l_strFieldGroupBy
-            r_strSQLCount = r_strSQLCount & " GROUP BY " & l_strFieldGroupBy
+            r_strSQLCount = "SELECT Count(*) FROM (SELECT Count(*) AS GroupRows FROM " & Mid(r_strSQLCount, Len("SELECT Count(*) FROM ") + 1) & " GROUP BY " & l_strFieldGroupBy & ") GroupCount"
         End If
 
         If Len(l_strSortBy) > 0 Then

@@ -388,7 +388,7 @@ Partial Public Module CommonQuery
 		End If
 		If Len(strGroupBy) > 0 And blnAddedTableToSQL Then
 			strSQLCommand = strSQLCommand & " GROUP BY " & strGroupBy
-			r_strSQLCount = r_strSQLCount & " GROUP BY " & strGroupBy
+			r_strSQLCount = "SELECT Count(*) FROM (SELECT Count(*) AS GroupRows FROM " & Mid(r_strSQLCount, Len("SELECT Count(*) FROM ") + 1) & " GROUP BY " & strGroupBy & ") GroupCount"
 		End If
 		If Len(strFldSortBy) > 0 Then
 			strSQLCommand = strSQLCommand & " ORDER BY " & strFldSortBy
