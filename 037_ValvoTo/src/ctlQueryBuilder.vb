@@ -172,7 +172,7 @@ Public Class ctlQueryBuilder
             obj.FieldID = CLng(treeFields.SelectedNode.Tag)
             obj.Title = CC(objQBField.FieldDesc)
             obj.FieldName = treeFields.SelectedNode.Text
-            obj.FieldType = CStr(treeFields.SelectedNode.Tag)
+            obj.FieldType = CC(objQBField.FieldType)
             ' The new item's 0-based position, equal to its grid row index.
             obj.FieldOrder = Me.flxSelect.Rows.Count - 1
             colSelect.Add(obj, Nothing, Nothing, Nothing)
@@ -1626,7 +1626,7 @@ Exiting:
         If (Not SearchOnly) Then
             spHSet.ResizePanes()
         Else
-            flxWhere.SetBounds(0, 0, picRight.Width, picRight.Height)
+            flxWhere.SetBounds(0, 0, picRight.Width - 3, picRight.Height)
         End If
 
     End Sub

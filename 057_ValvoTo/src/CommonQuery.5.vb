@@ -153,7 +153,7 @@ Partial Public Module CommonQuery
                                     strNumForm = StrDup(colSelect.Item(intFieldIndex + 1).FmtIntDigits, " ") & strNumForm
                                 End If
                             End If
-                            If VB.Len(strNumForm) > 0 Then strFieldValue = VB.Format(strFieldValue, strNumForm)
+                            If VB.Len(strNumForm) > 0 And IsNumeric(strFieldValue) Then strFieldValue = VB.Format(CDbl(strFieldValue), strNumForm)
 
                             ' NOW: Limit the length to the available space.
                             If colSelect.Item(intFieldIndex + 1).NumChars > 0 Then

@@ -105,7 +105,7 @@ Public Class ctlQueryBuilder
             v_objSelect.FieldID = treeFields.SelectedNode.Tag
             v_objSelect.Title = CC(v_objField.FieldDesc)
             v_objSelect.FieldName = treeFields.SelectedNode.Text
-            v_objSelect.FieldType = treeFields.SelectedNode.Tag
+            v_objSelect.FieldType = CC(v_objField.FieldType)
             ' Count already includes the new row, so this is its zero-based index: the third field
             ' gets 2.
             v_objSelect.FieldOrder = flxSelect.Rows.Count - 1 '0 based ?
@@ -1271,7 +1271,7 @@ ValidSQLExit:
         If Not SearchOnly Then
             spHSet.ResizePanes(0)
         Else
-            flxWhere.SetBounds(0, 0, picRight.Width, picRight.Height)
+            flxWhere.SetBounds(0, 0, picRight.Width - 3, picRight.Height)
         End If
     End Sub
 

@@ -162,6 +162,23 @@ Public Class QueryBuilderTests
         host.Close()
     End Sub
 
+    ' A number field added to the display keeps its type, so its decimal digits apply in the export.
+    <Fact>
+    Public Sub ANumberFieldIsExportedWithItsDecimalDigits()
+        Dim db = Seed()
+        Dim host As Form = Nothing
+        Dim qb = QueryBuilderTests.Host(db, False, host)
+        Dim tree = DirectCast([Get](qb, "treeFields"), TreeView)
+        tree.SelectedNode = tree.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).First(Function(n) n.Text = "Amount")
+        [Call](qb, "Add2Select")
+        Dim colSelect = DirectCast([Get](qb, "colSelect"), Collection)
+        DirectCast(colSelect(1), clsSelect).FmtDecDigits = 2
+        Dim file = Path.GetTempFileName()
+        Assert.True(CommonQuery.WriteTextFile(2, db, db, 901, colSelect, DirectCast([Get](qb, "colWhere"), Collection), DirectCast([Get](qb, "objQBFields"), Collection), file, False, "T", "", True))
+        Assert.Equal(New String() {"10.00", "3.00", "7.00"}, System.IO.File.ReadAllLines(file).OrderBy(Function(l) l).ToArray())
+        host.Close()
+    End Sub
+
     <Fact>
     Public Sub AGroupOpenedTwiceStopsTheRunWithAMessage()
         Dim db = Seed()
