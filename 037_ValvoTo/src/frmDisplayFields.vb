@@ -38,7 +38,7 @@ Public Class frmDisplayFields
     '-Save Title
     FieldTitle = txtFieldTitle.Text
     '-Customize size to user specified format
-    FieldSize = CLng(Int(txtFieldSize.Value * 1440))
+    FieldSize = CLng(Math.Round(txtFieldSize.Value * 1440))
     FieldNumChars = txtFieldNumChars.Value
     FmtIntDigits = txtFmtIntDigits.Value
     FmtDecDigits = txtFmtDecDigits.Value
@@ -96,8 +96,8 @@ Public Class frmDisplayFields
     Dim SQL As String, ix As Integer, UB As Integer
     '-Initialize File Size setting (converting from twips to inches)
     txtFieldTitle.Text = IIf(Len(Trim(FieldTitle)) = 0, FieldName, FieldTitle)
-    ' The size is kept in twips, at 1440 per inch: 2160 twips shows as 1.5 inches. On OK, Int
-    ' truncates the product, so 1.5 inches goes back to 2160.
+    ' The size is kept in twips, at 1440 per inch: 2160 twips shows as 1.5 inches. On OK, the
+    ' product is rounded to the nearest twip, so 1.5 inches goes back to 2160.
     txtFieldSize.Value = FieldSize / 1440
     txtFieldNumChars.Value = FieldNumChars
     txtFmtDecDigits.Value = FmtDecDigits

@@ -68,9 +68,9 @@ Public Class frmDisplayFields
     ByVal e As System.EventArgs) _
     Handles cmdOK.Click
         FieldTitle = txtFieldTitle.Text
-        ' Sizes are stored in twips, 1440 per inch, and Int rounds down, so 1.5 inches gives 2160
+        ' Sizes are stored in twips, 1440 per inch, rounded to the nearest twip, so 1.5 inches gives 2160
         ' and 1.50007 inches gives 2160 as well.
-        FieldSize = Int(txtFieldSize.Value * 1440)
+        FieldSize = Math.Round(txtFieldSize.Value * 1440)
         FieldNumChars = txtFieldNumChars.Value
         FmtIntDigits = txtFmtIntDigits.Value
         FmtDecDigits = txtFmtDecDigits.Value
