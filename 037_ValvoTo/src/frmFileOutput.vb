@@ -36,7 +36,7 @@ Public Class frmFileOutput
         Else : SaveDialog.Filter = "txt files (*.txt)|*.txt|All files (*.*)|*.*"
 
         SaveDialog.FilterIndex = 1
-        SaveDialog.ShowDialog()
+        If SaveDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         If Len(Trim(SaveDialog.FileName)) > 0 Then
             If Len(Dir(SaveDialog.FileName)) > 0 Then
                 If MsgBox("Overwrite " & Trim(SaveDialog.FileName) & "?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, "File Exists") = MsgBoxResult.No Then
