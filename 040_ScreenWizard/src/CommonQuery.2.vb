@@ -356,7 +356,7 @@ Partial Public Module CommonQuery
                                                                 ' heading test in the output loop then starts
                                                                 ' separate groups for them.
                                                                 objQBField.Category = arsCombo2.DefField("Category").Value & " (1)"
-                                                                objQBField.FieldDesc = arsCombo2.DefField("Description").Value
+                                                                objQBField.FieldDesc = arsCombo2.DefField("FieldDesc").Value
                                                                 objQBField.Description = arsCombo2.DefField("Description").Value
                                                                 objQBField.CCombo = arsCombo2.DefField("CCombo").Value
                                                                 objQBField.FieldType = arsCombo2.DefField("FieldType").Value
