@@ -46,7 +46,7 @@ Partial Public Module CommonQuery
                         k = r_strChildTable
                         i = InStr(r_strFrom, "LEFT JOIN " & r_strChildTable & " ON " & r_strChildTable & "." & v_strChildField)
 
-                        If i = 0 Then
+                        If InStr(r_strFrom, " " & r_strChildTable & "." & v_strChildField & " = " & v_strParentTable & "." & v_strParentField) = 0 Then
                             Do While i > 0
                                 j = j + 1
                                 k = r_strChildTable & CStr(j)
@@ -187,9 +187,9 @@ Partial Public Module CommonQuery
                             End If
                             If colSelect.Item(l_lngJ + 1).FmtIntDigits > 0 Then
                                 If colSelect.Item(l_lngJ + 1).LeadingZeros Then
-                                    l_strFmt = l_strFmt & MyString(colSelect.Item(l_lngJ + 1).FmtIntDigits, "0")
+                                    l_strFmt = MyString(colSelect.Item(l_lngJ + 1).FmtIntDigits, "0") & l_strFmt
                                 Else
-                                    l_strFmt = l_strFmt & MyString(colSelect.Item(l_lngJ + 1).FmtIntDigits, " ")
+                                    l_strFmt = MyString(colSelect.Item(l_lngJ + 1).FmtIntDigits, " ") & l_strFmt
                                 End If
                             End If
                             If Len(l_strFmt) > 0 Then
