@@ -259,14 +259,14 @@ Partial Public Module CommonQuery
                         If colWhere(l_lngCounter).FieldType = "D" And InStr("Y|M|D", colWhere(l_lngCounter).DateType) > 0 And Len(Trim(colWhere(l_lngCounter).DateType)) > 0 Then 'DrillDownExtract
                             Select Case colWhere(l_lngCounter).DateType
                                 Case "Y"
-                                    l_strCriteria2 = l_strCriteria2 & "Year(" & l_strFieldFromAlias & ")"
+                                    l_strCriteria2 = l_strCriteria2 & l_strDateIdent & "Year(" & l_strFieldFromAlias & ")"
                                 Case "M"
-                                    l_strCriteria2 = l_strCriteria2 & "Month(" & l_strFieldFromAlias & ")"
+                                    l_strCriteria2 = l_strCriteria2 & l_strDateIdent & "Month(" & l_strFieldFromAlias & ")"
                                 Case "D"
-                                    l_strCriteria2 = l_strCriteria2 & "Day(" & l_strFieldFromAlias & ")"
+                                    l_strCriteria2 = l_strCriteria2 & l_strDateIdent & "Day(" & l_strFieldFromAlias & ")"
                             End Select
 
-                            l_strCriteria2 = l_strCriteria2 & " " & l_strDateIdent & Trim(colWhere(l_lngCounter).Operation) & " " & CLng(colWhere(l_lngCounter).Value) & IIf(Len(Trim(l_strDateIdent)) > 0, ")", "")
+                            l_strCriteria2 = l_strCriteria2 & " " & Trim(colWhere(l_lngCounter).Operation) & " " & CLng(colWhere(l_lngCounter).Value) & IIf(Len(Trim(l_strDateIdent)) > 0, ")", "")
                         Else
                             If colWhere(l_lngCounter).FieldType = "D" And _
                                     l_objRS("InclTime").Value = "Y" _
@@ -299,11 +299,12 @@ Partial Public Module CommonQuery
                             Case "Is Not Null"
                                 l_strCriteria2 = l_strCriteria2 & l_strDateIdent & "Date(" & l_strFieldFromAlias & ")<>Date(0,0,0)" & IIf(Len(Trim(l_strDateIdent)) > 0, ")", "")
                             Case Else
+                                Dim varDateValue As Object = colWhere(l_lngCounter).Value
                                 If colWhere(l_lngCounter).CurrDatePlus Then
-                                    colWhere(l_lngCounter).Value = DateAdd("d", colWhere(l_lngCounter).Value, Now)
+                                    varDateValue = DateAdd("d", colWhere(l_lngCounter).Value, Now)
                                 End If
                                 l_strCriteria2 = l_strCriteria2 & l_strDateIdent & l_strFieldFromAlias & " " & Trim(colWhere(l_lngCounter).Operation)
-                                l_strCriteria2 = l_strCriteria2 & " Date(" & Year(colWhere(l_lngCounter).Value) & ", " & Month(colWhere(l_lngCounter).Value) & ", " & Day(colWhere(l_lngCounter).Value) & ")" & IIf(Len(Trim(l_strDateIdent)) > 0, ")", "")
+                                l_strCriteria2 = l_strCriteria2 & " Date(" & Year(varDateValue) & ", " & Month(varDateValue) & ", " & Day(varDateValue) & ")" & IIf(Len(Trim(l_strDateIdent)) > 0, ")", "")
                         End Select
                     Else
                         Select Case Trim(colWhere(l_lngCounter).Operation)

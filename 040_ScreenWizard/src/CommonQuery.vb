@@ -247,13 +247,13 @@ Partial Public Module CommonQuery
                             strOperator = CC(colWhere.Item(l).DateType).ToString
                             Select Case strOperator
                                 Case "Y"
-                                    strWhere = strWhere & "Year(" & strField2Display & ")"
+                                    strWhere = strWhere & strWhereRef & "Year(" & strField2Display & ")"
                                 Case "M"
-                                    strWhere = strWhere & "Month(" & strField2Display & ")"
+                                    strWhere = strWhere & strWhereRef & "Month(" & strField2Display & ")"
                                 Case "D"
-                                    strWhere = strWhere & "Day(" & strField2Display & ")"
+                                    strWhere = strWhere & strWhereRef & "Day(" & strField2Display & ")"
                             End Select
-                            strWhere = strWhere & " " & strWhereRef & Trim(colWhere.Item(l).Operation) & " " & colWhere.Item(l).Value & _
+                            strWhere = strWhere & " " & Trim(colWhere.Item(l).Operation) & " " & colWhere.Item(l).Value & _
                                 IIf(Len(Trim(strWhereRef)) > 0, ")", "")
                         ElseIf colWhere.Item(l).FieldType = "D" And rsTemp.DefField("InclTime").Value = "Y" And Trim(colWhere.Item(l).Operation) = "=" Then
                             '	Check if "CurrDate +/- xx" is selected.
@@ -288,9 +288,10 @@ Partial Public Module CommonQuery
                             Case "Is Null" : strWhere = strWhere & strWhereRef & "Date(" & strField2Display & ")=Date(0,0,0)" & IIf(Len(Trim(strWhereRef)) > 0, ")", "")
                             Case "Is Not Null" : strWhere = strWhere & strWhereRef & "Date(" & strField2Display & ")<>Date(0,0,0)" & IIf(Len(Trim(strWhereRef)) > 0, ")", "")
                             Case Else
-                                If colWhere.Item(l).CurrDatePlus Then colWhere.Item(l).Value = DateAdd("d", colWhere.Item(l).Value, Now)
+                                Dim varDateValue As Object = colWhere.Item(l).Value
+                                If colWhere.Item(l).CurrDatePlus Then varDateValue = DateAdd("d", colWhere.Item(l).Value, Now)
                                 strWhere = strWhere & strWhereRef & strField2Display & " " & Trim(colWhere.Item(l).Operation)
-                                strWhere = strWhere & " DateTime(" & Year(colWhere.Item(l).Value) & ", " & Month(colWhere.Item(l).Value) & ", " & Day(colWhere.Item(l).Value) & ")" & IIf(Len(Trim(strWhereRef)) > 0, ")", "")
+                                strWhere = strWhere & " DateTime(" & Year(varDateValue) & ", " & Month(varDateValue) & ", " & Day(varDateValue) & ")" & IIf(Len(Trim(strWhereRef)) > 0, ")", "")
                         End Select
                     Else
                         SQLOperator = Trim(colWhere.Item(l).Operation)

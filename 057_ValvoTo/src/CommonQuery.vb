@@ -255,13 +255,13 @@ Partial Public Module CommonQuery
 
 							Select Case colWhere(intLoop1).DateType
 								Case "Y"
-									strWhere = strWhere & "Year(" & strSelectField & ")"
+									strWhere = strWhere & strAddCommand & "Year(" & strSelectField & ")"
 								Case "M"
-									strWhere = strWhere & "Month(" & strSelectField & ")"
+									strWhere = strWhere & strAddCommand & "Month(" & strSelectField & ")"
 								Case "D"
-									strWhere = strWhere & "Day(" & strSelectField & ")"
+									strWhere = strWhere & strAddCommand & "Day(" & strSelectField & ")"
 							End Select
-							strWhere = strWhere & " " & strAddCommand & Trim(colWhere(intLoop1).Operation) & " " & Fix(Val(colWhere(intLoop1).Value)) & IIf(Len(Trim(strAddCommand)) > 0, ")", "")
+							strWhere = strWhere & " " & Trim(colWhere(intLoop1).Operation) & " " & Fix(Val(colWhere(intLoop1).Value)) & IIf(Len(Trim(strAddCommand)) > 0, ")", "")
 						ElseIf (colWhere(intLoop1).FieldType = "D" And rsTemp.DefField("InclTime").Value = "Y") _
                         And Trim(colWhere(intLoop1).Operation) = "=" Then
 							If (v_intDBType = 0) Then
@@ -299,9 +299,10 @@ Partial Public Module CommonQuery
 								Case "Is Not Null"
 									strWhere = strWhere & strAddCommand & "Date(" & strSelectField & ")<>Date(0,0,0)" & IIf(Len(Trim(strAddCommand)) > 0, ")", "")
 								Case Else
-									If colWhere(intLoop1).CurrDatePlus Then colWhere(intLoop1).Value = DateAdd("d", colWhere(intLoop1).Value, Now())
+									Dim varDateValue As Object = colWhere(intLoop1).Value
+									If colWhere(intLoop1).CurrDatePlus Then varDateValue = DateAdd("d", colWhere(intLoop1).Value, Now())
 									strWhere = strWhere & strAddCommand & strSelectField & " " & Trim(colWhere(intLoop1).Operation)
-									strWhere = strWhere & " Date(" & Year(colWhere(intLoop1).Value) & ", " & Month(colWhere(intLoop1).Value) & ", " & DateAndTime.Day(colWhere(intLoop1).Value) & ")" & IIf(Len(Trim(strAddCommand)) > 0, ")", "")
+									strWhere = strWhere & " Date(" & Year(varDateValue) & ", " & Month(varDateValue) & ", " & DateAndTime.Day(varDateValue) & ")" & IIf(Len(Trim(strAddCommand)) > 0, ")", "")
 
 							End Select
 
