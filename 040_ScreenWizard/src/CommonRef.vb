@@ -335,6 +335,7 @@ Module CommonRef
         Dim v_strSQL As String = ""
         bolNoPharen = IIf(Not IsNothing(bolNoPharen), bolNoPharen, False)
         varText = CheckEncrypt(Sys, strFieldEncrypt, v_strFieldSuperEncrypt, v_strCCNo, RTrim(varText), bolEncrypted)
+        bolEncrypted = (strFieldEncrypt = "Y" Or v_strFieldSuperEncrypt = "Y")
         Select Case strFieldType
             Case "C", "M"
                 If bolNoPharen Then
@@ -370,7 +371,7 @@ Module CommonRef
                     varText = IIf(Left(UCase(varText), 1) = "Y", IIf(intDBType = 0, -1, 1), 0)
                 End If
                 If bolNoPharen Then
-                    v_strSQL = IIf(varText = 1, "Y", "N")
+                    v_strSQL = IIf(Math.Abs(varText) = 1, "Y", "N")
                 Else
                     If v_strCheckBoxType = "Y" Then
                         v_strSQL = NC(varText)
