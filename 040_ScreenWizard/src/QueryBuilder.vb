@@ -28,7 +28,7 @@ Module QueryBuilder
     Send(Sys, "<link href=""" & Sys.SWServerName & "StyleSheets/Custom.css"" rel=""stylesheet"" type=""text/css"" />")
     Send(Sys, "</head>")
     Send(Sys, "<body class=""SWBody"">")
-    Send(Sys, "<form method=""POST"" action=""" & Sys.SWServerName & Sys.WebForm & "?Activity=" & GetCgiValue(Sys, "Activity") & "&ActType=SAVESELECT&TableNumber=" & (v_lngOrigTableNumber) & "&QueryID=" & Replace(CStr(v_lngQueryID), " ", "%20") & "&RowID=" & l_intIndex & "&UserString=" & Sys.objSecurity.UserString & WriteAddParams(Sys, v_strWhereClause) & """ target=""_top"">")
+    Send(Sys, "<form method=""POST"" action=""" & Sys.SWServerName & Sys.WebForm & "?Activity=" & HttpUtility.UrlEncode(GetCgiValue(Sys, "Activity")) & "&ActType=SAVESELECT&TableNumber=" & (v_lngOrigTableNumber) & "&QueryID=" & Replace(CStr(v_lngQueryID), " ", "%20") & "&RowID=" & l_intIndex & "&UserString=" & Sys.objSecurity.UserString & WriteAddParams(Sys, v_strWhereClause) & """ target=""_top"">")
     Send(Sys, "<table border=""0"" width=""406"">")
     Send(Sys, "<tr>")
     Send(Sys, "<td width=""390"" height=""5"" align=""center"" colspan=2><font face=""MS Sans Serif"" size=""1""><b>Properties For Display Fields</b></font></td>")
@@ -159,7 +159,7 @@ Module QueryBuilder
             Send(Sys, "    <td width=""250""><input type=""checkbox"" name=""FieldValue"" id=""FieldValue"" " & IIf(colWhere.Item(l_intIndex).Value = "Y", "checked", "") & " value=""Y""></td>")
           End If
         Case Else
-          Send(Sys, "    <td width=""250""><input type=""text"" name=""FieldValue"" id=""FieldValue"" size=""13"" value=""" & colWhere.Item(l_intIndex).Value & """ style=""font-family: MS Sans Serif; font-size: 8pt""></td>")
+          Send(Sys, "    <td width=""250""><input type=""text"" name=""FieldValue"" id=""FieldValue"" size=""13"" value=""" & HttpUtility.HtmlEncode(CStr(colWhere.Item(l_intIndex).Value)) & """ style=""font-family: MS Sans Serif; font-size: 8pt""></td>")
       End Select
       Send(Sys, "  </tr>")
     Else
@@ -341,7 +341,7 @@ Module QueryBuilder
     l_clsPL.PrintLine("</head>")
     l_clsPL.PrintLine("<body class=""SWBody"">")
     l_clsPL.PrintLine("<p align=""center""><font face=""MS Sans Serif"" size=""3""><b>Query Results (" & GetQueryName(Sys, v_lngQueryID) & ")</b></p>")
-    l_lngRows = 0
+    l_lngRows = -1
     If Not IsNothing(l_rsSW) Then
       l_lngRows = UBound(l_rsSW)
     End If
@@ -590,7 +590,7 @@ Module QueryBuilder
         colWhere.Item(l_intIndex).Value = NC(GetCgiValue(Sys, "FIELDVALUE"))
 
       Case "D"
-        If NC(GetCgiValue(Sys, "SWD0")) > 0 Then 'if contains a number
+        If NC(GetCgiValue(Sys, "SWD0")) <> 0 Then 'if contains a number
           colWhere.Item(l_intIndex).CurrDatePlus = True
           colWhere.Item(l_intIndex).value = NC(GetCgiValue(Sys, "SWD0"))
           colWhere.Item(l_intIndex).DateType = CC(GetCgiValue(Sys, "optDateType"))
@@ -809,7 +809,7 @@ Module QueryBuilder
       l_clsPL.PrintLine("<SCRIPT LANGUAGE=""JavaScript"">")
       l_clsPL.PrintLine("function AddRec()")
       l_clsPL.PrintLine("{")
-      l_clsPL.PrintLine("  var entry = prompt('Enter the Query Name:','" & v_strQueryName & "');")
+      l_clsPL.PrintLine("  var entry = prompt('Enter the Query Name:','" & Replace(Replace(Replace(v_strQueryName, "\", "\\"), "'", "\'"), "<", "\x3C") & "');")
       l_clsPL.PrintLine("  if (entry != null)")
       l_clsPL.PrintLine("    {")
       l_strChangeNameScript = Sys.SWServerName & Sys.WebForm & "?Activity=" & GetCgiValue(Sys, "Activity") & "&ActType=SAVEHEADER&TableNumber=" & v_lngOrigTableNumber & "&txtQueryID=""+entry+""&QueryID=" & v_lngQueryID & "&UserString=" & Sys.objSecurity.UserString & WriteAddParams(Sys, v_strWhereClause)
@@ -880,6 +880,7 @@ Module QueryBuilder
                     SQLDate(Sys.DBType, Now, Now) & ", 1, " & Sys.objSecurity.RowID & ") " & _
                 "SELECT @@IDENTITY As RowID"
               If Not Sys.objCommonDB.OpenArraySet(l_strSQL, l_rsSW) OrElse l_rsSW.IsEmptySet Then
+                l_clsPL.CloseFile()
                 Exit Function
               End If
             Else
@@ -889,6 +890,7 @@ Module QueryBuilder
               Sys.objCommonDB.ExecuteSQL(l_strSQL)
               l_strSQL = "SELECT RowID FROM QBProperties WHERE ScreenNum = " & v_lngTableNumber & " AND QueryID = '" & pNEWQUERYNAME & "'"
               If Not Sys.objCommonDB.OpenArraySet(l_strSQL, l_rsSW) OrElse l_rsSW.IsEmptySet Then
+                l_clsPL.CloseFile()
                 Exit Function
               End If
             End If
@@ -914,7 +916,7 @@ Module QueryBuilder
                 If v_lngQueryID = .DefField("RowID").Value Then
                   l_lngCurrentRowPtr = .AbsolutePosition
                 End If
-                l_clsPL.PrintLine("<option " & IIf(v_lngQueryID = .DefField("RowID").Value, "selected", "") & " value=""" & .DefField("RowID").Value & """>" & .DefField("QueryID").Value & "</option>")
+                l_clsPL.PrintLine("<option " & IIf(v_lngQueryID = .DefField("RowID").Value, "selected", "") & " value=""" & .DefField("RowID").Value & """>" & HttpUtility.HtmlEncode(CStr(.DefField("QueryID").Value)) & "</option>")
                 .MoveNext()
               End While
             End With
