@@ -264,7 +264,7 @@ Partial Module SWMain
         If intRefDBType = pACCESS Then
           v_strResult = "OLEOBJECT"
         Else
-          v_strResult = "VARBINARY"
+          v_strResult = "VARBINARY(MAX)"
         End If
       Case 12
         If intRefDBType = pACCESS Then
