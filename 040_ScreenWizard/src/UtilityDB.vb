@@ -69,7 +69,9 @@ Module UtilityDB
 				End If
 
 			Case Else
-				SQLStr = "" & v_varValue
+				If Not IsNothing(v_varValue) Then
+					SQLStr = "" & v_varValue
+				End If
 
 		End Select
 
