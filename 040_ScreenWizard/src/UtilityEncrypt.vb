@@ -49,16 +49,16 @@ Public Module UtilityEncrypt
 				key = ascii.GetBytes(Sys.Value("YEK2"))
 			End If
 
-			Dim rijndael As New System.Security.Cryptography.TripleDESCryptoServiceProvider()
+			Using rijndael As New System.Security.Cryptography.TripleDESCryptoServiceProvider()
 
 			Try
 				encryptedBytes = Convert.FromBase64String(l_strVal)
 			Catch ex As Exception
 				Return ""
 			End Try
-			Dim decryptor As System.Security.Cryptography.ICryptoTransform = rijndael.CreateDecryptor(key, iv)
+			Using decryptor As System.Security.Cryptography.ICryptoTransform = rijndael.CreateDecryptor(key, iv)
 			Dim memoryStream As New IO.MemoryStream()
-			Dim cryptoStream As New System.Security.Cryptography.CryptoStream(memoryStream, decryptor, System.Security.Cryptography.CryptoStreamMode.Write)
+			Using cryptoStream As New System.Security.Cryptography.CryptoStream(memoryStream, decryptor, System.Security.Cryptography.CryptoStreamMode.Write)
 			cryptoStream.Write(encryptedBytes, 0, encryptedBytes.Length)
 			cryptoStream.FlushFinalBlock()
 			memoryStream.Position = 0
@@ -66,6 +66,9 @@ Public Module UtilityEncrypt
 			memoryStream.Read(decryptedBytes, 0, CType(memoryStream.Length, Integer))
 			cryptoStream.Close()
 			DecryptTripleDES = (New System.Text.UTF8Encoding()).GetString(decryptedBytes)
+			End Using
+			End Using
+			End Using
 		End If
 	End Function
 End Module
