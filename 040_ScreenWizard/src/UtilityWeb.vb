@@ -10,7 +10,7 @@ Module UtilityWeb
 	Private Const pCGINAME As Integer = 0
 	Private Const pCGIVALUE As Integer = 1
 
-    Public Declare Sub Sleep Lib "KERNEL32" Alias "Sleep" (ByVal dwMilliseconds As Long)
+    Public Declare Sub Sleep Lib "KERNEL32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
     '************************************************************************************************
     '* IsValidTimeZone()
@@ -21,7 +21,7 @@ Module UtilityWeb
         If Len(Trim(Sys.Value("TimeZone"))) > 0 Then
             Dim x As Integer
             For x = 0 To TimeZoneInfo.GetSystemTimeZones.Count - 1
-                If UCase(TimeZoneInfo.GetSystemTimeZones(x).StandardName) = UCase(Sys.Value("TimeZone")) Then
+                If UCase(TimeZoneInfo.GetSystemTimeZones(x).Id) = UCase(Sys.Value("TimeZone")) Then
                     Exit For
                 End If
             Next x
@@ -330,7 +330,7 @@ Module UtilityWeb
 
                 strHTML = strHTML & "  </frameset>"
 
-            ElseIf Len(Trim(v_strDetailFile)) > 0 Then
+            ElseIf Len(Trim(v_strDetailFile)) > 0 And (Len(Trim(v_strBannerFile)) > 0 Or Len(Trim(v_strMainFile)) > 0) Then
                 strHTML = strHTML & "    <frame name=""main"" scrolling=""yes"" src=""" & Sys.SWServerName & "Temp/" & v_strDetailFile & """>"
             End If
         Else
@@ -462,7 +462,7 @@ Module UtilityWeb
         If Sys.IsWindowsForm = False Then
             strValue = Sys.WebParent.Request.Params.Item(cgiName)
         Else
-            If Not IsNothing(Sys.WebParent.Document) Then
+            If Not IsNothing(Sys.WebParent.Document) AndAlso Not IsNothing(Sys.WebParent.Document.All(cgiName)) Then
                 strValue = Sys.WebParent.Document.All(cgiName).GetAttribute("value")
             End If
         End If
