@@ -131,7 +131,7 @@ Partial Public Class clsScreenWizard
                                 If arrFieldProp(i, 1) <> "A" Then
                                     strCols = strCols & arrFieldProp(i, 0) & ", "
                                     strVals = strVals & arrFieldProp(i, 0) & ", "
-                                    If objTempValue <> 0 Or arrFieldProp(i, 20) = "Y" Then
+                                    If (Trim(objTempValue) <> vbNullString AndAlso objTempValue <> 0) Or arrFieldProp(i, 20) = "Y" Then
                                         strInsertSQL = strInsertSQL & CommonRef.SQLFieldType(Sys, objTempValue, arrFieldProp(i, 1), arrFieldProp(i, 12), arrFieldProp(i, 39), arrFieldProp(i, 48), arrFieldProp(i, 26), intDBType) & ", "
                                         If arrFieldProp(i, 4) = "A" Then
                                             strWhere = strWhere & arrFieldProp(i, 0) & " = " & CommonRef.SQLFieldType(Sys, objTempValue, arrFieldProp(i, 1), arrFieldProp(i, 12), arrFieldProp(i, 39), arrFieldProp(i, 48), arrFieldProp(i, 26), intDBType) & " AND "
@@ -212,7 +212,7 @@ Partial Public Class clsScreenWizard
                             End If
                         Case "N", "S", "A"
                             If arrFieldProp(i, 16) = "N" And arrFieldProp(i, 1) <> "A" Then
-                                If objTempValue <> 0 Or arrFieldProp(i, 20) = "Y" Then
+                                If (Trim(objTempValue) <> vbNullString AndAlso objTempValue <> 0) Or arrFieldProp(i, 20) = "Y" Then
                                     strUpdateValue = strUpdateValue & arrFieldProp(i, 0) & " = " & CommonRef.SQLFieldType(Sys, objTempValue, arrFieldProp(i, 1), arrFieldProp(i, 12), arrFieldProp(i, 39), arrFieldProp(i, 48), arrFieldProp(i, 26), intDBType) & ", "
                                 Else
                                     strUpdateValue = strUpdateValue & arrFieldProp(i, 0) & " = Null, "
