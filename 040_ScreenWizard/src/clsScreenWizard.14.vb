@@ -74,7 +74,7 @@ Partial Public Class clsScreenWizard
                 Case "N", "S", "A"
                     If arrFieldProp(i, 4) = "A" Then
                         If arrFieldProp(i, 1) <> "A" Then
-                            If Value > 0.0# Or arrFieldProp(i, 20) = "Y" Then
+                            If (Trim(Value) <> "" AndAlso Value > 0.0#) Or arrFieldProp(i, 20) = "Y" Then
                                 strSQL = strSQL & arrFieldProp(i, 0) & " = " & CommonRef.SQLFieldType(Sys, Value, arrFieldProp(i, 1), arrFieldProp(i, 12), arrFieldProp(i, 39), arrFieldProp(i, 48), arrFieldProp(i, 26), intDBType, Nothing, "N", 0) & " AND "
                                 If arrFieldProp(i, 18) = "Y" Then
                                     strFields = strFields & arrFieldProp(i, 8) & ", "
@@ -96,6 +96,9 @@ Partial Public Class clsScreenWizard
             End Select
         Next
 
+        If Right(strSQL, 7) = " WHERE " Then
+            Exit Function
+        End If
         strSQL = Left(strSQL, Len(strSQL) - 5) 'Remove last AND
         boolSuccess = Sys.objSWCommonDB.OpenSQL(strSQL, objrs, Nothing, False)
         If Not boolSuccess Then
