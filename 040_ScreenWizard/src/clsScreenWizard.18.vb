@@ -349,7 +349,7 @@ Partial Public Class clsScreenWizard
                             End If
 
                             'Fault 4558 bit to do with Audit not loading defaults
-                        ElseIf (Activity <> "NEW" Or (Activity = "REPLICATE" And arrFieldProp(intCol, 4) <> "A")) And Not IsNothing(arrData) Then
+                        ElseIf ((Activity <> "NEW" And Activity <> "REPLICATE") Or (Activity = "REPLICATE" And arrFieldProp(intCol, 4) <> "A")) And Not IsNothing(arrData) Then
 
                             objData = arrData(0, intCol)
 
