@@ -296,7 +296,7 @@ Partial Public Class clsScreenWizard
         ' Determine how many columns we have
         l_sngColumnSize = 100 \ NC(arrColumns(intRow, 41))
         ' Number of header rows, e.g. 6 tabs at 3 per row gives 2.
-        intColCount = lngUDFTabCount \ NC(arrColumns(intRow, 41))
+        intColCount = (lngUDFTabCount + NC(arrColumns(intRow, 41)) - 1) \ NC(arrColumns(intRow, 41))
         intStartFrom = 0
         intEndTo = intColCount - 1
         intStep = 1
@@ -314,7 +314,7 @@ Partial Public Class clsScreenWizard
         For i = intStartFrom To intEndTo Step intStep
             ' Caption index range for header row i, e.g. 3 per row and i = 1 gives 3 to 5.
             lngStart = CInt(i * NC(arrColumns(intRow, 41)))
-            lngStop = CInt(((i + 1) * Min(NC(arrColumns(intRow, 41)), lngUDFTabCount)) - 1)
+            lngStop = CInt(Min(((i + 1) * Min(NC(arrColumns(intRow, 41)), lngUDFTabCount)) - 1, lngUDFTabCount - 1))
             For j = lngStart To lngStop
                 intCellCounter = 1
                 intStart = 1
@@ -358,10 +358,10 @@ Partial Public Class clsScreenWizard
 
                         If (j + 1) = k Then
                             l_strUDFCaptionTmp = l_strUDFCaptionTmp & "document.getElementById('" & l_strDisplayCheck & "').style.display='';"
-                            l_strUDFCaptionTmp = l_strUDFCaptionTmp & "document.getElementById('" & l_strDisplayCheck & "CELL').className='TabUDFActive';"
+                            l_strUDFCaptionTmp = l_strUDFCaptionTmp & "if(document.getElementById('" & l_strDisplayCheck & "CELL'))document.getElementById('" & l_strDisplayCheck & "CELL').className='TabUDFActive';"
                         Else
                             l_strUDFCaptionTmp = l_strUDFCaptionTmp & "document.getElementById('" & l_strDisplayCheck & "').style.display='none';"
-                            l_strUDFCaptionTmp = l_strUDFCaptionTmp & "document.getElementById('" & l_strDisplayCheck & "CELL').className='TabUDFInActive';"
+                            l_strUDFCaptionTmp = l_strUDFCaptionTmp & "if(document.getElementById('" & l_strDisplayCheck & "CELL'))document.getElementById('" & l_strDisplayCheck & "CELL').className='TabUDFInActive';"
                         End If
                     Next
 
