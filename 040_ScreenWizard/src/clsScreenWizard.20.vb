@@ -349,7 +349,7 @@ Partial Public Class clsScreenWizard
         End If
 
         ' Widths under 1500 are written as fixed values. Anything wider is written as 100%.
-        strTD = strTD & "<TD style=""" & strCaptionStyle & ";WIDTH:" & IIf(l_lngWidth < 1500, l_lngWidth, "100%") & "px;"" ALIGN=" & strCaptionAlign & ">" & l_strCaption & "</TD>"
+        strTD = strTD & "<TD style=""" & strCaptionStyle & ";WIDTH:" & IIf(l_lngWidth < 1500, l_lngWidth & "px", "100%") & ";"" ALIGN=" & strCaptionAlign & ">" & l_strCaption & "</TD>"
 
         LW(arrColumns, intRow)
         r_lngLastLeft = l_lngLeft + l_lngWidth
