@@ -80,6 +80,8 @@ Partial Public Class clsScreenWizard
 
                 End If
 
+                strTable = Utility.CC(arrParent(0, 0))
+
                 'get any reference columns for the main parent
                 strSQL = "SELECT RefParent.TableName, RefColumn.CName FROM RefParent, RefColumn WHERE RefParent.Tab_LinkID = " & Utility.NC(arrColumn(intRow, 26)) & " AND RefColumn.Tab_LinkID = RefParent.Tab_LinkID AND RefColumn.Col_ID = " & Utility.NC(arrColumn(intRow, 28))
 
