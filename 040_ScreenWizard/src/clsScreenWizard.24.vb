@@ -49,7 +49,6 @@ Partial Public Class clsScreenWizard
             If arrDefinitions(l_intCOunter, 1) > 10 Then
                 arrDefinitions(l_intCOunter, 9) = UtilityWeb.GetCgiValue(Sys, "COMBOSEARCH" & l_intCOunter, False)
                 If Len(Trim(arrDefinitions(l_intCOunter, 9))) > 0 Then l_strNextBar = l_strNextBar & "&COMBOSEARCH" & l_intCOunter & "=" & Sys.WebParent.Server.URLEnCode(arrDefinitions(l_intCOunter, 9))
-                If Len(Trim(arrDefinitions(l_intCOunter, 9))) > 0 Then l_strNextBar = l_strNextBar & "&COMBOSEARCH" & l_intCOunter & "=" & Sys.WebParent.Server.URLEnCode(arrDefinitions(l_intCOunter, 9))
             End If
         Next
 
@@ -163,9 +162,9 @@ Partial Public Class clsScreenWizard
         End If
 
         If Len(l_strOrderBy) > 0 Then
-            l_strWinParams = l_strWinParams & " TOP " & Utility.Max(MaxRows, l_objDBLayer.MaxRowToRetrieve) & " " & l_strTemp1 & " FROM " & v_strTableName & " " & l_strWhere & " ORDER BY " & l_strOrderBy
+            l_strWinParams = l_strWinParams & If(MaxRows = -1 AndAlso l_objDBLayer.MaxRowToRetrieve <= 0, "", " TOP " & Utility.Max(MaxRows, l_objDBLayer.MaxRowToRetrieve) & " ") & l_strTemp1 & " FROM " & v_strTableName & " " & l_strWhere & " ORDER BY " & l_strOrderBy
         Else
-            l_strWinParams = l_strWinParams & " TOP " & Utility.Max(MaxRows, l_objDBLayer.MaxRowToRetrieve) & " " & l_strTemp1 & " FROM " & v_strTableName & " " & l_strWhere & " ORDER BY " & arrDefinitions(0, 0)
+            l_strWinParams = l_strWinParams & If(MaxRows = -1 AndAlso l_objDBLayer.MaxRowToRetrieve <= 0, "", " TOP " & Utility.Max(MaxRows, l_objDBLayer.MaxRowToRetrieve) & " ") & l_strTemp1 & " FROM " & v_strTableName & " " & l_strWhere & " ORDER BY " & arrDefinitions(0, 0)
         End If
         l_objDBLayer.OpenSQL(l_strWinParams, l_rsTemp, Nothing, False)
         l_objDBLayer.MaxRecords = 0
@@ -282,9 +281,9 @@ Partial Public Class clsScreenWizard
                         End If
                         l_lngCharLength = Math.Round((((arrDefinitions(l_intCOunter, 1) \ 15) / l_lngCharPercentage) * 100), 0)
                         If l_intCOunter >= 0 Then
-                            l_objPageBreak.PrintLine("<TD style=""white-space: nowrap;width:" & l_lngCharLength & "%;"" align=""" & l_strSpecialCase & """ " & "onclick=""doSelect('" & Replace(Replace(l_strTemp1, "'", "\'"), Chr(34), "") & "');" & """>" & l_strData & "</td>")
+                            l_objPageBreak.PrintLine("<TD style=""white-space: nowrap;width:" & l_lngCharLength & "%;"" align=""" & l_strSpecialCase & """ " & "onclick=""doSelect('" & HttpUtility.HtmlEncode(Replace(Replace(Replace(l_strTemp1, "\", "\\"), "'", "\'"), Chr(34), "")) & "');" & """>" & HttpUtility.HtmlEncode(l_strData) & "</td>")
                         Else
-                            l_objPageBreak.PrintLine("<TD style=""white-space: nowrap;width:" & l_lngCharLength & "%;"" align=""" & l_strSpecialCase & """ " & ">" & l_strData & "</td>")
+                            l_objPageBreak.PrintLine("<TD style=""white-space: nowrap;width:" & l_lngCharLength & "%;"" align=""" & l_strSpecialCase & """ " & ">" & HttpUtility.HtmlEncode(l_strData) & "</td>")
                         End If
                     End If
                 Next
