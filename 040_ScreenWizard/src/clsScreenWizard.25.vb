@@ -47,6 +47,7 @@ Partial Public Class clsScreenWizard
 
         Dim strTempString As String
         Dim lngCounter As Integer
+        Dim lngLastPage As Long
 
         strTempString = ""
         v_lngCurrentPage = Max(v_lngCurrentPage, 1)
@@ -71,7 +72,7 @@ Partial Public Class clsScreenWizard
             End If
         Next lngCounter
 
-        If v_lngTotalRecords Mod MaxRows > 0 Then
+        If v_lngTotalRecords Mod MaxRows > 0 And lngCounter > v_lngTotalRecords \ MaxRows Then
             ' After the loop, lngCounter is one past its last value, so with 45 records at 20 per
             ' page it is 3, the partial page.
             If (v_lngCurrentPage <> lngCounter) Then
@@ -81,10 +82,13 @@ Partial Public Class clsScreenWizard
             End If
         End If
 
+        lngLastPage = v_lngTotalRecords \ MaxRows
+        If v_lngTotalRecords Mod MaxRows > 0 Then lngLastPage += 1
+
         'Do not display the next link on the last page:
-        If v_lngCurrentPage < lngCounter Then
+        If v_lngCurrentPage < lngLastPage Then
             strTempString &= "<a href=" & WP(Sys, v_strAction & "&" & v_strPageName & "=" & CStr(v_lngCurrentPage + 1), v_blnWrapAction) & " target=""" & m_strTarget & """>Next&nbsp;></a>&nbsp;"
-            strTempString &= "<a href=" & WP(Sys, v_strAction & "&" & v_strPageName & "=" & CStr(lngCounter), v_blnWrapAction) & " target=""" & m_strTarget & """>>></a>"
+            strTempString &= "<a href=" & WP(Sys, v_strAction & "&" & v_strPageName & "=" & CStr(lngLastPage), v_blnWrapAction) & " target=""" & m_strTarget & """>>></a>"
         Else
             strTempString &= "Next&nbsp;>&nbsp;"
             strTempString &= ">>"

@@ -202,4 +202,16 @@ Public Class WebTests
         Assert.Contains("1 Rows Retrieved", result)
         Assert.DoesNotContain("Ada", result)
     End Sub
+
+    <Fact>
+    Public Sub GridPagingReachesPagesPastTheTenth()
+        Dim page = New Page()
+        Dim sys = WebTests.Sys(page)
+        DefineScreen(sys.objCommonDB)
+        Exec(sys.objCommonDB, "INSERT INTO SWPeople (RowID, PName) VALUES " & String.Join(", ", Enumerable.Range(3, 10).Select(Function(i) "(" & i & ", 'P" & i & "')")))
+        page.Params("TableNumber") = "900" : page.Params("txtMaxRows") = "1" : page.Params("SWPage") = "11"
+        Dim action As String = "", activity As String = "", rowId As String = "", detail As String = ""
+        Call New clsScreenWizard().WriteHTML(sys, 2, action, activity, rowId, False, False, False, detail, "", 900)
+        Assert.Contains("SWPage=12", page.Out.ToString())
+    End Sub
 End Class
