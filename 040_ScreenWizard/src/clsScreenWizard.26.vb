@@ -132,7 +132,7 @@ Partial Public Class clsScreenWizard
 				 & "document.getElementById('" & strID & "').value=MaskCCNo(document.getElementById('" & strID & "').value);"""
 				' Index 1 is not '*' only when the box holds typed, unmasked text, so only then is
 				' it copied into the hidden SW field before submit.
-				r_strJustBeforeSubmit &= "if(document.getElementById('" & strID & "').value.substr(1,1)!='*'){document.getElementById('SW" & arrFieldProp(intRow, 10) & "').value=document.getElementById('" & strID & "').value;}"
+				r_strJustBeforeSubmit &= "if(document.getElementById('" & strID & "')&&document.getElementById('" & strID & "').value.substr(1,1)!='*'){document.getElementById('SW" & arrFieldProp(intRow, 10) & "').value=document.getElementById('" & strID & "').value;}"
 			End If
 
 			If Utility.CC(arrColumns(intRow, pPASSWORD)) = "Y" Then
@@ -142,7 +142,7 @@ Partial Public Class clsScreenWizard
 				strCCFocus = "onfocus=""document.getElementById('" & strID & "').value=document.getElementById('SW" & arrFieldProp(intRow, 10) & "').value"" "
 				strCCFocus = strCCFocus & "onblur=""document.getElementById('SW" & arrFieldProp(intRow, 10) & "').value=document.getElementById('" & strID & "').value;" _
 				 & "document.getElementById('" & strID & "').value=MaskPassword(document.getElementById('" & strID & "').value);"""
-				r_strJustBeforeSubmit &= "if(document.getElementById('" & strID & "').value.substr(1,1)!='*'){document.getElementById('SW" & arrFieldProp(intRow, 10) & "').value=document.getElementById('" & strID & "').value;}"
+				r_strJustBeforeSubmit &= "if(document.getElementById('" & strID & "')&&document.getElementById('" & strID & "').value.substr(1,1)!='*'){document.getElementById('SW" & arrFieldProp(intRow, 10) & "').value=document.getElementById('" & strID & "').value;}"
 			End If
 
 			If UCase(Trim(Utility.CC(arrColumns(intRow, 48)))) <> "Y" Then
