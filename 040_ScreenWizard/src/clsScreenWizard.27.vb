@@ -131,7 +131,7 @@ Partial Public Class clsScreenWizard
                 strOutput &= "<TD style=""white-space: " & strNOWRAP & ";WIDTH:100%;text-align: left;vertical-align: top;"" >" & strFieldControl & "</TD>"
             End If
 
-            r_lngLastLeft = lngTotalLeftPos + (arrColumns(intRow, 3) \ 15)
+            r_lngLastLeft = lngTotalLeftPos + lngPixelWidth
 
             'just need to build a hidden for the field
         Else
