@@ -212,7 +212,7 @@ Partial Public Class clsScreenWizard
                         "RefColumn.Col_ID = RefAddLinks.Link_Col_ID " & _
                         "ORDER BY RefAddLinks.Column_Ref"
 
-                        If Sys.objRefCommonDB.OpenSQL(strSQL, l) Then
+                        If Not blnFound AndAlso Sys.objRefCommonDB.OpenSQL(strSQL, l) Then
                             If Not IsNothing(l) Then
                                 For Ni = 0 To UBound(l, 1)
                                     For iField = 0 To UBound(arrFieldProp, 1)
@@ -320,7 +320,7 @@ Partial Public Class clsScreenWizard
                         Next
 
                         If arrSearch(mintSortCount, 15) = "Y" Then
-                            mstrOrder = "<a id=""SORT" & iCols & """ href=""" & WrapAction(Sys, Sys.SWServerName & Sys.WebForm & "?TableNumber=" & TableNumber & "&Activity=SORT&SortRow=" & iSort & "&UserString=" & Sys.objSecurity.UserString & WriteAddParams(Sys, HideAdd, HideDelete, FormOnly, "", False, WhereClause, NewDefaults) & mstrSortString, False, "&Tab='+m_intTab+'&UDFTab='+m_intUDFTab+'") & """ Target=""_top"">"
+                            mstrOrder = "<a id=""SORT" & iCols & """ href=""" & WrapAction(Sys, Sys.SWServerName & Sys.WebForm & "?TableNumber=" & TableNumber & "&Activity=SORT&SortRow=" & iCols & "&UserString=" & Sys.objSecurity.UserString & WriteAddParams(Sys, HideAdd, HideDelete, FormOnly, "", False, WhereClause, NewDefaults) & mstrSortString, False, "&Tab='+m_intTab+'&UDFTab='+m_intUDFTab+'") & """ Target=""_top"">"
 
                             ' A sorted column gets two cells: the label at width minus 16 plus a
                             ' 16 px icon. Unsorted and unsortable columns use one colspan=2 cell,

@@ -214,4 +214,22 @@ Public Class WebTests
         Call New clsScreenWizard().WriteHTML(sys, 2, action, activity, rowId, False, False, False, detail, "", 900)
         Assert.Contains("SWPage=12", page.Out.ToString())
     End Sub
+
+    <Fact>
+    Public Sub SortLinkAfterAHiddenGridColumnSortsItsOwnColumn()
+        Dim page = New Page()
+        Dim sys = WebTests.Sys(page)
+        DefineScreen(sys.objCommonDB)
+        Exec(sys.objCommonDB, "UPDATE RefGrid SET Sort = 'A' WHERE Tab_LinkID = 900 AND Col_ID = 2",
+            "INSERT INTO RefGrid (Tab_LinkID, Col_ID, Grid_Ref, SLabel, CSize, Display, Link_Tab_LinkID) VALUES (900, 4, 0, 'Notes', 3000, 'N', 0)")
+        page.Params("TableNumber") = "900"
+        Dim action As String = "", activity As String = "", rowId As String = "", detail As String = ""
+        Call New clsScreenWizard().WriteHTML(sys, 2, action, activity, rowId, False, False, False, detail, "", 900)
+        Dim sortRow = System.Text.RegularExpressions.Regex.Match(page.Out.ToString(), "id=""SORT1"" href=""[^""]*SortRow=(\d+)").Groups(1).Value
+        page.Clear() : page.Params("SortRow") = sortRow
+        activity = "SORT"
+        Call New clsScreenWizard().WriteHTML(WebTests.Sys(page), 2, action, activity, rowId, False, False, False, detail, "", 900)
+        Dim html = page.Out.ToString()
+        Assert.InRange(html.IndexOf("Bob"), 0, html.IndexOf("Ada") - 1)
+    End Sub
 End Class
