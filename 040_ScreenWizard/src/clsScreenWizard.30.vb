@@ -198,7 +198,7 @@ Partial Public Class clsScreenWizard
 
         If InStr(UCase(v_strAction), "&TITLE") = 0 And (Len(Trim(Sys.Title)) <> 0) Then
             If Not v_blnNoTitle Then
-                ' Only the title is URL-encoded. Flags, QBFROM and the where clause are added as
+                ' The title and QBFROM are URL-encoded. Flags and the where clause are added as
                 ' they are.
                 strCaller = strCaller & "&TITLE=" & Sys.WebParent.Server.URLEnCode(Sys.Title)
             End If
@@ -206,7 +206,7 @@ Partial Public Class clsScreenWizard
 
         If Len(Trim(Sys.Flags)) > 0 Then strCaller = strCaller & "&FLAGS=" & Sys.Flags
         'Bug 7226: Have to use &QBFROM or it will be excluded for screens with a custom handler
-        If Len(Trim(GetCgiValue(Sys, "QBFROM"))) > 0 Then strCaller = strCaller & "&QBFROM=" & Trim(GetCgiValue(Sys, "QBFROM"))
+        If Len(Trim(GetCgiValue(Sys, "QBFROM"))) > 0 Then strCaller = strCaller & "&QBFROM=" & Sys.WebParent.Server.URLEnCode(Trim(GetCgiValue(Sys, "QBFROM")))
         If Len(Trim(v_strWhereClause)) > 0 Then strCaller = strCaller & "&WHERECLAUSE=" & v_strWhereClause
         ' AdditionalParams and v_strNewDefaults are appended as they are, so each must start with
         ' "&".
@@ -240,7 +240,7 @@ Partial Public Class clsScreenWizard
         m_blnHTMLOnly = True
         m_strHTML = ""
 
-        WriteHTML(Sys, v_intDBType, g_strAction, Activity, r_strSysRowID, True, v_blnViewOnly, True, r_strDetailFile, "", v_lngTableNumber, False, Nothing)
+        WriteHTML(Sys, v_intDBType, g_strAction, Activity, r_strSysRowID, v_blnFormOnly, v_blnViewOnly, v_blnNoFrame, r_strDetailFile, "", v_lngTableNumber, False, Nothing)
 
         Return m_strHTML
 
