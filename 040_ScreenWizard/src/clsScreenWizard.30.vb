@@ -200,7 +200,7 @@ Partial Public Class clsScreenWizard
             If Not v_blnNoTitle Then
                 ' The title and QBFROM are URL-encoded. Flags and the where clause are added as
                 ' they are.
-                strCaller = strCaller & "&TITLE=" & Sys.WebParent.Server.URLEnCode(Sys.Title)
+                strCaller = strCaller & "&TITLE=" & Sys.WebParent.Server.URLEnCode(System.Web.HttpUtility.HtmlDecode(Sys.Title))
             End If
         End If
 

@@ -214,7 +214,7 @@ Partial Public Class clsScreenWizard
 
         l_blnUseDetailStatus = Utility.CC(l_rsSet.DefField("UseDetailStatus").Value) = "Y"
 
-        Sys.Title = UtilityWeb.GetCgiValue(Sys, "TITLE", False)
+        Sys.Title = System.Web.HttpUtility.HtmlEncode(UtilityWeb.GetCgiValue(Sys, "TITLE", False))
         If Len(Trim(Sys.Title)) = 0 Then
             Sys.Title = l_rsSet.DefField("User_Reference").Value
         End If
@@ -471,7 +471,7 @@ Partial Public Class clsScreenWizard
                 l_strBodyStart &= "onload=""" & IIf(Not l_blnFormOnly, "resizeGrid();", "") & _
                 IIf(l_blnDeleted And Not m_blnNoBanner And Not m_blnIsPostBack, "SWGoto();", "") & "LoadToolBar();" & _
                 IIf((Activity = "NEW" Or Activity = "REPLICATE" Or Activity = "EDIT") And Not l_blnGridOnly, "DisableButtons();", "") & _
-                IIf(Len(Trim(Sys.PopupMessage)) > 0, "alert('" & Replace(Sys.PopupMessage, "'", "") & "');", "") & _
+                IIf(Len(Trim(Sys.PopupMessage)) > 0, "alert('" & System.Web.HttpUtility.HtmlAttributeEncode(Replace(Sys.PopupMessage, "'", "")) & "');", "") & _
                 IIf(Not l_blnGridOnly, "ShowIt();", "") & """"
             End If
 
@@ -894,6 +894,16 @@ Partial Public Class clsScreenWizard
                 l_PL.CloseFile()
             End If
 
+        ElseIf Not m_blnHTMLOnly Then
+            l_PL.PrintLine("</td></tr></table>")
+            l_PL.PrintLine("</td></tr></table>")
+            l_PL.PrintLine("</td></tr></table>")
+            If Len(Trim(l_strTopMenuText)) > 0 Or Len(Trim(l_strMenuHTML)) > 0 Then
+                l_PL.PrintLine("</td></tr></table>")
+            End If
+            l_PL.PrintLine("</BODY>")
+            l_PL.PrintLine("</HTML>")
+            l_PL.CloseFile()
         End If
 
         If v_blnReturnAsHTML Then
