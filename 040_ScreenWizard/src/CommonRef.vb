@@ -305,7 +305,7 @@ Module CommonRef
         'Date Picking
         v_strTemp = v_strTemp & "</td><td>"
         If Not v_blnUseTextBox Then
-            v_strTemp = v_strTemp & "<A HREF=""#"" onClick=""SWGetDate(" & v_strFormName & ".SW" & v_intRow & "Y," & v_strFormName & ".SW" & v_intRow & "M," & v_strFormName & ".SW" & v_intRow & "D,'ADate" & v_intRow & "','');" & IIf(Not v_blnNoDisable, "DisableButtons();", "") & """ NAME=""ADate" & v_intRow & """ ID=""ADate" & v_intRow & """>" & "<IMG title=""View Calendar"" border=0 src=""" & v_strServerName & "Images/Calendar.gif""></A>" & vbCr
+            v_strTemp = v_strTemp & "<A HREF=""#"" onClick=""SWGetDate(" & v_strFormName & ".SW" & v_intRow & "Y," & v_strFormName & ".SW" & v_intRow & "M," & IIf(v_blnNoDay, "{value:1}", v_strFormName & ".SW" & v_intRow & "D") & ",'ADate" & v_intRow & "','');" & IIf(Not v_blnNoDisable, "DisableButtons();", "") & """ NAME=""ADate" & v_intRow & """ ID=""ADate" & v_intRow & """>" & "<IMG title=""View Calendar"" border=0 src=""" & v_strServerName & "Images/Calendar.gif""></A>" & vbCr
         Else
             v_strTemp = v_strTemp & "<A HREF=""#"" onClick=""SWGetDate2(" & v_strFormName & ".SW" & v_intRow & ",'ADate" & v_intRow & "','');" & IIf(Not v_blnNoDisable, "DisableButtons();", "") & """ NAME=""ADate" & v_intRow & """ ID=""ADate" & v_intRow & """>" & "<IMG title=""View Calendar"" border=0 src=""" & v_strServerName & "Images/Calendar.gif""></A>" & vbCr
         End If

@@ -455,7 +455,7 @@ Public Module Utility
 		End If
 
 		' popup calendar
-		l_strTemp = l_strTemp & "<A HREF=""#"" onClick=""SWGetDate(" & v_strFormName & ".SW" & v_intRow & "Y," & v_strFormName & ".SW" & v_intRow & "M," & v_strFormName & ".SW" & v_intRow & "D,'ADate" & v_intRow & "','')"" NAME=""ADate" & v_intRow & """ ID=""ADate" & v_intRow & """><IMG title=""View Calendar"" border=0 src=""" & v_strServerName & "Images/Calendar.gif""></A>" & vbCr
+		l_strTemp = l_strTemp & "<A HREF=""#"" onClick=""SWGetDate(" & v_strFormName & ".SW" & v_intRow & "Y," & v_strFormName & ".SW" & v_intRow & "M," & IIf(v_blnNoDay, "{value:1}", v_strFormName & ".SW" & v_intRow & "D") & ",'ADate" & v_intRow & "','')"" NAME=""ADate" & v_intRow & """ ID=""ADate" & v_intRow & """><IMG title=""View Calendar"" border=0 src=""" & v_strServerName & "Images/Calendar.gif""></A>" & vbCr
 		' end of popup calendar
 
 		l_varReturn = l_strTemp

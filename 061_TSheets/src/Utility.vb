@@ -215,7 +215,7 @@ Public Module Utility
         v_strControl = v_strControl & "<A HREF=""#"" onClick=""SWGetDate(" & _
             v_strFormName & ".SW" & v_intRow & "Y," & _
             v_strFormName & ".SW" & v_intRow & "M," & _
-            v_strFormName & ".SW" & v_intRow & "D,'ADate" & v_intRow & "')"" NAME=""ADate" & v_intRow & """ ID=""ADate" & v_intRow & """>" & _
+            IIf(v_blnNoDay, "{value:1}", v_strFormName & ".SW" & v_intRow & "D") & ",'ADate" & v_intRow & "')"" NAME=""ADate" & v_intRow & """ ID=""ADate" & v_intRow & """>" & _
             "<IMG title=""View Calendar"" border=0 src=""" & v_strServerName & "Images/Calendar.gif""></A>" & vbCr
         Return v_strControl
     End Function

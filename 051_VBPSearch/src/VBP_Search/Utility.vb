@@ -357,7 +357,7 @@ Public Module Utility
 			End If
 		End If
 
-		strTemp = strTemp & "<A HREF=""#"" onClick=""SWGetDate(" & v_strFormName & ".SW" & v_intRow & "Y," & v_strFormName & ".SW" & v_intRow & "M," & v_strFormName & ".SW" & v_intRow & "D,'ADate" & v_intRow & "','')"" NAME=""ADate" & v_intRow & """ ID=""ADate" & v_intRow & """><IMG title=""View Calendar"" border=0 src=""" & v_strServerName & "Images/Calendar.gif""></A>" & vbCr
+		strTemp = strTemp & "<A HREF=""#"" onClick=""SWGetDate(" & v_strFormName & ".SW" & v_intRow & "Y," & v_strFormName & ".SW" & v_intRow & "M," & IIf(v_blnNoDay, "{value:1}", v_strFormName & ".SW" & v_intRow & "D") & ",'ADate" & v_intRow & "','')"" NAME=""ADate" & v_intRow & """ ID=""ADate" & v_intRow & """><IMG title=""View Calendar"" border=0 src=""" & v_strServerName & "Images/Calendar.gif""></A>" & vbCr
 
 		BuildDateControl = strTemp
 	End Function
