@@ -106,7 +106,9 @@ Partial Public Class RENVAREL_Quotes
                         SetAdvancedSearchParams()
                     ElseIf strQueryID.Trim().Length > 0 Then
                         'make sure the named search is selected
-                        Dim oQBItem As ListItem = ddlNamedSearch.Items.FindByValue(CInt(strQueryID))
+                        Dim intQueryID As Integer
+                        Dim oQBItem As ListItem = Nothing
+                        If Integer.TryParse(strQueryID, intQueryID) Then oQBItem = ddlNamedSearch.Items.FindByValue(CStr(intQueryID))
                         If Not oQBItem Is Nothing Then
                             oQBItem.Selected = True
                             'Save the named search params in the same session.
