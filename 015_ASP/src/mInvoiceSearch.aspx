@@ -92,7 +92,7 @@
 	                    window.location.replace("../Login.aspx?msg=" + errorVars["Message"]);
 	                }
 	                else {
-	                    showErrorMessage(errorVars["Message"]);
+	                    showErrorMessage(errorVars["Message"] || String(errorThrown || jqXHR.status));
 	                }
 	            }
 	        });

@@ -184,7 +184,7 @@ Namespace ASP
                 "                        window.location.replace(""../Login.aspx?msg="" + errorVars[""Message""]);", _
                 "                    }", _
                 "                    else {", _
-                "                        showErrorMessage(errorVars[""Message""]);", _
+                "                        showErrorMessage(errorVars[""Message""] || String(errorThrown || jqXHR.status));", _
                 "                    }", _
                 "                }", _
                 "            });", _

@@ -243,7 +243,7 @@ Namespace ASP
                 "                        window.location.replace(""../Login.aspx?msg="" + errorVars[""Message""]);",
                 "                    }",
                 "                    else {",
-                "                        showErrorMessage(errorVars[""Message""]);",
+                "                        showErrorMessage(errorVars[""Message""] || String(errorThrown || jqXHR.status));",
                 "                    }",
                 "                }",
                 "            });",

@@ -128,7 +128,7 @@ Namespace ASP
                 vbTab & "                    window.location.replace(""../Login.aspx?msg="" + errorVars[""Message""]);" & vbCrLf &
                 vbTab & "                }" & vbCrLf &
                 vbTab & "                else {" & vbCrLf &
-                vbTab & "                    showErrorMessage(errorVars[""Message""]);" & vbCrLf &
+                vbTab & "                    showErrorMessage(errorVars[""Message""] || String(errorThrown || jqXHR.status));" & vbCrLf &
                 vbTab & "                }" & vbCrLf &
                 vbTab & "            }" & vbCrLf &
                 vbTab & "        });" & vbCrLf &

@@ -178,7 +178,7 @@ Namespace ASP
                 vbTab & "                    window.location.replace(""../Login.aspx?msg="" + errorVars[""Message""]);",
                 vbTab & "                }",
                 vbTab & "                else {",
-                vbTab & "                    showErrorMessage(errorVars[""Message""]);",
+                vbTab & "                    showErrorMessage(errorVars[""Message""] || String(errorThrown || jqXHR.status));",
                 vbTab & "                }",
                 vbTab & "            }",
                 vbTab & "        });",

@@ -78,7 +78,7 @@ Namespace ASP
                 vbTab & "        var inputMapVar = $('input[name*=""_r""]');" & vbCrLf &
                 vbTab & "        //Reset validation highlighted elements" & vbCrLf &
                 vbTab & "        inputMapVar.each(function (index) {" & vbCrLf &
-                vbTab & "            $(this).prev().removeClass(""missing"");" & vbCrLf &
+                vbTab & "            $('label[for=""' + this.id + '""]').removeClass(""missing"");" & vbCrLf &
                 vbTab & "        });" & vbCrLf &
                 vbTab & "        //Perform Validataion" & vbCrLf &
                 vbTab & "        inputMapVar.each(function (index) {" & vbCrLf &
@@ -169,7 +169,7 @@ Namespace ASP
                 vbTab & "                    window.location.replace(""../Login.aspx?msg="" + errorVars[""Message""]);" & vbCrLf &
                 vbTab & "                }" & vbCrLf &
                 vbTab & "                else {" & vbCrLf &
-                vbTab & "                    showErrorMessage(errorVars[""Message""]);" & vbCrLf &
+                vbTab & "                    showErrorMessage(errorVars[""Message""] || String(errorThrown || jqXHR.status));" & vbCrLf &
                 vbTab & "                }" & vbCrLf &
                 vbTab & "            }" & vbCrLf &
                 vbTab & "        });" & vbCrLf &

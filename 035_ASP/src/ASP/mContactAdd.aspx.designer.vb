@@ -159,7 +159,7 @@ Public Class mobile_mcontactadd_aspx
             vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "window.location.replace(""../Login.aspx?msg="" + errorVars[""Message""]);" & vbCrLf & _
             vbTab & vbTab & vbTab & vbTab & vbTab & "}" & vbCrLf & _
             vbTab & vbTab & vbTab & vbTab & vbTab & "else {" & vbCrLf & _
-            vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "showErrorMessage(errorVars[""Message""]);" & vbCrLf & _
+            vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "showErrorMessage(errorVars[""Message""] || String(errorThrown || jqXHR.status));" & vbCrLf & _
             vbTab & vbTab & vbTab & vbTab & vbTab & "}" & vbCrLf & _
             vbTab & vbTab & vbTab & vbTab & "}" & vbCrLf & _
             vbTab & vbTab & vbTab & "});" & vbCrLf & _

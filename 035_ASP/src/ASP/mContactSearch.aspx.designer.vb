@@ -183,7 +183,7 @@ Namespace ASP
                 "                        window.location.replace(""../Login.aspx?msg="" + errorVars[""Message""]);" & vbCrLf &
                 "                    }" & vbCrLf &
                 "                    else {" & vbCrLf &
-                "                        showErrorMessage(errorVars[""Message""]);" & vbCrLf &
+                "                        showErrorMessage(errorVars[""Message""] || String(errorThrown || jqXHR.status));" & vbCrLf &
                 "                    }" & vbCrLf &
                 "                }" & vbCrLf &
                 "            });" & vbCrLf &

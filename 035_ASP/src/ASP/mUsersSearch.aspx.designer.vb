@@ -203,7 +203,7 @@ Public Class mobile_muserssearch_aspx
         html.Append("                        window.location.replace(""../Login.aspx?msg="" + errorVars[""Message""]);" & vbCrLf)
         html.Append("                    }" & vbCrLf)
         html.Append("                    else {" & vbCrLf)
-        html.Append("                        showErrorMessage(errorVars[""Message""]);" & vbCrLf)
+        html.Append("                        showErrorMessage(errorVars[""Message""] || String(errorThrown || jqXHR.status));" & vbCrLf)
         html.Append("                    }" & vbCrLf)
         html.Append("                }" & vbCrLf)
         html.Append("            });" & vbCrLf)
