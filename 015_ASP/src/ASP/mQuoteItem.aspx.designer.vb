@@ -280,7 +280,7 @@ Namespace ASP
                 "                    $('#txtDescription_r').val($(xml).find(""Description"").text());",
                 "                    $('#txtQuantity').val($(xml).find(""QTYOrdered"").text());",
                 "                    $('#txtDiscount').val($(xml).find(""DiscountRate"").text());",
-                "                    if ($('#txtProductPrice').val() == 0) {",
+                "                    if ($('#txtProductPrice').val().replace(""$"", """") == 0) {",
                 "                        $('#txtDiscount').prop('readonly', true);",
                 "                    }",
                 "                    if ($(xml).find(""UnitPrice"").text().length > 0) {",
