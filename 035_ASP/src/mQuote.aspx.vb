@@ -228,6 +228,9 @@ Partial Class Mobile_mQuote
                 End If
             End If
         End If
+        If intContact <= 0 Then
+            Throw New DataException("Invalid ContactID")
+        End If
 
         Try
             Dim objActivity As ScreenWizard.clsSW
@@ -747,6 +750,8 @@ Partial Class Mobile_mQuote
             If blnIsReadOnlyAccess Then
                 Throw New Exception("Read Only access is assigned")
             End If
+        Else
+            Throw New System.UnauthorizedAccessException("Access is not assigned")
         End If
 
         Dim deleteSuccessful As Boolean
