@@ -32,10 +32,12 @@ Partial Module Lib_SW_Results
         ' determine what type of contact this is, active contact or associate
         Select Case V_strKeyword
             Case "FROM_CONTACT"
-                lp_strAddressLine1 = Replace(R_objSW.AddressLine1.Value, " ", "+")
-                lp_strCity = R_objSW.City.Value
-                lp_strState = R_objSW.State.Value
-                lp_strZipCode = R_objSW.zipCode.Value
+                lp_strAddressLine1 = System.Web.HttpUtility.UrlEncode(CStr(R_objSW.AddressLine1.Value))
+                lp_strCity = System.Web.HttpUtility.UrlEncode(CStr(R_objSW.City.Value))
+                lp_strState = System.Web.HttpUtility.UrlEncode(CStr(R_objSW.State.Value))
+                lp_strZipCode = System.Web.HttpUtility.UrlEncode(CStr(R_objSW.zipCode.Value))
+                l_strError = "http://www.mapquest.com/maps/map.adp?country=US&countryid=250&address=" & lp_strAddressLine1 & "&city=" & lp_strCity & "&state=" & lp_strState & "&zipcode=" & lp_strZipCode & "&submit=Get+Map"
+                GoTo MapAddress_cleanup
             Case "FROM_ACTIVITY_CONTACT"
                 l_strSQL = "SELECT AddressLine1, AddressLine2, City, State, ZipCode, Country FROM Results_Contacts WHERE ContactID = " & R_objSW.ContactID.Value
             Case "FROM_ACTIVITY_ASSOCIATE"
@@ -86,9 +88,11 @@ MapAddress_cleanup:
 
                 ' see if there is an event associated to this activity type
                 If l_rstEvent.DefField("EventID").Value(0) = 0 Then
+                    l_rstEvent.CloseArraySet()
                     Exit Sub
                 End If
             Else
+                l_rstEvent.CloseArraySet()
                 Exit Sub
             End If
         Else
@@ -137,7 +141,7 @@ MapAddress_cleanup:
                     Sys.m_strErrors = "Auto Event " & l_rstEvents.DefField("EventName").Value(0) & " has been created!"
                 End If
             End If
-            
+            l_rstEvents.CloseArraySet()
         End If
         
     End Sub
