@@ -171,10 +171,10 @@ Partial Public Class ctlReference
 				.MoveFirst()
 				Do While Not .EOF
 					strSQL = "SELECT Count(*) As CountOfRecs FROM RefUDFCombo WHERE Tab_LinkID = " & rsRef.DefField("Tab_LinkID").Value(-1) & " AND " & "Col_ID = " & rsRef.DefField("Col_ID").Value(-1)
-					' A failed count query ends the scan of the remaining linked columns but still
-					' returns True.
+					' A failed count query ends the scan of the remaining linked columns and returns
+					' False, so the caller rolls back.
 					If Not objRefCommonDB.OpenArraySet(strSQL, rsCount) Then
-						Return blnOK
+						Return False
 					End If
 					If rsCount.DefField("CountOfRecs").Value(-1) = 0 Then
 						strAddClause = ""

@@ -175,6 +175,7 @@ Partial Public Class clsScreenWizard
                     "RefCombo.Combo_Col_ID = " & v_intFieldCol_ID & " AND " & _
                     "RefCombo.Col2Bind = 'Y'"
             If Not (Sys.objRefCommonDB.OpenArraySet(strSQL, objRefArrayset)) Then
+                ReplaceMergeDoIt = False
                 Exit Function
             End If
         Catch ex As Exception
@@ -192,6 +193,7 @@ Partial Public Class clsScreenWizard
                         "WHERE Tab_LinkID = " & objRefArrayset.DefField("Tab_LinkID").Value & " AND " & _
                         "Col_ID = " & objRefArrayset.DefField("Col_ID").Value
                 If Not (Sys.objRefCommonDB.OpenArraySet(strSQL, objChildrenArrayset)) Then
+                    ReplaceMergeDoIt = False
                     Exit Function
                 End If
                 If objChildrenArrayset.DefField("CountOfRecs").Value = 0 Then
@@ -224,8 +226,11 @@ Partial Public Class clsScreenWizard
                             'Undo any previous updates
                             strSQL = "DELETE FROM " & objSetLoop.DefField("TableName").Value & " WHERE " & objSetLoop.DefField("CNAME").Value & " = '" & Utility.ApConv(CommonRef.CheckEncrypt(Sys, objRefArrayset.DefField("Encrypt").Value, objRefArrayset.DefField("SuperEncrypt").Value, objRefArrayset.DefField("CCNo").Value, v_varOldValue, False)) & "'"
                             Sys.objSWCommonDB.ExecuteSQL(strSQL)
+                            ReplaceMergeDoIt = False
                         End If
                     Catch ex As Exception
+                        Sys.m_strErrors = "Error : " & ex.Message
+                        ReplaceMergeDoIt = False
                     End Try
 
                 End If
