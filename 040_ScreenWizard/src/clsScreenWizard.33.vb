@@ -68,7 +68,7 @@ Partial Public Class clsScreenWizard
             If Not Sys.ViewOnly AndAlso Not Sys.ViewOnlyRecord Then
                 l_strToolbarCode = l_strToolbarCode & "objToolbar.add(objToolbars.createSeparator(""" & Sys.SWServerName & "toolbar/design/image/style"" + design + ""/separator.gif""));"
 
-                l_strLink = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & TableNumber & "&Tab='+m_intTab+'&UDFTab='+m_intUDFTab+'&SysRowID=" & Sys.WebParent.Server.URLEnCode(l_varSysRowID)
+                l_strLink = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & TableNumber & "&Tab=""+m_intTab+""&UDFTab=""+m_intUDFTab+""&SysRowID=" & Sys.WebParent.Server.URLEnCode(l_varSysRowID)
                 l_strTempString = l_strLink & l_strSearchParam & "&UserString=" & Sys.objSecurity.UserString & WriteAddParams(Sys, HideAdd, HideDelete, FormOnly, "", False, WhereClause, NewDefaults)
 
                 If Activity <> "NEW" And Activity <> "REPLICATE" And Not m_blnIsPostBack Then
