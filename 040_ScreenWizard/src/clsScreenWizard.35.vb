@@ -25,6 +25,7 @@ Partial Public Class clsScreenWizard
         Dim l_varTemp As Object
         Dim l_intTotalColumns As Integer
         Dim l_intCurrentRow As Integer
+        Dim l_lngMinRowToRetrieve As Long
         Dim l_strLink As String
         Dim l_strFrom As String
         Dim l_strSQLSelect As String
@@ -196,6 +197,7 @@ Partial Public Class clsScreenWizard
             If l_varResult = False Then
                 Sys.objSWCommonDB.MaxRecords = 0
             Else
+                l_lngMinRowToRetrieve = Sys.objSWCommonDB.MinRowToRetrieve
                 Sys.objSWCommonDB.MaxRecords = 0
                 Sys.objSWCommonDB.MinRowToRetrieve = 0
                 Sys.objSWCommonDB.MaxRowToRetrieve = 0
@@ -391,7 +393,7 @@ Partial Public Class clsScreenWizard
                         r_arrGridData(l_intNumberOfCodeTabs + 1) = l_strFrom & "</tr>"
                     End If
 
-                    r_strStatusBar = l_intCurrentRow + Max(Sys.objSWCommonDB.MinRowToRetrieve, 1) & " of " & r_strStatusBar
+                    r_strStatusBar = l_intCurrentRow + Max(l_lngMinRowToRetrieve, 1) & " of " & r_strStatusBar
                 Else
                     l_blnOK = False
                     r_blnNoRecords = True
