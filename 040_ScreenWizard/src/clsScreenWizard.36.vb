@@ -178,7 +178,7 @@ Partial Public Class clsScreenWizard
             ' showModalDialog blocks until the dialog closes and returns its value, so no callback
             ' is needed here. Activity becomes SHOWCOMBOADD for NEW or REPLICATE and SHOWCOMBO
             ' otherwise. SysRowID is URL-encoded.
-            PrintLine(l_objDetailPL, "  retVal = showModalDialog(""" & Sys.SWServerName & Sys.WebForm & "?TableNumber=" & TableNumber & """ + Params + ""&Tab='+m_intTab+'&UDFTab='+m_intUDFTab+'&SysRowID=" & Sys.WebParent.Server.URLEnCode(l_varSysRowID) & "&Activity=SHOWCOMBO" & IIf(v_strActivity = "NEW" Or v_strActivity = "REPLICATE", "ADD", "") & "&UserString=" & Sys.objSecurity.UserString & """, sFeatures)")
+            PrintLine(l_objDetailPL, "  retVal = showModalDialog(""" & Sys.SWServerName & Sys.WebForm & "?TableNumber=" & TableNumber & """ + Params + ""&Tab="" + m_intTab + ""&UDFTab="" + m_intUDFTab + ""&SysRowID=" & Sys.WebParent.Server.URLEnCode(l_varSysRowID) & "&Activity=SHOWCOMBO" & IIf(v_strActivity = "NEW" Or v_strActivity = "REPLICATE", "ADD", "") & "&UserString=" & Sys.objSecurity.UserString & """, sFeatures)")
 
             ' A null result means the dialog closed without a choice, and the field is left as it
             ' was.
@@ -215,7 +215,7 @@ Partial Public Class clsScreenWizard
             ' reassigned anyway.
             PrintLine(l_objDetailPL, "targfield=targ;")
             PrintLine(l_objDetailPL, "AutoPostCol_ID=xAutoPostCol_ID;")
-            PrintLine(l_objDetailPL, "  openDGDialog(""" & Sys.SWServerName & Sys.WebForm & "?TableNumber=" & TableNumber & """ + Params + ""&Tab='+m_intTab+'&UDFTab='+m_intUDFTab+'&SysRowID=" & Sys.WebParent.Server.URLEnCode(l_varSysRowID) & "&Activity=SHOWCOMBO" & IIf(v_strActivity = "NEW" Or v_strActivity = "REPLICATE", "ADD", "") & "&UserString=" & Sys.objSecurity.UserString & """, 500, 500, setPrefs);")
+            PrintLine(l_objDetailPL, "  openDGDialog(""" & Sys.SWServerName & Sys.WebForm & "?TableNumber=" & TableNumber & """ + Params + ""&Tab="" + m_intTab + ""&UDFTab="" + m_intUDFTab + ""&SysRowID=" & Sys.WebParent.Server.URLEnCode(l_varSysRowID) & "&Activity=SHOWCOMBO" & IIf(v_strActivity = "NEW" Or v_strActivity = "REPLICATE", "ADD", "") & "&UserString=" & Sys.objSecurity.UserString & """, 500, 500, setPrefs);")
             PrintLine(l_objDetailPL, "}")
 
             PrintLine(l_objDetailPL, "//**********************************************************************")
