@@ -245,7 +245,7 @@ Partial Public Class clsScreenWizard
 														strValue = RTrim(Left(strValue, intLenPerChar)) & "..."
 													End If
 
-													strGridButtonDefs = strGridButtonDefs & "<TD class=""" & strRowStyle & """ style=""white-space: nowrap;"" ALIGN=" & strCellAlign & ">" & strValue & "</TD>" & vbCr
+													strGridButtonDefs = strGridButtonDefs & "<TD class=""" & strRowStyle & """ style=""white-space: nowrap;"" ALIGN=" & strCellAlign & ">" & HtmlEncode(CStr(strValue)) & "</TD>" & vbCr
 
 												Else
 													strGridButtonDefs = strGridButtonDefs & "<TD class=""" & strRowStyle & """>&nbsp;</TD>" & vbCr
@@ -496,7 +496,7 @@ Partial Public Class clsScreenWizard
 								'set up where...
 
 								strDefaultsSeen = GetNewDefaults(Sys, arrFieldProp, arrWhere, strGridTable, strWhere, r_arrRowData)
-								intWhereMax = UBound(arrWhere, 1)
+								intWhereMax = If(IsNothing(arrWhere), -1, UBound(arrWhere, 1))
 								strGridSearchWhere = ""
 								For intFieldPropsLoop = 0 To UBound(arrFieldProp, 1)
 									If arrFieldProp(intFieldPropsLoop, 16) = "N" Then
@@ -511,10 +511,12 @@ Partial Public Class clsScreenWizard
 										Next intWhereLoop
 									End If
 								Next intFieldPropsLoop
-								strGridSearchWhere = Left(strGridSearchWhere, Len(strGridSearchWhere) - 5)
+								If Len(strGridSearchWhere) > 0 Then
+									strGridSearchWhere = Left(strGridSearchWhere, Len(strGridSearchWhere) - 5)
+								End If
 
 								strSQL = "SELECT " & strGridTable & "." & strUDFSysRowID & " AS SysRowID, " & strSelectColumns & " FROM " & strDisplayNameSQL
-								strSQL = strSQL & " WHERE " & ConvertSysRowID(strTableName, strSysRowID) & " = " & SQLSysRowIDType(v_varSysRowID, strSysRowIDType) & IIf(Len(strWhereAdd) > 0, " AND " & strWhereAdd, "") & " AND " & strGridSearchWhere
+								strSQL = strSQL & " WHERE " & ConvertSysRowID(strTableName, strSysRowID) & " = " & SQLSysRowIDType(v_varSysRowID, strSysRowIDType) & IIf(Len(strWhereAdd) > 0, " AND " & strWhereAdd, "") & IIf(Len(strGridSearchWhere) > 0, " AND " & strGridSearchWhere, "")
 
 								If Not IsNothing(r_arrGridDefs) Then
 									For intGridDefLoop = 0 To UBound(r_arrGridDefs, 1)
@@ -618,7 +620,7 @@ Partial Public Class clsScreenWizard
 														strValue = RTrim(Left(strValue, intLenPerChar)) & "..."
 													End If
 
-													strGridButtonDefs = strGridButtonDefs & "<TD class=""" & strRowStyle & """ style=""white-space: nowrap;"" ALIGN=" & arrTemp(intColLoop - 1, 5) & ">" & strValue & "</TD>" & vbCr
+													strGridButtonDefs = strGridButtonDefs & "<TD class=""" & strRowStyle & """ style=""white-space: nowrap;"" ALIGN=" & arrTemp(intColLoop - 1, 5) & ">" & HtmlEncode(CStr(strValue)) & "</TD>" & vbCr
 												Else
 													strGridButtonDefs = strGridButtonDefs & "<TD class=""" & strRowStyle & """>&nbsp;</TD>" & vbCr
 												End If

@@ -114,6 +114,7 @@ Public Class WebTests
             "INSERT INTO SWPeople VALUES (1, 'Ada', 'A', 'first'), (2, 'Bob', 'I', 'second')",
             "DELETE FROM RefParent WHERE Tab_LinkID = 900", "DELETE FROM RefColumn WHERE Tab_LinkID = 900", "DELETE FROM RefTab WHERE Tab_LinkID = 900",
             "DELETE FROM RefGrid WHERE Tab_LinkID = 900", "DELETE FROM RefUDFCombo WHERE Tab_LinkID = 900", "DELETE FROM RefDBSpecific WHERE Tab_LinkID = 900",
+            "DELETE FROM RefGrids WHERE Tab_LinkID = 900", "DELETE FROM RefGridsLink WHERE Tab_LinkID = 900", "DELETE FROM RefGridsFields WHERE Tab_LinkID = 900",
             "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference, UseTabTitles) VALUES (900, 'SWPeople', 'People', 'Y')",
             "INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (900, -1, 'N', 'RowID')",
             "INSERT INTO RefTab (Tab_LinkID, TabID, TabDescription) VALUES (900, 1, 'General'), (900, 2, 'More')",
@@ -138,6 +139,30 @@ Public Class WebTests
         Assert.Contains("second", html)
         Assert.Contains("Inactive", html)
         Assert.Contains("General", html)
+    End Sub
+
+    <Fact>
+    Public Sub ChildGridShowsStoredMarkupAsText()
+        Dim page = New Page()
+        Dim sys = WebTests.Sys(page)
+        DefineScreen(sys.objCommonDB)
+        Exec(sys.objCommonDB, "DROP TABLE IF EXISTS SWNotes", "CREATE TABLE SWNotes (RowID Int PRIMARY KEY, PName VarChar(50), Note VarChar(255))",
+            "INSERT INTO SWNotes VALUES (1, 'Bob', '<b>bold</b>')",
+            "DELETE FROM RefParent WHERE Tab_LinkID = 901", "DELETE FROM RefColumn WHERE Tab_LinkID = 901", "DELETE FROM RefDBSpecific WHERE Tab_LinkID = 901",
+            "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (901, 'SWNotes', 'Notes')",
+            "INSERT INTO RefDBSpecific (Tab_LinkID, DBType, SysRowIDType, SysRowID) VALUES (901, -1, 'N', 'RowID')",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, CType, CSize, Tab, Reference, Visible, Enabled) VALUES " &
+            "(901, 2, 2, 'PName', 'Name', 'C', 2000, 1, 'N', 'Y', 'Y'), (901, 3, 3, 'Note', 'Note', 'C', 3000, 1, 'N', 'Y', 'Y')",
+            "INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab, UDFGrid) " &
+            "VALUES (900, 1, 901, 'NOTEGRID', 1, 2500, 100, 1500, 5000, 0, 0, 'N')",
+            "INSERT INTO RefGridsLink (Tab_LinkID, Grid_ID, Col_ID, Child_Col_ID) VALUES (900, 1, 2, 2)",
+            "INSERT INTO RefGridsFields (Tab_LinkID, Grid_ID, Child_Col_ID, Column_Ref, CSize, SLabel) VALUES (900, 1, 3, 1, 3000, 'Note')")
+        page.Params("TableNumber") = "900"
+        page.Params("SysRowID") = "2"
+        Dim action As String = "", activity As String = "", rowId As String = "2", detail As String = ""
+        Dim html = New clsScreenWizard().GetHTML(sys, 2, action, activity, rowId, False, False, False, detail, 900)
+        Assert.Contains("&lt;b&gt;bold", html)
+        Assert.DoesNotContain("<b>bold", html)
     End Sub
 
     Private Shared Sub QueryBuilder(sys As clsSystem, page As Page, ParamArray pairs As String())
