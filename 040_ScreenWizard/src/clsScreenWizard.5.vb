@@ -58,7 +58,7 @@ Partial Public Class clsScreenWizard
         End If
 
         ' Drops the last five characters, the " AND " after the final condition.
-        If strWhereClause <> "" Then strWhereClause = Left$(strWhereClause, Len(strWhereClause) - 5)
+        If Right$(strWhereClause, 5) = " AND " Then strWhereClause = Left$(strWhereClause, Len(strWhereClause) - 5)
 
         GetNewDefaults = strReturn
 
