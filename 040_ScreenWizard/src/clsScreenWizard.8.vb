@@ -124,6 +124,7 @@ Partial Public Class clsScreenWizard
                 strSQL = "DELETE FROM " & strTableName & " WHERE " & ConvertSysRowID(strTableName, strSysRowID) & " = " & SQLSysRowIDType(v_varSysRowID, strSysRowIDType, "")
                 If Not Sys.objSWCommonDB.ExecuteSQL(strSQL) Then
                     SendError("Table " & strTableName & " is inaccessable! Unable to Delete!", Sys)
+                    Delete = False
                 Else
                     RaiseEvent JustAfterDelete(Sys, TableNumber, strSysRowID, v_varSysRowID)
                 End If
