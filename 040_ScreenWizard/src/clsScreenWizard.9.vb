@@ -41,7 +41,7 @@ Partial Public Class clsScreenWizard
                 For lngCount = 0 To UBound(arrFieldProp)
                     vntData = arrData(0, lngCount)
                     'Field Position
-                    If arrFieldProp(lngCount) = v_lngAdd_Col_ID Then
+                    If arrFieldProp(lngCount, 10) = v_lngAdd_Col_ID Then
                         'Set Type
                         strSetType = arrFieldProp(lngCount, 1)
                         ' Each match assigns strWhere rather than appending, so if several entries
