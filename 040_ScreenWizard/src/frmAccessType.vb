@@ -155,9 +155,8 @@ Public Class frmAccessType
    End Sub
    
    Private Sub cmdContinue_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdContinue.Click
-      ' Continue succeeds only when Dir finds both the data file and the repository file, whatever
-      ' database type is selected.
-      If VB.Len(Dir(panMSDBName.Text)) = 0 Then
+      ' Continue succeeds only when Dir finds the repository file and, for Access, the data file.
+      If intDBType = pACCESS AndAlso VB.Len(Dir(panMSDBName.Text)) = 0 Then
          MsgBox("Invalid MS Access DB Name!!", MsgBoxStyle.Exclamation, "Input Error")
       ElseIf VB.Len(Dir(panRefDBName.Text)) = 0 Then
          MsgBox("Invalid Repository Name!!", MsgBoxStyle.Exclamation, "Input Error")
@@ -196,6 +195,7 @@ Public Class frmAccessType
          strMSRefPassword = .MSDConvPassword
          strMSDBPassword = .MSDBPassword
       End With
+      frmASecurity.Dispose()
       frmASecurity = Nothing
    End Sub
 
