@@ -905,8 +905,8 @@ Public Class frmChildGrid
             Exit Function
         End If
 
-        ' Any value other than "N", including empty, is validated as a UDF grid.
-        If (UDFGrid = "N") Then
+        ' Any value other than "Y", including empty, is validated as a normal grid.
+        If Not (UDFGrid = "Y") Then
 
             '   Check parent column reference
             If lstParentLink.Items.Count = 0 Then
@@ -982,9 +982,10 @@ Public Class frmChildGrid
         If Not IsNothing(arrColumns) Then
             With lstChildFields
                 ' Grid fields and child links refer to the previous table's columns, so they are
-                ' cleared. Parent links are kept.
+                ' cleared, together with the grid field rows behind them. Parent links are kept.
                 .Items.Clear()
                 Me.lstGridFields.Items.Clear()
+                If Not (UDFGrid = "Y") Then m_arrGridsFields = Nothing
                 Me.lstChildLink.Items.Clear()
 
                 intRows = UBound(arrColumns, 1)
