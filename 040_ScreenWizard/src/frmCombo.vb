@@ -412,6 +412,7 @@ Public Class frmCombo
 
             ' Close the frmulation
             frmSubDetail.Close()
+            frmSubDetail.Dispose()
             frmSubDetail = Nothing
 
         Else
@@ -598,6 +599,7 @@ Public Class frmCombo
 
                     ' Now that there is a selected value try 
                     ' to select the corresponding reference to the table
+                    arsCombo.MoveFirst()
                     strSQL = "SELECT Tab_LinkID, TableName FROM RefParent WHERE Tab_LinkID = " & arsCombo.DefField("COMBO_TAB_LINKID").Value
 
                     ' Attempt to open the script of tables
