@@ -122,7 +122,7 @@ Public Class frmComboColumn
     Private Sub lstParentFields_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstParentFields.DragEnter
         Dim SourceListBox As ListBox = e.Data.GetData(GetType(ListBox))
         ' If source is lstAddParentLink list box then allow to be copied to lstParentFields
-        If SourceListBox.Name = "lstAddParentLink" Then e.Effect = DragDropEffects.Copy
+        If SourceListBox IsNot Nothing AndAlso SourceListBox.Name = "lstAddParentLink" Then e.Effect = DragDropEffects.Copy
     End Sub
 
     Private Sub lstParentFields_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstParentFields.MouseDown
