@@ -62,6 +62,8 @@ Public Class frmError
             'reset for subsequent printing
             nChar = 0
         End If
+        stringFmt.Dispose()
+        stringFont.Dispose()
 
     End Sub
 
