@@ -25,10 +25,12 @@ Public Class frmGridColumn
         If objRefCommonDB.OpenSQL("SELECT Col_ID, CName FROM RefColumn WHERE Tab_LinkID = " & lngTab_LinkType & " ORDER BY Col_ID", arrColumns, Nothing, False) Then
             If Not IsNothing(arrColumns) Then
                 With lstChildFields
-                    ' The link and display fields belong to the previously selected table, so they
-                    ' are cleared with it. When the query returns no rows, nothing is cleared.
+                    ' The link, additional link and display fields belong to the previously selected
+                    ' table, so they are cleared with it. When the query returns no rows, nothing is cleared.
+                    ' The additional links loaded by LoadAddLink before the dialog shows are kept.
                     .Items.Clear()
                     lstChildLink.Items.Clear()
+                    If Me.Visible Then lstAddChildLink.Items.Clear()
                     lstChild2Display.Items.Clear()
                     intColumns = UBound(arrColumns, 1)
                     For k = 0 To intColumns
@@ -164,7 +166,7 @@ Public Class frmGridColumn
                     If r_AddLink(i, 3) = LinkType And r_AddLink(i, 0) = Col_ID And r_AddLink(i, 6) = Grid_ID Then
                         ' Parent columns marked Reference "Y" are skipped here, as they are in
                         ' lstParentFields. Both lists gain an item for a row, or neither does.
-                        If m_arrColumns(j, pCCOL_ID) = r_AddLink(i, 1) And m_arrColumns(j, pREFERENCE) <> "Y" Then
+                        If m_arrColumns(j, pCCOL_ID) = r_AddLink(i, 1) And Utility.CC(m_arrColumns(j, pREFERENCE)) <> "Y" Then
                             With lstAddParentLink
                                 lItem = New clsListBoxItem
                                 lItem.Text = m_arrColumns(j, pCCNAME)
