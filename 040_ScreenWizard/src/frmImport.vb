@@ -73,7 +73,7 @@ Public Class frmImport
             lstItem = grdTables.SelectedItems.Item(0)
 
             ' Sub-item 1 is the Table Name column.
-            If MsgBox("Import " & lstItem.SubItems.Item(1).Text & "?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "Import") = MsgBoxResult.Yes Then
+            If MsgBox("Import " & lstItem.SubItems.Item(1).Text & "?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Import") = MsgBoxResult.Yes Then
                 ' Set once the user confirms, before any rows are written.
                 OK2Load = True
                 cmdImport.Visible = False
@@ -85,6 +85,9 @@ Public Class frmImport
 
                 strSQL = "SELECT Max(Tab_LinkID) FROM RefParent"
                 If objRefCommonDB.OpenSQL(strSQL, rsTemp, Nothing, False) = False Then
+                    cmdImport.Visible = True
+                    cmdCancel.Visible = True
+                    lblMessage.Visible = False
                     Exit Sub
                 End If
 
@@ -219,7 +222,7 @@ Public Class frmImport
                 If IsDBNull(r_arrData(v_intRow, intCount)) = False And VarType(r_arrData(v_intRow, intCount)) < 8000 Then
 
                     ' Columns named LEFT, TOP or ROWID are never copied.
-                    If InStr("LEFT|TOP|ROWID", UCase(r_arrColDefs(intCount, 0))) = 0 Then
+                    If InStr("|LEFT|TOP|ROWID|", "|" & UCase(r_arrColDefs(intCount, 0)) & "|") = 0 Then
 
                         strColumns = strColumns & QuoteIdentifier(CStr(r_arrColDefs(intCount, 0))) & ", "
                         ' The name match ignores case. The matching column takes the supplied
@@ -233,7 +236,7 @@ Public Class frmImport
                                 Case Else
                                     ' Numbers and other non-text, non-date values go in unquoted,
                                     ' as their string form.
-                                    strInsert = strInsert & v_varValue & ", "
+                                    strInsert = strInsert & Convert.ToString(v_varValue, System.Globalization.CultureInfo.InvariantCulture) & ", "
                             End Select
                         Else
                             Select Case VarType(r_arrData(v_intRow, intCount))
@@ -242,7 +245,7 @@ Public Class frmImport
                                 Case vbString
                                     strInsert = strInsert & "'" & ApConv(r_arrData(v_intRow, intCount)) & "', "
                                 Case Else
-                                    strInsert = strInsert & r_arrData(v_intRow, intCount) & ", "
+                                    strInsert = strInsert & Convert.ToString(r_arrData(v_intRow, intCount), System.Globalization.CultureInfo.InvariantCulture) & ", "
                             End Select
                         End If
 
