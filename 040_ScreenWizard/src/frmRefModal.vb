@@ -66,7 +66,7 @@ Public Class frmRefModal
             .SnapToIncr = 4
             .TableNumber = Me.TableNumber
             .InitReference()
-            ' The window shrinks to zero size instead of closing here; the Enter handler closes it
+            ' The window shrinks to zero size instead of closing here; the Shown handler closes it
             ' later.
             If .UnloadForm = True Then 'This should be an error... so don't unload
                 Me.Height = 0
@@ -247,7 +247,7 @@ Public Class frmRefModal
 
 #End Region
 
-    Private Sub frmRefModal_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
+    Private Sub frmRefModal_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         ' This completes a failed Init by closing the zero-sized window.
         If CtlReference1.UnloadForm = True Then
             Me.Close()
