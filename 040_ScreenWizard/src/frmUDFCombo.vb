@@ -8,7 +8,7 @@ Public Class frmUDFCombo
     Public TableNumber As Long
     Public Col_ID As Long
     ''' <summary>
-    ''' Any value other than "C" makes ValCodes check the grid's first column for numbers.
+    ''' Any value other than "C" makes ValCodes check the grid's Code column for numbers.
     ''' </summary>
     Public ColType As String 'Either "N" for Numeric or "C" for Character
 
@@ -30,9 +30,9 @@ Public Class frmUDFCombo
                 drItem = grdUDFGrid.Rows(intRow)
                 ' Blank values are allowed. The loop stops at the first non-numeric value, so only
                 ' one message is shown.
-                If Len(Trim(drItem.Cells(0).Value)) > 0 Then
-                    If Not IsNumeric(drItem.Cells(0).Value) Then
-                        MsgBox("Invalid Numeric Code (" & drItem.Cells(0).Value & ")!", vbExclamation + vbOKOnly, "Validation Error")
+                If Len(Trim(drItem.Cells(1).Value)) > 0 Then
+                    If Not IsNumeric(drItem.Cells(1).Value) Then
+                        MsgBox("Invalid Numeric Code (" & drItem.Cells(1).Value & ")!", vbExclamation + vbOKOnly, "Validation Error")
                         blnReturn = False
                         Exit For
                     End If
