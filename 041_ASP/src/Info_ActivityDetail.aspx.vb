@@ -13,7 +13,7 @@ Partial Public Class Info_Info_ActivityDetail
 #Region " Page Events "
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Users who fail setup or have no security object are sent away before any query runs.
-        If Not ResultsCommon.SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        If Not ResultsCommon.SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then
             XRedirect("~/Results.aspx?activity=security", True)
             Exit Sub
         End If
@@ -54,6 +54,13 @@ Partial Public Class Info_Info_ActivityDetail
                 da.Fill(dt)
             End Using
         End Using
+
+        If dt.Rows.Count = 0 Then
+            lblErrors.Text = "Invalid Activity ID."
+            lblErrors.Visible = True
+            pnlActivity.Visible = False
+            Exit Sub
+        End If
 
         BindDataToFields(dt)
     End Sub
