@@ -173,11 +173,11 @@ Public Class info_info_invoices_aspx
         tableView.CommandItemTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf BuildCommandItemTemplate))
         tableView.CommandItemDisplay = GridCommandItemDisplay.Top
         tableView.ItemStyle.Wrap = False
-        tableView.RowIndicatorColumn.ItemStyle.Wrap = False
         tableView.GroupLoadMode = GridGroupLoadMode.Client
         tableView.ClientDataKeyNames = New String() {"InvoiceID"}
         tableView.TableLayout = GridTableLayout.Auto
         tableView.RowIndicatorColumn = BuildRowIndicatorColumn()
+        tableView.RowIndicatorColumn.ItemStyle.Wrap = False
         tableView.ExpandCollapseColumn = BuildExpandCollapseColumn()
         BuildColumns(tableView.Columns)
         tableView.HeaderStyle.Wrap = False
