@@ -51,7 +51,7 @@ Public Class Info_Activities
 
         ' The page is left at once when the system object cannot be set up or has no security
         ' data.
-        If SetSys(CType(Me, XForm), Sys) = False Or Sys.objSecurity Is Nothing Then
+        If SetSys(CType(Me, XForm), Sys) = False OrElse Sys.objSecurity Is Nothing Then
             XRedirect("~/Results.aspx?activity=security", True)
             Return
         End If
