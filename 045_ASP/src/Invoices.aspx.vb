@@ -43,7 +43,7 @@ Public Class Info_Invoices
         End If
         ' Without a system object or security context the user goes to the security page and
         ' nothing else on this page runs.
-        If Not SetSys(Me, Sys) Or (Sys.objSecurity Is Nothing) Then
+        If Not SetSys(Me, Sys) OrElse (Sys.objSecurity Is Nothing) Then
             XRedirect("~/Results.aspx?activity=security", True)
             Exit Sub
         End If
@@ -117,7 +117,7 @@ Public Class Info_Invoices
              + " Results_Contacts.DisplayName," _
              + " Results_Orders.InvoiceID," _
              + " Results_Orders.InvoiceDate," _
-             + " CASE WHEN Lookup_InvoiceTerms.Days Is NULL THEN '' ELSE DateAdd(day,Lookup_InvoiceTerms.Days,Results_Orders.InvoiceDate) END as DueDate," _
+             + " CASE WHEN Lookup_InvoiceTerms.Days Is NULL THEN NULL ELSE DateAdd(day,Lookup_InvoiceTerms.Days,Results_Orders.InvoiceDate) END as DueDate," _
              + " Results_Orders.PurchaseOrder," _
              + " Results_Orders.InvoiceAmount," _
              + " Results_Orders.TaxAmount, " _

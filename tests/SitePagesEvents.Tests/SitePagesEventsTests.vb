@@ -753,7 +753,7 @@ Public Class SitePagesEventsTests
             $"INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, InvoiceAmount, BalanceDueAmount, Term) VALUES (601, {id}, '2026-11-01', 100, 40, 'NET30'), (602, 99, '2026-11-02', 5, 5, '')")
         Dim html = client.GetStringAsync(site.Url & "Info/Info_Invoices.aspx" & us).Result
         Dim text = Regex.Replace(html, "<[^>]+>", " ")
-        Assert.Matches("601\s+11/0?1/2026[^\n]*?\s2026-12-01", text) ' the due date: the invoice date and the NET30 term's 30 days
+        Assert.Matches("601\s+11/0?1/2026[^\n]*?\s12/0?1/2026", text) ' the due date: the invoice date and the NET30 term's 30 days
         Assert.DoesNotContain("602", text)
         Dim pay = Regex.Match(html, "name=""([^""]*cmdOpenInvoicePayment)""").Groups(1).Value
         Dim r = PostBack("Info/Info_Invoices.aspx" & us, New Dictionary(Of String, String) From {{pay, "Pay Open Invoices"}}, client)
