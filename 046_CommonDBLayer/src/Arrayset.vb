@@ -308,7 +308,7 @@ Public Class Arrayset
         EOF = False
 
         ' Only the in-memory row at the cursor is removed here; the database is untouched.
-        If GlobalFields.MaxFields > -1 Then
+        If GlobalFields.MaxFields > -1 AndAlso Not IsNothing(GlobalFields.Coldata) Then
             GlobalFields.Coldata = RemoveCol(GlobalFields.Coldata, ArrPosition)
             GlobalFields.MaxRows = GlobalFields.MaxRows - 1
             ' Original values are kept in step with Coldata only when Cloned is set.
@@ -463,6 +463,7 @@ Public Class Arrayset
         Dim intLastDelPos As Integer
         Dim arrKeywords() As String = New String(3) {}
         Dim counter As Integer
+        Dim intKeyPos As Integer
 
         'Possible keywords that terminate the table list
         arrKeywords(0) = " WHERE "
@@ -471,25 +472,24 @@ Public Class Arrayset
         arrKeywords(3) = " GROUP BY "
 
         'Find the first delimter (after FROM keyword)
-        intFirstDelPos = InStr(m_strSQL, " FROM ") + 6
+        intFirstDelPos = InStr(1, m_strSQL, " FROM ", CompareMethod.Text) + 6
 
         'Find the terminating keyword
+        intLastDelPos = 0
         For counter = 0 To UBound(arrKeywords)
-            ' The first keyword in list order that occurs anywhere after FROM ends the table name,
-            ' not the earliest one in the text. The keywords are upper case, which matches because
-            ' the SQL setter upper-cases the statement.
-            intLastDelPos = InStr(intFirstDelPos, m_strSQL, arrKeywords(counter))
-            If intLastDelPos > 0 Then Exit For
+            ' The keyword that occurs earliest in the text after FROM ends the table name. The
+            ' keywords are matched ignoring case.
+            intKeyPos = InStr(intFirstDelPos, m_strSQL, arrKeywords(counter), CompareMethod.Text)
+            If intKeyPos > 0 AndAlso (intLastDelPos = 0 OrElse intKeyPos < intLastDelPos) Then intLastDelPos = intKeyPos
         Next
         'If no terminating keyword found then make the last delimter the last characters in the SQL query
-        If counter > UBound(arrKeywords) Then
-            ' Reached only when the loop ran out without Exit For, which leaves counter one past
-            ' UBound.
+        If intLastDelPos = 0 Then
+            ' Reached only when no keyword was found after FROM.
             intLastDelPos = Len(m_strSQL) + 1
         End If
         'Set the table name
 
-        TableName = Mid(m_strSQL, intFirstDelPos, intLastDelPos - intFirstDelPos)
+        TableName = UCase(Mid(m_strSQL, intFirstDelPos, intLastDelPos - intFirstDelPos))
 
     End Sub
 
@@ -671,9 +671,8 @@ Public Class Arrayset
             SQL = m_strSQL
         End Get
         Set(ByVal NewVal As String)
-            ' The whole statement is upper-cased, string literals included. Setting SQL also
-            ' re-derives TableName.
-            m_strSQL = UCase(NewVal)
+            ' Setting SQL also re-derives TableName.
+            m_strSQL = NewVal
             ParseTableName()
         End Set
     End Property
