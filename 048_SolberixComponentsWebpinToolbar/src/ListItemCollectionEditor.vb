@@ -21,16 +21,26 @@ Public Class ListItemCollectionEditor
 	End Function
 	Protected Sub InitializeForm(ByVal form As CollectionEditor.CollectionForm)
 		Dim c As Control
-		' Only the form's top-level controls are searched. If no PropertyGrid is found there,
+		' The form's controls are searched, nested ones included. If no PropertyGrid is found,
 		' the grid keeps its default settings.
 		For Each c In form.Controls
-			If c.GetType Is GetType(PropertyGrid) Then
-				InitializePropertyGrid(CType(c, PropertyGrid))
+			Dim grid As PropertyGrid = FindPropertyGrid(c)
+			If grid IsNot Nothing Then
+				InitializePropertyGrid(grid)
 				' Only the first grid found is adjusted.
 				Exit For
 			End If
 		Next
 	End Sub
+	Private Function FindPropertyGrid(ByVal ctl As Control) As PropertyGrid
+		If TypeOf ctl Is PropertyGrid Then Return CType(ctl, PropertyGrid)
+		Dim child As Control
+		For Each child In ctl.Controls
+			Dim found As PropertyGrid = FindPropertyGrid(child)
+			If found IsNot Nothing Then Return found
+		Next
+		Return Nothing
+	End Function
 	Protected Sub InitializePropertyGrid(ByVal propGrid As PropertyGrid)
 		propGrid.BackColor = System.Drawing.SystemColors.Control
 		propGrid.HelpVisible = True
