@@ -79,7 +79,7 @@ Property Tooltip2() As String
 
 
 	<PersistenceMode(PersistenceMode.Attribute)> _
-	<DefaultValue("")> _
+	<DefaultValue(True)> _
 	<Bindable(False)> _
 	<CategoryAttribute("Behavior")> _
 	<DescriptionAttribute("Defines if text and icon are changed after item select.")> _
