@@ -115,11 +115,11 @@ Public MustInherit Class ToolbarObject
         End Get
         Set(ByVal Value As String)
             ' An empty value is ignored and the current Id is kept. A value starting with a
-            ' digit shows a message box and is also rejected, so the stored Id never begins
-            ' with a digit.
+            ' digit is rejected, with a message box when the process is interactive, so the
+            ' stored Id never begins with a digit.
             If Value <> "" Then
                 If Char.IsDigit(Value, 0) Then
-                    MsgBox("ID must not start with a digit !", MsgBoxStyle.Critical)
+                    If Environment.UserInteractive Then MsgBox("ID must not start with a digit !", MsgBoxStyle.Critical)
                 Else
                     Me.m_sId = Trim(Value.ToString())
                 End If
@@ -428,6 +428,7 @@ Public Class TextBox
     Private m_bEnabled As Boolean = True
     Private m_sAction As String = ""
     Private m_enTextMode As TextBox.enTextMode = TextBox.enTextMode.SingleLine
+    Private Shared ReadOnly s_objRnd As New Random()
 
     ''' <summary>
     ''' The numeric values 0 and 1 are fixed. Keep them stable if they are persisted or compared
@@ -442,11 +443,13 @@ Public Class TextBox
 
     Public Sub New()
         MyBase.New()
-        Dim rnd As New Random()
+        Dim rnd As Random = s_objRnd
         ' Each new text box gets a default Id of "txt" plus a non-negative random number, for
         ' example "txt123456". Because of the prefix, the Id setter never rejects it for a
         ' leading digit.
-        Me.Id = "txt" + CStr(rnd.Next())
+        SyncLock rnd
+            Me.Id = "txt" + CStr(rnd.Next())
+        End SyncLock
     End Sub
 
 #Region " Properties "
@@ -482,7 +485,7 @@ Public Class TextBox
 
     <DescriptionAttribute("Defines button text"), _
     BindableAttribute(False), _
-    DefaultValueAttribute(""), _
+    DefaultValueAttribute(100), _
     CategoryAttribute("Appearance"), _
     PersistenceModeAttribute(PersistenceMode.Attribute)> Public Property MaxLength() As Integer
         Get
@@ -496,7 +499,7 @@ Public Class TextBox
     <CategoryAttribute("Behavior"), _
     BindableAttribute(False), _
     DescriptionAttribute("Defines button tooltip"), _
-    DefaultValueAttribute(""), _
+    DefaultValueAttribute(TextBox.enTextMode.SingleLine), _
     PersistenceModeAttribute(PersistenceMode.Attribute)> Public Property TextMode() As TextBox.enTextMode
         Get
             Return Me.m_enTextMode
@@ -580,15 +583,18 @@ Public Class PopupButton
     Private m_sPopupWidth As String = ""
     Private m_sPopupHeight As String = ""
     Private m_sValue As String = ""
+    Private Shared ReadOnly s_objRnd As New Random()
 
 #End Region
 
     Public Sub New()
         MyBase.New()
-        Dim rnd As New Random()
+        Dim rnd As Random = s_objRnd
         ' The base constructor runs first, so this "pop" Id replaces any Id set by Button's
         ' constructor.
-        Me.Id = "pop" + CStr(rnd.Next())
+        SyncLock rnd
+            Me.Id = "pop" + CStr(rnd.Next())
+        End SyncLock
     End Sub
 
 #Region " Properties "
