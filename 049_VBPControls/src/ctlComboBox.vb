@@ -108,6 +108,7 @@ Public Class ctlComboBox
 
         Me.ListIndex = -1
         Me.aGrid = New ArrayList()
+        cboMulti.DataSource = aGrid
 
     End Sub
 
@@ -480,14 +481,14 @@ Public Class ctlComboBox
         End Set
     End Property
 
+    Private m_oToolTip As New ToolTip
+
     Public Property ToolTip() As String
         Get
-            Dim oToolTip As New ToolTip
-            ToolTip = oToolTip.GetToolTip(cboMulti)
+            ToolTip = m_oToolTip.GetToolTip(cboMulti)
         End Get
         Set(ByVal Value As String)
-            Dim oToolTip As New ToolTip
-            oToolTip.SetToolTip(cboMulti, Value)
+            m_oToolTip.SetToolTip(cboMulti, Value)
         End Set
     End Property
 
