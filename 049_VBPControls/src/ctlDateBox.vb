@@ -40,6 +40,7 @@ Public Class ctlDateBox
     Private m_blnShowSpinner As Boolean
     Private m_blnShowDateDrop As Boolean
     Private m_blnUseAMPM As Boolean
+    Private m_objToolTip As New System.Windows.Forms.ToolTip
 
     Private Enum DateTypeType
         American
@@ -111,7 +112,7 @@ Public Class ctlDateBox
         If intSelected <= -1 Then Exit Sub
 
         ' Check if date is filled in, if not, fill in with NOW.
-        If Not IsDate(txtTextBox.Text & IIf(ShowTime And Not UseAMPM, "M", "")) Then
+        If Not IsDate(txtTextBox.Text & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")) Then
             ' An unparsable entry is replaced by the current date and time, so every section has
             ' digits to step.
             Value = Now
@@ -155,8 +156,8 @@ Public Class ctlDateBox
                     Format(intMonth, "00") & _
                     Mid(txtTextBox.Text, intStart + 1 + intLen)
 
-                If IsDate(newDate & IIf(ShowTime And Not UseAMPM, "M", "")) Then
-                    If BetweenMinMax(CDate(newDate & IIf(ShowTime And Not UseAMPM, "M", "")), True) Then
+                If IsDate(newDate & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")) Then
+                    If BetweenMinMax(CDate(newDate & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")), True) Then
                         txtTextBox.Text = newDate
                     End If
                 Else
@@ -181,14 +182,14 @@ Public Class ctlDateBox
                 ' A stepped day can name a day the month lacks. Stepping down from 01 wraps to 31,
                 ' and the loop walks back to the last valid day; February 2021 gives 28. Any other
                 ' invalid day came from stepping up past the month's end and restarts at 01.
-                If Not IsDate(newDate & IIf(ShowTime And Not UseAMPM, "M", "")) Then
+                If Not IsDate(newDate & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")) Then
 
                     If intDay = 31 Then
 
                         ' Starts at 32 because the loop decrements before rebuilding newDate, so
                         ' 31 is the first day tried.
                         intDay = 32
-                        Do While Not IsDate(newDate & IIf(ShowTime And Not UseAMPM, "M", "")) And intDay > 0
+                        Do While Not IsDate(newDate & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")) And intDay > 0
                             intDay = intDay - 1
                             newDate = Mid(txtTextBox.Text, 1, intStart) & _
                                 Format(intDay, "00") & _
@@ -204,8 +205,8 @@ Public Class ctlDateBox
 
                 End If
 
-                If IsDate(newDate & IIf(ShowTime And Not UseAMPM, "M", "")) Then
-                    If BetweenMinMax(CDate(newDate & IIf(ShowTime And Not UseAMPM, "M", "")), True) Then
+                If IsDate(newDate & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")) Then
+                    If BetweenMinMax(CDate(newDate & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")), True) Then
                         txtTextBox.Text = newDate
                     End If
                 Else
@@ -227,7 +228,7 @@ Public Class ctlDateBox
                     Format(intYear, "0000") & _
                     Mid(txtTextBox.Text, intStart + 1 + intLen)
 
-                If BetweenMinMax(CDate(newDate & IIf(ShowTime And Not UseAMPM, "M", "")), True) Then
+                If IsDate(newDate & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")) AndAlso BetweenMinMax(CDate(newDate & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")), True) Then
                     txtTextBox.Text = newDate
                 End If
 
@@ -257,7 +258,7 @@ Public Class ctlDateBox
                 ' After the step, the minute snaps to a multiple of MinuteChange. A remainder up
                 ' to 7 rounds down and a larger one rounds up. With MinuteChange 15, 10:07 stepped
                 ' up gives 10:22, remainder 7, so 10:15. 10:09 gives 10:24, remainder 9, so 10:30.
-                Dim lngMin = Minute(dteTemp) Mod MinuteChange
+                Dim lngMin = If(MinuteChange > 0, Minute(dteTemp) Mod MinuteChange, 0)
                 If lngMin > 0 Then
                     If lngMin <= 7 Then
                         dteTemp = DateAdd(DateInterval.Minute, -lngMin, dteTemp)
@@ -399,7 +400,7 @@ Public Class ctlDateBox
                                     End If
                                 Case 2
                                     If (HourFormat = HourFormatType.Format24Hour And KeyCode > Keys.D3) Or _
-                                        (HourFormat = HourFormatType.Format24Hour And KeyCode > Keys.D2) Then
+                                        (HourFormat = HourFormatType.Format12Hour And KeyCode > Keys.D2) Then
                                         txtTextBox.Text = Mid(txtTextBox.Text, 1, intStart + 1) & "0" & Mid(txtTextBox.Text, intStart + 1 + intLen)
                                         txtTextBox.SelStart = intStart + 2
                                     End If
@@ -625,8 +626,8 @@ Public Class ctlDateBox
             End If
         End If
 
-        If IsDate(strTemp & IIf(ShowTime And Not UseAMPM, "M", "")) Then
-            Value = CDate(strTemp & IIf(ShowTime And Not UseAMPM, "M", ""))
+        If IsDate(strTemp & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")) Then
+            Value = CDate(strTemp & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", ""))
         End If
 
         m_blnNoChange = False
@@ -720,11 +721,11 @@ Public Class ctlDateBox
             If Not IsDate(Mid(txtTextBox.Text, 1, IIf(ShowCentury, 10, 8))) _
                     Then txtTextBox.Text = "" : Exit Sub
             If ShowTime Then
-                If Not IsDate(Mid(txtTextBox.Text, IIf(ShowCentury, 13, 11)) & IIf(ShowTime And Not UseAMPM, "M", "")) _
+                If Not IsDate(Mid(txtTextBox.Text, IIf(ShowCentury, 13, 11)) & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")) _
                     Then txtTextBox.Text = "" : Exit Sub
             End If
             ' An out-of-range date keeps its text, shows a warning and returns focus to the box.
-            If Not BetweenMinMax(CDate(txtTextBox.Text & IIf(ShowTime And Not UseAMPM, "M", "")), True) Then txtTextBox.Focus()
+            If Not BetweenMinMax(CDate(txtTextBox.Text & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")), True) Then txtTextBox.Focus() : Exit Sub
             ' Reading and writing Value rewrites the text in the control's own format from the
             ' parsed date.
             Value = Value
@@ -835,12 +836,12 @@ Public Class ctlDateBox
 
     Public Overloads Property ToolTip() As String
         Get
-            Dim objToolTip As New System.Windows.Forms.ToolTip
+            Dim objToolTip As System.Windows.Forms.ToolTip = m_objToolTip
             Return objToolTip.GetToolTip(txtTextBox)
         End Get
         Set(ByVal value As String)
             ' Needs to set it again for the date dropdown and the textbox
-            Dim objToolTip As New System.Windows.Forms.ToolTip
+            Dim objToolTip As System.Windows.Forms.ToolTip = m_objToolTip
             objToolTip.SetToolTip(txtTextBox, value)
             objToolTip.SetToolTip(cmdDropDown, value)
         End Set
@@ -862,8 +863,8 @@ Public Class ctlDateBox
             Dim returnVal As Date
             ' An unparsable or out-of-range entry returns an unset Date. This range check shows no
             ' message.
-            If IsDate(txtTextBox.Text & IIf(ShowTime And Not UseAMPM, "M", "")) AndAlso BetweenMinMax(CDate(txtTextBox.Text & IIf(ShowTime And Not UseAMPM, "M", "")), False) Then
-                returnVal = CDate(txtTextBox.Text & IIf(ShowTime And Not UseAMPM, "M", ""))
+            If IsDate(txtTextBox.Text & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")) AndAlso BetweenMinMax(CDate(txtTextBox.Text & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")), False) Then
+                returnVal = CDate(txtTextBox.Text & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", ""))
             End If
             Return returnVal
         End Get
@@ -1002,12 +1003,12 @@ Public Class ctlDateBox
     End Property
 
     Private Sub cmdDropDown_Enter(sender As Object, e As EventArgs) Handles cmdDropDown.Enter
-        If Not IsDate(txtTextBox.Text & IIf(ShowTime And Not UseAMPM, "M", "")) Then
+        If Not IsDate(txtTextBox.Text & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", "")) Then
             ' The calendar opens on the typed date, or on the current time when the text does not
             ' parse.
             cmdDropDown.Value = Now
         Else
-            cmdDropDown.Value = CDate(txtTextBox.Text & IIf(ShowTime And Not UseAMPM, "M", ""))
+            cmdDropDown.Value = CDate(txtTextBox.Text & IIf(ShowTime And HourFormat = HourFormatType.Format12Hour And Not UseAMPM, "M", ""))
         End If
     End Sub
 

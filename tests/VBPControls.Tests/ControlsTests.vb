@@ -84,6 +84,15 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub DateBoxKeepsATimeInTwentyFourHourFormat()
+        Dim d = New ctlDateBox With {.ShowCentury = True, .ShowTime = True, .HourFormat = ctlDateBox.HourFormatType.Format24Hour, .UseAMPM = False}
+        Using UI.Host(d)
+            d.Value = New DateTime(2023, 12, 25, 14, 30, 0)
+            Assert.Equal(New DateTime(2023, 12, 25, 14, 30, 0), d.Value)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DateBoxPutsTheDayFirstWhereTheLocaleDoes()
         Dim culture = Thread.CurrentThread.CurrentCulture
         Thread.CurrentThread.CurrentCulture = New CultureInfo("en-GB")
