@@ -27,6 +27,7 @@ Public Class ctlDoubleBox
 
   Private m_strDecimal = "." 'decimal point
   Private m_blnEnterCell As Boolean = False
+  Private m_objToolTip As New System.Windows.Forms.ToolTip
 
   Private Sub ResizeBox()
     txtNumericBox.SetBounds(0, 0, Width, Height)
@@ -45,6 +46,8 @@ Public Class ctlDoubleBox
       If UCase(CustomFormat) = "PERCENT" Or InStr(CustomFormat, "%") > 0 Then
         If txtNumericBox.DecimalPlaces > 0 Then
           txtTextBox.Text = Format(Value, "0." & StrDup(txtNumericBox.DecimalPlaces, "0") & "#####")
+        Else
+          txtTextBox.Text = Trim(dblValue)
         End If
         txtTextBox.Text = txtTextBox.Text & "%"
       Else
@@ -91,6 +94,7 @@ Public Class ctlDoubleBox
         KeyCode = 0
       End If
       If (KeyAscii >= 48 And KeyAscii <= 57) And (txtNumericBox.DecimalPlaces > 0 Or txtNumericBox.DecimalPlaces > 0) Then
+        k = txtTextBox.SelectionStart
         j = CInt(InStr(txtTextBox.Text, m_strDecimal) - 1)
         spacesAfterDecimal = CInt(-1)
         If j = -1 Then
@@ -227,13 +231,11 @@ Public Class ctlDoubleBox
 
   Public Overloads Property ToolTip() As String
     Get
-      Dim tmpToolTip As New ToolTip
-      Return tmpToolTip.GetToolTip(txtNumericBox)
+      Return m_objToolTip.GetToolTip(txtNumericBox)
     End Get
     Set(ByVal Value As String)
-      Dim tmpToolTip As New ToolTip
-      tmpToolTip.SetToolTip(txtNumericBox, Value)
-      tmpToolTip.SetToolTip(txtTextBox, Value)
+      m_objToolTip.SetToolTip(txtNumericBox, Value)
+      m_objToolTip.SetToolTip(txtTextBox, Value)
     End Set
   End Property
 
@@ -438,7 +440,7 @@ Public Class ctlDoubleBox
 
   Private Sub txtTextBox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTextBox.Click
     If m_blnEnterCell Then
-      txtNumericBox.Select(0, Len(Trim(Str(txtNumericBox.Value))))
+      txtTextBox.Select(0, Len(txtTextBox.Text))
       m_blnEnterCell = False
     End If
     RaiseEvent Click(UniqueID)
@@ -466,7 +468,7 @@ Public Class ctlDoubleBox
   End Sub
 
   Private Sub txtTextBox_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTextBox.GotFocus
-    If FocusSelect Then txtNumericBox.Select(0, Len(txtNumericBox.Value))
+    If FocusSelect Then txtTextBox.Select(0, Len(txtTextBox.Text))
     RaiseEvent GotFocus(UniqueID)
   End Sub
 
@@ -484,8 +486,8 @@ Public Class ctlDoubleBox
 
   Private Sub txtTextBox_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTextBox.KeyDown
     If (e.KeyCode = Asc(m_strDecimal) Or e.KeyCode = Keys.Subtract) AndAlso CheckDouble(0, CInt(e.KeyCode)) = 0 Then
-      'Do Nothing
-      e.Handled = False
+      'The sign is already applied here, so no KeyPress follows
+      e.SuppressKeyPress = True
     End If
     RaiseEvent KeyDown(UniqueID, e)
   End Sub
@@ -600,7 +602,7 @@ Public Class ctlDoubleBox
   End Sub
 
   Private Sub ctlDoubleBox_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
-
+    m_objToolTip.Dispose()
   End Sub
 
   Public Sub Unload()
