@@ -71,6 +71,8 @@ Public Class ctlMemo
 
         e.Graphics.DrawString(Mid$(rtfMemo.Text, c + 1), fntPrint, _
             Brushes.Black, printableArea, sf)
+        sf.Dispose()
+        fntPrint.Dispose()
 
         ' The next page begins right after the characters that fit on this one.
         c += charsFittedInBox
@@ -134,7 +136,7 @@ Public Class ctlMemo
         If cmdUnderline.Checked Then fntStyle = fntStyle Or FontStyle.Underline
         ' The font is changed only when both a font name and a positive size are set.
         If Len(Trim(Me.cboFont.Text)) > 0 AndAlso Val(Me.cboFontSize.Text) > 0 Then
-            rtfMemo.SelectionFont = New System.Drawing.Font(Me.cboFont.Text, Val(Me.cboFontSize.Text), fntStyle, rtfMemo.SelectionFont.Unit)
+            rtfMemo.SelectionFont = New System.Drawing.Font(Me.cboFont.Text, Val(Me.cboFontSize.Text), fntStyle, If(rtfMemo.SelectionFont Is Nothing, rtfMemo.Font.Unit, rtfMemo.SelectionFont.Unit))
         End If
         ' Re-reads the selection so the bar shows the font actually applied.
         RefreshBar()
@@ -241,7 +243,13 @@ Public Class ctlMemo
         RaiseEvent KeyDown(UniqueID, e)
     End Sub
     Private Sub rtfMemo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles rtfMemo.KeyPress
-        RaiseEvent KeyPress(UniqueID, Asc(e.KeyChar))
+        Dim intKeyAscii As Integer = Asc(e.KeyChar)
+        RaiseEvent KeyPress(UniqueID, intKeyAscii)
+        If intKeyAscii = 0 Then
+            e.Handled = True
+        ElseIf intKeyAscii <> Asc(e.KeyChar) Then
+            e.KeyChar = Chr(intKeyAscii)
+        End If
     End Sub
     Private Sub rtfMemo_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles rtfMemo.KeyUp
         ' The caret may have moved, so the bar is synced to the formatting at the new position.
@@ -270,6 +278,10 @@ Public Class ctlMemo
     Private m_blnFocusSelect As Boolean
     Private m_blnUseRTF As Boolean
     Private StringToPrint As String
+    Private m_ToolTip As New System.Windows.Forms.ToolTip
+    Private Sub ctlMemo_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        m_ToolTip.Dispose()
+    End Sub
     Private Sub ctlMemo_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ResizeMemo()
     End Sub
@@ -367,13 +379,13 @@ Public Class ctlMemo
     Public Shadows Property ToolTipText() As String
         Get
             Dim locToolTip As System.Windows.Forms.ToolTip
-            locToolTip = New System.Windows.Forms.ToolTip
+            locToolTip = m_ToolTip
             ToolTipText = locToolTip.GetToolTip(Me.rtfMemo)
         End Get
         Set(ByVal nValue As String)
 
             Dim locToolTip As System.Windows.Forms.ToolTip
-            locToolTip = New System.Windows.Forms.ToolTip
+            locToolTip = m_ToolTip
             locToolTip.SetToolTip(Me.rtfMemo, nValue)
 
         End Set
@@ -390,10 +402,14 @@ Public Class ctlMemo
         End Get
         Set(ByVal nValue As String)
             If UseRTF Then
-                ' A value starting with "{" is loaded as RTF markup; anything else is loaded as
-                ' plain text.
+                ' A value starting with "{" is loaded as RTF markup when it is valid RTF; anything
+                ' else is loaded as plain text.
                 If Strings.Left(nValue, 1) = "{" Then
-                    rtfMemo.Rtf = nValue
+                    Try
+                        rtfMemo.Rtf = nValue
+                    Catch ex As ArgumentException
+                        rtfMemo.Text = nValue
+                    End Try
                 Else
                     rtfMemo.Text = nValue
                 End If
