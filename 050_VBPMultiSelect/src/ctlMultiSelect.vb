@@ -44,7 +44,7 @@ Public Class ctlMultiSelect
 
             lstItem.Text = lst.Items(0).Text
             lstItem.Tag = lst.Items(0).Tag
-            For ColCnt = 0 To lstItem.SubItems.Count - 1
+            For ColCnt = 1 To lst.Items(0).SubItems.Count - 1
                 lstItem.SubItems.Add(lst.Items(0).SubItems(ColCnt))
             Next ColCnt
 
@@ -262,7 +262,7 @@ Public Class ctlMultiSelect
 
                 lstItem.Text = lst.Items(iCnt).Text
                 lstItem.Tag = lst.Items(iCnt).Tag
-                For ColCnt = 0 To lstItem.SubItems.Count - 1
+                For ColCnt = 1 To lst.Items(iCnt).SubItems.Count - 1
                     lstItem.SubItems.Add(lst.Items(iCnt).SubItems(ColCnt))
                 Next ColCnt
 
@@ -322,7 +322,7 @@ Public Class ctlMultiSelect
 
             lstItem.Text = lst.Items(0).Text
             lstItem.Tag = lst.Items(0).Tag
-            For ColCnt = 0 To lstItem.SubItems.Count - 1
+            For ColCnt = 1 To lst.Items(0).SubItems.Count - 1
                 lstItem.SubItems.Add(lst.Items(0).SubItems(ColCnt))
             Next ColCnt
 
@@ -356,8 +356,8 @@ Public Class ctlMultiSelect
 
                 lstItem.Text = lst.Items(iCnt).Text
                 lstItem.Tag = lst.Items(iCnt).Tag
-                For ColCnt = 0 To lstItem.SubItems.Count - 1
-                    lstItem.SubItems(ColCnt) = lst.Items(iCnt).SubItems(ColCnt)
+                For ColCnt = 1 To lst.Items(iCnt).SubItems.Count - 1
+                    lstItem.SubItems.Add(lst.Items(iCnt).SubItems(ColCnt))
                 Next ColCnt
                 Me.lstLeft.Items.Add(lstItem)
                 lst.Items.RemoveAt(iCnt)
@@ -554,7 +554,7 @@ Public Class ctlMultiSelect
             lstItem = New ListViewItem
             lstItem.Text = lst.SelectedItems.Item(0).Text
             lstItem.Tag = lst.SelectedItems.Item(0).Tag
-            For iCnt = 0 To lstItem.SubItems.Count - 1
+            For iCnt = 1 To lst.SelectedItems.Item(0).SubItems.Count - 1
                 lstItem.SubItems.Add(lst.SelectedItems.Item(0).SubItems(iCnt))
             Next iCnt
             lstRight.Items.Insert(0, lstItem)
@@ -564,7 +564,7 @@ Public Class ctlMultiSelect
             lstItem = New ListViewItem
             lstItem.Text = lst.SelectedItems.Item(0).Text
             lstItem.Tag = lst.SelectedItems.Item(0).Tag
-            For iCnt = 0 To lstItem.SubItems.Count - 1
+            For iCnt = 1 To lst.SelectedItems.Item(0).SubItems.Count - 1
                 lstItem.SubItems.Add(lst.SelectedItems.Item(0).SubItems(iCnt))
             Next iCnt
             lstRight.Items.Insert(lstRight.Items.Count, lstItem)
@@ -599,7 +599,7 @@ Public Class ctlMultiSelect
             lstItem = New ListViewItem
             lstItem.Text = lst.SelectedItems.Item(0).Text
             lstItem.Tag = lst.SelectedItems.Item(0).Tag
-            For iCnt = 1 To lstItem.SubItems.Count - 1
+            For iCnt = 1 To lst.SelectedItems.Item(0).SubItems.Count - 1
                 lstItem.SubItems.Add(lst.SelectedItems.Item(0).SubItems(iCnt))
             Next iCnt
             ' Inserting at lPos - 1 pushes the original to lPos + 1. Its current index is taken
@@ -611,7 +611,7 @@ Public Class ctlMultiSelect
             lstItem = New ListViewItem
             lstItem.Text = lst.SelectedItems.Item(0).Text
             lstItem.Tag = lst.SelectedItems.Item(0).Tag
-            For iCnt = 0 To lstItem.SubItems.Count - 1
+            For iCnt = 1 To lst.SelectedItems.Item(0).SubItems.Count - 1
                 lstItem.SubItems.Add(lst.SelectedItems.Item(0).SubItems(iCnt))
             Next iCnt
             ' The original still occupies lPos, so the copy goes to lPos + 2. For A,B,C with A
@@ -660,7 +660,7 @@ Public Class ctlMultiSelect
 
         ' Compares against the designer Name, so renaming the lists requires updating these
         ' strings.
-        If lst.Name = "lstRight" Then
+        If lst IsNot Nothing AndAlso lst.Name = "lstRight" Then
             RemovePart()
         End If
 
@@ -671,7 +671,7 @@ Public Class ctlMultiSelect
 
         ' Only drags from the other list get an effect. A drag onto the same list leaves the
         ' effect at None, so nothing is dropped there.
-        If lst.Name = "lstRight" Then
+        If lst IsNot Nothing AndAlso lst.Name = "lstRight" Then
             e.Effect = DragDropEffects.Copy
         End If
     End Sub
@@ -692,7 +692,7 @@ Public Class ctlMultiSelect
     Private Sub lstRight_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstRight.DragDrop
         Dim lst As ListView = CType(e.Data.GetData(GetType(ListView)), ListView)
 
-        If lst.Name = "lstLeft" Then
+        If lst IsNot Nothing AndAlso lst.Name = "lstLeft" Then
             AddPart()
         End If
     End Sub
@@ -700,7 +700,7 @@ Public Class ctlMultiSelect
     Private Sub lstRight_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstRight.DragEnter
         Dim lst As ListView = CType(e.Data.GetData(GetType(ListView)), ListView)
 
-        If lst.Name = "lstLeft" Then
+        If lst IsNot Nothing AndAlso lst.Name = "lstLeft" Then
             e.Effect = DragDropEffects.Copy
         End If
     End Sub
