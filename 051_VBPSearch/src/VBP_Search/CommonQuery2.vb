@@ -200,7 +200,7 @@ Module CommonQuery2
             objTableRange(intDescIndex, 6) = "N"
             objTableRange(intDescIndex, 7) = Nothing
             objTableRange(intDescIndex, 8) = "N"
-            objTableRange(intNameIndex, 10) = "N"
+            objTableRange(intDescIndex, 10) = "N"
 
             strTableName = "RefUDFCombo"
 
@@ -259,7 +259,7 @@ Module CommonQuery2
                 'Fault 5739
                 arrDefinitions = r_objLookup.arrDefinitions
                 ' UBound without a dimension gives the last row index.
-                intUBound = UBound(arrDefinitions)
+                intUBound = If(IsNothing(arrDefinitions), -1, UBound(arrDefinitions))
                 For i = 0 To intUBound           'The UDFOnly flag may be turned on, but we also need these lookups turned on
                     ' Only the first INCLUDEINLOOKUPLIST row gets Y in slot 7; later matches are
                     ' left alone.
@@ -305,7 +305,7 @@ Module CommonQuery2
 
             Case 43, 45, 74
                 arrDefinitions = r_objLookup.arrDefinitions
-                intUBound = UBound(arrDefinitions)
+                intUBound = If(IsNothing(arrDefinitions), -1, UBound(arrDefinitions))
                 For i = 0 To intUBound           'The UDFOnly flag may be turned on, but we also need these lookups turned on
                     If arrDefinitions(i, 0) = "INCLUDEINLOOKUPLIST" Then
                         arrDefinitions(i, 7) = "Y"
