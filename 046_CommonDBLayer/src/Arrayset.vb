@@ -259,7 +259,7 @@ Public Class Arrayset
         ' Retval.New made its own clsGlobal, so the clone's cursor moves independently of this
         ' set.
         Retval.GlobalFields.Counter = GlobalFields.Counter
-        Retval.GlobalFields.Coldata = GlobalFields.Coldata
+        If Not IsNothing(GlobalFields.Coldata) Then Retval.GlobalFields.Coldata = CType(GlobalFields.Coldata, Array).Clone()
         Retval.GlobalFields.MaxRows = GlobalFields.MaxRows
         Retval.GlobalFields.MaxFields = GlobalFields.MaxFields
         Retval.GlobalFields.Cloned = False

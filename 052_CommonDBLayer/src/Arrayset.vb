@@ -227,7 +227,7 @@ Public Class Arrayset
     NewArraySet.TableName = Me.TableName
     NewArraySet.SQL = Me.SQL
     NewArraySet.GlobalFields.Counter = GlobalFields.Counter
-    NewArraySet.GlobalFields.Coldata = GlobalFields.Coldata
+    If Not IsNothing(GlobalFields.Coldata) Then NewArraySet.GlobalFields.Coldata = CType(GlobalFields.Coldata, Array).Clone()
     NewArraySet.GlobalFields.MaxRows = GlobalFields.MaxRows
     NewArraySet.GlobalFields.MaxFields = GlobalFields.MaxFields
     NewArraySet.GlobalFields.Cloned = False
@@ -265,7 +265,7 @@ Public Class Arrayset
     BOF = False
     EOF = False
 
-    If GlobalFields.MaxFields > -1 Then
+    If GlobalFields.MaxRows > -1 Then
       GlobalFields.Coldata = Me.RemoveCol(GlobalFields.Coldata, ArrPosition)
       GlobalFields.MaxRows = GlobalFields.MaxRows - 1
       If GlobalFields.Cloned Then
@@ -513,28 +513,29 @@ Public Class Arrayset
       SQL = m_strSQL
     End Get
     Set(Value As String)
-      m_strSQL = UCase(Value)
+      m_strSQL = Value
       ParseTableName()
     End Set
   End Property
 
   Private Sub ParseTableName()
     Dim strDelimiters(3) As String
-    Dim intPos1 As Integer, intPos2 As Integer
+    Dim intPos1 As Integer, intPos2 As Integer, intPosDelim As Integer
     Dim intDelim As Integer
     strDelimiters(0) = " WHERE "
     strDelimiters(1) = " ORDER BY "
     strDelimiters(2) = " HAVING "
     strDelimiters(3) = " GROUP BY "
-    intPos1 = InStr(m_strSQL, " FROM ") + 6
+    intPos1 = InStr(m_strSQL, " FROM ", CompareMethod.Text) + 6
+    intPos2 = 0
     For intDelim = 0 To UBound(strDelimiters)
-      intPos2 = InStr(intPos1, m_strSQL, strDelimiters(intDelim))
-      If intPos2 > 0 Then Exit For
+      intPosDelim = InStr(intPos1, m_strSQL, strDelimiters(intDelim), CompareMethod.Text)
+      If intPosDelim > 0 And (intPos2 = 0 Or intPosDelim < intPos2) Then intPos2 = intPosDelim
     Next intDelim
-    If intDelim > UBound(strDelimiters) Then
+    If intPos2 = 0 Then
       intPos2 = Len(m_strSQL) + 1
     End If
-    TableName = Mid(m_strSQL, intPos1, intPos2 - intPos1)
+    TableName = UCase(Mid(m_strSQL, intPos1, intPos2 - intPos1))
   End Sub
 #End Region
 

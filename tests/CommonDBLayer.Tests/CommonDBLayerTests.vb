@@ -59,6 +59,19 @@ Public Class CommonDBLayerTests
     End Sub
 
     <Fact>
+    Public Sub AddToDBWritesToTheTableOfAGroupedAndOrderedSelect()
+        Dim db = Table("DBLayerTest3")
+        db.ExecuteSQL("INSERT INTO DBLayerTest3 (ID, Name) VALUES (1, 'One')")
+        Dim rs As Arrayset = Nothing
+        Assert.True(db.OpenArraySet("SELECT ID, Name FROM DBLayerTest3 GROUP BY ID, Name ORDER BY ID", rs))
+        rs.AddNew()
+        rs("ID").Value(-1) = 2
+        rs("Name").Value(-1) = "Two"
+        rs.AddToDB()
+        Assert.Equal(2, Count(db, "SELECT COUNT(*) FROM DBLayerTest3"))
+    End Sub
+
+    <Fact>
     Public Sub EmptyResultIsBofAndEof()
         Dim db = Table("DBLayerTest2")
         Dim rs As Arrayset = Nothing
