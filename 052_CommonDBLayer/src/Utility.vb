@@ -21,7 +21,7 @@ Friend Module Utility
     End Function
 
     'Устанавливает массив arrTo ровно таким же как и arrFrom
-    Public Sub ArrayCopy(ByVal arrFrom, ByVal arrTo)
+    Public Sub ArrayCopy(ByVal arrFrom, ByRef arrTo)
         '29.07.2013
         Dim lx, ly As Integer
         Dim lxd, lyd As Integer
