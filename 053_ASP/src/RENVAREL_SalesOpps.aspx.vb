@@ -450,6 +450,7 @@ Partial Public Class RENVAREL_SalesOpps
         End If
 
         If blnDateOK Then
+            ClearAdvancedSearchParams()
             SaveBasicSearchParams()
             PopulateGrid()
             lblErrors.Visible = False

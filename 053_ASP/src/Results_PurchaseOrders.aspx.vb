@@ -441,6 +441,7 @@ Public Class RENVAREL_PurchaseOrders
     ' On an invalid date neither the session nor the grid changes.
     If bValidDate Then
       'Save search params in session
+      ClearAdvancedSearchParams()
       SaveBasicSearchParams()
       PopulateGrid()
       lblErrors.Visible = False
