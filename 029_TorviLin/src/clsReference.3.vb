@@ -132,13 +132,13 @@ Partial Public Class clsReference
                 'Label name
                 arrFieldProp(lngCount, 19) = ""
                 'Uppercase
-                arrFieldProp(lngCount, 7) = IIf(Not IsDBNull(rstColumns(lngCount, 12)), UCase(rstColumns(lngCount, 12)), "N")
+                arrFieldProp(lngCount, 7) = IIf(Not IsDBNull(rstColumns(lngCount, 12)), UCase(CC(rstColumns(lngCount, 12))), "N")
                 'Combo
-                arrFieldProp(lngCount, 9) = IIf(Not IsDBNull(rstColumns(lngCount, 16)), UCase(rstColumns(lngCount, 16)), "N")
+                arrFieldProp(lngCount, 9) = IIf(Not IsDBNull(rstColumns(lngCount, 16)), UCase(CC(rstColumns(lngCount, 16))), "N")
                 'Column id
                 arrFieldProp(lngCount, 10) = rstColumns(lngCount, 15)
                 'Encrypt
-                arrFieldProp(lngCount, 12) = IIf(Not IsDBNull(rstColumns(lngCount, 17)), UCase(rstColumns(lngCount, 17)), "N")
+                arrFieldProp(lngCount, 12) = IIf(Not IsDBNull(rstColumns(lngCount, 17)), UCase(CC(rstColumns(lngCount, 17))), "N")
                 'Sequence name
                 arrFieldProp(lngCount, 13) = Trim(CC(rstColumns(lngCount, 21)))
                 'Sequence field name

@@ -125,12 +125,12 @@ Partial Public Class clsReference
 
             arrFieldProp(RecCount, 19) = ""
 
-            arrFieldProp(RecCount, 7) = IIf(IsDBNull(RS(RecCount, 12)) = False, UCase(RS(RecCount, 12)), "N")
-            arrFieldProp(RecCount, 9) = IIf(IsDBNull(RS(RecCount, 16)) = False, UCase(RS(RecCount, 16)), "N")
+            arrFieldProp(RecCount, 7) = If(IsDBNull(RS(RecCount, 12)) = False, UCase(RS(RecCount, 12)), "N")
+            arrFieldProp(RecCount, 9) = If(IsDBNull(RS(RecCount, 16)) = False, UCase(RS(RecCount, 16)), "N")
 
             arrFieldProp(RecCount, 10) = RS(RecCount, 15)
 
-            arrFieldProp(RecCount, 12) = IIf(IsDBNull(RS(RecCount, 17)) = False, UCase(RS(RecCount, 17)), "N")
+            arrFieldProp(RecCount, 12) = If(IsDBNull(RS(RecCount, 17)) = False, UCase(RS(RecCount, 17)), "N")
 
 
             arrFieldProp(RecCount, 13) = Trim(CC(RS(RecCount, 21)))
@@ -180,9 +180,9 @@ Partial Public Class clsReference
             arrFieldProp(RecCount, 47) = 1
 
             ' Slot 47 is the number of tab rows for the container. For example, 7 tabs at 3 per
-            ' row gives 7/3 + 0.5 = 2.83, which rounds to 3.
+            ' row gives 7/3 = 2.33, which rounds up to 3.
             If NC(RS(RecCount, 69)) > NC(RS(RecCount, 70)) Then
-                arrFieldProp(RecCount, 47) = Math.Round((NC(RS(RecCount, 69)) / NC(RS(RecCount, 70))) + 0.5)
+                arrFieldProp(RecCount, 47) = Math.Ceiling(NC(RS(RecCount, 69)) / NC(RS(RecCount, 70)))
             End If
 
             arrFieldProp(RecCount, 27) = ""

@@ -81,7 +81,7 @@ Partial Public Class ctlReference
             arrFieldProp(i, 7) = IIf(CC(arrRefs(i, 12)) = "Y", "Y", "N") 'Uppercase
             arrFieldProp(i, 9) = IIf(CC(arrRefs(i, 16)) = "Y", "Y", "N") 'Combo, as opposed to list box.
             arrFieldProp(i, 10) = arrRefs(i, 15)      'Combo: tab. of vals
-            arrFieldProp(i, 12) = IIf(IsDBNull(arrRefs(i, 17)), "N", UCase(arrRefs(i, 17))) 'Encryption?
+            arrFieldProp(i, 12) = If(IsDBNull(arrRefs(i, 17)), "N", UCase(arrRefs(i, 17))) 'Encryption?
             arrFieldProp(i, 13) = Trim(CC(arrRefs(i, 21))) 'top
             arrFieldProp(i, 14) = Trim(CC(arrRefs(i, 22))) 'Left
             arrFieldProp(i, 15) = IIf(CC(arrRefs(i, pGRIDTABADJUST)) = "Y", "Y", "N")     'appGRIDTABADJUST
