@@ -38,8 +38,8 @@ Partial Public Class ctlReference
             For intMasterColLoop = 0 To UBound(arrMasterGrids)
                 If arrMasterGrids(intMasterColLoop, 15) = arrGrids(intRowLoop, 0) Then
                     'Set data and auto insert columns for run-time search procedures
-                    arrMasterGrids(intRowLoop, 11) = arrGrids(intRowLoop, 7)
-                    arrMasterGrids(intRowLoop, 12) = arrGrids(intRowLoop, 13)
+                    arrMasterGrids(intMasterColLoop, 11) = arrGrids(intRowLoop, 7)
+                    arrMasterGrids(intMasterColLoop, 12) = arrGrids(intRowLoop, 13)
                     Exit For
                 End If
             Next intMasterColLoop
