@@ -89,6 +89,7 @@ Friend Module PrintSW
 		gr = r_frmParent.CreateGraphics
 		sz = r_frmParent.Size
 
+		If formImage IsNot Nothing Then formImage.Dispose()
 		formImage = New Bitmap(sz.Width, sz.Height, gr)
 		formGraphics = Graphics.FromImage(formImage)
 		titlebarheight = r_frmParent.Height - r_frmParent.ClientRectangle.Height
@@ -99,6 +100,8 @@ Friend Module PrintSW
 		actualtitlebarheightnoborder = titlebarheight - actualborderwidth
 		' A copy of the window as the screen shows it (Mono's DrawToBitmap paints the form alone, without its controls).
 		formGraphics.CopyFromScreen(r_frmParent.Location, Point.Empty, sz)
+		formGraphics.Dispose()
+		gr.Dispose()
 
 	End Sub
 
@@ -110,10 +113,16 @@ Friend Module PrintSW
 		Dim gr As Graphics
 		' The bitmap takes the primary screen's size and the whole screen is copied into it.
 		hWnd = CurrentProcess.MainWindowHandle.ToInt32()
+		If formImage IsNot Nothing Then formImage.Dispose()
 		formImage = New Bitmap(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
 		gr = Graphics.FromImage(formImage)
 		gr.CopyFromScreen(0, 0, 0, 0, formImage.Size)
-		formImage.Save("c:\temp\image.jpg", Drawing.Imaging.ImageFormat.Jpeg)
+		gr.Dispose()
+		' The printout does not depend on the saved copy, which is skipped if the folder does not exist.
+		Try
+			formImage.Save("c:\temp\image.jpg", Drawing.Imaging.ImageFormat.Jpeg)
+		Catch ex As Runtime.InteropServices.ExternalException
+		End Try
 
 
 	End Sub

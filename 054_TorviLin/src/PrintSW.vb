@@ -78,6 +78,7 @@ Module PrintSW
 
         'Create a bitmap to hold the screen captures.
         Dim szForm As Size = r_frmParent.Size
+        If formImage IsNot Nothing Then formImage.Dispose()
         formImage = New Bitmap(szForm.Width, szForm.Height, grfxParent)
 
         'Get a graphics object for the bitmap.
@@ -107,6 +108,8 @@ Module PrintSW
 		grfxParent.ReleaseHdc(hdcScreen)
         ' Both handles must be released before formImage is drawn in PrintPage.
         grfxBitmap.ReleaseHdc(hdcBitmap)
+        grfxBitmap.Dispose()
+        grfxParent.Dispose()
     End Sub
 
     Private Sub GetScreenImage(ByRef r_frmParent As Form)
@@ -119,28 +122,34 @@ Module PrintSW
         ' If you plan to capture the screen more than once,
         '  be sure to use exactly the same size bitmap object
         '  each time.
+        If formImage IsNot Nothing Then formImage.Dispose()
         formImage = New Bitmap(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
 
         'Get a gaphics object for the bitmap.
         Dim grfxBitmap As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(formImage)
 
-        ' If the process has no main window, the handle is zero and GetWindowDC returns the
+        ' With a zero handle GetWindowDC returns the
         ' whole-screen context.
-        Dim HDC As Integer = GetWindowDC(New IntPtr(hWnd)).ToInt32()
+        Dim HDC As Integer = GetWindowDC(IntPtr.Zero).ToInt32()
 
         'And actually capture the screen into the bitmap.
         Dim hdcBitmap As IntPtr = grfxBitmap.GetHdc()
 
         BitBlt(CType(hdcBitmap, IntPtr), 0, 0, Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height, New IntPtr(HDC), 0, 0, SRCCOPY)
 
-        ' Only the screen path saves the file. Save throws if the folder does not exist.
-        formImage.Save("c:\temp\image.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+        ' Only the screen path saves the file. The copy is skipped if the folder does not exist.
+        Try
+            formImage.Save("c:\temp\image.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+        Catch ex As ExternalException
+            ' The printout does not depend on the saved copy.
+        End Try
 
         'Get rid of the device contexts.
         grfxBitmap.ReleaseHdc(hdcBitmap)
+        grfxBitmap.Dispose()
 
         ' A context from GetWindowDC must be released with ReleaseDC.
-        ReleaseDC(hWnd, HDC)
+        ReleaseDC(0, HDC)
 
     End Sub
 
