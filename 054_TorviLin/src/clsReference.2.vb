@@ -59,7 +59,7 @@ Partial Public Class clsReference
 
         strFrom = WF2(strTableName, intDBType)
         strJoin = ""
-        intUB = UBound(rsRef)
+        intUB = If(IsNothing(rsRef), -1, UBound(rsRef))
 
         intSortNum = -1
         ' Each row has slots 0 to 28, but this routine only fills 0 to 23.
