@@ -28,6 +28,7 @@ Partial Public Class clsReference
 		' strActivity stays "NOACT" on every exit path; it is "LOAD" only while the controls are
 		' being filled.
 		If objSWCommonDB.OpenArraySet(strSQL, rstScatter) = False Then
+			Scatter = False
 			strActivity = "NOACT"
 		Else
 			If rstScatter.IsEmptySet = True Then

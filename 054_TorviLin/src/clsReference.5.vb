@@ -43,6 +43,7 @@ Partial Public Class clsReference
         End If
         ' strActivity is set because screens with subtabs need it.
         If Not objSWCommonDB.OpenArraySet(strSQL_Scatter, aryRef) Then
+            Scatter = False
             strActivity = "NOACT"
             Exit Function
         End If
