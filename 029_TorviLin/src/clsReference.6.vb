@@ -123,6 +123,7 @@ Partial Public Class clsReference
 
               objTabStrip = CType(arrFieldProp(intRef, 44), System.Windows.Forms.TabControl)
               sField = New SWField
+              sField.Index = intRef
               sField.Name = arrFieldProp(objTabStrip.Tag, 0)
               sField.Value = objTabStrip.SelectedTab
               sField.FieldType = arrFieldProp(objTabStrip.Tag, 1)

@@ -117,6 +117,7 @@ Partial Public Class clsReference
                         'Below is a tabstrip
                         oTabs = arrFieldProp(i, 44)
                         objField = New SWField
+                        objField.Index = i
                         objField.Name = arrFieldProp(oTabs.Tag, 0)
                         ' The tab field's value is the selected TabPage itself, not its position.
                         objField.Value = oTabs.SelectedTab
@@ -586,7 +587,7 @@ Partial Public Class clsReference
         If Not IsNothing(arrGridProp) Then
             For i = 0 To UBound(arrGridProp)
                 objField = New SWField
-                objField.Index = i
+                objField.Index = -1
                 ' Grid names are trimmed before use as keys, so padded names still match what the
                 ' script asks for.
                 objField.Name = Trim(arrGridProp(i, 4))
@@ -756,7 +757,7 @@ Partial Public Class clsReference
                             ' at least as many entries as there are pages.
                             oTabs.TabPages(lngTemp).Text = objField.TabCaption(lngTemp + 1).Value 'is string
                         Next
-                        If objField.Value < oTabs.TabPages.Count - 1 Then
+                        If TypeOf objField.Value Is TabPage Then
                             oTabs.SelectedTab = objField.Value
                         End If
                         oTabs.Top = objField.Top
@@ -1055,7 +1056,7 @@ Partial Public Class clsReference
                     Case "M"
                         oMemo = arrFieldProp(objField.Index, 44)
                         oMemo.Text = objField.Value
-                        oMemo.Locked = objField.Enabled 'Fault 5686
+                        oMemo.Locked = Not objField.Enabled 'Fault 5686
                         arrFieldProp(oMemo.Tag, 30) = objField.Enabled 'Fault 5686
                         oMemo.BackColor = objField.ColColor
                         oMemo.BackColor = objField.BackColor
