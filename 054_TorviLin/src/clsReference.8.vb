@@ -214,7 +214,7 @@ Partial Public Class clsReference
                                 ctlMemo = CType(arrFieldProp(lngCount, 44), VBP_Controls.ctlMemo)
                                 If Len(ctlMemo.Text) <= 100000 Then
 
-                                    If Trim(ctlMemo.Text) <> "" And ctlMemo.Text <> arrFieldProp(lngCount, 19) Then
+                                    If arrFieldProp(lngCount, 20) = "Y" Or (Trim(ctlMemo.Text) <> "" And ctlMemo.Text <> arrFieldProp(lngCount, 19)) Then
                                         strSQL = strSQL & arrFieldProp(lngCount, 0) & " = " & CommonRef.SQLFieldType(ctlMemo.Text, CStr(arrFieldProp(lngCount, 1)), CStr(arrFieldProp(lngCount, 12)) _
                                                 , CStr(arrFieldProp(lngCount, 26)), intDBType, Nothing, "N", "") & ", "
                                     Else
