@@ -51,7 +51,7 @@ Partial Public Class ctlReference
                  "(RefColumn.HiddenField <> 'Y' OR RefColumn.HiddenField Is Null) "
         ' Grid_Ref sets the column order, so metadata row i becomes grid column i + 1.
         strSQL = strSQL & "ORDER BY RefGrid.Grid_Ref"
-        If Not objRefCommonDB.OpenSQL(strSQL, arrColProp) Then
+        If Not objRefCommonDB.OpenSQL(strSQL, arrColProp) OrElse IsNothing(arrColProp) Then
             SetupGrid = False
             Exit Function
         End If
