@@ -99,7 +99,7 @@ Partial Public Class ctlReference
             arrFieldProp(i, 17) = IIf(NC(arrRefs(i, 20)) <> 0, NC(arrRefs(i, 20)) - 1, 0) 'Jumping Tab
             ' Caps the raw 1-based tab at TabCount. The second loop converts it to 0-based for the
             ' Set routines.
-            If CInt(arrRefs(i, 20)) > tabReference.TabCount Then
+            If NC(arrRefs(i, 20)) > tabReference.TabCount Then
                 arrRefs(i, 20) = tabReference.TabCount
             End If
             arrFieldProp(i, 20) = IIf(CC(arrRefs(i, 30)) = "Y", "Y", "N") 'Grid Tab Adjust
@@ -123,10 +123,9 @@ Partial Public Class ctlReference
             arrFieldProp(i, 50) = arrRefs(i, 3)    'ComboNotReq
             arrFieldProp(i, 47) = 1
             If NC(arrRefs(i, 69)) > NC(arrRefs(i, 70)) Then
-                ' With column 69 above column 70, the ratio is rounded after adding 0.5. For
-                ' example, 10 and 4 give 2.5 + 0.5 = 3. Math.Round rounds halves to even, so an
-                ' exact quotient of 3 gives 4, while 2 gives 2.
-                arrFieldProp(i, 47) = Math.Round((NC(arrRefs(i, 69)) / NC(arrRefs(i, 70))) + 0.5)
+                ' With column 69 above column 70, the ratio is rounded up. For example, 10 and 4
+                ' give 3, and 6 and 2 give 3.
+                arrFieldProp(i, 47) = Math.Ceiling(NC(arrRefs(i, 69)) / NC(arrRefs(i, 70)))
             End If
 
             ' Non-numeric types keep an empty format.
