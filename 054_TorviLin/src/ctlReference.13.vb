@@ -23,7 +23,7 @@ Partial Public Class ctlReference
             objPage = r_objTab.TabPages.Item(intTab)
             intContrls = objPage.Controls.Count
 
-            For intEle = 0 To intContrls - 1
+            For intEle = intContrls - 1 To 0 Step -1
                 If TypeName(objPage.Controls.Item(intEle)) = "Label" Then
                     objLabel = objPage.Controls.Item(intEle)
                     ' An index past the end of the collection places the label last, which is the
@@ -44,7 +44,7 @@ Partial Public Class ctlReference
         Dim intContrls As Integer
 
         intContrls = r_objFrame.Controls.Count
-        For intEle = 0 To intContrls - 1
+        For intEle = intContrls - 1 To 0 Step -1
             If TypeName(r_objFrame.Controls.Item(intEle)) = "Label" Then
                 objLabel = r_objFrame.Controls.Item(intEle)
                 r_objFrame.Controls.SetChildIndex(objLabel, r_objFrame.Controls.Count + 1)
