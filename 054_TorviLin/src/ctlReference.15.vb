@@ -40,7 +40,7 @@ Partial Public Class ctlReference
             .UniqueID = intRow
 
             .ToolTip = arrColumns(intRow, 2)
-            .TabStop = IIf(CC(arrColumns(intRow, 47)) = "N", False, True)
+            .TabStop = IIf(CC(arrColumns(intRow, 47)) = "N" Or CC(arrColumns(intRow, 25)) = "Y", False, True)
             .Multiline = CC(arrColumns(intRow, 48)) = "Y"
             Select Case CC(arrColumns(intRow, 12))
                 Case "Y"
