@@ -128,7 +128,7 @@ Partial Public Class ctlReference
                     .Left = CInt(Utility.Twips2Pixel(2305))
                 End If
                 .Tag = intRow
-                tmrToolTip = New ToolTip()
+                tmrToolTip = m_FieldTip
                 tmrToolTip.SetToolTip(ctlButton, arrColumns(intRow, 2))
                 .Width = Utility.Twips2Pixel(1000)
                 If Utility.NC(arrColumns(intRow, 3)) Then .Width = Utility.Twips2Pixel(arrColumns(intRow, 3))

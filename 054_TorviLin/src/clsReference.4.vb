@@ -103,6 +103,7 @@ Partial Public Class clsReference
             .FlatStyle = FlatStyle.System
             .Tag = intRow
             yNewBoxTip.SetToolTip(NewCheckBox, arrColumns(intRow, 2))
+            AddHandler NewCheckBox.Disposed, Sub(s As Object, ev As EventArgs) yNewBoxTip.Dispose()
             .Font = CreateFont(IIf(Len(CC(arrColumns(intRow, 35))) > 0, CC(arrColumns(intRow, 35)), "Microsoft Sans Serif"), IIf(NC(arrColumns(intRow, 36)) > 0, NC(arrColumns(intRow, 36)), 8), (CC(arrColumns(intRow, 37)) = "Y"), (CC(arrColumns(intRow, 38)) = "Y"), False)
         End With
 

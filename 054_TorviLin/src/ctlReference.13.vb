@@ -85,6 +85,7 @@ Partial Public Class ctlReference
             .Tag = intRow
 
             ToolTip1.SetToolTip(picBox, arrColumns(intRow, 2))
+            AddHandler picBox.Disposed, Sub(s As Object, ev As EventArgs) ToolTip1.Dispose()
 
             ' The size defaults to 1000 by 1000 twips, and a nonzero setting replaces either side.
             .Width = Twips2Pixel(1000)
@@ -136,6 +137,7 @@ Partial Public Class ctlReference
             .Tag = intRow
 
             ToolTip1.SetToolTip(rdoBox, arrColumns(intRow, 2))
+            AddHandler rdoBox.Disposed, Sub(s As Object, ev As EventArgs) ToolTip1.Dispose()
 
             .Width = Twips2Pixel(1000)
             If NC(arrColumns(intRow, 3)) <> 0 Then
@@ -192,6 +194,7 @@ Partial Public Class ctlReference
             .Tag = intRow
 
             ToolTip2.SetToolTip(chkBox, arrColumns(intRow, 2))
+            AddHandler chkBox.Disposed, Sub(s As Object, ev As EventArgs) ToolTip2.Dispose()
 
             .Width = Twips2Pixel(1000)
             If NC(arrColumns(intRow, 3)) <> 0 Then

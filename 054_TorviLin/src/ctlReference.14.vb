@@ -27,6 +27,7 @@ Partial Public Class ctlReference
             End If
             .Tag = intRow
             objToolTip.SetToolTip(objLine, arrColumns(intRow, 2))
+            AddHandler objLine.Disposed, Sub(s As Object, ev As EventArgs) objToolTip.Dispose()
             .Width = 2
             ' Size columns accept any nonzero value, unlike position columns, which must be
             ' positive.
@@ -76,6 +77,7 @@ Partial Public Class ctlReference
             End If
             .Tag = intRow
             objToolTip.SetToolTip(objFrame, arrColumns(intRow, 2))
+            AddHandler objFrame.Disposed, Sub(s As Object, ev As EventArgs) objToolTip.Dispose()
             .Width = Utility.Twips2Pixel(1000)
             If Utility.NC(arrColumns(intRow, 3)) <> 0 Then
                 .Width = Utility.Twips2Pixel(arrColumns(intRow, 3))

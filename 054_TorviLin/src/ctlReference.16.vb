@@ -130,6 +130,7 @@ Partial Public Class ctlReference
                 .Tag = intRow
                 oTips = New ToolTip
                 oTips.SetToolTip(ctl, arrColumns(intRow, 2))
+                AddHandler ctl.Disposed, Sub(s As Object, ev As EventArgs) oTips.Dispose()
                 .Width = Twips2Pixel(1000)
                 If NC(arrColumns(intRow, 3)) <> 0 Then .Width = Twips2Pixel(arrColumns(intRow, 3))
                 .Height = Twips2Pixel(315)

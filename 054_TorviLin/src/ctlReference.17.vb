@@ -150,6 +150,7 @@ Partial Public Class ctlReference
 			End If
 			.Tag = intRow
 			tolTTip.SetToolTip(lbl, CStr(arrColumns(intRow, 2)))
+			AddHandler lbl.Disposed, Sub(s As Object, ev As EventArgs) tolTTip.Dispose()
 			.Width = CInt(Twips2Pixel(1000))
 			If NC(arrColumns(intRow, 3)) = 0 Then Else .Width = CInt(Twips2Pixel(arrColumns(intRow, 3)))
 			.Height = CInt(Twips2Pixel(315))
@@ -232,6 +233,7 @@ Partial Public Class ctlReference
 			End If
 			.Tag = intRow
 			tolTTip.SetToolTip(chk, CStr(arrColumns(intRow, 2)))
+			AddHandler chk.Disposed, Sub(s As Object, ev As EventArgs) tolTTip.Dispose()
 			.Width = CInt(Twips2Pixel(1000))
 			If NC(arrColumns(intRow, 3)) = 0 Then Else .Width = CInt(Twips2Pixel(arrColumns(intRow, 3)))
 			.Height = CInt(Twips2Pixel(315))
@@ -289,6 +291,8 @@ Partial Public Class ctlReference
         Else
             e.Graphics.DrawString(theTabControl.TabPages(e.Index).Text, theTabFont, SystemBrushes.ControlText, theTabRectF, fmt)
         End If
+        theTabFont.Dispose()
+        fmt.Dispose()
     End Sub
 
 End Class
