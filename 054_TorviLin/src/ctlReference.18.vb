@@ -58,6 +58,11 @@ Partial Public Class ctlReference
     Private Sub PASS_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim keyascii As Integer = Asc(e.KeyChar)
         SW_KeyPress(sender.tag, keyascii)
+        If keyascii = 0 Then
+            e.Handled = True
+        ElseIf keyascii <> Asc(e.KeyChar) Then
+            e.KeyChar = Chr(keyascii)
+        End If
     End Sub
 
     Private Sub PASS_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
