@@ -384,6 +384,7 @@ Partial Public Class ctlReference
                                 .objParent = Nothing
                                 .objNewDefaults = Nothing
                             End With
+                            frmModal.Dispose()
                             frmModal = Nothing
                             ' The lookup list is reloaded after the dialog closes, and the value
                             ' is assigned again so a newly added entry can be selected.
@@ -512,6 +513,9 @@ Partial Public Class ctlReference
                     End If
                 Else
                     MsgBox("This is a view only form!" & VB.Chr(13) & "Editing is not allowed!")
+                    If bolBusLock Then
+                        Call RowUnLock(objSWCommonDB, strTableName, lstRowRef.Tag) 'UnLock current Table record
+                    End If
                     RefreshControls = False
                 End If
             Else
