@@ -132,7 +132,7 @@ Partial Public Class ctlReference
                                     Dim txt As VBP_Controls.ctlDoubleBox
                                     txt = arrFieldProp(j, 44)
                                     rv.Add(arrParentFilter(vInt, 1), txt.Value, "")
-                                    strWhereClause = strWhereClause & strChildTableName & "." & arrParentFilter(vInt, 1) & " = " & txt.Value & " AND "
+                                    strWhereClause = strWhereClause & strChildTableName & "." & arrParentFilter(vInt, 1) & " = " & CommonRef.SQLFieldType(txt.Value, arrFieldProp(j, 1), arrFieldProp(j, 12), arrFieldProp(j, 26), intDBType, Nothing, "N", "") & " AND "
                                 Else
                                     Dim u As VBP_Lookup.ctlLookup
                                     u = arrFieldProp(j, 44)
