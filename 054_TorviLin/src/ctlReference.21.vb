@@ -405,6 +405,7 @@ Partial Public Class ctlReference
                         End If
 
                         arrUDFComboLinkField = Nothing
+                        arrUDFGrid = Nothing
 
                         If IsNothing(rsUDFComboLink) = False Then
                             intUDFCounter3 = UBound(rsUDFComboLink, 1)
@@ -472,6 +473,8 @@ Partial Public Class ctlReference
                             For intUDFCounter5 = 0 To intUDFColCounter
 
                                 Dim blnAllowPicklist As Boolean = True
+
+                                ObjALignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
 
                                 If CC(rsUDFComboCategory(intUDFCounter5, 6)) = "Y" Then
 
