@@ -59,8 +59,8 @@ Partial Public Class ctlReference
                             If arrFieldProp(X, 29) <> "Y" Then
                                 If IsNothing(cntUDFctl2) = False Then
                                     cntUDFctl2.Top = CInt(Twips2Pixel(arrFieldProp(X, 41)) - intTabAdjust)
+                                    cntTemp.Top = CInt(cntUDFctl2.Top + cntUDFctl2.Height)
                                 End If
-                                cntTemp.Top = CInt(cntUDFctl2.Top + cntUDFctl2.Height)
                             Else
                                 cntTemp.Top = CInt(Twips2Pixel(arrFieldProp(X, 41)) - intTabAdjust)
                                 If IsNothing(cntUDFctl2) = False Then
