@@ -793,7 +793,7 @@ Partial Public Class ctlReference
 							arrGridProp(lngLI, lngGridPropGridDeleteEnabled) = IIf(objSWField.GridDeleteEnabled, "N", "Y")
 							arrGridProp(lngLI, lngGridPropGridEditEnabled) = IIf(objSWField.GridEditEnabled, "N", "Y")
 							arrGridProp(lngLI, lngGridPropGridReplicateEnabled) = IIf(objSWField.GridReplicateEnabled, "N", "Y")
-							arrGridProp(lngLI, lngGridPropGriddeletesetting) = IIf(objSWField.GridDeleteEnabled, "N", "Y")
+							arrGridProp(lngLI, glngGridpropGridPrintEnabled) = IIf(objSWField.GridPrintEnabled, "N", "Y")
 
 							'Add buttons
 							arrGridProp(lngLI, lngGridPropAddButton).Enabled = arrGridProp(lngLI, lngGridPropGridaddeditsetting) <> "Y" And arrGridProp(lngLI, lngGridPropGridEditEnabled) <> "Y"

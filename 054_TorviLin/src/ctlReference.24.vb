@@ -808,7 +808,7 @@ Partial Public Class ctlReference
                             arrGridProp(c_intGrid, 7) = IIf(c_objField.GridDeleteEnabled, "N", "Y")
                             arrGridProp(c_intGrid, 0) = IIf(c_objField.GridEditEnabled, "N", "Y")
                             arrGridProp(c_intGrid, 6) = IIf(c_objField.GridReplicateEnabled, "N", "Y")
-                            arrGridProp(c_intGrid, 7) = IIf(c_objField.GridDeleteEnabled, "N", "Y")
+                            arrGridProp(c_intGrid, 8) = IIf(c_objField.GridPrintEnabled, "N", "Y")
                             ' Columns 14 to 18 hold the add, replicate, edit, delete and print
                             ' buttons. Their Enabled and Visible follow the same rules used when
                             ' the package was built.
@@ -1369,7 +1369,7 @@ Partial Public Class ctlReference
                         If Not c_objField.TabEnabled(c_intItem + 1).Value Then
                             c_tabPage.Text = "xxx"
                         End If
-                        If c_objField.TabVisible(c_intItem + 1).Value Then
+                        If Not c_objField.TabVisible(c_intItem + 1).Value Then
                             c_tabPage.Text = "xxx"
                         End If
                     Next
