@@ -132,6 +132,7 @@ Partial Public Class ctlReference
 		Next
 		' The current row is captured before the switch to FullRowSelect and selected again
 		' afterwards, so it stays highlighted once focus leaves.
+		row = Nothing
 		If grid.SelectedCells.Count > 0 Then
 			row = grid.Rows(grid.SelectedCells(0).RowIndex)
 		End If
