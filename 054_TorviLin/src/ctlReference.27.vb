@@ -57,11 +57,11 @@ Partial Public Class ctlReference
             .SizeMode = TabSizeMode.Fixed
             ' Column 47 records the number of tab rows and defaults to 1.
             arrFieldProp(intRow, 47) = 1
-            If NC(arrColumns(intRow, 40)) > NC(arrColumns(intRow, 41)) Then
-                ' The row count is pages / per-row + 0.5, rounded. For example, 7 pages at 3 per
-                ' row gives 2.83, which rounds to 3. For 6 at 3, Math.Round takes 2.5 to the even
-                ' value, 2.
-                arrFieldProp(intRow, 47) = Math.Round(NC(arrColumns(intRow, 40)) / NC(arrColumns(intRow, 41)) + 0.5)
+            If NC(arrColumns(intRow, 41)) > 0 AndAlso NC(arrColumns(intRow, 40)) > NC(arrColumns(intRow, 41)) Then
+                ' The row count is pages / per-row, rounded up. For example, 7 pages at 3 per
+                ' row gives 2.33, which rounds up to 3. For 6 at 3 it is exactly
+                ' 2.
+                arrFieldProp(intRow, 47) = Math.Ceiling(NC(arrColumns(intRow, 40)) / NC(arrColumns(intRow, 41)))
                 .Multiline = True
             End If
             intCol = 1
