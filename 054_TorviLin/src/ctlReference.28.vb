@@ -261,7 +261,7 @@ Partial Public Class ctlReference
                             Next i
 
                             'Strip off the last AND
-                            strWhere = Strings.Left(strWhere, Len(strWhere) - 5)
+                            If Len(strWhere) > 0 Then strWhere = Strings.Left(strWhere, Len(strWhere) - 5)
 
                             If intDBType = 0 Or intDBType = 2 Then
                                 strSQLString = "SELECT " & strTable & "." & strTableColumn & " AS SysRowID, " & strGridColumns & " FROM " & strSearchView
@@ -271,7 +271,7 @@ Partial Public Class ctlReference
 
                             End If
 
-                            strSQLString = strSQLString & " WHERE " & CommonRef.ConvertSysRowID(strTableName, strSysRowID) & " = " & CommonRef.SQLSysRowIDType(intDBType, lsItem.Tag, strSysRowIDType, "") & IIf(Len(strFilter) > 0, " AND " & strFilter, "") & " AND " & strWhere
+                            strSQLString = strSQLString & " WHERE " & CommonRef.ConvertSysRowID(strTableName, strSysRowID) & " = " & CommonRef.SQLSysRowIDType(intDBType, lsItem.Tag, strSysRowIDType, "") & IIf(Len(strFilter) > 0, " AND " & strFilter, "") & IIf(Len(strWhere) > 0, " AND " & strWhere, "")
 
                             If Len(v_strSQLWhere) > 0 Then strSQLString = strSQLString & " AND " & v_strSQLWhere
 
