@@ -340,6 +340,7 @@ Partial Public Class ctlReference
 
                         UpdateControls(False)                ' display the inputted Data
                         'UPGRADE_NOTE: Object frm may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.2019/commoner/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
+                        frm.Dispose()
                         frm = Nothing
                         ' A new form replaces the used one, so the next pass does not reuse a
                         ' closed dialog.
@@ -373,6 +374,7 @@ Partial Public Class ctlReference
         UpdateControls(False)                ' hide the inputted Data
 
         'UPGRADE_NOTE: Object frm may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.2019/commoner/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
+        frm.Dispose()
         frm = Nothing
 
         'SWRefresh BEGIN
@@ -495,7 +497,7 @@ Partial Public Class ctlReference
             End If
 
             'UPGRADE_WARNING: Couldn't resolve default property of object arrFieldProp(). Click for more: 'ms-help://MS.VSCC.2019/commoner/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-            If arrFieldProp(v_intPropRow, 1) = "M" Then
+            If Not v_blnIsGrid AndAlso arrFieldProp(v_intPropRow, 1) = "M" Then
                 'UPGRADE_WARNING: Couldn't resolve default property of object arrFieldProp(). Click for more: 'ms-help://MS.VSCC.2019/commoner/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 If arrFieldProp(v_intPropRow, 29) = "N" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object arrFieldProp(). Click for more: 'ms-help://MS.VSCC.2019/commoner/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
@@ -526,10 +528,10 @@ Partial Public Class ctlReference
 
             'SW_ScreenWizard_6434 BEGIN
 
-            strSQL = "SELECT LabelWidth FROM RefColumn WHERE Tab_LinkID = " & Me.TableNumber & " AND Col_ID = " & arrFieldProp(v_intPropRow, 10)
-            ' LabelWidth is set only when the query succeeds and returns a row; otherwise the
+            If Not v_blnIsGrid Then strSQL = "SELECT LabelWidth FROM RefColumn WHERE Tab_LinkID = " & Me.TableNumber & " AND Col_ID = " & arrFieldProp(v_intPropRow, 10)
+            ' LabelWidth is set only for a field when the query succeeds and returns a row; otherwise the
             ' attributes form keeps its own default.
-            If objRefCommonDB.OpenArraySet(strSQL, objArraySet) Then
+            If Not v_blnIsGrid AndAlso objRefCommonDB.OpenArraySet(strSQL, objArraySet) Then
                 If Not objArraySet.IsEmptySet Then
                     .LabelWidth = CLng(objArraySet.DefField("LabelWidth").Value(-1))
                 End If
@@ -543,6 +545,7 @@ Partial Public Class ctlReference
         End With
 
         'UPGRADE_NOTE: Object frm may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.2019/commoner/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
+        frm.Dispose()
         frm = Nothing
 
     End Sub
