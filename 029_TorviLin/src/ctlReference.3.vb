@@ -164,7 +164,8 @@ Partial Public Class ctlReference
 
 		blnOK = True
 		strSQL = "SELECT RefParent.User_Reference, RefParent.TableName, RefColumn.CName, RefColumn.Description, RefColumn.CType, RefColumn.EnCrypt, RefCombo.Tab_LinkID, RefCombo.Col_ID, RefParent.DefWhereClause FROM RefParent, RefColumn, RefCombo WHERE RefParent.Tab_LinkID = RefColumn.Tab_LinkID AND RefColumn.Tab_LinkID = RefCombo.Tab_LinkID AND RefColumn.Col_ID = RefCombo.Col_ID AND RefCombo.Combo_Tab_LinkID = " & TableNumber & " AND RefCombo.Combo_Col_ID = " & v_intFieldCol_ID & " AND RefCombo.Col2Bind = 'Y'"
-		If objRefCommonDB.OpenArraySet(strSQL, rsRef) AndAlso Not rsRef.IsEmptySet() Then
+		blnOK = objRefCommonDB.OpenArraySet(strSQL, rsRef)
+		If blnOK AndAlso Not rsRef.IsEmptySet() Then
 			Dim strAddWhere As String
 			Dim strAddClause As String
 			With rsRef

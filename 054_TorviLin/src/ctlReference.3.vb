@@ -163,7 +163,10 @@ Partial Public Class ctlReference
                    & "RefCombo.Combo_Tab_LinkID = " & CStr(TableNumber) & " AND RefCombo.Combo_Col_ID = " & CStr(v_intFieldCol_ID) & " AND " _
                    & "RefCombo.Col2Bind = 'Y'"
 
-        If Not objRefCommonDB.OpenArraySet(m_strSQL, m_rsReference) Then Exit Function
+        If Not objRefCommonDB.OpenArraySet(m_strSQL, m_rsReference) Then
+            ReplaceMergeDoIt = False
+            Exit Function
+        End If
 
         If Not m_rsReference.IsEmptySet Then
             With m_rsReference
@@ -209,8 +212,22 @@ Partial Public Class ctlReference
 
                         If Not objSWCommonDB.ExecuteSQL(m_strSQL) Then
                             'When the UPDATE cannot be done, the record is deleted from child table (POSSIBLY ERRONEOUSLY!)
-                            m_strDel = "DELETE FROM " & m_rsReference.DefField("TableName").Value & " WHERE " & m_rsReference.DefField("CNAME").Value & " = '" & ApConv(CheckEncrypt(m_rsReference.DefField("Encrypt").Value, v_varOldValue, False)) & "'"
+                            Select Case v_strFieldType
+                                Case "D" 'date
+                                    m_strDel = "DELETE FROM " & m_rsReference.DefField("TableName").Value & " WHERE " & m_rsReference.DefField("CNAME").Value & " = " & SQLDate(pintDBType, v_varOldValue, Nothing)
+                                Case "N", "S", "A" 'numeric
+                                    m_strDel = "DELETE FROM " & m_rsReference.DefField("TableName").Value & " WHERE " & m_rsReference.DefField("CNAME").Value & " = " & v_varOldValue
+                                Case Else
+                                    m_strDel = "DELETE FROM " & m_rsReference.DefField("TableName").Value & " WHERE " & m_rsReference.DefField("CNAME").Value & " = '" & ApConv(CheckEncrypt(m_rsReference.DefField("Encrypt").Value, v_varOldValue, False)) & "'"
+                            End Select
+                            If Len(Trim(m_rsReference.DefField("DefWhereClause").Value)) > 0 Then
+                                m_strDel = m_strDel & " AND " & m_rsReference.DefField("DefWhereClause").Value
+                            End If
+                            If Len(m_strAddSQL) > 0 Then
+                                m_strDel = m_strDel & m_strAddSQL
+                            End If
                             objSWCommonDB.ExecuteSQL(m_strDel)
+                            ReplaceMergeDoIt = False
                         End If
                     End If
                     .MoveNext()
