@@ -70,10 +70,10 @@ Partial Public Class ctlReference
 
         ctlThisControl.Left = lngLeft
 
-        ' A width of 0 keeps the current size. Height is applied only together with width.
+        ' A width or height of 0 keeps the current size. Height is applied only together with width.
         If lngWidth > 0 Then
             ctlThisControl.Width = lngWidth
-            ctlThisControl.Height = lngHeight
+            If lngHeight > 0 Then ctlThisControl.Height = lngHeight
         End If
 
         ' refresh Major Grid Navigation
@@ -99,7 +99,7 @@ Partial Public Class ctlReference
                     lngTop = lngTop + pGRIDTABADJUST * intStandardTabAdj - 3 * intStandardTabAdj
                 End If
                 ' The grid row in arrMasterGrids must share its index with arrGridProp.
-                strSQL = "UPDATE RefGrids SET GridTop = " & Pixel2Twips(lngTop) & ", GridLeft = " & Pixel2Twips(lngLeft) & ", GridWidth = " & Pixel2Twips(lngWidth) & ", GridHeight = " & Pixel2Twips(lngHeight + lngGridNavHeight) & " WHERE Tab_LinkID = " & TableNumber & " AND Grid_ID = " & arrMasterGrids(v_intPropRow, 15)
+                strSQL = "UPDATE RefGrids SET GridTop = " & Pixel2Twips(lngTop) & ", GridLeft = " & Pixel2Twips(lngLeft) & ", GridWidth = " & Pixel2Twips(lngWidth) & IIf(lngHeight > 0, ", GridHeight = " & Pixel2Twips(lngHeight + lngGridNavHeight), "") & " WHERE Tab_LinkID = " & TableNumber & " AND Grid_ID = " & arrMasterGrids(v_intPropRow, 15)
             Else
                 strSQL = "UPDATE RefGrids SET GridTop = " & Pixel2Twips(lngTop) & ", GridLeft = " & Pixel2Twips(lngLeft) & " WHERE Tab_LinkID = " & TableNumber & " AND Grid_ID = " & arrMasterGrids(v_intPropRow, 15)
             End If
@@ -288,9 +288,9 @@ Partial Public Class ctlReference
                 End If
             End If
 
-            ' The default of 0 is applied to the control but never stored, since the SQL part
+            ' The default of 0 is neither applied to the control nor stored, since the SQL part
             ' needs a value above 0.
-            If v_lngTabIndex >= 0 Then ctlThisControl.TabIndex = v_lngTabIndex
+            If v_lngTabIndex > 0 Then ctlThisControl.TabIndex = v_lngTabIndex
         End If
 
     End Sub

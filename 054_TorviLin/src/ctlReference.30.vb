@@ -9,6 +9,8 @@ Partial Public Class ctlReference
 
     'Cache for quicker processing
 
+    Private m_tltDesc As ToolTip     'shared tooltip for field descriptions
+
     ''' <summary>
     ''' Moves and resizes one field or grid column, saves it, then places its label or toolbar
     ''' buttons. A zero width or height leaves the stored size unchanged.
@@ -65,7 +67,7 @@ Partial Public Class ctlReference
 
         If lngWidth > 0 Then
             ctl.Width = lngWidth
-            ctl.Height = lngHeight
+            If lngHeight > 0 Then ctl.Height = lngHeight
         End If
 
         '+++++grid control start++++++++++++++++++++++++++
@@ -91,8 +93,9 @@ Partial Public Class ctlReference
                 End If
                 v_strSQL = "UPDATE RefGrids SET GridTop = " & Pixel2Twips(CObj(lngTop)) &
                     ", GridLeft = " & Pixel2Twips(CObj(lngLeft)) &
-                    ", GridWidth = " & Pixel2Twips(CObj(lngWidth)) & ", GridHeight = " & Pixel2Twips(CObj(lngHeight + v_iAdditionalHeight)) &
-                    " WHERE Tab_LinkID = " & TableNumber & " AND Grid_ID = " & arrMasterGrids(v_intPropRow, 15)
+                    ", GridWidth = " & Pixel2Twips(CObj(lngWidth))
+                If lngHeight > 0 Then v_strSQL = v_strSQL & ", GridHeight = " & Pixel2Twips(CObj(lngHeight + v_iAdditionalHeight))
+                v_strSQL = v_strSQL & " WHERE Tab_LinkID = " & TableNumber & " AND Grid_ID = " & arrMasterGrids(v_intPropRow, 15)
             Else
                 v_strSQL = "UPDATE RefGrids SET GridTop = " & Pixel2Twips(CObj(lngTop)) & ", GridLeft = " & Pixel2Twips(CObj(lngLeft)) &
                     " WHERE Tab_LinkID = " & TableNumber & " AND Grid_ID = " & arrMasterGrids(v_intPropRow, 15)
@@ -231,7 +234,11 @@ Partial Public Class ctlReference
             If Len(v_strDesc) > 0 Then
                 v_strSQL = v_strSQL & ", Description = '" & ApConv(v_strDesc) & "'"
 
-                tlt = New ToolTip()
+                If m_tltDesc Is Nothing Then
+                    m_tltDesc = New ToolTip()
+                    AddHandler Me.Disposed, Sub(sender As Object, e As System.EventArgs) m_tltDesc.Dispose()
+                End If
+                tlt = m_tltDesc
                 ' Type codes D, C, N, S and A take the text via ToolTip, and M via ToolTipText.
                 ' Any other type gets a Windows Forms ToolTip.
                 Select Case arrFieldProp(v_intPropRow, 1)
@@ -273,7 +280,7 @@ Partial Public Class ctlReference
             End If
             'end add
 
-            If v_lngTabIndex >= 0 Then ctl.TabIndex = v_lngTabIndex 'Corrected TabIndex change, to work with multiselect
+            If v_lngTabIndex > 0 Then ctl.TabIndex = v_lngTabIndex 'Corrected TabIndex change, to work with multiselect
         End If
         'end if grid
         '+++++screen control end++++++++++++++++++++++++++
