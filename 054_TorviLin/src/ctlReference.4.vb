@@ -44,7 +44,7 @@ Partial Public Class ctlReference
                     blnProceed = RecordNotInUseAsCombo
                     If Not blnProceed Then GoTo NextRecord
                     'Check for rows in RefDelete to see if any associated data exists
-                    strDeleteCriteria = "SELECT RefDelete.Tab_LinkID, RefColumn.CName, RefDelete.XRef_TableName, RefDelete.XRef_CName" & " FROM RefDelete, RefColumn" & " WHERE RefDelete.Tab_LinkID = RefColumn.Tab_LinkID" & " AND RefDelete.Col_ID = RefColumn.Col_ID" & " AND RefDelete.Tab_LinkID = " & TableNumber & " ORDER BY RefDelete.Col_ID"
+                    strDeleteCriteria = "SELECT RefDelete.Tab_LinkID, RefColumn.CName, RefDelete.XRef_TableName, RefDelete.XRef_CName, RefDelete.Col_ID" & " FROM RefDelete, RefColumn" & " WHERE RefDelete.Tab_LinkID = RefColumn.Tab_LinkID" & " AND RefDelete.Col_ID = RefColumn.Col_ID" & " AND RefDelete.Tab_LinkID = " & TableNumber & " ORDER BY RefDelete.Col_ID"
                     ' If RefDelete cannot be read, this row is not deleted and the loop goes on to
                     ' the next selected row.
                     If Not objRefCommonDB.OpenSQL(strDeleteCriteria, vntChildRowID, Nothing, False) Then
@@ -56,18 +56,19 @@ Partial Public Class ctlReference
                         'Therefore, checking the deletion criteria will be done by looping thru the referenced table and creating a where clause based on each row of the actual data.
                         If Not (IsNothing(vntChildRowID)) Then                                          ' Check if there are any child tables
 
-                            ' The query selects Tab_LinkID, CName, XRef_TableName and XRef_CName
-                            ' in that order. So column 2 of each row is the linked table and
-                            ' column 3 is the linked column used in the count query below.
+                            ' The query selects Tab_LinkID, CName, XRef_TableName, XRef_CName and
+                            ' Col_ID in that order. So column 2 of each row is the linked table,
+                            ' column 3 is the linked column used in the count query below and
+                            ' column 4 is the column of this table the link is defined for.
                             intCount = UBound(vntChildRowID, 1)
                             For i = 0 To intCount
                                 'Get the field value
                                 strFieldData = ""
-                                ' Each column that matches overwrites strFieldData, so the count
-                                ' query uses the value of the last matching column. strFieldData
-                                ' is cleared again for every linked table.
+                                ' Only the column this linked table is defined for sets
+                                ' strFieldData, so the count query uses that column's value.
+                                ' strFieldData is cleared again for every linked table.
                                 For intCol = 0 To UBound(arrFieldProp, 1)
-                                    If arrFieldProp(intCol, 16) = "N" Then
+                                    If arrFieldProp(intCol, 16) = "N" AndAlso VB.Val(arrFieldProp(intCol, 10)) = VB.Val(vntChildRowID(i, 4)) Then
                                         Select Case arrFieldProp(intCol, 1)
                                             Case "M"                ' Add '' to string and escape apostrophes in string
                                                 Dim memo As ctlMemo
