@@ -306,9 +306,9 @@ Partial Public Class ctlReference
                                     ctl5 = arrFieldProp(i, 44)
 
                                     If Len(ctl5.Text) <= 100000 Then
-                                        ' Unlike the insert, column 20 is not consulted for memos
-                                        ' here. Blank or unchanged-from-column-19 text is cleared.
-                                        If Trim(ctl5.Text) <> "" And (ctl5.Text <> arrFieldProp(i, 19)) Then
+                                        ' As in the insert, column 20 forces the text to be written.
+                                        ' Otherwise blank or unchanged-from-column-19 text is cleared.
+                                        If arrFieldProp(i, 20) = "Y" Or (Trim(ctl5.Text) <> "" And (ctl5.Text <> arrFieldProp(i, 19))) Then
                                             strUpdate = strUpdate & arrFieldProp(i, 0) & " = " & SQLFieldType(ctl5.Text, arrFieldProp(i, 1), arrFieldProp(i, 12), arrFieldProp(i, 26), intDBType, , "N", "") & ", "
                                         Else
                                             If intDBType = 2 Then
@@ -416,25 +416,27 @@ Partial Public Class ctlReference
 
                     strSQL = "SET NOCOUNT ON " & strSQL & " SELECT @@IDENTITY As RowID"
 
-                    Call objSWCommonDB.OpenArraySet(strSQL, udtRecordSet)
+                    SaveReference = objSWCommonDB.OpenArraySet(strSQL, udtRecordSet)
 
                 ElseIf strActivity = "ADD" Then
-                    Call objSWCommonDB.ExecuteSQL(strSQL)
+                    SaveReference = objSWCommonDB.ExecuteSQL(strSQL)
                 Else
-                    Call objSWCommonDB.ExecuteSQL(strUpdate)
+                    SaveReference = objSWCommonDB.ExecuteSQL(strUpdate)
+                End If
+                ' An identity key on other database types needs a separate @@IDENTITY query
+                ' after the insert and before the audit insert.
+                If blnAddActivity And blnHasIdentity And IsNothing(udtRecordSet) Then
+                    strWhere = "SELECT @@IDENTITY As RowID"
+                    Call objSWCommonDB.OpenArraySet(strWhere, udtRecordSet)
                 End If
                 ' The audit row is written after the main statement, for adds and edits alike.
-                If m_blnAuditTable Then
+                If m_blnAuditTable And SaveReference Then
                     Call objSWCommonDB.ExecuteSQL(strWhereInsert)
                 End If
 
-                If blnAddActivity Then 'Replicate and Add activities which do not have identity column
-                    ' An identity key on other database types needs a separate @@IDENTITY query
-                    ' after the insert.
-                    If blnHasIdentity And IsNothing(udtRecordSet) Then
-                        strWhere = "SELECT @@IDENTITY As RowID"
-                        Call objSWCommonDB.OpenArraySet(strWhere, udtRecordSet)
-                    End If
+                If Not SaveReference Then
+                    ' A failed insert or update leaves the screen in its activity.
+                ElseIf blnAddActivity Then 'Replicate and Add activities which do not have identity column
 
                     If blnHasIdentity = False Then
                         ' If the key-field lookup fails, the screen drops out of add mode and
@@ -553,8 +555,7 @@ Partial Public Class ctlReference
 
         End If
 
-        ' SaveReference is False only on the early exit above, so every path that gets here
-        ' unlocks and refreshes.
+        ' SaveReference is False here only when the insert or update failed.
         If SaveReference Then
 
             ' An add has no earlier selected row to release.

@@ -7,7 +7,7 @@ Partial Public Class ctlReference
     ''' <summary>
     ''' Saves the record on the screen as an insert or update, with an optional audit row. It
     ''' then writes large memos and pictures separately and refreshes the grid. Returns False
-    ''' only when an edit has no selected grid row.
+    ''' when an edit has no selected grid row or the insert or update fails.
     ''' </summary>
     Public Function SaveReference() As Boolean
         Dim strWhere As String
@@ -97,8 +97,10 @@ Partial Public Class ctlReference
             ' Audit Table
             ' ---------------------------------------------------
             If strActivity = "ADD" Or m_blnAuditTable Then
-                m_lngTotalRecords = m_lngTotalRecords + 1
-                SetStatusBar(m_lngTotalRecords, -1, -1, 1, 0)
+                If strActivity = "ADD" Then
+                    m_lngTotalRecords = m_lngTotalRecords + 1
+                    SetStatusBar(m_lngTotalRecords, -1, -1, 1, 0)
+                End If
 
                 strInsertSQL = "INSERT INTO " & strTableName & " ("
                 ' The audit column list starts with ActivityDate and UserCode to match the two
@@ -345,7 +347,7 @@ Partial Public Class ctlReference
                                     Continue For
                                 End If
 
-                                If Trim(ctlMemo.Text) <> "" And ctlMemo.Text <> arrFieldProp(lngI, 19) Then
+                                If arrFieldProp(lngI, 20) = "Y" Or (Trim(ctlMemo.Text) <> "" And ctlMemo.Text <> arrFieldProp(lngI, 19)) Then
                                     strUpdateSQL = strUpdateSQL & arrFieldProp(lngI, 0) & " = " & SQLFieldType(ctlMemo.Text, arrFieldProp(lngI, 1), arrFieldProp(lngI, 12), arrFieldProp(lngI, 26), intDBType, Nothing, "N", "") & ", "
                                 Else
                                     If intDBType = 2 Then
@@ -460,19 +462,21 @@ Partial Public Class ctlReference
                 End If
             End If
 
+            ' When the combined batch did not run, the identity is read with a separate
+            ' statement after the insert and before the audit insert.
+            If blnAdd = True And blnIdentity = True And IsNothing(arrsetReference) = True Then
+                strInsertSQLA = "SELECT @@IDENTITY As RowID"
+                objSWCommonDB.OpenArraySet(strInsertSQLA, arrsetReference)
+            End If
+
             ' Save into Audit Table
-            If m_blnAuditTable = True Then
+            If m_blnAuditTable = True And blnSaved = True Then
                 objSWCommonDB.ExecuteSQL(strAuditSQL)
             End If
 
-            If blnAdd = True Then
-                ' When the combined batch did not run, the identity is read with a separate
-                ' statement after the insert.
-                If blnIdentity = True And IsNothing(arrsetReference) = True Then
-                    strInsertSQLA = "SELECT @@IDENTITY As RowID"
-                    objSWCommonDB.OpenArraySet(strInsertSQLA, arrsetReference)
-                End If
-
+            If blnSaved = False Then
+                SaveReference = False
+            ElseIf blnAdd = True Then
                 ' Update grid and colour of records added
                 If blnIdentity = False Then
                     ' Without an identity, the new row is found by its key-field values. If

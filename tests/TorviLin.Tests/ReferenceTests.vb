@@ -491,4 +491,20 @@ Public Class ReferenceTests
         Assert.DoesNotContain("still open", shown)
         host.Close()
     End Sub
+
+    ' The database refuses the update (names are unique there): the save reports it.
+    <Fact>
+    Public Sub ASaveTheDatabaseRefusesReportsFailure()
+        Dim db = Seed()
+        Exec(db, "ALTER TABLE TVTCONTACT ADD UNIQUE (NAME)")
+        db.Silent = True
+        Dim host As Form = Nothing
+        Dim reference = Open(db, host)
+        [Select](reference, "Bob")
+        Field(reference, 0).Text = "Ann"
+        reference.strActivity = "EDIT"
+        Assert.False(reference.SaveReference())
+        Assert.Equal(New String() {"Ann=10", "Bob=3"}, Table(db))
+        host.Close()
+    End Sub
 End Class
