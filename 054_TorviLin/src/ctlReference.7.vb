@@ -43,6 +43,7 @@ Partial Public Class ctlReference
         objSWInit.Width = ParentForm.Width
         objSWInit.Height = ParentForm.Height
         blnViewOnly = ViewOnly
+        objSWInit.ViewOnly = ViewOnly
         ' Load handlers may change the table number, defaults, title, merge fields and every
         ' objSWInit value. The lines above copy the current settings in, and the lines below copy
         ' them back, so the two blocks must stay in step.
@@ -346,6 +347,7 @@ Partial Public Class ctlReference
             .ShowDialog()
             If .DataHasBeenImported Then RefreshGrid()
         End With
+        frmImport.Dispose()
     End Sub
 
     Private Function AdvancedFindAuto(ByVal v_strQueryID As String) As Boolean
@@ -354,7 +356,7 @@ Partial Public Class ctlReference
 
         strWhere = ""
         objQB.QBSQLString(pintDBType, objQBCommonDB, objRefCommonDB, Me.TableNumber, v_strQueryID, 2, m_strQBFROM, strWhere, False, CustomHiddenFlags, UseWhereForJoins)
-        m_strQBWhere = "(" & strWhere & ")"
+        If Len(Trim(strWhere)) > 0 Then m_strQBWhere = "(" & strWhere & ")" Else m_strQBWhere = ""
         AdvancedFindAuto = Len(Trim(m_strQBWhere)) > 0
 
         If Len(Trim(m_strQBWhere)) > 0 Then
