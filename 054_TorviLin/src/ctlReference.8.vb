@@ -178,6 +178,7 @@ Partial Public Class ctlReference
                             objForm.ShowDialog(Me)
                             lngMaxRowsDisplay = objForm.MaxRows
                             objForm.Close()
+                            objForm.Dispose()
                             objForm = Nothing
                         End If
 
@@ -333,7 +334,7 @@ Partial Public Class ctlReference
                                             strSearchData = dblTotal(lngCtr)
 
                                             lngGotRecords = FindPropRow(arrSearch(lngCtr, 0), arrFieldProp, -1)
-                                            If lngGotRecords > 0 Then
+                                            If lngGotRecords >= 0 Then
                                                 If Len(arrFieldProp(lngGotRecords, 27)) > 0 Then
 
                                                     strSearchData = Format(strSearchData, arrFieldProp(lngGotRecords, 27))
