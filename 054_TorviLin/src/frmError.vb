@@ -81,6 +81,8 @@ Public Class frmError
         'draw as many we can on a page
         e.Graphics.DrawString(Mid(txtError.Text, mIntCurrentChar + 1),
                                   fn, Brushes.Black, myrect, myformat)
+        fn.Dispose()
+        myformat.Dispose()
 
         ' The static offset survives between PrintPage calls and is reset after the last page so
         ' the next job starts from the top.
