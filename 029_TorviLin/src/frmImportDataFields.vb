@@ -44,13 +44,13 @@ Partial Public Class frmImportDataFields
         End If
         If l_blnInStr Then
             l_lngPos = InStr(CInt(r_lngLastPos + 1), v_strLine, IIf(l_blnInStr, v_strFieldDelim, "") & v_strFieldSep)
-            l_lngPos = l_lngPos + 1
+            If l_lngPos > 0 Then l_lngPos = l_lngPos + 1
         Else
             l_lngPos = InStr(CInt(r_lngLastPos + 1), v_strLine, v_strFieldSep)
         End If
-        If Len(v_strFieldDelim) > 0 Then
-            ' When a delimiter is set, the separator found must be followed by a delimiter or
-            ' another separator. Otherwise the search restarts for separator followed by
+        If Len(v_strFieldDelim) > 0 And Not l_blnInStr Then
+            ' When a delimiter is set, the separator after an unquoted field must be followed by a
+            ' delimiter or another separator. Otherwise the search restarts for separator followed by
             ' delimiter.
             If Mid(v_strLine, l_lngPos + 1, 1) <> v_strFieldDelim And Mid(v_strLine, l_lngPos + 1, 1) <> v_strFieldSep Then
                 l_lngPos = InStr(CInt(r_lngLastPos + 1), v_strLine, v_strFieldSep & v_strFieldDelim)
@@ -347,6 +347,7 @@ Partial Public Class frmImportDataFields
         FreeFile()
         l_lngCounter = 0
         Dim stream_reader As System.IO.StreamReader = System.IO.File.OpenText(m_strTableName)
+        Try
 
         l_strLine = stream_reader.ReadLine
 
@@ -372,7 +373,9 @@ Partial Public Class frmImportDataFields
             End If
             l_strLine = stream_reader.ReadLine
         Loop
-        stream_reader.Close()
+        Finally
+            stream_reader.Close()
+        End Try
 
         If Len(l_strErrorRows) > 0 Then
             'show it to users
@@ -399,11 +402,12 @@ Partial Public Class frmImportDataFields
         'FOR displaying the progress  {end}
         l_lngCounter = 0 'Begin from 0
         stream_reader = System.IO.File.OpenText(m_strTableName)
+        Try
 
         l_strLine = stream_reader.ReadLine
 
-        ' Unlike the first pass, a line of blanks does not stop this loop.
-        Do While Len(l_strLine) > 0 'Not EOF
+        ' As in the first pass, a line of blanks stops this loop.
+        Do While Len(Trim(l_strLine)) > 0 'Not EOF
             l_arrTemp = ParseToArray(l_strLine)
             If l_lngNumOfFields = UBound(l_arrTemp, 1) Then
                 If ParseToArray2(l_strLine, m_ArrFileData, l_lngCounter) Then
@@ -415,7 +419,9 @@ Partial Public Class frmImportDataFields
             End If
             l_strLine = stream_reader.ReadLine
         Loop
-        stream_reader.Close()
+        Finally
+            stream_reader.Close()
+        End Try
 
         l_ArrData = m_ArrFileData
         OpenASCII = l_ArrData

@@ -88,13 +88,13 @@ Partial Public Class frmImportDataFields
             lngNextLoop = InStr(r_lngLastPos + 1, v_strLine, IIf(blnUsingFieldDelimiter, v_strFieldDelim, "") & v_strFieldSep)
             ' Step from the closing quote to the separator after it, so the quote stays inside the
             ' slice and is trimmed below.
-            lngNextLoop = lngNextLoop + 1
+            If lngNextLoop > 0 Then lngNextLoop = lngNextLoop + 1
         Else
             '   Nope
             lngNextLoop = InStr(r_lngLastPos + 1, v_strLine, v_strFieldSep)
         End If
 
-        If Len(v_strFieldDelim) > 0 Then
+        If Len(v_strFieldDelim) > 0 And Not blnUsingFieldDelimiter Then
             If Not Mid(v_strLine, lngNextLoop + 1, 1) = v_strFieldDelim And Not Mid(v_strLine, lngNextLoop + 1, 1) = v_strFieldSep Then
                 lngNextLoop = InStr(r_lngLastPos + 1, v_strLine, v_strFieldSep & v_strFieldDelim)
             End If
@@ -532,6 +532,7 @@ Partial Public Class frmImportDataFields
         v_lngIndex_Row = 0
 
         filestr = System.IO.File.OpenText(m_strTableName)
+        Try
 
         v_chr_line = filestr.ReadLine()
 
@@ -557,7 +558,9 @@ Partial Public Class frmImportDataFields
             v_chr_line = filestr.ReadLine()
         Loop
 
-        filestr.Close()
+        Finally
+            filestr.Close()
+        End Try
 
         If Len(v_ErrString) > 0 Then
             v_frmerror = New frmError
@@ -588,10 +591,11 @@ Partial Public Class frmImportDataFields
         v_lngIndex_Row = 0
 
         filestr = System.IO.File.OpenText(m_strTableName)
+        Try
 
         v_chr_line = filestr.ReadLine()
 
-        Do While Len(v_chr_line) > 0
+        Do While Len(Trim(v_chr_line)) > 0
 
             v_arr_Data = ParseToArray(v_chr_line)
 
@@ -608,7 +612,9 @@ Partial Public Class frmImportDataFields
             v_chr_line = filestr.ReadLine()
         Loop
 
-        filestr.Close()
+        Finally
+            filestr.Close()
+        End Try
 
         OpenASCII = m_ArrFileData
 

@@ -507,4 +507,22 @@ Public Class ReferenceTests
         Assert.Equal(New String() {"Ann=10", "Bob=3"}, Table(db))
         host.Close()
     End Sub
+
+    ' A quoted field followed by an unquoted one ends at its closing quote.
+    <Fact>
+    Public Sub ImportSplitsAQuotedFieldFromAnUnquotedOne()
+        Dim fields = New frmImportDataFields With {.M_strFieldSeparator = ",", .M_strFieldDelimiter = """"}
+        Assert.Equal(New Object() {"Dee", "5", "Eve"}, DirectCast(fields.ParseToArray("""Dee"",5,""Eve"","), Object()))
+    End Sub
+
+    ' A line of blanks ends the file for both passes of the import.
+    <Fact>
+    Public Sub ImportStopsAtALineOfBlanks()
+        Dim file = Path.Combine(Path.GetTempPath(), "tvtblank.csv")
+        System.IO.File.WriteAllText(file, "Dee,5," & vbLf & " " & vbLf & "Eve,6," & vbLf)
+        Dim fields = New frmImportDataFields With {.myParent = New frmImportData, .m_strTableName = file, .M_strFieldSeparator = ",", .M_strFieldDelimiter = ""}
+        Dim data = DirectCast(fields.OpenASCII(), Object(,))
+        Assert.Equal(1, data.GetLength(0))
+        Assert.Equal("Dee", data(0, 0))
+    End Sub
 End Class
