@@ -24,7 +24,7 @@ Public Class frmReplaceMerge
 #End Region
 
 #Region "Control Resize Functions"
-    Private Sub cmdCancel_ClientSizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.ClientSizeChanged
+    Private Sub cmdCancel_ClientSizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
         Close()
     End Sub
     Private Sub cmdDoIt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdDoIt.Click
