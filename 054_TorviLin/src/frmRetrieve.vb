@@ -18,7 +18,7 @@ Public Class frmRetrieve
 			intRes = MsgBox("Retrieving " & NC(lngMaxRows.Text) & " records may cause system errors depending on your hardware configuration!" & vbCr & _
 			"Any errors you experience will not be the result of the current application!" & vbCr & _
 			"If you experience errors please contact your hardware vendor!" & vbCr & vbCr & _
-			"CONTINUE?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question)
+			"CONTINUE?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical)
 		End If
 		' Hide rather than close so the caller can still read MaxRows.
 		If intRes = MsgBoxResult.Yes Then Me.Hide()
