@@ -13,7 +13,7 @@ Partial Public Class ActivityImageViewer
         docmentIDs = Request.QueryString("DocIDs")
 
         Dim bRet As Boolean = ResultsCommon.SetSys(Me, Sys)
-        If Not bRet Or Sys.objSecurity Is Nothing Then
+        If Not bRet OrElse Sys.objSecurity Is Nothing Then
             XRedirect("~/Results.aspx?activity=security", True)
             Return
         End If
