@@ -14,7 +14,7 @@ Partial Class AttachAssociate
     Protected Sub Page_Load(sender As Object, e As System.EventArgs) Handles Me.Load
 
         ' Without a valid session, the user is redirected before any query runs.
-        If (Not SetSys(Me, Sys)) Or Sys.objSecurity Is Nothing Then
+        If (Not SetSys(Me, Sys)) OrElse Sys.objSecurity Is Nothing Then
             XRedirect("Results.aspx?activity=security", True)
             Exit Sub
         End If
