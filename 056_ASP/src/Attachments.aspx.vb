@@ -27,7 +27,9 @@ Partial Class Attachments
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Put user code to initialize the page here
 
-        If Not ResultsCommon.SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        If Not ResultsCommon.SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then
+            XRedirect("Results.aspx?activity=security", True)
+            Exit Sub
         End If
         m_ServerPath = Sys.Value("DIR_ATTACHMENTS")
         Dim s As String = Dir(m_ServerPath, vbDirectory)

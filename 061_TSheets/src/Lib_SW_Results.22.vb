@@ -267,7 +267,7 @@ Partial Public Module Lib_SW_Results
                             g_strAction = "javascript:alert('Document needs to be uploaded before it can be opened.')"
                         End If
                     Case "CMD_UPLOAD_DOC"
-                        g_strAction = Sys.SWServerName & "Attachments.aspx"
+                        g_strAction = Sys.SWServerName & "Attachments.aspx?UserString=" & Sys.objSecurity.UserString
                         g_strAction = "javascript:DisableButtons();" & RTWin_Extension & "('" & g_strAction & "');"
 
                     Case "CMDPROJECTS" '------------------------------------------------------Project Jump
