@@ -112,6 +112,7 @@ Public Class AutoEvent
                 lblErrors.Visible = True
             End If
         End If
+        arset.CloseArraySet()
 
     End Sub
 
