@@ -50,7 +50,7 @@ Partial Public Class CRPreview
             Else
                 CrystalReportViewer1.Visible = False
                 lblErrors.Visible = True
-                lblErrors.Text = "Report " & UtilityWeb.GetCgiValue(Sys, "ReportName") & " does not exist!"
+                lblErrors.Text = "Report " & Server.HtmlEncode(UtilityWeb.GetCgiValue(Sys, "ReportName")) & " does not exist!"
             End If
         End If
 
@@ -494,7 +494,7 @@ Partial Public Class CRPreview
     End Sub
     Protected Sub Page_Unload(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Unload
         Try
-            If Page.IsPostBack AndAlso Not IsNothing(crReportDocument) Then
+            If Not IsNothing(crReportDocument) Then
                 If crReportDocument.IsLoaded Then
                     crReportDocument.Close()
                 End If
