@@ -307,7 +307,7 @@ Public Class EmailModule
                 Exit Sub
             End If
 
-            Dim mail As New System.Net.Mail.MailMessage
+            Using mail As New System.Net.Mail.MailMessage
 
             ' MailAddress accepts a single address and throws FormatException for malformed text.
             ' The From and To boxes are parsed before the session check.
@@ -327,7 +327,7 @@ Public Class EmailModule
 
             mail.Body = Txtbody.Text
 
-            Dim smtp As New System.Net.Mail.SmtpClient(CStr(objSMTP.DefField("SMTPServer").Value(-1)))
+            Using smtp As New System.Net.Mail.SmtpClient(CStr(objSMTP.DefField("SMTPServer").Value(-1)))
 
             smtp.UseDefaultCredentials = False
             smtp.Credentials = New System.Net.NetworkCredential(CC(objSMTP.DefField("SMTPUserID").Value(-1)), CC(objSMTP.DefField("SMTPPassword").Value(-1)))
@@ -339,6 +339,9 @@ Public Class EmailModule
             smtp.Send(mail)
             mail.Attachments.Dispose()
             lblError.Text = "Email Sent Successfully."
+            BtnEmail.Enabled = False
+            End Using
+            End Using
 
         Catch ex As Exception
             ' Only the message survives; the original exception type and stack trace are lost.
@@ -1153,7 +1156,6 @@ Public Class EmailModule
         Try
 
             EmailReport(TxtAttachment.Text)
-            BtnEmail.Enabled = False
 
         Catch ex As Exception
             lblError.Text = ex.Message
@@ -1203,7 +1205,7 @@ Public Class EmailModule
     Protected Sub btnOpen_Click(sender As Object, e As EventArgs) Handles btnOpen.Click
         Dim ContentType As String = ""
         Dim strType As String = ""
-        strType = Left(StrReverse(TxtAttachment.Text), InStr(StrReverse(TxtAttachment.Text), ".") - 1)
+        strType = StrReverse(Left(StrReverse(TxtAttachment.Text), InStr(StrReverse(TxtAttachment.Text), ".") - 1))
         lblError.Text = ""
         ' No matching extension leaves ContentType as an empty string.
         Select Case strType.ToLower()
