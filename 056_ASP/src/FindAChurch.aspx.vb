@@ -277,8 +277,7 @@ Public Class FindAChurch
                 sqlQuery.Append(" Order By RC.DisplayName")
 
                 Dim churchData As New DataSet
-                ' If this query fails, data stays an empty string and is returned without an
-                ' error.
+                ' If this query fails, an error is thrown.
                 If sys.objCommonDB.OpenDataSet(sqlQuery.ToString, churchData, "Contact") Then
                     Dim doc As New XmlDocument
                     ' Loaded into an XmlDocument only to add the two attributes on the DataSet's
@@ -287,6 +286,8 @@ Public Class FindAChurch
                     doc.DocumentElement.SetAttribute("Count", CStr(recCount))
                     doc.DocumentElement.SetAttribute("MaxRecords", CStr(maxRecords))
                     data = doc.OuterXml
+                Else
+                    Throw New DataException("No Records - GetChurchSearchResults")
                 End If
             Else
                 data = "<NoRecords></NoRecords>"
