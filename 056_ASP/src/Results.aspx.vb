@@ -18,12 +18,12 @@ Partial Public Class NameSearchTestNew
         Dim strSQL As String
         Dim tblLink As Long
         Dim daGrids As SqlDataAdapter
-        Dim cnnParent As SqlConnection
+        Dim cnnParent As SqlConnection = Nothing
 
 
         ' Without a system object or security object, the request is sent back to Results.aspx
         ' with activity=security.
-        If Not SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        If Not SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then
             ' throw user back to logon.
             XRedirect("Results.aspx?activity=security", True)
             Exit Sub
@@ -51,8 +51,8 @@ Partial Public Class NameSearchTestNew
                 Session("NameSysRowID") = Request.QueryString("SysRowID")
                 populateTree(tblLink, 0, strConn)
 
-                ' GROUP BY gives each child link once. Each child link becomes a root at position
-                ' intCount + 1, after the main table's root at 0.
+                ' GROUP BY gives each child link once. Each child link becomes a root after the
+                ' main table's root.
                 strSQL = "SELECT Child_Tab_LinkID FROM RefGrids WHERE (flags is null or flags='full') and Tab_LinkID = " & tblLink & " GROUP BY Child_Tab_LinkID"
 
                 cnnParent = New SqlConnection(strConn)
@@ -74,20 +74,22 @@ Partial Public Class NameSearchTestNew
                 Next
             Catch Ex As Exception
                 Throw New Exception(Ex.Message)
+            Finally
+                If cnnParent IsNot Nothing Then cnnParent.Close()
             End Try
         End If
     End Sub
 
     ''' <summary>
-    ''' index must be the position of the root node for tabLinkID in TreeView1.Nodes. Later indexes
-    ''' assume each earlier call added exactly one root.
+    ''' index is set to the position of the root node added for tabLinkID in TreeView1.Nodes. A
+    ''' table whose root is already present is not built again.
     ''' </summary>
     Private Sub populateTree(ByVal tabLinkID As Long, ByVal index As Integer, ByVal strConn As String)
         Dim strSQL As String
         Dim daTest As SqlDataAdapter
         Dim tblTree As DataSet = New DataSet
         Dim cmdCheck As SqlCommand
-        Dim cnnDb As SqlConnection
+        Dim cnnDb As SqlConnection = Nothing
         Dim intCounter As Integer
         Dim clName As System.Web.UI.WebControls.TreeNode
         Dim intCtr As Integer
@@ -116,7 +118,9 @@ Partial Public Class NameSearchTestNew
 
             ' If no column qualifies, no root is added for this table and nothing else is built.
             If tblTree.Tables(0).Rows.Count > 0 Then
+                index = TreeView1.Nodes.Count
                 PopulateNodes(tblTree.Tables(0).Rows(0)("Tab_LinkID").ToString, tblTree.Tables(0).Rows(0)("Category").ToString)
+                If TreeView1.Nodes.Count = index Then Exit Sub
                 strSQL = "SELECT RefParent.Tab_LinkID, RefColumn.Col_ID, RefParent.User_Reference As Category, " & _
                                  "RefColumn.SLabel As FieldDesc, RefColumn.Description, RefColumn.CCombo, " & _
                                  "RefColumn.CType as FieldType, 'P' As ScreenType, 0 As Parent_Tab_LinkID, " & _
@@ -253,6 +257,8 @@ Partial Public Class NameSearchTestNew
 
         Catch Ex As Exception
             Throw New Exception(Ex.Message)
+        Finally
+            If cnnDb IsNot Nothing Then cnnDb.Close()
         End Try
     End Sub
 
