@@ -104,7 +104,6 @@ Partial Class SubmitFullNameforContactAssociate
                     End If
                     ddisplayName.Items.Add(TxtCompany.Text)
                     ddisplayName.Items.Add(TxtCompany.Text & "(" & TxtLast.Text & ")")
-                    ddisplayName.Items.Add(TxtLast.Text)
                 End If
             ElseIf Len(Trim(TxtFirst.Text)) > 0 And Len(Trim(TxtMiddle.Text)) > 0 Then
                 ddisplayName.Items.Add(TxtFirst.Text & " " & TxtMiddle.Text & "(" & TxtCompany.Text & ")")
@@ -161,7 +160,6 @@ Partial Class SubmitFullNameforContactAssociate
                 If Len(Trim(TxtSuffix.Text)) > 0 Then
                     ddisplayName.Items.Add(TxtLast.Text & " " & TxtSuffix.Text)
                 End If
-                ddisplayName.Items.Add(TxtLast.Text)
             End If
         ElseIf Len(Trim(TxtFirst.Text)) > 0 And Len(Trim(TxtMiddle.Text)) > 0 Then
             ddisplayName.Items.Add(TxtFirst.Text & " " & TxtMiddle.Text)
