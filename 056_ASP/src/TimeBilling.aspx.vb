@@ -34,7 +34,7 @@ Partial Public Class TimeBilling
 #End Region
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Not SetSys(Me, Sys) Or Sys.objSecurity Is Nothing Then
+        If Not SetSys(Me, Sys) OrElse Sys.objSecurity Is Nothing Then
             XRedirect("Results.aspx?activity=security", True)
             Exit Sub
         End If
@@ -148,10 +148,10 @@ Partial Public Class TimeBilling
 
 
     Protected Sub Page_PreRender(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PreRender
-        rngtxtbStartDate.MinimumValue = Convert.ToDateTime("01/01/1900").ToShortDateString()
-        rngtxtbStartDate.MaximumValue = Convert.ToDateTime("12/31/2100").ToShortDateString()
-        rngtxtbEndDate.MinimumValue = Convert.ToDateTime("01/01/1900").ToShortDateString()
-        rngtxtbEndDate.MaximumValue = Convert.ToDateTime("12/31/2100").ToShortDateString()
+        rngtxtbStartDate.MinimumValue = New DateTime(1900, 1, 1).ToShortDateString()
+        rngtxtbStartDate.MaximumValue = New DateTime(2100, 12, 31).ToShortDateString()
+        rngtxtbEndDate.MinimumValue = New DateTime(1900, 1, 1).ToShortDateString()
+        rngtxtbEndDate.MaximumValue = New DateTime(2100, 12, 31).ToShortDateString()
     End Sub
 
 End Class
