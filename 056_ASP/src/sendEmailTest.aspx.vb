@@ -32,6 +32,9 @@ Public Class sendEmailTest
             ' Any sending failure reaches the page as a plain Exception carrying only the original
             ' message.
             Throw New Exception(ex.Message)
+        Finally
+            message.Dispose()
+            client.Dispose()
         End Try
 
     End Sub
