@@ -45,7 +45,7 @@ Partial Public Module CommonQuery
             wsnd = UBound(arrWhere)
             For x = 0 To wsnd
                 ' get the field ID which equates to a given table number/field number/sequence
-                lngFieldID = GetFieldID(r_objQBFields, arrWhere(x, 0), arrWhere(x, 1), arrWhere(x, 11), arrWhere(x, 12), Utility.NC(arrWhere(x, 15)), Utility.NC(arrWhere(x, 16)))
+                lngFieldID = GetFieldID(r_objQBFields, arrWhere(x, 0), arrWhere(x, 1), Utility.NC(arrWhere(x, 11)), Utility.NC(arrWhere(x, 12)), Utility.NC(arrWhere(x, 15)), Utility.NC(arrWhere(x, 16)))
                 ' Rows whose field cannot be resolved to a field ID are dropped silently.
                 If lngFieldID >= 0 Then
                     ' and get the corresponding field object

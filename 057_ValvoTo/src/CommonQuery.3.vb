@@ -281,7 +281,7 @@ Partial Public Module CommonQuery
                     objSelect = New clsSelect
                     'Get the field collection id
 
-                    intFieldID = GetFieldID(r_objQBFields, CLng(fld(intCount, 0)), CLng(fld(intCount, 1)), CLng(fld(intCount, 14)), CLng(fld(intCount, 15)), NC(fld(intCount, 16)), NC(fld(intCount, 17)))
+                    intFieldID = GetFieldID(r_objQBFields, CLng(fld(intCount, 0)), CLng(fld(intCount, 1)), NC(fld(intCount, 14)), NC(fld(intCount, 15)), NC(fld(intCount, 16)), NC(fld(intCount, 17)))
                     ' Saved rows whose field is not in r_objQBFields are dropped without notice.
                     If intFieldID >= 0 Then
                         objSelect.FieldID = intFieldID

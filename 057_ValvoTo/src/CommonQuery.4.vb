@@ -34,7 +34,7 @@ Partial Public Module CommonQuery
                 If Not IsNothing(arvarSQLWhere) Then
 
                     For lngCount = 0 To UBound(arvarSQLWhere, 1)
-                        lngField = GetFieldID(r_objQBFields, arvarSQLWhere(lngCount, 0), arvarSQLWhere(lngCount, 1), arvarSQLWhere(lngCount, 11), arvarSQLWhere(lngCount, 12), nc(arvarSQLWhere(lngCount, 15)), nc(arvarSQLWhere(lngCount, 16)))
+                        lngField = GetFieldID(r_objQBFields, arvarSQLWhere(lngCount, 0), arvarSQLWhere(lngCount, 1), nc(arvarSQLWhere(lngCount, 11)), nc(arvarSQLWhere(lngCount, 12)), nc(arvarSQLWhere(lngCount, 15)), nc(arvarSQLWhere(lngCount, 16)))
 
                         ' Saved conditions whose field is no longer found are dropped silently.
                         If lngField >= 0 Then
