@@ -138,7 +138,7 @@ Public Class frmFilterFields
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        OK2Save = True
+        OK2Save = False
         ' Populate Operation Array
         ReDim m_arrOperation(13)
         ' Each index is the Value of an item in cboOperation as set in Init, so renumbering here

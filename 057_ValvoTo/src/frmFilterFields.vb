@@ -123,7 +123,7 @@ Public Class frmFilterFields
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        OK2Save = True
+        OK2Save = False
         ' Fourteen entries, 0 to 13. Each cboOperation item's Value in Init is an index into this
         ' array, so the two must be changed together.
         ReDim m_arrOperation(13)
