@@ -36,6 +36,7 @@ Public Class frmQuery
                 Me.Text = m_arsQBProperties.DefField("Heading").Value
             End If
         End With
+        frmPageSetup.Dispose()
     End Sub
 
     Private Function SetupThePrinting(ByVal v_strTitle As String, ByVal v_intCopies As Integer, ByVal v_blnLandScape As Boolean, ByVal v_strPaperName As String) As Boolean
@@ -56,10 +57,12 @@ Public Class frmQuery
         MyPrintDial.PrinterSettings.Copies = v_intCopies
         MyPrintDial.PrinterSettings.DefaultPageSettings.Landscape = v_blnLandScape
 
-        ' Only the paper name is passed in, because this size has zero width and height.
-        PaperSize = New PaperSize("Custom Paper size", 0, 0)
-        MyPrintDial.PrinterSettings.DefaultPageSettings.PaperSize = PaperSize
-        MyPrintDial.PrinterSettings.DefaultPageSettings.PaperSize.PaperName = v_strPaperName
+        For Each PaperSize In MyPrintDial.PrinterSettings.PaperSizes
+            If PaperSize.Kind.ToString() = v_strPaperName Then
+                MyPrintDial.PrinterSettings.DefaultPageSettings.PaperSize = PaperSize
+                Exit For
+            End If
+        Next
 
         If MyPrintDial.ShowDialog() <> DialogResult.OK Then
 

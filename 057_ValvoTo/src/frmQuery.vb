@@ -25,6 +25,7 @@ Public Class frmQuery
             m_arsQBProperties = objDIR.m_arsQBProperties
             Me.Text = CStr(m_arsQBProperties.DefField("Heading").Value)
         End If
+        objDIR.Dispose()
         objDIR = Nothing
     End Sub
 
@@ -57,9 +58,12 @@ Public Class frmQuery
         MyPrintDialog.PrinterSettings.Copies = CShort(v_intCopies)
 
         MyPrintDialog.PrinterSettings.DefaultPageSettings.Landscape = v_blnLandScape
-        NewPaperSize = New System.Drawing.Printing.PaperSize("Custom Paper size", 0, 0)
-        MyPrintDialog.PrinterSettings.DefaultPageSettings.PaperSize = NewPaperSize
-        MyPrintDialog.PrinterSettings.DefaultPageSettings.PaperSize.PaperName = v_strPaperName
+        For Each NewPaperSize In MyPrintDialog.PrinterSettings.PaperSizes
+            If NewPaperSize.Kind.ToString() = v_strPaperName Then
+                MyPrintDialog.PrinterSettings.DefaultPageSettings.PaperSize = NewPaperSize
+                Exit For
+            End If
+        Next
 
 
         If Not (MyPrintDialog.ShowDialog() = DialogResult.OK) Then
