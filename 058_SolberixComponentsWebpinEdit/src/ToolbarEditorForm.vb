@@ -75,7 +75,7 @@ Partial Public Class ToolbarEditorForm
             ElseIf asSplit2(lSplit1).StartsWith("B") Then
                 objToolbars = objToolbarsBottom
             Else
-                MsgBox("Unknown Toolbar key: " & asSplit2(lSplit1).Substring(1, 1))
+                MsgBox("Unknown Toolbar key: " & Mid(asSplit2(lSplit1), 1, 1))
                 Exit Sub
             End If
 
@@ -198,6 +198,7 @@ Partial Public Class ToolbarEditorForm
             ListToolbar(objToolbar)
         Else
             selectedToolbarId = ""
+            lvwToolbar.Items.Clear()
         End If
 
     End Sub
