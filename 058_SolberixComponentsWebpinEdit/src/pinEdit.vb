@@ -1445,7 +1445,7 @@ Public Class pinEdit
     ' the fetch returns "", the text is sent alone.
     If (m_sStyleSheetUrl <> "") Then
       Dim tmpString As String = ReadFileFromUrl(m_sStyleSheetUrl)
-      If (tmpString <> "") Then
+      If (tmpString <> "") And (tmpString <> "https") Then
         strContent = "<style>" & tmpString & "</style>" & m_sText
       Else
         strContent = m_sText
@@ -1480,8 +1480,8 @@ Public Class pinEdit
   ''' </summary>
   Private Function ReadFileFromUrl(ByVal sUrl As String) As String
     Dim objRequest As System.Net.HttpWebRequest
-    Dim objResponse As System.Net.HttpWebResponse
-    Dim objStreamReader As System.IO.StreamReader
+    Dim objResponse As System.Net.HttpWebResponse = Nothing
+    Dim objStreamReader As System.IO.StreamReader = Nothing
     Dim strContent As String = "1"
     Try
       If Not sUrl.ToLower().StartsWith("https") Then
@@ -1499,6 +1499,9 @@ Public Class pinEdit
       End If
     Catch ex As Exception
       strContent = ""
+    Finally
+      If Not objStreamReader Is Nothing Then objStreamReader.Close()
+      If Not objResponse Is Nothing Then objResponse.Close()
     End Try
 
     Return strContent
