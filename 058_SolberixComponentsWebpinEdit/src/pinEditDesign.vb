@@ -32,10 +32,14 @@ Public Class ToolbarEditor
         If Not objEditorService Is Nothing Then
             Dim objForm As New ToolbarEditorForm
             
-            objForm.Toolbar = value
-            objEditorService.ShowDialog(objForm)
-            ' Whatever the form holds once ShowDialog closes becomes the property's new value.
-            Return objForm.Toolbar
+            Try
+                objForm.Toolbar = value
+                objEditorService.ShowDialog(objForm)
+                ' Whatever the form holds once ShowDialog closes becomes the property's new value.
+                Return objForm.Toolbar
+            Finally
+                objForm.Dispose()
+            End Try
         Else : Return value
         End If
 
