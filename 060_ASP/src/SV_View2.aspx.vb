@@ -32,7 +32,7 @@ Partial Public Class BelnoRen_SV_View2
         End If
         strResult = String.Empty
         ' Response.Redirect ends the request, so the code below runs only with a usable Sys.
-        If Not ResultsCommon.SetSysMobile(strSysMobile, Sys, strResult) Or Sys.objSecurity Is Nothing Then
+        If Not ResultsCommon.SetSysMobile(strSysMobile, Sys, strResult) OrElse Sys.objSecurity Is Nothing Then
             Response.Redirect("../Results.aspx?activity=security")
         End If
 
@@ -132,8 +132,9 @@ Partial Public Class BelnoRen_SV_View2
         Catch ex As Exception
             ErrorLog.WriteEvent(ex.Source, ex.Message, ex.StackTrace, ex.GetBaseException.ToString, Nothing)
         Finally
-            System.Web.HttpContext.Current.Response.End()
+            System.Web.HttpContext.Current.Response.Flush()
             fiSVFile.Delete()
+            System.Web.HttpContext.Current.Response.End()
         End Try
 
 
