@@ -134,8 +134,8 @@ Public Class AppointmentList
         ' Matching uses the upper-cased key, so the Case labels have to be upper case to match.
         Select Case (UCase(ownerKey))
             Case "<Select a Department>"
-            ' With OverridePrivateFlag set this adds nothing, so this key puts no owner limit on
-            ' the query.
+            ' With OverridePrivateFlag set this adds an always-true condition, so this key puts no
+            ' owner limit on the query.
             Case "<ALL USERS>"
                 If Program.Security.OverridePrivateFlag = False Then
                     strSQL.AppendFormat(
@@ -143,6 +143,8 @@ Public Class AppointmentList
                         "AND Results_Activities.Private = 'N') OR Results_Activities.AssignedTo IS NULL OR " &
                         "LTRIM(Results_Activities.AssignedTo) = '')", Replace(Program.Security.ProperUserID, "'", "''"),
                         IIf(multi, "OR", ""))
+                Else
+                    strSQL.AppendFormat(" {0} (1 = 1)", IIf(multi, "OR", ""))
                 End If
             Case "{UNASSIGNED_OWNER}", "<UNASSIGNED!>"
                 strSQL.AppendFormat(

@@ -149,10 +149,12 @@ Public Class AppointmentList
       Dim sql As New StringBuilder
       Select Case UCase(ownerKey)
          Case "<ALL USERS>"
-            ' With OverridePrivateFlag set, this returns an empty string, meaning no owner
+            ' With OverridePrivateFlag set, this returns an always-true condition, meaning no owner
             ' restriction at all.
             If Not sys.objSecurity.OverridePrivateFlag Then
-               sql.AppendFormat(" OR (Results_Activities.AssignedTo = '{0}' OR (Results_Activities.AssignedTo <> '{0}' AND Results_Activities.Private = 'N') OR Results_Activities.AssignedTo IS NULL OR LTRIM(Results_Activities.AssignedTo) = '')", Replace(sys.objSecurity.ProperUserID, "'", "''"))
+               sql.AppendFormat(" {1} (Results_Activities.AssignedTo = '{0}' OR (Results_Activities.AssignedTo <> '{0}' AND Results_Activities.Private = 'N') OR Results_Activities.AssignedTo IS NULL OR LTRIM(Results_Activities.AssignedTo) = '')", Replace(sys.objSecurity.ProperUserID, "'", "''"), CType(IIf(multi, "OR", ""), String))
+            Else
+               sql.AppendFormat(" {0} (1 = 1)", CType(IIf(multi, "OR", ""), String))
             End If
          Case "<UNASSIGNED>", "{UNASSIGNED_OWNER}"
             sql.AppendFormat(" {0} (Results_Activities.AssignedTo IS NULL OR LTRIM(Results_Activities.AssignedTo) = '')", CType(IIf(multi, "OR", ""), String))
