@@ -175,7 +175,7 @@ Capital_W_something:
         v_strSectionData = ""
         v_strIniFilePath = Sys.Configuration.DataDirectory & "\ResultsQBI.INI"
         ' Collapses the doubled backslash produced when DataDirectory already ends with one.
-        v_strIniFilePath = Replace(v_strIniFilePath, "\\", "\")
+        v_strIniFilePath = Left(v_strIniFilePath, 1) & Replace(Mid(v_strIniFilePath, 2), "\\", "\")
         If Left(v_strSection, 1) <> "[" Then v_strSection = "[" & v_strSection & "]"
         v_strSection = v_strSection.ToUpper
         Using v_reader As New StreamReader(v_strIniFilePath)

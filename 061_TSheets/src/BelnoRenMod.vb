@@ -360,7 +360,7 @@ Public Module BelnoRenMod
                 strDir = GetIniParamFromFile(sys, "[GENERAL]", "DIR_DATA", "", strTemp) & "\"
                 ' Collapses the doubled slash when DIR_DATA already ends in one. For example,
                 ' "C:\Data\" & "\" becomes "C:\Data\".
-                strDir = Replace(strDir, "\\", "\")
+                strDir = Left(strDir, 1) & Replace(Mid(strDir, 2), "\\", "\")
                 g_strIniFileName = strDir & "ResultsQBI.Ini"  'Ini File for QuickBooks
             End If
             r_strIniFileName = g_strIniFileName
