@@ -245,7 +245,7 @@ Partial Module CommonQuery
 					Else
 						strAggregate = Trim(colWhere.Item(i).Operation)
 						If strAggregate = "Not Like" Then
-							strWhere = strWhere & "Not (" & strField & " Like " & SQLFieldType(v_intDBType, colWhere.Item(i).Value, colWhere.Item(i).FieldType, colWhere.Item(i).CheckType, colWhere.Item(i).CurrDatePlus) & strEndSign & ")"
+							strWhere = strWhere & "Not (" & strField & " Like '" & ApConv(colWhere.Item(i).Value) & strEndSign & "')"
 						ElseIf strAggregate = "Is Null" Then
 							strWhere = strWhere & "IsNull(" & strField & ")"
 						ElseIf strAggregate = "Is Not Null" Then

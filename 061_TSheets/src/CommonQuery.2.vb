@@ -233,7 +233,7 @@ Partial Public Module CommonQuery
                     Else
                         Select Case Trim(colWhere.Item(i).Operation)  'Special condtions for Certain Modifiers and for Non Crystal Reports Queries Only
                             Case "Not Like"
-                                strCriteria = strCriteria & "Not (" & strBuildFunction & " Like " & SQLFieldType(v_intDBType, colWhere.Item(i).Value, colWhere.Item(i).FieldType, colWhere.Item(i).CheckType, colWhere.Item(i).CurrDatePlus) & strWildCard & ")"
+                                strCriteria = strCriteria & "Not (" & strBuildFunction & " Like '" & ApConv(colWhere.Item(i).Value) & strWildCard & "')"
                             Case "Is Null"
                                 strCriteria = strCriteria & "IsNull(" & strBuildFunction & ")"
                             Case "Is Not Null"
@@ -302,7 +302,7 @@ Partial Public Module CommonQuery
         End If
 
         r_strFrom = strFrom
-        r_strWhere = strCriteria & IIf(Len(strWhere) > 0, " AND " & strWhere, "")
+        r_strWhere = strCriteria & IIf(Len(strCriteria) > 0 And Len(strWhere) > 0, " AND ", "") & strWhere
         Return strSQL1
     End Function
 #End Region
