@@ -151,12 +151,12 @@ Partial Public Module CommonQuery
                                                             arr_GridFields1.MoveFirst()
                                                             Do While Not arr_GridFields1.EOF
                                                                 arr_Query.AddNew()
-                                                                arr_Query.DefField("ParentGrid_Tab_LinkID").Value = arr_GridFields.DefField("Tab_LinkID").Value
-                                                                arr_Query.DefField("ParentGrid_Col_ID").Value = arr_GridFields.DefField("Col_ID").Value
+                                                                arr_Query.DefField("ParentGrid_Tab_LinkID").Value = arr_ChildGrids.DefField("Child_Tab_LinkID").Value
+                                                                arr_Query.DefField("ParentGrid_Col_ID").Value = 0
                                                                 arr_Query.DefField("Tab_LinkID").Value = arr_GridFields1.DefField("Tab_LinkID").Value
                                                                 arr_Query.DefField("Col_ID").Value = arr_GridFields1.DefField("Col_ID").Value
                                                                 arr_Query.DefField("Category").Value = arr_GridFields1.DefField("Category").Value
-                                                                arr_Query.DefField("FieldDesc").Value = arr_GridFields1.DefField("Description").Value
+                                                                arr_Query.DefField("FieldDesc").Value = arr_GridFields1.DefField("FieldDesc").Value
                                                                 arr_Query.DefField("Description").Value = arr_GridFields1.DefField("Description").Value
                                                                 arr_Query.DefField("CCombo").Value = arr_GridFields1.DefField("CCombo").Value
                                                                 arr_Query.DefField("FieldType").Value = arr_GridFields1.DefField("FieldType").Value
