@@ -228,7 +228,7 @@ Partial Module CommonQuery
 						Else
 
 							If InStr(r_strParentFrom, WF(UCase(objRsP.DefField("TableName").Value(0)), v_intDBType, v_blnCrystalReportsFormatted)) = 0 Then
-								r_strParentFrom = r_strParentFrom & WF(UCase(objRsP.DefField("TableName").Value(0)), v_intDBType, v_blnCrystalReportsFormatted)
+								r_strParentFrom = r_strParentFrom & IIf(Len(r_strParentFrom) > 0, ", ", "") & WF(UCase(objRsP.DefField("TableName").Value(0)), v_intDBType, v_blnCrystalReportsFormatted)
 							End If
 
 							strFrom = WF(objRs.DefField("TableName").Value(0), v_intDBType, v_blnCrystalReportsFormatted)

@@ -194,7 +194,7 @@ Partial Public Module CommonQuery
 
 						If v_blnUseWhereForJoins = False Then
 							If InStr(r_strParentFrom, WF(UCase(objRSParent.DefField("TableName").Value), v_intDBType, v_blnCrystalReportsFormatted)) = 0 Then
-								r_strParentFrom = r_strParentFrom & WF(UCase(objRSParent.DefField("TableName").Value), v_intDBType, v_blnCrystalReportsFormatted)
+								r_strParentFrom = r_strParentFrom & IIf(Len(r_strParentFrom) > 0, ", ", "") & WF(UCase(objRSParent.DefField("TableName").Value), v_intDBType, v_blnCrystalReportsFormatted)
 							End If
 						End If
 

@@ -84,7 +84,7 @@ Partial Public Module CommonQuery
                                 Exit Do
                             Else
                                 If InStr(r_strParentFrom, Utility.WF(UCase(arsCBRel.DefField("TableName").Value(-1)), v_intDBType, v_blnCrystalReportsFormatted)) = 0 Then
-                                    r_strParentFrom = r_strParentFrom & Utility.WF(UCase(arsCBRel.DefField("TableName").Value(-1)), v_intDBType, v_blnCrystalReportsFormatted)
+                                    r_strParentFrom = r_strParentFrom & If(Len(r_strParentFrom) > 0, ", ", "") & Utility.WF(UCase(arsCBRel.DefField("TableName").Value(-1)), v_intDBType, v_blnCrystalReportsFormatted)
                                 End If
                                 ' Overwritten on each row, so the last qualifying row's table is
                                 ' the one returned.
