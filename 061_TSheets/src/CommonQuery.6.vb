@@ -11,14 +11,16 @@ Partial Public Module CommonQuery
 
         strSQL = BuildSQLString(v_intDBType, objRefCommonDB, v_lngTableNumber, colSelect, colWhere, arsQBFields, , , v_strWhereClause)
 
-        On Error Resume Next
-        objCommonDB.OpenSQL(strSQL, varItems)
-        On Error GoTo 0
+        Try
+            objCommonDB.OpenSQL(strSQL, varItems)
+        Catch
+        End Try
 
         If Not IsNothing(varItems) Then
 
             Dim TextFile As New clsPL
             TextFile.OpenFile(Sys, "QB", v_strFileName)
+            Try
 
             Dim intRow As Integer
             Dim intCol As Integer
@@ -92,6 +94,7 @@ Partial Public Module CommonQuery
                                 strField = Right(strField, colSelect(intCol + 1).NumChars)
                             End If
                     End Select
+                    If v_strFileType = "C" Then strField = Replace(strField, Chr(34), Chr(34) & Chr(34))
                     strLine = strLine & strField
                     If v_strFileType = "C" And intCol < lngMaxCol Then
                         strLine = strLine & Chr(34) & "," & Chr(34)
@@ -105,7 +108,9 @@ Partial Public Module CommonQuery
                 End If
                 TextFile.PrintLine(strLine)
             Next intRow
+            Finally
             TextFile.CloseFile()
+            End Try
 
             blnDoneWrite = True
 
@@ -124,6 +129,7 @@ Partial Public Module CommonQuery
         Dim colWhere As New Microsoft.VisualBasic.Collection
         Dim strWhere As String = ""
         Dim strFrom As String = ""
+        Dim blnBuildFailed As Boolean = False
         Try
             arsQBFields = BuildQBFieldsQuickSearch(Sys, v_lngRowID)
 
@@ -160,11 +166,12 @@ Partial Public Module CommonQuery
 
             v_strQBWhere = strWhere
         Catch ex As Exception
+            blnBuildFailed = True
             Dim objError As New ErrorLog
             ErrorLog.WriteEvent("AdvancedFindAuto", ex.Message, ex.StackTrace, ex.GetBaseException.ToString, Nothing)
         End Try
 
-        If String.IsNullOrEmpty(v_strQBFrom) Then
+        If String.IsNullOrEmpty(v_strQBFrom) OrElse blnBuildFailed Then
             blnValidSQL = False
         Else
             blnValidSQL = True
