@@ -63,11 +63,10 @@ Module QBIXML
         r_strVlu = Replace(r_strVlu, Chr(31), "")
 
         ' The loop walks backwards so that widening a character into "&#n;" never shifts
-        ' characters not yet visited. Asc gives the ANSI code-page value, not the Unicode code
-        ' point.
+        ' characters not yet visited. AscW gives the Unicode code point.
         For i = Len(r_strVlu) To 1 Step -1
-            If Asc(Mid(r_strVlu, i, 1)) >= 128 Then
-                r_strVlu = Left(r_strVlu, i - 1) & "&#" & Trim(Str(Asc(Mid(r_strVlu, i, 1)))) & ";" & Mid(r_strVlu, i + 1)
+            If AscW(Mid(r_strVlu, i, 1)) >= 128 Then
+                r_strVlu = Left(r_strVlu, i - 1) & "&#" & Trim(Str(AscW(Mid(r_strVlu, i, 1)))) & ";" & Mid(r_strVlu, i + 1)
             End If
         Next i
 
@@ -876,8 +875,7 @@ L0:
 
                 If Mid(InsertParams, lngA, 4) = "#BN#" Then
                     If strParams(intA, intRep) <> "" And strParams(intA, intRep) <> "-*-RemoveMe-*-" Then
-                        If InStr("-1YTRUE", UCase(strParams(intA, intRep))) Then strParams(intA, intRep) = "false"
-                        If InStr("0NFALSE", UCase(strParams(intA, intRep))) Then strParams(intA, intRep) = "true"
+                        If InStr("-1YTRUE", UCase(strParams(intA, intRep))) Then strParams(intA, intRep) = "false" Else If InStr("0NFALSE", UCase(strParams(intA, intRep))) Then strParams(intA, intRep) = "true"
                     End If
                     lngA = lngA + 4
                 End If

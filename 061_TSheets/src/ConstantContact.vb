@@ -2,10 +2,11 @@ Imports System.Xml
 
 Public Module ConstantContact
     ''' <summary>
-    ''' Module fields are shared by every request and session in the application, not kept per user.
+    ''' Module fields are shared by every request and session in the application, not kept per user,
+    ''' except the request and response strings, which are kept per thread.
     ''' </summary>
-    Public g_strXmlResponse As String
-    Public g_strXmlRequest As String
+    <ThreadStatic()> Public g_strXmlResponse As String
+    <ThreadStatic()> Public g_strXmlRequest As String
     Public g_bln_QBMS_Production As Boolean
     Public G_strSpecialCustomerOptions As String
     Public g_intLogTrunc As Integer 'used to log which fields were truncated
@@ -61,9 +62,8 @@ Public Module ConstantContact
 
             objRequest = CType(System.Net.HttpWebRequest.Create(uri), System.Net.HttpWebRequest)
             objRequest.Method = "POST"
-            ' ContentLength counts characters; it matches the bytes the StreamWriter writes only
-            ' while the body is ASCII.
-            objRequest.ContentLength = strDataToSend.Length
+            ' ContentLength is the UTF-8 byte count, which is what the StreamWriter writes.
+            objRequest.ContentLength = System.Text.Encoding.UTF8.GetByteCount(strDataToSend)
             objRequest.ContentType = "application/x-qbmsxml"
             objWriter = New System.IO.StreamWriter(objRequest.GetRequestStream())
             objWriter.Write(strDataToSend)
@@ -75,6 +75,8 @@ Public Module ConstantContact
             objResponse = CType(objRequest.GetResponse(), System.Net.HttpWebResponse)
             Dim sr As New System.IO.StreamReader(objResponse.GetResponseStream())
             strResponse = sr.ReadToEnd()
+            sr.Close()
+            objResponse.Close()
 
             g_strXmlResponse = strResponse
             objXML.LoadXml(strResponse)
@@ -184,6 +186,7 @@ Public Module ConstantContact
         Exit Sub
 errHandler:
         MesgBox("report this error: LFIR Error, Missing? File: " & r_strXMLFile & " " & strStep & vbCr & ErrorToString())
+        g_strXmlRequest = ""
         Exit Sub
         Resume
     End Sub
@@ -217,7 +220,7 @@ errHandler:
                 ' row order.
                 For intPos = 1 To intRepeat
                     strRepOut = InsertParams(strRepeat, strParams, intPos)
-                    strXML = Left$(strXML, lngRepeatPos) & strRepOut & Mid$(strXML, lngRepeatPos + 1)
+                    strXML = Left$(strXML, lngRepeatPos - 1) & strRepOut & Mid$(strXML, lngRepeatPos)
                     lngRepeatPos += Len(strRepOut)
                 Next intPos
             End If
@@ -302,7 +305,7 @@ errHandler:
                         If InStr(strParams(intPos, intRep), ":") = 0 Then
                             ' Values without ":" are formatted as date only. Any result starting
                             ' with year 1899 is emptied.
-                            strParams(intPos, intRep) = Format(strParams(intPos, intRep), "yyyy-MM-dd")
+                            strParams(intPos, intRep) = Format(CDate(strParams(intPos, intRep)), "yyyy-MM-dd")
                         Else
                             strParams(intPos, intRep) = Format(CDate(strParams(intPos, intRep)), "yyyy-MM-ddTHH:mm:ss")
                         End If
@@ -314,7 +317,7 @@ errHandler:
                 If Mid$(InsertParams, lngEndPos, 4) = "#DT#" Then
                     If strParams(intPos, intRep) <> "" And strParams(intPos, intRep) <> "-*-RemoveMe-*-" Then
                         If InStr(strParams(intPos, intRep), ":") = 0 Then
-                            strParams(intPos, intRep) = Format(strParams(intPos, intRep), "yyyy-MM-dd")
+                            strParams(intPos, intRep) = Format(CDate(strParams(intPos, intRep)), "yyyy-MM-dd")
                         Else
                             strParams(intPos, intRep) = Format(CDate(strParams(intPos, intRep)), "yyyy-MM-dd HH:mm:ss")
                         End If
@@ -328,7 +331,7 @@ errHandler:
                 If Mid$(InsertParams, lngEndPos, 4) = "#TD#" Then
                     If strParams(intPos, intRep) <> "" And strParams(intPos, intRep) <> "-*-RemoveMe-*-" Then
                         If InStr(strParams(intPos, intRep), ":") = 0 Then
-                            strParams(intPos, intRep) = Format(strParams(intPos, intRep), "yyyy-MM-dd")
+                            strParams(intPos, intRep) = Format(CDate(strParams(intPos, intRep)), "yyyy-MM-dd")
                         Else
                             strParams(intPos, intRep) = Format(CDate(strParams(intPos, intRep)), "yyyy-MM-dd HH:mm:ss") 'be sure Day is day of month, etc
                         End If
@@ -359,8 +362,7 @@ errHandler:
                     If strParams(intPos, intRep) <> "" And strParams(intPos, intRep) <> "-*-RemoveMe-*-" Then
                         If InStr("-1YTRUE", UCase(strParams(intPos, intRep))) Then
                             strParams(intPos, intRep) = "false"
-                        End If
-                        If InStr("0NFALSE", UCase(strParams(intPos, intRep))) Then
+                        ElseIf InStr("0NFALSE", UCase(strParams(intPos, intRep))) Then
                             strParams(intPos, intRep) = "true"
                         End If
                     End If
@@ -445,7 +447,7 @@ errHandler:
                 If bolRemoveEmptyLine And strVlu = "" Then  'Strip back to previous full element
                     lngInTo = InStrRev(InsertParams, vbCrLf, lngInTo) + 2
                     lngEndPos = InStr(lngInTo, InsertParams, vbCrLf) + 2
-                    InsertParams = Left$(InsertParams, lngInTo) & Mid$(InsertParams, lngEndPos)
+                    InsertParams = Left$(InsertParams, lngInTo - 1) & Mid$(InsertParams, lngEndPos)
                 End If
                 ' Rescans from the start after each replacement until no copy of this placeholder
                 ' remains.
@@ -481,8 +483,8 @@ errHandler:
         ' Walks backwards so that widening a character into "&#n;" never shifts characters still
         ' to be checked. Every character with code 128 or more becomes a numeric reference.
         Do While lngPos >= 1
-            If Asc(Mid$(r_strVlu, lngPos, 1)) >= 128 Then
-                r_strVlu = Left$(r_strVlu, lngPos - 1) & "&#" & Trim$(Str(Asc(Mid$(r_strVlu, lngPos, 1)))) & ";" & Mid$(r_strVlu, lngPos + 1)
+            If AscW(Mid$(r_strVlu, lngPos, 1)) >= 128 Then
+                r_strVlu = Left$(r_strVlu, lngPos - 1) & "&#" & Trim$(Str(AscW(Mid$(r_strVlu, lngPos, 1)))) & ";" & Mid$(r_strVlu, lngPos + 1)
             End If
             lngPos = lngPos - 1
         Loop

@@ -56,7 +56,7 @@ Public Class ChargePage
         Dim info = ConstantContact.GetQBMSInfo(sys.objCommonDB, paymentType)
         Dim q = context.Request.QueryString
         Dim p = New String(40, 1) {}
-        p(8, 1) = q("card") : p(9, 1) = "03" : p(10, 1) = q("year") : p(11, 1) = "0" : p(12, 1) = q("amount") : p(13, 1) = "Ann Lee"
+        p(8, 1) = q("card") : p(9, 1) = "03" : p(10, 1) = q("year") : p(11, 1) = "0" : p(12, 1) = q("amount") : p(13, 1) = If(q("name"), "Ann Lee")
         p(14, 1) = "2 Mill Rd" : p(15, 1) = "YO1" : p(17, 1) = "767" : p(26, 1) = "0_" & Guid.NewGuid().ToString()
         Dim rs = DirectCast(ConstantContact.QBMS_SendRequest("QBMS_ChargeRequest.txt", p, info).GetElementsByTagName("CustomerCreditCardChargeRs")(0), System.Xml.XmlElement)
         context.Response.Write(rs.GetAttribute("statusCode") & "|" & rs.GetAttribute("statusMessage") & "|" & paymentType)
@@ -230,6 +230,17 @@ Public Class PageTests
             Assert.Equal(New String() {"Ann Lee 25.50"}, gateway.Charges)
             Assert.Equal("10401|Request was declined.|VISA", Encoding.UTF8.GetString([Get]("Events/Charge.ashx", "card=4111111111111112&year=" & year & "&amount=25.5").Body))
             Assert.Single(gateway.Charges)
+        End Using
+    End Sub
+
+    ' A card holder's accented name goes out as UTF-8 with its byte length, and the charge goes through.
+    <Fact>
+    Public Sub ACardHolderWithAnAccentedNameIsCharged()
+        SiteTests.Exec("DELETE FROM Results_ERP_Settings", "INSERT INTO Results_ERP_Settings (QBMS_AppID, QBMS_AppLogin, QBMS_ConnectionTicket, QBMS_ProductionYN, CC_PaymentType) VALUES ('1', 'shop.example', 'TKT-1', 'N', 'VISA')")
+        Using gateway = New QBMS.StandIn.GatewayServer(QbmsPort, "shop.example", "TKT-1")
+            Dim year = (DateTime.Today.Year + 2).ToString()
+            Assert.Equal("0|Status OK|VISA", Encoding.UTF8.GetString([Get]("Events/Charge.ashx", "card=4111111111111111&year=" & year & "&amount=25.5&name=Zo%C3%AB%20Lee").Body))
+            Assert.Equal(New String() {"Zo" & ChrW(235) & " Lee 25.50"}, gateway.Charges)
         End Using
     End Sub
 
