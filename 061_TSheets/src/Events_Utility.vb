@@ -97,7 +97,7 @@ ErrorHandler:
                     l_blnContinue = True
                     ' Lines after the header are collected up to and including the first line that
                     ' contains "}".
-                    While l_blnContinue = True
+                    While l_blnContinue = True AndAlso Not EOF(l_intFh)
                         l_strLine = LineInput(l_intFh)
 
                         GetCustomTextFromCSS = GetCustomTextFromCSS & l_strLine & vbCrLf
@@ -391,7 +391,7 @@ ErrorHandler:
                         .Fields("Addedby").Value = v_strAddedBy
                         l_strSavedNy = l_strSavedNy & "Addedby = " & SQLString(.Fields("Addedby").Value) & ", "
 
-                        .Fields("AddedOn").User = Format$(Now(), "yyyy/MM/dd hh:mm:ss tt")
+                        .Fields("AddedOn").Value = Format$(Now(), "yyyy/MM/dd hh:mm:ss tt")
                         l_strSavedNy = l_strSavedNy & "AddedOn = " & Utility.SQLDate(sys.DBType, CDate(.Fields("AddedOn").Value), Nothing) & ", "
                     End If
 
@@ -497,6 +497,7 @@ ErrorHandler:
             'Use vbcrlf in any change to the config string
 
             l_intPos1 = InStr(strConfig, v_strSetting & "=")
+            If l_intPos1 = 0 Then Exit Function
             ' The value runs from after "=" to the next vbCrLf, so each setting in the string must
             ' end with vbCrLf.
             l_intPos1 = InStr(l_intPos1, strConfig, "=") + 1
@@ -509,7 +510,6 @@ ErrorHandler:
             Exit Function
         End If
 
-        GetAPersonalConfigurationSetting = True
     End Function
 
     Public Sub MesgBox(ByVal sMessage As String)
