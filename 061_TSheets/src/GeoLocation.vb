@@ -1,5 +1,6 @@
 Imports Microsoft.VisualBasic
 Imports CommonSystem
+Imports System.Globalization
 
 ''' <summary>
 ''' A point on a sphere, stored in both radians and degrees. The radians feed the distance maths.
@@ -99,7 +100,22 @@ Public Class GeoLocation
     ' longitude apart give acos(cos(0.017453)) = 0.017453 rad, which is about 69.09 miles.
     Dim acosValue As Double = Math.Sin(Me.radLat) * Math.Sin(location.radLat) + Math.Cos(Me.radLat) * Math.Cos(location.radLat) * Math.Cos(Me.radLon - location.radLon)
 
-    Return Math.Acos(acosValue) * radius
+    Return Math.Acos(Math.Min(1.0, Math.Max(-1.0, acosValue))) * radius
+  End Function
+
+  ' The DistanceTo formula in SQL, its ACOS argument held within -1 to 1, numbers written invariantly.
+  Private Function DistanceSQL(ByVal radius As Double) As String
+    Dim l_strCos As String = String.Format(CultureInfo.InvariantCulture, "SIN({0}) * SIN(RADIANS(Latitude)) + COS({0}) * COS(RADIANS(Latitude)) * COS(RADIANS(Longitude) - {1})", Me.radLat, Me.radLon)
+    Return String.Format(CultureInfo.InvariantCulture, " ,ROUND((ACOS(CASE WHEN {0} > 1 THEN 1 WHEN {0} < -1 THEN -1 ELSE {0} END) * {1}), 2)  as Distance ", l_strCos, radius)
+  End Function
+
+  ' The bounding box condition; a box across the 180th meridian (minimum longitude above maximum) takes either side.
+  Private Function BoxSQL(ByVal l_objBB As GeoLocation()) As String
+    Dim l_strBBFormat As String = " AND ((Latitude >= {0} AND Latitude <= {1}) AND (Longitude >= {2} AND Longitude <= {3})) "
+    If l_objBB(0).degLon > l_objBB(1).degLon Then
+      l_strBBFormat = " AND ((Latitude >= {0} AND Latitude <= {1}) AND (Longitude >= {2} OR Longitude <= {3})) "
+    End If
+    Return String.Format(CultureInfo.InvariantCulture, l_strBBFormat, l_objBB(0).degLat, l_objBB(1).degLat, l_objBB(0).degLon, l_objBB(1).degLon)
   End Function
   ''' <summary>
   ''' Computes the bounding coordinates all points on the surface
@@ -180,11 +196,10 @@ Public Class GeoLocation
 
     ' This is the DistanceTo formula in SQL. This point goes in as radians, the stored columns are
     ' converted with RADIANS, and the result is rounded to 2 decimals.
-    l_sbSelectFormula = String.Format(" ,ROUND((ACOS(SIN({0}) * SIN(RADIANS(Latitude)) + COS({0}) * COS(RADIANS(Latitude)) * COS(RADIANS(Longitude) - {1})) * {2}), 2)  as Distance ", Me.radLat, Me.radLon, radius)
+    l_sbSelectFormula = DistanceSQL(radius)
 
-    Dim l_strBBFormat As String = " AND ((Latitude >= {0} AND Latitude <= {1}) AND (Longitude >= {2} AND Longitude <= {3})) "
     ' The box uses degrees because the columns are compared directly, without conversion.
-    l_strBB = String.Format(l_strBBFormat, l_objBB(0).degLat, l_objBB(1).degLat, l_objBB(0).degLon, l_objBB(1).degLon)
+    l_strBB = BoxSQL(l_objBB)
 
     l_strWhere = String.Empty
     If Not String.IsNullOrEmpty(activityStartDate) Then
@@ -295,10 +310,9 @@ Public Class GeoLocation
     Dim l_strSelect = " SELECT {0} RC.ContactID, RC.LastName, RC.FirstName, RC.DisplayName, RC.CompanyName, RC.AddressLine1, RC.AddressLine2, " &
       "RC.CityStateZip, RC.Country, RC.PhoneWork, RC.Email, Latitude, Longitude, (Select Count(*) From Results_Activities Where ContactID = RC.ContactID And ActivityStatus = 'PROGRESS') As ActivityProgressCount "
 
-    l_sbSelectFormula = String.Format(" ,ROUND((ACOS(SIN({0}) * SIN(RADIANS(Latitude)) + COS({0}) * COS(RADIANS(Latitude)) * COS(RADIANS(Longitude) - {1})) * {2}), 2)  as Distance ", Me.radLat, Me.radLon, radius)
+    l_sbSelectFormula = DistanceSQL(radius)
 
-    Dim l_strBBFormat As String = " AND ((Latitude >= {0} AND Latitude <= {1}) AND (Longitude >= {2} AND Longitude <= {3})) "
-    l_strBB = String.Format(l_strBBFormat, l_objBB(0).degLat, l_objBB(1).degLat, l_objBB(0).degLon, l_objBB(1).degLon)
+    l_strBB = BoxSQL(l_objBB)
 
     l_strWhere = String.Empty
     If Not String.IsNullOrEmpty(contactType) Then
@@ -361,10 +375,9 @@ Public Class GeoLocation
     Dim l_strSelect = " SELECT {0} RCA.AssociateID, RCA.LastName, RCA.FirstName, RCA.DisplayName, RCA.CompanyName, RCA.AddressLine1, RCA.AddressLine2, " &
       "RCA.CityStateZip, RCA.Country, RCA.PhoneWork, RCA.Email, Latitude, Longitude, (Select Count(*) From Results_Activities Where AssociateID = RCA.AssociateID And ActivityStatus = 'PROGRESS') As ActivityProgressCount "
 
-    l_sbSelectFormula = String.Format(" ,ROUND((ACOS(SIN({0}) * SIN(RADIANS(Latitude)) + COS({0}) * COS(RADIANS(Latitude)) * COS(RADIANS(Longitude) - {1})) * {2}), 2)  as Distance ", Me.radLat, Me.radLon, radius)
+    l_sbSelectFormula = DistanceSQL(radius)
 
-    Dim l_strBBFormat As String = " AND ((Latitude >= {0} AND Latitude <= {1}) AND (Longitude >= {2} AND Longitude <= {3})) "
-    l_strBB = String.Format(l_strBBFormat, l_objBB(0).degLat, l_objBB(1).degLat, l_objBB(0).degLon, l_objBB(1).degLon)
+    l_strBB = BoxSQL(l_objBB)
 
     l_strWhere = String.Empty
     If Not String.IsNullOrEmpty(associateType) Then
@@ -427,10 +440,9 @@ Public Class GeoLocation
       "convert(varchar, RA.EndDateTime, 101) as EndDate, RA.StartTime, RA.EndTime, RA.[Description], RA.[Location], RA.ContactID, RA.AssociateID, " &
       "DisplayName, Latitude, Longitude "
 
-    l_sbSelectFormula = String.Format(" ,ROUND((ACOS(SIN({0}) * SIN(RADIANS(Latitude)) + COS({0}) * COS(RADIANS(Latitude)) * COS(RADIANS(Longitude) - {1})) * {2}), 2)  as Distance ", Me.radLat, Me.radLon, radius)
+    l_sbSelectFormula = DistanceSQL(radius)
 
-    Dim l_strBBFormat As String = " AND ((Latitude >= {0} AND Latitude <= {1}) AND (Longitude >= {2} AND Longitude <= {3})) "
-    l_strBB = String.Format(l_strBBFormat, l_objBB(0).degLat, l_objBB(1).degLat, l_objBB(0).degLon, l_objBB(1).degLon)
+    l_strBB = BoxSQL(l_objBB)
 
     l_strWhere = String.Empty
     If Not String.IsNullOrEmpty(activityType) Then
