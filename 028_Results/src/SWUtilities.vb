@@ -465,9 +465,9 @@ Module SWUtilities
 		Dim v_intWords2Move As Integer
 		Dim v_strName As String = v_strFullName
 
-		If v_strPrefixList = "" Then v_strPrefixList = "/&/and/Mr/Ms/Mrs/Miss/Misses/Rabbi/Congressman/General/Prof/Capt/Lt/Dr/Rev/Esq/Esquire/Captain/CAPT/CPT/MAJ/GEN/LTC/LCDR/CDR/COL/SGT/SSGT/ADM/PVT/PFC/Pastor/Minister/Bishop/Father"
+		If v_strPrefixList = "" Then v_strPrefixList = "/&/and/Mr/Ms/Mrs/Miss/Misses/Rabbi/Congressman/General/Prof/Capt/Lt/Dr/Rev/Esq/Esquire/Captain/CAPT/CPT/MAJ/GEN/LTC/LCDR/CDR/COL/SGT/SSGT/ADM/PVT/PFC/Pastor/Minister/Bishop/Father/"
 		v_strPrefixList = UCase(v_strPrefixList)
-		If v_strSuffixList = "" Then v_strSuffixList = "/&/and/Jr/Sr/cpa/PhD/DDS/III/MBA/MA/BA/BS/DDE/Esq/Esquire"
+		If v_strSuffixList = "" Then v_strSuffixList = "/&/and/Jr/Sr/cpa/PhD/DDS/III/MBA/MA/BA/BS/DDE/Esq/Esquire/"
 		v_strSuffixList = UCase(v_strSuffixList)
 
 		v_intLastFixPos = 0

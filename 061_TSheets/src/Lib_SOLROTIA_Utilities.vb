@@ -45,7 +45,7 @@ Public Module Lib_SOLROTIA_Utilities
 
             V_strDataToReturn = Format(V_datTime, "HH:mm")
 
-            If V_strKeyword = "tt" Or V_strKeyword = "tt" Then
+            If V_strKeyword = "tt" Or V_strKeyword = "TT" Then
                 'get hours
                 If Val(Left(V_strDataToReturn, 2)) < 12 Then
                     ' Only a leading midnight hour changes: "00:05" becomes "12:05AM".
@@ -162,13 +162,13 @@ SOLROTIA_Date_Exit:
         ' Matching looks for "/WORD/", so each entry needs a slash on both sides. "&" and "and"
         ' sit in both lists, so "Mr & Mrs John Smith" gets prefix "Mr & Mrs".
         If v_strPrefixList = "" Then
-            v_strPrefixList = "/&/and/Mr/Ms/Mrs/Miss/Misses/Rabbi/Congressman/General/Prof/Capt/Lt/Dr/Rev/Esq/Esquire/Captain/CAPT/CPT/MAJ/GEN/LTC/LCDR/CDR/COL/SGT/SSGT/ADM/PVT/PFC/Pastor/Minister/Bishop/Father"
+            v_strPrefixList = "/&/and/Mr/Ms/Mrs/Miss/Misses/Rabbi/Congressman/General/Prof/Capt/Lt/Dr/Rev/Esq/Esquire/Captain/CAPT/CPT/MAJ/GEN/LTC/LCDR/CDR/COL/SGT/SSGT/ADM/PVT/PFC/Pastor/Minister/Bishop/Father/"
         End If
 
         v_strPrefixList = UCase(v_strPrefixList)
 
         If v_strSuffixList = "" Then
-            v_strSuffixList = "/&/and/Jr/Sr/cpa/PhD/DDS/III/MBA/MA/BA/BS/DDE/Esq/Esquire"
+            v_strSuffixList = "/&/and/Jr/Sr/cpa/PhD/DDS/III/MBA/MA/BA/BS/DDE/Esq/Esquire/"
         End If
 
         v_strSuffixList = UCase(v_strSuffixList)
