@@ -142,7 +142,10 @@ Partial Module SWResults
                 r_objSW.Fields("assignedto").Changed = True
             End If
         End If
-		v_intPos = InStr(1, r_objSW.Fields("Code").Value, "SEQ", CompareMethod.Text)
+		v_intPos = InStr(1, r_objSW.Fields("Code").Value, "SEQ", CompareMethod.Binary)
+		Do While v_intPos > 0 AndAlso Val(Mid(r_objSW.Fields("Code").Value & " ", v_intPos + 3, 1)) = 0
+			v_intPos = InStr(v_intPos + 1, r_objSW.Fields("Code").Value, "SEQ", CompareMethod.Binary)
+		Loop
 		If v_intPos > 0 Then
 			v_strChar = Mid(r_objSW.Fields("Code").Value & " ", v_intPos + 3, 1)
 			If Val(v_strChar) > 0 Then

@@ -101,7 +101,10 @@ Partial Public Module Lib_SW_Results
       End If
     End If
 
-    lngI = InStr(1, R_objSW.DefField("Code").Value, "SEQ", CompareMethod.Text)
+    lngI = InStr(1, R_objSW.DefField("Code").Value, "SEQ", CompareMethod.Binary)
+    Do While lngI > 0 AndAlso Val(Mid(R_objSW.DefField("Code").Value & " ", lngI + 3, 1)) = 0
+      lngI = InStr(lngI + 1, R_objSW.DefField("Code").Value, "SEQ", CompareMethod.Binary)
+    Loop
     If lngI > 0 Then
       ' Only a single digit from 1 to 9 after SEQ sets the width. Any other character leaves the
       ' token unchanged.
