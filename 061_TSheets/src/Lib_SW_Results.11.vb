@@ -103,6 +103,9 @@ Partial Public Module Lib_SW_Results
                          " by " & Sys.objSecurity.ProperUserID & " on " & Now() & "; " &
                          L_objChild.DefField("Remarks").value & Space(253), 253)
             L_objChild.DefField("Remarks").Changed = True
+            Sys.objCommonDB.ExecuteSQL("UPDATE Results_Quotes SET Remarks = '" &
+                         ApConv(CStr(L_objChild.DefField("Remarks").value)) & "' " &
+                         "WHERE QuoteID = " & quoteID)
 
             strSQL = "SELECT * FROM Results_QuotesDetail " &
                      "WHERE QuoteID = " & L_objChild.DefField("QuoteID").value &

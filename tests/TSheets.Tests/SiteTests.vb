@@ -189,4 +189,14 @@ Public Class SiteTests
         Assert.False(Valid(77, 101))
         Assert.StartsWith("Percent Complete should be between 0% and 100%", theSys.m_strErrors)
     End Sub
+
+    <Fact>
+    Public Sub AQuoteConvertedToAnInvoiceIsMarkedWithTheInvoice()
+        Exec("DELETE FROM Results_Quotes", "DELETE FROM Results_QuotesDetail", "DELETE FROM Results_Orders", "DELETE FROM SeqNumbers", "INSERT INTO SeqNumbers (Results_Orders) VALUES (700)",
+            "INSERT INTO Results_Quotes (QuoteID, ContactID, TaxRate, DiscountRate, BillToAssociateID, ShipToAssociateID, Remarks) VALUES (99, 77, 0, 0, 0, 0, 'Spring')")
+        Dim theSys = Sys()
+        theSys.objSecurity.ProperUserID = "JDoe"
+        Dim invoice = Lib_SW_Results.Convert2Invoice(theSys, 99, False)
+        Assert.StartsWith("Converted to Invoice # " & invoice & " by JDoe", CStr(Row("SELECT Remarks FROM Results_Quotes")(0)))
+    End Sub
 End Class
