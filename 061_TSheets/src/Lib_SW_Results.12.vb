@@ -85,10 +85,9 @@ Partial Public Module Lib_SW_Results
         'populate Dbl_OldQtyPrice', 'Dbl_OldTotalPrice', 'Str_OldTaxable', 'Dbl_OldTaxAmount', 'Str_DescChgd' with values from database
         'SCR 21518    
         If (V_strActivity = "LOAD" Or V_strActivity = "EDIT") And V_blnCheckAll = True Then
-            ' Only LOAD keeps the stored quantity as the baseline that the QTYORDERED branch adds
-            ' back to on-hand stock. EDIT starts from 0, so no stock is treated as already held by
-            ' this line.
-            R_objSW.DefField("Dbl_OldQtyOrdered").Value = IIf(V_strActivity = "LOAD", R_objSW.DefField("QtyOrdered").Value, 0)
+            ' LOAD and EDIT keep the stored quantity as the baseline that the QTYORDERED branch adds
+            ' back to on-hand stock, so stock already held by this line counts as available to it.
+            R_objSW.DefField("Dbl_OldQtyOrdered").Value = R_objSW.DefField("QtyOrdered").Value
             R_objSW.DefField("Dbl_OldQtyOrdered").Changed = True
             R_objSW.DefField("Dbl_OldTotalPrice").Value = R_objSW.DefField("TotalPrice").Value
             R_objSW.DefField("Dbl_OldTotalPrice").Changed = True
