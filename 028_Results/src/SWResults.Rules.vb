@@ -2203,6 +2203,10 @@ resume_next:
 									R_objSW.Fields("dbl_Cost").Changed = True
 									R_objSW.Fields("Taxable").Value = .Fields("Taxable").Value(-1)
 									R_objSW.Fields("Taxable").Changed = True
+									' 4.2.0 - UK VAT Changes
+									If Program.Sys.Value("CFG_COUNTRY").ToString().Equals("UK") Then
+										VatCode = .Fields("VATCode").Value(-1) & ""
+									End If
 									R_objSW.Fields("UnitOfMeasure").Value = .Fields("UnitOfMeasure").Value(-1)
 									R_objSW.Fields("UnitOfMeasure").Changed = True
 									R_objSW.Fields("Dbl_Weight").Value = .Fields("Weight").Value(-1)

@@ -150,6 +150,10 @@ Partial Public Module Lib_SW_Results
 									R_objSW.DefField("dbl_Cost").Changed = True
 									R_objSW.DefField("Taxable").Value = .DefField("Taxable").Value(-1)
 									R_objSW.DefField("Taxable").Changed = True
+									' 4.2.0 - UK VAT Changes
+									If Sys.Value("CFG_COUNTRY").ToString().Equals("UK") Then
+										VatCode = .DefField("VATCode").Value(-1) & ""
+									End If
 									R_objSW.DefField("UnitOfMeasure").Value = .DefField("UnitOfMeasure").Value(-1)
 									R_objSW.DefField("UnitOfMeasure").Changed = True
 									R_objSW.DefField("Dbl_Weight").Value = .DefField("Weight").Value(-1)
