@@ -150,7 +150,7 @@ Partial Module Lib_SW_Results
             End Select
         End With
 
-        Lookup_Label_Info = l_strReturn
+        Lookup_Label_Info = System.Net.WebUtility.HtmlEncode(l_strReturn).Replace("&lt;br&gt;", "<br>")
 
         Exit Function
 Error_Handler:

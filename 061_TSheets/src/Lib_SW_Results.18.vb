@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports System.Net
 Imports CommonSystem
 Imports CommonDBLayer
 
@@ -193,6 +194,7 @@ Partial Public Module Lib_SW_Results
 
         End With
 
+        strReturnVal = WebUtility.HtmlEncode(strReturnVal).Replace("&lt;br&gt;", "<br>").Replace("&lt;br/&gt;", "<br/>")
         Return strReturnVal
 
 Error_Trap:
