@@ -214,7 +214,7 @@ Partial Public Module Lib_SW_Results
                         g_strAction = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & CmTab.Associates & "&SysRowID=" & R_objSW.DefField("AssociateID").Value & "&WhereClause=Results_ContactAssociates.ContactID=" & R_objSW.DefField("ContactID").Value & "&UserString=" & Sys.objSecurity.UserString & "&NDFContactID=" & R_objSW.DefField("ContactID").Value & "&FormOnly=Y"
 
                         ' Check if a new row was selected and if so show a blank form
-                        If R_objSW.DefField("ContactID").Value = 0 Then
+                        If R_objSW.DefField("AssociateID").Value = 0 Then
 
                             g_strAction = g_strAction & "&Activity=NEW"
 
@@ -514,7 +514,7 @@ Partial Public Module Lib_SW_Results
                     End If
 
                     ' generate new return link
-                    g_strAction = "mailto:" & strReturnAddress & "?subject=" & objMailMessage.Subject & "&body=" & objMailMessage.Body
+                    g_strAction = "mailto:" & strReturnAddress & "?subject=" & Uri.EscapeDataString(objMailMessage.Subject) & "&body=" & Uri.EscapeDataString(objMailMessage.Body)
 
                 End If
 
