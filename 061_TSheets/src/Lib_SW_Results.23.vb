@@ -279,7 +279,7 @@ Partial Public Module Lib_SW_Results
                 'Populate the product location of the order lines from the changed ShipVia
                 If String.Equals(Sys.Customer, "BelveRia", StringComparison.CurrentCultureIgnoreCase) Then
                     Dim strupdateorderdetail As String = String.Empty
-                    If Not Equals(Sys.WebParent.XSession()("OldShipVia"), R_objSW.DefField(OrdersDetailFields.ShipVia).Value) Then
+                    If Not IsNothing(Sys.WebParent.XSession()("OldShipVia")) AndAlso Not Equals(Sys.WebParent.XSession()("OldShipVia"), R_objSW.DefField(OrdersDetailFields.ShipVia).Value) Then
                         strupdateorderdetail = "UPDATE Results_OrdersDetail SET " _
                           & "ProductLocation = '" & sqlEncode(R_objSW.DefField(OrdersDetailFields.ShipVia).Value) & "' WHERE " _
                           & "InvoiceID = " & R_objSW.DefField(OrdersDetailFields.InvoiceID).Value
@@ -325,7 +325,7 @@ Partial Public Module Lib_SW_Results
                 'Populate the product location of the sales order lines from the changed ShipVia
                 If String.Equals(Sys.Customer, "BelveRia", StringComparison.CurrentCultureIgnoreCase) Then
                     Dim strupdatesalesdetail As String = String.Empty
-                    If Not Equals(Sys.WebParent.XSession()("OldShipVia"), R_objSW.DefField(SalesOrdersFields.ShipVia).Value) Then
+                    If Not IsNothing(Sys.WebParent.XSession()("OldShipVia")) AndAlso Not Equals(Sys.WebParent.XSession()("OldShipVia"), R_objSW.DefField(SalesOrdersFields.ShipVia).Value) Then
                         strupdatesalesdetail = "UPDATE Results_SalesOrdersDetail SET " _
                           & "ProductLocation = '" & sqlEncode(R_objSW.DefField(SalesOrdersFields.ShipVia).Value) & "' WHERE " _
                           & "SalesOrderID = " & R_objSW.DefField(SalesOrdersFields.SalesOrderID).Value
