@@ -819,8 +819,8 @@ Partial Module SWResults
 
         If Program.CommonDB.OpenArraySet(V_strSQL, V_arsTemp) Then
             If Not V_arsTemp.IsEmptySet Then
-                varTaxSQLVal = CDbl(V_arsTemp.Fields("SumTaxableAmount").Value)
-                varTaxSQLOld = CDbl(V_arsTemp.Fields("SumTaxAmount").Value)
+                varTaxSQLVal = CDbl(SWUtilities.NumericCheck(V_arsTemp.Fields("SumTaxableAmount").Value))
+                varTaxSQLOld = CDbl(SWUtilities.NumericCheck(V_arsTemp.Fields("SumTaxAmount").Value))
             End If
         End If
         ' On delete the line is still in the table, so it is included in the sums above; its price
@@ -843,7 +843,7 @@ Partial Module SWResults
 
 
         V_strSQL = "UPDATE Results_PurchaseOrders SET " + _
-        "TaxAmount = TaxAmount + " & varTaxSQLOld & _
+        "TaxAmount = " & varTaxSQLOld & _
         ", TaxableAmount = " & varTaxSQLVal & _
         ", TotalAmount = TotalAmount - TaxAmount + " & (varSQLVal + varTaxSQLOld) & _
         ", BalanceDueAmount = BalanceDueAmount - TaxAmount + " & (varSQLVal + varTaxSQLOld) & _

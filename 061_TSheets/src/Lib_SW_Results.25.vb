@@ -29,8 +29,8 @@ Partial Public Module Lib_SW_Results
 
         If Sys.objCommonDB.OpenArraySet(V_strSQL, V_arsTemp) Then
             If Not V_arsTemp.IsEmptySet Then
-                varTaxSQLVal = CDbl(V_arsTemp.Fields("SumTaxableAmount").Value)
-                varTaxSQLOld = CDbl(V_arsTemp.Fields("SumTaxAmount").Value)
+                varTaxSQLVal = CDbl(Utility.NC(V_arsTemp.Fields("SumTaxableAmount").Value))
+                varTaxSQLOld = CDbl(Utility.NC(V_arsTemp.Fields("SumTaxAmount").Value))
             End If
         End If
         ' On delete the line is still in the table, so it is included in the sums above; its price
@@ -53,7 +53,7 @@ Partial Public Module Lib_SW_Results
 
 
         V_strSQL = "UPDATE Results_PurchaseOrders SET " + _
-        "TaxAmount = TaxAmount + " & varTaxSQLOld & _
+        "TaxAmount = " & varTaxSQLOld & _
         ", TaxableAmount = " & varTaxSQLVal & _
         ", TotalAmount = TotalAmount - TaxAmount + " & (varSQLVal + varTaxSQLOld) & _
         ", BalanceDueAmount = BalanceDueAmount - TaxAmount + " & (varSQLVal + varTaxSQLOld) & _

@@ -199,4 +199,14 @@ Public Class SiteTests
         Dim invoice = Lib_SW_Results.Convert2Invoice(theSys, 99, False)
         Assert.StartsWith("Converted to Invoice # " & invoice & " by JDoe", CStr(Row("SELECT Remarks FROM Results_Quotes")(0)))
     End Sub
+
+    <Fact>
+    Public Sub ResavingAPurchaseOrderLineSetsTheOrdersTaxToItsLinesTax()
+        Exec("DELETE FROM Results_PurchaseOrders", "DELETE FROM Results_PurchaseOrdersDetail",
+            "INSERT INTO Results_PurchaseOrders (PurchaseOrderID, TaxAmount, TaxableAmount, TotalAmount, BalanceDueAmount) VALUES (601, 2, 25, 27, 27)",
+            "INSERT INTO Results_PurchaseOrdersDetail (PurchaseOrdersDetailID, PurchaseOrderID, TotalPrice, Taxable, TaxAmount) VALUES (1, 601, 25, 'Y', 3)")
+        ' The line is saved again with its price unchanged and its tax now 3.
+        Lib_SW_Results.SavePurchaseOrdersDetail(Sys(), Record("PurchaseOrderID", 601, "TotalPrice", 25, "Dbl_OldTotalPrice", 25), "EDIT")
+        Assert.Equal(New Double() {3.0, 25, 28, 28}, Row("SELECT TaxAmount, TaxableAmount, TotalAmount, BalanceDueAmount FROM Results_PurchaseOrders").Select(AddressOf Convert.ToDouble))
+    End Sub
 End Class
