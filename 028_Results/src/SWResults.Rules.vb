@@ -624,7 +624,7 @@ Partial Module SWResults
         End If
         ' END to update the Payment Start for HTD,YTD   in contact 
 
-        Str_SQL = "UPDATE Results_Contacts SET InvYTDBilled =" & Dbl_ClientYTDBilled & ", InvHTDBilled = " & Dbl_ClientHTDBilled & ", INVYTDPAID=" & Dbl_ClientYTDPay & ", INVHTDPAID=" & Dbl_ClientHTDPay & ", InvBalanceDue = " & Dbl_ClientHTDBilled - Dbl_ClientHTDPay & "  WHERE ContactID = " & CLng(r_arsValues("ContactID").Value) ''New Chg
+        Str_SQL = "UPDATE Results_Contacts SET InvYTDBilled =" & Dbl_ClientYTDBilled.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", InvHTDBilled = " & Dbl_ClientHTDBilled.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", INVYTDPAID=" & Dbl_ClientYTDPay.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", INVHTDPAID=" & Dbl_ClientHTDPay.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", InvBalanceDue = " & (Dbl_ClientHTDBilled - Dbl_ClientHTDPay).ToString(System.Globalization.CultureInfo.InvariantCulture) & "  WHERE ContactID = " & CLng(r_arsValues("ContactID").Value) ''New Chg
         ' InvBalanceDue is all-time billed less all-time paid. The year-to-date figures do not
         ' affect it.
         Program.CommonDB.ExecuteSQL(Str_SQL)
@@ -923,8 +923,8 @@ Partial Module SWResults
             R_strSQL = "select sum(Paymentamount) as totPay from results_payments where invoiceID=" & SQLId(R_objSW.Fields("InvoiceID").Value)
             Program.CommonDB.OpenArraySet(R_strSQL, R_objOrderTotal)
             If Not R_objOrderTotal.IsEmptySet Then R_dblOrderPaid = R_objOrderTotal.Fields("totPay").Value(-1)
-            R_strSQL = "UPDATE Results_Orders SET PaymentAmount =" & R_dblOrderPaid & ", " _
-                & "BalanceDueAmount = Invoiceamount - " & R_dblOrderPaid _
+            R_strSQL = "UPDATE Results_Orders SET PaymentAmount =" & R_dblOrderPaid.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _
+                & "BalanceDueAmount = Invoiceamount - " & R_dblOrderPaid.ToString(System.Globalization.CultureInfo.InvariantCulture) _
                 & " WHERE InvoiceID = " & SQLId(R_objSW.Fields("InvoiceID").Value)
             Program.CommonDB.ExecuteSQL(R_strSQL)
         End If
@@ -949,11 +949,11 @@ Partial Module SWResults
         Program.CommonDB.OpenArraySet(R_strSQL, R_objOrderTotal)
         If Not R_objOrderTotal.IsEmptySet Then R_dblInvTotalYTDPaid = R_objOrderTotal.Fields("totPay").Value(-1)
         '++ Update Contact Totals
-        R_strSQL = "UPDATE Results_Contacts SET InvYTDBilled =" & R_dblInvYTDBilled _
-            & ", InvHTDBilled = " & R_dblInvTotalYTDBilled _
-            & ", INVYTDPAID=" & R_dblInvTotalYTDPaid _
-            & ", INVHTDPAID=" & R_dblInvTotalHTDPaid _
-            & ", InvBalanceDue = " & R_dblInvTotalYTDBilled - R_dblInvTotalHTDPaid _
+        R_strSQL = "UPDATE Results_Contacts SET InvYTDBilled =" & R_dblInvYTDBilled.ToString(System.Globalization.CultureInfo.InvariantCulture) _
+            & ", InvHTDBilled = " & R_dblInvTotalYTDBilled.ToString(System.Globalization.CultureInfo.InvariantCulture) _
+            & ", INVYTDPAID=" & R_dblInvTotalYTDPaid.ToString(System.Globalization.CultureInfo.InvariantCulture) _
+            & ", INVHTDPAID=" & R_dblInvTotalHTDPaid.ToString(System.Globalization.CultureInfo.InvariantCulture) _
+            & ", InvBalanceDue = " & (R_dblInvTotalYTDBilled - R_dblInvTotalHTDPaid).ToString(System.Globalization.CultureInfo.InvariantCulture) _
             & "  WHERE ContactID = " & SQLId(R_objSW.Fields("ContactID").Value)
         Program.CommonDB.ExecuteSQL(R_strSQL)
 

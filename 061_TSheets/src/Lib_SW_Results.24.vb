@@ -163,7 +163,7 @@ Partial Public Module Lib_SW_Results
         End If
         ' END to update the Payment Start for HTD,YTD   in contact 
 
-        Str_SQL = "UPDATE Results_Contacts SET InvYTDBilled =" & Dbl_ClientYTDBilled & ", InvHTDBilled = " & Dbl_ClientHTDBilled & ", INVYTDPAID=" & Dbl_ClientYTDPay & ", INVHTDPAID=" & Dbl_ClientHTDPay & ", InvBalanceDue = " & Dbl_ClientHTDBilled - Dbl_ClientHTDPay & "  WHERE ContactID = " & CLng(r_arsValues("ContactID").Value) ''New Chg
+        Str_SQL = "UPDATE Results_Contacts SET InvYTDBilled =" & Dbl_ClientYTDBilled.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", InvHTDBilled = " & Dbl_ClientHTDBilled.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", INVYTDPAID=" & Dbl_ClientYTDPay.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", INVHTDPAID=" & Dbl_ClientHTDPay.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", InvBalanceDue = " & (Dbl_ClientHTDBilled - Dbl_ClientHTDPay).ToString(System.Globalization.CultureInfo.InvariantCulture) & "  WHERE ContactID = " & CLng(r_arsValues("ContactID").Value) ''New Chg
         ' InvBalanceDue is all-time billed less all-time paid. The year-to-date figures do not
         ' affect it.
         Sys.objCommonDB.ExecuteSQL(Str_SQL)

@@ -88,8 +88,8 @@ Partial Public Module Lib_SW_Results
             R_strSQL = "select sum(Paymentamount) as totPay from results_payments where invoiceID=" & SQLId(R_objSW.DefField("InvoiceID").Value)
             Sys.objCommonDB.OpenArraySet(R_strSQL, R_objOrderTotal)
             If Not R_objOrderTotal.IsEmptySet Then R_dblOrderPaid = R_objOrderTotal.DefField("totPay").Value(-1)
-            R_strSQL = "UPDATE Results_Orders SET PaymentAmount =" & R_dblOrderPaid & ", " _
-                & "BalanceDueAmount = Invoiceamount - " & R_dblOrderPaid _
+            R_strSQL = "UPDATE Results_Orders SET PaymentAmount =" & R_dblOrderPaid.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _
+                & "BalanceDueAmount = Invoiceamount - " & R_dblOrderPaid.ToString(System.Globalization.CultureInfo.InvariantCulture) _
                 & " WHERE InvoiceID = " & SQLId(R_objSW.DefField("InvoiceID").Value)
             Sys.objCommonDB.ExecuteSQL(R_strSQL)
         End If
@@ -114,11 +114,11 @@ Partial Public Module Lib_SW_Results
         Sys.objCommonDB.OpenArraySet(R_strSQL, R_objOrderTotal)
         If Not R_objOrderTotal.IsEmptySet Then R_dblInvTotalYTDPaid = R_objOrderTotal.DefField("totPay").Value(-1)
         '++ Update Contact Totals
-        R_strSQL = "UPDATE Results_Contacts SET InvYTDBilled =" & R_dblInvYTDBilled _
-            & ", InvHTDBilled = " & R_dblInvTotalYTDBilled _
-            & ", INVYTDPAID=" & R_dblInvTotalYTDPaid _
-            & ", INVHTDPAID=" & R_dblInvTotalHTDPaid _
-            & ", InvBalanceDue = " & R_dblInvTotalYTDBilled - R_dblInvTotalHTDPaid _
+        R_strSQL = "UPDATE Results_Contacts SET InvYTDBilled =" & R_dblInvYTDBilled.ToString(System.Globalization.CultureInfo.InvariantCulture) _
+            & ", InvHTDBilled = " & R_dblInvTotalYTDBilled.ToString(System.Globalization.CultureInfo.InvariantCulture) _
+            & ", INVYTDPAID=" & R_dblInvTotalYTDPaid.ToString(System.Globalization.CultureInfo.InvariantCulture) _
+            & ", INVHTDPAID=" & R_dblInvTotalHTDPaid.ToString(System.Globalization.CultureInfo.InvariantCulture) _
+            & ", InvBalanceDue = " & (R_dblInvTotalYTDBilled - R_dblInvTotalHTDPaid).ToString(System.Globalization.CultureInfo.InvariantCulture) _
             & "  WHERE ContactID = " & SQLId(R_objSW.DefField("ContactID").Value)
         Sys.objCommonDB.ExecuteSQL(R_strSQL)
 
