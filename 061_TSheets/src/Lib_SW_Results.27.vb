@@ -247,7 +247,7 @@ Partial Public Module Lib_SW_Results
                         End If
                     End If
                 End If
-                If Len(R_objSW.DefField("QuoteID").Value) > 0 And (R_objSW.DefField("ContactID").Value = 0) Then
+                If Len(R_objSW.DefField("ActivityID").Value) > 0 And (R_objSW.DefField("ContactID").Value = 0) Then
                     v_strSql = "SELECT CategoryCode, ContactID FROM Results_Activities WHERE ActivityID = '" & Replace(CStr(R_objSW.DefField("ActivityID").Value), "'", "''") & "'"
                     If (Sys.objCommonDB.OpenArraySet(v_strSql, v_objRowset)) Then
                         If Not v_objRowset.IsEmptySet Then
