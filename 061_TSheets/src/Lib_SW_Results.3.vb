@@ -133,7 +133,7 @@ Partial Public Module Lib_SW_Results
         v_strSQLString = "SELECT Max(PrintSequence) As MaxOfPrintSequence FROM RESULTS_QuotesDetail" & " WHERE ContactID = " & v_lngContactID & " AND QuoteID = " & v_lngQuoteID
         If (sys.objCommonDB.OpenArraySet(v_strSQLString, v_arrAux)) Then
             If (Not v_arrAux.IsEmptySet) Then
-                v_lngPrintSequence = CLng(v_arrAux.DefField("MaxOfPrintSequence").Value)
+                v_lngPrintSequence = CLng(NC(v_arrAux.DefField("MaxOfPrintSequence").Value))
             End If
         End If
         v_lngPrintSequence = v_lngPrintSequence + 10
@@ -262,8 +262,8 @@ Partial Public Module Lib_SW_Results
         v_strSQLString = "SELECT Sum(TotalPrice) As TaxableAmount,Sum(TaxAmount) as TaxAmount FROM Results_QuotesDetail WHERE QuoteID = " & CLng(r_arsValues("QuoteID").Value) & " AND Taxable = 'Y'"
         If (sys.objCommonDB.OpenArraySet(v_strSQLString, v_arrAux)) Then
             If (Not v_arrAux.IsEmptySet) Then
-                v_dblTaxableAmount = CDbl(v_arrAux.DefField("TaxableAmount").Value)
-                v_dblTaxAmount = CDbl(v_arrAux.DefField("TaxAmount").Value)
+                v_dblTaxableAmount = CDbl(NC(v_arrAux.DefField("TaxableAmount").Value))
+                v_dblTaxAmount = CDbl(NC(v_arrAux.DefField("TaxAmount").Value))
             End If
         End If
 
