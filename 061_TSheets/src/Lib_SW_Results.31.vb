@@ -203,14 +203,14 @@ Partial Public Module Lib_SW_Results
                 Case "QTYORDERED"
 
                     If R_objSW.DefField("Str_TrackQty").Value = "Y" Then
-                        R_objSW.DefField("QtyShipped").Value = R_objSW.DefField("QtyOrdered").Value
+                        R_objSW.DefField("QtyShipped").Value = Max(Min(NC(R_objSW.DefField("Dbl_QtyOnHand").Value), R_objSW.DefField("QtyOrdered").Value), 0)
                         R_objSW.DefField("QtyShipped").Changed = True
-                        R_objSW.DefField("QtyBackOrdered").Value = R_objSW.DefField("QtyOrdered").Value
+                        R_objSW.DefField("QtyBackOrdered").Value = R_objSW.DefField("QtyOrdered").Value - R_objSW.DefField("QtyShipped").Value
                         R_objSW.DefField("QtyBackOrdered").Changed = True
                     Else
                         R_objSW.DefField("QtyShipped").Value = Max(R_objSW.DefField("QtyOrdered").Value, 0)
                         R_objSW.DefField("QtyShipped").Changed = True
-                        R_objSW.DefField("QtyBackOrdered").Value = R_objSW.DefField("QtyOrdered").Value
+                        R_objSW.DefField("QtyBackOrdered").Value = 0
                         R_objSW.DefField("QtyBackOrdered").Changed = True
                     End If
                 Case "QTYSHIPPED"

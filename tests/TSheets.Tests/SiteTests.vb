@@ -209,4 +209,16 @@ Public Class SiteTests
         Lib_SW_Results.SavePurchaseOrdersDetail(Sys(), Record("PurchaseOrderID", 601, "TotalPrice", 25, "Dbl_OldTotalPrice", 25), "EDIT")
         Assert.Equal(New Double() {3.0, 25, 28, 28}, Row("SELECT TaxAmount, TaxableAmount, TotalAmount, BalanceDueAmount FROM Results_PurchaseOrders").Select(AddressOf Convert.ToDouble))
     End Sub
+
+    <Fact>
+    Public Sub ATrackedLinesNewQuantityShipsWhatIsOnHandAndBackOrdersTheRest()
+        Exec("DELETE FROM Results_Products", "DELETE FROM Results_Orders",
+            "INSERT INTO Results_Products (ProductCode, ProductDescription, Price, Taxable, QtyOnHand, TrackQtyOnHand) VALUES ('WIDGET', 'Widget', 20, 'N', 3, 'Y')",
+            "INSERT INTO Results_Orders (InvoiceID, TaxRate) VALUES (501, 8)")
+        Dim line = Record("InvoiceID", 501, "ProductCode", "WIDGET", "Description", "Widget", "DiscountRate", 0, "QtyOrdered", 5, "UnitPrice", 20, "QtyShipped", 1, "QtyBackOrdered", 0,
+            "TotalPrice", 20, "TotalWeight", 0, "TaxAmount", 0, "Taxable", "N", "CostAtPOS", 0, "UnitOfMeasure", "", "Dbl_OldQtyOrdered", 0, "Dbl_OldTotalPrice", 0, "Str_OldTaxable", "",
+            "Dbl_OldTaxAmount", 0, "Str_DescChgd", "", "Dbl_QtyOnHand", 0, "Dbl_Weight", 0, "Str_TrackQty", "", "Dbl_Cost", 0, "Dbl_ProductPrice", 0)
+        Lib_SW_Results.RecalcOrdersDetail(Sys(), CLng(TblNum.OrdersDetail), False, "QTYORDERED", line, "EDIT")
+        Assert.Equal(New Double() {3.0, 2}, New String() {"QtyShipped", "QtyBackOrdered"}.Select(Function(f) Convert.ToDouble(line(f).Value)))
+    End Sub
 End Class
