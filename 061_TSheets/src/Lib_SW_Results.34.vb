@@ -265,7 +265,7 @@ Partial Public Module Lib_SW_Results
             If v_lngTableNumber = 64 Then
 
                 'If We are adding a new Contact, then Get New Contact ID...
-                If R_objSW.DefField("ContactID").Value = 0 OrElse V_strActivity = "ADD" Then
+                If R_objSW.DefField("ContactID").Value = 0 OrElse (V_strActivity = "ADD" AndAlso R_objSW.DefField("ContactID").Changed = False) Then
                     R_objSW.DefField("ContactID").Value = NewSeqID(Sys.objCommonDB, "Results_Contacts", "ContactID", "SeqNumbers", "Results_Contacts", False)
                     R_objSW.DefField("ContactID").Changed = True
                     Sys.CountContactRecords = Sys.CountContactRecords + 1
