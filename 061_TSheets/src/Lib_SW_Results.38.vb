@@ -150,11 +150,11 @@ Partial Public Module Lib_SW_Results
                         R_objSW.DefField("InvoiceAmount").Changed = True
                         ' For example, 254.50 - 100.00 = 154.50. Each side is rounded before
                         ' subtracting.
-                        R_objSW.DefField("BalanceDueAmount").Value = Math.Round(l_rsPayments.DefField("InvoiceAmount").Value(-1), 2) - Math.Round(l_rsPayments.DefField("PaymentAmount").Value(-1), 2)
+                        R_objSW.DefField("BalanceDueAmount").Value = Math.Round(l_rsPayments.DefField("InvoiceAmount").Value(-1), 2) - Math.Round(NC(l_rsPayments.DefField("PaymentAmount").Value(-1)), 2)
                         R_objSW.DefField("BalanceDueAmount").Changed = True
                         R_objSW.DefField("TaxAmount").Value = Math.Round(l_rsPayments.DefField("TaxAmount").Value(-1), 2)
                         R_objSW.DefField("TaxAmount").Changed = True
-                        R_objSW.DefField("PaymentAmount").Value = Math.Round(l_rsPayments.DefField("PaymentAmount").Value(-1), 2)
+                        R_objSW.DefField("PaymentAmount").Value = Math.Round(NC(l_rsPayments.DefField("PaymentAmount").Value(-1)), 2)
                         R_objSW.DefField("PaymentAmount").Changed = True
                         R_objSW.DefField("TaxableAmount").Value = Math.Round(l_rsPayments.DefField("TaxableAmount").Value(-1), 2)
                         R_objSW.DefField("TaxableAmount").Changed = True
