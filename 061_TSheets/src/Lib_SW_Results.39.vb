@@ -48,7 +48,7 @@ Partial Public Module Lib_SW_Results
                 If R_objSW.DefField("InvoiceID").Value > 0 Then
                     l_strSQL = "SELECT BalanceDueAmount,InvoiceDate FROM Results_Orders WHERE InvoiceID = " & CStr(R_objSW.DefField("InvoiceID").Value)
                     If Sys.objCommonDB.OpenArraySet(l_strSQL, l_rstTemp) Then
-                        If l_rstTemp.DefField("BalanceDueAmount").Value < R_objSW.DefField("PaymentAmount").Value - Utility.NC(R_objSW.DefField("Dbl_oldPaymentAmount").Value) Then
+                        If l_rstTemp.DefField("BalanceDueAmount").Value < R_objSW.DefField("PaymentAmount").Value - IIf(Utility.NC(R_objSW.DefField("Lng_oldInvoiceID").Value) = R_objSW.DefField("InvoiceID").Value, Utility.NC(R_objSW.DefField("Dbl_oldPaymentAmount").Value), 0) Then
                             Sys.PopupMessage = "Payment Amount exceeds Invoice Balance Due! <br> Record will be saved."
                         End If
                         If Sys.Value("CFG_WARNOFSUSPICIOUSDATE") = "Y" And R_objSW.DefField("PaymentDate").Value < l_rstTemp.DefField("InvoiceDate").Value Then
@@ -217,6 +217,7 @@ Partial Public Module Lib_SW_Results
                     l_ContactID = R_objSW.DefField("ContactID").Value
                     R_objSW.DefField("InvoiceID").Value = 0
                     R_objSW.DefField("InvoiceID").Changed = True
+                    R_objSW.DefField("Lbl_Invoice_Info").Value = ""
                     R_objSW.DefField("Lbl_Invoice_Info").Changed = True
                     R_objSW.DefField("CATEGORYCODE").Value = ""
                     R_objSW.DefField("CATEGORYCODE").Changed = True
