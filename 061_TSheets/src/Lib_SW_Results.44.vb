@@ -63,8 +63,6 @@ Partial Public Module Lib_SW_Results
                                   "&UDFTab=1" & IIf(Sys.FormOnly, "&FormOnly=Y", "") & Sys.WebParent.XFormsParameters
               End If
 
-              r_arrGridData = AddRow(r_arrGridData, 8)
-
               ' Single quotes in the link are escaped as \' so the link can sit inside a
               ' single-quoted string.
               r_arrGridData(.AbsolutePosition, 0) = vl_strContactName.Replace("'", "\'")
