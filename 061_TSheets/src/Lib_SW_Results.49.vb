@@ -200,8 +200,8 @@ AfterCheck:
               & Events_Utility.SQLString(arrRS_SO.Fields("Term").Value) & ", " _
               & Events_Utility.SQLString(arrRS_SO.Fields("ShipVia").Value) & ", " _
               & Events_Utility.SQLString(arrRS_SO.Fields("FOB").Value) & ", " _
-              & arrRS_SO.Fields("TaxRate").Value & ", " _
-              & arrRS_SO.Fields("discountrate").Value & ", " _
+              & Convert.ToString(arrRS_SO.Fields("TaxRate").Value, CultureInfo.InvariantCulture) & ", " _
+              & Convert.ToString(arrRS_SO.Fields("discountrate").Value, CultureInfo.InvariantCulture) & ", " _
               & "0, 0, 0, 0, 0, " _
               & Events_Utility.SQLString(arrRS_SO.Fields("ShipTrackingNumber").Value) & ", " _
               & Events_Utility.SQLString(arrRS_SO.Fields("Remarks").Value) & ", " _
