@@ -58,11 +58,13 @@ Partial Public Module Lib_SW_Results
                     If R_objSW.Fields("UnitPrice").Value < NC(R_objSW.Fields("Dbl_Cost").Value) Then
                         blnCheckIfNeedOk = (MsgBox("Unit Amount is below cost!" & vbNewLine & vbNewLine & "Continue?", MsgBoxStyle.Question + vbYesNo + MsgBoxStyle.Critical, "Results") = MsgBoxResult.Yes)
                         If Not blnCheckIfNeedOk Then
-                            ' If the user declines, the unit price is restored from the list price
+                            ' If the user declines and a list price exists, the unit price is restored from the list price
                             ' less the current discount, to 4 decimals. For example, list 80 at 10
                             ' gives 72.0000.
-                            R_objSW.Fields("UnitPrice").Value = Math.Round(NC(R_objSW.Fields("Dbl_ProductPrice").Value) - (NC(R_objSW.Fields("Dbl_ProductPrice").Value) * (R_objSW.Fields("discountrate").Value * 0.01)), 4)
-                            R_objSW.Fields("UnitPrice").Changed = True
+                            If NC(R_objSW.Fields("Dbl_ProductPrice").Value) > 0 Then
+                                R_objSW.Fields("UnitPrice").Value = Math.Round(NC(R_objSW.Fields("Dbl_ProductPrice").Value) - (NC(R_objSW.Fields("Dbl_ProductPrice").Value) * (R_objSW.Fields("discountrate").Value * 0.01)), 4)
+                                R_objSW.Fields("UnitPrice").Changed = True
+                            End If
                         End If
                     End If
                 Case Else
