@@ -155,6 +155,8 @@ Partial Public Module Lib_SW_Results
                                 If .IsEmptySet = False Then
                                     R_objSW.DefField("Description").Value = .DefField("ProductDescription").Value(-1)
                                     R_objSW.DefField("Description").Changed = True
+                                    R_objSW.DefField("Str_DescChgd").Value = "N"
+                                    R_objSW.DefField("Str_DescChgd").Changed = True
 
                                     R_objSW.DefField("str_Remarks").Value = .DefField("ProductInformation").Value(-1)
                                     R_objSW.DefField("str_Remarks").Changed = True

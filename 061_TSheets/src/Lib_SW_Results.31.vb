@@ -150,6 +150,8 @@ Partial Public Module Lib_SW_Results
                                 If Not .IsEmptySet Then
                                     R_objSW.DefField("Description").Value = .DefField("ProductDescription").Value(-1)
                                     R_objSW.DefField("Description").Changed = True
+                                    R_objSW.DefField("Str_DescChgd").Value = "N"
+                                    R_objSW.DefField("Str_DescChgd").Changed = True
 
                                     ' The discount already on the line is applied to the new
                                     ' product's price, rounded to 4 places. With a price of 20 and
