@@ -81,7 +81,7 @@ Partial Public Module Lib_SW_Results
                 l_strSQL = "SELECT Sum(DurationTotal) As TotalDuration, Sum(BillQuantity) As TotalBill " & _
                             "FROM Results_Activities WHERE CategoryCode = '" & sqlEncode(R_objSW.DefField("Code").Value) & "'"
                 ' SUM without GROUP BY returns one row even when no activity has this code.
-                If Sys.objCommonDB.OpenArraySet(l_strSQL, l_objDuration) And Not l_objDuration.IsEmptySet Then
+                If Sys.objCommonDB.OpenArraySet(l_strSQL, l_objDuration) AndAlso Not l_objDuration.IsEmptySet Then
                     R_objSW.DefField("LBL_TOTAL_HOURS").Value = "Total Hours: " & _
                                                                 Format(l_objDuration.DefField("TotalDuration").Value(-1) / 60, Sys.Value("CFG_GridsFormatHours")) & _
                                                                 " &nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp; Billable: " & _
@@ -277,7 +277,7 @@ Partial Public Module Lib_SW_Results
                 l_strSQL = "SELECT Sum(DurationTotal) As TotalDuration, Sum(BillQuantity) As TotalBill " & _
                             "FROM Results_Activities WHERE CategoryCode = '" & sqlEncode(R_objSW.DefField("Code").Value) & "'"
                 ' SUM without GROUP BY returns one row even when no activity has this code.
-                If Sys.objCommonDB.OpenArraySet(l_strSQL, l_objDuration) And Not l_objDuration.IsEmptySet Then
+                If Sys.objCommonDB.OpenArraySet(l_strSQL, l_objDuration) AndAlso Not l_objDuration.IsEmptySet Then
                     ' DurationTotal is divided by 60 before formatting, so 150 shows as 2.5 hours.
                     ' BillQuantity is not converted.
                     R_objSW.DefField("LBL_TOTAL_HOURS").Value = "Total Hours: " & _
