@@ -30,12 +30,13 @@ Public NotInheritable Class DataProvider
 			photo.Name = Path.GetFileName(fileName)
 			photo.Path = Path.GetFullPath(fileName)
 
-			Dim image As Image = System.Drawing.Image.FromFile(fileName)
+			Using image As Image = System.Drawing.Image.FromFile(fileName)
 
 			Using stream As New MemoryStream()
 				' Data always holds PNG bytes, whatever the file's own format.
 				image.Save(stream, System.Drawing.Imaging.ImageFormat.Png)
 				photo.Data = stream.ToArray()
+			End Using
 			End Using
 
 			_photos.Add(photo)
