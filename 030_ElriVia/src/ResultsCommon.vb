@@ -654,9 +654,9 @@ Module ResultsCommon
                     "'" & sqlEncode(v_strContactCategoryCode) & "', " & _
                     v_lngEventID & ", " & _
                     "'" & strActivityType & "', " & _
-                    "'" & rstDefaults.DefField("DefaultPriority").Value(0) & "', " & _
+                    "'" & sqlEncode(CStr(rstDefaults.DefField("DefaultPriority").Value(0))) & "', " & _
                     SQLDate(CInt(Sys.DBType), CDate(rstDefaults.DefField("DefaultStartDate").Value(0))) & ", " & _
-                    "'" & rstDefaults.DefField("DefaultCompleted").Value(0) & "', " & _
+                    "'" & sqlEncode(CStr(rstDefaults.DefField("DefaultCompleted").Value(0))) & "', " & _
                     "'" & rstDefaults.DefField("DefaultStartTime").Value(0) & "', " & _
                     SQLDate(CInt(Sys.DBType), dtStart, dtStart) & ", " & _
                     SQLDate(CInt(Sys.DBType), dtEnd, Nothing) & ", " & _

@@ -761,7 +761,7 @@ Public Module ResultsCommon
                 rsActivityDefaults.DefField("DefaultBillQuantity").Value = Math.Round(rsActivityDefaults.DefField("DefaultDurationTotal").Value / 60, 2)
                 rsActivityDefaults.DefField("DefaultProductCode").Value = v_strProductCode
             End If
-            If Not rsActivityDefaults Is Nothing Then
+            If Not rsActivityDefaults Is Nothing AndAlso V_strStartMode <> "DELETE" AndAlso V_strStartMode <> "DELETE_RECURRENCE" Then
                 blnNewActivityAllowed = isOk2Insert(Sys,
                                                     v_lngContactID,
                                                     v_strContactCategoryCode,
@@ -819,9 +819,9 @@ Public Module ResultsCommon
                                    & "'" & strShowInCalendar & "', " _
                                    & v_lngEventID & ", " _
                                    & "'" & sqlEncode(strActivityType) & "', " _
-                                   & "'" & rsActivityDefaults.DefField("DefaultPriority").Value & "', " _
+                                   & "'" & sqlEncode(CStr(rsActivityDefaults.DefField("DefaultPriority").Value)) & "', " _
                                    & SQLDate(Sys.DBType, CDate(rsActivityDefaults.DefField("DefaultStartDate").Value)) & ", " _
-                                   & "'" & rsActivityDefaults.DefField("DefaultCompleted").Value & "', " _
+                                   & "'" & sqlEncode(CStr(rsActivityDefaults.DefField("DefaultCompleted").Value)) & "', " _
                                    & "'" & rsActivityDefaults.DefField("DefaultStartTime").Value & "', " _
                                    & SQLDate(Sys.DBType, dtmStartDateTime, dtmStartDateTime) & ", " _
                                    & SQLDate(Sys.DBType, dtmEndDate) & ", " _
@@ -912,8 +912,9 @@ Public Module ResultsCommon
             If strSql > "" Then
                 If Sys.objCommonDB.ExecuteSQL(strSql) Then
                     If strSqlInsertRecurrences > "" Then Sys.objCommonDB.ExecuteSQL(strSqlInsertRecurrences)
+                    Return lngNewActivityID
                 End If
-                Return lngNewActivityID
+                Return 0
             End If
         End If
     End Function
@@ -1052,12 +1053,11 @@ Public Module ResultsCommon
         Dim iLen As Integer = FieldValue.Length
         Dim strWrapped As String = ""
 
-        For i = 0 To iLen
-            strWrapped += FieldValue.Substring(i, i + FieldValue.IndexOf(" "))
-            If strWrapped.Length - 1 >= 80 Then
+        For i = 0 To iLen - 1
+            strWrapped += FieldValue.Substring(i, 1)
+            If FieldValue.Substring(i, 1) = " " AndAlso strWrapped.Length - strWrapped.LastIndexOf(vbLf) - 1 >= 80 Then
                 strWrapped += vbLf
             End If
-            i = strWrapped.Length
         Next
 
         WrapField = strWrapped.ToString
