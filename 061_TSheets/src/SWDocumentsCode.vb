@@ -167,7 +167,7 @@ Public Module SWDocumentsCode
             & "RefColumn.Tab_LinkID = RefParent.Tab_LinkID AND " _
             & "Not RefColumn.CType In ('U','T','F') AND " _
             & "RefColumn.Reference <> 'Y' AND " _
-            & "RefColumn.QBField = 'N' AND " _
+            & "(RefColumn.QBField = 'N' OR RefColumn.QBField Is Null) AND " _
             & "RefColumn.Reference <> 'Y' AND (RefColumn.QBField = 'N' OR RefColumn.QBField Is Null) AND " _
             & "(RefColumn.Flags Is Null OR RefColumn.Flags = '' OR " _
             & "RefColumn.Flags = '" & IIf(Sys.Flags = "FA", "FA", "FULL") & "') " _
@@ -665,11 +665,14 @@ Public Module SWDocumentsCode
                                 objDoc.FieldCurrent = lngFieldCurrent
                                 If Val(objDoc.FieldData(lngFieldCurrent)) > 0 Then
                                     ' Handle fields that have values.
-                                    If intTempIndex <= arsTemp.Fields.Count() + 1 Then
+                                    If intTempIndex <= arsTemp.Fields.Count() Then
                                         ' This is a standard field
                                         objDoc.FieldText = CStr(arsTemp.Fields(intTempIndex).Value)
 
                                         intTempIndex = intTempIndex + 1
+                                    Else
+                                        lngFieldCurrent = objDoc.FieldNext(lngFieldCurrent)
+                                        Continue While
                                     End If
                                 Else
                                     ' Handle custom fields if required
