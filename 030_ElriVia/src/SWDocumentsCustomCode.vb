@@ -119,13 +119,14 @@ Module SWDocumentsCustomCode
                 strReturn = Now.ToLongDateString
 
             Case "BLOCK1"
-                strFrom = "SELECT JobTitle, CompanyName, AddressLine1, AddressLine2, CityStateZip, Country FROM " & strFrom
+                strFrom = "SELECT FullName, JobTitle, CompanyName, AddressLine1, AddressLine2, CityStateZip, Country FROM " & strFrom
 
                 If Sys.objCommonDB.OpenArraySet(strFrom, objData) = True Then
 
                     If objData.IsEmptySet = False Then
                         If objData.EOF = False Then
-                            strReturn = CStr(IIf(objData.DefField("JobTitle").Value(0).Length > 0, objData.DefField("JobTitle").Value(0) & "<br>", "") & _
+                            strReturn = CStr(IIf(objData.DefField("FullName").Value(0).Length > 0, objData.DefField("FullName").Value(0) & "<br>", "") & _
+                                IIf(objData.DefField("JobTitle").Value(0).Length > 0, objData.DefField("JobTitle").Value(0) & "<br>", "") & _
                                 IIf(objData.DefField("CompanyName").Value(0).Length > 0, objData.DefField("CompanyName").Value(0) & "<br>", "") & _
                                 IIf(objData.DefField("AddressLine1").Value(0).Length > 0, objData.DefField("AddressLine1").Value(0) & "<br>", "") & _
                                 IIf(objData.DefField("AddressLine2").Value(0).Length > 0, objData.DefField("AddressLine2").Value(0) & "<br>", "") & _

@@ -86,11 +86,12 @@ Public Module SWDocumentsCustomCode
                 SWGetData = Now.ToLongDateString
             Case "BLOCK1"
                 'Name, Title, Company and Address Block
-                strSql = "SELECT JobTitle, CompanyName, AddressLine1, AddressLine2, CityStateZip, Country FROM " & strWhere
+                strSql = "SELECT FullName, JobTitle, CompanyName, AddressLine1, AddressLine2, CityStateZip, Country FROM " & strWhere
                 If Sys.objCommonDB.OpenArraySet(strSql, ArrSet) Then
                     If Not ArrSet.IsEmptySet Then
                         If Not ArrSet.EOF Then
-                            SWGetData = IIf(ArrSet.DefField("JobTitle").[Value].Length > 0, ArrSet.DefField("JobTitle").[Value] & "<br>", "") & _
+                            SWGetData = IIf(ArrSet.DefField("FullName").[Value].Length > 0, ArrSet.DefField("FullName").[Value] & "<br>", "") & _
+                                        IIf(ArrSet.DefField("JobTitle").[Value].Length > 0, ArrSet.DefField("JobTitle").[Value] & "<br>", "") & _
                                         IIf(ArrSet.DefField("CompanyName").[Value].Length > 0, ArrSet.DefField("CompanyName").[Value] & "<br>", "") & _
                                         IIf(ArrSet.DefField("AddressLine1").[Value].Length > 0, ArrSet.DefField("AddressLine1").[Value] & "<br>", "") & _
                                         IIf(ArrSet.DefField("AddressLine2").[Value].Length > 0, ArrSet.DefField("AddressLine2").[Value] & "<br>", "") & _
