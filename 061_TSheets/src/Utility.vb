@@ -313,7 +313,7 @@ Public Module Utility
         End If
     End Function
 
-    Public Sub ArrayCopy(ByVal arrFrom, ByVal arrTo)
+    Public Sub ArrayCopy(ByVal arrFrom, ByRef arrTo)
         Dim cur_row As Integer
         Dim cur_col As Integer
         Dim max_row As Integer
