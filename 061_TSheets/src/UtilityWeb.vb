@@ -5,7 +5,10 @@ Imports System.Runtime.InteropServices
 Public Module UtilityWeb
 
 #Region "Variables"
-    Public Declare Sub Sleep Lib "KERNEL32" (ByVal dwMilliseconds As Long)
+    Private Declare Sub NativeSleep Lib "KERNEL32" Alias "Sleep" (ByVal dwMilliseconds As UInteger)
+    Public Sub Sleep(ByVal dwMilliseconds As Long)
+        NativeSleep(CUInt(dwMilliseconds And &HFFFFFFFFL))
+    End Sub
     ''' <summary>
     ''' Row indexes into Sys.m_arrCGIValues: row 0 holds the uppercased name and row 1 the value,
     ''' one column per entry, because ReDim Preserve can only grow the last dimension.
@@ -89,9 +92,11 @@ Public Module UtilityWeb
         ' not contain quotes.
         Sys.WebParent.Response.Write("<title>" & System.Web.HttpUtility.HtmlEncode(v_strTitle) & "</title>")
         Sys.WebParent.Response.Write("</head>")
-        If Len(Trim(v_strBannerFile)) = 0 And Len(Trim(v_strMainFile)) = 0 And Len(Trim(v_strGridFile)) = 0 Then
+        If Len(Trim(v_strBannerFile)) = 0 And Len(Trim(v_strMainFile)) = 0 Then
             Sys.WebParent.Response.Write("<frameset rows=""*"" framespacing=""0"" border=""1"">")
-            Sys.WebParent.Response.Write("  <frame name=""main"" scrolling=""yes"" src=""" & Sys.SWServerName & "Temp/" & v_strDetailFile & """>")
+            If Len(v_strGridFile) = 0 Then
+                Sys.WebParent.Response.Write("  <frame name=""main"" scrolling=""yes"" src=""" & Sys.SWServerName & "Temp/" & v_strDetailFile & """>")
+            End If
         End If
         ' Rows follow the frame order below: banner at v_intBannerHeight pixels, main2 taking the
         ' leftover, then the grid or detail frame at 90%.
@@ -122,7 +127,7 @@ Public Module UtilityWeb
                 Sys.WebParent.Response.Write("    <frame name=""main"" scrolling=""yes"" src=""" & Sys.SWServerName & "Temp/" & v_strDetailFile & """>")
             End If
             Sys.WebParent.Response.Write("  </frameset>")
-        ElseIf Len(Trim(v_strDetailFile)) > 0 Then
+        ElseIf Len(Trim(v_strDetailFile)) > 0 And (Len(Trim(v_strBannerFile)) > 0 Or Len(Trim(v_strMainFile)) > 0) Then
             Sys.WebParent.Response.Write("    <frame name=""main"" scrolling=""yes"" src=""" & Sys.SWServerName & "Temp/" & v_strDetailFile & """>")
         End If
         Sys.WebParent.Response.Write("  <noframes>")
@@ -279,10 +284,9 @@ Public Module UtilityWeb
     'Function to add where filters to navigation bars
     Public Function WriteWhere(ByVal v_strWhereClause As String) As String
         WriteWhere = ""
-        ' An empty clause adds nothing; only spaces are escaped, so & or # in the clause ends the
-        ' parameter early.
+        ' An empty clause adds nothing; the clause is percent-escaped, with spaces as %20.
         If Len(v_strWhereClause) > 0 Then
-            WriteWhere = "&WHERECLAUSE=" & Replace(v_strWhereClause, " ", "%20")
+            WriteWhere = "&WHERECLAUSE=" & Uri.EscapeDataString(v_strWhereClause)
         End If
     End Function
     ''' <summary>
