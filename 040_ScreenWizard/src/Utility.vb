@@ -409,7 +409,7 @@ Module Utility
             Return lnTop / lnBottom
         End If
     End Function
-    Public Sub ArrayCopy(ByVal arrFrom As Object, ByVal arrTo As Object)
+    Public Sub ArrayCopy(ByVal arrFrom As Object, ByRef arrTo As Object)
         If Not IsNothing(arrFrom) Then
             Dim i, j, l_intColNr As Int32
             Dim l_intRowNr As Int32 = UBound(arrFrom, 1)

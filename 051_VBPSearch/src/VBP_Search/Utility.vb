@@ -395,7 +395,7 @@ Public Module Utility
 			Return lnTop / lnBottom
 		End If
 	End Function
-	Public Sub ArrayCopy(ByVal arrFrom As Object, ByVal arrTo As Object)
+	Public Sub ArrayCopy(ByVal arrFrom As Object, ByRef arrTo As Object)
 		Dim intRow As Integer
 		Dim intCol As Integer
 		Dim intRows As Integer
