@@ -574,6 +574,7 @@ Public Module CommonRef
             End If
         End If
 
+        strTbl2Bind = arrParent(0, 0)
         ' The display column is read from the same parent table, using pLINK_DISP_COL_ID instead
         ' of pLINK_COL_ID.
         strSQL = "SELECT RefParent.TableName, RefColumn.CName FROM RefParent, " & _
@@ -584,8 +585,8 @@ Public Module CommonRef
 
         arrFieldProp(intRow, pFIELDLINKDISPCOLNAME) = CC(arrParent(0, 1))
 
-        ' strTbl2Bind holds the last name bound above: the parent's, or the last extra link's when
-        ' one matched. The trailing ", " is left for the caller to remove.
+        ' strTbl2Bind holds the name bound for the parent table, which may be an alias. The
+        ' trailing ", " is left for the caller to remove.
         strScatterCols = strScatterCols & UCase(strTbl2Bind) & "." & UCase(arrParent(0, 1)) & ", "
 
         Return True
