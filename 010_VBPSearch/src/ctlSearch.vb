@@ -239,7 +239,7 @@ Public Class ctlSearch
                             CType(objContr1, ComboBox).Items.Add("UnChecked")
 
                             objContr2 = New ComboBox
-                            CType(objContr1, ComboBox).DropDownStyle = ComboBoxStyle.DropDownList
+                            CType(objContr2, ComboBox).DropDownStyle = ComboBoxStyle.DropDownList
                             Me.Controls.Add(objContr2)
                             CType(objContr2, ComboBox).Items.Add("None")
                             CType(objContr2, ComboBox).Items.Add("Checked")
@@ -280,11 +280,13 @@ Public Class ctlSearch
                                 'Add textbox
                                 txtControl1 = New VBP_Controls.ctlTextBox
                                 AddHandler txtControl1.KeyPress, AddressOf txtSearch_KeyPress
+                                If arrSearch(intLoop, pSRCHCUCASE) = "Y" Then txtControl1.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.UpperCase
                                 txtControl1.UniqueID = intLoop
                                 Me.Controls.Add(txtControl1)
 
                                 txtControl2 = New VBP_Controls.ctlTextBox
                                 AddHandler txtControl2.KeyPress, AddressOf txtRange_KeyPress
+                                If arrSearch(intLoop, pSRCHCUCASE) = "Y" Then txtControl2.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.UpperCase
                                 AddHandler txtControl2.Change, AddressOf txtRange_Change
                                 txtControl2.UniqueID = intLoop
                                 Me.Controls.Add(txtControl2)
@@ -590,6 +592,7 @@ Public Class ctlSearch
         Dim intLoop As Integer
 
         EmptySearch = True
+        If IsNothing(arrSearch) Then Exit Function
         For intLoop = 0 To UBound(arrSearch)
             If Trim(arrSearch(intLoop, pSRCHTEXT)) <> Trim(arrSearch(intLoop, pSRCHMASK)) And Trim(arrSearch(intLoop, pSRCHTEXT)) <> "" Then
                 EmptySearch = False
@@ -664,7 +667,7 @@ Public Class ctlSearch
         Dim cboSearchType As VBP_Controls.ctlComboBox
         Dim txtRange As VBP_Controls.ctlTextBox
 
-        If arrSearch(UniqueID, pSRCHFIELDTYPE) <> "D" And arrSearch(UniqueID, pSRCHFIELDTYPE) <> "M" And arrSearch(UniqueID, pSRCHSORTSEARCH) <> "Y" Then
+        If arrSearch(UniqueID, pSRCHFIELDTYPE) <> "D" And arrSearch(UniqueID, pSRCHFIELDTYPE) <> "M" And arrSearch(UniqueID, pSRCHSORTSEARCH) = "Y" And TypeOf arrSearch(UniqueID, pSRCHCONTROLRANGE) Is VBP_Controls.ctlTextBox Then
             cboSearchType = arrSearch(UniqueID, pSRCHCONTROLCOMBO)
             txtRange = arrSearch(UniqueID, pSRCHCONTROLRANGE)
 

@@ -167,4 +167,15 @@ Public Class SearchTests
             Assert.Equal("Description", DirectCast(DirectCast(lookup.arrDefinitions, Object(,))(1, 0), String), True)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SearchWithNoFieldsIsAnEmptySearch()
+        Dim s = New ctlSearch With {.MaxRows = 200, .Flags = "", .SearchOnly = False}
+        Using UI.Host(s)
+            s.ShowSearch()
+            UI.Get(Of Button)(s, "cmdSearch").PerformClick()
+            Assert.True(s.OK2Search)
+            Assert.True(s.IsEmptySearch)
+        End Using
+    End Sub
 End Class

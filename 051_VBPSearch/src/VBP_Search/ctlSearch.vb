@@ -129,6 +129,7 @@ Public Class ctlSearch
         Dim bolEmpty As Boolean
 
         bolEmpty = True
+        If IsNothing(arrSearch) Then Return bolEmpty
         For Ctrl = 0 To UBound(arrSearch)
             If (Trim(arrSearch(Ctrl, pSRCHTEXT)) <> Trim(arrSearch(Ctrl, pSRCHMASK))) And Trim(arrSearch(Ctrl, pSRCHTEXT)) <> "" Then
                 bolEmpty = False
@@ -215,10 +216,11 @@ Public Class ctlSearch
 
         Static bolSkipCheck As Boolean
 
-        ' Columns 5 and 15 are pSRCHFIELDTYPE and pSRCHSORTSEARCH.
+        ' Columns 5 and 15 are pSRCHFIELDTYPE and pSRCHSORTSEARCH. Only text-box rows have a
+        ' range text box.
         If arrSearch(UniqueID, 5) <> "D" And _
         arrSearch(UniqueID, 5) <> "M" And _
-        arrSearch(UniqueID, 15) <> "Y" Then
+        arrSearch(UniqueID, 15) = "Y" And TypeOf arrSearch(UniqueID, pSRCHCONTROLRANGE) Is VBP_Controls.ctlTextBox Then
 
             'Error in case of combo query search type not getting to exact match
             Dim v_cboCombo As VBP_Controls.ctlComboBox
@@ -654,7 +656,7 @@ Public Class ctlSearch
                             v_chkTextBox2 = New ComboBox
                             ' The "None", "Checked" and "UnChecked" positions must match the index
                             ' mapping in cmdSearch_Click and ShowSearch.
-                            v_chkTextBox1.DropDownStyle = ComboBoxStyle.DropDownList
+                            v_chkTextBox2.DropDownStyle = ComboBoxStyle.DropDownList
                             Me.Controls.Add(v_chkTextBox2)
                             v_chkTextBox2.Items.Add("None")
                             v_chkTextBox2.Items.Add("Checked")
@@ -689,10 +691,12 @@ Public Class ctlSearch
 
                                 v_txtTextBox3 = New VBP_Controls.ctlTextBox        'Add new text box to the form
                                 AddHandler v_txtTextBox3.KeyPress, AddressOf txtSearch_KeyPress
+                                If arrSearch(v_lngMaxSrchCtrl, pSRCHCUCASE) = "Y" Then v_txtTextBox3.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.UpperCase
                                 v_txtTextBox3.UniqueID = v_lngMaxSrchCtrl
                                 Me.Controls.Add(v_txtTextBox3)
                                 v_txtTextBox4 = New VBP_Controls.ctlTextBox        'Add new textbox to the form
                                 AddHandler v_txtTextBox4.KeyPress, AddressOf txtRange_KeyPress
+                                If arrSearch(v_lngMaxSrchCtrl, pSRCHCUCASE) = "Y" Then v_txtTextBox4.CaseStyle = VBP_Controls.ctlTextBox.CaseStyleType.UpperCase
                                 AddHandler v_txtTextBox4.Change, AddressOf txtRange_Change
                                 v_txtTextBox4.UniqueID = v_lngMaxSrchCtrl
                                 Me.Controls.Add(v_txtTextBox4)
