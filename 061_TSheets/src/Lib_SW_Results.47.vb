@@ -201,7 +201,7 @@ Partial Public Module Lib_SW_Results
                     l_ado_RSparent.DefField("EventID").Value(-1) = 0
                 End If
                 If l_ado_RSparent.DefField("DocumentID").Value(-1) Is Nothing Or (Not IsNumeric(l_ado_RSparent.DefField("DocumentID").Value(-1))) Then
-                    l_ado_RSparent.DefField("DocumentID").Value(-1) = "N"
+                    l_ado_RSparent.DefField("DocumentID").Value(-1) = 0
                 End If
                 If l_ado_RSparent.DefField("DefaultNotes").Value(-1) Is Nothing Then
                     l_ado_RSparent.DefField("DefaultNotes").Value(-1) = ""
@@ -409,7 +409,7 @@ Partial Public Module Lib_SW_Results
         If l_strLocationType = "W" Or l_strLocationType = "S" Or l_strLocationType = "D" Then
             ' The test ignores case, so HTTPS matches as well. The location is then opened as
             ' stored.
-            If Microsoft.VisualBasic.Left(v_strLocation, 4).ToUpper = "HTTP" Then
+            If Microsoft.VisualBasic.Left(l_strLocation, 4).ToUpper = "HTTP" Then
                 strJavScript = l_strLocation
             Else
                 ' The attachments root is removed and backslashes become slashes. For example,
