@@ -52,6 +52,7 @@ Partial Public Module Lib_SW_Results
             state = R_objSW.DefField("State").Value
             zipCode = R_objSW.DefField("zipCode").Value
 
+            MapAddress = "javascript:window.open('http://maps.google.com/maps?saddr=" & HttpUtility.UrlEncode(R_objSW.DefField("AddressLine1").Value & "," & city & "," & state & " " & zipCode) & "');"
         Else
 
             Select Case V_strKeyword
@@ -224,7 +225,9 @@ Partial Public Module Lib_SW_Results
             End If
         Else
             'if the activity is not found and it has notes then update project notes
-            If Not String.IsNullOrEmpty(R_objSW.DefField("Notes").Value) Then
+            If Not String.IsNullOrEmpty(R_objSW.DefField("Notes").Value) AndAlso
+               Sys.objCommonDB.OpenArraySet("SELECT Notes as ProjectNotes FROM Results_Projects WHERE Code = '" & sqlEncode(CStr(R_objSW.DefField("CategoryCode").Value)) & "'", rsUpdateActions) AndAlso
+               Not rsUpdateActions.IsEmptySet Then
                 blnNotesChanged = True
             End If
         End If

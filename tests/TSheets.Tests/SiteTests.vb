@@ -170,6 +170,17 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub ANewActivitysNotesAreLoggedAboveTheProjectsNotes()
+        Exec("DELETE FROM Results_Activities", "DELETE FROM Results_Projects", "DELETE FROM Lookup_ActivityTypes",
+            "INSERT INTO Results_Projects (Code, ProjectStage, Notes) VALUES ('P1', 'OPEN', 'Kick-off')")
+        Dim activity = Record("ActivityID", 0, "CategoryCode", "P1", "Completed", "N", "Notes", "First call", "UpdatedBy", "JDoe")
+        Lib_SW_Results.SWJustBeforeSave(Sys(), 57, activity, "ADD") ' 57: Activities
+        Dim notes = DirectCast(Row("SELECT Notes FROM Results_Projects")(0), String)
+        Assert.Contains("(JDoe) - The Notes field was updated for Activity ID# 0", notes)
+        Assert.EndsWith("Kick-off", notes)
+    End Sub
+
+    <Fact>
     Public Sub AProjectForAnUnknownContactOrAbove100PercentIsRefused()
         Exec("DELETE FROM Results_Contacts", "INSERT INTO Results_Contacts (ContactID) VALUES (77)")
         Dim theSys = Sys()
