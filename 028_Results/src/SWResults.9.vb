@@ -91,9 +91,9 @@ Partial Module SWResults
                 ' Expense rows with no contact (ContactID 0 or null) are also let through.
                 Case 42
                     v_strSQL = v_strWhereClause & IIf(Len(v_strWhereClause) > 0, " AND ", "") &
-                               "({Results_Contacts.AssignedTo} = '" & ApostropheConvert(Security.ProperUserID) &
+                               "(({Results_Contacts.AssignedTo} = '" & ApostropheConvert(Security.ProperUserID) &
                                "' OR {Results_Contacts.Private} = 'E')" &
-                               " OR {Results_Expenses.ContactID} = 0 OR IsNull( {Results_Expenses.ContactID} )"
+                               " OR {Results_Expenses.ContactID} = 0 OR IsNull( {Results_Expenses.ContactID} ))"
 
             End Select
         ElseIf Not Security.OverridePrivateFlag Then
@@ -137,9 +137,9 @@ Partial Module SWResults
 
                 Case 42
                     v_strSQL = v_strWhereClause & IIf(Len(v_strWhereClause) > 0, " AND ", "") &
-                               "({Results_Contacts.AssignedTo} = '" & ApostropheConvert(Security.ProperUserID) & "'" _
+                               "(({Results_Contacts.AssignedTo} = '" & ApostropheConvert(Security.ProperUserID) & "'" _
                                & " OR {Results_Contacts.Private} <> 'Y')" &
-                               " OR {Results_Expenses.ContactID} = 0 OR IsNull( {Results_Expenses.ContactID} )"
+                               " OR {Results_Expenses.ContactID} = 0 OR IsNull( {Results_Expenses.ContactID} ))"
             End Select
         End If
 

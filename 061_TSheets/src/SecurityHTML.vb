@@ -852,8 +852,8 @@ Public Module SecurityHTML
 
                 Case 59L 'Results_Expenses
                     l_strWhere = v_strWhereClause & IIf(Len(v_strWhereClause) > 0, " AND ", "") & _
-                           "({Results_Contacts.AssignedTo} = '" & ApostropheConvert(Sys.objSecurity.ProperUserID) & "' OR {Results_Contacts.Private} = 'E')" & _
-                           " OR {Results_Expenses.ContactID} = 0 OR IsNull( {Results_Expenses.ContactID} )"
+                           "(({Results_Contacts.AssignedTo} = '" & ApostropheConvert(Sys.objSecurity.ProperUserID) & "' OR {Results_Contacts.Private} = 'E')" & _
+                           " OR {Results_Expenses.ContactID} = 0 OR IsNull( {Results_Expenses.ContactID} ))"
 
                 Case 61L 'Results_Payments
                     l_strWhere = v_strWhereClause & IIf(Len(v_strWhereClause) > 0, " AND ", "") & _
@@ -896,9 +896,9 @@ Public Module SecurityHTML
 
                     Case 59L 'Results_Expenses
                         l_strWhere = v_strWhereClause & IIf(Len(v_strWhereClause) > 0, " AND ", "") & _
-                               "({Results_Contacts.AssignedTo} = '" & ApostropheConvert(Sys.objSecurity.ProperUserID) & "'" & _
+                               "(({Results_Contacts.AssignedTo} = '" & ApostropheConvert(Sys.objSecurity.ProperUserID) & "'" & _
                                " OR {Results_Contacts.Private} <> 'Y')" & _
-                               " OR {Results_Expenses.ContactID} = 0 OR IsNull( {Results_Expenses.ContactID} )"
+                               " OR {Results_Expenses.ContactID} = 0 OR IsNull( {Results_Expenses.ContactID} ))"
 
                     Case 61L 'Results_Payments
                         l_strWhere = v_strWhereClause & IIf(Len(v_strWhereClause) > 0, " AND ", "") & _
@@ -1557,9 +1557,9 @@ newMenu:
                     ValidR4WUser = False
                     Exit Function
                 End If
-                l_strPassRequired = IIf(Trim(l_rsUser.DefField("PASSREQUIRED").Value) = "Y", "Y", l_rsUser.DefField("PASSREQUIRED").Value)
+                l_strPassRequired = IIf(Trim(l_rsUser.DefField("PASSREQUIRED").Value) = "Y", "Y", xx_uncrypt(CC(l_rsUser.DefField("PASSREQUIRED").Value)))
                 l_strIndicator2 = IIf(Len(Trim(l_rsUser.DefField("INDICATOR2").Value)) = 0, "Y", xx_uncrypt(l_rsUser.DefField("INDICATOR2").Value))
-                l_strIndicator2 = IIf(Len(Trim(l_rsUser.DefField("INDICATOR2").Value)) = 0, "Y", l_rsUser.DefField("INDICATOR2").Value)
+                l_strIndicator2 = IIf(Trim(l_rsUser.DefField("INDICATOR2").Value) = "Y", "Y", l_strIndicator2)
                 If Len(Trim(l_rsUser.DefField("Password2").Value)) = 0 Then l_strIndicator2 = "Y"
                 If l_strIndicator2 = "N" AndAlso Len(Trim(l_rsUser.DefField("Password2").Value)) = 0 Then l_strIndicator2 = "Y"
                 If l_strPassRequired = "Y" Then

@@ -61,6 +61,15 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub AnEncryptedPasswordRequiredFlagStillAsksForThePassword()
+        Users()
+        Exec($"UPDATE SecUsers SET Field8 = '{Utility.xx_crypt("Y")}' WHERE UserID = 'JDoe'") ' as InitPass writes the flag
+        Dim msg As String = ""
+        Assert.False(SecurityHTML.ValidUser(Sys(), "jdoe", "wrong", "", msg))
+        Assert.True(SecurityHTML.ValidUser(Sys(), "jdoe", "secret", "", msg))
+    End Sub
+
+    <Fact>
     Public Sub UdfTabsFollowTheUsersNodesAndTheLicence()
         Users()
         Dim theSys = Sys()
