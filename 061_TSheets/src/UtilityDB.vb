@@ -65,7 +65,7 @@ Public Module UtilityDB
             Case 16, 133, 134, 135
                 If Not IsNothing(v_varValue) And Not IsEmptyDate(v_varValue) Then strValue = "'" & Format(CDate(v_varValue), "yyyy-MM-dd HH:mm:ss") & "'"
             Case Else
-                strValue = "" & v_varValue
+                If ("" & v_varValue) <> "" Then strValue = "" & v_varValue
         End Select
         SQLStr = strValue
     End Function
