@@ -32,7 +32,7 @@ Public Class ErrorLog
      End Sub
 
      Public Shared Sub WriteToLog(ByVal ErrorMessage As String)
-          Dim objEventLog As New System.Diagnostics.EventLog
+          Using objEventLog As New System.Diagnostics.EventLog
           Dim Application As String = "VelviLia"
 
           '-- Make sure the source is properly defined... 
@@ -44,6 +44,7 @@ Public Class ErrorLog
 
           objEventLog.Source = Application
           objEventLog.WriteEntry(ErrorMessage, System.Diagnostics.EventLogEntryType.Error)
+          End Using
      End Sub
 
      Private Shared ReadOnly LogFileLock As New Object()

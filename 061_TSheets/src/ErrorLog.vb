@@ -32,7 +32,7 @@ Public Class ErrorLog
     End Sub
 
     Public Shared Sub WriteToLog(ByVal ErrorMessage As String)
-        Dim objEventlog As New EventLog()
+        Using objEventlog As New EventLog()
         Dim sSource As String
         Dim usLog As String
 
@@ -49,6 +49,7 @@ Public Class ErrorLog
         objEventlog.Source = usLog    'Set the Source property.
         objEventlog.WriteEntry(ErrorMessage, _
 EventLogEntryType.Error)    'Write the entries.
+        End Using
 
     End Sub
 
@@ -60,7 +61,7 @@ EventLogEntryType.Error)    'Write the entries.
     ''' </summary>
     Public Shared Sub WriteText(ByVal ErrorMessage As String)
         Dim i As String
-        i = Web.HttpContext.Current.Request("APPL_PHYSICAL_PATH") & "temp/WebErrorLog.log"
+        i = Web.HttpContext.Current.Request.ServerVariables("APPL_PHYSICAL_PATH") & "temp/WebErrorLog.log"
 
         SyncLock LogFileLock
             Dim sw As StreamWriter = File.AppendText(i)
