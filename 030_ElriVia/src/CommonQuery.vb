@@ -478,7 +478,7 @@ Optional ByRef strSysRowID As String = "" _
 
 		If Len(strGroupedFields) > 0 And blnAggregated Then
 			strQuery = strQuery & " GROUP BY " & strGroupedFields
-			r_strSQLCount = r_strSQLCount & " GROUP BY " & strGroupedFields
+			r_strSQLCount = "SELECT Count(*) FROM (SELECT 1 AS GroupRow" & Mid(r_strSQLCount, Len("SELECT Count(*)") + 1) & " GROUP BY " & strGroupedFields & ") AS GroupRows"
         End If
 		If Len(strOrderFields) > 0 Then
 			strQuery = strQuery & " ORDER BY " & strOrderFields

@@ -129,7 +129,7 @@ Partial Public Module CommonQuery
                                 strLinkWhere = strLinkWhere & rsTemp.DefField("DefWhereClause").Value & " AND "
                             End If
                         End If
-                        If InStr(strFrom, strPreviousFrom) = 0 Then strFrom = strFrom & strPreviousFrom
+                        If InStr(strFrom, strPreviousFrom) = 0 Then strFrom = IIf(Len(Trim(strFrom)) > 0, strFrom & ", ", "") & strPreviousFrom
                         If Len(strFieldEnd) = 0 Then
                             If colSelect.Item(l).Sort = "A" Then
                                 strOrder = strOrder & strField2Display & " ASC, "
@@ -221,7 +221,7 @@ Partial Public Module CommonQuery
                         End If
                     End If
                     If v_blnUseJoinForWhere = False Then
-                        If InStr(strFrom, strPreviousFrom) = 0 Then strFrom = strFrom & strPreviousFrom
+                        If InStr(strFrom, strPreviousFrom) = 0 Then strFrom = IIf(Len(Trim(strFrom)) > 0, strFrom & ", ", "") & strPreviousFrom
                     End If
                     If colWhere.Item(l).BeginGroup Then
                         strWhere = strWhere & "("
@@ -372,7 +372,7 @@ Partial Public Module CommonQuery
         'add combofield and select fields from selected columns with aggregates to group by
         If Len(strGroup) > 0 And blnGroup = True Then
             strSQL = strSQL & " GROUP BY " & strGroup
-            r_strSQLCount = r_strSQLCount & " GROUP BY " & strGroup
+            r_strSQLCount = "SELECT Count(*) FROM (SELECT 1 AS GroupRow" & Mid(r_strSQLCount, Len("SELECT Count(*)") + 1) & " GROUP BY " & strGroup & ") AS GroupRows"
         End If
         If Len(strOrder) > 0 Then strSQL = strSQL & " ORDER BY " & strOrder
 

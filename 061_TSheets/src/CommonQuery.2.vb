@@ -295,7 +295,7 @@ Partial Public Module CommonQuery
         End If
         If Len(strGroupBy) > 0 And blnAggregate Then
             strSQL1 = strSQL1 & " GROUP BY " & strGroupBy
-            r_strSQLCount = r_strSQLCount & " GROUP BY " & strGroupBy
+            r_strSQLCount = "SELECT Count(*) FROM (SELECT 1 AS GroupRow" & Mid(r_strSQLCount, Len("SELECT Count(*)") + 1) & " GROUP BY " & strGroupBy & ") AS GroupRows"
         End If
         If Len(strOrderBy) > 0 Then
             strSQL1 = strSQL1 & " ORDER BY " & strOrderBy

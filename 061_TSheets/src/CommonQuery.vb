@@ -404,7 +404,7 @@ Partial Public Module CommonQuery
         End If
         If Len(strGroupBy) > 0 And blnUsingAggregate = True Then
             strSQL = strSQL & " GROUP BY " & strGroupBy
-            r_strSQLCount = r_strSQLCount & " GROUP BY " & strGroupBy
+            r_strSQLCount = "SELECT Count(*) FROM (SELECT 1 AS GroupRow" & Mid(r_strSQLCount, Len("SELECT Count(*)") + 1) & " GROUP BY " & strGroupBy & ") AS GroupRows"
         End If
         If Len(strOrderBy) > 0 Then
             strSQL = strSQL & " ORDER BY " & strOrderBy
