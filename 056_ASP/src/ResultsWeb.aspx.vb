@@ -210,16 +210,16 @@ Partial Class ResultsWeb
                                     Exit Sub
                                 End If
                                 If InStr(UCase(sList(Me.Session("Counter")).ToString), UCase("created")) = 0 Then
-                                    sList(Me.Session("counter")) = sList(Me.Session("counter")).ToString & "&created=" & Date.Now().ToString("mm/dd/yy:hh:mm:ss")
+                                    sList(Me.Session("counter")) = sList(Me.Session("counter")).ToString & "&created=" & Date.Now().ToString("MM/dd/yy:HH:mm:ss")
                                 Else
                                     eqIndex = InStr(UCase(sList(Me.Session("Counter")).ToString), UCase("created"))
                                     otherValues = Strings.Left(sList(Me.Session("Counter")).ToString, eqIndex - 1)
                                     otherVariables = Strings.Mid(sList(Me.Session("Counter")).ToString, eqIndex + 6)
                                     eqIndex = InStr(otherVariables, "&")
                                     If eqIndex > 0 Then
-                                        sList(Me.Session("counter")) = otherValues & "Created=" & Date.Now().ToString("mm/dd/yy:hh:mm:ss") & Strings.Mid(otherVariables, eqIndex)
+                                        sList(Me.Session("counter")) = otherValues & "Created=" & Date.Now().ToString("MM/dd/yy:HH:mm:ss") & Strings.Mid(otherVariables, eqIndex)
                                     Else
-                                        sList(Me.Session("counter")) = otherValues & "Created=" & Date.Now().ToString("mm/dd/yy:hh:mm:ss")
+                                        sList(Me.Session("counter")) = otherValues & "Created=" & Date.Now().ToString("MM/dd/yy:HH:mm:ss")
                                     End If
                                 End If
                                 Me.Session("requestString") = sList
@@ -270,20 +270,20 @@ Partial Class ResultsWeb
                                             Exit Sub
                                         End If
                                         Me.Session("Counter") = Convert.ToInt32(Me.Session("Counter")) + 1
-                                        sList.Add(Me.Session("Counter"), MainWeb.SysSWServerHost & objSystem.WebParent.request.rawUrl & "&created=" & Date.Now().ToString("mm/dd/yy:hh:mm:ss"))
+                                        sList.Add(Me.Session("Counter"), MainWeb.SysSWServerHost & objSystem.WebParent.request.rawUrl & "&created=" & Date.Now().ToString("MM/dd/yy:HH:mm:ss"))
 
                                         Me.Session("requestString") = sList
                                     ElseIf InStr(UCase(sList(Me.Session("Counter")).ToString), UCase("created")) = 0 Then
-                                        sList(Me.Session("counter")) = sList(Me.Session("counter")).ToString & "&created=" & Date.Now().ToString("mm/dd/yy:hh:mm:ss")
+                                        sList(Me.Session("counter")) = sList(Me.Session("counter")).ToString & "&created=" & Date.Now().ToString("MM/dd/yy:HH:mm:ss")
                                     Else
                                         eqIndex = InStr(UCase(sList(Me.Session("Counter")).ToString), UCase("created"))
                                         otherValues = Strings.Left(sList(Me.Session("Counter")).ToString, eqIndex - 1)
                                         otherVariables = Strings.Mid(sList(Me.Session("Counter")).ToString, eqIndex + 6)
                                         eqIndex = InStr(otherVariables, "&")
                                         If eqIndex > 0 Then
-                                            sList(Me.Session("counter")) = otherValues & "Created=" & Date.Now().ToString("mm/dd/yy:hh:mm:ss") & Strings.Mid(otherVariables, eqIndex)
+                                            sList(Me.Session("counter")) = otherValues & "Created=" & Date.Now().ToString("MM/dd/yy:HH:mm:ss") & Strings.Mid(otherVariables, eqIndex)
                                         Else
-                                            sList(Me.Session("counter")) = otherValues & "Created=" & Date.Now().ToString("mm/dd/yy:hh:mm:ss")
+                                            sList(Me.Session("counter")) = otherValues & "Created=" & Date.Now().ToString("MM/dd/yy:HH:mm:ss")
                                         End If
                                     End If
                                 Else
@@ -422,10 +422,11 @@ Partial Class ResultsWeb
 
                                 End Select
                             End If
+                            If Response.StatusCode = 302 Then Exit Sub
 
                             ActivityParam = ""
 
-                            If Not IsNumeric(GetCgiValue(objSystem, "TableNumber")) Then GetUserID(objSystem, "Please enter your UserID/Password.")
+                            If Not IsNumeric(GetCgiValue(objSystem, "TableNumber")) Then GetUserID(objSystem, "Please enter your UserID/Password.") : Exit Sub
 
                             objSWCustom.SWMainNew(objSystem, objSystem.DBType, strFields, Activity, _
                                                         CType(Me.Session("requestString"), System.Collections.SortedList), _

@@ -209,6 +209,18 @@ Public Class SitePagesTests
         Assert.Matches("ResultsHome.aspx\?UserString=[A-Z0-9]+$", back.Headers.Location.OriginalString)
     End Sub
 
+    ' A user without the contacts right who opens a contact's screen is sent to Unauthorized, and the screen is not built.
+    <Fact>
+    Public Sub ARefusedUserOpeningAScreenIsSentAwayWithoutTheRecord()
+        Dim us = UserString()
+        Sql("DELETE FROM Results_Contacts WHERE ContactID = 8101", "INSERT INTO Results_Contacts (ContactID, FirstName, LastName, CompanyName, DisplayName) VALUES (8101, 'Ann', 'Quill', 'Acme', 'Quill, Ann')")
+        [Get]("ResultsHome.aspx", us)
+        Dim refused = http.GetAsync(site.Url & "Results.aspx?TableNumber=64&WhereClause=(Results_Contacts.ContactID=8101)&ActType=Edit&FormOnly=Y&" & us).Result
+        Assert.Equal(HttpStatusCode.Found, refused.StatusCode)
+        Assert.StartsWith("/Unauthorized.aspx?UserString=", refused.Headers.Location.OriginalString)
+        Assert.DoesNotContain("Quill", refused.Content.ReadAsStringAsync().Result)
+    End Sub
+
     ' A contact (not private) with one row in each data center's table.
     Private Shared Sub DataCenterRows()
         Sql("DELETE FROM Results_Contacts WHERE ContactID = 99001", "DELETE FROM Results_Orders WHERE InvoiceID = 99011",
