@@ -106,7 +106,7 @@ Friend NotInheritable Class Desk
         AddHandler timer.Tick,
             Sub(s, e)
                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If Not f.Modal OrElse Not DirectCast(GetType(Form).GetField("shown_raised", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Boolean) Then Continue For   ' not while it still loads
+                    If Not f.Modal OrElse Not f.Visible OrElse Not DirectCast(GetType(Form).GetField("shown_raised", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Boolean) Then Continue For   ' not while it still loads, nor once it is hidden (its dialog is ending)
                     If Not done.Contains(f) Then
                         Seen.Add(f.GetType().Name & ": " & f.Text & " | " & MsgText(f) & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
                         If onModal IsNot Nothing AndAlso onModal(f) Then Continue For
