@@ -160,13 +160,13 @@ Public Class clsCalendar
                         strDesc = strDesc & "[OK] "
                     End If
 
-                    strDesc = strDesc & RemoveLineBreaks(objContacts.DefField("Description").Value(-1))
+                    strDesc = strDesc & RemoveLineBreaks(HttpUtility.HtmlEncode(System.Convert.ToString(objContacts.DefField("Description").Value(-1))))
 
                     'Add a hyperlink to each of the users html statements
                     objPlannerEvent.Caption.Text = strDesc
                     objPlannerEvent.Hint = strDesc
 
-                    objPlannerEvent.CreateHyperLink(Sys.SWServerName & Sys.WebForm & "?TableNumber=" & 57 & "&UserString=" & Sys.objSecurity.UserString & "&FormOnly=Y&UDFTab=2&WhereClause=Results_Activities.ActivityID=" & (objContacts.DefField("ActivityID").Value(-1)).ToString() & "&PrivateContact=" & IsContactPrivate(objContacts.DefField("ActivityID").Value(-1).ToString()), "_blank", "Test Link")
+                    objPlannerEvent.Caption.Text = objPlannerEvent.CreateHyperLink(Sys.SWServerName & Sys.WebForm & "?TableNumber=" & 57 & "&UserString=" & Sys.objSecurity.UserString & "&FormOnly=Y&UDFTab=2&WhereClause=Results_Activities.ActivityID=" & (objContacts.DefField("ActivityID").Value(-1)).ToString() & "&PrivateContact=" & IsContactPrivate(objContacts.DefField("ActivityID").Value(-1).ToString()), "_blank", HttpUtility.HtmlDecode(strDesc))
 
 
                     If objContacts.DefField("Priority").Value(-1) = "H" Then
@@ -316,12 +316,12 @@ Public Class clsCalendar
                         strDesc = strDesc & "[OK] "
                     End If
                     If (resourceID.Equals("0")) Then
-                        strDesc = strDesc & "&lt;" & objContacts.DefField("AssignedTo").Value(-1) & "&gt; "
+                        strDesc = strDesc & "&lt;" & HttpUtility.HtmlEncode(System.Convert.ToString(objContacts.DefField("AssignedTo").Value(-1))) & "&gt; "
                     End If
-                    strDesc = strDesc & RemoveLineBreaks(objContacts.DefField("Description").Value(-1))
+                    strDesc = strDesc & RemoveLineBreaks(HttpUtility.HtmlEncode(System.Convert.ToString(objContacts.DefField("Description").Value(-1))))
 
                     'Add a hyperlink to each of the users html statements
-                    objPlannerEvent.Caption.Text = objPlannerEvent.CreateHyperLink(Sys.SWServerName & Sys.WebForm & "?TableNumber=" & 57 & "&UserString=" & Sys.objSecurity.UserString & "&FormOnly=Y&UDFTab=2&WhereClause=Results_Activities.ActivityID=" & (objContacts.DefField("ActivityID").Value(-1)).ToString() & "&PrivateContact=" & IsContactPrivate(objContacts.DefField("ActivityID").Value(-1).ToString()), "_parent", strDesc)
+                    objPlannerEvent.Caption.Text = objPlannerEvent.CreateHyperLink(Sys.SWServerName & Sys.WebForm & "?TableNumber=" & 57 & "&UserString=" & Sys.objSecurity.UserString & "&FormOnly=Y&UDFTab=2&WhereClause=Results_Activities.ActivityID=" & (objContacts.DefField("ActivityID").Value(-1)).ToString() & "&PrivateContact=" & IsContactPrivate(objContacts.DefField("ActivityID").Value(-1).ToString()), "_parent", HttpUtility.HtmlDecode(strDesc))
                     objPlannerEvent.Hint = strDesc
                     If objContacts.DefField("Priority").Value(-1) = "H" Then
                         objPlannerEvent.Flagged = True
@@ -434,7 +434,7 @@ Public Class clsCalendar
         strSql = strSql & " LEFT OUTER JOIN Lookup_ActivityTypes On Results_Activities.ActivityType = Lookup_ActivityTypes.Code"
 
         strSql = strSql & " WHERE " & strWhere
-        strSql = strSql & " ( StartDate<=" & SQLDate(Sys.DBType, DateFilter, Nothing) & "AND EndDate<=" & SQLDate(Sys.DBType, DateFilter.AddDays(6), Nothing) & ")"
+        strSql = strSql & " ( StartDate<=" & SQLDate(Sys.DBType, DateFilter.AddDays(6), Nothing) & " AND EndDate>=" & SQLDate(Sys.DBType, DateFilter, Nothing) & ")"
         strSql = strSql & " And ShowInCalendar <> 'N'"
 
         StartTime = ""
@@ -474,12 +474,12 @@ Public Class clsCalendar
                         strDesc = strDesc & "[OK] "
                     End If
                     If (resourceID.Equals("0")) Then
-                        strDesc = strDesc & "&lt;" & objContacts.DefField("AssignedTo").Value(-1) & "&gt; "
+                        strDesc = strDesc & "&lt;" & HttpUtility.HtmlEncode(System.Convert.ToString(objContacts.DefField("AssignedTo").Value(-1))) & "&gt; "
                     End If
-                    strDesc = strDesc & RemoveLineBreaks(objContacts.DefField("Description").Value(-1))
+                    strDesc = strDesc & RemoveLineBreaks(HttpUtility.HtmlEncode(System.Convert.ToString(objContacts.DefField("Description").Value(-1))))
 
                     'Add a hyperlink to each of the users html statements
-                    objPlannerEvent.Caption.Text = objPlannerEvent.CreateHyperLink(Sys.SWServerName & Sys.WebForm & "?TableNumber=" & 57 & "&UserString=" & Sys.objSecurity.UserString & "&FormOnly=Y&UDFTab=2&WhereClause=Results_Activities.ActivityID=" & (objContacts.DefField("ActivityID").Value(-1)).ToString() & "&PrivateContact=" & IsContactPrivate(objContacts.DefField("ActivityID").Value(-1).ToString()), "_parent", strDesc)
+                    objPlannerEvent.Caption.Text = objPlannerEvent.CreateHyperLink(Sys.SWServerName & Sys.WebForm & "?TableNumber=" & 57 & "&UserString=" & Sys.objSecurity.UserString & "&FormOnly=Y&UDFTab=2&WhereClause=Results_Activities.ActivityID=" & (objContacts.DefField("ActivityID").Value(-1)).ToString() & "&PrivateContact=" & IsContactPrivate(objContacts.DefField("ActivityID").Value(-1).ToString()), "_parent", HttpUtility.HtmlDecode(strDesc))
                     objPlannerEvent.Hint = strDesc
                     If objContacts.DefField("Priority").Value(-1) = "H" Then
                         objPlannerEvent.Flagged = True

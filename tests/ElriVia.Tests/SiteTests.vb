@@ -120,6 +120,19 @@ Public Class SiteTests
         Assert.Contains("id=""IR6C0""", html)                           ' at 09:00, the 7th half hour of the day from 06:00
     End Sub
 
+    ' The event's caption links to its activity; a description's "&" shows as written in the caption and the hint.
+    <Fact>
+    Public Sub CalendarLinksTheActivityAndShowsItsDescriptionAsWritten()
+        Dim user = LoggedIn()
+        Dim today = DateTime.Today.ToString("yyyy-MM-dd")
+        Exec("DELETE FROM Results_Activities", "INSERT INTO Results_Activities (ActivityID, Description, StartDate, EndDate, StartTime, DurationTotal, AssignedTo, ShowInCalendar, Completed) VALUES " &
+            $"(503, 'Tom & Jerry', '{today}', '{today}', '09:00 AM', 60, 'JDoe', 'Y', 'N')")
+        Dim html = [Get]("Calendar.aspx", user)
+        Assert.Contains("ActivityID=503&amp;PrivateContact=", html)
+        Assert.Contains(">Tom &amp; Jerry<\/a>", html)
+        Assert.Contains("Hint"">Tom &amp; Jerry</DIV>", html)
+    End Sub
+
     ' A link back from a pop-up form carries its flag (CIP) into the calendar's first request.
     <Fact>
     Public Sub CalendarOpenedWithThePopUpFlagStillSetShowsTheUsersActivities()

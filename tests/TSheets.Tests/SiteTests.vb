@@ -241,4 +241,14 @@ Public Class SiteTests
         Lib_SW_Results.RecalcOrdersDetail(Sys(), CLng(TblNum.OrdersDetail), False, "QTYORDERED", line, "EDIT")
         Assert.Equal(New Double() {3.0, 2}, New String() {"QtyShipped", "QtyBackOrdered"}.Select(Function(f) Convert.ToDouble(line(f).Value)))
     End Sub
+
+    ' The week of 2 March shows the activity of its Wednesday, and not one that ended in January.
+    <Fact>
+    Public Sub TheCalendarWeekShowsItsMidweekActivityAndNoOlderOne()
+        Exec("DELETE FROM Results_Activities", "INSERT INTO Results_Activities (ActivityID, Description, StartDate, EndDate, StartTime, DurationTotal, AssignedTo, ShowInCalendar, Completed) VALUES " &
+            "(601, 'Midweek', '2026-03-04', '2026-03-04', '09:00 AM', 60, 'JDoe', 'Y', 'N'), (602, 'Old', '2026-01-05', '2026-01-05', '09:00 AM', 60, 'JDoe', 'Y', 'N')")
+        Dim planner = New BRIRENEX.WebPlanner.WebPlanner()
+        Call New clsCalendar With {.Sys = Sys()}.LoadDataWeekNew("", New Date(2026, 3, 2), planner, "1")
+        Assert.Equal({"601"}, planner.Items.Cast(Of BRIRENEX.WebPlanner.PlannerEvent)().Select(Function(e) e.Key))
+    End Sub
 End Class

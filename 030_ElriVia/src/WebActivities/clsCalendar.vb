@@ -191,7 +191,7 @@ Namespace WebActivities
                     If rsTemp.DefField("Completed").Value(0) = "Y" Then
                         strTempDesc = strTempDesc & "[OK] "
                     End If
-                    strTempDesc = strTempDesc & RemoveLineBreaks(rsTemp.DefField("Description").Value(0))
+                    strTempDesc = strTempDesc & RemoveLineBreaks(System.Web.HttpUtility.HtmlEncode(Convert.ToString(rsTemp.DefField("Description").Value(0))))
 
                     ptrNewEvent.Caption.Text = strTempDesc
                     ptrNewEvent.Hint = strTempDesc 'the web planner uses "Hint" as the users description of the clicked item
