@@ -44,6 +44,7 @@ Public Class DataGridPager
 
 
 	Protected Overrides Sub OnInit(ByVal e As EventArgs)
+		MyBase.OnInit(e)
 		'' Create dg
 		Try
 			' The grid is searched for only inside "ContentPlaceholder1" of the master page. If

@@ -24,6 +24,7 @@ Public Class clsDataGridPager
     End Sub
 
     Protected Overrides Sub OnInit(ByVal e As EventArgs)
+        MyBase.OnInit(e)
         Try
             dg = CType(Parent.FindControl(DataGridToAttachTo), DataGrid)
         Catch
