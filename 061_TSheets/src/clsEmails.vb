@@ -294,7 +294,7 @@ Public Class clsEmails
         Properties.Add("ESR")
         Properties.Add("ETN")
         Properties.Add("EWC")
-        Properties.Add("ESC")
+        Properties.Add("EmailSortClause")
         Properties.Add("ESC")
         Properties.Add("ESF")
         Properties.Add("ScreenWidth")
