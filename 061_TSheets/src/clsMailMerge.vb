@@ -244,7 +244,7 @@ Public Class clsMailMerge
                 & " WHERE PaymentID = " & SysRowId
         End Select
 
-        m_strSQL = m_strSQL & " UNION SELECT EmailAddress As Email, 'Assigned:' As Origin FROM SecUsers WHERE UserID = '" & Replace(m_strAssignedTo, "'", "''") & "'"
+        m_strSQL = m_strSQL & IIf(m_strSQL.Length > 0, " UNION", "") & " SELECT EmailAddress As Email, 'Assigned:' As Origin FROM SecUsers WHERE UserID = '" & Replace(m_strAssignedTo, "'", "''") & "'"
 
         m_strSQL = m_strSQL & " ORDER By Origin"
 
@@ -298,6 +298,7 @@ Public Class clsMailMerge
                 m_strAssignedTo = m_rs.DefField("AssignedTo").Value
             End If
         End If
+        m_rs.CloseArraySet()
 
         Return m_strAssignedTo
 
@@ -426,6 +427,7 @@ Public Class clsMailMerge
 
             End If
         End If
+        m_rsSecUsers.CloseArraySet()
     End Function
 
     Public Function GetParentID(ByVal i_strTable As Integer) As String

@@ -256,7 +256,7 @@ Namespace WebActivities
             End Select
             ' The assigned user's address is added for every table. The UNION drops repeated
             ' (Email, Origin) pairs, but the same address under two origins stays twice.
-            strSQL = strSQL & " UNION SELECT EmailAddress As Email, 'Assigned:' As Origin FROM SecUsers WHERE UserID = '" & SqlText(UserID) & "'"
+            strSQL = strSQL & IIf(strSQL.Length > 0, " UNION", "") & " SELECT EmailAddress As Email, 'Assigned:' As Origin FROM SecUsers WHERE UserID = '" & SqlText(UserID) & "'"
             ' Origin sorts alphabetically: "Assigned:" comes before "Associate:" (i before o), and
             ' both come before "Contact:".
             strSQL = strSQL & " ORDER By Origin"
@@ -314,6 +314,7 @@ Namespace WebActivities
             If Sys.objCommonDB.OpenArraySet(mstrSQL, rsTemp) AndAlso Not rsTemp.IsEmptySet Then
                 AssignedTo = rsTemp.DefField("AssignedTo").Value
             End If
+            rsTemp.CloseArraySet()
             Return AssignedTo
         End Function
 
@@ -451,6 +452,7 @@ Namespace WebActivities
             If Sys.objCommonDB.OpenArraySet(strSql, rsTemp) AndAlso Not rsTemp.IsEmptySet Then
                 GetOwner = rsTemp.DefField("RowID").Value
             End If
+            rsTemp.CloseArraySet()
         End Function
 
         ''' <summary>
