@@ -108,7 +108,7 @@ Partial Public Class CRPreview
                     If String.IsNullOrEmpty(crReportDocument.RecordSelectionFormula) Then
                         crReportDocument.RecordSelectionFormula = rsReports.DefField("ReportFilter").Value
                     Else
-                        crReportDocument.RecordSelectionFormula = crReportDocument.RecordSelectionFormula & " AND " & rsReports.DefField("ReportFilter").Value
+                        crReportDocument.RecordSelectionFormula = "(" & crReportDocument.RecordSelectionFormula & ") AND (" & rsReports.DefField("ReportFilter").Value & ")"
                     End If
                 End If
             End If

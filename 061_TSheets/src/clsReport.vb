@@ -150,10 +150,10 @@ Public Class clsReport
                 If String.IsNullOrEmpty(crReportDocument.RecordSelectionFormula) Then
                     crReportDocument.RecordSelectionFormula = reportAs.DefField("ReportFilter").Value
                 Else
-                    ' The two filters are joined with AND, and no brackets are added around either
-                    ' part. For example, "{T.ID} = 42" and "{T.Flag} = 'Y'" give "{T.ID} = 42 AND
-                    ' {T.Flag} = 'Y'".
-                    crReportDocument.RecordSelectionFormula = crReportDocument.RecordSelectionFormula & " AND " & reportAs.DefField("ReportFilter").Value
+                    ' The two filters are joined with AND, and each part is put in brackets. For
+                    ' example, "{T.ID} = 42" and "{T.Flag} = 'Y'" give "({T.ID} = 42) AND
+                    ' ({T.Flag} = 'Y')".
+                    crReportDocument.RecordSelectionFormula = "(" & crReportDocument.RecordSelectionFormula & ") AND (" & reportAs.DefField("ReportFilter").Value & ")"
                 End If
             End If
         End If

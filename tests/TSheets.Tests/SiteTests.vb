@@ -251,4 +251,12 @@ Public Class SiteTests
         Call New clsCalendar With {.Sys = Sys()}.LoadDataWeekNew("", New Date(2026, 3, 2), planner, "1")
         Assert.Equal({"601"}, planner.Items.Cast(Of BRIRENEX.WebPlanner.PlannerEvent)().Select(Function(e) e.Key))
     End Sub
+
+    <Fact>
+    Public Sub AReportsStoredFilterHoldsForEveryTermOfTheCallersFilter()
+        Exec("DELETE FROM Results_Reports WHERE ReportName = 'T69.rpt'", "INSERT INTO Results_Reports (ReportName, ReportFilter) VALUES ('T69.rpt', '{T.Flag} = ''Y''')")
+        Dim doc = New CrystalDecisions.CrystalReports.Engine.ReportDocument()
+        Call New clsReport(doc).LoadReport(Sys(), "T69.rpt", Path.GetTempFileName(), "{T.ID} = 1 OR {T.ID} = 2")
+        Assert.Equal("({T.ID} = 1 OR {T.ID} = 2) AND ({T.Flag} = 'Y')", doc.RecordSelectionFormula)
+    End Sub
 End Class
