@@ -145,9 +145,9 @@ Public Class clsSWCustom
         SW.CustomHiddenFlags = IIf(Sys.Flags = "FA", "FA", "FULL")
         'Use Horizontal Tabs
         If Not String.IsNullOrEmpty(Sys.Value("CFG_USE_HORIZONTAL_TABS")) Then
-            SW.m_blnUDFHorizontalTabs = Not CBool(Sys.Value("CFG_USE_HORIZONTAL_TABS"))
+            SW.m_blnUDFHorizontalTabs = CBool(Sys.Value("CFG_USE_HORIZONTAL_TABS"))
         Else
-            SW.m_blnUDFHorizontalTabs = True
+            SW.m_blnUDFHorizontalTabs = False
         End If
         If String.Equals(Sys.objSecurity.FirstName, "Pat") AndAlso String.Equals(Sys.objSecurity.LastName, "Sample") Then
             SW.m_blnUDFHorizontalTabs = False
