@@ -90,7 +90,7 @@ Public Class Timesheet
         Dim intPageCount As Integer = 0
 
         '1/14/08 Parameters for additional filter options
-        dsTimesheet = TimesheetModule.GetActivitiesToDisplay(Sys, ddlUsers.SelectedItem.Text, txtbTSStartDate.Text, txtbTSEndDate.Text, ddlLoadOrder.SelectedItem.Value, txtbContactID.Text, txtbProjectCode.Text, chkbExclPending.Checked, chkbExclPrivate.Checked)
+        dsTimesheet = TimesheetModule.GetActivitiesToDisplay(Sys, ddlUsers.SelectedItem.Text, txtbTSStartDate.Text, txtbTSEndDate.Text, ddlLoadOrder.SelectedItem.Value, txtbContactID.Text, txtbProjectCode.Text, chkbExclPrivate.Checked, chkbExclPending.Checked)
 
         SetDataGridHeaders()
         dgTimeEntryGrid.DataSource = dsTimesheet

@@ -169,6 +169,20 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub TimesheetsOnlyCompletedAndExcludePrivateBoxesFilterTheirOwnRows()
+        Dim user = LoggedIn()
+        Dim today = DateTime.Today.ToString("yyyy-MM-dd")
+        Exec(CallType.Concat({"INSERT INTO Results_Activities (ActivityID, Description, StartDate, ActivityType, CategoryCode, DurationTotal, AssignedTo, Completed, Private) VALUES " &
+            $"(601, 'a', '{today}', 'CALL', 'PRJ1', 60, 'JDoe', 'N', 'N'), (602, 'b', '{today}', 'CALL', 'PRJ2', 60, 'JDoe', 'Y', 'Y')"}).ToArray())
+        Dim html = Post("Timesheet.aspx", user, [Get]("Timesheet.aspx", user), "chkbExclPending", "on", "btnInitialize", "Load")   ' Only completed
+        Assert.DoesNotContain("PRJ1", html)
+        Assert.Contains("PRJ2", html)
+        html = Post("Timesheet.aspx", user, [Get]("Timesheet.aspx", user), "chkbExclPrivate", "on", "btnInitialize", "Load")   ' Exclude private
+        Assert.Contains("PRJ1", html)
+        Assert.DoesNotContain("PRJ2", html)
+    End Sub
+
+    <Fact>
     Public Sub TimesheetSavesTheHoursTypedIntoEachDayOfTheWeek()
         Dim user = LoggedIn()
         Exec(CallType)
