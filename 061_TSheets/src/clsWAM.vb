@@ -117,6 +117,7 @@ Public Class clsWAM
                     EndDateTime = arrset.DefField("Associate").Value
 
                     If HideContactInfo(arrset.DefField("ContactAssignedTo").Value.ToUpper, arrset.DefField("Private").Value.ToUpper) Then
+                        tmpName = ""
                         EndDateTime = ""
                     End If
 

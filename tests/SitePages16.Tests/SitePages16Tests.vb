@@ -478,9 +478,11 @@ Public Class SitePages16Tests
         Assert.Contains("Not billable", html)
         Assert.Contains("id=""dgWAMActivities_ctl01_hlDetails_0"" class=""aspNetDisabled""", html) ' JDOE lacks right 210: the grid is disabled
         Assert.DoesNotContain("Other contact", html)
+        Sql("DELETE FROM Results_Contacts WHERE ContactID = 6", "INSERT INTO Results_Contacts (ContactID, DisplayName, Private, AssignedTo) VALUES (6, 'Roe, Kit', 'Y', 'BOB')")
         html = [Get]("ActivitySummary.aspx?UserString=" & LogIn()) ' no clause: every activity
         Assert.Contains("Site visit", html)
         Assert.Contains("Other contact", html)
+        Assert.DoesNotContain("Roe, Kit", html) ' BOB's private contact
     End Sub
 
     <Fact>
