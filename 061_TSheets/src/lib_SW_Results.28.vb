@@ -218,11 +218,14 @@ Partial Public Module Lib_SW_Results
                     'Display Product Location description rather than code
                     If Len(Trim(R_objSW.DefField("PRODUCTLOCATION").Value)) = 0 Then
                         R_objSW.DefField("LBL_LOCATION").Value = ""
+                        R_objSW.DefField("LBL_LOCATION").Changed = True
                     Else
                         Dim strSQLL As String = ""
                         Dim objLocRec As CommonDBLayer.Arrayset
                         strSQLL = "SELECT Description FROM LOOKUP_PRODUCTLOCATIONS WHERE Code = '" & ResultsCommon.sqlEncode(R_objSW.DefField("PRODUCTLOCATION").Value) & "'"
                         objLocRec = New CommonDBLayer.Arrayset
+                        R_objSW.DefField("LBL_LOCATION").Value = " "
+                        R_objSW.DefField("LBL_LOCATION").Changed = True
                         If Sys.objCommonDB.OpenArraySet(strSQLL, objLocRec) Then
                             If Not objLocRec.IsEmptySet() Then
                                 R_objSW.DefField("LBL_LOCATION").Value = objLocRec.DefField("Description").Value(-1)
