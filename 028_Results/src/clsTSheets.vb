@@ -704,6 +704,7 @@ ErrorHandler:
                     Else
                         r_strErrors = r_strErrors & "Add/Edit user problem  for " & strId & ": " & QBIGlobals.NullB(status("_status_extra")) & vbCrLf
                         r_strResultsUserIDs(k, 3) = -99999
+                        CreateOrUpdateUsers = False
                     End If
                 End If
             Next

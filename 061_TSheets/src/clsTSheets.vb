@@ -705,6 +705,9 @@ Public Class clsTSheets
                 ZSign = v_dtmSendAt.ToString("zzz", System.Globalization.CultureInfo.InvariantCulture)
                 ZHours = Val(Left(ZSign, 3))
                 ZMinutes = Val(Right(ZSign, 2))
+                If Left(ZSign, 1) = "-" Then
+                    ZMinutes = 0 - ZMinutes
+                End If
                 dtmSendAtUtc = DateAdd(DateInterval.Hour, 0 - ZHours, dtmSendAtUtc)
                 dtmSendAtUtc = DateAdd(DateInterval.Minute, 0 - ZMinutes, dtmSendAtUtc)
                 dtmSendAtString = dtmSendAtUtc.ToString("s", System.Globalization.CultureInfo.InvariantCulture) & "+00:00"
@@ -846,6 +849,7 @@ ErrorHandler:
                         Else
                             r_strErrors = r_strErrors & "Add/Edit user problem  for " & strResultsID & ": " & NullB(singleResults("_status_extra")) & vbCrLf
                             r_strResultsUserIDs(i, 3) = -99999
+                            AllSuccessSaveInfo = False
 
                         End If
 
@@ -1253,7 +1257,6 @@ ErrorHandler:
                         MsgBox(messageText)
                         returnStatus(UO) = 0
                     End If
-                    Stop
                 End If
             Next UO
         End If

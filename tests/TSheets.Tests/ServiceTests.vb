@@ -33,6 +33,29 @@ Public Class ServiceTests
         End Using
     End Sub
 
+    ' St John's is 3h30 behind Greenwich in winter: 09:00 there is 12:30 UTC.
+    <Fact>
+    Public Sub ANotificationIsDueAtTheUtcTimeOfAZoneHalfAnHourOffWestOfGreenwich()
+        Dim tz = Environment.GetEnvironmentVariable("TZ")
+        Using api = New TSheetsServer(18062)
+            Try
+                Environment.SetEnvironmentVariable("TZ", "America/St_Johns")
+                TimeZoneInfo.ClearCachedData()
+                SiteTests.Exec("DELETE FROM Results_SystemConfiguration",
+                    $"INSERT INTO Results_SystemConfiguration (TSheetsClientID, TSheetsToken) VALUES ('{Utility.xx_cryptHigh("client")}', '{Utility.xx_cryptHigh("token-1")}')")
+                Dim sys = SiteTests.Sys()
+                sys("TSHEETS_BASEURI") = api.BaseUri
+                Dim ids(51, 1) As Integer
+                ids(1, 1) = 55
+                Call New clsTSheets(sys).SendNotifications("Call Ann", ids, New Date(2026, 1, 15, 9, 0, 0))
+                Assert.Equal(New Date(2026, 1, 15, 12, 30, 0), CType(api.List("notifications").Values.Single()("delivery_time"), Date).ToUniversalTime())
+            Finally
+                Environment.SetEnvironmentVariable("TZ", tz)
+                TimeZoneInfo.ClearCachedData()
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub VaultUploadsListsDownloadsAndDeletesARecordsDocuments()
         Dim root = Path.Combine(Path.GetTempPath(), "vault-" & Guid.NewGuid().ToString("N"))
