@@ -445,7 +445,7 @@ Public Class clsReports
         TmpCollection.Add("txtbSrchRptNumber")
         TmpCollection.Add("txtbSrchRptDesc")
         TmpCollection.Add("txtbSrchRptModule")
-        TmpCollection.Add("txtbSrchRptSummary")
+        TmpCollection.Add("txtbSrchRptLayout")
         TmpCollection.Add("txtbSrchRptFilter")
         TmpCollection.Add("txtbSrchRptSort")
         TmpCollection.Add("ReportsModule")

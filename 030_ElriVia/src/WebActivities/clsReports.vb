@@ -394,7 +394,7 @@ Public Class clsReports
 		NewCol.Add("txtbSrchRptName", Nothing, Nothing, Nothing)
 		NewCol.Add("txtbSrchRptDesc", Nothing, Nothing, Nothing)
 		NewCol.Add("txtbSrchRptModule", Nothing, Nothing, Nothing)
-		NewCol.Add("txtbSrchRptSummary", Nothing, Nothing, Nothing)
+		NewCol.Add("txtbSrchRptLayout", Nothing, Nothing, Nothing)
 		NewCol.Add("txtbSrchRptFilter", Nothing, Nothing, Nothing)
 		NewCol.Add("txtbSrchRptSort", Nothing, Nothing, Nothing)
 		NewCol.Add("ReportsModule", Nothing, Nothing, Nothing)
