@@ -183,7 +183,7 @@ Partial Public Class clsHomePage
                 If Utility.CC(objRS.DefField("QueryID").Value(-1)).Length = 0 Then
                     ' No named search is associated with this datacenter
                     dcDesc = "Named Search does not exist for '" & objRS.DefField("HPSearchDescr").Value(-1) & "'."
-                    strRecordCount = "--"
+                    strRecordCount = "--" : strCalcValue = ""
                 Else
 
                     DCWhere = "" : QueryID = "" : strRecordCount = "" : strCalcValue = ""
