@@ -112,25 +112,15 @@ Public Class SiteTests
         Dim today = DateTime.Today.ToString("yyyy-MM-dd")
         Exec("DELETE FROM Results_Activities",   ' The time of day is stored as its own text (varchar(8)), as 034's mapping declares it.
             "INSERT INTO Results_Activities (ActivityID, Description, StartDate, EndDate, StartTime, DurationTotal, AssignedTo, ShowInCalendar, Completed) VALUES " &
-            $"(501, 'Call the bank', '{today}', '{today}', '09:00 AM', 60, 'JDoe', 'Y', 'N')")
+            $"(501, 'Call the bank & Tom', '{today}', '{today}', '09:00 AM', 60, 'JDoe', 'Y', 'N')")
         Dim html = [Get]("Calendar.aspx", user)
         Assert.Contains("function PE(", html)                           ' 008's client script
         Assert.Contains("PE(ResultsWebPlannermyplanner,", html)          ' the activity as a planner event
         Assert.Contains("Call the bank", html)
         Assert.Contains("id=""IR6C0""", html)                           ' at 09:00, the 7th half hour of the day from 06:00
-    End Sub
-
-    ' The event's caption links to its activity; a description's "&" shows as written in the caption and the hint.
-    <Fact>
-    Public Sub CalendarLinksTheActivityAndShowsItsDescriptionAsWritten()
-        Dim user = LoggedIn()
-        Dim today = DateTime.Today.ToString("yyyy-MM-dd")
-        Exec("DELETE FROM Results_Activities", "INSERT INTO Results_Activities (ActivityID, Description, StartDate, EndDate, StartTime, DurationTotal, AssignedTo, ShowInCalendar, Completed) VALUES " &
-            $"(503, 'Tom & Jerry', '{today}', '{today}', '09:00 AM', 60, 'JDoe', 'Y', 'N')")
-        Dim html = [Get]("Calendar.aspx", user)
-        Assert.Contains("ActivityID=503&amp;PrivateContact=", html)
-        Assert.Contains(">Tom &amp; Jerry<\/a>", html)
-        Assert.Contains("Hint"">Tom &amp; Jerry</DIV>", html)
+        Assert.Contains("ActivityID=501&amp;PrivateContact=", html)      ' the caption links to its activity, and an "&" shows as written
+        Assert.Contains(">Call the bank &amp; Tom<\/a>", html)
+        Assert.Contains("Hint"">Call the bank &amp; Tom</DIV>", html)
     End Sub
 
     ' A link back from a pop-up form carries its flag (CIP) into the calendar's first request.
