@@ -5,39 +5,39 @@ namespace BRIRENEX.WebPlanner
 	// The delegate fields behind the events of the WebPlanner (each event adds and removes its handlers here).
 	public partial class WebPlanner
 	{
-		private PlannerCellsSelectedEventHandler d; // CellsSelected
-		private EventHandler f; // CultureChanged
-		private PlannerDoubleClickEventHandler g; // DoubleClick
-		private PlannerEventCreateHandler h; // FailedCreate
-		private PlannerEventMoveHandler j; // FailedMove
-		private PlannerEventResizeHandler k; // FailedResize
-		private PlannerEventClickHandler m; // EventCaptionChanged
-		private PlannerEventEventHandler n; // EventCreated
-		private PlannerEventClickHandler o; // EventCustomEdit
-		private PlannerEventClickHandler p; // EventRecurrencyEdit
-		private PlannerEventEventHandler q; // EventDeleted
-		private PlannerEventDeletingEventHandler r; // EventDeleting
-		private PlannerEventDoubleClickHandler u; // EventDoubleClick
-		private PlannerEventEventHandler v; // EventEdited
-		private PlannerEventEventHandler w; // EventInserted
-		private PlannerEventInsertingEventHandler x; // EventInserting
-		private PlannerEventMoveHandler y; // EventMoved
-		private PlannerEventResizeHandler z; // EventResized
-		private PlannerEventEventHandler aa; // EventRetrieved
-		private PlannerCollectionEventHandler ab; // EventsRetrieved
-		private PlannerEventClickHandler ac; // EventSelected
-		private PlannerEventEventHandler ad; // EventUpdated
-		private PlannerEventEventHandler ae; // EventUpdating
-		private PlannerEventHintHandler af; // EventHint
-		private PlannerHeaderClickEventHandler ag; // HeaderClick
-		private PlannerSideBarClickEventHandler ah; // SideBarClick
-		private TimeStringsRetrievedEventHandler ai; // TimeStringsRetrieved
-		private WaitlistEventDroppedHandler aj; // WaitlistEventDropped
-		private CustomClientEventHandler ak; // CustomClientEvent
-		private CustomClickEventHandler al; // EventCustomClick
-		private LinkRefClickEventHandler am; // EventLinkClicked
-		private ChangeSelectQueryEventHandler an; // ChangeSelectQuery
-		private SetCellColorEventHandler ao; // SetCellColor
+		private PlannerCellsSelectedEventHandler _cellsSelected;
+		private EventHandler _cultureChanged;
+		private PlannerDoubleClickEventHandler _doubleClick;
+		private PlannerEventCreateHandler _failedCreate;
+		private PlannerEventMoveHandler _failedMove;
+		private PlannerEventResizeHandler _failedResize;
+		private PlannerEventClickHandler _eventCaptionChanged;
+		private PlannerEventEventHandler _eventCreated;
+		private PlannerEventClickHandler _eventCustomEdit;
+		private PlannerEventClickHandler _eventRecurrencyEdit;
+		private PlannerEventEventHandler _eventDeleted;
+		private PlannerEventDeletingEventHandler _eventDeleting;
+		private PlannerEventDoubleClickHandler _eventDoubleClick;
+		private PlannerEventEventHandler _eventEdited;
+		private PlannerEventEventHandler _eventInserted;
+		private PlannerEventInsertingEventHandler _eventInserting;
+		private PlannerEventMoveHandler _eventMoved;
+		private PlannerEventResizeHandler _eventResized;
+		private PlannerEventEventHandler _eventRetrieved;
+		private PlannerCollectionEventHandler _eventsRetrieved;
+		private PlannerEventClickHandler _eventSelected;
+		private PlannerEventEventHandler _eventUpdated;
+		private PlannerEventEventHandler _eventUpdating;
+		private PlannerEventHintHandler _eventHint;
+		private PlannerHeaderClickEventHandler _headerClick;
+		private PlannerSideBarClickEventHandler _sideBarClick;
+		private TimeStringsRetrievedEventHandler _timeStringsRetrieved;
+		private WaitlistEventDroppedHandler _waitlistEventDropped;
+		private CustomClientEventHandler _customClientEvent;
+		private CustomClickEventHandler _eventCustomClick;
+		private LinkRefClickEventHandler _eventLinkClicked;
+		private ChangeSelectQueryEventHandler _changeSelectQuery;
+		private SetCellColorEventHandler _setCellColor;
 	}
 
 	// The delegate fields behind the events of the MonthPlanner (each event adds and removes its handlers here).

@@ -192,7 +192,7 @@ namespace BRIRENEX.WebPlanner
                 }
 
                 string strOnDblClick = string.Empty;
-                if (this.SelectionMode == SelectMode.SingleSelect && this.g != null)
+                if (this.SelectionMode == SelectMode.SingleSelect && this._doubleClick != null)
                 {
                     strOnDblClick = "True";
                 }
@@ -213,7 +213,7 @@ namespace BRIRENEX.WebPlanner
                     strColSpan = " colspan=\"" + subColSpan.ToString() + "\" ";
                 }
 
-                if (this.SelectionMode == SelectMode.SingleSelect && this.g != null)
+                if (this.SelectionMode == SelectMode.SingleSelect && this._doubleClick != null)
                 {
                     strOnDblClick = " ondblclick = \"PlannerDblClick();\" ";
                 }

@@ -402,7 +402,7 @@ namespace BRIRENEX.WebPlanner
                   // HeaderClick handler is set. The position number passed is 1-based.
                   lstrEvents += "return " + ElementID + "ceHC('" + i.ToString() + "');";
                 }
-                if (ag != null)
+                if (_headerClick != null)
                 {
                   // The postback argument has the form "HeaderClick#n", where n is the 1-based
                   // column index.
@@ -856,7 +856,7 @@ namespace BRIRENEX.WebPlanner
                 }
 
                 lstrHintId = string.Empty;
-                if (SelectionMode == SelectMode.SingleSelect && g != null)
+                if (SelectionMode == SelectMode.SingleSelect && _doubleClick != null)
                   lstrHintId = " ondblclick = \"PlannerDblClick();\" ";
                 lstrClientClick = string.Empty;
                 // Only the first row sets the spacer width. Later rows take their width from the
@@ -1119,7 +1119,7 @@ namespace BRIRENEX.WebPlanner
                 {
                   lstrEvents += "return " + ElementID + "ceHC('" + i.ToString() + "');";
                 }
-                if (ag != null)
+                if (_headerClick != null)
                 {
                   lstrEvents += "__doPostBack('" + this.UniqueID + "','HeaderClick' + '#' + ('" + i.ToString() + "'));";
                 }

@@ -46,7 +46,7 @@ namespace BRIRENEX.WebPlanner
 			htmlText.AppendFormat("\n#{0}Caption   \n{{\n        color: {1};\n        font-size: {2};\n        font-family: {3};\n",StyleUniqueID,_header.ForeColorHex, _header.Font.Size, _header.Font.Name);
 			if (Header.Font.Bold) htmlText.Append("        font-weight: bold;\n");
 			if (Header.Font.Italic) htmlText.Append("        font-style: italic;\n");
-			if (ag!=null || this.ClientEvents.HeaderClick.Length>0) htmlText.Append("        text-decoration: underline;\ncursor: pointer;\n");
+			if (_headerClick!=null || this.ClientEvents.HeaderClick.Length>0) htmlText.Append("        text-decoration: underline;\ncursor: pointer;\n");
             align = HtmlUtil.HtmlAlign(_header.Alignment);
             if (align.Length>0) htmlText.AppendFormat("       {0};\n",align);
 			htmlText.AppendFormat("        border-color:{0};\n", _header.LineColorHex);
@@ -65,7 +65,7 @@ namespace BRIRENEX.WebPlanner
 			if (_sideBar.Font.Name.Length==0) _sideBar.Font.Name = "Verdana";
 			if (_sideBar.Font.Size.IsEmpty) _sideBar.Font.Size = new FontUnit(8);
 			htmlText.AppendFormat(".{0}SB   \n{{\n        color: {1};\n       {2};\n        font-size: {3};\n        font-family: {4};\n",StyleUniqueID,_sideBar.ForeColorHex, HtmlUtil.ColorToStyle(_sideBar.BackColor, _sideBar.BackColorTo, _sideBar.GradientDirection,_browser), _sideBar.Font.Size, _sideBar.Font.Name);
-			if (ah!=null || this.ClientEvents.SideBarClick.Length>0) htmlText.Append("        text-decoration: underline;\ncursor: pointer;\n");
+			if (_sideBarClick!=null || this.ClientEvents.SideBarClick.Length>0) htmlText.Append("        text-decoration: underline;\ncursor: pointer;\n");
 			if (_sideBar.Font.Bold) htmlText.Append("        font-weight: bold;\n");
 			if (_sideBar.Font.Italic) htmlText.Append("        font-style: italic;\n");
             align = HtmlUtil.HtmlAlign(_sideBar.Alignment);
@@ -83,7 +83,7 @@ namespace BRIRENEX.WebPlanner
 				htmlText.Append("#cDH { overflow:hidden;height:"+(OverlapSpacerWidth+1)+"px;width:"+(Display.RowHeight-3).ToString()+"px;}\n#hO { overflow:hidden;width:"+(Display.RowHeight-3).ToString()+"px;}\n");
 			htmlText.Append("#tableItem {border:0px solid black;width:100%;border-collapse:collapse; cellspacing:0; cellpadding:0}\n");
 			htmlText.AppendFormat(".{0}SO   \n{{\n        color: {1};\n       {2};\n        font-size: {3};\n        font-family: {4};\n",StyleUniqueID, HtmlUtil.RGBtoHex(_sideBar.OccupiedFontColor), HtmlUtil.ColorToStyle(_sideBar.OccupiedColor, _sideBar.OccupiedColorTo, _sideBar.GradientDirection, _browser), _sideBar.OccupiedFont.Size, _sideBar.OccupiedFont.Name);
-			if (ah!=null || this.ClientEvents.SideBarClick.Length>0) htmlText.Append("        text-decoration: underline;\ncursor: pointer;\n");
+			if (_sideBarClick!=null || this.ClientEvents.SideBarClick.Length>0) htmlText.Append("        text-decoration: underline;\ncursor: pointer;\n");
 			if (_sideBar.OccupiedFont.Bold) htmlText.Append("        font-weight: bold;\n");
 			if (_sideBar.OccupiedFont.Italic) htmlText.Append("        font-style: italic;\n");
             align = HtmlUtil.HtmlAlign(_sideBar.Alignment);

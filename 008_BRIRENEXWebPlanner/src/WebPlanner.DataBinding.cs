@@ -583,15 +583,15 @@ namespace BRIRENEX.WebPlanner
           pe.ResourceID = -1;
         if (_eventCaption.EnterCaptionForNewEvent)
           pe.Caption.Text = _selectedEventCaption;
-        // When the new event illegally overlaps, it is not added. Subscribers to h get the cell
+        // When the new event illegally overlaps, it is not added. Subscribers to FailedCreate get the cell
         // range instead, and null is returned.
         bool b = IllegallyOverlaps(pe, _selectedEventBegin, _selectedEventEnd, _selectedEventPosition);
         if (b)
         {
-          if (h != null)
+          if (_failedCreate != null)
           {
             PlannerEventCreateEventArgs e = new PlannerEventCreateEventArgs(pe.BeginCell, pe.EndCell, pe.Position);
-            h(this, e);
+            _failedCreate(this, e);
           }
           pe = null;
         }
@@ -620,8 +620,8 @@ namespace BRIRENEX.WebPlanner
       if (pe != null)
       {
         PlannerEventEventArgs e = new PlannerEventEventArgs(pe);
-        if (n != null)
-          n(this, e);
+        if (_eventCreated != null)
+          _eventCreated(this, e);
         if (InsertPlannerEvent(pe))
         {
           if (AutoEditOnCreate)
@@ -672,8 +672,8 @@ namespace BRIRENEX.WebPlanner
         pe.StartTime = StartTime;
         pe.EndTime = EndTime;
         PlannerEventEventArgs e = new PlannerEventEventArgs(pe);
-        if (n != null)
-          n(this, e);
+        if (_eventCreated != null)
+          _eventCreated(this, e);
         if (InsertPlannerEvent(pe))
         {
           if (AutoEditOnCreate)
@@ -710,21 +710,21 @@ namespace BRIRENEX.WebPlanner
       PlannerEventEventArgs ev;
       if (DataSourceID != string.Empty)
       {
-        if (r != null)
+        if (_eventDeleting != null)
           OnEventDeleting(e);
         if (e.AllowDelete)
         {
           RemoveFromDataSource(plannerEvent);
-          if (q != null)
+          if (_eventDeleted != null)
           {
             ev = new PlannerEventEventArgs(plannerEvent);
             OnEventDeleted(ev);
           }
         }
       }
-      else if (q != null)
+      else if (_eventDeleted != null)
       {
-        if (r != null)
+        if (_eventDeleting != null)
           OnEventDeleting(e);
         if (e.AllowDelete)
         {
@@ -734,7 +734,7 @@ namespace BRIRENEX.WebPlanner
       }
       else
       {
-        if (r != null)
+        if (_eventDeleting != null)
           OnEventDeleting(e);
         if (e.AllowDelete)
           _events.Remove(plannerEvent);
@@ -746,7 +746,7 @@ namespace BRIRENEX.WebPlanner
     /// </summary>
     protected void InsertInDataSource(PlannerEvent plannerEvent)
     {
-      if (x != null)
+      if (_eventInserting != null)
       {
         PlannerEventInsertingEventArgs e1 = new PlannerEventInsertingEventArgs(plannerEvent);
         OnEventInserting(e1);
@@ -825,7 +825,7 @@ namespace BRIRENEX.WebPlanner
       }
       else
       {
-        if (x != null)
+        if (_eventInserting != null)
         {
           PlannerEventInsertingEventArgs e = new PlannerEventInsertingEventArgs(plannerEvent);
           OnEventInserting(e);
@@ -886,10 +886,10 @@ namespace BRIRENEX.WebPlanner
       // A handler can keep the automatic filter (AutoChange) or supply the whole statement. When
       // AutoChange is false, args.Statement replaces the command text and the computed filter is
       // not appended.
-      if (an != null)
+      if (_changeSelectQuery != null)
       {
         args = new ChangeSelectQueryEventArgs(lowerbound, upperbound, e.Command.CommandText, rep, true);
-        this.an(this, args);
+        this._changeSelectQuery(this, args);
         if (args.AutoChange)
           e.Command.CommandText = e.Command.CommandText + rep;
         else

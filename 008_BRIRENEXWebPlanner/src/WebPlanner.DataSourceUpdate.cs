@@ -21,7 +21,7 @@ namespace BRIRENEX.WebPlanner
     protected void UpdateDataSource(PlannerEvent plannerEvent)
     {
       // Raised before any values are collected, so a handler can still alter the event.
-      if(ae!=null)ae(this, new PlannerEventEventArgs(plannerEvent));
+      if(_eventUpdating!=null)_eventUpdating(this, new PlannerEventEventArgs(plannerEvent));
 
       HybridDictionary keys = new HybridDictionary();
       HybridDictionary values = new HybridDictionary();
@@ -86,7 +86,7 @@ namespace BRIRENEX.WebPlanner
       // The same dictionary is passed as both new values and old values, so a data source that
       // compares old values for concurrency sees no difference from the new ones.
       view.Update(keys, values, values, new DataSourceViewOperationCallback(this.OnDataSourceViewOperationCallback));
-      if(ad!=null)ad(this, new PlannerEventEventArgs(plannerEvent));
+      if(_eventUpdated!=null)_eventUpdated(this, new PlannerEventEventArgs(plannerEvent));
     }
     #endregion
 
@@ -96,8 +96,8 @@ namespace BRIRENEX.WebPlanner
       // subscribers must persist the change themselves.
       if(this.DataSourceID != string.Empty)
         UpdateDataSource(plannerEvent);
-      else if(ae!=null)
-        ae(this, new PlannerEventEventArgs(plannerEvent));
+      else if(_eventUpdating!=null)
+        _eventUpdating(this, new PlannerEventEventArgs(plannerEvent));
     }
     #endregion
 

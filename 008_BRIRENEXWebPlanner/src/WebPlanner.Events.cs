@@ -28,13 +28,13 @@ namespace BRIRENEX.WebPlanner
       {
         // Each add appends to the handler list, so a handler registered twice runs twice every
         // time the event is raised.
-        n += value;
+        _eventCreated += value;
       }
       remove
       {
         // Removes the last matching registration only; removing a handler that was never added
         // changes nothing.
-        n -= value;
+        _eventCreated -= value;
       }
     }
     /// <summary>
@@ -50,11 +50,11 @@ namespace BRIRENEX.WebPlanner
       {
         // EventCustomEdit shares its handler type with EventSelected and EventRecurrencyEdit, so
         // one method can be attached to all three.
-        o += value;
+        _eventCustomEdit += value;
       }
       remove
       {
-        o -= value;
+        _eventCustomEdit -= value;
       }
     } 
     /// <summary>
@@ -68,11 +68,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        p += value;
+        _eventRecurrencyEdit += value;
       }
       remove
       {
-        p -= value;
+        _eventRecurrencyEdit -= value;
       }
     } 
     /// <summary>
@@ -86,11 +86,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        q += value;
+        _eventDeleted += value;
       }
       remove
       {
-        q -= value;
+        _eventDeleted -= value;
       }
     }
     /// <summary>
@@ -106,11 +106,11 @@ namespace BRIRENEX.WebPlanner
       {
         // EventDeleting has its own handler type, unlike EventDeleted, so a method written for one
         // will not attach to the other.
-        r += value;
+        _eventDeleting += value;
       }
       remove
       {
-        r -= value;
+        _eventDeleting -= value;
       }
     }
     /// <summary>
@@ -124,11 +124,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        u += value;
+        _eventDoubleClick += value;
       }
       remove
       {
-        u -= value;
+        _eventDoubleClick -= value;
       }
     }
     /// <summary>
@@ -142,11 +142,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        v += value;
+        _eventEdited += value;
       }
       remove
       {
-        v -= value;
+        _eventEdited -= value;
       }
     }
 
@@ -161,11 +161,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        w += value;
+        _eventInserted += value;
       }
       remove
       {
-        w -= value;
+        _eventInserted -= value;
       }
     }
     /// <summary>
@@ -179,11 +179,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        x += value;
+        _eventInserting += value;
       }
       remove
       {
-        x -= value;
+        _eventInserting -= value;
       }
     }
     /// <summary>
@@ -197,11 +197,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        y += value;
+        _eventMoved += value;
       }
       remove
       {
-        y -= value;
+        _eventMoved -= value;
       }
     }
 
@@ -216,11 +216,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        z += value;
+        _eventResized += value;
       }
       remove
       {
-        z -= value;
+        _eventResized -= value;
       }
     }
     /// <summary>
@@ -234,11 +234,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        aa += value;
+        _eventRetrieved += value;
       }
       remove
       {
-        aa -= value;
+        _eventRetrieved -= value;
       }
     }
     /// <summary>
@@ -252,11 +252,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        ab += value;
+        _eventsRetrieved += value;
       }
       remove
       {
-        ab -= value;
+        _eventsRetrieved -= value;
       }
     }
     /// <summary>
@@ -270,11 +270,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        ac += value;
+        _eventSelected += value;
       }
       remove
       {
-        ac -= value;
+        _eventSelected -= value;
       }
     }
     /// <summary>
@@ -288,11 +288,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        ad += value;
+        _eventUpdated += value;
       }
       remove
       {
-        ad -= value;
+        _eventUpdated -= value;
       }
     }
 
@@ -310,11 +310,11 @@ namespace BRIRENEX.WebPlanner
       {
         // EventUpdating and EventUpdated take the same handler type, so one method can serve both
         // and must tell them apart itself if that matters.
-        ae += value;
+        _eventUpdating += value;
       }
       remove
       {
-        ae -= value;
+        _eventUpdating -= value;
       }
     }
     /// <summary>
@@ -328,11 +328,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        af += value;
+        _eventHint += value;
       }
       remove
       {
-        af -= value;
+        _eventHint -= value;
       }
     }
 
@@ -347,11 +347,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        ag += value;
+        _headerClick += value;
       }
       remove
       {
-        ag -= value;
+        _headerClick -= value;
       }
     }
 
@@ -366,11 +366,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        ah += value;
+        _sideBarClick += value;
       }
       remove
       {
-        ah -= value;
+        _sideBarClick -= value;
       }
     }
 
@@ -385,11 +385,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        ai += value;
+        _timeStringsRetrieved += value;
       }
       remove
       {
-        ai -= value;
+        _timeStringsRetrieved -= value;
       }
     }
 
@@ -404,11 +404,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        aj += value;
+        _waitlistEventDropped += value;
       }
       remove
       {
-        aj -= value;
+        _waitlistEventDropped -= value;
       }
     }
 
@@ -423,11 +423,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        ak += value;
+        _customClientEvent += value;
       }
       remove
       {
-        ak -= value;
+        _customClientEvent -= value;
       }
     }
 
@@ -442,11 +442,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        al += value;
+        _eventCustomClick += value;
       }
       remove
       {
-        al -= value;
+        _eventCustomClick -= value;
       }
     }
 
@@ -461,11 +461,11 @@ namespace BRIRENEX.WebPlanner
     {
       add
       {
-        am += value;
+        _eventLinkClicked += value;
       }
       remove
       {
-        am -= value;
+        _eventLinkClicked -= value;
       }
     }
 
@@ -480,11 +480,11 @@ namespace BRIRENEX.WebPlanner
 	{
 		add
 		{
-			an += value;
+			_changeSelectQuery += value;
 		}
 		remove
 		{
-			an -= value;
+			_changeSelectQuery -= value;
 		}
 	}
 
@@ -501,11 +501,11 @@ namespace BRIRENEX.WebPlanner
 		// Raised once per drawn cell, so handlers run many times per render and should stay cheap.
 		add
 		{
-			ao += value;
+			_setCellColor += value;
 		}
 		remove
 		{
-			ao -= value;
+			_setCellColor -= value;
 		}
 	}
     /// <summary>
@@ -516,8 +516,8 @@ namespace BRIRENEX.WebPlanner
     {
       // Invoking a delegate with no handlers would throw NullReferenceException, so an event
       // nobody subscribed to is skipped.
-      if(q!=null)
-        q(this, e);
+      if(_eventDeleted!=null)
+        _eventDeleted(this, e);
     }
     /// <summary>
     /// Fires the event deleting event.
@@ -527,8 +527,8 @@ namespace BRIRENEX.WebPlanner
     {
       // Handlers run in the order they were added and all receive this one args instance, so a
       // later handler sees what an earlier one set on it.
-      if(r!=null)
-        r(this, e);
+      if(_eventDeleting!=null)
+        _eventDeleting(this, e);
     }
     /// <summary>
     /// Fires the event insertedevent.
@@ -536,8 +536,8 @@ namespace BRIRENEX.WebPlanner
     /// <param name="e"></param>
     protected virtual void OnEventInserted(PlannerEventEventArgs e)
     {
-      if(w!=null)
-        w(this, e);
+      if(_eventInserted!=null)
+        _eventInserted(this, e);
     }
     /// <summary>
     /// Fires the event inserting event.
@@ -546,8 +546,8 @@ namespace BRIRENEX.WebPlanner
     protected virtual void OnEventInserting(PlannerEventInsertingEventArgs e)
     {
       // As with deleting, every handler sees the same args object, in registration order.
-      if(x!=null)
-        x(this, e);
+      if(_eventInserting!=null)
+        _eventInserting(this, e);
     }
     /// <summary>
     /// Fires the event retrieved event.
@@ -556,8 +556,8 @@ namespace BRIRENEX.WebPlanner
     protected virtual void OnEventRetrieved(PlannerEventEventArgs e)
     {
       // Raised once per retrieved event, so a slow handler costs that much again for every record.
-      if(aa!=null)
-        aa(this, e);
+      if(_eventRetrieved!=null)
+        _eventRetrieved(this, e);
     }
     /// <summary>
     /// Fires the event retrieved event.
@@ -567,8 +567,8 @@ namespace BRIRENEX.WebPlanner
     {
       // Carries the whole collection, so handlers that need all items at once belong here rather
       // than on EventRetrieved.
-      if(ab!=null)
-        ab(this, e);
+      if(_eventsRetrieved!=null)
+        _eventsRetrieved(this, e);
     }
     /// <summary>
     /// Fires the event updated event.
@@ -576,8 +576,8 @@ namespace BRIRENEX.WebPlanner
     /// <param name="e"></param>
     protected virtual void OnEventUpdated(PlannerEventEventArgs e)
     {
-      if(ad!=null)
-        ad(this, e);
+      if(_eventUpdated!=null)
+        _eventUpdated(this, e);
     }
     /// <summary>
     /// Fires the event updating event
@@ -587,8 +587,8 @@ namespace BRIRENEX.WebPlanner
     {
       // EventUpdating uses plain PlannerEventEventArgs, while deleting and inserting have args
       // types of their own.
-      if(ae!=null)
-        ae(this, e);
+      if(_eventUpdating!=null)
+        _eventUpdating(this, e);
     }
 
 	/// <summary>
@@ -599,8 +599,8 @@ namespace BRIRENEX.WebPlanner
 	{
 		// A derived control can override this to colour cells without subscribing; it must call
 		// the base method or page handlers stop running.
-		if(ao!=null)
-			ao(this, e);
+		if(_setCellColor!=null)
+			_setCellColor(this, e);
 	}
     /// <summary>
     /// Defines the EventDeleted event handler.
@@ -695,8 +695,8 @@ namespace BRIRENEX.WebPlanner
     {
       // Raised directly rather than through a virtual On method, with this control always given as
       // sender.
-      if(ai!=null)
-        ai(this, e);
+      if(_timeStringsRetrieved!=null)
+        _timeStringsRetrieved(this, e);
     }
     #endregion
 

@@ -486,18 +486,18 @@ namespace BRIRENEX.WebPlanner
                 string tag = string.Empty;
                 tag = plannerEvent.Hint.Replace("\"", "&quot;");
 
-                if (af != null)
+                if (_eventHint != null)
                 { // item hint handler
                     if (Items.Count > 0)
                     {
                         PlannerEventHintEventArgs e1 = new PlannerEventHintEventArgs(Items.IndexOf(plannerEvent), plannerEvent, tag);
-                        af(this, e1);
+                        _eventHint(this, e1);
                         tag = e1.Hint.Replace("\"", "\'");
                         tag = tag.Trim();
                     }
                 }
 
-                if (((tag != string.Empty) || (af != null)) && !(hidden))
+                if (((tag != string.Empty) || (_eventHint != null)) && !(hidden))
                     _hiddenHints.Append("<DIV id=\"" + ElementID + "HNT" + plannerEventIndex.ToString() + "\" class=\"" + StyleUniqueID + "Hint\">" + tag + "</DIV>");
 
 
@@ -522,7 +522,7 @@ namespace BRIRENEX.WebPlanner
                     bECustClick = true;
 
                 bool bEditEv = false;
-                if (o != null)
+                if (_eventCustomEdit != null)
                     bEditEv = true;
 
 

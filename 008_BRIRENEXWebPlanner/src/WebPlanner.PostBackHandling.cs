@@ -248,15 +248,15 @@ namespace BRIRENEX.WebPlanner
           {
             sTemp = sTemp.Remove(0, 7);
             custEv = new CustomEventArgs(sTemp);
-            if (ak != null)
-              ak(this, custEv);
+            if (_customClientEvent != null)
+              _customClientEvent(this, custEv);
           }
           if (sTemp.IndexOf("EventCustomClick") == 0)
           {
             sTemp = sTemp.Remove(0, 16);
             custClickEv = new CustomClickEventArgs(int.Parse(sTemp));
-            if (al != null)
-              al(this, custClickEv);
+            if (_eventCustomClick != null)
+              _eventCustomClick(this, custClickEv);
           }
 
           // REFERRED LINK CLICK
@@ -274,8 +274,8 @@ namespace BRIRENEX.WebPlanner
             int lCapIndex = int.Parse(words[1]);
 
             linkRefClickEv = new LinkRefClickEventArgs(sRef, lCapIndex);
-            if (am != null)
-              am(this, linkRefClickEv);
+            if (_eventLinkClicked != null)
+              _eventLinkClicked(this, linkRefClickEv);
           }
 
           if (sTemp.IndexOf("DblClick") == 0)
@@ -287,8 +287,8 @@ namespace BRIRENEX.WebPlanner
             if (plannerItem != null)
             {
               ev = new PlannerEventClickEventArgs(itemIndex, plannerItem, true);
-              if (u != null)
-                u(this, ev);
+              if (_eventDoubleClick != null)
+                _eventDoubleClick(this, ev);
             }
           }
 
@@ -301,8 +301,8 @@ namespace BRIRENEX.WebPlanner
             if (plannerItem != null)
             {
               ev = new PlannerEventClickEventArgs(itemIndex, plannerItem, true);
-              if (ac != null)
-                ac(this, ev);
+              if (_eventSelected != null)
+                _eventSelected(this, ev);
               if (ev.SelectEvent)
                 Select(plannerItem);
             }
@@ -317,10 +317,10 @@ namespace BRIRENEX.WebPlanner
             sIndex = sIndex.Substring(sIndex.IndexOf('#') + 1);
             plannerItem = (PlannerEvent)_events[itemIndex];
             plannerItem.Caption.Text = sIndex;			// New Caption has been sent
-            if (m != null)			// If there's a changed event
+            if (_eventCaptionChanged != null)			// If there's a changed event
             {
               ev = new PlannerEventClickEventArgs(itemIndex, plannerItem, true);
-              m(this, ev);
+              _eventCaptionChanged(this, ev);
             }
             UpdatePlannerEvent(plannerItem);
           }
@@ -368,10 +368,10 @@ namespace BRIRENEX.WebPlanner
 
               if (IllegallyOverlaps(plannerItem, NewRow, plannerItem.EndCell, plannerItem.Position))
               {
-                if (k != null)
+                if (_failedResize != null)
                 {
                   PlannerEventResizeEventArgs resizeEv = new PlannerEventResizeEventArgs(plannerItem, plannerItem.Position, NewBegin, NewEnd, NewRow, plannerItem.EndCell);
-                  k(this, resizeEv);
+                  _failedResize(this, resizeEv);
                 }
                 return;   // Item can't be sized to new position, return.
               }
@@ -394,10 +394,10 @@ namespace BRIRENEX.WebPlanner
 
               if (IllegallyOverlaps(plannerItem, plannerItem.BeginCell, NewRow , plannerItem.Position))
               {
-                if (k != null)
+                if (_failedResize != null)
                 {
                   PlannerEventResizeEventArgs resizeEv = new PlannerEventResizeEventArgs(plannerItem, plannerItem.Position, NewBegin, NewEnd, plannerItem.BeginCell, NewRow);
-                  k(this, resizeEv);
+                  _failedResize(this, resizeEv);
                 }
                 return;   // Item can't be sized to new position, return.
               }
@@ -445,9 +445,9 @@ namespace BRIRENEX.WebPlanner
             }            
 
             PlannerEventResizeEventArgs plEv = new PlannerEventResizeEventArgs(plannerItem, plannerItem.Position, NewBegin, NewEnd, plannerItem.BeginCell, plannerItem.EndCell);
-            if (z != null)
+            if (_eventResized != null)
             {
-              z(this, plEv);
+              _eventResized(this, plEv);
               if (plEv.ResizeAllowed)
                 UpdatePlannerEvent(plannerItem);
               else
@@ -590,10 +590,10 @@ namespace BRIRENEX.WebPlanner
               _mode.UpdateItemTimes(_display, plannerItem);
               plannerItem.ResourceID = EntryResourceID;
               plannerItem.Position = oldPosition;
-              if (j != null)
+              if (_failedMove != null)
               {
                 moveEv = new PlannerEventMoveEventArgs(plannerItem, plannerItem.BeginCell, plannerItem.EndCell, plannerItem.Position, NewRow, NewEnd2, newPosition);
-                j(this, moveEv);
+                _failedMove(this, moveEv);
               }
               return; // New position is out of bounds, cancel.			
             }
@@ -632,10 +632,10 @@ namespace BRIRENEX.WebPlanner
             }
             
 
-            if (y != null)
+            if (_eventMoved != null)
             {
               moveEv = new PlannerEventMoveEventArgs(plannerItem, NewBegin, NewEnd, oldPosition, NewRow, NewEnd2, newPosition);
-              y(this, moveEv);
+              _eventMoved(this, moveEv);
               if (moveEv.MoveAllowed)
                 UpdatePlannerEvent(plannerItem);
               else
@@ -694,10 +694,10 @@ namespace BRIRENEX.WebPlanner
               NewRow1 = int.Parse(sIndex.Substring(1, sIndex.IndexOf('#') - 1));
               sIndex = sIndex.Substring(sIndex.IndexOf('#') + 2);
               NewBegin1 = int.Parse(sIndex);
-              if (g != null)
+              if (_doubleClick != null)
               {
                 dev = new PlannerDoubleClickEventArgs(NewRow1, NewBegin1);
-                g(this, dev);
+                _doubleClick(this, dev);
               }
             }
           }
@@ -776,10 +776,10 @@ namespace BRIRENEX.WebPlanner
             StopEdit();
             Select(plannerItem);
 
-            if (ac != null)
+            if (_eventSelected != null)
             {
               ev = new PlannerEventClickEventArgs(itemIndex, plannerItem, true);
-              ac(this, ev);
+              _eventSelected(this, ev);
               if (ev.SelectEvent)
                 StartEdit(plannerItem, itemIndex);
             }
@@ -811,8 +811,8 @@ namespace BRIRENEX.WebPlanner
             plannerItem.Caption.Text = Caption;
 						
             PlannerEventEventArgs plEv = new PlannerEventEventArgs(plannerItem);
-            if (v != null)
-									v(this, plEv);
+            if (_eventEdited != null)
+									_eventEdited(this, plEv);
             UpdatePlannerEvent(plannerItem);
           }
           
@@ -824,8 +824,8 @@ namespace BRIRENEX.WebPlanner
             plannerItem = (PlannerEvent)_events[itemIndex];
 
             PlannerEventEventArgs plEv = new PlannerEventEventArgs(plannerItem);
-            if (v != null)
-              v(this, plEv);
+            if (_eventEdited != null)
+              _eventEdited(this, plEv);
           }
 
           // EMBEDDED TEXT
@@ -855,8 +855,8 @@ namespace BRIRENEX.WebPlanner
             StopEdit();
 						
             PlannerEventEventArgs plEv = new PlannerEventEventArgs(plannerItem);
-            if (v != null)
-									v(this, plEv);
+            if (_eventEdited != null)
+									_eventEdited(this, plEv);
 
             UpdatePlannerEvent(plannerItem);
           }
@@ -875,11 +875,11 @@ namespace BRIRENEX.WebPlanner
             sIndex = sTemp.Substring(12);
             itemIndex = 0;
             itemIndex = int.Parse(sIndex) - 1;
-            if (ag != null)
+            if (_headerClick != null)
             {
               Resource rf = PositionToResource(itemIndex);
               hev = new PlannerHeaderClickEventArgs(itemIndex, rf);
-              ag(this, hev);
+              _headerClick(this, hev);
             }
           }
 
@@ -889,10 +889,10 @@ namespace BRIRENEX.WebPlanner
             sIndex = sTemp.Substring(13);
             int itemRow = 0;
             itemRow = int.Parse(sIndex);
-            if (ah != null)
+            if (_sideBarClick != null)
             {
               iev = new PlannerSideBarClickEventArgs(itemRow);
-              ah(this, iev);
+              _sideBarClick(this, iev);
             }
           }
 
@@ -916,8 +916,8 @@ namespace BRIRENEX.WebPlanner
 							if (itemIndex >= 0)
 							{
 								wev = new WaitlistEventDroppedEventArgs(itemIndex, itemRow, position, from);
-								if (aj != null)
-									aj(this, wev);
+								if (_waitlistEventDropped != null)
+									_waitlistEventDropped(this, wev);
 							}
 						}
           }
@@ -956,7 +956,7 @@ namespace BRIRENEX.WebPlanner
             sIndex = sIndex.Substring(sIndex.IndexOf("*") + 2);
             int itemRow = 0;
             itemRow = int.Parse(sIndex);
-            if (d != null)
+            if (_cellsSelected != null)
             {
               Resource rf = PositionToResource(itemRow);
 
@@ -965,7 +965,7 @@ namespace BRIRENEX.WebPlanner
               else
                 cev = new PlannerCellsSelectedEventArgs(j, i, itemRow, rf);
 
-              d(this, cev);
+              _cellsSelected(this, cev);
             }
           }
 
@@ -980,17 +980,17 @@ namespace BRIRENEX.WebPlanner
             {
               if (!plannerItem.Selected)
               {
-                if (ac != null)
+                if (_eventSelected != null)
                 {
                   ev = new PlannerEventClickEventArgs(itemIndex, plannerItem, true);
-                  ac(this, ev);
+                  _eventSelected(this, ev);
                   if (ev.SelectEvent)
                     Select(plannerItem);
                 }
               }
               ev = new PlannerEventClickEventArgs(itemIndex, plannerItem, true);
-              if (o != null)
-                o(this, ev);
+              if (_eventCustomEdit != null)
+                _eventCustomEdit(this, ev);
             }
           }
 
@@ -1005,17 +1005,17 @@ namespace BRIRENEX.WebPlanner
             {
               if (!plannerItem.Selected)
               {
-                if (ac != null)
+                if (_eventSelected != null)
                 {
                   ev = new PlannerEventClickEventArgs(itemIndex, plannerItem, true);
-                  ac(this, ev);
+                  _eventSelected(this, ev);
                   if (ev.SelectEvent)
                     Select(plannerItem);
                 }
               }
               ev = new PlannerEventClickEventArgs(itemIndex, plannerItem, true);
-              if (p != null)
-                p(this, ev);
+              if (_eventRecurrencyEdit != null)
+                _eventRecurrencyEdit(this, ev);
             }
           }
 
@@ -1031,14 +1031,14 @@ namespace BRIRENEX.WebPlanner
     /// </summary>
     [Description("Occurs when user has selected one or more cells & SelectionMode is SingleSelect or MultiSelect."), Category("Action")]
     public event PlannerCellsSelectedEventHandler CellsSelected
-    {  add  { d += value; } remove  { d -= value; }  }
+    {  add  { _cellsSelected += value; } remove  { _cellsSelected -= value; }  }
 
     /// <summary>
     /// Occurs when the WebPlanner has switched the current thread's culture to match that of the client browser.
     /// </summary>
     [Category("Format"), Description("Occurs when the WebPlanner has switched the current thread's culture to match that of the client browser.")]
     public event EventHandler CultureChanged
-    {  add  { f += value; } remove  { f -= value; }  }
+    {  add  { _cultureChanged += value; } remove  { _cultureChanged -= value; }  }
 
 
     /// <summary>
@@ -1046,7 +1046,7 @@ namespace BRIRENEX.WebPlanner
     /// </summary>
     [Description("Occurs when user has double-clicked a cell and the planner is in Single Select mode."), Category("Action")]
     public event PlannerDoubleClickEventHandler DoubleClick
-    {  add  { g += value; } remove  { g -= value; }  }
+    {  add  { _doubleClick += value; } remove  { _doubleClick -= value; }  }
 
 
     /// <summary>
@@ -1054,7 +1054,7 @@ namespace BRIRENEX.WebPlanner
     /// </summary>
     [Description("Occurs when the creation of a new PlannerEvent fails."), Category("Error")]
     public event PlannerEventCreateHandler FailedCreate
-    {  add  { h += value; } remove  { h -= value; }  }
+    {  add  { _failedCreate += value; } remove  { _failedCreate -= value; }  }
 
 
     /// <summary>
@@ -1062,7 +1062,7 @@ namespace BRIRENEX.WebPlanner
     /// </summary>
     [Description("Occurs when the drag and drop of a PlannerEvent has failed."), Category("Error")]
     public event PlannerEventMoveHandler FailedMove
-    {  add  { j += value; } remove  { j -= value; }  }
+    {  add  { _failedMove += value; } remove  { _failedMove -= value; }  }
 
 
     /// <summary>
@@ -1070,7 +1070,7 @@ namespace BRIRENEX.WebPlanner
     /// </summary>
     [Description("Occurs when the resizing of an item has failed."), Category("Error")]
     public event PlannerEventResizeHandler FailedResize
-    {  add  { k += value; } remove  { k -= value; }  }
+    {  add  { _failedResize += value; } remove  { _failedResize -= value; }  }
 
 
     /// <summary>
@@ -1078,7 +1078,7 @@ namespace BRIRENEX.WebPlanner
     /// </summary>
     [Description("Occurs when a PlannerEvent's caption is changed."), Category("Action")]
     public event PlannerEventClickHandler EventCaptionChanged
-    {  add  { m += value; } remove  { m -= value; }  }
+    {  add  { _eventCaptionChanged += value; } remove  { _eventCaptionChanged -= value; }  }
 
 		
 #endregion

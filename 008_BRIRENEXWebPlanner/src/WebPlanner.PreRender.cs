@@ -57,8 +57,8 @@ namespace BRIRENEX.WebPlanner
             // and resource lookup does not. Handlers of CultureChanged run after the thread
             // culture is already set.
             Thread.CurrentThread.CurrentCulture = ci;
-            if (f != null)
-              f(this,EventArgs.Empty);
+            if (_cultureChanged != null)
+              _cultureChanged(this,EventArgs.Empty);
           }
           
         }

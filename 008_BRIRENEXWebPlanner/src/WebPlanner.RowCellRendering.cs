@@ -96,9 +96,9 @@ public partial class WebPlanner : System.Web.UI.WebControls.DataBoundControl, IP
 				cellHtml = string.Format("{0}\" width=\"{1}px\" height=\"{2}px\"{3}{4}",cellID,rowHeight - 2,itemHeight,rowSpan,bgColor);
 
 			string dblClick=string.Empty;
-			// The double-click handler is only emitted in single-select mode and only when g is
-			// set.
-			if (SelectionMode == SelectMode.SingleSelect && g != null)
+			// The double-click handler is only emitted in single-select mode and only when DoubleClick has
+			// a handler.
+			if (SelectionMode == SelectMode.SingleSelect && _doubleClick != null)
 				dblClick = " ondblclick = \"PlannerDblClick();\" ";
 
 			cellHtml = cellHtml + dblClick;

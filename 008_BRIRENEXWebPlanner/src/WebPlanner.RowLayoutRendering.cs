@@ -183,7 +183,7 @@ namespace BRIRENEX.WebPlanner
           if (ClientEvents.SideBarClick.Length > 0)
             html += ElementID + "ceSBC(" + row + ");";
 
-          if (ah != null)
+          if (_sideBarClick != null)
           html = html + "__doPostBack(\"" + this.UniqueID + "\",\"SideBarClick\" + " + 
                    "\"#\" + (\"" + row.ToString() + "\"));";
 
@@ -514,7 +514,7 @@ namespace BRIRENEX.WebPlanner
             html += "return " + ElementID + 
                     "ceHC('" + pos + "');";
 
-            if (ag != null)
+            if (_headerClick != null)
             html = html + "__doPostBack('" + this.UniqueID + "'," + 
                    "'HeaderClick' + '#' + ('" + pos + "'))";
 						
@@ -841,7 +841,7 @@ namespace BRIRENEX.WebPlanner
                   html += "return " + ElementID + 
                           "ceHC('" + pos + "');";
 
-                if (ag != null)
+                if (_headerClick != null)
                   html = html + "__doPostBack('" + this.UniqueID + "'," + 
                          "'HeaderClick' + '#' + ('" + pos + "'))";
 						
@@ -1185,7 +1185,7 @@ namespace BRIRENEX.WebPlanner
           if (ClientEvents.SideBarClick.Length > 0)
             html += ElementID + "ceSBC(" + row + ");";
 
-          if (ah != null)
+          if (_sideBarClick != null)
           html = html + "__doPostBack(\"" + this.UniqueID + "\",\"SideBarClick\" + " + 
                    "\"#\" + (\"" + row.ToString() + "\"));";
 

@@ -115,7 +115,7 @@ namespace BRIRENEX.WebPlanner {
 
                 // Quotes are escaped as \" because this text ends up inside a double-quoted
                 // argument of the SBC call below. Plain quotes would end that argument early.
-                if (ah != null)
+                if (_sideBarClick != null)
                     eventClick += "__doPostBack(\\\"" + this.UniqueID + "\\\",\\\"SideBarClick\\\" + \\\"#\\\" + (\\\"" + rowIndex.ToString()  + "\\\"));";
 
                         
