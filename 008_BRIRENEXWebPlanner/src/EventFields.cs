@@ -40,35 +40,4 @@ namespace BRIRENEX.WebPlanner
 		private SetCellColorEventHandler _setCellColor;
 	}
 
-	// The delegate fields behind the events of the MonthPlanner (each event adds and removes its handlers here).
-	public partial class MonthPlanner
-	{
-		private PlannerDoubleClickEventDTHandler ba; // DoubleClick
-		private MonthPlannerClickHandler bb; // NextYearClick
-		private MonthPlannerClickHandler bc; // NextMonthClick
-		private MonthPlannerClickHandler bd; // PrevYearClick
-		private MonthPlannerClickHandler be; // PrevMonthClick
-		private PlannerEventClickHandler bf; // EventCaptionChanged
-		private PlannerEventEventHandler bg; // EventCreated
-		private PlannerEventClickHandler bh; // EventCustomClick
-		private PlannerEventClickHandler bi; // EventCustomEdit
-		private PlannerEventEventHandler bj; // EventDeleted
-		private PlannerEventDeletingEventHandler bk; // EventDeleting
-		private PlannerEventEventHandler bl; // EventEdited
-		private PlannerEventEventHandler bm; // EventInserted
-		private PlannerEventInsertingEventHandler bn; // EventInserting
-		private PlannerEventMoveDTHandler bo; // EventMoved
-		private PlannerEventResizeDTHandler bp; // EventResized
-		private PlannerEventEventHandler bq; // EventRetrieved
-		private PlannerCollectionEventHandler br; // EventsRetrieved
-		private PlannerEventClickHandler bs; // EventSelected
-		private PlannerEventEventHandler bt; // EventUpdated
-		private PlannerEventEventHandler bu; // EventUpdating
-		private PlannerEventHintHandler bv; // EventHint
-		private ChangeSelectQueryEventHandler bw; // ChangeSelectQuery
-		private PlannerEventCreateDTHandler bx; // FailedCreate
-		private PlannerEventMoveDTHandler bz; // FailedMove
-		private PlannerEventResizeDTHandler ca; // FailedResize
-	}
-
 }

@@ -381,10 +381,10 @@ namespace BRIRENEX.WebPlanner
 
 				TT = anEvent.Hint;
 
-				if (bv!=null)
+				if (_eventHint!=null)
 				{ 
 					PlannerEventHintEventArgs args = new PlannerEventHintEventArgs(Items.IndexOf(anEvent),anEvent,TT);
-					bv(this,args);
+					_eventHint(this,args);
 					TT=args.Hint.Replace("\"","'");
 				}				
 
@@ -402,7 +402,7 @@ namespace BRIRENEX.WebPlanner
 				if (ClientEvents.EventDoubleClick!=string.Empty) MouseEvents +=  " ondblclick=\"" + ElementID + "ceDC(" + Items.IndexOf(anEvent).ToString() + ");\"";
 
 
-				if (anEvent.Hint!=string.Empty || bv!=null)
+				if (anEvent.Hint!=string.Empty || _eventHint!=null)
 					_hiddenHints.Append("<DIV id=\"" + ElementID + "HNT" + _events.IndexOf(anEvent).ToString() + "\" class=\"" +  ElementID.Replace("_","") + "Hint\">" + TT + "</DIV>");
 
 
@@ -853,7 +853,7 @@ namespace BRIRENEX.WebPlanner
 									",event,true,'" + anEvent.ShowViewTarget.ToString().ToLower() + "')";
 							}
 							else
-								if (bh != null)
+								if (_eventCustomClick != null)
 							{
 								vC+="__doPostBack('" + ElementID + "','CustomClick#" + _events.IndexOf(anEvent).ToString() + "')";
 							}

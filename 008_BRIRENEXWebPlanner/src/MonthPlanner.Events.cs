@@ -111,8 +111,8 @@ namespace BRIRENEX.WebPlanner
     {
       // Each public event here is backed by a privately named delegate field; adding and removing
       // only combine or drop handlers on that field.
-      add{ba += value;}
-      remove{ba -= value;}
+      add{_doubleClick += value;}
+      remove{_doubleClick -= value;}
     }
     #endregion 
 
@@ -124,8 +124,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when next year button is clicked.")]
     public event MonthPlannerClickHandler NextYearClick
     {
-      add{bb += value;}
-      remove{bb -= value;}
+      add{_nextYearClick += value;}
+      remove{_nextYearClick -= value;}
     }
 
     /// <summary>
@@ -134,8 +134,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when next month button is clicked.")]
     public event MonthPlannerClickHandler NextMonthClick
     {
-      add{bc += value;}
-      remove{bc -= value;}
+      add{_nextMonthClick += value;}
+      remove{_nextMonthClick -= value;}
     }
 
     /// <summary>
@@ -144,8 +144,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when previous year button is clicked.")]
     public event MonthPlannerClickHandler PrevYearClick
     {
-      add{bd += value;}
-      remove{bd -= value;}
+      add{_prevYearClick += value;}
+      remove{_prevYearClick -= value;}
     }
 
     /// <summary>
@@ -154,8 +154,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when previous month button is clicked.")]
     public event MonthPlannerClickHandler PrevMonthClick
     {
-      add{be += value;}
-      remove{be -= value;}
+      add{_prevMonthClick += value;}
+      remove{_prevMonthClick -= value;}
     }
 
     #endregion
@@ -169,8 +169,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when a PlannerEvent's caption is changed.")]
     public event PlannerEventClickHandler EventCaptionChanged
     {
-      add{bf += value;}
-      remove{bf -= value;}
+      add{_eventCaptionChanged += value;}
+      remove{_eventCaptionChanged -= value;}
     }
     #endregion
 
@@ -182,8 +182,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when a PlannerEvent is created.")]
     public event PlannerEventEventHandler EventCreated
     {
-      add{bg += value;}
-      remove{bg -= value;}
+      add{_eventCreated += value;}
+      remove{_eventCreated -= value;}
     }
     #endregion
 
@@ -195,8 +195,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when the CustomGlyph on the Event's Caption is clicked.")]
     public event PlannerEventClickHandler EventCustomClick
     {
-      add{bh += value;}
-      remove{bh -= value;}
+      add{_eventCustomClick += value;}
+      remove{_eventCustomClick -= value;}
     }
 
     /// <summary>
@@ -205,8 +205,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when a PlannerEvent is clicked and editType is Custom.")]
     public event PlannerEventClickHandler EventCustomEdit
     {
-      add{bi += value;}
-      remove{bi -= value;}
+      add{_eventCustomEdit += value;}
+      remove{_eventCustomEdit -= value;}
     }
     #endregion
 
@@ -218,8 +218,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs after a PlannerEvent has been deleted.")]
     public event PlannerEventEventHandler EventDeleted
     {
-      add{bj += value;}
-      remove{bj -= value;}
+      add{_eventDeleted += value;}
+      remove{_eventDeleted -= value;}
     }
 
     /// <summary>
@@ -228,8 +228,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when a PlannerEvent is about to be deleted.")]
     public event PlannerEventDeletingEventHandler EventDeleting
     {
-      add{bk += value;}
-      remove{bk -= value;}
+      add{_eventDeleting += value;}
+      remove{_eventDeleting -= value;}
     }
     #endregion
 
@@ -241,8 +241,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when a PlannerEvent has been edited.")]
     public event PlannerEventEventHandler EventEdited
     {
-      add{bl += value;}
-      remove{bl -= value;}
+      add{_eventEdited += value;}
+      remove{_eventEdited -= value;}
     }
     #endregion
 
@@ -255,8 +255,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs just after a PlannerEvent has been inserted into the DataStore.")]
     public event PlannerEventEventHandler EventInserted
     {
-      add{bm += value;}
-      remove{bm -= value;}
+      add{_eventInserted += value;}
+      remove{_eventInserted -= value;}
     }
 
     /// <summary>
@@ -266,8 +266,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs just before a PlannerEvent is inserted into the DataStore.")]
     public event PlannerEventInsertingEventHandler EventInserting
     {
-      add{bn += value;}
-      remove{bn -= value;}
+      add{_eventInserting += value;}
+      remove{_eventInserting -= value;}
     }
     #endregion
 
@@ -280,8 +280,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when an event is moved.")]
     public event PlannerEventMoveDTHandler EventMoved
     {
-      add{bo += value;}
-      remove{bo -= value;}
+      add{_eventMoved += value;}
+      remove{_eventMoved -= value;}
     }
     #endregion
 
@@ -293,8 +293,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when a PlannerEvent is resized.")]
     public event PlannerEventResizeDTHandler EventResized
     {
-      add{bp += value;}
-      remove{bp -= value;}
+      add{_eventResized += value;}
+      remove{_eventResized -= value;}
     }
     #endregion 
 
@@ -306,8 +306,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when a PlannerEvent is retrieved from the DataStore.")]
     public event PlannerEventEventHandler EventRetrieved
     {
-      add{bq += value;}
-      remove{bq -= value;}
+      add{_eventRetrieved += value;}
+      remove{_eventRetrieved -= value;}
     }
 
     /// <summary>
@@ -316,8 +316,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs after all PlannerEvents have been retrieved from the DataStore.")]
     public event PlannerCollectionEventHandler EventsRetrieved
     {
-      add{br += value;}
-      remove{br -= value;}
+      add{_eventsRetrieved += value;}
+      remove{_eventsRetrieved -= value;}
     }
     #endregion
 
@@ -329,8 +329,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when a PlannerEvent is selected.")]
     public event PlannerEventClickHandler EventSelected
     {
-      add{bs += value;}
-      remove{bs -= value;}
+      add{_eventSelected += value;}
+      remove{_eventSelected -= value;}
     }
 
     #endregion
@@ -345,8 +345,8 @@ namespace BRIRENEX.WebPlanner
     [Browsable(true)]
     public event PlannerEventEventHandler EventUpdating
     {
-      add{bu += value;}
-      remove{bu -= value;}
+      add{_eventUpdating += value;}
+      remove{_eventUpdating -= value;}
     }
 
     /// <summary>
@@ -356,8 +356,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs just after a PlannerEvent has been updated in the DataStore.")]
     public event PlannerEventEventHandler EventUpdated
     {
-      add{bt += value;}
-      remove{bt -= value;}
+      add{_eventUpdated += value;}
+      remove{_eventUpdated -= value;}
     }
     #endregion
 
@@ -369,8 +369,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Action"), Description("Occurs when each PlannerEvent is being rendered. Allows customization of hint for the event.")]
     public event PlannerEventHintHandler EventHint
     {
-      add{bv += value;}
-      remove{bv -= value;}
+      add{_eventHint += value;}
+      remove{_eventHint -= value;}
     }
     #endregion
 
@@ -382,8 +382,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Data")]
     public event ChangeSelectQueryEventHandler ChangeSelectQuery
     {
-      add{bw += value;}
-      remove{bw -= value;}
+      add{_changeSelectQuery += value;}
+      remove{_changeSelectQuery -= value;}
     }
     #endregion
 
@@ -394,8 +394,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Error"), Description("Occurs when the creation of a new PlannerEvent fails.")]
     public event PlannerEventCreateDTHandler FailedCreate
     {
-      add{bx += value;}
-      remove{bx -= value;}
+      add{_failedCreate += value;}
+      remove{_failedCreate -= value;}
     }
     #endregion
 
@@ -406,8 +406,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Error"), Description("Occurs when the drag and drop of a PlannerEvent has failed.")]
     public event PlannerEventMoveDTHandler FailedMove
     {
-      add{bz += value;}
-      remove{bz -= value;}
+      add{_failedMove += value;}
+      remove{_failedMove -= value;}
     }
     #endregion
 
@@ -418,8 +418,8 @@ namespace BRIRENEX.WebPlanner
     [Category("Error"), Description("Occurs when the resizing of an item has failed.")]
     public event PlannerEventResizeDTHandler FailedResize
     {
-      add{ca += value;}
-      remove{ca -= value;}
+      add{_failedResize += value;}
+      remove{_failedResize -= value;}
     }
     #endregion
 
@@ -434,8 +434,8 @@ namespace BRIRENEX.WebPlanner
       // Each On... raiser tests its field for null first, because invoking a delegate with no
       // subscribers would throw NullReferenceException. Derived classes can override these raisers
       // to intercept the event before subscribers see it.
-      if (bj != null)
-        bj(this, e);
+      if (_eventDeleted != null)
+        _eventDeleted(this, e);
     }
     #endregion
 
@@ -449,8 +449,8 @@ namespace BRIRENEX.WebPlanner
     {
       // Subscribers get the deleting args before the delete goes ahead, so whatever they set on
       // the args is visible to the caller once this returns.
-      if (bk != null)
-        bk(this, e);
+      if (_eventDeleting != null)
+        _eventDeleting(this, e);
 
     }
     #endregion
@@ -463,8 +463,8 @@ namespace BRIRENEX.WebPlanner
     /// <param name="e">A PlannerEventEventArgs that contains the event data.</param>
     protected virtual void OnEventInserted(PlannerEventEventArgs e)
     {
-      if (bm != null)
-        bm(this, e);
+      if (_eventInserted != null)
+        _eventInserted(this, e);
 
     }
     #endregion
@@ -478,8 +478,8 @@ namespace BRIRENEX.WebPlanner
     protected virtual void OnEventInserting(PlannerEventInsertingEventArgs e)
     {
       // Runs before the insert into the data store, so handlers can still change the args.
-      if (bn != null)
-        bn(this, e);
+      if (_eventInserting != null)
+        _eventInserting(this, e);
 
     }
     #endregion
@@ -492,8 +492,8 @@ namespace BRIRENEX.WebPlanner
     /// <param name="e">A PlannerEventEventArgs that contains the event data.</param>
     protected virtual void OnEventRetrieved(PlannerEventEventArgs e)
     {
-      if (bq != null)
-        bq(this, e);
+      if (_eventRetrieved != null)
+        _eventRetrieved(this, e);
 
     }
     #endregion
@@ -508,8 +508,8 @@ namespace BRIRENEX.WebPlanner
     {
       // Raised once for the whole retrieved collection, after the per-item EventRetrieved
       // notifications.
-      if (br != null)
-        br(this, e);
+      if (_eventsRetrieved != null)
+        _eventsRetrieved(this, e);
 
     }
     #endregion
@@ -522,8 +522,8 @@ namespace BRIRENEX.WebPlanner
     /// <param name="e">A PlannerEventEventArgs that contains the event data.</param>
     protected virtual void OnEventUpdated(PlannerEventEventArgs e)
     {
-      if (bt != null)
-        bt(this, e);
+      if (_eventUpdated != null)
+        _eventUpdated(this, e);
 
     }
     #endregion
@@ -537,8 +537,8 @@ namespace BRIRENEX.WebPlanner
     protected virtual void OnEventUpdating(PlannerEventEventArgs e)
     {
       // Runs before the update in the data store; EventUpdated below runs after it.
-      if (bu != null)
-        bu(this, e);
+      if (_eventUpdating != null)
+        _eventUpdating(this, e);
 
     }
     #endregion

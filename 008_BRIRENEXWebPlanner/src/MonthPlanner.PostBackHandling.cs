@@ -28,26 +28,26 @@ namespace BRIRENEX.WebPlanner
 				if (e.IndexOf("PrevY") >= 0) // Previous Year clicked -----------
 				{
 					Year = Year - 1;
-					if (bd != null) bd(this);
+					if (_prevYearClick != null) _prevYearClick(this);
 				}
 				else if (e.IndexOf("NextY") >= 0) // Next Year clicked -----------
 				{
 					Year = Year + 1;
-					if (bb != null) bb(this);
+					if (_nextYearClick != null) _nextYearClick(this);
 				}
 				else if (e.IndexOf("Prev") >= 0) // previous clicked -----
 				{
 					// Going back from January gives December of the previous year.
 					if (Month > 1) Month = Month - 1;
 					else { Month = 12; Year = Year - 1; }
-					if (be != null) be(this);
+					if (_prevMonthClick != null) _prevMonthClick(this);
 				}
 				else if (e.IndexOf("Next") >= 0) // next clicked -----
 				{
 					// Going forward from December gives January of the next year.
 					if (Month < 12) Month = Month + 1;
 					else { Month = 1; Year = Year + 1; }
-					if (bc != null) bc(this);
+					if (_nextMonthClick != null) _nextMonthClick(this);
 				} 
 				else if (e.IndexOf("Delete") >= 0) // Delete Item
 				{
@@ -82,10 +82,10 @@ namespace BRIRENEX.WebPlanner
 
 					// With a handler attached, editing starts only if the handler leaves
 					// SelectEvent true; without one, editing always starts.
-					if (bs != null)
+					if (_eventSelected != null)
 					{
 						var args = new PlannerEventClickEventArgs(index, ev, true);
-						bs(this, args);
+						_eventSelected(this, args);
 						if (args.SelectEvent) StartEdit(ev, index);
 					}
 					else
@@ -125,8 +125,8 @@ namespace BRIRENEX.WebPlanner
 						
 						StopEdit() ;
 						var eevargs = new PlannerEventEventArgs(ev);
-						if (bl != null)
-							bl(this, eevargs);
+						if (_eventEdited != null)
+							_eventEdited(this, eevargs);
 						UpdatePlannerEvent(ev);
 					}
 					else if (e.IndexOf("CancelEdit") >= 0) // cancel Edit
@@ -227,10 +227,10 @@ namespace BRIRENEX.WebPlanner
 							if (!readonlyperiod)
 							{
 								bool moveallowed = true;
-								if (bo != null)
+								if (_eventMoved != null)
 								{
 									var moveargs = new PlannerEventMoveDTEventArgs(ev, OldStartTime, OldEndTime, newdtstart, newdtend);
-									bo(this, moveargs);
+									_eventMoved(this, moveargs);
 									if (!moveargs.MoveAllowed) moveallowed = false;
 								}
 
@@ -305,10 +305,10 @@ namespace BRIRENEX.WebPlanner
 									}
 									else // invalid edit
 									{
-										if (bz != null)
+										if (_failedMove != null)
 										{
 											var args = new PlannerEventMoveDTEventArgs(ev, OldStartTime, OldEndTime, newdtstart, newdtend, false);
-											bz(this, args);
+											_failedMove(this, args);
 										}
 
 									}
@@ -316,10 +316,10 @@ namespace BRIRENEX.WebPlanner
 							} 
 							else 
 							{
-								if (bz != null)
+								if (_failedMove != null)
 								{
 									var args = new PlannerEventMoveDTEventArgs(ev, OldStartTime, OldEndTime, newdtstart, newdtend, false);
-									bz(this, args);
+									_failedMove(this, args);
 								}
 							}
 						}
@@ -387,10 +387,10 @@ namespace BRIRENEX.WebPlanner
 									}
 									else
 									{
-										if (ca != null)
+										if (_failedResize != null)
 										{
 											var args = new PlannerEventResizeDTEventArgs(ev, ev.StartTime, ev.EndTime, firstmonthday.AddDays(offdays), ev.EndTime);
-											ca(this, args);
+											_failedResize(this, args);
 										}
 										// A refused resize leaves the item untouched.
 										return; // invalid edit
@@ -403,9 +403,9 @@ namespace BRIRENEX.WebPlanner
 								}
 
 								PlannerEventResizeDTEventArgs resizearg = new PlannerEventResizeDTEventArgs(ev, OldStartTime, OldEndTime, ev.StartTime, ev.EndTime);
-								if (bp != null) 
+								if (_eventResized != null) 
 								{
-									bp(this, resizearg);									
+									_eventResized(this, resizearg);									
 
 									// When the handler is attached, the first-occurrence times are
 									// shifted before ResizeAllowed is read.
@@ -546,10 +546,10 @@ namespace BRIRENEX.WebPlanner
 									}
 									else
 									{
-										if (ca != null)
+										if (_failedResize != null)
 										{
 											var args = new PlannerEventResizeDTEventArgs(ev, ev.StartTime, ev.EndTime, ev.StartTime, firstmonthday.AddDays(offdays));
-											ca(this, args);
+											_failedResize(this, args);
 										}
 										return; // invalid edit
 									}
@@ -570,9 +570,9 @@ namespace BRIRENEX.WebPlanner
 
 								
 								PlannerEventResizeDTEventArgs resizearg = new PlannerEventResizeDTEventArgs(ev, OldStartTime, OldEndTime, ev.StartTime, ev.EndTime);
-								if (bp != null) 
+								if (_eventResized != null) 
 								{
-									bp(this, resizearg);
+									_eventResized(this, resizearg);
 
 									if (ev.Recurrency != string.Empty) 
 									{
@@ -730,8 +730,8 @@ namespace BRIRENEX.WebPlanner
 
 							ev.Caption.Text = caption;
 							var eevargs = new PlannerEventEventArgs(ev);
-							if (bl != null)
-								bl(this, eevargs);
+							if (_eventEdited != null)
+								_eventEdited(this, eevargs);
 							UpdatePlannerEvent(ev);
 
 						}
@@ -746,10 +746,10 @@ namespace BRIRENEX.WebPlanner
 							PlannerEvent ev = (PlannerEvent)_events[index];
 							ev.Caption.Text = strid.Substring(strid.IndexOf('#')+1);					
 
-							if (bf != null)
+							if (_eventCaptionChanged != null)
 							{
 								var args = new PlannerEventClickEventArgs(index, ev, true);
-								bf(this, args);
+								_eventCaptionChanged(this, args);
 							}
 						}
 						else if (e.IndexOf("CustomClick") >= 0) // custom button click
@@ -759,10 +759,10 @@ namespace BRIRENEX.WebPlanner
 							if (!IsEventIndex(index)) return;
 							var ev = (PlannerEvent)_events[index];
 
-							if (ev != null && bh != null)
+							if (ev != null && _eventCustomClick != null)
 							{
 								var args = new PlannerEventClickEventArgs(index, ev, true);
-								bh(this, args);
+								_eventCustomClick(this, args);
 							}
 						}
 						else if (e.IndexOf("FirstSel") >= 0) // First Click
@@ -775,7 +775,7 @@ namespace BRIRENEX.WebPlanner
 							if (ev != null)
 							{
 								var args = new PlannerEventClickEventArgs(index, ev, true);
-								if (bs != null) bs(this, args);
+								if (_eventSelected != null) _eventSelected(this, args);
 								if (args.SelectEvent) Select(ev);
 							}
 
@@ -789,10 +789,10 @@ namespace BRIRENEX.WebPlanner
 							if (!IsEventIndex(index)) return;
 							var ev = (PlannerEvent)_events[index];
 
-							if (ev != null && bi != null)
+							if (ev != null && _eventCustomEdit != null)
 							{
 								var args = new PlannerEventClickEventArgs(index, ev, true);
-								bi(this, args);
+								_eventCustomEdit(this, args);
 							}
 						}
 						else
@@ -826,10 +826,10 @@ namespace BRIRENEX.WebPlanner
 									_selectedEventBegin = newdateS;
 									_selectedEventEnd = newdateE;
 
-									if (ba != null)
+									if (_doubleClick != null)
 									{
 										var args = new PlannerDoubleClickDTEventArgs(newdateS);
-										ba(this, args);
+										_doubleClick(this, args);
 									}
 								}
 							}

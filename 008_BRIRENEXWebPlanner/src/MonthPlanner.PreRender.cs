@@ -208,7 +208,7 @@ namespace BRIRENEX.WebPlanner
             this.Page.ClientScript.RegisterStartupScript(this.GetType(), "ClientCode", "function ExecuteEditDone() {\n" + l_CE + "\n}\n", true);
 
             // 7/23/2003 Show the popup at start if the flag is true and editing mode is popup
-            if (this._popupVisible && (this.bs != null) && (this.EditType == EditType.Popup))
+            if (this._popupVisible && (this._eventSelected != null) && (this.EditType == EditType.Popup))
             {
                 int l_formCaptionType = 1;
                 // The caption type tells the client popup whether to show a caption input. It is 0
@@ -266,7 +266,7 @@ namespace BRIRENEX.WebPlanner
 
             // 7/23/2003 Now Show the popup at start if the flag is true and editing mode is popup
             // AND this is the double click selected item
-            if (this._popupVisible && (this.bs != null))
+            if (this._popupVisible && (this._eventSelected != null))
             {
                 int l_formCaptionType = 1;
                 if (this._events.Count >= this._selectedIndex)
@@ -392,7 +392,7 @@ namespace BRIRENEX.WebPlanner
                 throw new ArgumentException("DetailEdit.EditTarget cannot be empty.");
 
             string l_DroppedOnIvalid = "False";
-            if (this.ba != null)
+            if (this._doubleClick != null)
                 l_DroppedOnIvalid = "True";
             //sbm2.1
             string l_keyboard_on = "";
@@ -422,7 +422,7 @@ namespace BRIRENEX.WebPlanner
                 this.EventCaption.ShowChangeConfirm.ToString() + @"','" + this.EventCaption.ChangeConfirmText.Replace("'","&#39;") + @"','" + 
                 // 2002-07-27 ready for drop invalid news
                 this.Alerts.DroppedInvalidPeriod  + @"','" + 
-                (this.CellsSelected != null).ToString() + @"','" + (this.bi != null).ToString() + @"','" + (this.bs != null).ToString() + @"','" + l_SelMode + @"','" + this.KeyboardEnabled.ToString() + 
+                (this.CellsSelected != null).ToString() + @"','" + (this._eventCustomEdit != null).ToString() + @"','" + (this._eventSelected != null).ToString() + @"','" + l_SelMode + @"','" + this.KeyboardEnabled.ToString() + 
                 @"','" + l_UseDetailEdit + @"','" + l_DetailEditEditTarget + @"','" + l_DetailEditViewTarget + @"','" + l_RecurrencyTarget + @"','" + l_CustomPageTarget + @"','" + 
                 this.DetailEdit.Width.ToString() + @"','" + this.DetailEdit.Height.ToString() + @"','" + this.DetailEdit.Left.ToString() + @"','" + this.DetailEdit.Top.ToString() + @"','" + 
                 l_DetailEditRequestParams + @"','" + l_DetailEditPosition + @"','" + l_DroppedOnIvalid + @"'," + 

@@ -1671,10 +1671,10 @@ namespace BRIRENEX.WebPlanner
 					overlaps = IllegallyOverlaps(plannerEvent, _selectedEventBegin, _selectedEventEnd);
 				if (overlaps)
 				{
-					if (bx != null)
+					if (_failedCreate != null)
 					{
 						PlannerEventCreateDTEventArgs args = new PlannerEventCreateDTEventArgs(plannerEvent.StartTime, plannerEvent.EndTime);
-						bx(this, args);
+						_failedCreate(this, args);
 					}
 					// A rejected event is never added to _events, and null is returned. The
 					// counter is still advanced below.
@@ -1714,8 +1714,8 @@ namespace BRIRENEX.WebPlanner
 			if (plannerEvent != null)
 			{
 				PlannerEventEventArgs args = new PlannerEventEventArgs(plannerEvent);
-				if (bg != null)
-					bg(this, args);
+				if (_eventCreated != null)
+					_eventCreated(this, args);
 				if (InsertPlannerEvent(plannerEvent))
 				{
 					if (AutoEditOnCreate)
@@ -1761,8 +1761,8 @@ namespace BRIRENEX.WebPlanner
 				plannerEvent.StartTime = StartTime;
 				plannerEvent.EndTime = EndTime;
 				PlannerEventEventArgs args = new PlannerEventEventArgs(plannerEvent);
-				if (bg != null)
-					bg(this, args);
+				if (_eventCreated != null)
+					_eventCreated(this, args);
 				if (InsertPlannerEvent(plannerEvent))
 				{
 					if (AutoEditOnCreate)
@@ -1795,9 +1795,9 @@ namespace BRIRENEX.WebPlanner
 			{
 				RemoveFromDataSource(plannerEvent);
 			}
-			else if (bj != null)
+			else if (_eventDeleted != null)
 			{
-				if (bk != null)
+				if (_eventDeleting != null)
 					OnEventDeleting(deletingArgs);
 				// AllowDelete decides. Without a handler, its value from the args constructor is
 				// used.
@@ -1809,7 +1809,7 @@ namespace BRIRENEX.WebPlanner
 			}
 			else
 			{
-				if (bk != null)
+				if (_eventDeleting != null)
 					OnEventDeleting(deletingArgs);
 				// Without a data source, the event is only removed from memory.
 				if (deletingArgs.AllowDelete)
@@ -1821,7 +1821,7 @@ namespace BRIRENEX.WebPlanner
 
 		protected void InsertInDataSource(PlannerEvent plannerEvent)
 		{
-			if (bn != null)
+			if (_eventInserting != null)
 			{
 				PlannerEventInsertingEventArgs insertingArgs = new PlannerEventInsertingEventArgs(plannerEvent);
 				OnEventInserting(insertingArgs);
@@ -1911,10 +1911,10 @@ namespace BRIRENEX.WebPlanner
 				filter = " AND " + filter;
 			else
 				filter = " WHERE " + filter;
-			if (bw != null)
+			if (_changeSelectQuery != null)
 			{
 				ChangeSelectQueryEventArgs args = new ChangeSelectQueryEventArgs(startDate, endDate, e.Command.CommandText, filter, true);
-				bw(this, args);
+				_changeSelectQuery(this, args);
 				// When AutoChange stays true, the filter is appended. Otherwise the statement from
 				// the args replaces the command text completely.
 				if (args.AutoChange)

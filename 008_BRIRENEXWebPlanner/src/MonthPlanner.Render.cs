@@ -157,7 +157,7 @@ namespace BRIRENEX.WebPlanner {
 
         mouseover = " onmouseOver=\"return mmO('" + ElementID + "',this,event);\" ";
             
-        if(this.SelectionMode == SelectMode.SingleSelect && this.ba != null)
+        if(this.SelectionMode == SelectMode.SingleSelect && this._doubleClick != null)
             doubleclick = " ondblclick=\"mPlannerDblClick('" + ElementID + "',this,event);\" ";
 
             

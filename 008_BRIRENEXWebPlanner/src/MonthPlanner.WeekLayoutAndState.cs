@@ -70,7 +70,7 @@ namespace BRIRENEX.WebPlanner
 			int sp = 1;
 			Attr2 = " onmouseOver=\"return mmO('" + ElementID + "',this,event);\" ";
 			Attr = " onmouseDown=\"return mmD('" + ElementID + "',this,event," + Items.Count +");\" ";
-			if (SelectionMode == SelectMode.SingleSelect && ba != null)
+			if (SelectionMode == SelectMode.SingleSelect && _doubleClick != null)
 				StrAttr = " ondblclick=\"mPlannerDblClick('" + ElementID + "',this,event);\" ";
 			// Emits one table row per conflict row. Cells on the first row carry rowspans over the
 			// rows below, so later rows emit only the cells not yet covered.
