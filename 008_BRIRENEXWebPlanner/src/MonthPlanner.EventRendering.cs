@@ -766,7 +766,7 @@ namespace BRIRENEX.WebPlanner
 							"px\" height=\"" + titleH.ToString() 
 							+ "px\" " + T0C + TextAlignHorizontal + ">");
 						
-						bool clickable=(!ReadOnlyTmp && (int) anEvent.Caption.CaptionStyle!=0 && anEvent.Caption.CaptionStyle!=CaptionType.Time);
+						bool clickable=(!ReadOnlyTmp && anEvent.Caption.CaptionStyle!=CaptionType.None && anEvent.Caption.CaptionStyle!=CaptionType.Time);
 
 						if (!FPos && !ReadOnly)
 							Res.Append("<SPAN onmousedown=\"return mStartMove('" + ElementID + "','" + _events.IndexOf(anEvent).ToString() + 
@@ -920,7 +920,7 @@ namespace BRIRENEX.WebPlanner
 						hintUpdEvent = string.Empty;
 						if (EditType !=EditType.None && EventCaption.Hints.EditEvent!= string.Empty) hintUpdEvent = " title=\"" + EventCaption.Hints.EditEvent + "\" ";
 
-						bool caseAB=(EditType==EditType.Popup || (int) EditType==0 ||  EditType==EditType.DetailEdit || EditType==EditType.DetailEditEmbedded);
+						bool caseAB=(EditType==EditType.Popup || EditType==EditType.Custom ||  EditType==EditType.DetailEdit || EditType==EditType.DetailEditEmbedded);
 						if (caseAB)
 						{
 							TC = "";
