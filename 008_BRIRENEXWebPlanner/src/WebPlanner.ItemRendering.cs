@@ -79,7 +79,7 @@ namespace BRIRENEX.WebPlanner
 
                 if (
                    (SelectedIndex > -1) &&
-                   ((object)plannerEvent == (object)_events[_selectedIndex]) &&
+                   (plannerEvent == _events[_selectedIndex]) &&
                     (plannerEvent.ShowSelection) &&
                    (plannerEvent.SelectionColor != Color.Empty))
                 {
@@ -605,7 +605,7 @@ namespace BRIRENEX.WebPlanner
                     Convert.ToInt32(plannerEvent.Background) + ", " + Convert.ToInt32(plannerEvent.Editing) + ", " +
                     Convert.ToInt32(hidden) + ", \"" + HtmlUtil.RGBtoHex(bgcol) + "\", \"" +
                     HtmlUtil.RGBtoHex(fgcol) + "\", " + _selectedIndex.ToString() + ", " +
-                    Convert.ToInt32((object)plannerEvent == (object)_events[_selectedIndex]) + ", " +
+                    Convert.ToInt32(plannerEvent == _events[_selectedIndex]) + ", " +
                     Convert.ToInt32(plannerEvent.InHeader) + ", " + Convert.ToInt32(_bSelectRight) + ", \"" +
                     strTime + "\", " + iGradientType + ", " + _width.ToString() + ", " + _captionLength.ToString() + ", \"" +
                     sBackColor + "\", \"" + HtmlUtil.RGBtoHex(bc) + "\", \"" +
@@ -813,7 +813,7 @@ namespace BRIRENEX.WebPlanner
                     string s4 = "";
                     string s5 = "";
 
-                    if (_selectedIndex > -1 && ((object)plannerEvent == (object)_events[_selectedIndex]) && plannerEvent.ShowSelection && plannerEvent.SelectionFontColor != Color.Empty)
+                    if (_selectedIndex > -1 && (plannerEvent == _events[_selectedIndex]) && plannerEvent.ShowSelection && plannerEvent.SelectionFontColor != Color.Empty)
                         s4 = HtmlUtil.RGBtoHex(plannerEvent.SelectionFontColor);
                     else
                         s4 = HtmlUtil.RGBtoHex(plannerEvent.ForeColor);
@@ -822,7 +822,7 @@ namespace BRIRENEX.WebPlanner
                     string s1 = "";
 
                     if ((_selectedIndex > -1) &&
-                        ((object)plannerEvent == (object)_events[_selectedIndex]) &&
+                        (plannerEvent == _events[_selectedIndex]) &&
                         (plannerEvent.ShowSelection))
                     {
                         if (plannerEvent.SelectionColor == Color.Empty)
