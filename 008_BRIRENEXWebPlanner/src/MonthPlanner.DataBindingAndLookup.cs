@@ -231,9 +231,9 @@ namespace BRIRENEX.WebPlanner
 			// The first-time columns get the edited event's own times when it does not recur, and
 			// the series' first-occurrence times when it does.
 			if (FirstStartTimeField != string.Empty)
-				columnsToUpdate.Add(FirstStartTimeField, (plannerEvent.Recurrency == string.Empty) ? (object)plannerEvent.PlannerStartTime : plannerEvent.RecurrencyStartTimeFirst);
+				columnsToUpdate.Add(FirstStartTimeField, (plannerEvent.Recurrency == string.Empty) ? plannerEvent.PlannerStartTime : plannerEvent.RecurrencyStartTimeFirst);
 			if (FirstEndTimeField != string.Empty)
-				columnsToUpdate.Add(FirstEndTimeField, (plannerEvent.Recurrency == string.Empty) ? (object)plannerEvent.PlannerEndTime : plannerEvent.RecurrencyEndTimeFirst);
+				columnsToUpdate.Add(FirstEndTimeField, (plannerEvent.Recurrency == string.Empty) ? plannerEvent.PlannerEndTime : plannerEvent.RecurrencyEndTimeFirst);
 			if (ResourceField != string.Empty)
 				columnsToUpdate.Add(ResourceField, plannerEvent.ResourceID);
 			if (RecurrencyField != string.Empty)

@@ -64,10 +64,10 @@ namespace BRIRENEX.WebPlanner
       // The first-occurrence fields take the first occurrence's start and end for a recurring
       // event, even when the main time fields hold the series span.
       if(this.FirstStartTimeField!=string.Empty)
-        values.Add(this.FirstStartTimeField, plannerEvent.Recurrency==string.Empty ? (object)plannerEvent.PlannerStartTime : plannerEvent.RecurrencyStartTimeFirst);
+        values.Add(this.FirstStartTimeField, plannerEvent.Recurrency==string.Empty ? plannerEvent.PlannerStartTime : plannerEvent.RecurrencyStartTimeFirst);
 
       if(this.FirstEndTimeField!=string.Empty)
-        values.Add(this.FirstEndTimeField, plannerEvent.Recurrency==string.Empty ? (object)plannerEvent.PlannerEndTime : plannerEvent.RecurrencyEndTimeFirst);
+        values.Add(this.FirstEndTimeField, plannerEvent.Recurrency==string.Empty ? plannerEvent.PlannerEndTime : plannerEvent.RecurrencyEndTimeFirst);
 
       if(this.ResourceField!=string.Empty)
         values.Add(this.ResourceField, plannerEvent.ResourceID);
