@@ -84,7 +84,7 @@ namespace BRIRENEX.WebPlanner
     public bool Visible
     {
       get { return this._visible; }
-      set { this._visible = (bool)value; }
+      set { this._visible = value; }
     }
 
     #region ISerializable Members

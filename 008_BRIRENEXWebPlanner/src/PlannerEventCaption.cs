@@ -79,7 +79,7 @@ namespace BRIRENEX.WebPlanner
     public WebPlannerAlignment Alignment
     {
       get { return this._alignment; }
-      set { this._alignment = (WebPlannerAlignment)value; }
+      set { this._alignment = value; }
     }
 
     [Description("The color of the caption background.")]
@@ -105,7 +105,7 @@ namespace BRIRENEX.WebPlanner
     public CaptionType CaptionStyle
     {
       get { return this._captionStyle; }
-      set { this._captionStyle = (CaptionType)value; }
+      set { this._captionStyle = value; }
     }
 
     [DefaultValue(true)]
@@ -142,7 +142,7 @@ namespace BRIRENEX.WebPlanner
     public GradientDirection GradientDirection
     {
       get { return this._gradientDirection; }
-      set { this._gradientDirection = (GradientDirection)value; }
+      set { this._gradientDirection = value; }
     }
 
     /// <summary>
