@@ -93,7 +93,7 @@ namespace BRIRENEX.WebPlanner {
 		[NotifyParentProperty( true )]
 		[Description("The end position of the active time zone.")]
 		[RefreshProperties(RefreshProperties.All)]
-		[DefaultValue(28)]
+		[DefaultValue(DefaultActiveEndPosition)]
 		public int ActiveEndPosition
 		{
 			get{ return _activeEndPosition; } 
@@ -106,7 +106,7 @@ namespace BRIRENEX.WebPlanner {
 		[Description("The start position of the active time zone.")]
 		[RefreshProperties(RefreshProperties.All)]
 		[NotifyParentProperty( true )]
-		[DefaultValue(4)]
+		[DefaultValue(DefaultActiveStartPosition)]
 		public int ActiveStartPosition
 		{
 			get{ return _activeStartPosition; } 
@@ -157,7 +157,7 @@ namespace BRIRENEX.WebPlanner {
 		[Description("The end of the displayed time zone. This is expressed in time units.")]
 		[RefreshProperties(RefreshProperties.All)]
 		[NotifyParentProperty( true )]
-		[DefaultValue(46)]
+		[DefaultValue(DefaultEndPosition)]
 		public int EndPosition
 		{
 			get{ return _endPosition; } 
@@ -197,7 +197,7 @@ namespace BRIRENEX.WebPlanner {
 		/// Property Offset (int)
 		/// </summary>       
 		[NotifyParentProperty( true )]
-		[DefaultValue(0)]
+		[DefaultValue(DefaultOffset)]
 		[Description("The number of minutes by which each cell is to be offset.")]
 		[RefreshProperties(RefreshProperties.All)] 
 		public int Offset
@@ -216,7 +216,7 @@ namespace BRIRENEX.WebPlanner {
 		/// Property RowHeight (int)
 		/// </summary>
 		[Description("For vertical timescales, the height of the row in pixels. For horizontal timescales, the column width.")]
-		[DefaultValue(24)]
+		[DefaultValue(DefaultRowHeight)]
 		[NotifyParentProperty( true )]
 		public int RowHeight
 		{
@@ -228,7 +228,7 @@ namespace BRIRENEX.WebPlanner {
 		/// Property StartPosition (int)
 		/// </summary>
 		[Description("The start of the displayed time zone. This is expressed in time units.")]
-		[DefaultValue(14)]
+		[DefaultValue(DefaultStartPosition)]
 		[RefreshProperties(RefreshProperties.All)]
 		[NotifyParentProperty( true )]
 		public int StartPosition
@@ -255,7 +255,7 @@ namespace BRIRENEX.WebPlanner {
 		/// Property TimeUnit (int)
 		/// </summary>
 		[NotifyParentProperty( true )]
-		[DefaultValue(30)]
+		[DefaultValue(DefaultTimeUnit)]
 		[Description("For Day mode, the time in minutes represented by one cell. For other modes, this may be expressed in days.")]
 		[RefreshProperties(RefreshProperties.All)]
 		public int TimeUnit

@@ -149,7 +149,7 @@ namespace BRIRENEX.WebPlanner
     /// Kept equal to DefaultCaptionHeight.
     /// </summary>
     [NotifyParentProperty(true)]
-    [DefaultValue(17)]
+    [DefaultValue(DefaultCaptionHeight)]
     public int Height
     {
       get { return this._height; }

@@ -311,7 +311,7 @@ namespace BRIRENEX.WebPlanner
         /// two cells. For example, if the date mode is displaying 30-minute cells, and this property
         /// is set to 2, the displayed time will increment by 1 hour.
         /// </summary>
-        [DefaultValue(0)]
+        [DefaultValue(DefaultTextInterval)]
         [Description("The interval, in cells, in which the time is to be displayed. An interval of 2 displays the time every other cell.")]
         [NotifyParentProperty(true)]
         public int TextInterval
