@@ -96,16 +96,16 @@ namespace BRIRENEX.WebPlanner
 
 		#region Events
 		// Create event with custom event accessors
-		private HeaderChangeEventHandler cb;
+		private HeaderChangeEventHandler _onHeaderChanged;
 
 		public event HeaderChangeEventHandler OnHeaderChanged
 		{
 			// Synchronized locks on this instance, so concurrent subscribe and unsubscribe calls
 			// cannot lose a handler.
 			[MethodImpl(MethodImplOptions.Synchronized)]
-			add { cb += value; }
+			add { _onHeaderChanged += value; }
 			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove { cb -= value; }
+			remove { _onHeaderChanged -= value; }
 		}
 		#endregion Events
 
@@ -393,9 +393,9 @@ namespace BRIRENEX.WebPlanner
 				cs.OnComponentChanged(_owner, null, null, null);
 
 			// Raise an event to be sent downstream
-			if (cb != null)
+			if (_onHeaderChanged != null)
 			{
-				cb(this, new EventArgs());
+				_onHeaderChanged(this, new EventArgs());
 			}
 		}
 
