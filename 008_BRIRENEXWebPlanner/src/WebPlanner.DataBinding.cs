@@ -585,8 +585,7 @@ namespace BRIRENEX.WebPlanner
           pe.Caption.Text = _selectedEventCaption;
         // When the new event illegally overlaps, it is not added. Subscribers to FailedCreate get the cell
         // range instead, and null is returned.
-        bool b = IllegallyOverlaps(pe, _selectedEventBegin, _selectedEventEnd, _selectedEventPosition);
-        if (b)
+        if (IllegallyOverlaps(pe, _selectedEventBegin, _selectedEventEnd, _selectedEventPosition))
         {
           if (_failedCreate != null)
           {
