@@ -1092,7 +1092,7 @@ namespace BRIRENEX.WebPlanner
             {
               PlannerEvent pe = null;
               if (DefaultEvent == null)
-                pe = new PlannerEvent((IPlanner)this);
+                pe = new PlannerEvent(this);
               else
                 pe = (PlannerEvent)DefaultEvent.Clone();
               pe.Origin = EventOrigin.DataStore;
