@@ -104,7 +104,7 @@ namespace BRIRENEX.WebPlanner.Design
       {
         WebPlanner p = (WebPlanner)this.Component;
         IController controller = p.GetController(controllerName);
-        if (controller != null) { p.Controller = (IController)controller; }
+        if (controller != null) { p.Controller = controller; }
       }
     }
     #endregion
