@@ -27,7 +27,7 @@ namespace Universal_Installer
                 {
                     '='
                 }, 2)
-                    select x.Trim()).ToArray<string>();
+                    select x.Trim()).ToArray();
                 if (keyValue.Length == 2)
                 {
                     string key = keyValue[0].ToLower();
@@ -97,8 +97,7 @@ namespace Universal_Installer
             if (!makeRef)
             {
                 // DBTYPENAME takes the first new slot right after the copied lines.
-                int num2 = lines.Length;
-                newLines[num2] = "DBTYPENAME=SQL";
+                newLines[lines.Length] = "DBTYPENAME=SQL";
             }
 
             if (!makeConfig)
