@@ -19,8 +19,8 @@ namespace Universal_Installer
             APCINIConfig config = new APCINIConfig();
             string s = File.ReadAllText(path);
             bool encryptVal = false;
-            var str = s.Replace("\r\n", "\n").Split('\n').Where(x => !string.IsNullOrWhiteSpace(x)).ToArray();
-            foreach (string v in str)
+            var lines = s.Replace("\r\n", "\n").Split('\n').Where(x => !string.IsNullOrWhiteSpace(x)).ToArray();
+            foreach (string v in lines)
             {
                 // Split on the first '=' only, so values that contain '=' stay whole; lines
                 // without '=' are skipped.

@@ -19,9 +19,9 @@ namespace Universal_Installer
         {
 
             // Blank lines are dropped, and each remaining line is split on its first '=' only.
-            var str = File.ReadAllText(path).Replace("\r\n", "\n").Split('\n').Where((x => !string.IsNullOrWhiteSpace(x))).ToArray();
+            var lines = File.ReadAllText(path).Replace("\r\n", "\n").Split('\n').Where((x => !string.IsNullOrWhiteSpace(x))).ToArray();
             bool encryptVal = false;
-            foreach (string v in str)
+            foreach (string v in lines)
             {
                 string[] values = v.Split(new char[] { '=' }, 2).Select((string x) => x.Trim()).ToArray();
                 if (values.Length == 2)
@@ -94,8 +94,8 @@ namespace Universal_Installer
         /// </summary>
         public static bool parseAutoUpdate(string path, SQLConfiguration config)
         {
-            var str = File.ReadAllText(path).Replace("\r\n", "\n").Split('\n').Where(x => !string.IsNullOrWhiteSpace(x)).ToArray();
-            foreach (string v in str)
+            var lines = File.ReadAllText(path).Replace("\r\n", "\n").Split('\n').Where(x => !string.IsNullOrWhiteSpace(x)).ToArray();
+            foreach (string v in lines)
             {
                 string[] values = v.Split(new char[] { '=' }, 2).Select((string x) => x.Trim()).ToArray();
                 if (values.Length == 2)
