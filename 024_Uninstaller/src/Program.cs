@@ -44,8 +44,7 @@ namespace Uninstaller
 
         private static void EnsureResultsIsNotRunning()
         {
-            Process[] processesByName = Process.GetProcessesByName("results");
-            if (processesByName.Length != 0)
+            if (Process.GetProcessesByName("results").Length != 0)
             {
                 MessageBox.Show("Results is currently running. Please close Results before running this uninstaller.", "Results is Running", MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
                 Environment.Exit(0);
