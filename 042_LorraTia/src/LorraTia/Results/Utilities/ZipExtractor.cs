@@ -32,11 +32,11 @@ namespace LorraTia.Results.Utilities
 				File.WriteAllBytes (_tempPath, _zipData);
 				GC.Collect ();
 			} catch (Exception ex) {
-				Exception error1 = new InstallationException ("The system was unable to write installation files to the hard drive. Please ensure that you have the access permissions necessary to install programs.", ex);
+				Exception writeError = new InstallationException ("The system was unable to write installation files to the hard drive. Please ensure that you have the access permissions necessary to install programs.", ex);
 				if (_error != null) {
-					_error (error1, false);
+					_error (writeError, false);
 				} else {
-					throw error1;
+					throw writeError;
 				}
 			}
 
