@@ -33,7 +33,7 @@ namespace BelnoRen.Server
 		}
 
 		public CorruptFileDetectedException(object _0, Exception innerException = null)
-			: this(innerException, unchecked((int)-519962530), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.CorruptFileDetectedException, _0)) { WriteEvent(_0); }
+			: this(innerException, -519962530, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.CorruptFileDetectedException, _0)) { WriteEvent(_0); }
 		private void WriteEvent(object _0)
 		{
 			// Each argument is formatted on its own as "{0}", so a null argument still yields an

@@ -32,7 +32,7 @@ namespace BelnoRen.Server
 		}
 
 		public CouldNotConnectToReportingServerException(object _0, object _1, Exception innerException = null)
-			: this(innerException, unchecked((int)-519962529), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.CouldNotConnectToReportingServerException, _0, _1)) { WriteEvent(_0, _1); }
+			: this(innerException, -519962529, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.CouldNotConnectToReportingServerException, _0, _1)) { WriteEvent(_0, _1); }
 		private void WriteEvent(object _0, object _1)
 		{
 			// The event text has two entries, one for each argument in the order given, so its

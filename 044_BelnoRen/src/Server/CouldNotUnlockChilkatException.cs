@@ -36,9 +36,9 @@ namespace BelnoRen.Server
 		}
 
 		public CouldNotUnlockChilkatException()
-			: this(null, unchecked((int)-519962528), Server.ExceptionStrings.CouldNotUnlockChilkatException) { WriteEvent(); }
+			: this(null, -519962528, Server.ExceptionStrings.CouldNotUnlockChilkatException) { WriteEvent(); }
 		public CouldNotUnlockChilkatException(Exception innerException)
-			: this(innerException, unchecked((int)-519962528), Server.ExceptionStrings.CouldNotUnlockChilkatException) { WriteEvent(); }
+			: this(innerException, -519962528, Server.ExceptionStrings.CouldNotUnlockChilkatException) { WriteEvent(); }
 		private void WriteEvent()
 		{
 			// An empty array is passed because the fixed message needs no arguments.

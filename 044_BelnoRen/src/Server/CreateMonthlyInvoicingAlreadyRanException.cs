@@ -32,7 +32,7 @@ namespace BelnoRen.Server
 		}
 
 		public CreateMonthlyInvoicingAlreadyRanException(object _0, Exception innerException = null)
-			: this(innerException, unchecked((int)-519962523), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.CreateMonthlyInvoicingAlreadyRanException, _0)) { WriteEvent(_0); }
+			: this(innerException, -519962523, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.CreateMonthlyInvoicingAlreadyRanException, _0)) { WriteEvent(_0); }
 		private void WriteEvent(object _0)
 		{
 			// The one argument becomes exactly one insertion string in the event.

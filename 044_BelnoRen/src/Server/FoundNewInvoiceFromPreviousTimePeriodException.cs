@@ -32,7 +32,7 @@ namespace BelnoRen.Server
 		}
 
 		public FoundNewInvoiceFromPreviousTimePeriodException(object _0, object _1, Exception innerException = null)
-			: this(innerException, unchecked((int)-519962522), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.FoundNewInvoiceFromPreviousTimePeriodException, _0, _1)) { WriteEvent(_0, _1); }
+			: this(innerException, -519962522, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.FoundNewInvoiceFromPreviousTimePeriodException, _0, _1)) { WriteEvent(_0, _1); }
 		private void WriteEvent(object _0, object _1)
 		{
 			// Each argument is formatted separately, giving two entries that line up with the

@@ -32,7 +32,7 @@ namespace BelnoRen.Server
 		}
 
 		public InvalidMediaIdFoundException(object _0, object _1, Exception innerException = null)
-			: this(innerException, unchecked((int)-519962527), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.InvalidMediaIdFoundException, _0, _1)) { WriteEvent(_0, _1); }
+			: this(innerException, -519962527, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.InvalidMediaIdFoundException, _0, _1)) { WriteEvent(_0, _1); }
 		private void WriteEvent(object _0, object _1)
 		{
 			// Each value is formatted separately, so the event gets exactly two entries that match

@@ -32,7 +32,7 @@ namespace BelnoRen.Server
 		}
 
 		public InvalidMediaLocationException(object _0, object _1, Exception innerException = null)
-			: this(innerException, unchecked((int)-519962526), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.InvalidMediaLocationException, _0, _1)) { WriteEvent(_0, _1); }
+			: this(innerException, -519962526, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.InvalidMediaLocationException, _0, _1)) { WriteEvent(_0, _1); }
 		private void WriteEvent(object _0, object _1)
 		{
 			// Two insertion strings are passed, one for each argument, each formatted on its own.

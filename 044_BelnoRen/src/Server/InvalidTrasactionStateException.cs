@@ -37,9 +37,9 @@ namespace BelnoRen.Server
 		}
 
 		public InvalidTrasactionStateException()
-			: this(null, unchecked((int)-519962532), Server.ExceptionStrings.InvalidTrasactionStateException) { WriteEvent(); }
+			: this(null, -519962532, Server.ExceptionStrings.InvalidTrasactionStateException) { WriteEvent(); }
 		public InvalidTrasactionStateException(Exception innerException)
-			: this(innerException, unchecked((int)-519962532), Server.ExceptionStrings.InvalidTrasactionStateException) { WriteEvent(); }
+			: this(innerException, -519962532, Server.ExceptionStrings.InvalidTrasactionStateException) { WriteEvent(); }
 		private void WriteEvent()
 		{
 			string[] strings = new string[] {};

@@ -32,7 +32,7 @@ namespace BelnoRen.Server
 		}
 
 		public InvoiceAmountsChangedInTimePeriodException(object _0, Exception innerException = null)
-			: this(innerException, unchecked((int)-519962521), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.InvoiceAmountsChangedInTimePeriodException, _0)) { WriteEvent(_0); }
+			: this(innerException, -519962521, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.InvoiceAmountsChangedInTimePeriodException, _0)) { WriteEvent(_0); }
 		private void WriteEvent(object _0)
 		{
 			// Exactly one insertion string is passed, formatted with "{0}".

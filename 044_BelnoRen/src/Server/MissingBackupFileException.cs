@@ -36,9 +36,9 @@ namespace BelnoRen.Server
 		}
 
 		public MissingBackupFileException()
-			: this(null, unchecked((int)-519962518), Server.ExceptionStrings.MissingBackupFileException) { WriteEvent(); }
+			: this(null, -519962518, Server.ExceptionStrings.MissingBackupFileException) { WriteEvent(); }
 		public MissingBackupFileException(Exception innerException)
-			: this(innerException, unchecked((int)-519962518), Server.ExceptionStrings.MissingBackupFileException) { WriteEvent(); }
+			: this(innerException, -519962518, Server.ExceptionStrings.MissingBackupFileException) { WriteEvent(); }
 		private void WriteEvent()
 		{
 			// No insertion strings are passed because the message is fixed.

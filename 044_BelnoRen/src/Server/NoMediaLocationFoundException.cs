@@ -32,7 +32,7 @@ namespace BelnoRen.Server
 		}
 
 		public NoMediaLocationFoundException(object _0, Exception innerException = null)
-			: this(innerException, unchecked((int)-519962525), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.NoMediaLocationFoundException, _0)) { WriteEvent(_0); }
+			: this(innerException, -519962525, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.NoMediaLocationFoundException, _0)) { WriteEvent(_0); }
 		private void WriteEvent(object _0)
 		{
 			// Formatting with "{0}" always yields exactly one entry, even when the argument is

@@ -36,9 +36,9 @@ namespace BelnoRen.Server
 		}
 
 		public OneOrMoreCorruptDocumentsException()
-			: this(null, unchecked((int)-519962517), Server.ExceptionStrings.OneOrMoreCorruptDocumentsException) { WriteEvent(); }
+			: this(null, -519962517, Server.ExceptionStrings.OneOrMoreCorruptDocumentsException) { WriteEvent(); }
 		public OneOrMoreCorruptDocumentsException(Exception innerException)
-			: this(innerException, unchecked((int)-519962517), Server.ExceptionStrings.OneOrMoreCorruptDocumentsException) { WriteEvent(); }
+			: this(innerException, -519962517, Server.ExceptionStrings.OneOrMoreCorruptDocumentsException) { WriteEvent(); }
 		private void WriteEvent()
 		{
 			// An empty array is passed because the message takes no arguments.

@@ -36,9 +36,9 @@ namespace BelnoRen.Server
 		}
 
 		public OnlyOneStreamPerFileException()
-			: this(null, unchecked((int)-519962524), Server.ExceptionStrings.OnlyOneStreamPerFileException) { WriteEvent(); }
+			: this(null, -519962524, Server.ExceptionStrings.OnlyOneStreamPerFileException) { WriteEvent(); }
 		public OnlyOneStreamPerFileException(Exception innerException)
-			: this(innerException, unchecked((int)-519962524), Server.ExceptionStrings.OnlyOneStreamPerFileException) { WriteEvent(); }
+			: this(innerException, -519962524, Server.ExceptionStrings.OnlyOneStreamPerFileException) { WriteEvent(); }
 		private void WriteEvent()
 		{
 			// The event has no insertion strings because the message takes no arguments.

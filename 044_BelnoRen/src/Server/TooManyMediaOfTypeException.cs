@@ -32,7 +32,7 @@ namespace BelnoRen.Server
 		}
 
 		public TooManyMediaOfTypeException(object _0, Exception innerException = null)
-			: this(innerException, unchecked((int)-519962516), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.TooManyMediaOfTypeException, _0)) { WriteEvent(_0); }
+			: this(innerException, -519962516, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.TooManyMediaOfTypeException, _0)) { WriteEvent(_0); }
 		private void WriteEvent(object _0)
 		{
 			// Exactly one insertion string is passed, even when the argument is null.

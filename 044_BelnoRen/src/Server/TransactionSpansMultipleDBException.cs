@@ -36,9 +36,9 @@ namespace BelnoRen.Server
 		}
 
 		public TransactionSpansMultipleDBException()
-			: this(null, unchecked((int)-519962531), Server.ExceptionStrings.TransactionSpansMultipleDBException) { WriteEvent(); }
+			: this(null, -519962531, Server.ExceptionStrings.TransactionSpansMultipleDBException) { WriteEvent(); }
 		public TransactionSpansMultipleDBException(Exception innerException)
-			: this(innerException, unchecked((int)-519962531), Server.ExceptionStrings.TransactionSpansMultipleDBException) { WriteEvent(); }
+			: this(innerException, -519962531, Server.ExceptionStrings.TransactionSpansMultipleDBException) { WriteEvent(); }
 		private void WriteEvent()
 		{
 			// No insertion strings are passed because the message has no arguments.

@@ -32,7 +32,7 @@ namespace BelnoRen.Server
 		}
 
 		public UnzipFailedException(object _0, Exception innerException = null)
-			: this(innerException, unchecked((int)-519962520), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.UnzipFailedException, _0)) { WriteEvent(_0); }
+			: this(innerException, -519962520, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.UnzipFailedException, _0)) { WriteEvent(_0); }
 		private void WriteEvent(object _0)
 		{
 			// One argument gives exactly one insertion string.

@@ -32,7 +32,7 @@ namespace BelnoRen.Server
 		}
 
 		public ZipFailedException(object _0, Exception innerException = null)
-			: this(innerException, unchecked((int)-519962519), Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.ZipFailedException, _0)) { WriteEvent(_0); }
+			: this(innerException, -519962519, Server.ExceptionStrings.SafeFormat(Server.ExceptionStrings.ZipFailedException, _0)) { WriteEvent(_0); }
 		private void WriteEvent(object _0)
 		{
 			// A single insertion string is formatted from the one argument.
