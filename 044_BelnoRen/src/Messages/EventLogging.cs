@@ -34,9 +34,9 @@ namespace BelnoRen.Messages
             // Only a call without an error writes to the log; with an error, category, id and
             // arguments are just attached to its Data. Data.Add throws on a repeated key, so
             // passing the same exception twice fails.
-            bool testCrashes = (error == null);
+            bool writeToLog = (error == null);
 
-            if (!testCrashes)
+            if (!writeToLog)
             {
                 error.Data.Add("Category", category);
                 error.Data.Add("EventId", eventId);
