@@ -24,7 +24,7 @@ namespace Universal_Installer
             {
                 // Split on the first '=' only, so values that contain '=' stay whole; lines
                 // without '=' are skipped.
-                string[] values = v.Split(new char[] { '=' }, 2).Select((string x) => x.Trim()).ToArray();
+                string[] values = v.Split(new char[] { '=' }, 2).Select(x => x.Trim()).ToArray();
                 if (values.Length == 2)
                 {
                     string key = values[0].ToLower();

@@ -19,11 +19,11 @@ namespace Universal_Installer
         {
 
             // Blank lines are dropped, and each remaining line is split on its first '=' only.
-            var lines = File.ReadAllText(path).Replace("\r\n", "\n").Split('\n').Where((x => !string.IsNullOrWhiteSpace(x))).ToArray();
+            var lines = File.ReadAllText(path).Replace("\r\n", "\n").Split('\n').Where(x => !string.IsNullOrWhiteSpace(x)).ToArray();
             bool encryptVal = false;
             foreach (string v in lines)
             {
-                string[] values = v.Split(new char[] { '=' }, 2).Select((string x) => x.Trim()).ToArray();
+                string[] values = v.Split(new char[] { '=' }, 2).Select(x => x.Trim()).ToArray();
                 if (values.Length == 2)
                 {
                     string key = values[0].ToLower();
@@ -97,7 +97,7 @@ namespace Universal_Installer
             var lines = File.ReadAllText(path).Replace("\r\n", "\n").Split('\n').Where(x => !string.IsNullOrWhiteSpace(x)).ToArray();
             foreach (string v in lines)
             {
-                string[] values = v.Split(new char[] { '=' }, 2).Select((string x) => x.Trim()).ToArray();
+                string[] values = v.Split(new char[] { '=' }, 2).Select(x => x.Trim()).ToArray();
                 if (values.Length == 2)
                 {
                     string key = values[0].ToLower();

@@ -14,13 +14,13 @@ namespace LorraTia.Results.Utilities
 		{
 			string[] lines = (from x in File.ReadAllText(path).Replace("\r\n", "\n").Split('\n')
 							  where !String.IsNullOrWhiteSpace(x)
-							  select x).ToArray<string>();
+							  select x).ToArray();
 
 			install.DatabaseConfiguration = new SQLConfiguration();
 			foreach (string line in lines)
 			{
 				var read = (from x in line.Split(new[] { '=' }, 2)
-							select x.Trim()).ToArray<string>();
+							select x.Trim()).ToArray();
 
 				if (read.Length < 2)
 				{
