@@ -74,22 +74,21 @@ namespace Universal_Installer
             try
             {
                 //Parse NetSuite ID from DirData filename
-                string ID = config.DataDir;
-                string IDP = "";
+                string digits = "";
                 // Keeps only the first run of digits, e.g. "C:\Data\Client12345\Files" gives
                 // "12345"; no digits gives an empty string.
-                foreach (char c in ID)
+                foreach (char c in config.DataDir)
                 {
                     if ("0123456789".Contains(c))
                     {
-                        IDP = (IDP + c.ToString());
+                        digits = digits + c.ToString();
                     }
-                    else if (IDP.Length > 0)
+                    else if (digits.Length > 0)
                     {
                         break;
                     }
                 }
-                config.NetSuiteID = IDP;
+                config.NetSuiteID = digits;
             }
             catch
             {
