@@ -41,7 +41,7 @@ namespace BelnoRen.Client
 		void WriteEvent(object argumentZero)
 		{
 			string[] strings = new string[] { Client.ExceptionStrings.SafeFormat("{0}", argumentZero) };
-			Client.WriteEvent(Client.EventLogName, Client.EventSourceName, Client.EventCategoryId, EventLogEntryType.Error, unchecked((long)3238199346), strings, this);
+			Client.WriteEvent(Client.EventLogName, Client.EventSourceName, Client.EventCategoryId, EventLogEntryType.Error, 3238199346L, strings, this);
 		}
 
 		#endregion

@@ -41,7 +41,7 @@ namespace BelnoRen.Client
 		void WriteEvent(object argumentZero, object argumentOne)
 		{
 			string[] strings = new string[] { Client.ExceptionStrings.SafeFormat("{0}", argumentZero), Client.ExceptionStrings.SafeFormat("{0}", argumentOne) };
-			Client.WriteEvent(Client.EventLogName, Client.EventSourceName, Client.EventCategoryId, EventLogEntryType.Error, unchecked((long)3238199336), strings, this);
+			Client.WriteEvent(Client.EventLogName, Client.EventSourceName, Client.EventCategoryId, EventLogEntryType.Error, 3238199336L, strings, this);
 		}
 
 		#endregion

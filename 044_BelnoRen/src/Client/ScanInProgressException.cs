@@ -50,7 +50,7 @@ namespace BelnoRen.Client
 		void WriteEvent()
 		{
 			string[] strings = new string[0];
-			Client.WriteEvent(Client.EventLogName, Client.EventSourceName, Client.EventCategoryId, EventLogEntryType.Error, unchecked((long)3238199341), strings, this);
+			Client.WriteEvent(Client.EventLogName, Client.EventSourceName, Client.EventCategoryId, EventLogEntryType.Error, 3238199341L, strings, this);
 		}
 
 		#endregion
