@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new ContentEncodingNotSupportedException((Exception)null, hResult, message);
+			return new ContentEncodingNotSupportedException(null, hResult, message);
 		}
 
 		private ContentEncodingNotSupportedException(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public ContentEncodingNotSupportedException()
-			: this((Exception)null, -519962605, Server.ExceptionStrings.ContentEncodingNotSupportedException)
+			: this(null, -519962605, Server.ExceptionStrings.ContentEncodingNotSupportedException)
 		{
 			this.WriteEvent();
 		}

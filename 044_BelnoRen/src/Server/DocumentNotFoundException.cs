@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new DocumentNotFoundException((Exception)null, hResult, message);
+			return new DocumentNotFoundException(null, hResult, message);
 		}
 
 		private DocumentNotFoundException(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public DocumentNotFoundException()
-			: this((Exception)null, -519962604, Server.ExceptionStrings.DocumentNotFoundException)
+			: this(null, -519962604, Server.ExceptionStrings.DocumentNotFoundException)
 		{
 			this.WriteEvent();
 		}

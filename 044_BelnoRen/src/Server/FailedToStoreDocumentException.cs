@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new FailedToStoreDocumentException((Exception)null, hResult, message);
+			return new FailedToStoreDocumentException(null, hResult, message);
 		}
 
 		private FailedToStoreDocumentException(Exception innerException, int hResult, string message)

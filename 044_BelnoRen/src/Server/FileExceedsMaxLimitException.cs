@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new FileExceedsMaxLimitException((Exception)null, hResult, message);
+			return new FileExceedsMaxLimitException(null, hResult, message);
 		}
 
 		private FileExceedsMaxLimitException(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public FileExceedsMaxLimitException()
-			: this((Exception)null, -519962603, Server.ExceptionStrings.FileExceedsMaxLimitException)
+			: this(null, -519962603, Server.ExceptionStrings.FileExceedsMaxLimitException)
 		{
 			this.WriteEvent();
 		}

@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new InvalidContentException((Exception)null, hResult, message);
+			return new InvalidContentException(null, hResult, message);
 		}
 
 		private InvalidContentException(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public InvalidContentException()
-			: this((Exception)null, -519962602, Server.ExceptionStrings.InvalidContentException)
+			: this(null, -519962602, Server.ExceptionStrings.InvalidContentException)
 		{
 			this.WriteEvent();
 		}

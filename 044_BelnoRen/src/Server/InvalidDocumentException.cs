@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new InvalidDocumentException((Exception)null, hResult, message);
+			return new InvalidDocumentException(null, hResult, message);
 		}
 
 		private InvalidDocumentException(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public InvalidDocumentException()
-			: this((Exception)null, -519962601, Server.ExceptionStrings.InvalidDocumentException)
+			: this(null, -519962601, Server.ExceptionStrings.InvalidDocumentException)
 		{
 			this.WriteEvent();
 		}

@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new InvalidPassword((Exception)null, hResult, message);
+			return new InvalidPassword(null, hResult, message);
 		}
 
 		private InvalidPassword(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public InvalidPassword()
-			: this((Exception)null, -519962596, Server.ExceptionStrings.InvalidPassword)
+			: this(null, -519962596, Server.ExceptionStrings.InvalidPassword)
 		{
 			this.WriteEvent();
 		}

@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new InvalidPermissionsException((Exception)null, hResult, message);
+			return new InvalidPermissionsException(null, hResult, message);
 		}
 
 		private InvalidPermissionsException(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public InvalidPermissionsException()
-			: this((Exception)null, -519962595, Server.ExceptionStrings.InvalidPermissionsException)
+			: this(null, -519962595, Server.ExceptionStrings.InvalidPermissionsException)
 		{
 			this.WriteEvent();
 		}

@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new InvalidUploadIdException((Exception)null, hResult, message);
+			return new InvalidUploadIdException(null, hResult, message);
 		}
 
 		private InvalidUploadIdException(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public InvalidUploadIdException()
-			: this((Exception)null, -519962600, Server.ExceptionStrings.InvalidUploadIdException)
+			: this(null, -519962600, Server.ExceptionStrings.InvalidUploadIdException)
 		{
 			this.WriteEvent();
 		}

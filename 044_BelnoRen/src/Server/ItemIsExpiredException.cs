@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new ItemIsExpiredException((Exception)null, hResult, message);
+			return new ItemIsExpiredException(null, hResult, message);
 		}
 
 		private ItemIsExpiredException(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public ItemIsExpiredException()
-			: this((Exception)null, -519962594, Server.ExceptionStrings.ItemIsExpiredException)
+			: this(null, -519962594, Server.ExceptionStrings.ItemIsExpiredException)
 		{
 			this.WriteEvent();
 		}

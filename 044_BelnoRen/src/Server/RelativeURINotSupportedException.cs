@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new RelativeURINotSupportedException((Exception)null, hResult, message);
+			return new RelativeURINotSupportedException(null, hResult, message);
 		}
 
 		private RelativeURINotSupportedException(Exception innerException, int hResult, string message)

@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new ServerDoesNotExistException((Exception)null, hResult, message);
+			return new ServerDoesNotExistException(null, hResult, message);
 		}
 
 		private ServerDoesNotExistException(Exception innerException, int hResult, string message)

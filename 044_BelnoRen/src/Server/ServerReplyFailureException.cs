@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new ServerReplyFailureException((Exception)null, hResult, message);
+			return new ServerReplyFailureException(null, hResult, message);
 		}
 
 		private ServerReplyFailureException(Exception innerException, int hResult, string message)

@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new UnableToCreateException((Exception)null, hResult, message);
+			return new UnableToCreateException(null, hResult, message);
 		}
 
 		private UnableToCreateException(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public UnableToCreateException()
-			: this((Exception)null, -519962598, Server.ExceptionStrings.UnableToCreateException)
+			: this(null, -519962598, Server.ExceptionStrings.UnableToCreateException)
 		{
 			this.WriteEvent();
 		}

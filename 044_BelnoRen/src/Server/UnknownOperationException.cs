@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new UnknownOperationException((Exception)null, hResult, message);
+			return new UnknownOperationException(null, hResult, message);
 		}
 
 		private UnknownOperationException(Exception innerException, int hResult, string message)

@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new UserAccountActivated((Exception)null, hResult, message);
+			return new UserAccountActivated(null, hResult, message);
 		}
 
 		private UserAccountActivated(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public UserAccountActivated()
-			: this((Exception)null, -519962593, Server.ExceptionStrings.UserAccountActivated)
+			: this(null, -519962593, Server.ExceptionStrings.UserAccountActivated)
 		{
 			this.WriteEvent();
 		}

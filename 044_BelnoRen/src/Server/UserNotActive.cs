@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new UserNotActive((Exception)null, hResult, message);
+			return new UserNotActive(null, hResult, message);
 		}
 
 		private UserNotActive(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public UserNotActive()
-			: this((Exception)null, -519962592, Server.ExceptionStrings.UserNotActive)
+			: this(null, -519962592, Server.ExceptionStrings.UserNotActive)
 		{
 			this.WriteEvent();
 		}

@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new UserNotActiveAndExpired((Exception)null, hResult, message);
+			return new UserNotActiveAndExpired(null, hResult, message);
 		}
 
 		private UserNotActiveAndExpired(Exception innerException, int hResult, string message)
@@ -27,7 +27,7 @@ namespace BelnoRen.Server
 		}
 
 		public UserNotActiveAndExpired()
-			: this((Exception)null, -519962591, Server.ExceptionStrings.UserNotActiveAndExpired)
+			: this(null, -519962591, Server.ExceptionStrings.UserNotActiveAndExpired)
 		{
 			this.WriteEvent();
 		}

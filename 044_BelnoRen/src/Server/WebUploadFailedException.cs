@@ -16,7 +16,7 @@ namespace BelnoRen.Server
 
 		internal static Exception Create(int hResult, string message)
 		{
-			return new WebUploadFailedException((Exception)null, hResult, message);
+			return new WebUploadFailedException(null, hResult, message);
 		}
 
 		private WebUploadFailedException(Exception innerException, int hResult, string message)
