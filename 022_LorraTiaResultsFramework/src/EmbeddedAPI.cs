@@ -228,9 +228,9 @@ namespace LorraTia.Results.Framework
                             // BETWEEN is written as two inclusive comparisons and assumes
                             // valueList holds at least two entries.
                             string ccSubClause = "{0} >= {1} AND {0} <= {2}";
-                            string getReadRequestCrystalReportsFilterHelperString = this.GetReadRequestCrystalReportsFilterHelperString(wc.valueList[0]);
-                            string getReadRequestCrystalReportsFilterHelperString2 = this.GetReadRequestCrystalReportsFilterHelperString(wc.valueList[1]);
-                            subClauseStr = string.Format(ccSubClause, newColumnName, getReadRequestCrystalReportsFilterHelperString, getReadRequestCrystalReportsFilterHelperString2);
+                            string lowValue = this.GetReadRequestCrystalReportsFilterHelperString(wc.valueList[0]);
+                            string highValue = this.GetReadRequestCrystalReportsFilterHelperString(wc.valueList[1]);
+                            subClauseStr = string.Format(ccSubClause, newColumnName, lowValue, highValue);
                         }
                         else if (wc.comparison == WhereType.IN || wc.comparison == WhereType.NIN)
                         {
@@ -240,24 +240,24 @@ namespace LorraTia.Results.Framework
                             {
                                 valueList.Add(this.GetReadRequestCrystalReportsFilterHelperString(x));
                             }
-                            string getReadRequestCrystalReportsFilterHelperString = ParameterizedGeneratedWhereClause.ComparisonToString(wc.comparison);
-                            subClauseStr = string.Format(ccSubClause, newColumnName, getReadRequestCrystalReportsFilterHelperString, string.Join(", ", valueList));
+                            string comparisonOperator = ParameterizedGeneratedWhereClause.ComparisonToString(wc.comparison);
+                            subClauseStr = string.Format(ccSubClause, newColumnName, comparisonOperator, string.Join(", ", valueList));
                         }
                         else
                         {
                             string ccSubClause = "{0} {1} {2}";
-                            string getReadRequestCrystalReportsFilterHelperString = this.GetReadRequestCrystalReportsFilterHelperString(wc.value);
+                            string filterValue = this.GetReadRequestCrystalReportsFilterHelperString(wc.value);
 
                             // Crystal Reports uses * for the wild card in LIKE strings instead of SQL syntax of %
                             if (wc.comparison == WhereType.LIKE || wc.comparison == WhereType.NLIKE)
                             {
                                 // The replacement runs on the quoted value, so any literal % in
                                 // the search text also becomes a wildcard.
-                                getReadRequestCrystalReportsFilterHelperString = getReadRequestCrystalReportsFilterHelperString.Replace("%", "*");
+                                filterValue = filterValue.Replace("%", "*");
                             }
 
-                            string getReadRequestCrystalReportsFilterHelperString2 = ParameterizedGeneratedWhereClause.ComparisonToString(wc.comparison);
-                            subClauseStr = string.Format(ccSubClause, newColumnName, getReadRequestCrystalReportsFilterHelperString2, getReadRequestCrystalReportsFilterHelperString);
+                            string comparisonOperator = ParameterizedGeneratedWhereClause.ComparisonToString(wc.comparison);
+                            subClauseStr = string.Format(ccSubClause, newColumnName, comparisonOperator, filterValue);
                         }
                     }
                     else
