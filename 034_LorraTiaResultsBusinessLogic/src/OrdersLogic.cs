@@ -90,12 +90,12 @@ namespace LorraTia.Results.BusinessLogic
             {
                 if (readOnly == false)
                 {
-                    int pk;
+                    int rowsModified;
                     applySecurity(request);
-                    pk = (int)ProcessMeta.get("results_orders").ProcessEdit(request);
+                    rowsModified = (int)ProcessMeta.get("results_orders").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
-                    retVal.rowsModified = pk;
-                    retVal.success = (pk > 0);
+                    retVal.rowsModified = rowsModified;
+                    retVal.success = (rowsModified > 0);
                     return retVal;
                 }
                 else

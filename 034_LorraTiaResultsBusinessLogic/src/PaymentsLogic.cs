@@ -76,12 +76,12 @@ namespace LorraTia.Results.BusinessLogic
             {
                 if (readOnly == false)
                 {
-                    int pk;
+                    int rowsModified;
                     applySecurity(request);
-                    pk = (int)ProcessMeta.get("results_payments").ProcessEdit(request);
+                    rowsModified = (int)ProcessMeta.get("results_payments").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
-                    retVal.rowsModified = pk;
-                    retVal.success = (pk > 0);                    
+                    retVal.rowsModified = rowsModified;
+                    retVal.success = (rowsModified > 0);                    
                     return retVal;
                 }
                 else

@@ -70,10 +70,10 @@ namespace LorraTia.Results.BusinessLogic
             {
                 if (readOnly == false)
                 {
-                    int pk = (int)ProcessMeta.get("results_products").ProcessEdit(request);
+                    int rowsModified = (int)ProcessMeta.get("results_products").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
-                    retVal.rowsModified = pk;
-                    retVal.success = (pk > 0);
+                    retVal.rowsModified = rowsModified;
+                    retVal.success = (rowsModified > 0);
                     return retVal;
                 }
                 else

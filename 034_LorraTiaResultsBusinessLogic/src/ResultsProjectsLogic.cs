@@ -162,10 +162,10 @@ namespace LorraTia.Results.BusinessLogic
             {
                 if (readOnly == false)
                 {
-                    int pk = (int)ProcessMeta.get("results_salesopps").ProcessEdit(request);
+                    int rowsModified = (int)ProcessMeta.get("results_salesopps").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
-                    retVal.rowsModified = pk;
-                    retVal.success = (pk > 0);
+                    retVal.rowsModified = rowsModified;
+                    retVal.success = (rowsModified > 0);
                     return retVal;
                 }
                 else
@@ -194,7 +194,7 @@ namespace LorraTia.Results.BusinessLogic
             {
                 if (readOnly == false)
                 {
-                    int pk = (int)ProcessMeta.get("results_projects").ProcessEdit(request);
+                    int rowsModified = (int)ProcessMeta.get("results_projects").ProcessEdit(request);
                     UpdateResponse retVal = new UpdateResponse();
                     retVal.success = true;
                     return retVal;
