@@ -222,23 +222,23 @@ Friend Class EmailSelectForm
 		' Purpose:  Get EntryID of all subfolders of a given folder, store in m_arrFolders().
 		'
 		Dim strFolderName As String
-		Dim oFolder_Renamed, oApp_Renamed, objFolders_Renamed_Renamed, vFolder As Object
+		Dim oFolder, oApp, objFolders, vFolder As Object
 
-		oApp_Renamed = CreateObject("Outlook.Application")
-		objFolders_Renamed_Renamed = oApp_Renamed.GetNamespace("MAPI")
-		objFolders_Renamed_Renamed.Logon()
+		oApp = CreateObject("Outlook.Application")
+		objFolders = oApp.GetNamespace("MAPI")
+		objFolders.Logon()
 
 		' Get Parent Folder from ID.
-		vFolder = objFolders_Renamed_Renamed.GetFolderFromID(r_strFolderID)
+		vFolder = objFolders.GetFolderFromID(r_strFolderID)
 
 		' Get Subfolders of the Parent Folder.
-		For Each oFolder_Renamed In vFolder.Folders
+		For Each oFolder In vFolder.Folders
 
 			' Process only mail folders.
-			If oFolder_Renamed.DefaultItemType = 0 Then
+			If oFolder.DefaultItemType = 0 Then
 
 				' Create case-agnostic folder name.
-				strFolderName = UCase(oFolder_Renamed.Name)
+				strFolderName = UCase(oFolder.Name)
 
 				If strFolderName <> "DELETED ITEMS" Then
 
@@ -247,21 +247,21 @@ Friend Class EmailSelectForm
 					Else
 						ReDim Preserve m_arrFolders(UBound(m_arrFolders) + 1)
 					End If
-					m_arrFolders(UBound(m_arrFolders)) = oFolder_Renamed.EntryID
+					m_arrFolders(UBound(m_arrFolders)) = oFolder.EntryID
 
-					frmEmailSelect_GetSubFolderIDs(oFolder_Renamed.EntryID)
+					frmEmailSelect_GetSubFolderIDs(oFolder.EntryID)
 
 				End If
 
-			End If 'oFolder_Renamed.DefaultItemType = 0
+			End If 'oFolder.DefaultItemType = 0
 
-		Next oFolder_Renamed
+		Next oFolder
 
-		oFolder_Renamed = Nothing
+		oFolder = Nothing
 		vFolder = Nothing
-		objFolders_Renamed_Renamed.Logoff()
-		objFolders_Renamed_Renamed = Nothing
-		oApp_Renamed = Nothing
+		objFolders.Logoff()
+		objFolders = Nothing
+		oApp = Nothing
 
 	End Sub
 
@@ -343,7 +343,7 @@ Friend Class EmailSelectForm
 		'           in grid.
 		'
 		Dim strSQL As String
-		Dim Rs_Renamed As CommonDBLayer.Arrayset = Nothing
+		Dim Rs As CommonDBLayer.Arrayset = Nothing
 		Dim lRowCount As Short
 
 		frmEmailSelect_InitGrid()
@@ -357,16 +357,16 @@ Friend Class EmailSelectForm
 			strSQL = "SELECT DisplayName, Email, ContactID, AssociateID" & " FROM Results_ContactAssociates" & " WHERE ContactID = " & CStr(m_lngContactID) & " AND AssociateID = " & CStr(m_lngAssociateID) & " AND Email > '' ORDER BY DisplayName"
 		End If
 
-		If Program.CommonDB.OpenArraySet(strSQL, Rs_Renamed) Then
+		If Program.CommonDB.OpenArraySet(strSQL, Rs) Then
 			' An empty result leaves only the header row, and the default display name stays
 			' unset.
-			If Rs_Renamed.IsEmptySet() Then
+			If Rs.IsEmptySet() Then
 				Exit Sub
 			End If
 		End If
 
 
-		With Rs_Renamed
+		With Rs
 			grdEmailAddr.Redraw = False
 			.MoveFirst()
 
@@ -435,7 +435,7 @@ fTrapError:
 		' Purpose:  This is a recursive function. If all subfolders of the parent folder are to be
 		'           scanned based on the settings in Program.Sys.Configuration, load the default mail folders.
 		'
-		Dim strTest_Renamed As String
+		Dim strFolderName As String
 		Dim iRowCounter As Short
 		Dim blnCheck As Boolean
 		Dim oFolder As Object
@@ -448,13 +448,13 @@ fTrapError:
 
 		For Each oFolder In r_objFolder.Folders
 			If oFolder.DefaultItemType = 0 Then
-				strTest_Renamed = UCase(oFolder.Name)
+				strFolderName = UCase(oFolder.Name)
 				' Names are upper-cased first, so Deleted Items is skipped in any case, along with
 				' everything beneath it.
-				If strTest_Renamed <> "DELETED ITEMS" Then
+				If strFolderName <> "DELETED ITEMS" Then
 					' Inbox and Sent Items start ticked, or every folder does when
 					' ScanAllMailFolders is "Y".
-					blnCheck = (strTest_Renamed = "INBOX" Or strTest_Renamed = "SENT ITEMS" Or Program.Sys.Configuration.ScanAllMailFolders = "Y")
+					blnCheck = (strFolderName = "INBOX" Or strFolderName = "SENT ITEMS" Or Program.Sys.Configuration.ScanAllMailFolders = "Y")
 					iRowCounter = grdFolders.Rows
 					grdFolders.Rows = iRowCounter + 1
 					grdFolders.Row = iRowCounter

@@ -684,7 +684,7 @@ GTFFErr:
     ''' Items count to rise.
     ''' </summary>
     Private Function SendAndFlushOutlookMailQueue(ByRef OItem As Object, _
-        ByRef NameSpace_Renamed As Object, _
+        ByRef olNameSpace As Object, _
         ByRef fdSentItems As Object, _
         ByRef txtStatus As System.Windows.Forms.TextBox, ByRef Application As Object) As Boolean
         '- OItem Sending now, and the NameSpace are required parameters!
@@ -744,7 +744,7 @@ GTFFErr:
                     End If
                 Next
                 If fdSentItems.Items.Count = intSentBox Then
-                    ol_SentBox = NameSpace_Renamed.SyncObjects.item(1)
+                    ol_SentBox = olNameSpace.SyncObjects.item(1)
                     ol_SentBox.start()
                     For y = 1 To x
                         tempDateTime = CStr(Now)

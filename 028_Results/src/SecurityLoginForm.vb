@@ -28,7 +28,7 @@ Friend Class SecurityLoginForm
 		InitializeComponent()
         AddHandler Microsoft.Win32.SystemEvents.UserPreferenceChanged, AddressOf SystemEvents_UserPreferenceChanged
         Me.Font = System.Drawing.SystemFonts.IconTitleFont
-        Form_Initialize_Renamed()
+        Form_Initialize()
 	End Sub
 
     Public Property LoginSucceeded() As Boolean
@@ -52,7 +52,7 @@ Friend Class SecurityLoginForm
 #End Region 'Bubble Events to Container
 
 #Region "Initialize Form"
-    Private Sub Form_Initialize_Renamed()
+    Private Sub Form_Initialize()
         _loginSucceeded = False
     End Sub
 #End Region 'Initialize Form
