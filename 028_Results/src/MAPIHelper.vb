@@ -119,20 +119,20 @@ GTFFErr:
 
         Dim blnSendEMailOK As Boolean
         Dim l_strTemp1 As String
-        Dim l_intMsgLinesCount As Integer
+        Dim l_intImageCount As Integer
         Dim varMsgBodyLines As String
-        Dim varTempAppParent As Object
-        Dim l_lngaddr As Long
-        Dim varTmpFolder7, varMapi3 As Object
+        Dim varAttachment As Object
+        Dim l_lngTagStart As Long
+        Dim varSentFolder, varSentItems As Object
         Dim strTimeOutlookWasInvoked As String = ""
         Dim l_strHTMLOrPlain As Boolean
         Dim varMapi, varTmpFolder As Object
         Dim blnDontBatherUser As Boolean = False
-        Dim varFieldItems As Object
+        Dim olApp As Object
         Dim intTemp As Short
-        Dim intFieldLoop As Integer
-        Dim l_intWork, l_intPaperClipLoop As Integer
-        Dim mApplication66, varOItem As Object
+        Dim intSaveAsType As Integer
+        Dim l_intWork, l_intQuoteEnd As Integer
+        Dim olNameSpace, varOItem As Object
         Dim intPropType As Short
         Dim l_intPropTag As Integer
         Dim blnNeedToSaveInResults As Boolean
@@ -176,8 +176,8 @@ GTFFErr:
             ' Outlook 64-bit, and setups without Outlook, go through the MAPI class in the Else
             ' branch.
             If UCase(Results.Program.Sys.Configuration.UseOutLook) = "Y" And Results.Program.Sys.Configuration.UseOutLook64.ToUpper <> "Y" Then
-                Dim varBody As Object
-                Dim aARIpm As Integer
+                Dim rdoSession As Object
+                Dim intSendNowFolder As Integer
                 Dim l_strRecipient As String
 
                 TextIntoTextbox(o_txtStatus, "Opening link to Outlook, ", False)
@@ -191,21 +191,21 @@ GTFFErr:
                 L0 = "A 0020"
                 LogMailAt(L0)
 
-                varFieldItems = CreateObject("Outlook.Application")
+                olApp = CreateObject("Outlook.Application")
 
                 TextIntoTextbox(o_txtStatus, "Getting Outlook namespace", False)
                 L0 = "A 0040"
                 LogMailAt(L0)
-                mApplication66 = varFieldItems.GetNamespace("MAPI")
+                olNameSpace = olApp.GetNamespace("MAPI")
                 L0 = "A 0060"
                 LogMailAt(L0)
-                mApplication66.Logon()
+                olNameSpace.Logon()
                 L0 = "A 0080"
                 LogMailAt(L0)
 
                 TextIntoTextbox(o_txtStatus, "Getting default folder", False)
 
-                varTmpFolder = mApplication66.GetDefaultFolder(5) '- olFolderSentMail = 5
+                varTmpFolder = olNameSpace.GetDefaultFolder(5) '- olFolderSentMail = 5
                 L0 = "A 0091 B"
                 LogMailAt(L0)
 
@@ -213,25 +213,25 @@ GTFFErr:
                 ' The RDO session shares the MAPI session of the Outlook application, so items
                 ' created through it belong to the same profile. PointToRedemptionDLLs is called
                 ' before every RedemptionLoader use in this module.
-                varBody = Redemption.RedemptionLoader.new_RDOSession()
-                varBody.MAPIOBJECT = varFieldItems.Session.MAPIOBJECT
+                rdoSession = Redemption.RedemptionLoader.new_RDOSession()
+                rdoSession.MAPIOBJECT = olApp.Session.MAPIOBJECT
 
                 If v_blnSendNow Then
                     '- When we send it now, we create it in the folder set in the ini file (Sent Items by default).
 
-                    aARIpm = CInt(FENSAROIni.GetIniParam("[EMailing]", "SendNowMailbox", "5"))   '- 5 is Sent Items.
-                    If aARIpm < 0 Then
+                    intSendNowFolder = CInt(FENSAROIni.GetIniParam("[EMailing]", "SendNowMailbox", "5"))   '- 5 is Sent Items.
+                    If intSendNowFolder < 0 Then
                         '- A negative folder number means don't save the item.
                         blnDontBatherUser = True
-                        aARIpm = -aARIpm
+                        intSendNowFolder = -intSendNowFolder
                     End If
-                    L0 = "A 0091 F " & aARIpm
+                    L0 = "A 0091 F " & intSendNowFolder
                     LogMailAt(L0)
-                    varMapi = varBody.GetDefaultFolder(aARIpm).Items.Add("IPM.Note")
-                    L0 = "A 0093 Now (NOT) Sent Folder " & aARIpm & " No Save " & blnDontBatherUser
+                    varMapi = rdoSession.GetDefaultFolder(intSendNowFolder).Items.Add("IPM.Note")
+                    L0 = "A 0093 Now (NOT) Sent Folder " & intSendNowFolder & " No Save " & blnDontBatherUser
                     LogMailAt(L0)
                 Else
-                    varMapi = varBody.GetDefaultFolder(16).Items.Add("IPM.Note") '- 16 is Drafts.
+                    varMapi = rdoSession.GetDefaultFolder(16).Items.Add("IPM.Note") '- 16 is Drafts.
                     L0 = "A 0094 Later Drafts"
                     LogMailAt(L0)
                 End If
@@ -317,46 +317,46 @@ GTFFErr:
                 '- We'll place images within the outlook email's attachments instead of into the HTML.
                 If l_strHTMLOrPlain Then
 
-                    '- l_intMsgLinesCount counts the number of image attachments we add.
+                    '- l_intImageCount counts the number of image attachments we add.
                     l_strTemp1 = "<IMG "
-                    l_intMsgLinesCount = 0 : l_intWork = InStr(UCase(v_strBody), l_strTemp1)
+                    l_intImageCount = 0 : l_intWork = InStr(UCase(v_strBody), l_strTemp1)
                     Do While l_intWork > 0
                         '- Remember where the image tag begins, then pick out the image file name.
-                        l_lngaddr = l_intWork
+                        l_lngTagStart = l_intWork
                         ' The +5 skips src=" so that l_intWork lands on the first character of the
                         ' path. This needs a lower-case src= followed by a double quote. When src=
                         ' is missing, InStr gives 0, l_intWork becomes 5, and the test below sends
                         ' the tag to the else branch.
                         l_intWork = InStr(l_intWork, v_strBody, "src=") + 5
                         If l_intWork > 7 Then
-                            l_intMsgLinesCount = l_intMsgLinesCount + 1
-                            l_intPaperClipLoop = InStr(l_intWork, v_strBody, Chr(34))  '- Ending quote.
-                            varMsgBodyLines = Mid(v_strBody, l_intWork, l_intPaperClipLoop - l_intWork)
+                            l_intImageCount = l_intImageCount + 1
+                            l_intQuoteEnd = InStr(l_intWork, v_strBody, Chr(34))  '- Ending quote.
+                            varMsgBodyLines = Mid(v_strBody, l_intWork, l_intQuoteEnd - l_intWork)
                             varMsgBodyLines = Replace(varMsgBodyLines, "file:///", "")
                             varMsgBodyLines = Replace(varMsgBodyLines, "/", "\")
 
                             varMapi.Attachments.Add(varMsgBodyLines)
                             l_intAttachIndex = CInt(varMapi.attachments.count)
-                            varTempAppParent = varMapi.Attachments(l_intAttachIndex)
+                            varAttachment = varMapi.Attachments(l_intAttachIndex)
                             ' Every inline image gets the MIME type image/jpeg, whatever the file
                             ' type. Content IDs run myident_1, myident_2 and so on, in the order
                             ' the tags appear, and the body below points to them as cid:myident_N.
-                            varTempAppParent.Fields(&H370E001E) = "image/jpeg" '- PR_ATTACH_MIME_TAG
-                            varTempAppParent.Fields(&H3712001E) = "myident_" & CStr(l_intMsgLinesCount) '- PR_ATTACH_CONTENT_ID
+                            varAttachment.Fields(&H370E001E) = "image/jpeg" '- PR_ATTACH_MIME_TAG
+                            varAttachment.Fields(&H3712001E) = "myident_" & CStr(l_intImageCount) '- PR_ATTACH_CONTENT_ID
                             If Not blnDontBatherUser Then
                                 varMapi.save()
                             End If
                             varMapi.Attachments(l_intAttachIndex).Fields(&H370E001E) = "image/jpeg"
-                            varMapi.Attachments(l_intAttachIndex).Fields(&H3712001E) = "myident_" & CStr(l_intMsgLinesCount)
+                            varMapi.Attachments(l_intAttachIndex).Fields(&H3712001E) = "myident_" & CStr(l_intImageCount)
                             If Not blnDontBatherUser Then
                                 varMapi.save()
                             End If
 
-                            v_strBody = Left(v_strBody, l_intWork - 2) & "cid:myident_" & CStr(l_intMsgLinesCount) & Mid(v_strBody, l_intPaperClipLoop + 1)
+                            v_strBody = Left(v_strBody, l_intWork - 2) & "cid:myident_" & CStr(l_intImageCount) & Mid(v_strBody, l_intQuoteEnd + 1)
                         Else
                             ' Resumes the search three characters past the start of the tag that
                             ' had no src=, so that tag is not found again.
-                            l_intWork = l_lngaddr + 3
+                            l_intWork = l_lngTagStart + 3
                         End If
                         l_intWork = InStr(l_intWork, UCase(v_strBody), l_strTemp1)
                     Loop
@@ -390,7 +390,7 @@ GTFFErr:
 
                 ' The body is set again only when at least one image was attached, because only
                 ' then was v_strBody rewritten with cid references.
-                If l_intMsgLinesCount > 0 Then
+                If l_intImageCount > 0 Then
                     varMapi.HTMLBody = v_strBody
                     If Not blnDontBatherUser Then
                         varMapi.save()
@@ -491,10 +491,10 @@ GTFFErr:
                         ' Success is judged by Dir finding the file, not by SaveAs returning.
                         If v_strMsgFile <> "" And blnNeedToSaveInResults Then
                             '- 3 is olMSG.
-                            intFieldLoop = 3
+                            intSaveAsType = 3
                             Try
                                 varMsgBodyLines = varMapi.subject
-                                varMapi.SaveAs(v_strMsgFile, intFieldLoop)
+                                varMapi.SaveAs(v_strMsgFile, intSaveAsType)
                                 If Dir(v_strMsgFile) <> "" Then
                                     blnNeedToSaveInResults = False
                                 End If
@@ -525,13 +525,13 @@ GTFFErr:
                 If v_strMsgFile <> "" And blnNeedToSaveInResults And Not blnCausedAnError Then
                     L0 &= " M001"
                     LogMailAt(L0)
-                    intFieldLoop = 3
+                    intSaveAsType = 3
 
                     Try
                         blnNeedToSaveInResults = False
                         varMsgBodyLines = varMapi.subject
 
-                        varMapi.SaveAs(v_strMsgFile, intFieldLoop)
+                        varMapi.SaveAs(v_strMsgFile, intSaveAsType)
                         If Dir(v_strMsgFile) = "" Then
                             MsgBox("Please report Message file " & v_strMsgFile & " not created for an unknown reason")
                             blnNeedToSaveInResults = True
@@ -546,11 +546,11 @@ GTFFErr:
                 If blnNeedToSaveInResults And v_strMsgFile <> "" Then
                     If strTimeOutlookWasInvoked <> "" Then
                         Try
-1000:                       varTmpFolder7 = mApplication66.GetDefaultFolder(5)
-                            varMapi3 = varTmpFolder7.items
-                            varOItem = varMapi3.find(strTimeOutlookWasInvoked)
+1000:                       varSentFolder = olNameSpace.GetDefaultFolder(5)
+                            varSentItems = varSentFolder.items
+                            varOItem = varSentItems.find(strTimeOutlookWasInvoked)
                             If varOItem Is Nothing Then
-1500:                           varOItem = SearchAllMailFoldersForAnItem(mApplication66.folders, strTimeOutlookWasInvoked)
+1500:                           varOItem = SearchAllMailFoldersForAnItem(olNameSpace.folders, strTimeOutlookWasInvoked)
 1520:
                             End If
 
@@ -561,7 +561,7 @@ GTFFErr:
 2200:                           intSaveTries = 0
 2300:                           Do While intSaveTries < 20
                                     Try
-2400:                                   varMapi.SaveAs(v_strMsgFile, intFieldLoop)
+2400:                                   varMapi.SaveAs(v_strMsgFile, intSaveAsType)
 2415:                                   varMapi.mileage = ""
 2420:                                   If Not blnDontBatherUser Then varMapi.save()
 
@@ -579,7 +579,7 @@ GTFFErr:
                                             FENSAROMain.MyDoEvents()
                                         Loop
                                         If InStr(Err.Description, "operation fail") > 0 Then
-                                            varOItem = SearchAllMailFoldersForAnItem(mApplication66.folders, strTimeOutlookWasInvoked)
+                                            varOItem = SearchAllMailFoldersForAnItem(olNameSpace.folders, strTimeOutlookWasInvoked)
                                             If varOItem Is Nothing Then
                                                 Call MsgBox("Could not re-find item")
                                                 intSaveTries = "8888"
@@ -607,7 +607,7 @@ GTFFErr:
 
                 L0 &= " Q001"
                 LogMailAt(L0)
-                varTempAppParent = Nothing
+                varAttachment = Nothing
                 varMapi = Nothing
                 varMapi = Nothing
                 varOItem = Nothing
