@@ -70,9 +70,9 @@ Public Class FrameworkOptionalUpdate
         Program.chooseToUpdate = True
         While (Program.EnsureOutlookIsNotRunningCheck())
             Dim ans As Integer = MessageBox.Show("Outlook appears to be running on your system. This can interfere with the installation. Press Cancel to cancel the installation, or close Outlook and press Okay to continue the installation.", "Outlook is Running", MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
-            ' A result of 2 is DialogResult.Cancel. OK falls through and the loop checks Outlook
-            ' again, so the prompt repeats until Outlook is closed or the user cancels.
-            If ans = 2 Then
+            ' OK falls through and the loop checks Outlook again, so the prompt repeats until
+            ' Outlook is closed or the user cancels.
+            If ans = System.Windows.Forms.DialogResult.Cancel Then
                 Temp = True
                 Program.chooseToUpdate = False
                 Exit While

@@ -437,7 +437,7 @@ Partial Friend Class QBIExportCustomersVendorsForm
                             If Not g_blnDoingAll Then
                                 intRetryAnswer = CShort(MsgBox("Tried at least 3 times.  Do you want to try again?" & vbCr & vbCr & msg, MsgBoxStyle.YesNo))
                             Else
-                                intRetryAnswer = 7
+                                intRetryAnswer = MsgBoxResult.No
                             End If
 9500:                       If intRetryAnswer = MsgBoxResult.No Then
                                 Exit Sub

@@ -49,9 +49,8 @@ Partial Public Class SalesOpportunitiesGridControl
             MsgBox("This Sales Opportunity does not currently have a Linked Contact.", MsgBoxStyle.OkOnly, "No Linked Contact")
         ElseIf itemIDs.Length > 0 Then
             Dim HasNoContactID As Boolean = False
-            ' 1 matches MsgBoxResult.Ok, so the linked items open unless the user is asked and
-            ' cancels.
-            Dim msgResult As Integer = 1
+            ' The linked items open unless the user is asked and cancels.
+            Dim msgResult As Integer = MsgBoxResult.Ok
 
             For i = 0 To UBound(itemIDs)
                 If itemIDs(i) = "" Then
@@ -60,11 +59,11 @@ Partial Public Class SalesOpportunitiesGridControl
             Next
 
             If HasNoContactID Then
-                msgResult = 2
+                msgResult = MsgBoxResult.Cancel
                 msgResult = MsgBox("One or more of these Sales Opportunities do not currently have a Linked Contact. Would you like to Continue?", MsgBoxStyle.OkCancel, "No Linked Contact")
             End If
 
-            If msgResult = 1 Then
+            If msgResult = MsgBoxResult.Ok Then
                 ' When the user continues, the blank IDs are still passed along with the others.
                 OnOpenLinkedItem(New GridLinkedContactEventArgs(e.Tool.Key, itemIDs))
             End If
