@@ -212,7 +212,7 @@ Public Class AppointmentItem
         ' With no subject, the start time travels in the third argument with ADD_APPT. With a
         ' subject, the subject takes that slot and the start goes in the fifth, with INSERT_APPT.
         If subject = "" Then
-            Call LoadActivityRecord("ADD_APPT", appointmentID, CObj(startDateTime), ownerKey, Nothing, 0, "", "", 0, 0, "", "", "", 0, "", 0, 0, 0, "", "", "", 0, "", "", "", "", -9999, "", "", 0, "", "")
+            Call LoadActivityRecord("ADD_APPT", appointmentID, startDateTime, ownerKey, Nothing, 0, "", "", 0, 0, "", "", "", 0, "", 0, 0, 0, "", "", "", 0, "", "", "", "", -9999, "", "", 0, "", "")
         Else
             Call LoadActivityRecord("INSERT_APPT", appointmentID, subject, ownerKey, startDateTime, 0, "", "", 0, 0, "", "", "", 0, "", 0, 0, 0, "", "", "", 0, "", "", "", "", -9999, "", "", 0, "", "")
         End If
@@ -291,12 +291,12 @@ Public Class AppointmentItem
             ' writes nothing but still returns True.
             Select Case prompt
                 Case 0
-                    If LoadActivityRecord("CHANGE_COMPLETE", appointmentID, CObj(IIf(complete = True, "Y", "N")), "", Nothing, 0, "", "", 0, 0, "", "", "", 0, "", 0, 0, 0, "", "", "", 0, "", "", "", "", -9999, "", "", 0, "", "") = appointmentID Then
+                    If LoadActivityRecord("CHANGE_COMPLETE", appointmentID, IIf(complete = True, "Y", "N"), "", Nothing, 0, "", "", 0, 0, "", "", "", 0, "", 0, 0, 0, "", "", "", 0, "", "", "", "", -9999, "", "", 0, "", "") = appointmentID Then
                         ActivityNotification(appointmentID, False, True)
                     End If
 
                 Case 1
-                    LoadActivityRecord("CHANGE_RECURRENCE_COMPLETE", RecurrenceID, CObj(IIf(complete = True, "Y", "N")), "", Nothing, 0, "", "", 0, 0, "", "", "", 0, "", 0, 0, 0, "", "", "", 0, "", "", "", "", -9999, "", "", 0, "", "")
+                    LoadActivityRecord("CHANGE_RECURRENCE_COMPLETE", RecurrenceID, IIf(complete = True, "Y", "N"), "", Nothing, 0, "", "", 0, 0, "", "", "", 0, "", 0, 0, 0, "", "", "", 0, "", "", "", "", -9999, "", "", 0, "", "")
 
             End Select
 

@@ -91,7 +91,7 @@ Partial Module SWResults
     ''' user's own record.
     ''' </summary>
     Public Sub SecurityUsers(ByVal v_blnUserOnly As Boolean)
-        AddEditRecord(Program.MainForm, 2, "Users Maintenance", True, IIf(v_blnUserOnly, CObj(Program.Security.UserNbr), ""))
+        AddEditRecord(Program.MainForm, 2, "Users Maintenance", True, IIf(v_blnUserOnly, Program.Security.UserNbr, ""))
     End Sub
 
     ''' <summary>

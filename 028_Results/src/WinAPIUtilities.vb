@@ -443,9 +443,9 @@ Module WinAPIUtilities
     'Note        :
     'Date/Time   :
     '-------------------------------------------------------------------------------
-    DPS_Max = CObj(VB.IIf(V_varValue2 > V_varValue1,
-                          V_varValue2,
-                          V_varValue1))
+    DPS_Max = VB.IIf(V_varValue2 > V_varValue1,
+                     V_varValue2,
+                     V_varValue1)
   End Function
 
 
