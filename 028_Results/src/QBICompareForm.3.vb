@@ -5,8 +5,8 @@ Imports Results.QBIMain
 Partial Friend Class QBICompareForm
     Inherits System.Windows.Forms.Form
 
-    Private hc As Date
-    Private hd As Short
+    Private m_dteDayBeforeFound As Date
+    Private m_intQBReadResult As Short
 
     Public Sub CustChangeNotes(ByRef r_tblA As DataTable, ByVal v_FullNameCol As Short)
 
@@ -177,7 +177,7 @@ Partial Friend Class QBICompareForm
         System.Windows.Forms.Application.DoEvents()
         g_strImportWhat = r_strImportWhat
         strDateRange = g_strImportWhat
-        hd = QBIDataTable.Get25QBRecs3(strDateRange, "", r_dteStartDate, r_tblA, 1, "", VB6.Format(r_dteEndDate, "yyyy-mm-dd"), "", "", "ZZZY", "ZZZY", "")
+        m_intQBReadResult = QBIDataTable.Get25QBRecs3(strDateRange, "", r_dteStartDate, r_tblA, 1, "", VB6.Format(r_dteEndDate, "yyyy-mm-dd"), "", "", "ZZZY", "ZZZY", "")
 200:
         If QBIDataTable.GetDTValue(r_tblA, 1, 0) <> "*LAST*BADS" Then
             g_lngImpExpProc = g_lngImpExpProc + 1
@@ -188,15 +188,15 @@ Partial Friend Class QBICompareForm
             ' Splits the range around the day of the first payment returned. That day is validated
             ' here, then the days before and the days after are each handled by a recursive call
             ' until a range comes back empty.
-            hc = DateAdd(DateInterval.Day, -1, dteQBModTime)
+            m_dteDayBeforeFound = DateAdd(DateInterval.Day, -1, dteQBModTime)
             ' Stops recursing once the day before the found date falls ahead of the range start.
             ' Without this the lower half would be fetched again indefinitely.
-            If Not hc < r_dteStartDate Then
-                DoRecursivePaymentValidation(r_dteStartDate, hc, r_strImportWhat, r_intOutBuf)
+            If Not m_dteDayBeforeFound < r_dteStartDate Then
+                DoRecursivePaymentValidation(r_dteStartDate, m_dteDayBeforeFound, r_strImportWhat, r_intOutBuf)
             End If
 300:        dteQBModTime = DateAdd(DateInterval.Day, 1, dteQBModTime)
-            ' hc is a class field that the recursive call above may overwrite, so this upper range
-            ' is built from the local date instead.
+            ' m_dteDayBeforeFound is a class field that the recursive call above may overwrite, so
+            ' this upper range is built from the local date instead.
             DoRecursivePaymentValidation(dteQBModTime, r_dteEndDate, r_strImportWhat, r_intOutBuf)
         End If
         Exit Sub

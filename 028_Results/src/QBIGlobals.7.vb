@@ -4,7 +4,7 @@ Imports Microsoft.VisualBasic.Compatibility.VB6
 
 Partial Module QBIGlobals
 
-  Private ni As Short
+  Private m_intLastCleanupDay As Short
 
   ''' <summary>
   ''' Shortens oversized Res*.Tx? logs in the _QBI folder. At most once per day of the month, it
@@ -51,10 +51,10 @@ Partial Module QBIGlobals
       End If
     Loop
 
-    ' Only the day of the month is compared. Because ni starts at 0, the first call in a process
-    ' always runs the cleanup.
-    If ni <> Now.Day Then
-      ni = Now.Day
+    ' Only the day of the month is compared. Because m_intLastCleanupDay starts at 0, the first
+    ' call in a process always runs the cleanup.
+    If m_intLastCleanupDay <> Now.Day Then
+      m_intLastCleanupDay = Now.Day
       Dim lngMaxAgeInDays As Integer
       lngMaxAgeInDays = Val(QBIIni.GetIniParam("[QBI]", "QBI_MaxDaysForOldLogs", "180"))
       ' The folder is added to the path variable so the error message below shows the Old_Logs

@@ -3,7 +3,7 @@ Imports ResultsSystem.DB_TYPE_TYPE
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Partial Friend Class QBIImportInvoicesForm
     Inherits System.Windows.Forms.Form
-    Private kf As Short
+    Private m_intQBReadResult As Short
 
 
     Public Function AddResultsSomeOrderHeader(ByVal v_strTableExtra As String, ByRef r_tblA As DataTable, ByVal r_intRow As Int16, ByVal r_strImportWhat As String) As Integer
@@ -304,7 +304,7 @@ ErrHandler:
                 l_strItemListTag = "**QBOELineAdjust**"
                 l_strTransacLineIDTag = "<Line><ListID>"
             End If
-            kf = Get25QBRecs3("Transaction5", "Start", r_dteStartModifyDate, l_tblTransacList, GetQBMaxRecRead(), l_strTransacLineIDTag, l_strTransaction, l_strTransDateCol, l_strItemListTag, CStr(l_strModDateRangeStart), "ZZZY", m_strAutoContactListID)
+            m_intQBReadResult = Get25QBRecs3("Transaction5", "Start", r_dteStartModifyDate, l_tblTransacList, GetQBMaxRecRead(), l_strTransacLineIDTag, l_strTransaction, l_strTransDateCol, l_strItemListTag, CStr(l_strModDateRangeStart), "ZZZY", m_strAutoContactListID)
 
             Do While l_tblTransacList.Columns.Count > 5 AndAlso GetDTValue(l_tblTransacList, 0, 0) > 0 AndAlso l_blnExit = False AndAlso Not GetDTValue(l_tblTransacList, 1, 0) = "*LAST*BADS"
                 If r_strImportWhat = "Invoice" And g_intAccountingProgram = 0 Then
@@ -360,7 +360,7 @@ ErrHandler:
                     If g_lngIteratorRCount = 0 Then
                         l_tblTransacList.Reset()
                     Else
-                        kf = Get25QBRecs3("Transaction5", g_strIteratorID, r_dteStartModifyDate, l_tblTransacList, GetQBMaxRecRead(), l_strTransacLineIDTag, l_strTransaction, l_strTransDateCol, l_strItemListTag, l_strModDateRangeStart, "ZZZY", m_strAutoContactListID)
+                        m_intQBReadResult = Get25QBRecs3("Transaction5", g_strIteratorID, r_dteStartModifyDate, l_tblTransacList, GetQBMaxRecRead(), l_strTransacLineIDTag, l_strTransaction, l_strTransDateCol, l_strItemListTag, l_strModDateRangeStart, "ZZZY", m_strAutoContactListID)
                     End If
                 End If
             Loop
