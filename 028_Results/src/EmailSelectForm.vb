@@ -399,19 +399,19 @@ Friend Class EmailSelectForm
 		' Any Outlook failure jumps to the end, leaving the combo filled only up to that point.
 		On Error GoTo fTrapError
 
-		Dim intRemoteBox, oApp As Object
+		Dim objFolders, oApp As Object
 		Dim intI As Short
 
 		oApp = CreateObject("Outlook.Application")
-		intRemoteBox = oApp.GetNamespace("MAPI")
-		intRemoteBox.Logon()
+		objFolders = oApp.GetNamespace("MAPI")
+		objFolders.Logon()
 
-		For intI = 1 To intRemoteBox.Folders.Count
-			If intRemoteBox.Folders(intI).DefaultItemType = 0 Then 'MailItem
-				cboDefaultOutlookDB.Items.Add(intRemoteBox.Folders(intI).Name)
+		For intI = 1 To objFolders.Folders.Count
+			If objFolders.Folders(intI).DefaultItemType = 0 Then 'MailItem
+				cboDefaultOutlookDB.Items.Add(objFolders.Folders(intI).Name)
 				' Default folder 6 is the Inbox. The store that holds it becomes the preselected
 				' entry.
-				If intRemoteBox.Folders(intI).StoreID = intRemoteBox.GetDefaultFolder(6).Parent.StoreID Then
+				If objFolders.Folders(intI).StoreID = objFolders.GetDefaultFolder(6).Parent.StoreID Then
 					intDefaultPosition = cboDefaultOutlookDB.Items.Count
 				End If
 			End If
@@ -421,8 +421,8 @@ Friend Class EmailSelectForm
 			cboDefaultOutlookDB.SelectedIndex = intDefaultPosition - 1
 		End If
 
-		intRemoteBox.Logoff()
-		intRemoteBox = Nothing
+		objFolders.Logoff()
+		objFolders = Nothing
 		oApp = Nothing
 
 fTrapError:
