@@ -12,7 +12,7 @@ Imports System.Configuration
 Imports LorraTia.Results.Framework.Integrations.FENMEDORMaster
 Partial Module SWResults
     'Used to store max lengths for project code
-    Private mf As Integer
+    Private m_intCodeLength As Integer
 
     ''' <summary>
     ''' Looks up one Results_Documents row and turns its Location into a file path according to
@@ -209,16 +209,16 @@ Partial Module SWResults
             Exit Function
         End If
         'Truncate NewValue (if necessary to prevent an error
-        If mf = 0 Then
+        If m_intCodeLength = 0 Then
             Dim vararylngFieldLenghts(1, 2) As String
             vararylngFieldLenghts(1, 1) = "Code"
-            mf = GetFieldLengths("Results_Projects", vararylngFieldLenghts, 1)
+            m_intCodeLength = GetFieldLengths("Results_Projects", vararylngFieldLenghts, 1)
         End If
         ' A NewValue longer than the Code column is cut to fit; with a length of 10, a
         ' 12-character code keeps its first 10. If cutting makes it equal to the original, nothing
         ' is renamed.
-        If Len(NewValue) > mf Then
-            NewValue = Left(NewValue, mf)
+        If Len(NewValue) > m_intCodeLength Then
+            NewValue = Left(NewValue, m_intCodeLength)
             If NewValue = OriginalValue Then
                 Exit Function
             End If

@@ -357,20 +357,20 @@ No_Doc_Err:
         m_tmrHide.Enabled = False
         m_tmr.Enabled = False
     End Sub
-    Private em As Integer
+    Private m_intBodyLength As Integer
     Public Sub MyTimerHideTick()
-        ' A zero em means no length has been captured yet. Later ticks compare against it and hide
-        ' the tabs again whenever the body length changes.
-        If em = 0 Then
+        ' A zero m_intBodyLength means no length has been captured yet. Later ticks compare against
+        ' it and hide the tabs again whenever the body length changes.
+        If m_intBodyLength = 0 Then
             On Error GoTo Later_Error
-            em = Me.WB1.Document.Body.InnerHtml.Length
+            m_intBodyLength = Me.WB1.Document.Body.InnerHtml.Length
             On Error Resume Next
         End If
 
         On Error GoTo Later_Error
 
-        If em <> Me.WB1.Document.Body.InnerHtml.Length Then
-            em = Me.WB1.Document.Body.InnerHtml.Length
+        If m_intBodyLength <> Me.WB1.Document.Body.InnerHtml.Length Then
+            m_intBodyLength = Me.WB1.Document.Body.InnerHtml.Length
             On Error Resume Next
             HideTabsForThisAuto()
             Me.PutInListBox("tmrh Doc Len Chg ")
