@@ -577,47 +577,47 @@ L0:
 
    ' Miscellaneous functions here because the functions that I wanted to use in other places
    ' are in this file.
-   Private kg As Boolean
-   Private kh As Boolean
+   Private m_blnImportJobsAsAssoc As Boolean
+   Private m_blnImportJobsAsAssocRead As Boolean
    ''' <summary>
    ''' The setting is read once and cached, and passing True rereads it. It is always False unless
    ''' g_intAccountingProgram is 0.
    ''' </summary>
    Public Function fnImportJobsAsAssoc(Optional ByVal v_blnReset As Boolean = False) As Boolean
-      If kh = False Or v_blnReset Then
+      If m_blnImportJobsAsAssocRead = False Or v_blnReset Then
          '+++ You can isolate running in Single Entry by changing this.
-         kh = True
-         kg = g_intAccountingProgram = 0 AndAlso GetIniCheckboxBoolean("ImportJobsAsAssociates", False)
+         m_blnImportJobsAsAssocRead = True
+         m_blnImportJobsAsAssoc = g_intAccountingProgram = 0 AndAlso GetIniCheckboxBoolean("ImportJobsAsAssociates", False)
       End If
-      fnImportJobsAsAssoc = kg
+      fnImportJobsAsAssoc = m_blnImportJobsAsAssoc
    End Function
 
-   Private ki As Boolean
-   Private kj As Boolean
+   Private m_blnJobsAreContacts As Boolean
+   Private m_blnJobsAreContactsRead As Boolean
    ''' <summary>
    ''' This follows the same cached pattern for the QBI_JobsAreContacts setting.
    ''' </summary>
    Public Function fnJobsAreContacts(Optional ByVal v_blnReset As Boolean = False) As Boolean
-      If kj = False Or v_blnReset Then
+      If m_blnJobsAreContactsRead = False Or v_blnReset Then
          '+++ You can isolate running in Single Entry by changing this.
-         kj = True
-         ki = g_intAccountingProgram = 0 AndAlso GetIniCheckboxBoolean("QBI_JobsAreContacts", False)
+         m_blnJobsAreContactsRead = True
+         m_blnJobsAreContacts = g_intAccountingProgram = 0 AndAlso GetIniCheckboxBoolean("QBI_JobsAreContacts", False)
       End If
-      fnJobsAreContacts = ki
+      fnJobsAreContacts = m_blnJobsAreContacts
    End Function
 
-   Private kk As Boolean
-   Private kl As Boolean
+   Private m_blnImportJobsAsProjects As Boolean
+   Private m_blnImportJobsAsProjectsRead As Boolean
    ''' <summary>
    ''' This follows the same cached pattern for the QBI_ProjToJob setting.
    ''' </summary>
    Public Function fnImportJobsAsProjects(Optional ByVal v_blnReset As Boolean = False) As Boolean
-      If kl = False Or v_blnReset Then
+      If m_blnImportJobsAsProjectsRead = False Or v_blnReset Then
          '+++ You can isolate running in Single Entry by changing this.
-         kl = True
-         kk = g_intAccountingProgram = 0 AndAlso GetIniCheckboxBoolean("QBI_ProjToJob", False)
+         m_blnImportJobsAsProjectsRead = True
+         m_blnImportJobsAsProjects = g_intAccountingProgram = 0 AndAlso GetIniCheckboxBoolean("QBI_ProjToJob", False)
       End If
-      fnImportJobsAsProjects = kk
+      fnImportJobsAsProjects = m_blnImportJobsAsProjects
    End Function
 
 End Class
