@@ -687,13 +687,13 @@ X:
         txtSecurityCodeMatch.Text = m_CCOutput.strSecurityCodeMatch
     End Sub
 
-    Private fg As Boolean           ' flag indicating that we have increased the form's size once, and should only do it once.
+    Private m_blnFormEnlarged As Boolean ' flag indicating that we have increased the form's size once, and should only do it once.
 
     Public Sub IncreaseFormHeight()
         ' increases the form's size once to show the results.
 
         If cmdProcess.Top + cmdProcess.Height + 80 > Me.Height Then ' increase only the first time we see this situation.
-            fg = True                                               ' marker.
+            m_blnFormEnlarged = True                                ' marker.
             Me.Height = Me.Height + fraResults.Height
             MyDoEvents()
         End If

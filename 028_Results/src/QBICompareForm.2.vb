@@ -230,7 +230,7 @@ eh:
     End Sub
 
     ''' <summary>Set once the user asks not to see the relink message again.</summary>
-    Private hb As Boolean
+    Private m_blnHideRelinkMessage As Boolean
 
     Private Sub cmdLink_ClickEvent(eventSender As Object, eventArgs As EventArgs) Handles cmdLink.Click
         Dim listid As String = ""
@@ -279,12 +279,12 @@ eh:
         If Program.CommonDB.ExecuteSQL(sql) Then
             Application.DoEvents()
             txtCurLink.Text = listid
-            ' Once the user answers No, hb stays set and later relinks in this form skip the
-            ' message.
-            If hb Then
+            ' Once the user answers No, m_blnHideRelinkMessage stays set and later relinks in this
+            ' form skip the message.
+            If m_blnHideRelinkMessage Then
             Else
                 If MsgBox("Relink accomplished.  Keep showing this message?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
-                    hb = True
+                    m_blnHideRelinkMessage = True
                 End If
             End If
         End If

@@ -7,7 +7,7 @@ Module QBIIni
     ''' <summary>
     ''' Makes the missing-field message show only once per run.
     ''' </summary>
-    Private no As Boolean
+    Private m_blnMissingFieldReported As Boolean
 
 
 
@@ -166,8 +166,8 @@ Zikes:
         End If
         Return v_strRes
 Capital_W_something:
-        If Not no Then MsgBox("Please report to Results that " & v_strFieldName & " is missing from the configuration table")
-        no = True
+        If Not m_blnMissingFieldReported Then MsgBox("Please report to Results that " & v_strFieldName & " is missing from the configuration table")
+        m_blnMissingFieldReported = True
         r_blnNoSuchField = True
     End Function
     Sub GetSectionFromIniFileIntoTable(v_strSection As String, v_strFieldName As String)
