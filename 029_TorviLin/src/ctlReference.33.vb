@@ -138,11 +138,10 @@ Partial Public Class ctlReference
 		Dim answer As Long
 		answer = MsgBox("Do you wish to save your changes?", vbExclamation + vbYesNoCancel, "System Message")
 
-		' MsgBox returns 6 for Yes and 7 for No. Cancel returns 2, matches neither branch and
-		' leaves the pending changes in place.
-		If answer = 6 Then
+		' Cancel matches neither branch and leaves the pending changes in place.
+		If answer = vbYes Then
 			SaveReference()
-		ElseIf answer = 7 Then
+		ElseIf answer = vbNo Then
 			CancelReference(True)
 		End If
 	End Sub
