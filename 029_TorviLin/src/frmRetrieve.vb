@@ -8,8 +8,8 @@ Public Class frmRetrieve
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        ' 6 is the MsgBox value for Yes, so with no confirmation asked the dialog just closes.
-        Dim varAns As Integer = 6
+        ' With no confirmation asked the answer stays Yes, so the dialog just closes.
+        Dim varAns As Integer = MsgBoxResult.Yes
         ' Only a count above the one set through MaxRows needs confirmation; lower or equal counts
         ' pass.
         If lngBegRows < NC(lngMaxRows.Text) Then
@@ -18,7 +18,7 @@ Public Class frmRetrieve
                     "If you experience errors please contact your hardware vendor!" & vbCr & _
                     vbCr & "CONTINUE?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical)
         End If
-        If varAns = 6 Then
+        If varAns = MsgBoxResult.Yes Then
             ' Hide keeps the instance, so MaxRows can still be read afterwards.
             Hide()
         End If
