@@ -260,16 +260,15 @@ Public Class frmChildGrid
         Dim col As Integer
         Dim intResponse As Integer
 
-        ' MsgBox returns 7 for No (close without saving) and 2 for Cancel (stay open). Yes falls
-        ' through to the save.
+        ' No closes without saving and Cancel stays open. Yes falls through to the save.
         intResponse = MsgBox("Save any Changes?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Combo Columns")
 
-        If intResponse = 7 Then
+        If intResponse = MsgBoxResult.No Then
             Close()
             Exit Sub
         End If
 
-        If intResponse = 2 Then
+        If intResponse = MsgBoxResult.Cancel Then
             Exit Sub
         End If
 
