@@ -14,14 +14,14 @@ Partial Public Class ctlReference
     ''' Only one window can be locked at a time, so locking while another is locked fails and
     ''' returns False. Every lock must be paired with an unlock, or the window stays frozen.
     ''' </summary>
-    Friend Shared Function LockWindowUpdate(ByVal ByValhWndLock As IntPtr) As Boolean
-        If ByValhWndLock = IntPtr.Zero Then
+    Friend Shared Function LockWindowUpdate(ByVal hWndLock As IntPtr) As Boolean
+        If hWndLock = IntPtr.Zero Then
             If m_ctlLocked IsNot Nothing Then m_ctlLocked.ResumeLayout() : m_ctlLocked.Refresh()
             m_ctlLocked = Nothing
             Return True
         End If
         If m_ctlLocked IsNot Nothing Then Return False
-        m_ctlLocked = Control.FromHandle(ByValhWndLock)
+        m_ctlLocked = Control.FromHandle(hWndLock)
         If m_ctlLocked IsNot Nothing Then m_ctlLocked.SuspendLayout()
         Return True
     End Function
