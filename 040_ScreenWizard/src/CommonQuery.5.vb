@@ -193,7 +193,7 @@ Partial Public Module CommonQuery
                                 End If
                             End If
                             If Len(l_strFmt) > 0 Then
-                                l_strDataFormat = Format(CType(l_strDataFormat, Object), l_strFmt)
+                                l_strDataFormat = Format(l_strDataFormat, l_strFmt)
                             End If
                             If colSelect.Item(l_lngJ + 1).NumChars > 0 Then
                                 ' Numbers are right-aligned. Keeping the rightmost NumChars drops
