@@ -11,7 +11,7 @@ Public Module ConvertRTF
     ''' </summary>
     Public Function RTF2Text(ByVal v_strRTF As String, ByRef r_strAdjustment As String) As String
         Dim sb As New StringBuilder
-        Dim strRTF As String = CStr(v_strRTF & "")
+        Dim strRTF As String = v_strRTF & ""
         Dim intSkipDepth As Integer = -1, intDepth As Integer = 0, i As Integer = 0
         Dim strBreak As String = IIf(InStr(r_strAdjustment & "", "+CR") > 0, vbCrLf, " ")
         Do While i < strRTF.Length
