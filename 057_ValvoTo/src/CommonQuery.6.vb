@@ -31,7 +31,7 @@ Partial Public Module CommonQuery
             QBExecute(objQBCommonDB, "INSERT INTO QBProperties (ScreenNum, QueryID, Heading, PageOrient, PageSize, QueryType, QBTemp, ActivityDate, Flags) VALUES (?, ?, ?, ?, ?, ?, 0, ?, ?)",
                       v_lngTableNumber, cKey, CC(.DefField("Heading").Value), CC(.DefField("PageOrient").Value), CC(.DefField("PageSize").Value), strType, Now, CC(v_strFlags))
         End With
-        If objQBCommonDB.OpenSQL("SELECT MAX(RowID) FROM QBProperties WHERE ScreenNum = " & CLng(v_lngTableNumber), varData, Nothing, False) AndAlso Not IsNothing(varData) Then
+        If objQBCommonDB.OpenSQL("SELECT MAX(RowID) FROM QBProperties WHERE ScreenNum = " & v_lngTableNumber, varData, Nothing, False) AndAlso Not IsNothing(varData) Then
             r_lngQBProp_RowID = NC(varData(0, 0))
         End If
 
