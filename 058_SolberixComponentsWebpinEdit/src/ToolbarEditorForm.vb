@@ -270,7 +270,7 @@ Partial Public Class ToolbarEditorForm
             ' Root Tags are compared as strings; toolbar nodes carry their numeric id.
             Select Case CStr(node.Tag)
                 Case "U", "L"
-                    MsgBox("Root nodes can't be removed !", 64, "pinEdit Toolbar Designer")
+                    MsgBox("Root nodes can't be removed !", MsgBoxStyle.Information, "pinEdit Toolbar Designer")
                     Exit Sub
                 Case Else
                     tvwToolbar.Nodes.Remove(node)
@@ -305,24 +305,24 @@ Partial Public Class ToolbarEditorForm
 
         'Validate Toolbar
         If Len(sToolbar) < 3 Then
-            MsgBox("Please define a minimum of one toolbar item !", 48, "pinEdit Toolbar Designer")
+            MsgBox("Please define a minimum of one toolbar item !", MsgBoxStyle.Exclamation, "pinEdit Toolbar Designer")
             Exit Sub
         End If
 
         ' The integer is converted to the String parameter, so 50 is compared as "50". Buttons 50,
         ' 51 and 52 are only accepted when button 49 is on some toolbar.
         If IsItemUsed(50) And Not IsItemUsed("49") Then
-            MsgBox("If you want to use the 'Insert text module' function please configure the 'text module' too !", 64, "pinEdit Toolbar Designer")
+            MsgBox("If you want to use the 'Insert text module' function please configure the 'text module' too !", MsgBoxStyle.Information, "pinEdit Toolbar Designer")
             Exit Sub
         End If
 
         If IsItemUsed(51) And Not IsItemUsed("49") Then
-            MsgBox("If you want to use the 'Create text module' function please configure the 'text module' too !", 64, "pinEdit Toolbar Designer")
+            MsgBox("If you want to use the 'Create text module' function please configure the 'text module' too !", MsgBoxStyle.Information, "pinEdit Toolbar Designer")
             Exit Sub
         End If
 
         If IsItemUsed(52) And Not IsItemUsed("49") Then
-            MsgBox("If you want to use the 'Remove text module' function please configure the 'text module' too !", 64, "pinEdit Toolbar Designer")
+            MsgBox("If you want to use the 'Remove text module' function please configure the 'text module' too !", MsgBoxStyle.Information, "pinEdit Toolbar Designer")
             Exit Sub
         End If
 
@@ -348,7 +348,7 @@ Partial Public Class ToolbarEditorForm
                 lvwToolbar.Items.Remove(objLVI)
             Next
         Else
-            MsgBox("Please select a toolbar item !", 64, "pinEdit Toolbar Designer")
+            MsgBox("Please select a toolbar item !", MsgBoxStyle.Information, "pinEdit Toolbar Designer")
         End If
 
     End Sub
@@ -364,7 +364,7 @@ Partial Public Class ToolbarEditorForm
 
             ' Items can only be added once a toolbar node, not a root, has been selected.
             If selectedToolbarId = "" Then
-                MsgBox("Please select a toolbar item !", 64, "pinEdit Toolbar Designer")
+                MsgBox("Please select a toolbar item !", MsgBoxStyle.Information, "pinEdit Toolbar Designer")
                 Exit Sub
             End If
 
@@ -385,7 +385,7 @@ Partial Public Class ToolbarEditorForm
                 itemNumber += 1
             Next
         Else
-            MsgBox("Please select an item !", 64, "pinEdit Toolbar Designer")
+            MsgBox("Please select an item !", MsgBoxStyle.Information, "pinEdit Toolbar Designer")
             Exit Sub
         End If
 
