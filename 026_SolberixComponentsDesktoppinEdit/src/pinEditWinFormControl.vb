@@ -2779,13 +2779,13 @@ Partial Public Class pinEditWinFormControl
                 ' as "83" with param3 set and becomes 131155, which is Keys.Control Or Keys.S.
                 i = CInt(param1)
                 If param2 <> "" Then
-                    i = 65536 + i
+                    i = Keys.Shift + i
                 End If
                 If param3 <> "" Then
-                    i = 131072 + i
+                    i = Keys.Control + i
                 End If
                 If param4 <> "" Then
-                    i = 262144 + i
+                    i = Keys.Alt + i
                 End If
                 Dim e As New System.Windows.Forms.KeyEventArgs(i)
                 Me.OnKeyDown(e)
@@ -2798,13 +2798,13 @@ Partial Public Class pinEditWinFormControl
                 ' Same key and modifier mapping as KEYDOWN; a suppressed key returns "1".
                 i = CInt(param1)
                 If param2 <> "" Then
-                    i = 65536 + i
+                    i = Keys.Shift + i
                 End If
                 If param3 <> "" Then
-                    i = 131072 + i
+                    i = Keys.Control + i
                 End If
                 If param4 <> "" Then
-                    i = 262144 + i
+                    i = Keys.Alt + i
                 End If
                 Dim e As New System.Windows.Forms.KeyEventArgs(i)
                 Me.OnKeyUp(e)
