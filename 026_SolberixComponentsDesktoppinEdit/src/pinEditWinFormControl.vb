@@ -2770,7 +2770,7 @@ Partial Public Class pinEditWinFormControl
                 ' parent form instead of reaching the editor, and "1" reports it as handled.
                 ' ParentForm must be set here; otherwise the exception ends in ErrorMessage.
                 If TabStop = True And param1 = "9" Then
-                    Dim result As Boolean = Me.ParentForm.SelectNextControl(Me, True, True, True, True)
+                    Me.ParentForm.SelectNextControl(Me, True, True, True, True)
                     Return "1"
                 End If
                 Dim i As Integer
