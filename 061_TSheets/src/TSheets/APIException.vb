@@ -9,19 +9,19 @@ Namespace TSheets
    <Serializable()> _
    Public Class ApiException
       Inherits Exception
-      Public Sub New(ByVal message As String, Optional ByVal url__1 As String = "", Optional ByVal httpCode__2 As String = "", Optional ByVal errorText__3 As String = "", Optional ByVal errorCode__4 As String = "")
+      Public Sub New(ByVal message As String, Optional ByVal url As String = "", Optional ByVal httpCode As String = "", Optional ByVal errorText As String = "", Optional ByVal errorCode As String = "")
          MyBase.New(message)
-         Url = url__1
-         HttpCode = httpCode__2
-         ErrorText = errorText__3
-         ErrorCode = errorCode__4
+         Me.Url = url
+         Me.HttpCode = httpCode
+         Me.ErrorText = errorText
+         Me.ErrorCode = errorCode
       End Sub
-      Public Sub New(ByVal message As String, ByVal innerException As Exception, Optional ByVal url__1 As String = "", Optional ByVal httpCode__2 As String = "", Optional ByVal errorText__3 As String = "", Optional ByVal errorCode__4 As String = "")
+      Public Sub New(ByVal message As String, ByVal innerException As Exception, Optional ByVal url As String = "", Optional ByVal httpCode As String = "", Optional ByVal errorText As String = "", Optional ByVal errorCode As String = "")
          MyBase.New(message, innerException)
-         Url = url__1
-         HttpCode = httpCode__2
-         ErrorText = errorText__3
-         ErrorCode = errorCode__4
+         Me.Url = url
+         Me.HttpCode = httpCode
+         Me.ErrorText = errorText
+         Me.ErrorCode = errorCode
       End Sub
       ''' <summary>
       ''' Required so the exception can be deserialized. The four names read here must match the

@@ -6,11 +6,11 @@ Namespace TSheets
    Public Class ConnectionInfo
       Private _baseUri As String
 
-      Sub New(ByVal baseUri__1 As String, ByVal clientId__2 As String, ByVal redirectUri__3 As String, ByVal clientSecret__4 As String)
-         BaseUri = baseUri__1
-         ClientId = clientId__2
-         RedirectUri = redirectUri__3
-         ClientSecret = clientSecret__4
+      Sub New(ByVal baseUri As String, ByVal clientId As String, ByVal redirectUri As String, ByVal clientSecret As String)
+         Me.BaseUri = baseUri
+         Me.ClientId = clientId
+         Me.RedirectUri = redirectUri
+         Me.ClientSecret = clientSecret
       End Sub
 
       Public Property BaseUri() As String

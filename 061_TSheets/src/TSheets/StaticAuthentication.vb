@@ -19,9 +19,9 @@ Namespace TSheets
       ''' <summary>
       ''' Arguments are stored unchanged, so they must already be in the form xx_uncryptHigh reads.
       ''' </summary>
-      Public Sub New(ByVal accessToken__1 As String, ByVal refreshToken__1 As String)
-         AccessToken = accessToken__1
-         RefreshToken = refreshToken__1
+      Public Sub New(ByVal accessToken As String, ByVal refreshToken As String)
+         Me.AccessToken = accessToken
+         Me.RefreshToken = refreshToken
       End Sub
       Private m_RefreshToken As String
       Public Property RefreshToken() As String
