@@ -60,11 +60,11 @@ EventLogEntryType.Error)    'Write the entries.
     ''' already exist. AppendText creates the file if it is missing.
     ''' </summary>
     Public Shared Sub WriteText(ByVal ErrorMessage As String)
-        Dim i As String
-        i = Web.HttpContext.Current.Request.ServerVariables("APPL_PHYSICAL_PATH") & "temp/WebErrorLog.log"
+        Dim strLogFile As String
+        strLogFile = Web.HttpContext.Current.Request.ServerVariables("APPL_PHYSICAL_PATH") & "temp/WebErrorLog.log"
 
         SyncLock LogFileLock
-            Dim sw As StreamWriter = File.AppendText(i)
+            Dim sw As StreamWriter = File.AppendText(strLogFile)
             sw.WriteLine(ErrorMessage)
             sw.Close()
         End SyncLock
