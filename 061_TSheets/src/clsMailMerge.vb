@@ -42,7 +42,7 @@ Public Class clsMailMerge
         m_rsSWLetters = New CommonDBLayer.Arrayset
 
         m_strSQL = "SELECT LetterID, LetterName, LetterFileName, CreatedDate, LastModifiedDate, Owner, Private, Template,"
-        m_strSQL = m_strSQL & IIf(Sys.DBType = 2, " LEN(Cast(Document as varchar)) As Web", " LEN(Document) As Web")
+        m_strSQL = m_strSQL & IIf(Sys.DBType = clsSystem.DBTypeType.DBSqlServer, " LEN(Cast(Document as varchar)) As Web", " LEN(Document) As Web")
         If InStr(m_strFlags, "DPS") > 0 Then
             m_strSQL = m_strSQL & ", DPSCode"
         End If
@@ -92,7 +92,7 @@ Public Class clsMailMerge
 
         'Web only
         If WebOnly Then
-            FormatWhereClause = FormatWhereClause & " AND " & IIf(Sys.DBType = 2, "LEN(Cast(Document as varchar)) > 0 ", "LEN(Document) > 0") & " "
+            FormatWhereClause = FormatWhereClause & " AND " & IIf(Sys.DBType = clsSystem.DBTypeType.DBSqlServer, "LEN(Cast(Document as varchar)) > 0 ", "LEN(Document) > 0") & " "
         End If
 
         'Private
