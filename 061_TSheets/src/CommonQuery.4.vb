@@ -141,7 +141,7 @@ Partial Public Module CommonQuery
 		Dim lngFieldID As Integer
 		Dim objSelect As clsSelect
 
-		If v_intDBType = 0 Then
+		If v_intDBType = pACCESS Then
 			strSQL = "Select Tab_LinkID, Col_ID, FieldType, FieldFormat, Title, FieldName, QBSize, QBSort, QBAggregate, " & _
 				"NumChars, FmtIntDigits, FmtDecDigits, LeadingZeros, FieldOrder, Parent_Tab_LinkID, Parent_Col_ID " & _
 				"FROM QBSelect " & _
