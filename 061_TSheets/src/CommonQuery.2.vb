@@ -31,9 +31,9 @@ Partial Public Module CommonQuery
         blnAggregate = False    'Initialize blnAggregate flag (is there an aggregate in the select statement??)
 
         Select Case v_intDBType
-            Case 0
+            Case pACCESS
                 strWildCard = "*"
-            Case 2
+            Case pSQLSERVER
                 strWildCard = "%"
         End Select
 

@@ -165,7 +165,7 @@ Partial Public Module CommonQuery
         End If
 
         Select Case intDBType
-            Case 1
+            Case pORACLE
                 'appending Child table if not present
                 If InStr(r_strFrom, ", " & r_strChildTable & ", ") = 0 And Not Left(r_strFrom, Len(r_strChildTable & ", ")) = r_strChildTable & ", " And Not Right(r_strFrom, Len(", " & r_strChildTable)) = ", " & r_strChildTable And Not r_strChildTable = r_strFrom Then
                     r_strFrom = r_strFrom & ", " & UCase(r_strChildTable)
@@ -174,7 +174,7 @@ Partial Public Module CommonQuery
                 ' condition is appended even if it is already there.
                 r_strWhere = r_strWhere & UCase(r_strChildTable) & "." & UCase(v_strChildField) & "(+) = " & v_strParentTable & "." & v_strParentField & " AND "
 
-            Case 0, 2
+            Case pACCESS, pSQLSERVER
                 ' No join is added when the child is the whole FROM, or when a field would join to
                 ' itself.
                 If UCase(r_strChildTable) = UCase(r_strFrom) Then Exit Sub

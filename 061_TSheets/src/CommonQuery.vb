@@ -69,9 +69,9 @@ Partial Public Module CommonQuery
 
         blnUsingAggregate = False
         Select Case v_intDBType
-            Case 0
+            Case pACCESS
                 strWildcard = "*"
-            Case 2
+            Case pSQLSERVER
                 If v_blnCrystalReportsFormatted = True Then
                     strWildcard = "*"
                 Else
