@@ -167,10 +167,10 @@ Partial Public Module Lib_SW_Results
                 R_objSW.DefField("EndDateTime").Value = SOLROTIA_Date(Nothing, "EMPTY")
             Else
 
-                ' DBType 0 and 2 both limit the start date to 1900 through 2100. Any other DBType
+                ' Access and SQL Server both limit the start date to 1900 through 2100. Any other DBType
                 ' skips the range check.
                 Select Case Sys.DBType
-                    Case 0 'ACCESS
+                    Case DBTypeType.DBAccess
                         'date restriction currently disallows early 1900 dates (including invalid dateentries
                         If (R_objSW.DefField("StartDate").Value > DateValue("12/31/2100")) _
                                  Or (R_objSW.DefField("StartDate").Value < DateValue("1/1/1900")) Then
@@ -178,7 +178,7 @@ Partial Public Module Lib_SW_Results
                             ActivitiesValidInput = False
                             Exit Function
                         End If
-                    Case 2 'SQL
+                    Case DBTypeType.DBSqlServer
                         'date restriction currently disallows early 1900 dates (including invalid dateentries
                         If (R_objSW.DefField("StartDate").Value > DateValue("12/31/2100")) _
                                  Or (R_objSW.DefField("StartDate").Value < DateValue("1/1/1900")) Then
