@@ -321,13 +321,13 @@ Public Module BelnoRenMod
     ''' <remarks></remarks>
     Public Sub GetDataAccessFromINI(ByVal sys As CommonSystem.clsSystem)
         Dim temp, MesPart() As String
-        Dim str1 As String = GetIniParam(sys, "[QBI]", "BelnoRenParams", "")
-        If str1 = "" Then
+        Dim strBelnoRenParams As String = GetIniParam(sys, "[QBI]", "BelnoRenParams", "")
+        If strBelnoRenParams = "" Then
             MesgBox(Err.Erl & " " & Err.Description & vbCrLf & "Before using BelnoRen on a workstation that does not have QuickBooks, you need to have someone with QuickBooks installed on their workstation save a document in BelnoRen.  You can then use BelnoRen on this workstation." & vbCrLf & "If you have QB, please log in as Administrator and allow Results access to it when it comes up" & vbCrLf & Err.Erl & "  " & Err.Description)
         Else
             ' The value is caret-separated, and the QuickBooks file ID is the third field. For
             ' example, "a^b^c" gives "c". Fewer than three fields throws here.
-            MesPart = Split(str1, "^")
+            MesPart = Split(strBelnoRenParams, "^")
             temp = MesPart(0)
             QuickBooksFileID = MesPart(2)
         End If
