@@ -18,7 +18,7 @@ Partial Public Class Events_Events_Review2
 
         sys = New CommonSystem.clsSystem
         InitializeCommonDB()
-        Dim str1 As String = SetStyleSheetAndImage()
+        SetStyleSheetAndImage()
 
         Call LoadMyControls()
 
