@@ -23,7 +23,7 @@ Partial Public Class results_master
         Me.RibbonBarGroupInvoices.Text = "Invoices"
 
         Me.__BuildControl__control86(Me.RibbonBarGroupInvoices.Items)
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 18034, 778, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 18034, 778, False)
         Return __ctrl
     End Function
 
@@ -76,7 +76,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 18361, 191, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 18361, 191, False)
         Return __ctrl
     End Function
 
@@ -106,7 +106,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 18562, 200, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 18562, 200, False)
         Return __ctrl
     End Function
 
@@ -131,7 +131,7 @@ Partial Public Class results_master
         Me.RibbonBarGroupPayments.Text = "Payments"
 
         Me.__BuildControl__control90(Me.RibbonBarGroupPayments.Items)
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 18820, 788, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 18820, 788, False)
         Return __ctrl
     End Function
 
@@ -184,7 +184,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 18946, 195, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 18946, 195, False)
         Return __ctrl
     End Function
 
@@ -214,7 +214,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 19151, 193, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 19151, 193, False)
         Return __ctrl
     End Function
 
@@ -244,7 +244,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 19354, 204, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 19354, 204, False)
         Return __ctrl
     End Function
 
@@ -269,7 +269,7 @@ Partial Public Class results_master
         Me.RibbonBarGroupPurchaseOrders.Text = "Purchase Orders"
 
         Me.__BuildControl__control94(Me.RibbonBarGroupPurchaseOrders.Items)
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 19616, 437, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 19616, 437, False)
         Return __ctrl
     End Function
 
@@ -319,7 +319,7 @@ Partial Public Class results_master
         __ctrl.Width = New System.Web.UI.WebControls.Unit(80.0, System.Web.UI.WebControls.UnitType.Pixel)
 
         CType(__ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("Style", "min-width: 80px;")
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 19763, 239, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 19763, 239, False)
         Return __ctrl
     End Function
 
@@ -344,7 +344,7 @@ Partial Public Class results_master
         Me.RibbonBarGroupProductsPricing.Text = "Products"
 
         Me.__BuildControl__control96(Me.RibbonBarGroupProductsPricing.Items)
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 20061, 817, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 20061, 817, False)
         Return __ctrl
     End Function
 
@@ -397,7 +397,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 20201, 200, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 20201, 200, False)
         Return __ctrl
     End Function
 
@@ -427,7 +427,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 20411, 198, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 20411, 198, False)
         Return __ctrl
     End Function
 
@@ -457,7 +457,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 20619, 209, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 20619, 209, False)
         Return __ctrl
     End Function
 
@@ -482,7 +482,7 @@ Partial Public Class results_master
         Me.RibbonBarGroupFinanceExpenses.Text = "Expenses"
 
         Me.__BuildControl__control100(Me.RibbonBarGroupFinanceExpenses.Items)
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 20886, 807, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 20886, 807, False)
         Return __ctrl
     End Function
 
@@ -535,7 +535,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 21020, 199, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 21020, 199, False)
         Return __ctrl
     End Function
 
@@ -565,7 +565,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 21229, 196, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 21229, 196, False)
         Return __ctrl
     End Function
 
@@ -595,7 +595,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 21435, 208, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 21435, 208, False)
         Return __ctrl
     End Function
 
@@ -620,7 +620,7 @@ Partial Public Class results_master
         Me.RibbonBarFinances.Text = "Finances"
 
         Me.__BuildControl__control85(Me.RibbonBarFinances.Groups)
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 17933, 3790, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 17933, 3790, False)
         Return __ctrl
     End Function
 
@@ -682,7 +682,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 21951, 209, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 21951, 209, False)
         Return __ctrl
     End Function
 
@@ -712,7 +712,7 @@ Partial Public Class results_master
 
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Ridge
         __ctrl.BorderColor = System.Drawing.Color.Transparent
-        Me.__PageInspector_SetTraceData(__ctrl, DirectCast(Nothing, System.Object), 22170, 208, False)
+        Me.__PageInspector_SetTraceData(__ctrl, Nothing, 22170, 208, False)
         Return __ctrl
     End Function
 
