@@ -273,8 +273,7 @@ Namespace ASP
             Get
                 ' Returning False means handlers such as Page_Load are not wired by name and must
                 ' be attached explicitly.
-                Dim autoEventWireup As Boolean = False
-                Return autoEventWireup
+                Return False
             End Get
         End Property
 
