@@ -644,8 +644,7 @@ Namespace ASP
         End Sub
 
         Public Overrides Function GetTypeHashCode() As Integer
-            Dim hashCode As Integer = -933768276
-            Return hashCode
+            Return -933768276
         End Function
 
         Public Overrides Sub ProcessRequest(context As System.Web.HttpContext)
