@@ -28,8 +28,7 @@ Namespace ASP
 
         Protected Overrides ReadOnly Property SupportAutoEvents As Boolean
             Get
-                Dim result As Boolean = False
-                Return result
+                Return False
             End Get
         End Property
 
@@ -239,8 +238,7 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Public Overrides Function GetTypeHashCode() As Integer
-            Dim hash As Integer = -1600045544
-            Return hash
+            Return -1600045544
         End Function
 
         <DebuggerNonUserCode()>
