@@ -7,7 +7,6 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control136() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Sales Opportunity Types"
@@ -20,13 +19,11 @@ Namespace ASP
             traceData(3) = 80
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control137() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Sales Opportunity Status"
@@ -39,13 +36,11 @@ Namespace ASP
             traceData(3) = 82
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control138() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Sales Opportunity Stage"
@@ -58,13 +53,11 @@ Namespace ASP
             traceData(3) = 80
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control139() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Quotes Status"
@@ -77,13 +70,11 @@ Namespace ASP
             traceData(3) = 77
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control140() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Document Types"
@@ -96,8 +87,7 @@ Namespace ASP
             traceData(3) = 79
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
@@ -116,7 +106,6 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control134() As RibbonBarMenu
-            Dim result As RibbonBarMenu
             Dim menu As New RibbonBarMenu()
             menu.ApplyStyleSheetSkin(Me.Page)
             menu.Size = RibbonBarItemSize.Large
@@ -136,13 +125,11 @@ Namespace ASP
             traceData(3) = 709
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = menu
-            Return result
+            Return menu
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control143() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Project Types"
@@ -155,13 +142,11 @@ Namespace ASP
             traceData(3) = 72
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control144() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Project Status"
@@ -174,13 +159,11 @@ Namespace ASP
             traceData(3) = 74
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control145() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Project Stage"
@@ -193,8 +176,7 @@ Namespace ASP
             traceData(3) = 72
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
@@ -209,7 +191,6 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control141() As RibbonBarMenu
-            Dim result As RibbonBarMenu
             Dim menu As New RibbonBarMenu()
             menu.ApplyStyleSheetSkin(Me.Page)
             menu.Size = RibbonBarItemSize.Large
@@ -229,13 +210,11 @@ Namespace ASP
             traceData(3) = 501
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = menu
-            Return result
+            Return menu
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control148() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Invoice Terms"
@@ -248,13 +227,11 @@ Namespace ASP
             traceData(3) = 80
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control149() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Payment Types"
@@ -267,13 +244,11 @@ Namespace ASP
             traceData(3) = 80
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control150() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Product Lines"
@@ -286,13 +261,11 @@ Namespace ASP
             traceData(3) = 73
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control151() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Product Locations"
@@ -305,13 +278,11 @@ Namespace ASP
             traceData(3) = 81
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control152() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Expense Categories"
@@ -324,13 +295,11 @@ Namespace ASP
             traceData(3) = 83
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control153() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Expense Types"
@@ -343,13 +312,11 @@ Namespace ASP
             traceData(3) = 73
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control154() As RibbonBarMenuItem
-            Dim result As RibbonBarMenuItem
             Dim item As New RibbonBarMenuItem()
             item.ApplyStyleSheetSkin(Me.Page)
             item.Text = "Wage Types"
@@ -362,8 +329,7 @@ Namespace ASP
             traceData(3) = 74
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = item
-            Return result
+            Return item
         End Function
 
         <DebuggerNonUserCode()>
@@ -386,7 +352,6 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control146() As RibbonBarMenu
-            Dim result As RibbonBarMenu
             Dim menu As New RibbonBarMenu()
             menu.ApplyStyleSheetSkin(Me.Page)
             menu.Size = RibbonBarItemSize.Large
@@ -406,8 +371,7 @@ Namespace ASP
             traceData(3) = 868
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = menu
-            Return result
+            Return menu
         End Function
 
         <DebuggerNonUserCode()>
@@ -426,7 +390,6 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function __BuildControlRibbonBarGroupLookupTable() As RibbonBarGroup
-            Dim result As RibbonBarGroup
             Dim group As New RibbonBarGroup()
             RibbonBarGroupLookupTable = group
             group.ApplyStyleSheetSkin(Me.Page)
@@ -442,13 +405,11 @@ Namespace ASP
             traceData(3) = 3787
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = group
-            Return result
+            Return group
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control156() As RibbonBarButton
-            Dim result As RibbonBarButton
             Dim button As New RibbonBarButton()
             button.ApplyStyleSheetSkin(Me.Page)
             button.Size = RibbonBarItemSize.Large
@@ -468,8 +429,7 @@ Namespace ASP
             traceData(3) = 197
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = button
-            Return result
+            Return button
         End Function
 
         <DebuggerNonUserCode()>
@@ -480,7 +440,6 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function __BuildControlRibbonBarGroupProcess() As RibbonBarGroup
-            Dim result As RibbonBarGroup
             Dim group As New RibbonBarGroup()
             RibbonBarGroupProcess = group
             group.ApplyStyleSheetSkin(Me.Page)
@@ -500,13 +459,11 @@ Namespace ASP
             traceData(3) = 419
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = group
-            Return result
+            Return group
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control158() As RibbonBarButton
-            Dim result As RibbonBarButton
             Dim button As New RibbonBarButton()
             button.ApplyStyleSheetSkin(Me.Page)
             button.Size = RibbonBarItemSize.Large
@@ -526,8 +483,7 @@ Namespace ASP
             traceData(3) = 192
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = button
-            Return result
+            Return button
         End Function
 
         <DebuggerNonUserCode()>
@@ -538,7 +494,6 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function __BuildControlRibbonBarGroupSeurity() As RibbonBarGroup
-            Dim result As RibbonBarGroup
             Dim group As New RibbonBarGroup()
             RibbonBarGroupSeurity = group
             group.ApplyStyleSheetSkin(Me.Page)
@@ -554,13 +509,11 @@ Namespace ASP
             traceData(3) = 576
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = group
-            Return result
+            Return group
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control160() As RibbonBarButton
-            Dim result As RibbonBarButton
             Dim button As New RibbonBarButton()
             button.ApplyStyleSheetSkin(Me.Page)
             button.Size = RibbonBarItemSize.Large
@@ -580,8 +533,7 @@ Namespace ASP
             traceData(3) = 186
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = button
-            Return result
+            Return button
         End Function
 
         <DebuggerNonUserCode()>
@@ -592,7 +544,6 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function __BuildControlRibbonBarGroupGeocode() As RibbonBarGroup
-            Dim result As RibbonBarGroup
             Dim group As New RibbonBarGroup()
             RibbonBarGroupGeocode = group
             group.ApplyStyleSheetSkin(Me.Page)
@@ -614,8 +565,7 @@ Namespace ASP
             traceData(3) = 437
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = group
-            Return result
+            Return group
         End Function
 
         <DebuggerNonUserCode()>
@@ -632,7 +582,6 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function __BuildControlRibbonBarSetup() As RibbonBarTab
-            Dim result As RibbonBarTab
             Dim tab As New RibbonBarTab()
             RibbonBarSetup = tab
             tab.ApplyStyleSheetSkin(Me.Page)
@@ -648,8 +597,7 @@ Namespace ASP
             traceData(3) = 5383
             traceData(4) = False
             master.__PageInspector_SetTraceData(traceData)
-            result = tab
-            Return result
+            Return tab
         End Function
     End Class
 End Namespace
