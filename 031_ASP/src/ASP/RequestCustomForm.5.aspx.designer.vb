@@ -8,7 +8,6 @@ Partial Public Class requestcustomform_aspx
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control166() As Telerik.Web.UI.LayoutRow
-        Dim result As Telerik.Web.UI.LayoutRow
         Dim ctrl As Telerik.Web.UI.LayoutRow = New Telerik.Web.UI.LayoutRow()
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.RowType = Telerik.Web.UI.PageLayout.Enums.RowType.Container
@@ -23,13 +22,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 1279
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control176() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "                                                ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -39,13 +36,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 50
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControllblMessages() As System.Web.UI.WebControls.Label
-        Dim result As System.Web.UI.WebControls.Label
         Dim ctrl As System.Web.UI.WebControls.Label = New System.Web.UI.WebControls.Label()
         lblMessages = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -60,13 +55,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 153
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control177() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "                                            ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -76,13 +69,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 46
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control175() As Telerik.Web.UI.LayoutColumn
-        Dim result As Telerik.Web.UI.LayoutColumn
         Dim ctrl As Telerik.Web.UI.LayoutColumn = New Telerik.Web.UI.LayoutColumn()
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.Span = 12
@@ -105,8 +96,7 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 342
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
@@ -117,7 +107,6 @@ Partial Public Class requestcustomform_aspx
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlrowMessages() As Telerik.Web.UI.LayoutRow
-        Dim result As Telerik.Web.UI.LayoutRow
         Dim ctrl As Telerik.Web.UI.LayoutRow = New Telerik.Web.UI.LayoutRow()
         rowMessages = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -135,13 +124,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 716
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control180() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "                                                ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -151,13 +138,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 50
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlValidationSummary1() As System.Web.UI.WebControls.ValidationSummary
-        Dim result As System.Web.UI.WebControls.ValidationSummary
         Dim ctrl As System.Web.UI.WebControls.ValidationSummary = New System.Web.UI.WebControls.ValidationSummary()
         ValidationSummary1 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -175,13 +160,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 260
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control181() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "                                            ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -191,13 +174,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 46
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control179() As Telerik.Web.UI.LayoutColumn
-        Dim result As Telerik.Web.UI.LayoutColumn
         Dim ctrl As Telerik.Web.UI.LayoutColumn = New Telerik.Web.UI.LayoutColumn()
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.Span = 12
@@ -220,8 +201,7 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 448
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
@@ -232,7 +212,6 @@ Partial Public Class requestcustomform_aspx
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlrowValidation() As Telerik.Web.UI.LayoutRow
-        Dim result As Telerik.Web.UI.LayoutRow
         Dim ctrl As Telerik.Web.UI.LayoutRow = New Telerik.Web.UI.LayoutRow()
         rowValidation = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -250,8 +229,7 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 825
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
@@ -266,7 +244,6 @@ Partial Public Class requestcustomform_aspx
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control164() As Telerik.Web.UI.LayoutRow
-        Dim result As Telerik.Web.UI.LayoutRow
         Dim ctrl As Telerik.Web.UI.LayoutRow = New Telerik.Web.UI.LayoutRow()
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.RowType = Telerik.Web.UI.PageLayout.Enums.RowType.Container
@@ -280,8 +257,7 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 3120
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
@@ -292,7 +268,6 @@ Partial Public Class requestcustomform_aspx
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlrplButtons() As Telerik.Web.UI.RadPageLayout
-        Dim result As Telerik.Web.UI.RadPageLayout
         Dim ctrl As Telerik.Web.UI.RadPageLayout = New Telerik.Web.UI.RadPageLayout()
         rplButtons = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -307,8 +282,7 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 3271
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
@@ -329,7 +303,6 @@ Partial Public Class requestcustomform_aspx
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control17() As Telerik.Web.UI.LayoutRow
-        Dim result As Telerik.Web.UI.LayoutRow
         Dim ctrl As Telerik.Web.UI.LayoutRow = New Telerik.Web.UI.LayoutRow()
         ctrl.ApplyStyleSheetSkin(Me)
         Me.__BuildControl__control18(ctrl.Content)
@@ -341,8 +314,7 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 42543
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
@@ -353,7 +325,6 @@ Partial Public Class requestcustomform_aspx
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlrplContent() As Telerik.Web.UI.RadPageLayout
-        Dim result As Telerik.Web.UI.RadPageLayout
         Dim ctrl As Telerik.Web.UI.RadPageLayout = New Telerik.Web.UI.RadPageLayout()
         rplContent = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -368,13 +339,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 42670
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control182() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "            ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -384,13 +353,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 14
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlSqlDataSourceState() As System.Web.UI.WebControls.SqlDataSource
-        Dim result As System.Web.UI.WebControls.SqlDataSource
         Dim ctrl As System.Web.UI.WebControls.SqlDataSource = New System.Web.UI.WebControls.SqlDataSource()
         SqlDataSourceState = ctrl
         ctrl.ID = "SqlDataSourceState"
@@ -404,13 +371,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 198
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control183() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "            ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -420,13 +385,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 14
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlSqlDataSourceCountries() As System.Web.UI.WebControls.SqlDataSource
-        Dim result As System.Web.UI.WebControls.SqlDataSource
         Dim ctrl As System.Web.UI.WebControls.SqlDataSource = New System.Web.UI.WebControls.SqlDataSource()
         SqlDataSourceCountries = ctrl
         ctrl.ID = "SqlDataSourceCountries"
@@ -440,13 +403,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 205
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control184() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "            ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -456,13 +417,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 14
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlSqlDataSourceRequiredDate() As System.Web.UI.WebControls.SqlDataSource
-        Dim result As System.Web.UI.WebControls.SqlDataSource
         Dim ctrl As System.Web.UI.WebControls.SqlDataSource = New System.Web.UI.WebControls.SqlDataSource()
         SqlDataSourceRequiredDate = ctrl
         ctrl.ID = "SqlDataSourceRequiredDate"
@@ -476,13 +435,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 309
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control185() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "            ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -492,13 +449,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 14
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlSqlDataSourceStructureType() As System.Web.UI.WebControls.SqlDataSource
-        Dim result As System.Web.UI.WebControls.SqlDataSource
         Dim ctrl As System.Web.UI.WebControls.SqlDataSource = New System.Web.UI.WebControls.SqlDataSource()
         SqlDataSourceStructureType = ctrl
         ctrl.ID = "SqlDataSourceStructureType"
@@ -512,13 +467,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 295
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control186() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "            ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -528,13 +481,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 14
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlSqlDataSourceElevatorType() As System.Web.UI.WebControls.SqlDataSource
-        Dim result As System.Web.UI.WebControls.SqlDataSource
         Dim ctrl As System.Web.UI.WebControls.SqlDataSource = New System.Web.UI.WebControls.SqlDataSource()
         SqlDataSourceElevatorType = ctrl
         ctrl.ID = "SqlDataSourceElevatorType"
@@ -548,13 +499,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 293
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control187() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "            ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -564,13 +513,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 14
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlSqlDataSourceBuildingType() As System.Web.UI.WebControls.SqlDataSource
-        Dim result As System.Web.UI.WebControls.SqlDataSource
         Dim ctrl As System.Web.UI.WebControls.SqlDataSource = New System.Web.UI.WebControls.SqlDataSource()
         SqlDataSourceBuildingType = ctrl
         ctrl.ID = "SqlDataSourceBuildingType"
@@ -584,13 +531,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 293
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control188() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "            ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -600,13 +545,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 14
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlSqlDataSourceElevatorStops() As System.Web.UI.WebControls.SqlDataSource
-        Dim result As System.Web.UI.WebControls.SqlDataSource
         Dim ctrl As System.Web.UI.WebControls.SqlDataSource = New System.Web.UI.WebControls.SqlDataSource()
         SqlDataSourceElevatorStops = ctrl
         ctrl.ID = "SqlDataSourceElevatorStops"
@@ -620,13 +563,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 295
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control189() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "            ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -636,13 +577,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 14
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlSqlDataSourceLanding() As System.Web.UI.WebControls.SqlDataSource
-        Dim result As System.Web.UI.WebControls.SqlDataSource
         Dim ctrl As System.Web.UI.WebControls.SqlDataSource = New System.Web.UI.WebControls.SqlDataSource()
         SqlDataSourceLanding = ctrl
         ctrl.ID = "SqlDataSourceLanding"
@@ -656,13 +595,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 288
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control190() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "            ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -672,13 +609,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 14
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlSqlDataSourceInstallationArea() As System.Web.UI.WebControls.SqlDataSource
-        Dim result As System.Web.UI.WebControls.SqlDataSource
         Dim ctrl As System.Web.UI.WebControls.SqlDataSource = New System.Web.UI.WebControls.SqlDataSource()
         SqlDataSourceInstallationArea = ctrl
         ctrl.ID = "SqlDataSourceInstallationArea"
@@ -692,13 +627,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 301
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control191() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "            ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -708,13 +641,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 14
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControlSqlDataSourceFoundUs() As System.Web.UI.WebControls.SqlDataSource
-        Dim result As System.Web.UI.WebControls.SqlDataSource
         Dim ctrl As System.Web.UI.WebControls.SqlDataSource = New System.Web.UI.WebControls.SqlDataSource()
         SqlDataSourceFoundUs = ctrl
         ctrl.ID = "SqlDataSourceFoundUs"
@@ -728,13 +659,11 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 283
         traceData(4) = False
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode>
     Private Function __BuildControl__control192() As System.Web.UI.LiteralControl
-        Dim result As System.Web.UI.LiteralControl
         Dim ctrl As System.Web.UI.LiteralControl = New System.Web.UI.LiteralControl(vbCrLf & "        ")
         Dim thisPage As requestcustomform_aspx = Me
         Dim traceData As Object() = New Object(4) {}
@@ -744,8 +673,7 @@ Partial Public Class requestcustomform_aspx
         traceData(3) = 10
         traceData(4) = True
         thisPage.__PageInspector_SetTraceData(traceData)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
 End Class
