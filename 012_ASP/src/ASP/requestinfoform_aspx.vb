@@ -275,14 +275,13 @@ Namespace ASP
             ' Hands the control and two numbers to the inspector helper. The last slot is True for
             ' plain literals and False for container controls. The array must keep five items,
             ' since Invoke passes it as the helper's argument list.
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = literal
             traceData(1) = Nothing
             traceData(2) = 116
             traceData(3) = 8624
             traceData(4) = True
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return literal
         End Function
 
@@ -312,28 +311,26 @@ Namespace ASP
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control3() As LiteralControl
             Dim literal As New LiteralControl(vbCrLf & "            ")
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = literal
             traceData(1) = Nothing
             traceData(2) = 8809
             traceData(3) = 14
             traceData(4) = True
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return literal
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control4() As LiteralControl
             Dim literal As New LiteralControl("Back")
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = literal
             traceData(1) = Nothing
             traceData(2) = 8941
             traceData(3) = 4
             traceData(4) = True
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return literal
         End Function
 
@@ -357,14 +354,13 @@ Namespace ASP
             Dim backText As LiteralControl = Me.__BuildControl__control4()
             Dim parser As IParserAccessor = anchor
             parser.AddParsedSubObject(backText)
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = anchor
             traceData(1) = Nothing
             traceData(2) = 8823
             traceData(3) = 126
             traceData(4) = False
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return anchor
         End Function
 
@@ -375,14 +371,13 @@ Namespace ASP
                 "                Request Information" & vbCrLf &
                 "            </h1>" & vbCrLf &
                 "        ")
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = literal
             traceData(1) = Nothing
             traceData(2) = 8949
             traceData(3) = 84
             traceData(4) = True
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return literal
         End Function
 
@@ -406,14 +401,13 @@ Namespace ASP
             parser.AddParsedSubObject(anchor)
             titleLiteral = Me.__BuildControl__control5()
             parser.AddParsedSubObject(titleLiteral)
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = div
             traceData(1) = Nothing
             traceData(2) = 8740
             traceData(3) = 299
             traceData(4) = False
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return div
         End Function
 
@@ -423,14 +417,13 @@ Namespace ASP
                 "        <!-- /header -->" & vbCrLf &
                 "        <div data-role=""content"" data-theme=""d"">" & vbCrLf &
                 "            ")
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = literal
             traceData(1) = Nothing
             traceData(2) = 9039
             traceData(3) = 90
             traceData(4) = True
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return literal
         End Function
 
@@ -441,14 +434,13 @@ Namespace ASP
                 "                    Page not properly setup. Please properly configure the CFG_RequestInfo_* settings" & vbCrLf &
                 "                    in the .ini file.</p>" & vbCrLf &
                 "            ")
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = literal
             traceData(1) = Nothing
             traceData(2) = 9186
             traceData(3) = 181
             traceData(4) = True
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return literal
         End Function
 
@@ -465,28 +457,26 @@ Namespace ASP
             Dim literal As LiteralControl = Me.__BuildControl__control7()
             Dim parser As IParserAccessor = div
             parser.AddParsedSubObject(literal)
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = div
             traceData(1) = Nothing
             traceData(2) = 9129
             traceData(3) = 244
             traceData(4) = False
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return div
         End Function
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control8() As LiteralControl
             Dim literal As New LiteralControl(vbCrLf & "            ")
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = literal
             traceData(1) = Nothing
             traceData(2) = 9373
             traceData(3) = 14
             traceData(4) = True
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return literal
         End Function
 
@@ -549,14 +539,13 @@ Namespace ASP
                 "                </div>" & vbCrLf &
                 "                <br />" & vbCrLf &
                 "                ")
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = literal
             traceData(1) = Nothing
             traceData(2) = 9441
             traceData(3) = 3173
             traceData(4) = True
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return literal
         End Function
 
@@ -585,14 +574,13 @@ Namespace ASP
                 "                            maxlength=""10"" data-mini=""true"" />" & vbCrLf &
                 "                    </div>" & vbCrLf &
                 "                ")
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = literal
             traceData(1) = Nothing
             traceData(2) = 12666
             traceData(3) = 1191
             traceData(4) = True
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return literal
         End Function
 
@@ -605,14 +593,13 @@ Namespace ASP
             Dim literal As LiteralControl = Me.__BuildControl__control11()
             Dim parser As IParserAccessor = div
             parser.AddParsedSubObject(literal)
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = div
             traceData(1) = Nothing
             traceData(2) = 12614
             traceData(3) = 1249
             traceData(4) = False
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return div
         End Function
 
@@ -682,14 +669,13 @@ Namespace ASP
                 "                <input id=""btnSubmit"" type=""button"" value=""Submit"" data-theme=""e"" data-mini=""true"" />" & vbCrLf &
                 "                <br />" & vbCrLf &
                 "            ")
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = literal
             traceData(1) = Nothing
             traceData(2) = 13863
             traceData(3) = 3656
             traceData(4) = True
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return literal
         End Function
 
@@ -712,14 +698,13 @@ Namespace ASP
             parser.AddParsedSubObject(addressGrid)
             trailingLiteral = Me.__BuildControl__control12()
             parser.AddParsedSubObject(trailingLiteral)
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = div
             traceData(1) = Nothing
             traceData(2) = 9387
             traceData(3) = 8138
             traceData(4) = False
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return div
         End Function
 
@@ -732,14 +717,13 @@ Namespace ASP
                 "    <!-- /page -->" & vbCrLf &
                 "</body>" & vbCrLf &
                 "</html>" & vbCrLf)
-            Dim page As requestinfoform_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = literal
             traceData(1) = Nothing
             traceData(2) = 17525
             traceData(3) = 91
             traceData(4) = True
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return literal
         End Function
 
