@@ -553,14 +553,13 @@ Namespace ASP
                 "</html>",
                 ""
             }))
-            Dim page As mobile_minvoiceitem_aspx = Me
             Dim traceData(4) As Object
             traceData(0) = literal
             traceData(1) = Nothing
             traceData(2) = 112
             traceData(3) = 23059
             traceData(4) = True
-            page.__PageInspector_SetTraceData(traceData)
+            Me.__PageInspector_SetTraceData(traceData)
             Return literal
         End Function
 
