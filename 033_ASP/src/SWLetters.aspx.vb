@@ -640,14 +640,14 @@ Partial Class SWLetters
                                 ByVal field6 As Integer) As String
 
         Dim NewLink As String
-        Dim ReadOnly0 As Boolean = False
+        Dim blnViewOnly As Boolean = False
         Dim HotKeyHandler As String = CustomMenusNew(Sys, RowID)
 
-        ReadOnly0 = False
+        blnViewOnly = False
         If HotKeyHandler.IndexOf("javascript") < 0 Then
             ' this line checks the permissions known to this object
             ' for the activity being enquired in the "field6" variable
-            If field6 = 0 OrElse Sys.objSecurity.ValidUser(field6, ReadOnly0) Then
+            If field6 = 0 OrElse Sys.objSecurity.ValidUser(field6, blnViewOnly) Then
                 If Len(HotKeyHandler) > 0 Then
                     NewLink = HotKeyHandler & "&MenuRowID=" & Convert.ToString(RowID)
                 Else
@@ -689,9 +689,9 @@ Partial Class SWLetters
                     End If
                 End If
 
-                If (ReadOnly0 And (RowID = 7 Or RowID = 15 Or RowID = 16 Or RowID = 23 Or RowID = 45 Or RowID = 46 Or RowID = 48 Or RowID = 51)) Then
+                If (blnViewOnly And (RowID = 7 Or RowID = 15 Or RowID = 16 Or RowID = 23 Or RowID = 45 Or RowID = 46 Or RowID = 48 Or RowID = 51)) Then
                     NewLink = "javascript:alert('You do not have Access Rights. \n\nContact your System Administrator.')"
-                ElseIf (ReadOnly0) Then
+                ElseIf (blnViewOnly) Then
                     NewLink = NewLink & "&ViewOnly=Y"
                 End If
             Else
