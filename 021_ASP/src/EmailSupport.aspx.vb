@@ -287,44 +287,44 @@ Partial Class EmailSupport
     ''' </summary>
     Public Function CustomMenusNew(ByRef Sys As CommonSystem.clsSystem, ByVal v_lngRowID As Long, Optional ByVal v_strSysRowID As String = "", Optional ByVal v_strParentID As String = "", Optional ByVal v_intUDFTab As Integer = 0) As String
         Dim strMenu As String = ""
-        Dim CReadOnly As Long = 0
+        Dim lngTableNumber As Long = 0
 
         Select Case v_lngRowID
             Case 0, 66
                 strMenu = Sys.SWServerName & "ResultsHome.aspx?UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 0
+                lngTableNumber = 0
                 strMenu = strMenu & "&ActType=Clear&Activity=MENU"
             Case 1
                 strMenu = Sys.SWServerName & "RENVAREL_Contacts.aspx?UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 64
+                lngTableNumber = 64
             Case 2, 70
                 strMenu = Sys.SWServerName & "Results.aspx?Activity=Security"
                 strMenu = strMenu & "&ActType=Clear&TimeString=" & Format(Now, "yyyyMMddHHmmss")   ' Setting Timestring value to current value so that page always loads based on time stamp
             Case 3
                 If IsModuleInstalled(Sys, "PRO", True) Then
                     strMenu = Sys.SWServerName & "RENVAREL_Invoices.aspx?UserString=" & Sys.objSecurity.UserString
-                    CReadOnly = 62
+                    lngTableNumber = 62
                 Else
                     strMenu = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                 End If
             Case 4
                 If IsModuleInstalled(Sys, "PRO", True) Then
                     strMenu = Sys.SWServerName & "RENVAREL_Payments.aspx?UserString=" & Sys.objSecurity.UserString
-                    CReadOnly = 61
+                    lngTableNumber = 61
                 Else
                     strMenu = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                 End If
             Case 5
                 If IsModuleInstalled(Sys, "PRO", True) Then
                     strMenu = Sys.SWServerName & "RENVAREL_Products.aspx?UserString=" & Sys.objSecurity.UserString
-                    CReadOnly = 60
+                    lngTableNumber = 60
                 Else
                     strMenu = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                 End If
             Case 6
                 If IsModuleInstalled(Sys, "PRO", True) Then
                     strMenu = Sys.SWServerName & "RENVAREL_Expenses.aspx?UserString=" & Sys.objSecurity.UserString
-                    CReadOnly = 59
+                    lngTableNumber = 59
                 Else
                     strMenu = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                 End If
@@ -332,16 +332,16 @@ Partial Class EmailSupport
                 ' AppSettings.Get returns Nothing for a missing key, so ToString throws here. Rows
                 ' 15 and 16 skip ToString and leave the table number empty instead.
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=" & ConfigurationManager.AppSettings.Get("Contacts").ToString() & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y"
-                CReadOnly = 64
+                lngTableNumber = 64
             Case 12
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=" & 73 & "&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 73
+                lngTableNumber = 73
             Case 13
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=33&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 33
+                lngTableNumber = 33
             Case 14
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=14&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 14
+                lngTableNumber = 14
             Case 15
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=" & ConfigurationManager.AppSettings.Get("Activities") & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y"
             Case 16
@@ -349,58 +349,58 @@ Partial Class EmailSupport
 
             Case 17
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=16&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 16
+                lngTableNumber = 16
             Case 18
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=17&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 17
+                lngTableNumber = 17
             Case 19
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=18&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 18
+                lngTableNumber = 18
             Case 20
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=11&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 11
+                lngTableNumber = 11
             Case 21
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=12&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 12
+                lngTableNumber = 12
             Case 22
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=10&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 10
+                lngTableNumber = 10
             Case 23
                 If IsModuleInstalled(Sys, "PRO", True) Then
                     strMenu = Sys.SWServerName & "Results.aspx?TableNumber=" & ConfigurationManager.AppSettings.Get("Invoices").ToString() & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y"
-                    CReadOnly = 62
+                    lngTableNumber = 62
                 Else
                     strMenu = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                 End If
             Case 24
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=29&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 29
+                lngTableNumber = 29
             Case 25
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=23&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 23
+                lngTableNumber = 23
             Case 26
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=9&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 9
+                lngTableNumber = 9
             Case 27
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=8&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 8
+                lngTableNumber = 8
             Case 28
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=15&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 15
+                lngTableNumber = 15
             Case 29
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=4&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 4
+                lngTableNumber = 4
             Case 30
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=5&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 5
+                lngTableNumber = 5
             Case 31
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=25&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 25
+                lngTableNumber = 25
             Case 32
                 strMenu = SecurityHTML.SecurityUsers(Sys, False)
             Case 33
                 strMenu = Sys.SWServerName & "Results.aspx?TableNumber=" & 1 & "&UserString=" & Sys.objSecurity.UserString
-                CReadOnly = 1
+                lngTableNumber = 1
             Case 45
                 strMenu = Sys.SWServerName & "Results.aspx?tablenumber=" & ConfigurationManager.AppSettings.Get("SaleOpportunities").ToString() & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y"
             Case 71, 82
@@ -408,7 +408,7 @@ Partial Class EmailSupport
             Case 46
                 If IsModuleInstalled(Sys, "PRO", True) Then
                     strMenu = Sys.SWServerName & "Results.aspx?tablenumber=" & ConfigurationManager.AppSettings.Get("Expense").ToString() & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y"
-                    CReadOnly = 59
+                    lngTableNumber = 59
                 Else
                     strMenu = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                 End If
@@ -423,10 +423,10 @@ Partial Class EmailSupport
                 Else
                     strMenu = strMenu & "&UDFTab=" & v_intUDFTab
                 End If
-                CReadOnly = 57
+                lngTableNumber = 57
             Case 48
                 strMenu = Sys.SWServerName & "Results.aspx?tablenumber=" & ConfigurationManager.AppSettings.Get("ServiceOrders").ToString() & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y"
-                CReadOnly = 63
+                lngTableNumber = 63
             Case 49
                 strMenu = Sys.SWServerName & "RENVAREL_Projects.aspx?UserString=" & Sys.objSecurity.UserString
             Case 68, 100
