@@ -662,16 +662,16 @@ Partial Public Class ResultsHome
     End Function
     Public Function CustomMenusNew(ByRef Sys As CommonSystem.clsSystem, ByVal v_lngRowID As Long, Optional ByVal v_strSysRowID As String = "", Optional ByVal v_strParentID As String = "", Optional ByVal v_intUDFTab As Integer = 0) As String
         Dim strLink As String = ""
-        Dim blnRecordRestricted As Long = 0
+        Dim lngTableNumber As Long = 0
 
         Select Case v_lngRowID
             Case 0, 66  'TABLENUMBER is 0 (All) so it is a MENU COMMAND  or 0 as Home Page. 
                 strLink = Sys.SWServerName & "ResultsHome.aspx?UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = 0
+                lngTableNumber = 0
                 strLink &= "&ActType=Clear&Activity=MENU"
             Case 1 'Contacts
                 strLink = Sys.SWServerName & "RENVAREL_Contacts.aspx?UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = RecordRestriction.rstRestrictContacts
+                lngTableNumber = RecordRestriction.rstRestrictContacts
 
 
             Case 2, 70 'Logout
@@ -682,14 +682,14 @@ Partial Public Class ResultsHome
             Case 3  'Invoices
                 If Main_Results.IsModuleInstalled(Sys, "PRO", True) Then
                     strLink = Sys.SWServerName & "RENVAREL_Invoices.aspx?UserString=" & Sys.objSecurity.UserString
-                    blnRecordRestricted = RecordRestriction.rstRestrictInvoices
+                    lngTableNumber = RecordRestriction.rstRestrictInvoices
                 Else
                     strLink = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                 End If
             Case 4 'Payments
                 If Main_Results.IsModuleInstalled(Sys, "PRO", True) Then
                     strLink = Sys.SWServerName & "RENVAREL_Payments.aspx?UserString=" & Sys.objSecurity.UserString
-                    blnRecordRestricted = RecordRestriction.rstRestrictContactPayments
+                    lngTableNumber = RecordRestriction.rstRestrictContactPayments
                 Else
                     strLink = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                 End If
@@ -697,7 +697,7 @@ Partial Public Class ResultsHome
             Case 5 'Products / Services
                 If Main_Results.IsModuleInstalled(Sys, "PRO", True) Then
                     strLink = Sys.SWServerName & "RENVAREL_Products.aspx?UserString=" & Sys.objSecurity.UserString
-                    blnRecordRestricted = RecordRestriction.rstRestrictProducts
+                    lngTableNumber = RecordRestriction.rstRestrictProducts
                 Else
                     strLink = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                 End If
@@ -705,26 +705,26 @@ Partial Public Class ResultsHome
             Case 6  'Expense
                 If Main_Results.IsModuleInstalled(Sys, "PRO", True) Then
                     strLink = Sys.SWServerName & "RENVAREL_Expenses.aspx?UserString=" & Sys.objSecurity.UserString
-                    blnRecordRestricted = RecordRestriction.rstRestrictExpenses
+                    lngTableNumber = RecordRestriction.rstRestrictExpenses
                 Else
                     strLink = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                 End If
 
             Case 7 'New Contact
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=" & System.Configuration.ConfigurationManager.AppSettings("Contacts").ToString() & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y"
-                blnRecordRestricted = RecordRestriction.rstRestrictContacts
+                lngTableNumber = RecordRestriction.rstRestrictContacts
 
             Case 12 'Suppliers
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=" & ResTable.Suppliers & "&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = ResTable.Suppliers
+                lngTableNumber = ResTable.Suppliers
 
             Case 13  'Products
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=33&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = 33
+                lngTableNumber = 33
 
             Case 14  'Articles
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=14&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = RecordRestriction.rstRestrictArticles
+                lngTableNumber = RecordRestriction.rstRestrictArticles
 
             Case 15 'New Activity
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=" & System.Configuration.ConfigurationManager.AppSettings("Activities") & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y"
@@ -734,62 +734,62 @@ Partial Public Class ResultsHome
 
             Case 17  'Kits
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=16&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = RecordRestriction.rstRestrictKits
+                lngTableNumber = RecordRestriction.rstRestrictKits
 
             Case 18  'Listings
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=17&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = RecordRestriction.rstRestrictListings
+                lngTableNumber = RecordRestriction.rstRestrictListings
 
             Case 19  'Salutations
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=18&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = RecordRestriction.rstRestrictSalutations
+                lngTableNumber = RecordRestriction.rstRestrictSalutations
 
             Case 20  'Addresses 
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=11&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = 11
+                lngTableNumber = 11
             Case 21 'Phones
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=12&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = 12
+                lngTableNumber = 12
             Case 22 'EMails 
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=10&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = 10
+                lngTableNumber = 10
             Case 23 'New Invoice
                 If Main_Results.IsModuleInstalled(Sys, "PRO", True) Then
                     strLink = Sys.SWServerName & "Results.aspx?TableNumber=" & System.Configuration.ConfigurationManager.AppSettings("Invoices").ToString() & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y"
-                    blnRecordRestricted = RecordRestriction.rstRestrictInvoices
+                    lngTableNumber = RecordRestriction.rstRestrictInvoices
                 Else
                     strLink = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                 End If
 
             Case 24 'Invoice Items
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=29&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = 29
+                lngTableNumber = 29
             Case 25  'Payment Methods
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=23&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = 23
+                lngTableNumber = 23
             Case 26  'Reminder Actions
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=9&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = 9
+                lngTableNumber = 9
             Case 27  'Reminders Records
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=8&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = 8
+                lngTableNumber = 8
             Case 28 'Supplier Product Records
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=15&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = RecordRestriction.rstRestrictSupplierPrices
+                lngTableNumber = RecordRestriction.rstRestrictSupplierPrices
             Case 29 'Sites
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=4&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = 4
+                lngTableNumber = 4
             Case 30  'Sites
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=5&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = 5
+                lngTableNumber = 5
             Case 31  'Product Prices
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=25&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = 25
+                lngTableNumber = 25
             Case 32  'Configure Users
                 strLink = SecurityHTML.SecurityUsers(Sys, False)
             Case 33  'Data Center Files
                 strLink = Sys.SWServerName & "Results.aspx?TableNumber=" & ResTable.System_Files & "&UserString=" & Sys.objSecurity.UserString
-                blnRecordRestricted = ResTable.System_Files
+                lngTableNumber = ResTable.System_Files
             Case 45 'New Sales Oppurtunity
                 strLink = Sys.SWServerName & "Results.aspx?tablenumber=" & System.Configuration.ConfigurationManager.AppSettings("SaleOpportunities").ToString() & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y"
 
@@ -799,7 +799,7 @@ Partial Public Class ResultsHome
             Case 46  'New Expense
                 If Main_Results.IsModuleInstalled(Sys, "PRO", True) Then
                     strLink = Sys.SWServerName & "Results.aspx?tablenumber=" & System.Configuration.ConfigurationManager.AppSettings("Expense").ToString() & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y"
-                    blnRecordRestricted = RecordRestriction.rstRestrictExpenses
+                    lngTableNumber = RecordRestriction.rstRestrictExpenses
                 Else
                     strLink = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                 End If
@@ -812,12 +812,12 @@ Partial Public Class ResultsHome
                 Else
                     strLink = strLink & "&UDFTab=" & Convert.ToString(v_intUDFTab)
                 End If
-                blnRecordRestricted = ResTable.Activity_Calls
+                lngTableNumber = ResTable.Activity_Calls
 
 
             Case 48  'New Service Call
                 strLink = Sys.SWServerName & "Results.aspx?tablenumber=" & System.Configuration.ConfigurationManager.AppSettings("ServiceOrders").ToString() & "&UserString=" & Sys.objSecurity.UserString & "&Activity=NEW&FormOnly=Y"
-                blnRecordRestricted = RecordRestriction.rstRestrictServicecalls
+                lngTableNumber = RecordRestriction.rstRestrictServicecalls
 
             Case 49  'Projects
                 strLink = Sys.SWServerName & "RENVAREL_Projects.aspx?UserString=" & Sys.objSecurity.UserString
