@@ -555,11 +555,11 @@ Public Class SWDocument
 	Private Function GetLinkNew(ByRef Sys As CommonSystem.clsSystem, ByVal RowID As Integer, ByVal screenLink As String, ByVal field6 As Int32) As String
 
 		Dim sTemp As String
-		Dim bytViewOnly As Boolean = False
+		Dim blnViewOnly As Boolean = False
 		Dim URL As String = CustomMenusNew(Sys, RowID)
-		bytViewOnly = False
+		blnViewOnly = False
 		If URL.IndexOf("javascript") < 0 Then
-			If field6 = 0 OrElse Sys.objSecurity.ValidUser(field6, bytViewOnly) Then
+			If field6 = 0 OrElse Sys.objSecurity.ValidUser(field6, blnViewOnly) Then
 				If Len(URL) > 0 Then
 					sTemp = URL & "&MenuRowID=" & Convert.ToString(RowID)
 				Else
@@ -596,7 +596,7 @@ Public Class SWDocument
 						sTemp = Sys.SWServerName & sTemp
 					End If
 				End If
-				If bytViewOnly = True Then
+				If blnViewOnly = True Then
 					If RowID = 7 Or RowID = 15 Or RowID = 16 Or RowID = 23 Or RowID = 45 Or RowID = 46 Or RowID = 48 Or RowID = 51 Then
 						sTemp = "javascript:alert('You do not have Access Rights. \n\nContact your System Administrator.')"
 					Else
