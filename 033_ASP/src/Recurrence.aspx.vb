@@ -1333,15 +1333,15 @@ Partial Class Recurrence
     Private Function GetLinkNew(ByRef Sys As clsSystem, ByVal RowID As Integer, _
                                 ByVal screenLink As String, ByVal field6 As Integer) As String
         Dim strLink As String
-        Dim lngExport As Boolean = False
+        Dim blnViewOnly As Boolean = False
         Dim strMenuLink As String
 
         strLink = CustomMenusNew(Sys, RowID, "", "", 0)
 
-        lngExport = False
+        blnViewOnly = False
 
         If strLink.IndexOf("javascript") < 0 Then
-            If field6 = 0 OrElse Sys.objSecurity.ValidUser(field6, lngExport) Then
+            If field6 = 0 OrElse Sys.objSecurity.ValidUser(field6, blnViewOnly) Then
                 If Len(strLink) > 0 Then
                     strMenuLink = strLink & "&MenuRowID=" & Convert.ToString(RowID)
                 Else
@@ -1400,7 +1400,7 @@ Partial Class Recurrence
                     End If
                 End If
 
-                If lngExport = True Then
+                If blnViewOnly = True Then
                     strMenuLink = strMenuLink & "&ViewOnly=Y"
                 End If
             Else
