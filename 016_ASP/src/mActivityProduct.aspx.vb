@@ -299,7 +299,7 @@ Partial Public Class Mobile_mActivityProduct
     <ScriptMethod(ResponseFormat:=ResponseFormat.Json)>
     Public Shared Function DeleteActivityProduct(ByVal userString As String, ByVal activitiesProductsID As Integer) As Boolean
 
-        Dim strJSONReply As Boolean
+        Dim blnSuccess As Boolean
         Dim MySys As New CommonSystem.clsSystem
         Dim ClientScripPath As String = String.Empty
 
@@ -318,7 +318,7 @@ Partial Public Class Mobile_mActivityProduct
                 Throw New DataException(MySys.m_strErrors)
             End If
 
-            strJSONReply = True
+            blnSuccess = True
 
         Catch ex As Exception
 
@@ -327,7 +327,7 @@ Partial Public Class Mobile_mActivityProduct
 
         End Try
 
-        Return strJSONReply
+        Return blnSuccess
 
     End Function
 
