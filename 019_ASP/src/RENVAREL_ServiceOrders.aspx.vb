@@ -319,8 +319,8 @@ Partial Class RENVAREL_ServiceOrders
 
         If (sourceControl Is RadGrid1) Then
             If eventArgument.IndexOf("RowDblClicked") <> -1 Then
-                Dim intRowNum As String = Integer.Parse(eventArgument.Split(":")(1))
-                Me.Response.Redirect(getNavForQuickView(intRowNum))
+                Dim activityID As String = Integer.Parse(eventArgument.Split(":")(1))
+                Me.Response.Redirect(getNavForQuickView(activityID))
             End If
         End If
     End Sub
