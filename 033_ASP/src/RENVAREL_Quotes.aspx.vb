@@ -306,8 +306,8 @@ Partial Public Class RENVAREL_Quotes
         ' argument must contain "RowDblClicked" and a numeric second colon-separated part, e.g.
         ' "RowDblClicked:1234" opens quote 1234. Integer.Parse throws on anything else.
         If sourceControl Is RadGrid1 AndAlso eventArgument.IndexOf("RowDblClicked") <> -1 Then
-            Dim strId As Integer = Integer.Parse(eventArgument.Split(":")(1))
-            Response.Redirect(getNavForQuickView(strId))
+            Dim quoteID As Integer = Integer.Parse(eventArgument.Split(":")(1))
+            Response.Redirect(getNavForQuickView(quoteID))
         End If
     End Sub
 
