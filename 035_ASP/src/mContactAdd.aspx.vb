@@ -52,12 +52,12 @@ Public Class Mobile_mContactAdd
                                      ByVal remarks As String, _
                                      ByVal contactType As String) As String
 
-    Dim ISharePrincipleMod As CommonSystem.clsSystem = New CommonSystem.clsSystem
+    Dim objSystem As CommonSystem.clsSystem = New CommonSystem.clsSystem
     Dim strErrors As String = String.Empty
     Dim contactID As String
     ' Or evaluates both sides, so objSecurity is checked even when SetSysMobile returns False. The
     ' check sits outside the Try, so this exception reaches the caller unwrapped.
-    If SetSysMobile(userString, ISharePrincipleMod, strErrors) = False Or ISharePrincipleMod.objSecurity Is Nothing Then
+    If SetSysMobile(userString, objSystem, strErrors) = False Or objSystem.objSecurity Is Nothing Then
       Throw New UnauthorizedAccessException(strErrors)
     End If
 
@@ -101,7 +101,7 @@ Public Class Mobile_mContactAdd
 
       strSelect = "SELECT * FROM Results_Contacts WHERE ContactID = -1"
 
-      If ISharePrincipleMod.objCommonDB.OpenArraySet(strSelect, arNewFields) = False Then
+      If objSystem.objCommonDB.OpenArraySet(strSelect, arNewFields) = False Then
         Throw New DataException("Validation Data Access Error - AddContact")
       Else
         If Not IsNothing(arNewFields) Then
@@ -166,25 +166,25 @@ Public Class Mobile_mContactAdd
       swNew.DefField("UpdatedBy").Value = Trim(strAddedBy)
 
       ' Validation and both save hooks must get the same 64.
-      blnValid = ValidateContactsNew(ISharePrincipleMod, swNew, True, String.Empty, String.Empty, 64)
+      blnValid = ValidateContactsNew(objSystem, swNew, True, String.Empty, String.Empty, 64)
 
       If blnValid Then
 
         'SWJustBefore
-        SWJustBeforeSave(ISharePrincipleMod, 64, swNew, "ADD")
+        SWJustBeforeSave(objSystem, 64, swNew, "ADD")
 
-        contactAdded = (ResultsCommon.AddResultsContact(ISharePrincipleMod, swNew) <> 0)
+        contactAdded = (ResultsCommon.AddResultsContact(objSystem, swNew) <> 0)
 
         'SWJustAfter
-        SWJustAfterSave(ISharePrincipleMod, 64, swNew, "ADD")
+        SWJustAfterSave(objSystem, 64, swNew, "ADD")
 
       Else
         ' This check must run before the generic throw below, so the blank display name error gets
         ' the friendlier message.
-        If ISharePrincipleMod.m_strErrors.Contains("Display Name cannot be blank") Then
+        If objSystem.m_strErrors.Contains("Display Name cannot be blank") Then
           Throw New ArgumentException("Validation Error - Please enter an Individual and/or Company name.")
         End If
-        Throw New ArgumentException("Validation Error - " & ISharePrincipleMod.m_strErrors)
+        Throw New ArgumentException("Validation Error - " & objSystem.m_strErrors)
       End If
 
       If contactAdded Then
@@ -210,9 +210,9 @@ Public Class Mobile_mContactAdd
   <System.Web.Script.Services.ScriptMethod(ResponseFormat:=Script.Services.ResponseFormat.Xml)> _
   <WebMethod()> _
   Public Shared Function GetContactType(ByVal userString As String) As String
-    Dim ISharePrincipleMod As CommonSystem.clsSystem = New CommonSystem.clsSystem
+    Dim objSystem As CommonSystem.clsSystem = New CommonSystem.clsSystem
     Dim strErrors As String = String.Empty
-    If SetSysMobile(userString, ISharePrincipleMod, strErrors) = False Or ISharePrincipleMod.objSecurity Is Nothing Then
+    If SetSysMobile(userString, objSystem, strErrors) = False Or objSystem.objSecurity Is Nothing Then
       Throw New UnauthorizedAccessException(strErrors)
     End If
     Try
@@ -220,7 +220,7 @@ Public Class Mobile_mContactAdd
       Dim sql As String = "SELECT Code, Description FROM Lookup_ContactTypes"
       Dim DS As New DataSet
 
-      If ISharePrincipleMod.objCommonDB.OpenDataSet(sql.ToString, DS, "ContactType") Then
+      If objSystem.objCommonDB.OpenDataSet(sql.ToString, DS, "ContactType") Then
         retVal = DS.GetXml()
       Else
         Throw New DataException("No Records - GetContactTypes")
