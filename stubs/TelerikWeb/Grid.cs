@@ -101,8 +101,7 @@ namespace Telerik.Web.UI
         internal string FormatValue(object value)
         {
             if (value == null || value == DBNull.Value) return "";
-            string s = string.IsNullOrEmpty(DataFormatString) ? Convert.ToString(value) : string.Format(DataFormatString, value);
-            return s;
+            return string.IsNullOrEmpty(DataFormatString) ? Convert.ToString(value) : string.Format(DataFormatString, value);
         }
     }
 
