@@ -1161,7 +1161,6 @@ namespace Infragistics.Win.UltraWinGrid
     public delegate void SummaryValueChangedEventHandler(object sender, SummaryValueChangedEventArgs e);
     public class InitializeGroupByRowEventArgs : EventArgs { public UltraGridGroupByRow Row { get; set; } public bool ReInitialize { get; set; } }
     public delegate void InitializeGroupByRowEventHandler(object sender, InitializeGroupByRowEventArgs e);
-    public class CancelableRowEventArgs2 : CancelableRowEventArgs { public CancelableRowEventArgs2(UltraGridRow r) : base(r) { } }
     public delegate void BeforeRowExpandedEventHandler(object sender, CancelableRowEventArgs e);
     public class FilterRowEventArgs : EventArgs { public UltraGridRow Row { get; set; } public bool RowFilteredOut { get; set; } }
     public delegate void FilterRowEventHandler(object sender, FilterRowEventArgs e);
