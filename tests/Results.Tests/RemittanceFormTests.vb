@@ -2,8 +2,8 @@ Imports LorraTia.Results.Framework
 Imports Results
 Imports Xunit
 
-' The remaining integration jobs, each through 028's own code behind the licence check (Desk.Begin).
-Public Class IntegrationRemainderTests
+' The DORLEDEX remittance (receipting) form's jobs, each through 028's own code behind the licence check (Desk.Begin).
+Public Class RemittanceFormTests
     <Fact>
     Public Sub A_receipt_is_saved_as_a_payment_with_one_line_per_split_only_once_all_of_it_is_distributed()
         Desk.Begin()
