@@ -4,8 +4,8 @@ Imports Results
 Imports Xunit
 Imports Qbi
 
-' QuickBooks integration (QBI): the further exports, against the qbXML request processor stand-in.
-Public Class QuickBooksMoreTests
+' QuickBooks integration (QBI): the inventory item and payment exports, against the qbXML request processor stand-in.
+Public Class QuickBooksItemAndPaymentExportTests
     <Fact>
     Public Sub Inventory_items_are_exported_an_item_already_in_QuickBooks_is_linked_and_quantities_are_adjusted()
         Company("h22r", "QBI_LastProductExportDate", "1980/01/01", "QBI_InventoryIncomeAcct", "Sales", "QBI_InventoryExpenseAcct", "Cost of Goods Sold",
