@@ -8,7 +8,7 @@ Imports Xunit
 
 ' The mobile activity page's jobs that reach outside the activity row: the timer through TSheets, the purchase order status,
 ' the notification mails. Bo Stone (contact 21) has the activity 7, assigned to ANNL.
-Public Class MobileRemainderTests
+Public Class MobileActivityJobsTests
     Implements IClassFixture(Of EventsSite), IDisposable
 
     Private ReadOnly site As EventsSite
