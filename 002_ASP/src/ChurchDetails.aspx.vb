@@ -42,6 +42,9 @@ Public Class ChurchDetails
             Else
                 strSQLItemList.Append(" WHERE RC.ContactID = '" & Replace(contactID, "'", "''") & "'")
             End If
+            ' Only the churches the finder lists are shown, as no login is asked for.
+            Dim sChurchList As String = IIf(String.IsNullOrEmpty(objSystem.Value("DORLEDEX_ACTIVE_CHURCH_DESIGNATOR")), "C-CH,C-CI,C-CM,C-CN,C-CP,C-PM", objSystem.Value("DORLEDEX_ACTIVE_CHURCH_DESIGNATOR"))
+            strSQLItemList.Append(" AND RC.ContactType in ('" & Join(sChurchList.Split(",").Select(Function(c) Replace(c, "'", "''")).ToArray, "','") & "')")
 
 
             Dim objData As New DataSet

@@ -210,6 +210,7 @@ Public Class SitePages16Tests
         End Try
         Assert.Contains("Grace Chapel", PageMethod("FindAChurchHQ.aspx/GetChurchSearchResults", "{""city"":""Austin"",""state"":""unselected"",""zipcode"":""""}"))
         Assert.Contains("<CompanyName>Grace Chapel</CompanyName>", PageMethod("ChurchDetails.aspx/GetChurchDetails", "{""userString"":"""",""contactID"":""11""}"))
+        Assert.DoesNotContain("A Shop", PageMethod("ChurchDetails.aspx/GetChurchDetails", "{""userString"":"""",""contactID"":""13""}")) ' not a church
     End Sub
 
     <Fact>
