@@ -252,6 +252,25 @@ namespace ResultsServerModules.Tests
                 WaitFor(() => Find<TransportClientDisconnected>(first)?.ClientAck.ApplicationName == "B");
             }
         }
+
+        [Fact]
+        public void APacketOfATypeTheTransportDoesNotCarryIsNotRead()
+        {
+            fixture.EnsureRunning();
+            var kernel = ResultsServerService.Kernel;
+            var resources = kernel.Get<IAzureResources>();
+            resources.Initialize(new LocalAuthClient());
+            using (var client = kernel.Get<ITransportClient>())
+            {
+                client.Initialize(resources, TransportClientType.IXTEVEX, "C", "1.0");
+                WaitFor(() => client.Connected);
+                client.EnqueueMessage(new TransportMessage<Version> { To = TransportClientType.Service, MessageLabel = "Version", Message = new Version(1, 0) });
+                client.EnqueueMessage(new TransportMessage<IXTEVEXErrorMessage> { To = TransportClientType.Service, Message = new IXTEVEXErrorMessage { Message = "after the version" } });
+                WaitFor(() => { lock (ServiceMessageHandler.Received) return ServiceMessageHandler.Received.OfType<TransportMessage<IXTEVEXErrorMessage>>().Any(m => m.Message.Message == "after the version"); });
+                Thread.Sleep(500);
+                lock (ServiceMessageHandler.Received) Assert.Empty(ServiceMessageHandler.Received.OfType<TransportMessage<Version>>());
+            }
+        }
     }
 
     public class LicenceTests

@@ -5,6 +5,7 @@ using System.Diagnostics;
 using System.IO;
 using System.Linq;
 using System.Net.Sockets;
+using System.Runtime.Serialization;
 using System.Runtime.Serialization.Formatters.Binary;
 using System.Threading;
 using System.Threading.Tasks;
@@ -24,7 +25,7 @@ namespace AlneBex.Core.Client.Transport {
 		readonly ILog logger;
 		readonly Func<ITransportConnection> transportConnectionFactory;
 
-		readonly BinaryFormatter formatter = new BinaryFormatter();
+		readonly BinaryFormatter formatter = new BinaryFormatter { Binder = new TransportMessageBinder() };
 		readonly Stopwatch initializeTime = new Stopwatch();
 		readonly Mutex listenerLock = new Mutex();
 		readonly int retryTimeout = 30000;
@@ -391,6 +392,31 @@ namespace AlneBex.Core.Client.Transport {
 
 		public TransportMessageReceivedEventArgs (TransportMessage message) {
 			Message = message;
+		}
+	}
+
+	/// <summary>
+	/// Reads only the types a transport packet carries: the message, its payloads and the client type,
+	/// all in the transport namespace of AlneBex.Common.ServiceModel. A packet naming any other type is
+	/// refused before that type is made.
+	/// </summary>
+	class TransportMessageBinder : SerializationBinder {
+		public override Type BindToType(string assemblyName, string typeName) {
+			var transport = typeof(TransportMessage);
+			var type = new System.Reflection.AssemblyName(assemblyName).Name == transport.Assembly.GetName().Name ? transport.Assembly.GetType(typeName) : null;
+
+			if (type == null || !IsTransportType(type))
+				throw new SerializationException("Transport-Listener: " + typeName + " is not a transport message type.");
+
+			return type;
+		}
+
+		static bool IsTransportType(Type type) {
+			if (type.IsArray)
+				return IsTransportType(type.GetElementType());
+
+			return type.Assembly == typeof(TransportMessage).Assembly && (type.Namespace ?? "").StartsWith(typeof(TransportMessage).Namespace)
+				&& type.GetGenericArguments().All(IsTransportType);
 		}
 	}
 }
