@@ -28,6 +28,11 @@ namespace LorraTia.Results.BusinessLogic
         [CustomMethod("set")]
         public object Set(NameValueCollection args, ResultsUser user, QueryParams request)
         {
+            var viewOnly = false;
+            if (!ResultsDesktopAuthProvider.ValidUser(user, "Configuration &Options...", ref viewOnly) || viewOnly)
+            {
+                throw new ApiException("This user cannot change the settings.", null, ApiError.ACCESS_DENIED);
+            }
             var values = JsonConvert.DeserializeObject<Dictionary<string, string>>(getSerializedJSON());
             foreach(string key in args)
             {

@@ -174,6 +174,21 @@ namespace LorraTiaResultsFramework.Tests
         }
 
         [Fact]
+        public void TheSettingsAreSavedOnlyByAUserWithConfigurationRights()
+        {
+            ApiFixture.As("ADMIN", "ADMINPASS");
+            DatabaseHelper.Command("DELETE FROM keyvaluestore WHERE store_key = 'settings' AND username IS NULL");
+            DatabaseHelper.Command("INSERT INTO keyvaluestore (store_key, store_value) VALUES ('settings', '{}')");
+
+            var refused = Send(ApiFixture.As("CLERK", "CLERKPASS"), "settings/set", QueryCommand.UPDATE, null, "{\"colour\":\"red\"}");
+            Assert.Equal((int)ApiError.ACCESS_DENIED, (int)refused["errorCode"]);
+            Assert.Equal("{}", DatabaseHelper.ReadScalar("SELECT store_value FROM keyvaluestore WHERE store_key = 'settings' AND username IS NULL"));
+
+            Assert.True((bool)Send(ApiFixture.As("ADMIN", "ADMINPASS"), "settings/set", QueryCommand.UPDATE, null, "{\"colour\":\"blue\"}")["success"]);
+            Assert.Equal("{\"COLOUR\":\"blue\"}", DatabaseHelper.ReadScalar("SELECT store_value FROM keyvaluestore WHERE store_key = 'settings' AND username IS NULL"));
+        }
+
+        [Fact]
         public void ADeleteWithoutAKeyIsRefused()
         {
             var api = ApiFixture.As("ADMIN", "ADMINPASS");
