@@ -42,9 +42,19 @@ Partial Class Attachments
         UploadDetails.Visible = True
         Dim Filepath As String = MyFile.PostedFile.FileName
         Dim strName As String = IO.Path.GetFileName(Filepath)
+        ' A file of that name already in the folder is kept: the upload's name gets a number added.
+        Dim intCount As Integer = 1
+        Do While IO.File.Exists(m_ServerPath & strName)
+            strName = IO.Path.GetFileNameWithoutExtension(Filepath) & "(" & intCount & ")" & IO.Path.GetExtension(Filepath)
+            intCount += 1
+        Loop
         FinalFile.Value = strName
         Dim strServerFile As String = m_ServerPath & strName
         Try
+            ' Page and script types that the web server would run or serve are refused.
+            If Array.IndexOf(New String() {".asp", ".aspx", ".ashx", ".asmx", ".asax", ".ascx", ".axd", ".config", ".cshtml", ".vbhtml", ".svc", ".soap", ".rem", ".php", ".cer", ".asa", ".htm", ".html", ".xhtml", ".shtml", ".stm", ".js"}, IO.Path.GetExtension(strName.TrimEnd("."c, " "c)).ToLowerInvariant()) >= 0 Then
+                Throw New ArgumentException("Invalid file name for attachment.")
+            End If
             MyFile.PostedFile.SaveAs(strServerFile)
             Span1.InnerHtml = "Your File Uploaded Sucessfully"
             Span2.Visible = False

@@ -385,6 +385,28 @@ Public Class SitePages16Tests
         Assert.Equal("hello", File.ReadAllText(Path.Combine(site.Dir, "_Attachments", "note.txt")))
     End Sub
 
+    Private Function UploadAttachment(name As String, text As String) As String
+        Dim page = "Attachments.aspx?UserString=" & LogIn()
+        Dim form = New MultipartFormDataContent()
+        For Each m As Match In Regex.Matches([Get](page), "name=""(__[A-Z]+)""[^>]*value=""([^""]*)""") : form.Add(New StringContent(m.Groups(2).Value), m.Groups(1).Value) : Next
+        form.Add(New ByteArrayContent(Encoding.ASCII.GetBytes(text)), "MyFile", name)
+        form.Add(New StringContent("Upload"), "cmdUpload")
+        Return http.PostAsync(site.Url & page, form).Result.Content.ReadAsStringAsync().Result
+    End Function
+
+    <Fact>
+    Public Sub AttachmentsRefusesAPageFile()
+        Assert.DoesNotContain("Your File Uploaded Sucessfully", UploadAttachment("hello.aspx", "hello"))
+        Assert.False(File.Exists(Path.Combine(site.Dir, "_Attachments", "hello.aspx")))
+    End Sub
+
+    <Fact>
+    Public Sub AttachmentsKeepsAnEarlierFileOfTheSameName()
+        UploadAttachment("scan.txt", "first")
+        Assert.Contains("value=""scan(1).txt""", UploadAttachment("scan.txt", "second"))
+        Assert.Equal("first|second", File.ReadAllText(Path.Combine(site.Dir, "_Attachments", "scan.txt")) & "|" & File.ReadAllText(Path.Combine(site.Dir, "_Attachments", "scan(1).txt")))
+    End Sub
+
     <Fact>
     Public Sub MobileEmailReportMailsTheActivityReportThroughTheSitesMailServer()
         Dim mail = Path.Combine(site.Dir, "mail")
