@@ -6,6 +6,7 @@ Public Class ContactsRENVAREL
 #Region " Private Fields "
 
     Private _duplicatesField As String = ""
+    Private _chosenGroup As String = ""
     Private ReadOnly _gridControl As New ContactsGridControl
     Private ReadOnly _searchControl As New ContactsSearchControl
     Private _FENMEDORProductsSearchControl As New FENMEDORProductsSearchControl
@@ -761,6 +762,7 @@ Public Class ContactsRENVAREL
         Dim chosenGroup As String = SWResults.SelectFromGroups(True, True, "StandardGroupSearchFromContactsRENVAREL")
 
         If chosenGroup <> "" Then
+            _chosenGroup = chosenGroup
             _searchControl.GroupTextBox.Text = chosenGroup
             StandardSearchControl_FindButtonClicked(sender, e)
         End If
@@ -869,6 +871,8 @@ Public Class ContactsRENVAREL
                 ' this will only work if combos and IN clause are done
                 ' need to use likes and other options until [ADDL_GROUP_WHERE_CRITERIA] is not needed.
                 additionalGroupWhere = Mid(fieldValue, InStr(fieldValue, "[ADDL_GROUP_WHERE_CRITERIA]") + 27)
+                ' Only the criteria that the group dialog built go into the SQL; other text after the marker is dropped.
+                If Not _chosenGroup.EndsWith("[ADDL_GROUP_WHERE_CRITERIA]" & additionalGroupWhere) Then additionalGroupWhere = ""
                 fieldValue = LTrim(Left(fieldValue, InStr(fieldValue, "[ADDL_GROUP_WHERE_CRITERIA]") - 1))
             End If
 

@@ -101,6 +101,29 @@ Public Class DataCentreSearchTests
         End Try
     End Sub
 
+    ' The Categories box: text typed after the group dialog's criteria marker is not SQL (the codes before it still
+    ' search); the criteria that the dialog itself put there still narrow the group.
+    <Fact>
+    Public Sub Contacts_standard_search_by_category_runs_only_the_group_dialogs_criteria()
+        Dim main = StartWithContacts()
+        Desk.Sql("DELETE FROM Results_ContactCategories WHERE CategoryID IN (9801, 9803)")
+        Desk.Sql("INSERT INTO Results_ContactCategories (CategoryID, ContactID, AssociateID, CategoryCode, Remarks) VALUES (9801, 9801, 0, 'H5G', 'paid'), (9803, 9803, 0, 'H5G', 'due')")
+        Try
+            Dim dc = DataCentreTests.Open(main, "Standard Search...")
+            Dim box = DirectCast(dc.StandardSearchControl, ContactsSearchControl).GroupTextBox
+            box.Text = "H5G[ADDL_GROUP_WHERE_CRITERIA] paid"
+            Desk.Run(AddressOf dc.StandardSearchControl.FindButton.PerformClick)
+            Assert.Equal(New String() {"9801", "9803"}, ContactIds(dc))
+            box.Text = "'H5G'[ADDL_GROUP_WHERE_CRITERIA] AND (Results_ContactCategories.Remarks LIKE '%paid%')"   ' as the group dialog returns it
+            GetType(ContactsRENVAREL).GetField("_chosenGroup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(dc, box.Text)
+            Desk.Run(AddressOf dc.StandardSearchControl.FindButton.PerformClick)
+            Assert.Equal(New String() {"9801"}, ContactIds(dc))
+        Finally
+            DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID IN (9801, 9802, 9803)")
+            Desk.Sql("DELETE FROM Results_ContactCategories WHERE CategoryID IN (9801, 9803)")
+        End Try
+    End Sub
+
     ' "Advanced / Named Search...": the advanced pane offers the contacts' saved searches (QBProperties); the one picked
     ' runs its saved condition (QBWhere, through the query builder's field list of the contacts screen) within the
     ' user's record restrictions.
