@@ -1069,7 +1069,7 @@ Public Class JavaScriptInterop
                            End If
                            If MsgBox(r_strQuestion, vbYesNo, "Convert a Quote") = MsgBoxResult.Yes Then
                                r_strInputbox = InputBox("To proceed with the Conversion, please Enter your Password.",, r_strPassword)
-                               If Len(Trim(r_strInputbox)) < 8 Then
+                               If UCase(r_strInputbox) <> UCase(QBIDAO.GetSecUserPassword(Program.Security.ProperUserID, False)) Then
                                    MsgBox("The Password is invalid and the Conversion will be cancelled.")
                                    Exit Sub
                                End If
@@ -1196,7 +1196,7 @@ Public Class JavaScriptInterop
                            End If
                            If MsgBox(r_strQuestion, vbYesNo, "Convert a Quote") = MsgBoxResult.Yes Then
                                r_strInputbox = InputBox("To proceed with the Conversion, please Enter your Password.",, r_strPassword)
-                               If Len(Trim(r_strInputbox)) < 8 Then
+                               If UCase(r_strInputbox) <> UCase(QBIDAO.GetSecUserPassword(Program.Security.ProperUserID, False)) Then
                                    MsgBox("The Password is invalid and the Conversion will be cancelled.")
                                    Exit Sub
                                End If
@@ -1362,7 +1362,7 @@ Public Class JavaScriptInterop
                                r_strQuestion = "Has all necessary paperwork been received?" & vbCr & vbCr & "WARNING: This quote does NOT have a Sales Opportunity linked to it.  If it is converted to a Sales Order no project will be automatically created for it." & vbCr & vbCr & "Do you wish to proceed?" & Chr(34)
                            End If
                            If MsgBox(r_strQuestion, vbYesNo, "Convert a Quote") = MsgBoxResult.Yes Then
-                               If Len(Trim(InputBox("To proceed with the Conversion, please Enter your Password.",, r_strCalcBy))) < 8 Then
+                               If UCase(InputBox("To proceed with the Conversion, please Enter your Password.",, r_strCalcBy)) <> UCase(QBIDAO.GetSecUserPassword(Program.Security.ProperUserID, False)) Then
                                    MsgBox("The Password is invalid and the Conversion will be cancelled.")
                                    Exit Sub
                                End If

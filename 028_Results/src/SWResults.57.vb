@@ -65,7 +65,7 @@ Partial Module SWResults
 				strMsg = "Has all necessary paperwork been received?" & vbCr & vbCr & "WARNING: This quote does NOT have a Sales Opportunity linked to it.  If it is converted to a Sales Order no project will be automatically created for it." & vbCr & vbCr & "Do you wish to proceed?"""
 			End If
 			If MsgBox(strMsg, vbYesNo, "Convert a Quote") = vbYes Then
-				If Len(Trim(InputBox("To proceed with the Conversion, please Enter your Password.", "", strPassword, -1, -1))) < 8 Then
+				If UCase(InputBox("To proceed with the Conversion, please Enter your Password.", "", strPassword, -1, -1)) <> UCase(QBIDAO.GetSecUserPassword(Program.Security.ProperUserID, False)) Then
 					MsgBox("The Password is invalid and the Conversion will be cancelled.")
 					Exit Sub
 				End If

@@ -76,9 +76,9 @@ Partial Module SWResults
 
                 If MsgBox(strPartialInfo, vbYesNo, "Convert a Quote") = vbYes Then
 
-                    ' The entry is only checked for a trimmed length of at least 8. A shorter
-                    ' entry cancels before anything is written.
-                    If Len(Trim(InputBox("To proceed with the Conversion, please Enter your Password.", "", strPassword))) < 8 Then
+                    ' The entry is checked against the user's password, as the login checks it. Any
+                    ' other entry cancels before anything is written.
+                    If UCase(InputBox("To proceed with the Conversion, please Enter your Password.", "", strPassword)) <> UCase(QBIDAO.GetSecUserPassword(Program.Security.ProperUserID, False)) Then
                         MsgBox("The Password is invalid and the Conversion will be cancelled.")
                         Exit Sub
                     End If

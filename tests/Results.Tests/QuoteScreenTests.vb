@@ -111,4 +111,29 @@ Public Class QuoteScreenTests
             DataCentreTests.Close(main) : Clean()
         End Try
     End Sub
+
+    ' The conversion's password prompt (asked for the SolreRio site) refuses an entry that is not the user's password.
+    <Fact>
+    Public Sub Converting_a_quote_to_activities_is_refused_for_a_password_that_is_not_the_users()
+        Dim main = Desk.Start()
+        Desk.Sql("DELETE FROM Results_Quotes WHERE QuoteID = 95954")
+        Desk.Sql("INSERT INTO Results_Quotes (QuoteID, ContactID, QuoteDate, ConvertedToActivitiesBy) VALUES (95954, 95954, CURDATE(), '')")
+        Dim sw = New TorviLin.clsSW
+        For Each kv In {New Object() {"ConvertedToActivitiesBy", ""}, New Object() {"CategoryCode", ""}, New Object() {"QuoteID", 95954}, New Object() {"ContactID", 95954}, New Object() {"ShipToAssociateID", 0}}
+            sw.Fields.Add(New TorviLin.SWField With {.Name = CStr(kv(0)), .Value = kv(1)}, CStr(kv(0)))
+        Next
+        Program.isSolreRio = True
+        Desk.Seen.Clear()
+        Try
+            Desk.Run(Sub() GetType(SWResults).GetMethod("ConvertQuote2Activities", Any).Invoke(Nothing, New Object() {sw, Nothing}), Function(f)
+                For Each t In f.Controls.OfType(Of TextBox)() : t.Text = "notmypassword" : Next
+                Return False
+            End Function)
+            Assert.Contains(Desk.Seen, Function(s) s.Contains("The Password is invalid"))
+            Assert.Equal("", Row("SELECT ConvertedToActivitiesBy FROM Results_Quotes WHERE QuoteID = 95954")(0).ToString())
+        Finally
+            Program.isSolreRio = False
+            DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Results_Quotes WHERE QuoteID = 95954")
+        End Try
+    End Sub
 End Class
