@@ -95,6 +95,8 @@ Partial Class Mobile_mSVDocument
                 If (bReadOnly) Then
                     Throw New System.Exception("Read Only access is assigned")
                 End If
+            Else
+                Throw New System.UnauthorizedAccessException("Access is not assigned")
             End If
         End If
 

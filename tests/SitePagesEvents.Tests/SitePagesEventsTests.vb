@@ -210,9 +210,9 @@ Public Class SitePagesEventsTests
     End Sub
 
     ' A user logged in through Results.aspx (the seeded ADMIN), as the mobile client is: its user string and session.
-    Private Function MobileUser() As (HttpClient, String)
+    Private Function MobileUser(Optional user As String = "admin", Optional password As String = "results") As (HttpClient, String)
         Dim client = New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .CookieContainer = New CookieContainer()})
-        Dim r = client.PostAsync(site.Url & "Results.aspx?Activity=LOGIN", New FormUrlEncodedContent(New Dictionary(Of String, String) From {{"TXTUSERID", "admin"}, {"TXTPASSWORD", "results"}})).Result
+        Dim r = client.PostAsync(site.Url & "Results.aspx?Activity=LOGIN", New FormUrlEncodedContent(New Dictionary(Of String, String) From {{"TXTUSERID", user}, {"TXTPASSWORD", password}})).Result
         Return (client, Regex.Match(r.Headers.Location.Query, "UserString=([^&]+)").Groups(1).Value)
     End Function
 
@@ -629,6 +629,12 @@ Public Class SitePagesEventsTests
             Dim file = client.GetAsync(site.Url & "Mobile/mSVDocument.aspx?UserString=" & us & "&fileName=plan.txt&downloadUri=" & System.Uri.EscapeDataString(uri)).Result
             Assert.Equal("attachment; filename=plan.txt", file.Content.Headers.GetValues("Content-Disposition").Single())
             Assert.Equal("hello", file.Content.ReadAsStringAsync().Result)   ' the file alone, no page markup after it
+            Dim c = Function(v As String) Utility.xx_crypt(v) ' JDoe (password SECRET), a user with no access rows, may not delete it
+            Sql("DELETE FROM SecUsers WHERE UserID = 'JDoe'", "INSERT INTO SecUsers (UserID, Field1, Field2, Field3, Field4, Field5, Field6, Field8, Field9, LoginAllowed, ValroRix, WAM, UserConfiguration) " &
+                $"VALUES ('JDoe', '{c("8")}', '{c("Jane")}', '{c("Doe")}', '{c("JDOE")}', '{c("N")}', '{c("SECRET")}', 'Y', '{c("3")}', 'Y', 1, 0, '')")
+            Dim jdoe = MobileUser("jdoe", "secret")
+            Assert.Contains("Access is not assigned", [Call](jdoe.Item1, "Mobile/mSVDocument.aspx/DeleteDocument", "{""userString"":""" & jdoe.Item2 & """,""davUri"":""" & uri & """}"))
+            Assert.Contains("<DavUri>" & uri & "</DavUri>", Docs())
             Assert.Contains("""d"":true", [Call](client, "Mobile/mSVDocument.aspx/DeleteDocument", "{""userString"":""" & us & """,""davUri"":""" & uri & """}"))
             Assert.DoesNotContain("plan.txt", Docs())
         Finally
