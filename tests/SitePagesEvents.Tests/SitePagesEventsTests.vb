@@ -649,6 +649,8 @@ Public Class SitePagesEventsTests
         Dim answer = client.PostAsync(site.Url & "Mobile/FileUploadHandler.ashx", Upload(us, "A", "note.txt")).Result.Content.ReadAsStringAsync().Result
         Assert.Contains("""Location"":""A7/note.txt""", answer)
         Assert.Equal("hello", File.ReadAllText(site.Dir & "/_Attachments/A7/note.txt"))
+        client.PostAsync(site.Url & "Mobile/FileUploadHandler.ashx", Upload(us, "A", "note.aspx")).Result.Dispose() ' a page the site would run is refused
+        Assert.False(File.Exists(site.Dir & "/_Attachments/A7/note.aspx"))
         Assert.Equal(Of Object)("A7/note.txt Plan 7 21 ADMIN", Scalar("SELECT CONCAT_WS(' ', d.Location, d.Description, d.ActivityID, d.ContactID, a.UpdatedBy) FROM Results_Documents d JOIN Results_Activities a ON a.ActivityID = d.ActivityID"))
     End Sub
 
