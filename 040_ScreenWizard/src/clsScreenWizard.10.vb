@@ -61,6 +61,8 @@ Partial Public Class clsScreenWizard
                 Else
                     objTempValue = GetCgiValue(Sys, "SW" & arrFieldProp(i, 10))
                 End If
+                ' A password posted back as its mask is unchanged: the stored one stays.
+                If Activity <> "ADD" AndAlso arrFieldProp(i, 54) = "Y" AndAlso Len(objTempValue) > 0 AndAlso Replace(objTempValue, "*", "") = "" Then Continue For
 
                 If Activity = "ADD" Or v_blnAuditTable = True Then
                     strFieldType = arrFieldProp(i, 1)

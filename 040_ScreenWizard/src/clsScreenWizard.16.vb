@@ -62,9 +62,9 @@ Partial Public Class clsScreenWizard
 			
 			j = UBound(arrColumns, 1)
 
-            ' The second dimension is written up to index 53, so pPICACTION - 1 must be at least
-            ' 53.
-            ReDim arrFieldProp(j, pPICACTION - 1)
+            ' The second dimension is written up to index 54, so pPICACTION must be at least
+            ' 54.
+            ReDim arrFieldProp(j, pPICACTION)
 			r_lngMaxWidth = 0
 			strScatterCols = ""
 			' BuildReferenceStrings adds to this list after the base table.
@@ -123,6 +123,7 @@ Partial Public Class clsScreenWizard
                 arrFieldProp(i, 51) = IIf(CC(arrColumns(i, pMIN_INCR_15)) = "Y", "Y", "N")
                 arrFieldProp(i, 52) = IIf(CC(arrColumns(i, pMIN_INCR_30)) = "Y", "Y", "N")
                 arrFieldProp(i, 53) = IIf(CC(arrColumns(i, pALLOWDBLCLICK)) = "Y", "Y", "N") 'Allow dblclick 
+                arrFieldProp(i, 54) = IIf(CC(arrColumns(i, pPASSWORD)) = "Y", "Y", "N") 'Password
 
                 arrFieldProp(i, 27) = "" 'Stores the default format for each field
                 If (arrFieldProp(i, 1) = "N" Or arrFieldProp(i, 1) = "S" Or arrFieldProp(i, 1) = "A") AndAlso NC(arrColumns(i, 14)) > 0 Then

@@ -84,6 +84,10 @@ Partial Public Class clsScreenWizard
 			lngRowNumber = lngTempLeft + 3
 		End If
 
+		' A stored password goes to the page only as its mask; SaveReference keeps the stored one
+		' when the mask is posted back.
+		If Utility.CC(arrColumns(intRow, pPASSWORD)) = "Y" And Not m_blnIsPostBack And Activity <> "NEW" And Activity <> "REPLICATE" Then v_varValue = CommonRef.MaskPassword(v_varValue)
+
 		' When v_blnDisplayNotOnScreen is True, only fields with property 37 = "Y" are drawn; all
 		' others get just a hidden input.
 		If Utility.CC(arrFieldProp(intRow, 18)) = "Y" And (Not v_blnDisplayNotOnScreen Or arrFieldProp(intRow, 37) = "Y") Then
@@ -115,7 +119,7 @@ Partial Public Class clsScreenWizard
 			strOptionalStyleInfo = "WIDTH: " & (lngWidth - IIf(arrFieldProp(intRow, 9) = "Y", 25, 0)) & "px;"
 
 			' The X prefix keeps read-only, card and password boxes from posting as SW; the hidden
-			' SW input added below then carries the unmasked value.
+			' SW input added below then carries the unmasked value (a stored password only its mask).
 			strID = IIf(blnReadOnly Or Utility.CC(arrFieldProp(intRow, 48)) = "Y" Or Utility.CC(arrColumns(intRow, pPASSWORD)) = "Y", "X", "") & "SW" & arrFieldProp(intRow, 10)
 			strValue = v_varValue
 			strCCFocus = ""
@@ -136,8 +140,8 @@ Partial Public Class clsScreenWizard
 			End If
 
 			If Utility.CC(arrColumns(intRow, pPASSWORD)) = "Y" Then
-				' The password is masked on the server every time; the hidden SW input still gets
-				' the unmasked v_varValue.
+				' The password is masked on the server every time; the hidden SW input gets
+				' v_varValue, which for a stored password is masked above as well.
 				strValue = CommonRef.MaskPassword(v_varValue)
 				strCCFocus = "onfocus=""document.getElementById('" & strID & "').value=document.getElementById('SW" & arrFieldProp(intRow, 10) & "').value"" "
 				strCCFocus = strCCFocus & "onblur=""document.getElementById('SW" & arrFieldProp(intRow, 10) & "').value=document.getElementById('" & strID & "').value;" _

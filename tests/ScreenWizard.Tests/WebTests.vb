@@ -165,6 +165,27 @@ Public Class WebTests
         Assert.DoesNotContain("<b>bold", html)
     End Sub
 
+    <Fact>
+    Public Sub AStoredPasswordIsSentMaskedAndSavingItUnchangedKeepsIt()
+        Dim page = New Page()
+        Dim sys = WebTests.Sys(page)
+        DefineScreen(sys.objCommonDB)
+        Exec(sys.objCommonDB, "ALTER TABLE SWPeople ADD PWord VarChar(20)", "UPDATE SWPeople SET PWord = 'letmein' WHERE RowID = 2",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, CType, CSize, CTop, CLeft, Tab, Reference, Visible, Enabled, CCombo, CPassword) " &
+            "VALUES (900, 5, 5, 'PWord', 'Password', 'C', 1500, 400, 100, 1, 'N', 'Y', 'Y', 'N', 'Y')")
+        page.Params("TableNumber") = "900" : page.Params("SysRowID") = "2"
+        Dim action As String = "", activity As String = "", rowId As String = "2", detail As String = ""
+        Dim html = New clsScreenWizard().GetHTML(sys, 2, action, activity, rowId, False, False, False, detail, 900)
+        Assert.DoesNotContain("letmein", html)
+        ' Save the record as the page posts it: each SW input with the value it was given.
+        For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(html, "name=""(SW\d+)"" id=""SW\d+""[^>]*?value = ""([^""]*)""")
+            page.Params(m.Groups(1).Value) = HttpUtility.HtmlDecode(m.Groups(2).Value)
+        Next
+        activity = "EDIT"
+        Call New clsScreenWizard().GetHTML(WebTests.Sys(page), 2, action, activity, rowId, False, False, False, detail, 900)
+        Assert.Equal("letmein", Rows(Db(), "SELECT PWord FROM SWPeople WHERE RowID = 2")(0, 0))
+    End Sub
+
     Private Shared Sub QueryBuilder(sys As clsSystem, page As Page, ParamArray pairs As String())
         page.Params.Clear() : page.Out.GetStringBuilder().Clear()
         page.Params("TABLENUMBER") = "900"
