@@ -767,11 +767,13 @@ Module QueryBuilder
         l_clsPL.PrintLine("<p align=""center""><font face=""MS Sans Serif"" size=""3""><b>" & titleText & " (" & l_rsSWQB.DefField("User_Reference").Value & ")</b></p>")
       End If
       l_clsPL.PrintLine("<p style=""white-space : nowrap;"">")
-      If Len(Trim(Sys.WebParent.Request("QBRedirect"))) > 0 Then
+      ' A requested redirect is kept only when it is a page of this site, and it is written
+      ' encoded for the script string and the onclick attribute that hold it.
+      If Len(Trim(Sys.WebParent.Request("QBRedirect"))) > 0 AndAlso Left(Sys.WebParent.Request("QBRedirect"), Len(Sys.SWServerName)) = Sys.SWServerName Then
         Sys.WebParent.XSession("QBRedirect") = Sys.WebParent.Request("QBRedirect")
       End If
       If Len(Trim(Sys.WebParent.XSession("QBRedirect"))) > 0 Then
-        l_strChangeNameScript = Sys.WebParent.XSession("QBRedirect") & "&UserString=" & Sys.objSecurity.UserString & WriteAddParams(Sys, v_strWhereClause)
+        l_strChangeNameScript = HttpUtility.HtmlAttributeEncode(HttpUtility.JavaScriptStringEncode(Replace(Sys.WebParent.XSession("QBRedirect"), " ", "%20"))) & "&UserString=" & Sys.objSecurity.UserString & WriteAddParams(Sys, v_strWhereClause)
       Else
         l_strChangeNameScript = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & v_lngOrigTableNumber & "&UserString=" & Sys.objSecurity.UserString & WriteAddParams(Sys, v_strWhereClause)
       End If
@@ -796,7 +798,7 @@ Module QueryBuilder
         If Len(Trim(Sys.WebParent.XSession("QBRedirect"))) = 0 Then
           l_strChangeNameScript = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & v_lngOrigTableNumber & "&Activity=SEARCH" & "&UserString=" & Sys.objSecurity.UserString & WriteAddParams(Sys, v_strWhereClause)
         Else
-          l_strChangeNameScript = Sys.WebParent.XSession("QBRedirect") & "&Activity=SEARCH" & "&UserString=" & Sys.objSecurity.UserString & WriteAddParams(Sys, v_strWhereClause)
+          l_strChangeNameScript = HttpUtility.HtmlAttributeEncode(HttpUtility.JavaScriptStringEncode(Replace(Sys.WebParent.XSession("QBRedirect"), " ", "%20"))) & "&Activity=SEARCH" & "&UserString=" & Sys.objSecurity.UserString & WriteAddParams(Sys, v_strWhereClause)
         End If
 
         l_clsPL.PrintLine("<button type=button onclick=window.open(""" & l_strChangeNameScript & """,""_top"");><img border=""0"" src=""" & Sys.SWServerName & "Images/VSpace.gif"">Apply Filter</button>")

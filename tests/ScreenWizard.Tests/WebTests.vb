@@ -250,6 +250,17 @@ Public Class WebTests
     End Sub
 
     <Fact>
+    Public Sub QueryBuilderReturnKeepsToTheSitesOwnPages()
+        Dim page = New Page()
+        Dim sys = WebTests.Sys(page)
+        DefineScreen(sys.objCommonDB)
+        QueryBuilder(sys, page, "QBRedirect", "http://example.org/Reports.aspx?ReportsModule=1")
+        Assert.Null(page.Session("QBRedirect"))
+        QueryBuilder(sys, page, "QBRedirect", "/Reports.aspx?ReportsModule=1")
+        Assert.Equal("/Reports.aspx?ReportsModule=1", page.Session("QBRedirect"))
+    End Sub
+
+    <Fact>
     Public Sub GridPagingReachesPagesPastTheTenth()
         Dim page = New Page()
         Dim sys = WebTests.Sys(page)
