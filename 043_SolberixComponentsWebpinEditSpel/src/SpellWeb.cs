@@ -8,6 +8,7 @@ namespace Solberix.Components.Web.pinEdit.Spell
 	using System.Web.UI;
 	using System.ComponentModel;
 	using System.Collections;
+	using System.IO;
 	using System.Text.RegularExpressions;
 	
 
@@ -378,6 +379,16 @@ namespace Solberix.Components.Web.pinEdit.Spell
 				|| u.StartsWith( "https:" , StringComparison.OrdinalIgnoreCase );
 		}
 
+		// A posted dictionary file, kept inside the application's folder (relative names resolve there).
+		private string inApplicationFolder( string file )
+		{
+			string folder = Path.GetFullPath( Page.Request.PhysicalApplicationPath ).TrimEnd( Path.DirectorySeparatorChar ) + Path.DirectorySeparatorChar;
+			string full = Path.GetFullPath( Path.Combine( folder , file ) );
+			if( !full.StartsWith( folder , StringComparison.OrdinalIgnoreCase ) )
+				throw new HttpException( 403 , "The dictionary " + file + " is outside the application folder." );
+			return full;
+		}
+
 		private string lineEnd( string t )
 		{
 			t = t.Replace( "\r" , "\\r" );
@@ -505,7 +516,7 @@ namespace Solberix.Components.Web.pinEdit.Spell
 				
 					if( !userDictionaryFile.Equals( "" ) )
 				    {
-				        CheckerEngine.SetUserDictionary( userDictionaryFile );
+				        CheckerEngine.SetUserDictionary( inApplicationFolder( userDictionaryFile ) );
 			    	    CheckerEngine.AddWord( Page.Request.Params[ "word" ] );    
 			    	}
 				
@@ -548,7 +559,7 @@ namespace Solberix.Components.Web.pinEdit.Spell
 					
 				dictFile = Page.Request.Form.Get( "DictFile" );
 				if( dictFile != null && !dictFile.Equals( "" ) )
-					CheckerEngine.DictFilePath = dictFile;
+					CheckerEngine.DictFilePath = inApplicationFolder( dictFile );
 											
 				userDictionaryFile = Page.Request.Form.Get( "UserDictionaryFile" );
 				if( userDictionaryFile == null )
@@ -556,7 +567,7 @@ namespace Solberix.Components.Web.pinEdit.Spell
 					
 					
 				if( !userDictionaryFile.Equals( "" ) )
-					CheckerEngine.SetUserDictionary( userDictionaryFile );
+					CheckerEngine.SetUserDictionary( inApplicationFolder( userDictionaryFile ) );
 				
 				if( userDictionary != null && userDictionary.IsValid() )
 					CheckerEngine.SetUserDictionary(userDictionary);

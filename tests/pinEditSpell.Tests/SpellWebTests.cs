@@ -34,6 +34,9 @@ public class SpellWebTests
 		protected override void OnInit(EventArgs e) { Controls.Add(Spell); base.OnInit(e); }
 	}
 
+	// The dialog page's application folder, as a host sets it.
+	static SpellWebTests() { AppDomain.CurrentDomain.SetData(".appPath", Path.GetTempPath()); }
+
 	static string Render(string form)
 	{
 		StringWriter output = new StringWriter();
@@ -87,8 +90,40 @@ public class SpellWebTests
 	[Fact]
 	public void AddWordToAnUnwritableDictionaryReportsTheError()
 	{
-		string reply = Render("fMessage=addWord&word=Zorvex&UserDictionaryFile=" + HttpUtility.UrlEncode("/no/such/folder/user.dic"));
+		string reply = Render("fMessage=addWord&word=Zorvex&UserDictionaryFile=" + HttpUtility.UrlEncode(Path.Combine(Path.GetTempPath(), "no/such/folder/user.dic")));
 		Assert.Contains("An error occured writing to the user dictionary", reply);
+	}
+
+	// A file of the test's own folder, outside the application folder.
+	static string Outside(string name, string text)
+	{
+		string file = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name);
+		File.WriteAllText(file, text);
+		return file;
+	}
+
+	[Fact]
+	public void AddWordRefusesAUserDictionaryOutsideTheApplicationFolder()
+	{
+		string dict = Outside("outside.dict", "");
+		string reply = Render("fMessage=addWord&word=Zorvex&UserDictionaryFile=" + HttpUtility.UrlEncode(dict));
+		Assert.Contains("An error occured writing to the user dictionary", reply);
+		Assert.Equal("", File.ReadAllText(dict));
+	}
+
+	[Fact]
+	public void CheckRefusesAUserDictionaryOutsideTheApplicationFolder()
+	{
+		string dict = Outside("outside.dict", "Zorvex\n");
+		Assert.ThrowsAny<Exception>(() => Render("textToCheck=Zorvex&UserDictionaryFile=" + HttpUtility.UrlEncode(dict)));
+	}
+
+	[Fact]
+	public void CheckRefusesADictionaryOutsideTheApplicationFolder()
+	{
+		Outside("outside.aff", "SET UTF-8\n");
+		string dict = Outside("outside.dic", "1\nZorvex\n");
+		Assert.ThrowsAny<Exception>(() => Render("textToCheck=Zorvex&DictFile=" + HttpUtility.UrlEncode(dict)));
 	}
 
 	[Fact]
