@@ -151,7 +151,7 @@ Partial Public Module Lib_SW_Results
                         Else
                             g_strAction = Sys.SWServerName & "Reports.aspx?ReportsModule=ORDERS&ActType=RESET&SysRowID=" & R_objSW.DefField("InvoiceID").Value & "&UserString=" & Sys.objSecurity.UserString & ""
                             If CC(R_objSW.DefField("CATEGORYCODE").Value).Length > 0 Then
-                                g_strAction = g_strAction & "&ProjectCode=" & R_objSW.DefField("CATEGORYCODE").Value
+                                g_strAction = g_strAction & "&ProjectCode=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("CATEGORYCODE").Value))
                             End If
                             If R_objSW.DefField("CONTACTID").Value > 0 Then
                                 g_strAction = g_strAction & "&ContactID=" & R_objSW.DefField("CONTACTID").Value
@@ -165,7 +165,7 @@ Partial Public Module Lib_SW_Results
                         Else
                             g_strAction = Sys.SWServerName & "Reports.aspx?ReportsModule=ORDERS-INVOICES&ActType=RESET&SysRowID=" & R_objSW.DefField("InvoiceID").Value & "&UserString=" & Sys.objSecurity.UserString & "&PRINT=Y"
                             If CC(R_objSW.DefField("CATEGORYCODE").Value).Length > 0 Then
-                                g_strAction = g_strAction & "&ProjectCode=" & R_objSW.DefField("CATEGORYCODE").Value
+                                g_strAction = g_strAction & "&ProjectCode=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("CATEGORYCODE").Value))
                             End If
                             If R_objSW.DefField("CONTACTID").Value > 0 Then
                                 g_strAction = g_strAction & "&ContactID=" & R_objSW.DefField("CONTACTID").Value
@@ -173,7 +173,7 @@ Partial Public Module Lib_SW_Results
                         End If
                     Case "CMDPROJECTS" '------------------------------------------------------Project Jump
                         If Len(Trim(R_objSW.DefField("CategoryCode").Value)) > 0 Then
-                            g_strAction = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & ConvertToCS(81) & "&SysRowID=" & R_objSW.DefField("CategoryCode").Value & "&UserString=" & Sys.objSecurity.UserString & "&UDFTab=5&NDFCATEGORYCODE=" & R_objSW.DefField("CATEGORYCODE").Value
+                            g_strAction = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & ConvertToCS(81) & "&SysRowID=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("CategoryCode").Value)) & "&UserString=" & Sys.objSecurity.UserString & "&UDFTab=5&NDFCATEGORYCODE=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("CATEGORYCODE").Value))
                             strRestrictions = GetRecordRestrictions(Sys, 81)
                             If strRestrictions.Length > 0 Then
                                 g_strAction = g_strAction & "&WHERECLAUSE=" & strRestrictions
@@ -186,7 +186,7 @@ Partial Public Module Lib_SW_Results
                     Case "CMDADDORDERSDETAIL" '--------------------------------ADD LINE ITEM
                         g_strAction = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & ConvertToCS(63) & "&Activity=NEW" & "&HideSearch=Y" & "&NDFINVOICEID=" & R_objSW.DefField("InvoiceID").Value & "&UserString=" & Sys.objSecurity.UserString & "&WHERECLAUSE=Results_OrdersDetail.InvoiceID=" & R_objSW.DefField("InvoiceID").Value
                         If CC(R_objSW.DefField("CATEGORYCODE").Value).Length > 0 Then
-                            g_strAction = g_strAction & "&NDFCATEGORYCODE=" & R_objSW.DefField("CATEGORYCODE").Value
+                            g_strAction = g_strAction & "&NDFCATEGORYCODE=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("CATEGORYCODE").Value))
                         ElseIf R_objSW.DefField("CONTACTID").Value > 0 Then
                             g_strAction = g_strAction & "&NDFCONTACTID=" & R_objSW.DefField("CONTACTID").Value
                         End If
@@ -231,7 +231,7 @@ Partial Public Module Lib_SW_Results
                                 g_strAction = g_strAction & "&InvoiceID=" & R_objSW.DefField("INVOICEID").Value
                             End If
                             If CC(R_objSW.DefField("CATEGORYCODE").Value).Length > 0 Then
-                                g_strAction = g_strAction & "&ProjectCode=" & R_objSW.DefField("CATEGORYCODE").Value
+                                g_strAction = g_strAction & "&ProjectCode=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("CATEGORYCODE").Value))
                             End If
                             If R_objSW.DefField("CONTACTID").Value > 0 Then
                                 g_strAction = g_strAction & "&ContactID=" & R_objSW.DefField("CONTACTID").Value
@@ -272,7 +272,7 @@ Partial Public Module Lib_SW_Results
 
                     Case "CMDPROJECTS" '------------------------------------------------------Project Jump
                         If Len(Trim(R_objSW.DefField("CategoryCode").Value)) > 0 Then
-                            g_strAction = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & ConvertToCS(81) & "&SysRowID=" & R_objSW.DefField("CategoryCode").Value & "&UserString=" & Sys.objSecurity.UserString & "&UDFTab=4&NDFCATEGORYCODE=" & R_objSW.DefField("CATEGORYCODE").Value
+                            g_strAction = Sys.SWServerName & Sys.WebForm & "?TableNumber=" & ConvertToCS(81) & "&SysRowID=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("CategoryCode").Value)) & "&UserString=" & Sys.objSecurity.UserString & "&UDFTab=4&NDFCATEGORYCODE=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("CATEGORYCODE").Value))
                             strRestrictions = GetRecordRestrictions(Sys, 81)
                             If strRestrictions.Length > 0 Then
                                 g_strAction = g_strAction & "&WHERECLAUSE=" & strRestrictions
@@ -353,7 +353,7 @@ Partial Public Module Lib_SW_Results
                         ElseIf Not IsModuleInstalled(Sys, "PRO") Then
                             g_strAction = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                         Else
-                            g_strAction = Sys.SWServerName & "Reports.aspx?ReportsModule=PROJECTS&ActType=RESET&SysRowID=" & R_objSW.DefField("Code").Value & "&UserString=" & Sys.objSecurity.UserString & ""
+                            g_strAction = Sys.SWServerName & "Reports.aspx?ReportsModule=PROJECTS&ActType=RESET&SysRowID=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("Code").Value)) & "&UserString=" & Sys.objSecurity.UserString & ""
                             If R_objSW.DefField("CONTACTID").Value > 0 Then
                                 g_strAction = g_strAction & "&ContactID=" & R_objSW.DefField("CONTACTID").Value
                             End If
@@ -384,7 +384,7 @@ Partial Public Module Lib_SW_Results
                             g_strAction = "javascript:alert('No Contact Selected.')"
                         End If
                     Case "CMDEVENT"
-                        g_strAction = Sys.SWServerName & "AutoEvent.aspx?CategoryCode=" & R_objSW.DefField("Code").Value & "&ContactID=" & R_objSW.DefField("ContactID").Value & "&UserString=" & Sys.objSecurity.UserString
+                        g_strAction = Sys.SWServerName & "AutoEvent.aspx?CategoryCode=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("Code").Value)) & "&ContactID=" & R_objSW.DefField("ContactID").Value & "&UserString=" & Sys.objSecurity.UserString
                         g_strAction = "javascript:" & RTWin_Extension & "('" & Replace(g_strAction, " ", "%20") & "', '', 'width=400,height=200,top=10,left=10');"
                     Case "CMDNAMEDDROPDOWN"
                         'Popup window to chose from the dropdown by searching the name.
@@ -432,7 +432,7 @@ Partial Public Module Lib_SW_Results
                         ElseIf Not IsModuleInstalled(Sys, "PRO") Then
                             g_strAction = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                         Else
-                            g_strAction = Sys.SWServerName & "Reports.aspx?ReportsModule=SALES-OPPORTUNITIES&ActType=RESET&SysRowID=" & R_objSW.DefField("Code").Value & "&UserString=" & Sys.objSecurity.UserString & ""
+                            g_strAction = Sys.SWServerName & "Reports.aspx?ReportsModule=SALES-OPPORTUNITIES&ActType=RESET&SysRowID=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("Code").Value)) & "&UserString=" & Sys.objSecurity.UserString & ""
                             If R_objSW.DefField("CONTACTID").Value > 0 Then
                                 g_strAction = g_strAction & "&ContactID=" & R_objSW.DefField("CONTACTID").Value
                             End If
@@ -442,7 +442,7 @@ Partial Public Module Lib_SW_Results
                         End If
 
                     Case "CMDEVENT"
-                        g_strAction = Sys.SWServerName & "AutoEvent.aspx?CategoryCode=" & R_objSW.DefField("Code").Value & "&ContactID=" & R_objSW.DefField("ContactID").Value & "&UserString=" & Sys.objSecurity.UserString
+                        g_strAction = Sys.SWServerName & "AutoEvent.aspx?CategoryCode=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("Code").Value)) & "&ContactID=" & R_objSW.DefField("ContactID").Value & "&UserString=" & Sys.objSecurity.UserString
                         g_strAction = "javascript:" & RTWin_Extension & "('" & Replace(g_strAction, " ", "%20") & "', '', 'width=400,height=200,top=10,left=10');"
 
                     Case "TABSUBMISSION"
@@ -506,7 +506,7 @@ Partial Public Module Lib_SW_Results
                                 g_strAction = g_strAction & "&ContactID=" & R_objSW.DefField("CONTACTID").Value
                             End If
                             If CC(R_objSW.DefField("CATEGORYCODE").Value).Length > 0 Then
-                                g_strAction = g_strAction & "&ProjectCode=" & R_objSW.DefField("CATEGORYCODE").Value
+                                g_strAction = g_strAction & "&ProjectCode=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("CATEGORYCODE").Value))
                             End If
                         End If
 
@@ -533,7 +533,7 @@ Partial Public Module Lib_SW_Results
                                 g_strAction = g_strAction & "&ContactID=" & R_objSW.DefField("CONTACTID").Value
                             End If
                             If CC(R_objSW.DefField("CATEGORYCODE").Value).Length > 0 Then
-                                g_strAction = g_strAction & "&ProjectCode=" & R_objSW.DefField("CATEGORYCODE").Value
+                                g_strAction = g_strAction & "&ProjectCode=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("CATEGORYCODE").Value))
                             End If
                         End If
 
@@ -571,7 +571,7 @@ Partial Public Module Lib_SW_Results
                         End If
 
                     Case "CMDEVENT"
-                        g_strAction = Sys.SWServerName & "AutoEvent.aspx?CategoryCode=" & R_objSW.DefField("Code").Value & "&ContactID=" & R_objSW.DefField("ContactID").Value & "&UserString=" & Sys.objSecurity.UserString
+                        g_strAction = Sys.SWServerName & "AutoEvent.aspx?CategoryCode=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("Code").Value)) & "&ContactID=" & R_objSW.DefField("ContactID").Value & "&UserString=" & Sys.objSecurity.UserString
                         g_strAction = "javascript:" & RTWin_Extension & "('" & Replace(g_strAction, " ", "%20") & "', '', 'width=400,height=200,top=10,left=10');"
                     Case "CMD_REPORTS"
                         If Not Sys.objSecurity.ValidUser(997) Then
@@ -579,7 +579,7 @@ Partial Public Module Lib_SW_Results
                         ElseIf Not IsModuleInstalled(Sys, "PRO") Then
                             g_strAction = "javascript:alert('The Results Business Suite Edition is required for this Feature.')"
                         Else
-                            g_strAction = Sys.SWServerName & "Reports.aspx?ReportsModule=PROJECTS&ActType=RESET&SysRowID=" & R_objSW.DefField("Code").Value & "&UserString=" & Sys.objSecurity.UserString & ""
+                            g_strAction = Sys.SWServerName & "Reports.aspx?ReportsModule=PROJECTS&ActType=RESET&SysRowID=" & HttpUtility.UrlEncode(Convert.ToString(R_objSW.DefField("Code").Value)) & "&UserString=" & Sys.objSecurity.UserString & ""
                             If R_objSW.DefField("CONTACTID").Value > 0 Then
                                 g_strAction = g_strAction & "&ContactID=" & R_objSW.DefField("CONTACTID").Value
                             End If

@@ -242,6 +242,13 @@ Public Class SiteTests
         Assert.Equal(New Double() {3.0, 2}, New String() {"QtyShipped", "QtyBackOrdered"}.Select(Function(f) Convert.ToDouble(line(f).Value)))
     End Sub
 
+    <Fact>
+    Public Sub AProjectsEventButtonCarriesItsWholeCode()
+        Dim action As String = ""
+        Lib_SW_Results.SWButtonClick(Sys(), 142, "CMDEVENT", Record("Code", "O'Brien & Sons", "ContactID", 77), "", action) ' 142: Projects
+        Assert.Contains("AutoEvent.aspx?CategoryCode=O%27Brien+%26+Sons&ContactID=77&", action)
+    End Sub
+
     ' The week of 2 March shows the activity of its Wednesday, and not one that ended in January.
     <Fact>
     Public Sub TheCalendarWeekShowsItsMidweekActivityAndNoOlderOne()
