@@ -249,6 +249,14 @@ Public Class SiteTests
         Assert.Contains("AutoEvent.aspx?CategoryCode=O%27Brien+%26+Sons&ContactID=77&", action)
     End Sub
 
+    <Fact>
+    Public Sub AnAssociatesFullNameButtonCarriesItsWholePrefix()
+        Dim action As String = ""
+        Lib_SW_Results.SWButtonClick(Sys(), 65, "CMD_FULL_NAME", Record("Prefix", "Mr & Mrs", "FIRSTNAME", "Ann", "MIDDLENAME", "", "LastName", "O'Brien", "Suffix", "",
+            "FULLNAME", "", "SALUTATION", "", "DisplayName", "", "CompanyName", "O'Brien & Sons"), "", action) ' 65: Contact associates
+        Assert.Contains("?PrefixforAssoc=Mr+%26+Mrs&FirstNameforAssoc=Ann", action)
+    End Sub
+
     ' The week of 2 March shows the activity of its Wednesday, and not one that ended in January.
     <Fact>
     Public Sub TheCalendarWeekShowsItsMidweekActivityAndNoOlderOne()
