@@ -254,7 +254,7 @@ Public Class SiteTests
         Dim action As String = ""
         Lib_SW_Results.SWButtonClick(Sys(), 65, "CMD_FULL_NAME", Record("Prefix", "Mr & Mrs", "FIRSTNAME", "Ann", "MIDDLENAME", "", "LastName", "O'Brien", "Suffix", "",
             "FULLNAME", "", "SALUTATION", "", "DisplayName", "", "CompanyName", "O'Brien & Sons"), "", action) ' 65: Contact associates
-        Assert.Contains("?PrefixforAssoc=Mr+%26+Mrs&FirstNameforAssoc=Ann", action)
+        Assert.Contains("?PrefixforAssoc=Mr+%26+Mrs&FirstNameforAssoc=Ann&MiddleNameforAssoc=&", action)
     End Sub
 
     ' The week of 2 March shows the activity of its Wednesday, and not one that ended in January.
