@@ -16,7 +16,7 @@ public class SpellWebTests
 	class Post : SimpleWorkerRequest
 	{
 		readonly byte[] body;
-		public Post(string form, TextWriter output) : base("/", Path.GetTempPath(), "spell.aspx", "", output) { body = Encoding.UTF8.GetBytes(form); }
+		public Post(string form, TextWriter output) : base("/", AppFolder, "spell.aspx", "", output) { body = Encoding.UTF8.GetBytes(form); }
 		public override string GetHttpVerbName() { return "POST"; }
 		public override string GetKnownRequestHeader(int index)
 		{
@@ -34,8 +34,9 @@ public class SpellWebTests
 		protected override void OnInit(EventArgs e) { Controls.Add(Spell); base.OnInit(e); }
 	}
 
-	// The dialog page's application folder, as a host sets it.
-	static SpellWebTests() { AppDomain.CurrentDomain.SetData(".appPath", Path.GetTempPath()); }
+	// The dialog page's application folder, as a host sets it: a folder of its own in the temp folder.
+	static readonly string AppFolder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "spellweb-app")).FullName;
+	static SpellWebTests() { AppDomain.CurrentDomain.SetData(".appPath", AppFolder); }
 
 	static string Render(string form)
 	{
@@ -77,7 +78,8 @@ public class SpellWebTests
 	[Fact]
 	public void AddWordWritesTheUserDictionaryAndItIsThenAccepted()
 	{
-		string dict = Path.GetTempFileName();
+		string dict = Path.Combine(AppFolder, Path.GetRandomFileName());
+		File.WriteAllText(dict, "");
 		string reply = Render("fMessage=addWord&word=Zorvex&UserDictionaryFile=" + HttpUtility.UrlEncode(dict));
 		Assert.Contains("addButton.value=\"Add\"", reply);
 		Assert.Equal("Zorvex", File.ReadAllText(dict).Trim());
@@ -90,14 +92,14 @@ public class SpellWebTests
 	[Fact]
 	public void AddWordToAnUnwritableDictionaryReportsTheError()
 	{
-		string reply = Render("fMessage=addWord&word=Zorvex&UserDictionaryFile=" + HttpUtility.UrlEncode(Path.Combine(Path.GetTempPath(), "no/such/folder/user.dic")));
+		string reply = Render("fMessage=addWord&word=Zorvex&UserDictionaryFile=" + HttpUtility.UrlEncode(Path.Combine(AppFolder, "no/such/folder/user.dic")));
 		Assert.Contains("An error occured writing to the user dictionary", reply);
 	}
 
-	// A file of the test's own folder, outside the application folder.
+	// A file of the temp folder, outside the application folder.
 	static string Outside(string name, string text)
 	{
-		string file = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name);
+		string file = Path.Combine(Path.GetTempPath(), name);
 		File.WriteAllText(file, text);
 		return file;
 	}
