@@ -213,7 +213,7 @@ namespace BRIRENEX.WebPlanner
                 int l_formCaptionType = 1;
                 // The caption type tells the client popup whether to show a caption input. It is 0
                 // for time-only or no caption, and 1 otherwise.
-                if (this._events.Count >= this._selectedIndex)
+                if (this._selectedIndex > -1 && this._events.Count > this._selectedIndex)
                 {
                     PlannerEvent pe = (PlannerEvent)this._events[this._selectedIndex];
                     if ((pe.Caption.CaptionStyle == CaptionType.Time) || (pe.Caption.CaptionStyle == CaptionType.None))
@@ -230,7 +230,7 @@ namespace BRIRENEX.WebPlanner
             else if (this.EditType == EditType.Popup &&(this._showEditingMode) && AutoEditOnCreate)
             {
                 int l_formCaptionType = 1;
-                if (this._events.Count >= this._selectedIndex)
+                if (this._selectedIndex > -1 && this._events.Count > this._selectedIndex)
                 {
                     PlannerEvent pe = (PlannerEvent)this._events[this._selectedIndex];
                     if ((pe.Caption.CaptionStyle == CaptionType.Time) || (pe.Caption.CaptionStyle == CaptionType.None))
@@ -269,7 +269,7 @@ namespace BRIRENEX.WebPlanner
             if (this._popupVisible && (this._eventSelected != null))
             {
                 int l_formCaptionType = 1;
-                if (this._events.Count >= this._selectedIndex)
+                if (this._selectedIndex > -1 && this._events.Count > this._selectedIndex)
                 {
                     PlannerEvent pe = (PlannerEvent)this._events[this._selectedIndex];
                     if ((pe.Caption.CaptionStyle == CaptionType.Time) || (pe.Caption.CaptionStyle == CaptionType.None))

@@ -376,6 +376,29 @@ public class PlannerTests
         Assert.Equal(new DateTime(2024, 3, 1, 9, 15, 0), rows.Updated["FirstEnd"]);
     }
 
+    [Fact] public void AClickedEventsPopupRendersWhenTheEventIsGoneAtTheNextBind() => Hosted(nameof(AClickedEventsPopupRendersWhenTheEventIsGoneAtTheNextBind_));
+    static void AClickedEventsPopupRendersWhenTheEventIsGoneAtTheNextBind_()
+    {
+        foreach (var edit in new[] { EditType.Popup, EditType.InPlace })
+        {
+            var mp = StandUps(out var table);
+            mp.DataSource = table;
+            mp.EditType = edit;
+            mp.EventSelected += (s, e) => { };
+            HttpContext.Current.Session["mSequenceNumber" + mp.ClientID] = 1;
+            new MonthPage { Planner = mp, Loaded = () =>
+            {
+                mp.DataBind();
+                ((IPostBackDataHandler)mp).LoadPostData("mp", new System.Collections.Specialized.NameValueCollection { { "mpHT", "30| | | | |" } });
+                ((IPostBackEventHandler)mp).RaisePostBackEvent("FirstSel#30");   // the stand-up on 31 March
+                table.Rows[0]["Recurrency"] = "D1 #30";   // the series ends a day earlier when the page binds again
+                mp.DataBind();
+            } }.ProcessRequest(HttpContext.Current);
+            HttpContext.Current.Response.Flush();
+            Assert.Contains("mShowPopup('mp',", output.ToString());
+        }
+    }
+
     [Fact] public void AnEventOnTheLastDayOfTheMonthIsShownWhenOtherMonthDaysAreHidden() => Hosted(nameof(AnEventOnTheLastDayOfTheMonthIsShownWhenOtherMonthDaysAreHidden_));
     static void AnEventOnTheLastDayOfTheMonthIsShownWhenOtherMonthDaysAreHidden_()
     {
