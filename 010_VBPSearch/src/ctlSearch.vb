@@ -202,6 +202,7 @@ Public Class ctlSearch
                     cboSearchType.HeaderText = "Code"
                     cboSearchType.ShowColumnHeader = False
                     AddHandler cboSearchType.Change, AddressOf cboSearchType_Change
+                    cboSearchType.UniqueID = intLoop
                     Me.Controls.Add(cboSearchType)
                     cboSearchType.Clear()
                     cboSearchType.Width = 105

@@ -178,4 +178,27 @@ Public Class SearchTests
             Assert.True(s.IsEmptySearch)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub StartOfFieldOnARowWithARangeTurnsBackToExact()
+        Dim s = Search(Fields(New String() {"Description", "C", "N"}, New String() {"Code", "C", "N"}))
+        Dim shown = 0
+        Dim watcher = New Timer With {.Interval = 50}
+        AddHandler watcher.Tick, Sub()
+                                     For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToArray()
+                                         shown += 1 : f.Close()
+                                     Next
+                                 End Sub
+        Using UI.Host(s)
+            s.ShowSearch()
+            Dim a = DirectCast(s.arrSearch, Object(,))
+            DirectCast(a(1, CRANGE), ctlTextBox).Text = "B"
+            watcher.Start()
+            Choose(a(1, CCOMBOBOX), 1)
+            watcher.Stop()
+            Dim combo = DirectCast(a(1, CCOMBOBOX), ctlComboBox)
+            Assert.Equal(0, System.Convert.ToInt32(combo.ItemData(combo.ListIndex)))
+            Assert.Equal(1, shown)
+        End Using
+    End Sub
 End Class

@@ -620,6 +620,7 @@ Public Class ctlSearch
                     v_cboSearchType.HeaderText = "Code"
                     v_cboSearchType.ShowColumnHeader = False
                     AddHandler v_cboSearchType.Change, AddressOf cboSearchType_Change
+                    v_cboSearchType.UniqueID = v_lngMaxSrchCtrl
                     Me.Controls.Add(v_cboSearchType)
                     v_cboSearchType.Clear()
                     v_cboSearchType.Width = 105
