@@ -176,12 +176,12 @@ Module Utility
             End If
 
             If IsNothing(varTime) Then
-                strResult = "CONVERT(DateTime,'" & Format(varDate, "MM/dd/yyyy") & "',101)"
+                strResult = "CONVERT(DateTime,'" & varDate.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "',101)"
             Else
                 If IsDate(varTime) Then
                     varTime = CDate(varTime)
                 End If
-                strResult = "CONVERT(DateTime,'" & Format(varDate, "MM/dd/yyyy") & " " & Format(varTime, "HH:mm:ss") & "',101)"
+                strResult = "CONVERT(DateTime,'" & varDate.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & " " & CDate(varTime).ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',101)"
             End If
         End If
         SQLServerDate = strResult

@@ -157,4 +157,20 @@ Public Class LookupTests
             Assert.Equal(New String() {"Secret"}, grid.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
         End Using
     End Sub
+
+    ' The style 101 literal keeps its slashes, colons and Gregorian year under any culture.
+    <Theory>
+    <InlineData("fi-FI")>
+    <InlineData("th-TH")>
+    Public Sub SqlServerDateIsWrittenTheSameUnderEveryCulture(culture As String)
+        Dim sqlServerDate = GetType(ctlLookup).Assembly.GetType("VBP_Lookup.Utility").GetMethod("SQLServerDate")
+        Dim was = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(culture)
+        Try
+            Assert.Equal("CONVERT(DateTime,'03/04/2020',101)", sqlServerDate.Invoke(Nothing, New Object() {#3/4/2020#, Nothing}))
+            Assert.Equal("CONVERT(DateTime,'03/04/2020 13:05:06',101)", sqlServerDate.Invoke(Nothing, New Object() {#3/4/2020#, #1:05:06 PM#}))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
+    End Sub
 End Class

@@ -201,4 +201,18 @@ Public Class SearchTests
             Assert.Equal(1, shown)
         End Using
     End Sub
+
+    ' The style 101 literal keeps its slashes, colons and Gregorian year under any culture.
+    <Fact>
+    Public Sub SqlServerDateIsWrittenTheSameUnderEveryCulture()
+        Dim was = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
+        Try
+            Assert.Equal("CONVERT(DateTime,'03/04/2020 13:05:06',101)", Utility.SQLServerDate(#3/4/2020#, #1:05:06 PM#))
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("th-TH")
+            Assert.Equal("CONVERT(DateTime,'03/04/2020',101)", Utility.SQLServerDate(#3/4/2020#))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
+    End Sub
 End Class

@@ -741,10 +741,10 @@ Public Module Utility
 			varDate = CDate(varDate)
 			If Year(varDate) = 1 Then varDate = DateAdd(DateInterval.Year, 1898, varDate)
 			If IsNothing(varTime) Then
-				lReturnValue = "CONVERT(DateTime,'" & Format(varDate, "MM/dd/yyyy") & "',101)"
+				lReturnValue = "CONVERT(DateTime,'" & varDate.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "',101)"
 			Else
 				If IsDate(varTime) Then varTime = CDate(varTime)
-				lReturnValue = "CONVERT(DateTime,'" & Format(varDate, "MM/dd/yyyy") & " " & Format(varTime, "HH:mm:ss") & "',101)"
+				lReturnValue = "CONVERT(DateTime,'" & varDate.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & " " & CDate(varTime).ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',101)"
 			End If
 		End If
 		Return lReturnValue
