@@ -837,12 +837,12 @@ End Function
 				varDate = DateAdd(DateInterval.Year, 1898, varDate) ' add 1898 years if it is year 1
 			End If
 			If IsNothing(varTime) Then
-				lc_strReturn = "CONVERT(DateTime,'" & Format(varDate, "MM/dd/yyyy") & "',101)"
+				lc_strReturn = "CONVERT(DateTime,'" & varDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',101)"
 			Else
 				If IsDate(varTime) Then
 					varTime = CType(varTime, Date)
 				End If
-				lc_strReturn = "CONVERT(DateTime,'" & Format(varDate, "MM/dd/yyyy") & " " & Format(varTime, "HH:mm:ss") & "',101)"
+				lc_strReturn = "CONVERT(DateTime,'" & varDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & " " & CType(varTime, Date).ToString("HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',101)"
 			End If
 		End If
 

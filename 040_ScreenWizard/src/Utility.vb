@@ -784,10 +784,10 @@ Quit_Me:
             End If
 
             If IsNothing(varTime) Then
-                SQLServerDate = "CONVERT(DateTime,'" & Format(varDate, "MM/dd/yyyy") & "',101)"
+                SQLServerDate = "CONVERT(DateTime,'" & varDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',101)"
             Else
                 If IsDate(varTime) Then varTime = CType(varTime, Date)
-                SQLServerDate = "CONVERT(DateTime,'" & Format(varDate, "MM/dd/yyyy") & " " & Format(varTime, "HH:mm:ss:fff") & "',101)"
+                SQLServerDate = "CONVERT(DateTime,'" & varDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & " " & CType(varTime, Date).ToString("HH:mm:ss:fff", System.Globalization.CultureInfo.InvariantCulture) & "',101)"
             End If
         End If
         Return SQLServerDate

@@ -270,12 +270,12 @@ Friend Module Utility
             lvDateTime = varDate
             If Year(varDate) = 1 Then lvDateTime = DateAdd(DateInterval.Year, 1898, varDate)
             If IsNothing(varTime) Then
-                strReturn = "CONVERT(DateTime,'" & Format(lvDateTime, "MM/dd/yyyy") & "',101)"
+                strReturn = "CONVERT(DateTime,'" & lvDateTime.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "',101)"
             Else
                 If IsDate(varTime) Then
                     varTime = CDate(varTime)
                 End If
-                strReturn = "CONVERT(DateTime,'" & Format(lvDateTime, "MM/dd/yyyy") & " " & Format(varTime, "HH:mm:ss") & "',101)"
+                strReturn = "CONVERT(DateTime,'" & lvDateTime.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & " " & CDate(varTime).ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',101)"
             End If
         End If
         Return strReturn

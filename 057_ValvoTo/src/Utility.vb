@@ -1012,12 +1012,12 @@ Public Module Utility
 			' tTime has format "m/d/yyyy hh:mm"
 
 			If IsNothing(varTime) Then
-				l_strSQL = "CONVERT(DateTime,'" & Format(varDate, "MM/dd/yyyy") & "',101)"
+				l_strSQL = "CONVERT(DateTime,'" & varDate.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "',101)"
 			Else
 				If IsDate(varTime) Then
 					varTime = CDate(varTime)
 				End If
-				l_strSQL = "CONVERT(DateTime,'" & Format(varDate, "MM/dd/yyyy") & " " & Format(varTime, "HH:mm:ss") & "',101)"
+				l_strSQL = "CONVERT(DateTime,'" & varDate.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & " " & CDate(varTime).ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',101)"
 			End If
 		End If
 

@@ -758,12 +758,12 @@ Public Module Utility
                 varDate = DateAdd(DateInterval.Year, 1898, varDate)
             End If
             If IsNothing(varTime) Then
-                SQLServerDate = "CONVERT(DateTime,'" & Format(varDate, "MM/dd/yyyy") & "',101)"
+                SQLServerDate = "CONVERT(DateTime,'" & varDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',101)"
             Else
                 If IsDate(varTime) = True Then
                     varTime = CDate(varTime)
                 End If
-                SQLServerDate = "CONVERT(DateTime,'" & Format(varDate, "MM/dd/yyyy") & " " & Format(varTime, "HH:mm:ss") & "',101)"
+                SQLServerDate = "CONVERT(DateTime,'" & varDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & " " & CDate(varTime).ToString("HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',101)"
             End If
         End If
     End Function

@@ -150,4 +150,18 @@ Public Class CommonDBLayerTests
         Assert.Equal(2, Count(db, "SELECT COUNT(*) FROM DBLayerTest6 WHERE Made > '12/16/2026' And Made < '12/18/2026'"))
         Assert.Equal(2, Count(db, "SELECT COUNT(*) FROM DBLayerTest6 WHERE Made BETWEEN '12/16/2026' AND '12/18/2026'"))
     End Sub
+
+    ' The style 101 literal keeps its slashes and colons under a culture with other separators.
+    <Fact>
+    Public Sub SqlServerDateIsWrittenTheSameUnderEveryCulture()
+        Dim sqlDate = GetType(clsCommonDBLayer).Assembly.GetType("CommonDBLayer.Utility").GetMethod("SQLDate")
+        Dim was = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
+        Try
+            Assert.Equal("CONVERT(DateTime,'03/04/2020',101)", sqlDate.Invoke(Nothing, New Object() {2, #3/4/2020#, Nothing}))
+            Assert.Equal("CONVERT(DateTime,'03/04/2020 13:05:06',101)", sqlDate.Invoke(Nothing, New Object() {2, #3/4/2020#, #1:05:06 PM#}))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
+    End Sub
 End Class

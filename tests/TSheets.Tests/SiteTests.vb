@@ -274,4 +274,17 @@ Public Class SiteTests
         Call New clsReport(doc).LoadReport(Sys(), "T69.rpt", Path.GetTempFileName(), "{T.ID} = 1 OR {T.ID} = 2")
         Assert.Equal("({T.ID} = 1 OR {T.ID} = 2) AND ({T.Flag} = 'Y')", doc.RecordSelectionFormula)
     End Sub
+
+    ' The site's SQL Server dates keep the style 101 slashes and colons under a culture with other separators.
+    <Fact>
+    Public Sub SqlServerDateIsWrittenTheSameUnderEveryCulture()
+        Dim was = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("fi-FI")
+        Try
+            Assert.Equal("CONVERT(DateTime,'03/04/2020',101)", Utility.SQLDate(clsSystem.DBTypeType.DBSqlServer, #3/4/2020#, Nothing))
+            Assert.Equal("CONVERT(DateTime,'03/04/2020 13:05:06',101)", Utility.SQLDate(clsSystem.DBTypeType.DBSqlServer, #3/4/2020#, #1:05:06 PM#))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
+    End Sub
 End Class
