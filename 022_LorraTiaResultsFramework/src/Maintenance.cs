@@ -105,7 +105,7 @@ namespace LorraTia.Results.Framework
                                  .ToArray();
       foreach(var mappingClass in mappingClasses) {
         var version = mappingClass.GetCustomAttribute<Revision>().version;
-        var table = mappingClass.GetCustomAttribute<MappingClass>().table;
+        var table = mappingClass.GetCustomAttribute<MappingClass>().table.ToLower();
 
         if(version == null) {
           throw new UnexpectedException(string.Format("The ORM class {0} is missing a {1} attribute.",

@@ -42,24 +42,24 @@ namespace LorraTia.Results.Framework
         public delegate void DeserializeDelegate(object obj, SqlDataReader data);
 
         /// <summary>
-        /// The lookup key is the table value from the MappingClass attribute, used exactly as
-        /// given.
+        /// The lookup key is the table value from the MappingClass attribute, lowercased as
+        /// loadORMClass registers it.
         /// </summary>
         public static Dictionary<string, DynamicAccessor> getFields(object r)
         {
-            var tableName = r.GetType().GetCustomAttribute<MappingClass>().table;
+            var tableName = r.GetType().GetCustomAttribute<MappingClass>().table.ToLower();
             return classFields[tableName];
         }
 
         public static string getReadQuery(object r)
         {
-            var tableName = r.GetType().GetCustomAttribute<MappingClass>().table;
+            var tableName = r.GetType().GetCustomAttribute<MappingClass>().table.ToLower();
             return readQueries[tableName];
         }
 
         public static DeserializeDelegate getDeserializer(object r)
         {
-            var tableName = r.GetType().GetCustomAttribute<MappingClass>().table;
+            var tableName = r.GetType().GetCustomAttribute<MappingClass>().table.ToLower();
             return deserializationFunctions[tableName];
         }
 

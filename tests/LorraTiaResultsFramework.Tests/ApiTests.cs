@@ -223,5 +223,28 @@ namespace LorraTiaResultsFramework.Tests
             var reply = Send(ApiFixture.As("LIMITED", "LIMITEDPASS"), "get/dashboard/getresults/990001", QueryCommand.READ);
             Assert.Equal("fw-search mine", Column(reply["records"].Single(), "description"));
         }
+
+        [MappingClass("Properties"), Revision("1.0.0.0")]
+        public class MixedCaseProperties : RelationalMapping
+        {
+            [Field("PropertyOrder"), SqlType("int")]
+            public int? propertyorder;
+
+            public MixedCaseProperties(System.Collections.Generic.Dictionary<string, object> data) : base(data) { }
+            public override void computeAdd() { }
+            public override void computeEdit() { }
+            public override void validate() { }
+        }
+
+        [Fact]
+        public void AMappingClassWhoseTableNameHasCapitalsIsRead()
+        {
+            ApiFixture.As("ADMIN", "ADMINPASS");
+            MappingMeta.loadORMClass(typeof(MixedCaseProperties));
+            var row = new MixedCaseProperties(new System.Collections.Generic.Dictionary<string, object> { { "PropertyOrder", 3 } });
+            Assert.Equal(3, row.propertyorder);
+            Assert.Equal("SELECT propertyorder FROM properties", MappingMeta.getReadQuery(row));
+            Assert.NotNull(MappingMeta.getDeserializer(row));
+        }
     }
 }
