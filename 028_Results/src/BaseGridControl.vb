@@ -509,7 +509,7 @@ Partial Public Class BaseGridControl
 
     Public Sub SetColumn(fieldName As String, columnType As ColumnType, Optional [readOnly] As Boolean = True)
 
-        SetColumn(fieldName, fieldName, columnType, True)
+        SetColumn(fieldName, fieldName, columnType, [readOnly])
 
     End Sub
 
@@ -520,7 +520,7 @@ Partial Public Class BaseGridControl
 
     Public Sub SetColumn(fieldName As String, headerText As String, columnType As ColumnType, Optional [readOnly] As Boolean = True)
 
-        SetColumn(fieldName, headerText, columnType, -1, True, False, HAlign.Default, False)
+        SetColumn(fieldName, headerText, columnType, -1, [readOnly], False, HAlign.Default, False)
 
     End Sub
 

@@ -49,6 +49,16 @@ Public Class DataCentreTests
         End Try
     End Sub
 
+    ' A data centre grid column set through the short SetColumn stays editable when asked.
+    <Fact>
+    Public Sub Set_column_leaves_a_column_editable_when_asked()
+        Desk.Start()
+        Using grid = New BaseGridControl()
+            grid.SetColumn("City", BaseGridControl.ColumnType.Text, False)
+            Assert.Equal(Infragistics.Win.UltraWinGrid.Activation.AllowEdit, grid.GetColumn("City").CellActivation)
+        End Using
+    End Sub
+
     Private Shared Function All(c As Control) As IEnumerable(Of Control)
         Return (New Control() {c}).Concat(c.Controls.Cast(Of Control)().SelectMany(AddressOf All))
     End Function
