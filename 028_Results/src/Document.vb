@@ -44,8 +44,8 @@ Public Class Document
 	End Property
 
 	''' <summary>
-	''' Spans from the nearest "&lt;" before the marker to the first "&gt;" after it, brackets
-	''' included. Setting it replaces that whole span.
+	''' Spans from the nearest "&lt;" before the marker (or from the marker itself when none comes
+	''' before it) to the first "&gt;" after it, brackets included. Setting it replaces that whole span.
 	''' </summary>
 	Public Property FieldText As String
 		Get
@@ -53,6 +53,7 @@ Public Class Document
 
 			If (_currentPosition > 0) Then
 				Dim intStart As Integer = InStrRev(_text, "<", _currentPosition)
+				If (intStart = 0) Then intStart = _currentPosition
 				Dim intEnd As Integer = InStr(_currentPosition, _text, ">")
 				If (intEnd > 0) Then
 					fieldTextRet = Mid(_text, intStart, intEnd - intStart + 1)
@@ -64,6 +65,7 @@ Public Class Document
 		Set(ByVal value As String)
 			If (_currentPosition > 0) Then
 				Dim intStart As Integer = InStrRev(_text, "<", _currentPosition)
+				If (intStart = 0) Then intStart = _currentPosition
 				Dim intEnd As Integer = InStr(_currentPosition, _text, ">")
 				If (intEnd > 0) Then
 					_text = Mid(_text, 1, intStart - 1) + value + Mid(_text, intEnd + 1)

@@ -133,6 +133,16 @@ Public Class OfficeJobsTests
         End Try
     End Sub
 
+    ' A merge marker with no "<" before it: its field is read and replaced from the marker on.
+    <Fact>
+    Public Sub Merge_field_without_an_opening_bracket_is_read_and_replaced_from_its_marker()
+        Dim doc = New Document With {.Text = "Dear SW*Name*>, hello"}
+        doc.FieldCurrent = 1
+        Assert.Equal("SW*Name*>", doc.FieldText)
+        doc.FieldText = "Lea"
+        Assert.Equal("Dear Lea, hello", doc.Text)
+    End Sub
+
     <Fact>
     Public Sub Merge_blanks_a_merge_field_no_longer_in_the_list_and_fills_the_next_with_its_own_value()
         Dim main = Desk.Start()
