@@ -151,7 +151,9 @@ Namespace AxMSFlexGridLib
                 Return view.Columns(c).Width * 15
             End Get
             Set(value As Integer)
-                view.Columns(c).Width = Math.Max(value \ 15, 2)
+                ' (a width of 0 hides the column, as in MSFlexGrid)
+                view.Columns(c).Visible = value > 0
+                view.Columns(c).Width = Math.Max(value \ 15, view.Columns(c).MinimumWidth)
             End Set
         End Property
         Public Property RowHeight(r As Integer) As Integer
