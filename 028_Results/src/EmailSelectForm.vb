@@ -13,6 +13,8 @@ Friend Class EmailSelectForm
 	Public m_lngContactID As Integer
 	Dim m_blnAllSelected As Boolean
 	Private m_strDefaultDisplayName As String
+	' The image list hands out a new picture on each read, so the ticks are set from and compared with these.
+	Private m_imgChecked, m_imgUnChecked As System.Drawing.Image
 
 	Private Sub chkAllDates_CheckStateChanged(eventSender As Object, eventArgs As EventArgs) Handles chkAllDates.CheckStateChanged
 		' The date range is editable only while All Dates is unticked.
@@ -52,7 +54,7 @@ Friend Class EmailSelectForm
 				.Row = iRowCounter
 				' The tick state lives only in the cell picture. There is no separate selected
 				' flag.
-				If .CellPicture.Equals(Images.Images.Item("Checked")) Then
+				If .CellPicture.Equals(m_imgChecked) Then
 					If IsNothing(m_arrMail) Then
 						iTemp = 0
 						ReDim m_arrMail(3, iTemp)
@@ -110,7 +112,7 @@ Friend Class EmailSelectForm
 					'
 					If Not blnRowEntered Or (blnRowEntered And CShort(.TextMatrix(CInt(iRowCounter), 3)) <= lAllFoldersMinukLevel) Then
 						blnRowEntered = False
-						If .CellPicture.Equals(Images.Images.Item("Checked")) Then
+						If .CellPicture.Equals(m_imgChecked) Then
 							If IsNothing(m_arrFolders) Then
 								ReDim m_arrFolders(0)
 							Else
@@ -300,6 +302,8 @@ Friend Class EmailSelectForm
 	End Sub
 
 	Private Sub frmEmailSelect_Load(eventSender As Object, eventArgs As EventArgs) Handles MyBase.Load
+		m_imgChecked = Images.Images.Item("Checked")
+		m_imgUnChecked = Images.Images.Item("UnChecked")
 		CenterToScreen()
 
 		KeyPreview = True
@@ -377,7 +381,7 @@ Friend Class EmailSelectForm
 				grdEmailAddr.Row = lRowCount
 				grdEmailAddr.Col = 0
 				' Every loaded address starts ticked.
-				grdEmailAddr.CellPicture = Images.Images.Item("Checked")
+				grdEmailAddr.CellPicture = m_imgChecked
 				grdEmailAddr.CellPictureAlignment = 4 'Centered
 				grdEmailAddr.set_TextMatrix(lRowCount, 1, .Fields("DisplayName").Value)
 				grdEmailAddr.set_TextMatrix(lRowCount, 2, .Fields("email").Value)
@@ -460,9 +464,9 @@ fTrapError:
 					grdFolders.Row = iRowCounter
 					grdFolders.Col = 0
 					If blnCheck Then
-						grdFolders.CellPicture = Images.Images.Item("Checked")
+						grdFolders.CellPicture = m_imgChecked
 					Else
-						grdFolders.CellPicture = Images.Images.Item("UnChecked")
+						grdFolders.CellPicture = m_imgUnChecked
 					End If
 					grdFolders.CellPictureAlignment = 4 'Centered
 					' Indent is five spaces per level, so a level-2 folder gets ten.
@@ -483,10 +487,10 @@ fTrapError:
 
 	Private Sub grdEmailAddr_ClickEvent(eventSender As Object, eventArgs As EventArgs) Handles grdEmailAddr.ClickEvent
 		If grdEmailAddr.MouseRow <> 0 And grdEmailAddr.MouseCol = 0 Then
-			If grdEmailAddr.CellPicture.Equals(Images.Images.Item("Checked")) Then
-				grdEmailAddr.CellPicture = Images.Images.Item("UnChecked")
+			If grdEmailAddr.CellPicture.Equals(m_imgChecked) Then
+				grdEmailAddr.CellPicture = m_imgUnChecked
 			Else
-				grdEmailAddr.CellPicture = Images.Images.Item("Checked")
+				grdEmailAddr.CellPicture = m_imgChecked
 			End If
 		End If
 	End Sub
@@ -497,10 +501,10 @@ fTrapError:
 		If grdFolders.MouseCol = 0 Then
 			If grdFolders.MouseRow <> 0 Then
 				grdFolders.Col = 0
-				If grdFolders.CellPicture.Equals(Images.Images.Item("Checked")) Then
-					grdFolders.CellPicture = Images.Images.Item("UnChecked")
+				If grdFolders.CellPicture.Equals(m_imgChecked) Then
+					grdFolders.CellPicture = m_imgUnChecked
 				Else
-					grdFolders.CellPicture = Images.Images.Item("Checked")
+					grdFolders.CellPicture = m_imgChecked
 				End If
 			Else
 				grdFolders.Redraw = False
@@ -511,9 +515,9 @@ fTrapError:
 				' A header click flips the flag shared by all rows rather than reading any cell.
 				m_blnAllSelected = Not m_blnAllSelected
 				If m_blnAllSelected Then
-					grdFolders.CellPicture = Images.Images.Item("Checked")
+					grdFolders.CellPicture = m_imgChecked
 				Else
-					grdFolders.CellPicture = Images.Images.Item("UnChecked")
+					grdFolders.CellPicture = m_imgUnChecked
 				End If
 				grdFolders.Row = grdFolders.FixedRows
 				grdFolders.Redraw = True

@@ -42,4 +42,24 @@ Public Class OutlookTests
         Assert.All(items, Sub(c) Assert.Equal("ann@acme.example", c.Email1Address)) ' set through Redemption's SafeContactItem
         DatabaseHelper.Command("DELETE FROM Results_Contacts", Nothing)
     End Sub
+    ' The contact's e-mail list first asks which of its addresses (each ticked at the start) to look for: Get Emails passes on
+    ' the ones still ticked, not one the user unticked.
+    <Fact>
+    Public Sub Email_selection_passes_on_the_ticked_addresses()
+        Desk.Begin()
+        Program.Sys.Configuration.UseOutLook = "N"
+        DatabaseHelper.Command("DELETE FROM Results_ContactAssociates WHERE ContactID = 9211", Nothing) : DatabaseHelper.Command("DELETE FROM Results_Contacts WHERE ContactID = 9211", Nothing)
+        DatabaseHelper.Command("INSERT INTO Results_Contacts (ContactID, DisplayName, Email, Private) VALUES (9211, 'Ann Lee', 'ann@h75g.example', 'N')", Nothing)
+        DatabaseHelper.Command("INSERT INTO Results_ContactAssociates (AssociateID, ContactID, DisplayName, Email) VALUES (92111, 9211, 'Bob Lee', 'bob@h75g.example')", Nothing)
+        Using form = New EmailSelectForm With {.m_lngContactID = 9211}
+            form.Show()
+            With form.grdEmailAddr
+                .Row = 2 : .Col = 0 : .MouseRow = 2 : .MouseCol = 0   ' a click on Bob's tick
+            End With
+            Desk.Call(form, "grdEmailAddr_ClickEvent", form.grdEmailAddr, EventArgs.Empty)
+            form.cmdProcess.PerformClick()
+            Assert.Equal({"ANN@H75G.EXAMPLE"}, Enumerable.Range(0, UBound(form.m_arrMail, 2) + 1).Select(Function(i) CStr(form.m_arrMail(0, i))).ToArray())
+        End Using
+        DatabaseHelper.Command("DELETE FROM Results_ContactAssociates WHERE ContactID = 9211", Nothing) : DatabaseHelper.Command("DELETE FROM Results_Contacts WHERE ContactID = 9211", Nothing)
+    End Sub
 End Class
