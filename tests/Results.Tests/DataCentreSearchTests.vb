@@ -32,6 +32,7 @@ Public Class DataCentreSearchTests
     <InlineData("Expenses Management", "Results_Expenses", "ExpenseID", "PaidToTextBox", "(ExpenseID, ContactID, ExpenseDate, ExpensePaidTo) VALUES (98101, 9801, CURDATE(), 'Alpha {UK} h21g'), (98102, 9801, CURDATE(), 'Beta h21g'), (98103, 9802, CURDATE(), 'Alpha {UK} h21g')", "Alpha {UK}")>
     <InlineData("Products & Pricing Management", "Results_Products", "ProductCode", "CodeTextBox", "(ProductCode, ProductDescription) VALUES ('H21GPR1', 'One'), ('H21GPR2', 'Two')")>
     <InlineData("Documents Management", "Results_Documents", "DocumentID", "IDTextBox", "(DocumentID, ContactID, Owner, Private) VALUES (98121, 9801, 'ADMIN', 'N'), (98122, 9801, 'ADMIN', 'N'), (98123, 9801, 'BOB', 'Y')")>
+    <InlineData("Documents Management", "Results_Documents", "DocumentID", "DescriptionTextBox", "(DocumentID, ContactID, Owner, Private, Description) VALUES (98121, 9801, 'ADMIN', 'N', 'Plan {v2} h21g'), (98122, 9801, 'ADMIN', 'N', 'Memo h21g'), (98123, 9801, 'BOB', 'Y', 'Plan {v2} h21g')", "Plan {v2}")>
     <InlineData("Associates Management", "Results_ContactAssociates", "AssociateID", "IDTextBox", "(AssociateID, ContactID, DisplayName) VALUES (98131, 9801, 'One h21g'), (98132, 9801, 'Two h21g'), (98133, 9802, 'Three h21g')")>
     Public Sub Data_centre_lists_the_rows_of_its_sql_and_its_search_narrows_them(menu As String, table As String, key As String, field As String, rows As String, Optional search As String = Nothing)
         Desk.Begin()
