@@ -21,7 +21,7 @@ Partial Module QBIGlobals
     ''' "WND-POS": top,left,height,width). Missing parts give the order 00..35 and the position
     ''' -1,-1,0,0.
     ''' </summary>
-    Public Sub GetLastColumnOrder(ByRef r_strColumnOrder As Object, ByVal r_strIniLine As String, ByRef r_lngPosTop As Integer, ByRef r_lngPosLeft As Integer, ByVal r_lngHeight As Integer, ByVal r_lngWidth As Integer)
+    Public Sub GetLastColumnOrder(ByRef r_strColumnOrder As Object, ByVal r_strIniLine As String, ByRef r_lngPosTop As Integer, ByRef r_lngPosLeft As Integer, ByRef r_lngHeight As Integer, ByRef r_lngWidth As Integer)
 
         Dim strLastColumnOrder As String
         Dim strLastGridWidths As String

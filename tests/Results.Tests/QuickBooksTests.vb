@@ -28,4 +28,13 @@ Public Class QuickBooksTests
         Assert.False(QBIXML.GetQBVersionCheckConnection(ver))
         Assert.Equal("", QBIGlobals.g_strXmlResponse)
     End Sub
+
+    <Fact>
+    Public Sub A_saved_column_order_and_window_position_read_back_whole()
+        QBIGlobals.WriteLastColumnOrder("02 00 01", "H75WNDPOS", 10, 20, 300, 400)
+        Dim order As Object = Nothing, t, l, h, w As Integer
+        QBIGlobals.GetLastColumnOrder(order, "H75WNDPOS", t, l, h, w)
+        Assert.Equal({10, 20, 300, 400}, {t, l, h, w})
+        Assert.StartsWith("02 00 01 03 04", order)
+    End Sub
 End Class
