@@ -628,11 +628,11 @@ L0:
         If l_strAccountsPayable = "" Then l_strAccountsPayable = IIf(InStr(g_strXmlResponse, "</Payment>") > 0, "</Payment>", "")
         If l_strAccountsPayable = "" Then l_strAccountsPayable = IIf(InStr(g_strXmlResponse, "</PurchaseOrder>") > 0, "</PurchaseOrder>", "")
         If l_strAccountsPayable = "" Then l_strAccountsPayable = IIf(InStr(g_strXmlResponse, "</CreditMemo>") > 0, "</CreditMemo>", "")
-        ' An unmatched transaction type halts here. The order of the checks above decides which
-        ' close tag wins when several appear.
+        ' An unmatched transaction type is reported and its response left unchanged. The order of
+        ' the checks above decides which close tag wins when several appear.
         If l_strAccountsPayable = "" Then
             MsgBox("Unknown transaction for line removal: " & g_strXmlRequest)
-            Stop
+            Exit Sub
         End If
         ' Payment amount lines keep their <Line> name and are moved along with the other blocks
         ' below.

@@ -37,4 +37,13 @@ Public Class QuickBooksTests
         Assert.Equal({10, 20, 300, 400}, {t, l, h, w})
         Assert.StartsWith("02 00 01 03 04", order)
     End Sub
+
+    <Fact>
+    Public Sub A_reply_of_a_transaction_the_line_removal_does_not_know_is_reported_and_left_as_it_came()
+        Dim reply = "<BillRet>" & vbCrLf & "<Line>" & vbCrLf & "        <Amount>5.00</Amount>" & vbCrLf & "</Line>" & vbCrLf & "</BillRet>"
+        QBIGlobals.g_strXmlResponse = reply
+        Desk.Run(Sub() QBIDataTable.QboeXmlLineAdjust())
+        Assert.Equal(reply, QBIGlobals.g_strXmlResponse)
+        Assert.Contains(Desk.Seen, Function(s) s.Contains("Unknown transaction for line removal"))
+    End Sub
 End Class
