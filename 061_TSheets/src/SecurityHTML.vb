@@ -1295,8 +1295,8 @@ newMenu:
         '.. Go get Password
         r_strUserPassword = ""
         l_intIndex = l_intIndexNext + 1
-        l_intIndexNext = InStr(l_intIndex + 1, l_strUserString, ":")
-        If l_intIndexNext > 0 Then
+        l_intIndexNext = InStrRev(l_strUserString, ":")
+        If l_intIndexNext > l_intIndex Then
             r_strUserPassword = Mid(l_strUserString, l_intIndex, l_intIndexNext - l_intIndex)
         Else
             l_intIndexNext = l_intIndex
@@ -1341,8 +1341,8 @@ newMenu:
         '.. Go get Password
         r_strUserPassword = ""
         l_intIndex = l_intIndexNext + 1
-        l_intIndexNext = InStr(l_intIndex + 1, l_strUserString, ":")
-        If l_intIndexNext > 0 Then
+        l_intIndexNext = InStrRev(l_strUserString, ":")
+        If l_intIndexNext > l_intIndex Then
             r_strUserPassword = Mid(l_strUserString, l_intIndex, l_intIndexNext - l_intIndex)
         Else
             l_intIndexNext = l_intIndex

@@ -145,6 +145,9 @@ Public Class PageTests
 
         Dim garbage = [Get]("Home.aspx", "TimeIn=1&UserString=12")
         Assert.Contains("Invalid+Userstring", Header(garbage, "Location"))
+
+        SiteTests.Exec($"UPDATE SecUsers SET Field6 = '{Utility.xx_crypt("SE:CRET")}' WHERE UserID = 'JDoe'") ' a password with a colon in it
+        Assert.Equal("OK JDoe 7", Encoding.UTF8.GetString([Get]("Home.aspx", "TimeIn=1&UserString=" & UserString("JDOE", "SE:CRET")).Body))
     End Sub
 
     Private Shared Function QuickAdd(user As String, pw As String, xml As String, type As Integer) As String
