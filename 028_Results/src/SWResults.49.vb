@@ -112,7 +112,7 @@ Module SWResults
     ''' name, each added only when non-empty. Duplicate values are not removed, and the second
     ''' column is always blank.
     ''' </summary>
-    Private Function SetSalutation(ByRef r_objSW As TorviLin.clsSW) As String
+    Private Function SetSalutation(ByRef r_objSW As TorviLin.clsSW) As Object
         Dim Salutation As Object = Nothing
         Salutation = AddRow(Salutation, 1)
         Salutation(UBound(Salutation), 0) = SetDefaultSalutation(r_objSW.Fields("firstname").Value.ToString(), r_objSW.Fields("lastname").Value.ToString(), r_objSW.Fields("Prefix").Value.ToString, r_objSW.Fields("FullName").Value.ToString())
@@ -132,7 +132,7 @@ Module SWResults
             Salutation(UBound(Salutation), 0) = RTrim$(r_objSW.Fields("DisplayName").Value)
             Salutation(UBound(Salutation), 1) = ""
         End If
-        SetSalutation = Salutation.ToString
+        SetSalutation = Salutation
     End Function
 
 

@@ -263,4 +263,18 @@ Public Class RecordScreenTests
             DataCentreTests.Close(main) : Desk.Sql("DELETE FROM Results_Products WHERE ContactID = 9967 OR ProductCode = 'H21P'") : Desk.Sql("DELETE FROM Results_Contacts WHERE ContactID = 9967")
         End Try
     End Sub
+
+    ' The Salutation field of a contact screen, on focus, offers the choices built from the contact's names.
+    <Fact>
+    Public Sub A_contacts_salutation_offers_the_choices_built_from_its_names()
+        Desk.Start()
+        Dim sw = New TorviLin.clsSW
+        For Each kv In {New String() {"Prefix", "Dr"}, New String() {"firstname", "Ann"}, New String() {"lastname", "Lee"}, New String() {"FullName", "Dr Ann Lee"}, New String() {"DisplayName", "Lee, Ann"}, New String() {"Salutation", ""}}
+            sw.Fields.Add(New TorviLin.SWField With {.Name = kv(0), .Value = kv(1)}, kv(0))
+        Next
+        SWResults.SWGotFocus(Program.G_con_intTableContacts, "SALUTATION", sw, "EDIT")
+        Dim rows = DirectCast(DirectCast(sw.Fields("Salutation"), TorviLin.SWField).ComboData, Object(,))
+        Assert.Equal(New Object() {"Dr Lee", "Ann", "Dr Ann Lee", "Lee, Ann"}, Enumerable.Range(0, rows.GetLength(0)).Select(Function(i) rows(i, 0)).ToArray())
+    End Sub
+
 End Class
