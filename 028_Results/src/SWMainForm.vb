@@ -691,7 +691,7 @@ Partial Friend Class SWMainForm
                         If v_objGridSet.IsEmptySet = False Then
                             v_objGridSet.MoveFirst()
                             Do While v_objGridSet.EOF = False
-                                v_strSQL = "SELECT COUNT(*) AS CountOfRecs FROM RefGrids WHERE Tab_LinkID = " & v_objMainSet.DefField("Tab_LinkID").Value & " AND Grid_ID = " & v_objGridSet.DefField("Grid_ID").Value
+                                v_strSQL = "SELECT COUNT(*) AS CountOfRecs FROM RefGridsFields WHERE Tab_LinkID = " & v_objMainSet.DefField("Tab_LinkID").Value & " AND Grid_ID = " & v_objGridSet.DefField("Grid_ID").Value
                                 If CommonDB.OpenArraySet(v_strSQL, v_objTempSet) = True Then
                                     If v_objTempSet.DefField("CountOfRecs").Value = 0 Then
                                         m_strErrors = m_strErrors & "Table #:  " & v_objMainSet.DefField("Tab_LinkID").Value & "  Table Name:  " & UCase(v_objMainSet.DefField("TableName").Value) & "  Grid Name:  " & v_objGridSet.DefField("Grid_Name").Value & " - Does not have any FIELDS ASSIGNED TO THE GRID!" & Chr(13)

@@ -277,4 +277,23 @@ Public Class RecordScreenTests
         Assert.Equal(New Object() {"Dr Lee", "Ann", "Dr Ann Lee", "Lee, Ann"}, Enumerable.Range(0, rows.GetLength(0)).Select(Function(i) rows(i, 0)).ToArray())
     End Sub
 
+    ' Closing the users screen (table 1) checks the screen definitions: a grid with no fields assigned to it is reported.
+    <Fact>
+    Public Sub Closing_the_users_screen_reports_a_grid_with_no_fields()
+        Desk.Start()
+        Desk.Sql("INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (9981, 'Results_Contacts', 'Grid check')")
+        Desk.Sql("INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Grid_Name) VALUES (9981, 1, 'EMPTY9981')")
+        Dim errors = ""
+        Try
+            Using screen As New SWMainForm With {.CommonDB = Program.CommonDB}
+                Desk.Run(Sub() Assert.False(CBool(GetType(SWMainForm).GetMethod("ValidSWTables", Any).Invoke(screen, Nothing))), Function(f)
+                    If TypeOf f Is TorviLin.frmError Then errors = DirectCast(f, TorviLin.frmError).Errors
+                    Return False
+                End Function)
+            End Using
+            Assert.Contains("Grid Name:  EMPTY9981 - Does not have any FIELDS ASSIGNED TO THE GRID!", errors)
+        Finally
+            Desk.Sql("DELETE FROM RefGrids WHERE Tab_LinkID = 9981") : Desk.Sql("DELETE FROM RefParent WHERE Tab_LinkID = 9981")
+        End Try
+    End Sub
 End Class
