@@ -184,6 +184,10 @@ Partial Module SWResults
                     If l_rsResults.IsEmptySet = False Then
                         r_objSW.Fields("PaymentAmount").Value = l_rsResults.Fields("BalanceDueAmount").Value
                         r_objSW.Fields("PaymentAmount").Changed = True
+                        If l_rsResults.Fields("ContactID").Value > 0 Then
+                            r_objSW.Fields("ContactID").Value = l_rsResults.Fields("ContactID").Value
+                            r_objSW.Fields("ContactID").Changed = True
+                        End If
                             
                         r_objSW.Fields("CategoryCode").Value = l_rsResults.Fields("CategoryCode").Value
                         r_objSW.Fields("CategoryCode").Changed = True

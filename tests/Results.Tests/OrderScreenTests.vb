@@ -64,4 +64,24 @@ Public Class OrderScreenTests
             Desk.Sql("DELETE FROM Results_Payments WHERE PaymentID = 97211")
         End Try
     End Sub
+
+    ' A new payment for an invoice with no project code takes the invoice's contact, as SWBeforeNew defaults it.
+    <Fact>
+    Public Sub A_new_payment_for_an_invoice_takes_the_invoices_contact()
+        Desk.Start()
+        Desk.Sql("UPDATE SecUsers SET UserConfiguration = 'CFG_PREVIEWNEWSCREENS=N" & vbCrLf & "' WHERE UserID = 'ADMIN'")
+        Program.Sys.ReadPersonalConfiguration()
+        Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID = 99711")
+        Desk.Sql("INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, InvoiceAmount, PaymentAmount, BalanceDueAmount, CategoryCode) VALUES (99711, 9972, CURDATE(), 80, 0, 80, '')")
+        Dim sw = New TorviLin.clsSW
+        For Each name In "InvoiceID ContactID PaymentAmount CategoryCode CCAuthorization QBI_TxnID QBI_ImportBy QBI_ImportOn QBI_ExportBy QBI_ExportOn".Split(" "c)
+            sw.Fields.Add(New TorviLin.SWField With {.Name = name, .Value = If(name = "InvoiceID", 99711, If(name = "ContactID", 0, CObj("")))}, name)
+        Next
+        Try
+            SWResults.SWBeforeNew(Program.G_con_intTablePayments, sw, False)
+            Assert.Equal(New Object() {9972, 80D}, New Object() {Convert.ToInt32(DirectCast(sw.Fields("ContactID"), TorviLin.SWField).Value), Convert.ToDecimal(DirectCast(sw.Fields("PaymentAmount"), TorviLin.SWField).Value)})
+        Finally
+            Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID = 99711")
+        End Try
+    End Sub
 End Class
