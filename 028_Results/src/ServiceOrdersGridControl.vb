@@ -177,7 +177,7 @@ Public Class ServiceOrdersGridControl
 
         Else
 
-            RaiseEvent ServiceOrdersOpenBasicView(Me, New GridEventArgs(e.Tool.SharedProps.Tag.ToString, {"0"}))
+            RaiseEvent ServiceOrdersOpenBasicView(Me, New GridEventArgs(e.Tool.SharedProps.Tag.ToString, selectedIDs))
 
         End If
 

@@ -120,6 +120,19 @@ Public Class ProjectScreenTests
             Assert.Equal("Fix boiler", Assert.Single(grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)(), Function(r) r.Cells("ContactID").Value.ToString() = "9974").Cells("Description").Value)
         End Sub)
     End Sub
+    ' The service order grid's Open Basic View item sends the selected order's ID on, not a fixed one.
+    <Fact>
+    Public Sub Open_basic_view_sends_the_selected_service_order()
+        WithContact(9976, "DELETE FROM Results_Activities WHERE ContactID = 9976", Sub(main)
+            Desk.Sql("INSERT INTO Results_Activities (ActivityID, ContactID, ActivityGroup, AssignedTo, Completed, StartDate, Description) VALUES (99761, 9976, 'Services', 'ADMIN', 'N', CURDATE() + INTERVAL 1 DAY, 'Fix pump')")
+            Dim gc = DirectCast(DataCentreTests.Open(main, "My Service Orders").GridControl, ServiceOrdersGridControl)
+            gc.BaseGridView.ActiveRow = gc.BaseGridView.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) r.Cells("ActivityID").Value.ToString() = "99761")
+            Dim sent As String() = Nothing
+            AddHandler gc.ServiceOrdersOpenBasicView, Sub(s, e) sent = e.PrimaryIDs
+            Desk.Run(Sub() Desk.Call(gc, "ServiceOrdersOpenBasicViewItem_Click", Nothing, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(New Infragistics.Win.UltraWinToolbars.ButtonTool("Open Basic View") With {.Tag = "Open Basic View"}, Nothing)))
+            Assert.Equal(New String() {"99761"}, sent)
+        End Sub)
+    End Sub
     ' A project opened from the Projects data centre shows its client, the hours of its activities and the total of its invoice lines.
     <Fact>
     Public Sub A_project_opened_from_its_data_centre_shows_its_client_hours_and_total_invoiced()
