@@ -97,6 +97,7 @@ Partial Public Class clsReference
         objW.HideReplicate = HideReplicate
         objW.UseLetters = UseLetters
         objW.WhereClause = WhereClause
+        objW.ViewOnly = ViewOnly
         ' The host may change the hide options, letters and WhereClause in WrapLoad; they are read
         ' back from objW whether or not a host exists.
         If Not IsNothing(objParent) Then
@@ -140,8 +141,9 @@ Partial Public Class clsReference
             Exit Function
         End If
         strTableName = UCase(objSet.DefField("TableName").Value(-1))
-        ' Only a value of "Y" enables these modes; anything else leaves them off.
-        ViewOnly = (CC(objSet.DefField("ViewOnly").Value(-1)) = "Y")
+        ' Only a value of "Y" enables these modes; anything else leaves them off, except that
+        ' a ViewOnly of True from the host or WrapLoad stays on.
+        ViewOnly = (CC(objSet.DefField("ViewOnly").Value(-1)) = "Y") Or ViewOnly
         bolGridOnly = (CC(objSet.DefField("gridonly").Value(-1)) = "Y")
         ' A host FormOnly of True forces form-only mode even when the table says otherwise; it
         ' cannot turn form-only off.

@@ -93,6 +93,7 @@ Partial Public Class clsReference
 		objSWInit.HideReplicate = HideReplicate
 		objSWInit.UseLetters = UseLetters
 		objSWInit.WhereClause = WhereClause
+		objSWInit.ViewOnly = ViewOnly
 		' Hide flags and WhereClause go into objSWInit so WrapLoad can change them; the results
 		' are copied back below.
 		If Not IsNothing(objParent) Then objParent.WrapLoad(TableNumber, objNewDefaults, strTemp, objSWInit, colLoad)
@@ -128,8 +129,8 @@ Partial Public Class clsReference
 				bolResult = False
 			Else
 				strTableName = UCase(objArrayset.DefField("TableName").Value)
-				' This replaces the ViewOnly value taken from WrapLoad.
-				ViewOnly = Utility.CC(objArrayset.DefField("ViewOnly").Value) = "Y"
+				' The table row can turn ViewOnly on; it keeps a True from the caller or WrapLoad.
+				ViewOnly = Utility.CC(objArrayset.DefField("ViewOnly").Value) = "Y" Or ViewOnly
 				bolGridOnly = Utility.CC(objArrayset.DefField("gridonly").Value) = "Y"
 				' The caller's FormOnly forces form-only even when the table row does not.
 				bolFormOnly = Utility.CC(objArrayset.DefField("FormOnly").Value) = "Y" Or FormOnly

@@ -389,6 +389,16 @@ Public Class ReferenceTests
         host.Close()
     End Sub
 
+    ' The caller's read-only mode holds when the table's ViewOnly is not Y.
+    <Fact>
+    Public Sub TheCallersViewOnlyHoldsThroughInitReference()
+        Dim db = Seed()
+        Exec(db, "DELETE FROM RefGrids WHERE Tab_LinkID = 902")
+        Dim reference = New clsReference With {.objSWCommonDB = db, .objRefCommonDB = db, .objQBCommonDB = db, .objParent = New ctlReference, .intDBType = 2, .TableNumber = 902, .SysRowID = 1, .ViewOnly = True}
+        Assert.True(reference.InitReference())
+        Assert.True(reference.ViewOnly)
+    End Sub
+
     ' The host refuses to unload; OK2Exit then reports that the screen may not close.
     <Fact>
     Public Sub TheHostsUnloadRefusalKeepsTheScreenOpen()
