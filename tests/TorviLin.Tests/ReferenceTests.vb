@@ -389,11 +389,11 @@ Public Class ReferenceTests
         host.Close()
     End Sub
 
-    ' The caller's read-only mode holds when the table's ViewOnly is not Y.
+    ' The caller's read-only mode holds when the table's ViewOnly is not Y; a child grid's settings are read.
     <Fact>
     Public Sub TheCallersViewOnlyHoldsThroughInitReference()
         Dim db = Seed()
-        Exec(db, "DELETE FROM RefGrids WHERE Tab_LinkID = 902")
+        Exec(db, "DELETE FROM RefGrids WHERE Tab_LinkID = 902", "INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab, GridTop, GridLeft, GridHeight, GridWidth, Container_Col_ID, Container_Tab, GridEdit) VALUES (902, 1, 902, 'SELF', 1, 1500, 100, 1500, 4000, 0, 0, 'Y')")
         Dim reference = New clsReference With {.objSWCommonDB = db, .objRefCommonDB = db, .objQBCommonDB = db, .objParent = New ctlReference, .intDBType = 2, .TableNumber = 902, .SysRowID = 1, .ViewOnly = True}
         Assert.True(reference.InitReference())
         Assert.True(reference.ViewOnly)
