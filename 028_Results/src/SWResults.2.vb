@@ -15,7 +15,7 @@ Partial Module SWResults
         Dim TempList As String = ""
         SQL = "SELECT * FROM Results_Recurrences WHERE RecurrenceID = " & recurrenceID
         ' An empty string is returned when the recurrence cannot be read.
-        If Not CommonDB.OpenArraySet(SQL, tempSet) Then Return ""
+        If Not CommonDB.OpenArraySet(SQL, tempSet) OrElse tempSet.IsEmptySet Then Return ""
         With tempSet
             ' An unmatched Pattern leaves Result empty, but the "Recurrence: Occurs" sentence is
             ' still built around it.

@@ -28,7 +28,7 @@ Partial Module Lib_SW_Results
         'Get the pattern from the DB
         strSQL = "SELECT * FROM Results_Recurrences WHERE RecurrenceID = " & v_lngRecurID
 
-        If Not Sys.objCommonDB.OpenArraySet(strSQL, objRecurSet) Then
+        If Not Sys.objCommonDB.OpenArraySet(strSQL, objRecurSet) OrElse objRecurSet.IsEmptySet Then
             'Was there no data returned
             Exit Function
         End If

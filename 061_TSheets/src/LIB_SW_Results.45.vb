@@ -19,7 +19,7 @@ Partial Public Module Lib_SW_Results
         Dim i As Integer = 0
         Dim v_strWeekdays As String = ""
         v_strSQL = "SELECT * FROM Results_Recurrences WHERE RecurrenceID = " & v_lngRecurID
-        If (Sys.objCommonDB.OpenArraySet(v_strSQL, v_Set) = False) Then
+        If (Sys.objCommonDB.OpenArraySet(v_strSQL, v_Set) = False) OrElse v_Set.IsEmptySet Then
             '
         Else
             With v_Set

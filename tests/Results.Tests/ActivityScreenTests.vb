@@ -107,6 +107,14 @@ Public Class ActivityScreenTests
         End Try
     End Sub
 
+    ' An activity whose recurrence row is gone shows no pattern, as when the row cannot be read.
+    <Fact>
+    Public Sub A_missing_recurrence_row_gives_no_pattern()
+        Desk.Begin()
+        Desk.Sql("DELETE FROM Results_Recurrences WHERE RecurrenceID = 9989")
+        Assert.Equal("", SWResults.ActivityRecurrencePattern(9989))
+    End Sub
+
     <Fact>
     Public Sub The_recurrence_button_makes_a_weekly_series_of_the_new_appointment()
         Dim main = Begin()

@@ -275,6 +275,13 @@ Public Class SiteTests
         Assert.Equal("({T.ID} = 1 OR {T.ID} = 2) AND ({T.Flag} = 'Y')", doc.RecordSelectionFormula)
     End Sub
 
+    ' An activity whose recurrence row is gone shows no pattern, as when the row cannot be opened.
+    <Fact>
+    Public Sub AMissingRecurrenceRowGivesNoPattern()
+        Exec("DELETE FROM Results_Recurrences WHERE RecurrenceID = 4242")
+        Assert.Equal("", Lib_SW_Results.ActivityRecurrencePattern(Sys(), 4242))
+    End Sub
+
     ' The site's SQL Server dates keep the style 101 slashes and colons under a culture with other separators.
     <Fact>
     Public Sub SqlServerDateIsWrittenTheSameUnderEveryCulture()
