@@ -374,7 +374,15 @@ Module SWUtilities
 					End If
 				End If
 			Else
-				v_strSQL = "INSERT INTO " & v_strSeqTableName & " (" & v_strSeqFieldName & ") VALUES (1)"
+				If Not v_blnForceSequence Then
+					v_strSQL = "SELECT Max(" & v_strFieldName & ") FROM " & v_strTableName
+					If r_objCommonDB.OpenSQL(v_strSQL, v_varID, Nothing, False) Then
+						If Not IsNothing(v_varID) Then
+							If Val(NumericCheck(v_varID(0, 0))) > 0 Then NewSeqID = NumericCheck(v_varID(0, 0)) + 1
+						End If
+					End If
+				End If
+				v_strSQL = "INSERT INTO " & v_strSeqTableName & " (" & v_strSeqFieldName & ") VALUES (" & NewSeqID & ")"
 				r_objCommonDB.ExecuteSQL(v_strSQL)
 			End If
 		End If

@@ -41,8 +41,16 @@ Module UtilityDB
 					End If
 				End If
 			Else
+				If Not v_blnForceSequence Then
+					l_strSQL = "SELECT Max(" & v_strFieldName & ") FROM " & v_strTableName
+					If r_objCommonDB.OpenSQL(l_strSQL, l_rsSet2, Nothing, False) Then
+						If Not IsNothing(l_rsSet2) Then
+							If Val(NC(l_rsSet2(0, 0))) > 0 Then l_lngNewID = NC(l_rsSet2(0, 0)) + 1
+						End If
+					End If
+				End If
 				l_strSQL = "INSERT INTO " & v_strSeqTableName & " " _
-					& "(" & v_strSeqFieldName & ") VALUES (1)"
+					& "(" & v_strSeqFieldName & ") VALUES (" & CStr(l_lngNewID) & ")"
 				Call r_objCommonDB.ExecuteSQL(l_strSQL)
 			End If
 		End If

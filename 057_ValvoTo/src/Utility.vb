@@ -131,7 +131,15 @@ Public Module Utility
 					End If
 				End If
 			Else
-				l_strSQL = "INSERT INTO " & v_strSeqTableName & " (" & v_strSeqFieldName & ") VALUES (1)"
+				If Not v_blnForceSequence Then
+					l_strSQL = "SELECT Max(" & v_strFieldName & ") FROM " & v_strTableName
+					If r_objQBCommonDB.OpenSQL(l_strSQL, l_varReturn2, Nothing, False) Then
+						If Not IsNothing(l_varReturn2) Then
+							If Val(NC(l_varReturn2(0, 0))) > 0 Then NewSeqID = NC(l_varReturn2(0, 0)) + 1
+						End If
+					End If
+				End If
+				l_strSQL = "INSERT INTO " & v_strSeqTableName & " (" & v_strSeqFieldName & ") VALUES (" & NewSeqID & ")"
 				r_objQBCommonDB.ExecuteSQL(l_strSQL)
 			End If
 

@@ -56,4 +56,13 @@ Public Class HomePageTests
             DataCentreTests.Close(main) : Clean()
         End Try
     End Sub
+
+    ' An empty sequence table starts the new IDs past the highest one the data table already holds.
+    <Fact>
+    Public Sub A_new_sequence_starts_past_the_tables_highest_id()
+        Desk.Begin()
+        For Each s In {"DROP TABLE IF EXISTS HPSeqTest", "CREATE TABLE HPSeqTest (HPID Int)", "DROP TABLE IF EXISTS HPSeqData", "CREATE TABLE HPSeqData (HPID Int)", "INSERT INTO HPSeqData VALUES (1), (7)"} : Desk.Sql(s) : Next
+        Assert.Equal(8, SWUtilities.NewSeqID(Program.CommonDB, "HPSeqData", "HPID", "HPSeqTest", "HPID", False))
+        Assert.Equal(9, SWUtilities.NewSeqID(Program.CommonDB, "HPSeqData", "HPID", "HPSeqTest", "HPID", False))
+    End Sub
 End Class

@@ -186,6 +186,20 @@ Public Class WebTests
         Assert.Equal("letmein", Rows(Db(), "SELECT PWord FROM SWPeople WHERE RowID = 2")(0, 0))
     End Sub
 
+    <Fact>
+    Public Sub ANewRecordsSequenceStartsPastTheTablesHighestID()
+        Dim page = New Page()
+        Dim sys = WebTests.Sys(page)
+        DefineScreen(sys.objCommonDB)
+        Exec(sys.objCommonDB, "DROP TABLE IF EXISTS SWSeq", "CREATE TABLE SWSeq (RowID Int)",
+            "INSERT INTO RefColumn (Tab_LinkID, Col_ID, Column_Ref, CName, SLabel, CType, CSize, CTop, CLeft, Tab, Reference, Visible, Enabled, CCombo, SeqName, SeqFieldName) " &
+            "VALUES (900, 1, 1, 'RowID', 'ID', 'S', 1000, 100, 100, 1, 'N', 'Y', 'N', 'N', 'SWSeq', 'RowID')")
+        page.Params("TableNumber") = "900"
+        Dim action As String = "", activity As String = "NEW", rowId As String = "", detail As String = ""
+        Call New clsScreenWizard().GetHTML(sys, 2, action, activity, rowId, False, False, False, detail, 900)
+        Assert.Equal(3, Convert.ToInt32(Rows(Db(), "SELECT RowID FROM SWSeq")(0, 0)))
+    End Sub
+
     Private Shared Sub QueryBuilder(sys As clsSystem, page As Page, ParamArray pairs As String())
         page.Params.Clear() : page.Out.GetStringBuilder().Clear()
         page.Params("TABLENUMBER") = "900"

@@ -215,4 +215,13 @@ Public Class SearchTests
             Threading.Thread.CurrentThread.CurrentCulture = was
         End Try
     End Sub
+
+    ' An empty sequence table starts past the highest ID already in the data table.
+    <Fact>
+    Public Sub ANewSequenceStartsPastTheTablesHighestID()
+        Dim db = SearchTests.Db()
+        Sql(db, "DROP TABLE IF EXISTS SRCHSEQ", "CREATE TABLE SRCHSEQ (RowID Int)", "DROP TABLE IF EXISTS SRCHDATA", "CREATE TABLE SRCHDATA (RowID Int)", "INSERT INTO SRCHDATA VALUES (1), (7)")
+        Assert.Equal(8L, Utility.NewSeqID(db, "SRCHDATA", "RowID", "SRCHSEQ", "RowID"))
+        Assert.Equal(9L, Utility.NewSeqID(db, "SRCHDATA", "RowID", "SRCHSEQ", "RowID"))
+    End Sub
 End Class

@@ -228,4 +228,13 @@ Public Class QueryBuilderTests
         Assert.Null(lookup.arrDefinitions)
         Assert.Equal("", lookup.TableName)
     End Sub
+
+    ' An empty sequence table starts past the highest ID already in the data table.
+    <Fact>
+    Public Sub ANewSequenceStartsPastTheTablesHighestID()
+        Dim db = Seed()
+        Exec(db, "DROP TABLE IF EXISTS QBTSEQ", "CREATE TABLE QBTSEQ (AMOUNT Int)")
+        Assert.Equal(11L, Utility.NewSeqID(db, "QBTCUST", "AMOUNT", "QBTSEQ", "AMOUNT"))
+        Assert.Equal(12L, Utility.NewSeqID(db, "QBTCUST", "AMOUNT", "QBTSEQ", "AMOUNT"))
+    End Sub
 End Class

@@ -94,7 +94,15 @@ Public Module Utility
 					End If
 				End If
 			Else
-				strSQL = "INSERT INTO " & v_strSeqTableName & " (" & v_strSeqFieldName & ") VALUES (1)"
+				If Not v_blnForceSequence Then
+					strSQL = "SELECT Max(" & v_strFieldName & ") FROM " & v_strTableName
+					If r_objQBCommonDB.OpenSQL(strSQL, RS2) Then
+						If Not IsNothing(RS2) Then
+							If Val(NC(RS2(0, 0))) > 0 Then result = NC(RS2(0, 0)) + 1
+						End If
+					End If
+				End If
+				strSQL = "INSERT INTO " & v_strSeqTableName & " (" & v_strSeqFieldName & ") VALUES (" & result & ")"
 				r_objQBCommonDB.ExecuteSQL(strSQL)
 			End If
 		End If
