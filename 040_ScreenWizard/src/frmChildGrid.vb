@@ -677,7 +677,7 @@ Public Class frmChildGrid
 
         ' only the parent columns list is set up for Drag and Drop Operations
         ' from and to other lists.
-        If objDraggedBox.Name = "lstChildLink" Or objDraggedBox.Name = "lstGridFields" Then
+        If (objDraggedBox.Name = "lstChildLink" Or objDraggedBox.Name = "lstGridFields") AndAlso objDraggedBox.SelectedIndex >= 0 Then
 
             If objDraggedBox.Name = "lstGridFields" Then
                 If Not IsNothing(m_arrGridsFields) Then
@@ -716,7 +716,7 @@ Public Class frmChildGrid
 
         ' only the parent columns list is set up for Drag and Drop Operations
         ' from and to other lists.
-        If objDraggedBox.Name = "lstChildFields" Then
+        If objDraggedBox.Name = "lstChildFields" AndAlso objDraggedBox.SelectedIndex >= 0 Then
             lstItem = New clsListBoxItem
             lstItem.Text = objDraggedBox.Items(objDraggedBox.SelectedIndex).Text
             lstItem.Value = objDraggedBox.Items(objDraggedBox.SelectedIndex).Value
@@ -751,7 +751,7 @@ Public Class frmChildGrid
         objDraggedBox = e.Data.GetData(GetType(System.Windows.Forms.ListBox))
 
         '   Add item to list box - for now can drag from only lstChildFields
-        If objDraggedBox.Name = "lstChildFields" Then
+        If objDraggedBox.Name = "lstChildFields" AndAlso objDraggedBox.SelectedIndex >= 0 Then
             lstItem = New clsListBoxItem
             lstItem.Text = objDraggedBox.Items(objDraggedBox.SelectedIndex).Text
             lstItem.Value = objDraggedBox.Items(objDraggedBox.SelectedIndex).Value
@@ -821,7 +821,7 @@ Public Class frmChildGrid
 
         ' only the parent columns list is set up for Drag and Drop Operations
         ' from and to other lists.
-        If objDraggedBox.Name = "lstParentLink" Then
+        If objDraggedBox.Name = "lstParentLink" AndAlso objDraggedBox.SelectedIndex >= 0 Then
             objDraggedBox.Items.RemoveAt(objDraggedBox.SelectedIndex)
         End If
     End Sub
@@ -847,7 +847,7 @@ Public Class frmChildGrid
 
         ' only the parent columns list is set up for Drag and Drop Operations
         ' from and to other lists.
-        If objDraggedBox.Name = "lstParentFields" Then
+        If objDraggedBox.Name = "lstParentFields" AndAlso objDraggedBox.SelectedIndex >= 0 Then
             lstItem = New clsListBoxItem
             lstItem.Text = objDraggedBox.Items(objDraggedBox.SelectedIndex).Text
             lstItem.Value = objDraggedBox.Items(objDraggedBox.SelectedIndex).Value

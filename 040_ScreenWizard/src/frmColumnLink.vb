@@ -447,6 +447,7 @@ Public Class frmColumnLink
         Dim objListBoxItem As New clsListBoxItem
 
         Dim lstListBox As ListBox = CType(e.Data.GetData(GetType(ListBox)), ListBox)
+        If lstListBox.SelectedItems.Count = 0 Then Exit Sub
         Select Case lstListBox.Name
             Case "lstChildFields"
 
@@ -488,6 +489,7 @@ Public Class frmColumnLink
     Private Sub lstAddParentLink_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstAddParentLink.DragDrop
         Dim objListBoxItem As New clsListBoxItem
         Dim lstListBox As ListBox = CType(e.Data.GetData(GetType(ListBox)), ListBox)
+        If lstListBox.SelectedItems.Count = 0 Then Exit Sub
         Select Case lstListBox.Name
             Case "lstParentFields"
 
@@ -518,6 +520,7 @@ Public Class frmColumnLink
     Private Sub lstParentFields_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstParentFields.DragDrop
 
         Dim lstListBox As ListBox = CType(e.Data.GetData(GetType(ListBox)), ListBox)
+        If lstListBox.SelectedItems.Count = 0 Then Exit Sub
 
         Select Case lstListBox.Name
             Case "lstAddParentLink"
@@ -545,6 +548,7 @@ Public Class frmColumnLink
         Dim objListBoxItem As New clsListBoxItem
 
         Dim lstListBox As ListBox = CType(e.Data.GetData(GetType(ListBox)), ListBox)
+        If lstListBox.SelectedItems.Count = 0 Then Exit Sub
         Select Case lstListBox.Name
             Case "lstChildFields"
 
@@ -601,6 +605,7 @@ Public Class frmColumnLink
     Private Sub lstChildFields_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstChildFields.DragDrop
 
         Dim lstListBox As ListBox = CType(e.Data.GetData(GetType(ListBox)), ListBox)
+        If lstListBox.SelectedItems.Count = 0 Then Exit Sub
 
         Select Case lstListBox.Name
             Case "lstChildLink", "lstChild2Display", "lstAddChildLink"
@@ -613,6 +618,7 @@ Public Class frmColumnLink
         Dim objListBoxItem As clsListBoxItem
 
         Dim lstListBox As ListBox = CType(e.Data.GetData(GetType(ListBox)), ListBox)
+        If lstListBox.SelectedItems.Count = 0 Then Exit Sub
         Select Case lstListBox.Name
             Case "lstChildFields"
 

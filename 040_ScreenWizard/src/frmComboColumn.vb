@@ -87,7 +87,7 @@ Public Class frmComboColumn
         ' item and tells the lists apart by Name.
         SourceListBox = e.Data.GetData(GetType(ListBox))
 
-        If SourceListBox.Name = "lstParentFields" Then
+        If SourceListBox.Name = "lstParentFields" AndAlso SourceListBox.SelectedItems.Count > 0 Then
             With lstAddParentLink
                 lstitem = New clsListBoxItem
                 lstitem.Text = SourceListBox.SelectedItems(0).Text
@@ -114,7 +114,7 @@ Public Class frmComboColumn
         Dim lstitem As New clsListBoxItem
         SourceListBox = e.Data.GetData(GetType(ListBox))
 
-        If SourceListBox.Name = "lstAddParentLink" Then
+        If SourceListBox.Name = "lstAddParentLink" AndAlso SourceListBox.SelectedItems.Count > 0 Then
             SourceListBox.Items.Remove(SourceListBox.SelectedItems(0))
         End If
     End Sub

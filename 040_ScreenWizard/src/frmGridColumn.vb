@@ -232,7 +232,7 @@ Public Class frmGridColumn
         lsrc = e.Data.GetData(GetType(ListBox))
 
         ' Repeated drops append again, so the same field can appear more than once.
-        If lsrc.Name = "lstChildFields" Then
+        If lsrc.Name = "lstChildFields" AndAlso lsrc.SelectedIndex >= 0 Then
             With lstAddChildLink
                 itmNew = New clsListBoxItem
                 itmNew.Text = lsrc.Items(lsrc.SelectedIndex).Text
@@ -260,7 +260,7 @@ Public Class frmGridColumn
 
         lsrc = e.Data.GetData(GetType(ListBox))
 
-        If lsrc.Name = "lstParentFields" Then
+        If lsrc.Name = "lstParentFields" AndAlso lsrc.SelectedIndex >= 0 Then
             With lstAddParentLink
                 itmNew = New clsListBoxItem
                 itmNew.Text = lsrc.Items(lsrc.SelectedIndex).Text
@@ -286,7 +286,7 @@ Public Class frmGridColumn
         lsrc = e.Data.GetData(GetType(ListBox))
 
         ' Same removal rule for the parent side.
-        If lsrc.Name = "lstAddParentLink" Then lsrc.Items.RemoveAt(lsrc.SelectedIndex)
+        If lsrc.Name = "lstAddParentLink" AndAlso lsrc.SelectedIndex >= 0 Then lsrc.Items.RemoveAt(lsrc.SelectedIndex)
     End Sub
     Private Sub lstParentFields_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstParentFields.DragEnter
         Dim lsrc As ListBox
@@ -379,7 +379,7 @@ Public Class frmGridColumn
 
         lsrc = e.Data.GetData(GetType(ListBox))
 
-        If lsrc.Name = "lstChildFields" Then
+        If lsrc.Name = "lstChildFields" AndAlso lsrc.SelectedIndex >= 0 Then
             With lstChild2Display
                 ' Holds at most one field. Further drops are ignored until the item is dragged
                 ' back to lstChildFields.
@@ -410,7 +410,7 @@ Public Class frmGridColumn
 
         ' Dropping an item back onto the field list removes it from the list it came from. The
         ' field list itself is not changed.
-        If lsrc.Name = "lstChildLink" Or lsrc.Name = "lstChild2Display" Or lsrc.Name = "lstAddChildLink" Then lsrc.Items.RemoveAt(lsrc.SelectedIndex)
+        If (lsrc.Name = "lstChildLink" Or lsrc.Name = "lstChild2Display" Or lsrc.Name = "lstAddChildLink") AndAlso lsrc.SelectedIndex >= 0 Then lsrc.Items.RemoveAt(lsrc.SelectedIndex)
     End Sub
     Private Sub lstChildFields_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstChildFields.DragEnter
         Dim lsrc As ListBox
@@ -428,7 +428,7 @@ Public Class frmGridColumn
 
         lsrc = e.Data.GetData(GetType(ListBox))
 
-        If lsrc.Name = "lstChildFields" Then
+        If lsrc.Name = "lstChildFields" AndAlso lsrc.SelectedIndex >= 0 Then
             With lstChildLink
                 ' Same single-item rule as lstChild2Display.
                 If .Items.Count = 0 Then

@@ -620,4 +620,31 @@ Public Class DesignerTests
         form.Dispose()
         form.Dispose()
     End Sub
+
+    ' Drags within one link window, as the lists' own handlers take them: DragEnter, then DragDrop where it allowed one.
+    Private Shared Function Dragged(f As Form, source As String, target As String, selected As Integer) As Dictionary(Of String, ListBox)
+        Dim lists = All(f).OfType(Of ListBox)().ToDictionary(Function(l) l.Name)
+        lists(source).Items.Add(New ValvoTo.clsListBoxItem With {.Text = "ContactID", .Value = 5})
+        lists(source).SelectedIndex = selected
+        Dim e = New DragEventArgs(New DataObject(lists(source)), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
+        Dim enter = If(f.GetType().GetMethod(target & "_DragEnter", Any), f.GetType().GetMethod(target & "_DragOver", Any))   ' (frmGridColumn's lstChildLink)
+        enter.Invoke(f, New Object() {lists(target), e})
+        If e.Effect <> DragDropEffects.None Then f.GetType().GetMethod(target & "_DragDrop", Any).Invoke(f, New Object() {lists(target), e})
+        Return lists
+    End Function
+
+    ' A press on a list with nothing selected, dropped on another list of the window, moves nothing.
+    <Fact>
+    Public Sub DropsNothingFromAListWithNothingSelected()
+        Dim links = "lstChildFields>lstAddChildLink lstParentFields>lstAddParentLink lstAddParentLink>lstParentFields lstChildFields>lstChild2Display lstChildLink>lstChildFields lstChild2Display>lstChildFields lstAddChildLink>lstChildFields lstChildFields>lstChildLink"
+        For Each form In {(GetType(frmComboColumn), "lstParentFields>lstAddParentLink lstAddParentLink>lstParentFields"), (GetType(frmColumnLink), links), (GetType(frmGridColumn), links),
+                          (GetType(frmChildGrid), "lstChildLink>lstChildFields lstGridFields>lstChildFields lstChildFields>lstChildLink lstChildFields>lstGridFields lstParentLink>lstParentFields lstParentFields>lstParentLink")}
+            For Each drag In form.Item2.Split(" "c).Select(Function(x) x.Split(">"c))
+                Dim f = DirectCast(Activator.CreateInstance(form.Item1), Form)
+                Dim lists = Dragged(f, drag(0), drag(1), -1)
+                Assert.Equal(1, lists(drag(0)).Items.Count + lists(drag(1)).Items.Count)
+                f.Dispose()
+            Next
+        Next
+    End Sub
 End Class
