@@ -156,7 +156,7 @@ Public Class frmRefModal
                         If arrGrids.IsEmptySet = False Then
                             arrGrids.MoveFirst()
                             Do While arrGrids.EOF = False
-                                strSQL = "SELECT Count(*) As CountOfRecs FROM RefGrids WHERE Tab_LinkID = " & arrMainTable("Tab_LinkID").Value & " AND Grid_ID = " & arrGrids("Grid_ID").Value
+                                strSQL = "SELECT Count(*) As CountOfRecs FROM RefGridsFields WHERE Tab_LinkID = " & arrMainTable("Tab_LinkID").Value & " AND Grid_ID = " & arrGrids("Grid_ID").Value
                                 If objCommonDB.OpenArraySet(strSQL, arrCount) Then
                                     If arrCount("CountOfRecs").Value = 0 Then
                                         strMessage = strMessage & "Table #:  " & arrMainTable("Tab_LinkID").Value & "  Table Name:  " & UCase(arrMainTable("TableName").Value) & "  Grid Name:  " & arrGrids("Grid_Name").Value & " - Does not have any FIELDS ASSIGNED TO THE GRID!" & vbCr

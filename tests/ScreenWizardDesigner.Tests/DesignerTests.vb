@@ -621,6 +621,29 @@ Public Class DesignerTests
         form.Dispose()
     End Sub
 
+    ' Closing the screen definitions (frmRefModal.ValidSWTables) reports a grid of RefGrids that has no fields.
+    <Fact>
+    Public Sub ReportsAGridWithoutFieldsOnClose()
+        Dim db = Connect()
+        For Each t In {"RefParent", "RefGrids", "RefGridsFields"} : Exec(db, "DELETE FROM " & t & " WHERE Tab_LinkID = 960") : Next
+        Exec(db, "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (960, 'RefTab', 'Bare grid')",
+            "INSERT INTO RefGrids (Tab_LinkID, Grid_ID, Child_Tab_LinkID, Grid_Name, GridTab) VALUES (960, 1, 2, 'BARE', 1)")
+        Dim errors As String = Nothing
+        Dim timer = New Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub(s, e)
+                Dim f = Application.OpenForms.OfType(Of frmError)().FirstOrDefault()
+                If f IsNot Nothing Then timer.Stop() : errors = f.Errors : f.Close()
+            End Sub
+        timer.Start()
+        Dim form = New frmRefModal With {.objCommonDB = db}
+        GetType(frmRefModal).GetMethod("ValidSWTables", Any).Invoke(form, Nothing)
+        timer.Stop()
+        Exec(db, "DELETE FROM RefGrids WHERE Tab_LinkID = 960", "DELETE FROM RefParent WHERE Tab_LinkID = 960")
+        Assert.Contains("Grid Name:  BARE - Does not have any FIELDS ASSIGNED TO THE GRID!", errors)
+        form.Dispose()
+    End Sub
+
     ' Drags within one link window, as the lists' own handlers take them: DragEnter, then DragDrop where it allowed one.
     Private Shared Function Dragged(f As Form, source As String, target As String, selected As Integer) As Dictionary(Of String, ListBox)
         Dim lists = All(f).OfType(Of ListBox)().ToDictionary(Function(l) l.Name)
