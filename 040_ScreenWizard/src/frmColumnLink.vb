@@ -597,7 +597,7 @@ Public Class frmColumnLink
         Dim lstListBox As ListBox = CType(e.Data.GetData(GetType(ListBox)), ListBox)
 
         Select Case lstListBox.Name
-            Case "lstChildLink", "lstChild2Display"
+            Case "lstChildLink", "lstChild2Display", "lstAddChildLink"
                 e.Effect = DragDropEffects.Copy
         End Select
     End Sub

@@ -656,6 +656,14 @@ Public Class DesignerTests
         Return lists
     End Function
 
+    ' An additional child link of frmColumnLink dragged back onto the child fields is removed.
+    <Fact>
+    Public Sub RemovesAnAdditionalChildLinkDraggedBack()
+        Dim f = New frmColumnLink()
+        Assert.Equal(0, Dragged(f, "lstAddChildLink", "lstChildFields", 0)("lstAddChildLink").Items.Count)
+        f.Dispose()
+    End Sub
+
     ' A press on a list with nothing selected, dropped on another list of the window, moves nothing.
     <Fact>
     Public Sub DropsNothingFromAListWithNothingSelected()
