@@ -588,7 +588,7 @@ Public Class clsDoubleBox
         End Set
     End Property
 
-    Public Sub OnKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Public Sub OnKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         MyBase.Text = e.KeyChar.ToString
         MyBase.SelectionStart = 1
     End Sub

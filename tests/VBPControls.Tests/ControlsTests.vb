@@ -59,6 +59,18 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub DoubleBoxKeepsEveryTypedDigit()
+        Dim d = New clsDoubleBox()
+        Using UI.Host(d)
+            d.Focus()
+            d.SelectAll()
+            UI.Keys(d, "12x.5")
+            Assert.Equal("12.5", d.Text)
+            Assert.Equal(12.5, d.Value)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DateBoxTakesTypedDateSpinsAndDropsDown()
         Dim d = New ctlDateBox With {.ShowCentury = True}
         Using UI.Host(d)

@@ -19,6 +19,14 @@ Public NotInheritable Class UI
         For Each ch In text : [Call](c, "OnKeyPress", New KeyPressEventArgs(ch)) : Next
     End Sub
 
+    ' Sends each character as the window message a key press makes, so the box itself inserts it.
+    Public Shared Sub Keys(c As Control, text As String)
+        For Each ch In text
+            Dim m = Message.Create(c.Handle, &H102, New IntPtr(AscW(ch)), IntPtr.Zero)
+            c.GetType().GetMethod("WndProc", All).Invoke(c, New Object() {m})
+        Next
+    End Sub
+
     Public Shared Sub Key(c As Control, k As Keys)
         [Call](c, "OnKeyDown", New KeyEventArgs(k))
     End Sub
