@@ -485,10 +485,11 @@ Inherits System.Windows.Forms.TextBox
 
                             pintLastKey = 0
                             ' Moves left past literal mask characters and blanks the nearest
-                            ' placeholder, leaving the caret on it. At the start of the text
-                            ' nothing changes. Example: "12/3_" with the caret at 4 gives "12/__"
-                            ' with the caret at 3.
-                            Do While intPos > 0
+                            ' placeholder, leaving the caret on it. At the start of the text, or
+                            ' with a selection (already blanked above), nothing more changes.
+                            ' Example: "12/3_" with the caret at 4 gives "12/__" with the caret
+                            ' at 3.
+                            Do While intPos > 0 And intSelLen = 0
                                 intPos = intPos - 1
                                 strMaskChar = Mid$(Mask, intPos + 1, 1)
                                 If InStr("*%#UL?", strMaskChar) > 0 Or IsCustomMaskChar(strMaskChar) Then

@@ -441,10 +441,11 @@ Public Class ctlTextBox
                     strTextSoFar = DefaultMask(strTextSoFar, True)
                 End If
                 ' Backspace walks left past literal mask characters to the nearest slot and clears
-                ' it; the caret ends on that slot. At caret 0 nothing changes.
+                ' it; the caret ends on that slot. At caret 0, or with a selection (already blanked
+                ' above), nothing more changes.
                 If KeyAscii = 8 Then                   '   Backspace pressed
                     pintLastKey = 0
-                    Do While intPos > 0
+                    Do While intPos > 0 And intSelLen = 0
                         intPos = intPos - 1
                         strMaskChar = Mid$(Mask, intPos + 1, 1)
                         If InStr("*%#UL?", strMaskChar) > 0 Or (IsCustomMaskChar(strMaskChar)) Then

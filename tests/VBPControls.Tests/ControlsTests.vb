@@ -21,6 +21,10 @@ Public Class ControlsTests
             UI.Type(box, "1x2ab")
             Assert.Equal("12-AB", t.TextRaw)
             Assert.Equal(5, t.MaxLength)
+            t.SelStart = 3 : t.SelLength = 2
+            UI.Type(box, Chr(8))
+            Assert.Equal("12-__", t.TextRaw)
+            Assert.Equal(3, t.SelStart)
 
             plain.Text = "bill of sale"
             Assert.Equal("Bill of Sale", plain.Text)
@@ -55,6 +59,21 @@ Public Class ControlsTests
             UI.Type(t, "ab")
             Assert.Equal("ab__", t.TextRaw)
             Assert.Equal(2, t.SelStart)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MaskedFillCharTextBoxBackspaceBlanksTheSelectionOnly()
+        Dim t = New clsTextBox With {.UseFillChar = True, .Mask = "##-##"}
+        Using UI.Host(t)
+            t.Focus()
+            Application.DoEvents()
+            t.SelStart = 0
+            UI.Type(t, "1234")
+            Assert.Equal("12-34", t.TextRaw)
+            t.SelStart = 3 : t.SelLength = 2
+            UI.Type(t, Chr(8))
+            Assert.Equal("12-__", t.TextRaw)
         End Using
     End Sub
 
