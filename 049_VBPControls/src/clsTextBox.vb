@@ -525,12 +525,12 @@ Inherits System.Windows.Forms.TextBox
                                             Exit Do
                                         Case "%"
                                             bolMatch = (KeyAscii >= Asc("0") And KeyAscii <= Asc("9")) _
-                                                        Or KeyAscii = Asc("m")
+                                                        Or KeyAscii = Asc("-")
                                             Exit Do
                                         Case "#"
                                             bolMatch = (KeyAscii >= Asc("0") And KeyAscii <= Asc("9")) _
-                                                        Or KeyAscii = Asc("m") _
-                                                        Or KeyAscii = Asc("n")
+                                                        Or KeyAscii = Asc("-") _
+                                                        Or KeyAscii = Asc(".")
                                             Exit Do
                                         Case "U"
                                             bolMatch = KeyAscii >= Asc("A") And KeyAscii <= Asc("Z")

@@ -74,6 +74,8 @@ Public Class ControlsTests
             t.SelStart = 3 : t.SelLength = 2
             UI.Type(t, Chr(8))
             Assert.Equal("12-__", t.TextRaw)
+            UI.Type(t, "m-")
+            Assert.Equal("12--_", t.TextRaw)
         End Using
     End Sub
 
