@@ -81,6 +81,7 @@ Public Class clsCommonDB
     Private M_odbcTrans As Odbc.OdbcTransaction
 
     Private m_blnLastContinuousConnection As Boolean
+    Private m_blnInTrans As Boolean
 
     ''' <summary>
     ''' Writes into SQLDebugTime, which nothing here creates. Every error is swallowed, so a
@@ -192,6 +193,7 @@ Public Class clsCommonDB
         '--- Enforces that the connection stays open during a transaction
         m_blnLastContinuousConnection = ContinuousConnection
         ContinuousConnection = True
+        m_blnInTrans = True
         If OpenConnection() Then
             If M_intDBType = DB_ADO Then
                 If Len(Trim(ODBCDSName)) = 0 Then
@@ -219,6 +221,7 @@ Public Class clsCommonDB
         End If
         ' Restores the caller's setting saved by BeginTrans. If that setting was False, the
         ' connection is closed now and the next call opens a new one.
+        m_blnInTrans = False
         ContinuousConnection = m_blnLastContinuousConnection
         If ContinuousConnection = False Then
             M_blnConnEstablished = False
@@ -361,9 +364,10 @@ NextTry:
             v_strErrDescript = Err.Description + _
                 vbCr + vbCr + "SQL STATEMENT: " + vbCr + _
                 v_strSQL
-            ' There is exactly one retry. The first failure closes the connection so the second
-            ' attempt reopens it, and a second failure ends the loop.
-            If v_intCount < 1 Then
+            ' There is exactly one retry, and none inside a transaction, whose work a close would roll
+            ' back. The first failure closes the connection so the second attempt reopens it, and a
+            ' second failure ends the loop.
+            If v_intCount < 1 And Not m_blnInTrans Then
                 CloseConnection()
                 M_blnConnEstablished = False
                 v_intCount = v_intCount + 1
@@ -727,9 +731,10 @@ NextTry:
             R_arrRows = Nothing
             R_arrColDefs = Nothing
             OpenSQL = False
-            ' There is exactly one retry. The first failure closes the connection so the second
-            ' attempt opens a fresh one, and a second failure leaves the loop.
-            If v_intCount < 1 Then
+            ' There is exactly one retry, and none inside a transaction, whose work a close would roll
+            ' back. The first failure closes the connection so the second attempt opens a fresh one,
+            ' and a second failure leaves the loop.
+            If v_intCount < 1 And Not m_blnInTrans Then
                 CloseConnection()
                 M_blnConnEstablished = False
                 v_intCount = v_intCount + 1
@@ -917,6 +922,7 @@ NextTry:
         End If
         ' Restores the setting saved by BeginTrans, and closes the connection when that setting
         ' was False.
+        m_blnInTrans = False
         ContinuousConnection = m_blnLastContinuousConnection
         If ContinuousConnection = False Then
             M_blnConnEstablished = False

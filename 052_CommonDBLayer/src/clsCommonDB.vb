@@ -247,6 +247,7 @@ Public Class clsCommonDB
     End Function
 
     Private m_blnLastContinuousConnection As Boolean
+    Private m_blnInTrans As Boolean
 
     Public Sub BeginTrans()
         ' The previous mode is saved so CommitTrans and RollBack can restore it. Forcing
@@ -254,6 +255,7 @@ Public Class clsCommonDB
         ' ExecuteSQL and OpenSQL calls.
         m_blnLastContinuousConnection = ContinuousConnection
         ContinuousConnection = True
+        m_blnInTrans = True
         If OpenConnection Then
             If M_intDBType = DB_ADO Then
                 If Len(Trim(ODBCDSName)) = 0 Then
@@ -284,6 +286,7 @@ Public Class clsCommonDB
                 M_daoTrans.Commit()
             End If
         End If
+        m_blnInTrans = False
         ContinuousConnection = m_blnLastContinuousConnection
         'restore old connection mode
         If Not ContinuousConnection Then
@@ -463,9 +466,10 @@ OpenSQL_ErrorHandler:
             l_strErrSource = Err.Source
             l_strErrDescript = Err.Description & vbCr & vbCr & "SQL STATEMENT: " & vbCr & v_strSQL
 
-            ' One retry only. The first failure closes the connection so the next pass reopens it;
-            ' the second failure leaves the loop and the error is reported.
-            If l_intRetries < 1 Then
+            ' One retry only, and none inside a transaction, whose work a close would roll back. The
+            ' first failure closes the connection so the next pass reopens it; the second failure
+            ' leaves the loop and the error is reported.
+            If l_intRetries < 1 And Not m_blnInTrans Then
                 CloseConnection()
                 M_blnConnEstablished = False
                 l_intRetries = l_intRetries + 1
@@ -843,7 +847,7 @@ OpenSQL_ErrorHandler:
             R_arrColDefs = Nothing
             OpenSQL = False
 
-            If l_intRetries < 1 Then
+            If l_intRetries < 1 And Not m_blnInTrans Then
                 CloseConnection()
                 M_blnConnEstablished = False
                 l_intRetries = l_intRetries + 1
@@ -1089,6 +1093,7 @@ OpenSQLDataSet_ErrorHandler:
                 M_daoTrans.Rollback()
             End If
         End If
+        m_blnInTrans = False
         ContinuousConnection = m_blnLastContinuousConnection
         'restore old connection mode
         If Not ContinuousConnection Then

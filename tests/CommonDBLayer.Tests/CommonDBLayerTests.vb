@@ -95,6 +95,18 @@ Public Class CommonDBLayerTests
     End Sub
 
     <Fact>
+    Public Sub AStatementFailingInATransactionKeepsTheTransaction()
+        Dim db = Table("DBLayerTest6")
+        db.BeginTrans()
+        db.ExecuteSQL("INSERT INTO DBLayerTest6 (ID, Name) VALUES (1, 'One')")
+        db.Silent = True
+        Assert.False(db.ExecuteSQL("INSERT INTO DBLayerTest6 (ID, Name) VALUES (1, 'Again')"))
+        db.ExecuteSQL("INSERT INTO DBLayerTest6 (ID, Name) VALUES (2, 'Two')")
+        db.RollBack()
+        Assert.Equal(0, Count(db, "SELECT COUNT(*) FROM DBLayerTest6"))
+    End Sub
+
+    <Fact>
     Public Sub FailingStatementIsLoggedToSQLErrLogAndRaised()
         Dim db = Open()
         db.ExecuteSQL("DELETE FROM SQLErrLog")
