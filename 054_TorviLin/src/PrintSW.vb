@@ -137,16 +137,16 @@ Module PrintSW
 
         BitBlt(CType(hdcBitmap, IntPtr), 0, 0, Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height, New IntPtr(HDC), 0, 0, SRCCOPY)
 
+        'Get rid of the device contexts.
+        grfxBitmap.ReleaseHdc(hdcBitmap)
+        grfxBitmap.Dispose()
+
         ' Only the screen path saves the file. The copy is skipped if the folder does not exist.
         Try
             formImage.Save("c:\temp\image.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
         Catch ex As ExternalException
             ' The printout does not depend on the saved copy.
         End Try
-
-        'Get rid of the device contexts.
-        grfxBitmap.ReleaseHdc(hdcBitmap)
-        grfxBitmap.Dispose()
 
         ' A context from GetWindowDC must be released with ReleaseDC.
         ReleaseDC(0, HDC)
