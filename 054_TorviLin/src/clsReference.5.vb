@@ -155,7 +155,7 @@ Partial Public Class clsReference
             "RefGrids.GridTab, RefGrids.GridViewOnly, RefParent.Tablename, RefParent.Tab_LinkID, " & _
             "RefGrids.DefWhereClause, RefGrids.Container_Col_ID, RefGrids.Container_Tab, RefColumn.CType, " & _
             "RefGrids.GridHideAdd, RefGrids.GridHideReplicate, RefGrids.GridHideDelete, RefGrids.GridHidePrint, RefGrids.UDFGrid, RefGrids.ResizeField, RefGrids.DistanceFromBottom, " & _
-            "RefColumn.UDFTABS, RefColumn.UDFTABSPERROW " & _
+            "RefColumn.UDFTABS, RefColumn.UDFTABSPERROW, RefGrids.GridEdit " & _
             "FROM (RefGrids INNER JOIN RefParent ON RefGrids.CHILD_TAB_LINKID = RefParent.TAB_LINKID) " & _
             "LEFT JOIN REFCOLUMN ON (RefGrids.CONTAINER_COL_ID = REFCOLUMN.COL_ID) AND " & _
             "(RefGrids.TAB_LINKID = REFCOLUMN.TAB_LINKID) " & _
