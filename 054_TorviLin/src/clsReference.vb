@@ -125,7 +125,7 @@ Partial Public Class clsReference
 			bolResult = False
 		Else
 			strSQL = "SELECT * FROM RefParent WHERE Tab_Linkid = " & TableNumber
-			If Not objRefCommonDB.OpenArraySet(strSQL, objArrayset) Then
+			If Not objRefCommonDB.OpenArraySet(strSQL, objArrayset) OrElse objArrayset.IsEmptySet() Then
 				bolResult = False
 			Else
 				strTableName = UCase(objArrayset.DefField("TableName").Value)
