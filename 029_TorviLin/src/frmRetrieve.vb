@@ -4,6 +4,8 @@ Public Class frmRetrieve
         Dim bmpError As Bitmap = pctError.Image
         bmpError.MakeTransparent(Color.Magenta)
         pctError.Image = bmpError
+        ' As the form's cancel button, OK would close the dialog before No could keep it open.
+        cmdOK.DialogResult = System.Windows.Forms.DialogResult.None
         Beep()
     End Sub
 

@@ -9,6 +9,8 @@ Public Class frmRetrieve
 		objImg = pctError.Image
 		objImg.MakeTransparent(System.Drawing.Color.Magenta)
 		pctError.Image = objImg
+		' As the form's cancel button, OK would close the dialog before No could keep it open.
+		cmdOK.DialogResult = System.Windows.Forms.DialogResult.None
 		Beep()
 	End Sub
 	Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click

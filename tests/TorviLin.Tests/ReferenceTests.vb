@@ -535,4 +535,28 @@ Public Class ReferenceTests
         Assert.Equal(1, data.GetLength(0))
         Assert.Equal("Dee", data(0, 0))
     End Sub
+
+    ' No to the confirmation of a raised row count keeps the retrieve dialog open for another count.
+    <Fact>
+    Public Sub NoToARaisedRowCountKeepsTheRetrieveDialogOpen()
+        Dim dlg = New frmRetrieve With {.MaxRows = 10}
+        Dim count = New String() {"20", "10"}, clicks = 0
+        Dim timer = New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub(s, e)
+                Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                If box IsNot Nothing Then
+                    Click("No").Invoke(box)
+                ElseIf clicks < 2 AndAlso dlg.Visible Then
+                    DirectCast([Get](dlg, "lngMaxRows"), TextBox).Text = count(clicks) : clicks += 1
+                    dlg.BeginInvoke(New Action(AddressOf DirectCast([Get](dlg, "cmdOK"), Button).PerformClick))
+                End If
+            End Sub
+        timer.Start()
+        dlg.ShowDialog()
+        timer.Stop()
+        Dim rows = dlg.MaxRows : dlg.Dispose()
+        Assert.Equal(2, clicks)
+        Assert.Equal(10, rows)
+    End Sub
 End Class
