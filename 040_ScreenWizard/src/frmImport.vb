@@ -18,6 +18,7 @@ Public Class frmImport
     Public objRefCommonDB As clsCommonDBLayer   'RefScreens Tables
     Public objImpCommonDB As clsCommonDBLayer   'Exported Database
     Public OK2Load As Boolean
+    Private pbolImportFailed As Boolean
     '
 
     Private Sub ImportRefTable(ByVal v_strTableName As String, ByVal v_lngTab_LinkID As Long, ByVal v_lngNewTabLinkID As Long)
@@ -35,7 +36,10 @@ Public Class frmImport
 
         strImpSQL = "SELECT * FROM " & v_strTableName & " WHERE Tab_LinkID = " & CStr(v_lngTab_LinkID)
 
-        If objImpCommonDB.OpenSQL(strImpSQL, rsTemp, arrColDefs, False) = False Then Exit Sub
+        If objImpCommonDB.OpenSQL(strImpSQL, rsTemp, arrColDefs, False) = False Then
+            pbolImportFailed = True
+            Exit Sub
+        End If
 
         If IsNothing(rsTemp) = False Then
             ' Rows are the first dimension of the result array, and columns are the second.
@@ -46,8 +50,9 @@ Public Class frmImport
                 strSQL = BuildSQLString(rsTemp, arrColDefs, intCount, v_strTableName, "TAB_LINKID", v_lngNewTabLinkID)
 
                 ' The first failed insert skips the rest of this table's rows. The caller still
-                ' goes on to the next table.
+                ' goes on to the next table, then rolls the whole import back.
                 If objRefCommonDB.ExecuteSQL(strSQL) = False Then
+                    pbolImportFailed = True
                     Exit Sub
                 End If
 
@@ -136,6 +141,7 @@ Public Class frmImport
                 End If
 
                 ' The copies below run in one transaction. The deletes above run before it starts.
+                pbolImportFailed = False
                 objRefCommonDB.BeginTrans()
 
                 lblMessage.Text = "Importing RefParent!"
@@ -186,9 +192,14 @@ Public Class frmImport
                 lblMessage.Refresh()
                 ImportRefTable("REFUDFCOMBO", lngRefTabNumber, lngTabNumber)
 
-                objRefCommonDB.CommitTrans()
+                If pbolImportFailed Then
+                    objRefCommonDB.RollBack()
+                    MsgBox("Import Failed!", MsgBoxStyle.Exclamation, "Import")
+                Else
+                    objRefCommonDB.CommitTrans()
 
-                MsgBox("Import Completed Successfully!", MsgBoxStyle.Exclamation, "Import")
+                    MsgBox("Import Completed Successfully!", MsgBoxStyle.Exclamation, "Import")
+                End If
                 cmdImport.Visible = True
                 cmdCancel.Visible = True
                 lblMessage.Visible = False

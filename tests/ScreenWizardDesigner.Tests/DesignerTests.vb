@@ -644,6 +644,32 @@ Public Class DesignerTests
         form.Dispose()
     End Sub
 
+    ' An exported database made before RefAddLinks existed: reading that table fails, so the import keeps none of
+    ' the screen and reports no success.
+    <Fact>
+    Public Sub AnImportFailingOnOneTableKeepsNothingAndReportsNoSuccess()
+        Dim db = DesignerTests.Db(), exported = DesignerTests.Db("SWRef")
+        exported.Silent = True
+        Exec(exported, "DELETE FROM RefParent WHERE Tab_LinkID = 970", "INSERT INTO RefParent (Tab_LinkID, TableName, User_Reference) VALUES (970, 'IMPT', 'Imported')", "RENAME TABLE RefAddLinks TO RefAddLinksOld")
+        Dim number = CLng(Rows(db, "SELECT Max(Tab_LinkID) FROM RefParent")(0, 0)) + 1
+        Dim seen = Messages("Yes")
+        Dim ok = New Timer With {.Interval = 200}
+        AddHandler ok.Tick, Sub(s, e) Application.OpenForms.Cast(Of Form)().SelectMany(Function(f) All(f)).OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "OK")?.PerformClick()
+        ok.Start()
+        Dim form = New frmImport With {.objRefCommonDB = db, .objImpCommonDB = exported}
+        form.Show()
+        DirectCast(GetType(frmImport).GetProperty("grdTables", Any).GetValue(form), ListView).Items.Cast(Of ListViewItem)().First(Function(i) CLng(i.Tag) = 970).Selected = True
+        Try
+            Press(form, "cmdImport_Click")
+        Finally
+            ok.Stop() : watcher.Stop()
+            Exec(exported, "RENAME TABLE RefAddLinksOld TO RefAddLinks")
+        End Try
+        Assert.Null(Rows(db, "SELECT Tab_LinkID FROM RefParent WHERE Tab_LinkID = " & number))
+        Assert.DoesNotContain("Import Completed Successfully!", seen)
+        form.Dispose()
+    End Sub
+
     ' Drags within one link window, as the lists' own handlers take them: DragEnter, then DragDrop where it allowed one.
     Private Shared Function Dragged(f As Form, source As String, target As String, selected As Integer) As Dictionary(Of String, ListBox)
         Dim lists = All(f).OfType(Of ListBox)().ToDictionary(Function(l) l.Name)
