@@ -53,7 +53,7 @@ Public Class frmDisplayFields
     ' The combo index doubles as the row index into parrQBFormat, so the list must hold exactly
     ' one item per row, added in row order. The stored FieldFormat code is saved, not the
     ' Description that is shown.
-    If cboFieldFormat.SelectedIndex > -1 Then FieldFormat = parrQBFormat(cboFieldFormat.SelectedIndex, pFIELDFORMAT)
+    If cboFieldFormat.SelectedIndex > -1 Then FieldFormat = Trim(parrQBFormat(cboFieldFormat.SelectedIndex, pFIELDFORMAT))
     FieldAgg = ""
     ' The item text is saved, and Form_Load matches against these same strings.
     If cboFieldAgg.SelectedIndex > -1 Then FieldAgg = cboFieldAgg.Text

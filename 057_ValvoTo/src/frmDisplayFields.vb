@@ -91,7 +91,7 @@ Public Class frmDisplayFields
         If cboFieldFormat.SelectedIndex >= 0 Then
             ' Combo positions line up with array rows because Form_Load adds exactly one item per
             ' row, in row order.
-            FieldFormat = parrQBFormat(cboFieldFormat.SelectedIndex, pFIELDFORMAT)
+            FieldFormat = Trim(parrQBFormat(cboFieldFormat.SelectedIndex, pFIELDFORMAT))
         End If
 
         ' Reset first so an aggregate cleared by its button is saved as empty.

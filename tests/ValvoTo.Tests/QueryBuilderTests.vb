@@ -229,6 +229,24 @@ Public Class QueryBuilderTests
         Assert.Equal("", lookup.TableName)
     End Sub
 
+    ' A format code stored with trailing blanks is saved as the code, so the field's dialog shows it chosen again.
+    <Fact>
+    Public Sub AFormatStoredPaddedIsChosenAgainWhenTheDialogReopens()
+        Dim db = QueryBuilderTests.Db()
+        Exec(db, "DELETE FROM QBFormat WHERE FieldType = 'N'", "INSERT INTO QBFormat VALUES ('N', '0.00  ', 'Two places')")
+        Dim format = ""
+        For pass = 1 To 2
+            Dim f = New frmDisplayFields With {.objRefCommonDB = db, .FieldName = "AMOUNT", .FieldType = "N", .FieldFormat = format}
+            f.Show()
+            Dim combo = DirectCast([Get](f, "cboFieldFormat"), ComboBox)
+            If pass = 2 Then Assert.Equal(0, combo.SelectedIndex)
+            combo.SelectedIndex = 0
+            DirectCast([Get](f, "cmdOK"), Button).PerformClick()
+            format = f.FieldFormat
+        Next
+        Assert.Equal("0.00", format)
+    End Sub
+
     ' An empty sequence table starts past the highest ID already in the data table.
     <Fact>
     Public Sub ANewSequenceStartsPastTheTablesHighestID()
