@@ -153,12 +153,12 @@ Module Utility
         If IsDate(varDate) Then
             varDate = varDate
             If IsNothing(varTime) Then
-                strResult = "TO_DATE('" & Format(varDate, "dd-MMM-yyyy") & "','dd-MON-yyyy')"
+                strResult = "TO_DATE('" & varDate.ToString("dd-MMM-yyyy", Globalization.CultureInfo.InvariantCulture) & "','dd-MON-yyyy')"
             Else
                 If IsDate(varTime) Then
                     varTime = CDate(varTime)
                 End If
-                strResult = "TO_DATE('" & Format(varDate, "dd-MMM-yyyy") & " " & Format(varTime, "HH:mm:ss") & "','dd-MON-yyyy HH24:MI:SS')"
+                strResult = "TO_DATE('" & varDate.ToString("dd-MMM-yyyy", Globalization.CultureInfo.InvariantCulture) & " " & CDate(varTime).ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "','dd-MON-yyyy HH24:MI:SS')"
             End If
         End If
         ORADate = strResult

@@ -814,12 +814,12 @@ End Function
 		If IsDate(varDate) Then
 			varDate = CType(varDate, Date)
 			If IsNothing(varTime) Then
-				lc_strReturn = "TO_DATE('" & Format(varDate, "dd-MMM-yyyy") & "','dd-MON-yyyy')"
+				lc_strReturn = "TO_DATE('" & varDate.ToString("dd-MMM-yyyy", System.Globalization.CultureInfo.InvariantCulture) & "','dd-MON-yyyy')"
 			Else
 				If IsDate(varTime) Then
 					varTime = CType(varTime, Date)
 				End If
-				lc_strReturn = "TO_DATE('" & Format(varDate, "dd-MMM-yyyy") & " " & Format(varTime, "HH:mm:ss") & "','dd-MON-yyyy HH24:MI:SS')"
+				lc_strReturn = "TO_DATE('" & varDate.ToString("dd-MMM-yyyy", System.Globalization.CultureInfo.InvariantCulture) & " " & CDate(varTime).ToString("HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','dd-MON-yyyy HH24:MI:SS')"
 			End If
 		End If
 

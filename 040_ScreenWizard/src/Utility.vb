@@ -767,10 +767,10 @@ Quit_Me:
         If IsDate(varDate) Then
             varDate = CType(varDate, Date)
             If IsNothing(varTime) Then
-                ORADate = "TO_DATE('" & Format(varDate, "dd-MMM-yyyy") & "','dd-MON-yyyy')"
+                ORADate = "TO_DATE('" & varDate.ToString("dd-MMM-yyyy", System.Globalization.CultureInfo.InvariantCulture) & "','dd-MON-yyyy')"
             Else
                 If IsDate(varTime) Then varTime = CType(varTime, Date)
-                ORADate = "TO_DATE('" & Format(varDate, "dd-MMM-yyyy") & " " & Format(varTime, "HH:mm:ss") & "','dd-MON-yyyy HH24:MI:SS')"
+                ORADate = "TO_DATE('" & varDate.ToString("dd-MMM-yyyy", System.Globalization.CultureInfo.InvariantCulture) & " " & CDate(varTime).ToString("HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','dd-MON-yyyy HH24:MI:SS')"
             End If
         End If
         Return ORADate

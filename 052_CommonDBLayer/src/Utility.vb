@@ -253,9 +253,9 @@ Friend Module Utility
         Dim strReturn As String = "Null"
         If IsDate(varDate) Then
             If IsNothing(varTime) Then
-                strReturn = "TO_DATE('" & Format(varDate, "dd-MMM-yyyy") & "','DD-MON-YYYY')"
+                strReturn = "TO_DATE('" & CDate(varDate).ToString("dd-MMM-yyyy", Globalization.CultureInfo.InvariantCulture) & "','DD-MON-YYYY')"
             Else
-                strReturn = "TO_DATE('" & Format(varDate, "dd-MMM-yyyy") & " " & Format(varTime, "HH:mm:ss") & "','DD-MON-YYYY HH24:MI:SS')"
+                strReturn = "TO_DATE('" & CDate(varDate).ToString("dd-MMM-yyyy", Globalization.CultureInfo.InvariantCulture) & " " & CDate(varTime).ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "','DD-MON-YYYY HH24:MI:SS')"
             End If
         End If
         Return strReturn

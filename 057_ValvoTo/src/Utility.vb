@@ -992,12 +992,12 @@ Public Module Utility
 			' tTime has format "m/d/yyyy hh:mm"
 
 			If IsNothing(varTime) Then
-				l_strSQL = "TO_DATE('" & Format(varDate, "dd-MMM-yyyy") & "','dd-MON-yyyy')"
+				l_strSQL = "TO_DATE('" & varDate.ToString("dd-MMM-yyyy", Globalization.CultureInfo.InvariantCulture) & "','dd-MON-yyyy')"
 			Else
 				If IsDate(varTime) Then
 					varTime = CDate(varTime)
 				End If
-				l_strSQL = "TO_DATE('" & Format(varDate, "dd-MMM-yyyy") & " " & Format(varTime, "HH:mm:ss") & "','dd-MON-yyyy HH24:MI:SS')"
+				l_strSQL = "TO_DATE('" & varDate.ToString("dd-MMM-yyyy", Globalization.CultureInfo.InvariantCulture) & " " & CDate(varTime).ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "','dd-MON-yyyy HH24:MI:SS')"
 			End If
 		End If
 

@@ -176,4 +176,17 @@ Public Class CommonDBLayerTests
             Threading.Thread.CurrentThread.CurrentCulture = was
         End Try
     End Sub
+
+    ' The Oracle literal names its month in English and keeps the colons of its time, as its mask reads them.
+    <Fact>
+    Public Sub OracleDateIsWrittenTheSameUnderEveryCulture()
+        Dim sqlDate = GetType(clsCommonDBLayer).Assembly.GetType("CommonDBLayer.Utility").GetMethod("SQLDate")
+        Dim was = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
+        Try
+            Assert.Equal("TO_DATE('04-Oct-2020 13:05:06','DD-MON-YYYY HH24:MI:SS')", sqlDate.Invoke(Nothing, New Object() {1, #10/4/2020#, #1:05:06 PM#}))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
+    End Sub
 End Class

@@ -173,4 +173,18 @@ Public Class LookupTests
             Threading.Thread.CurrentThread.CurrentCulture = was
         End Try
     End Sub
+
+    ' The Oracle literal names its month in English and keeps the colons of its time, as its mask reads them, under any culture.
+    <Fact>
+    Public Sub OracleDateNamesItsMonthInEnglishUnderEveryCulture()
+        Dim oraDate = GetType(ctlLookup).Assembly.GetType("VBP_Lookup.Utility").GetMethod("ORADate")
+        Dim was = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
+        Try
+            Assert.Equal("TO_DATE('04-Oct-2020','dd-MON-yyyy')", oraDate.Invoke(Nothing, New Object() {#10/4/2020#, Nothing}))
+            Assert.Equal("TO_DATE('04-Oct-2020 13:05:06','dd-MON-yyyy HH24:MI:SS')", oraDate.Invoke(Nothing, New Object() {#10/4/2020#, #1:05:06 PM#}))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
+    End Sub
 End Class

@@ -734,10 +734,10 @@ Public Module Utility
 		If IsDate(varDate) Then
 			varDate = CDate(varDate)
 			If IsNothing(varTime) Then
-				lReturnValue = "TO_DATE('" & Format(varDate, "dd-MMM-yyyy") & "','dd-MON-yyyy')"
+				lReturnValue = "TO_DATE('" & varDate.ToString("dd-MMM-yyyy", Globalization.CultureInfo.InvariantCulture) & "','dd-MON-yyyy')"
 			Else
 				If IsDate(varTime) Then varTime = CDate(varTime)
-				lReturnValue = "TO_DATE('" & Format(varDate, "dd-MMM-yyyy") & " " & Format(varTime, "HH:mm:ss") & "','dd-MON-yyyy HH24:MI:SS')"
+				lReturnValue = "TO_DATE('" & varDate.ToString("dd-MMM-yyyy", Globalization.CultureInfo.InvariantCulture) & " " & CDate(varTime).ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "','dd-MON-yyyy HH24:MI:SS')"
 			End If
 		End If
 		Return lReturnValue
