@@ -213,7 +213,7 @@ Partial Public Class clsHomePage
                             If (objRS.DefField("DCMainTable").Value(-1).ToString.ToUpper = "RESULTS_CONTACTS") Then
                                 strCountSQL = "Select count(*) " & strCalc & " from " & objRS.DefField("DCMainTable").Value(-1) & " WHERE " & objRS.DefField("DCUniqueField").Value(-1) & " IN "
                             Else
-                                strCountSQL = "Select count(*) " & strCalc & " from " & objRS.DefField("DCMainTable").Value(-1) & ", Results_Contacts WHERE " & objRS.DefField("DCUniqueField").Value(-1) & " IN "
+                                strCountSQL = "Select count(*) " & strCalc & " from " & objRS.DefField("DCMainTable").Value(-1) & " WHERE " & objRS.DefField("DCUniqueField").Value(-1) & " IN "
                             End If
                         Else
                             strCountSQL = "Select count(*) " & strCalc & " from " & objRS.DefField("DCMainTable").Value(-1) & " WHERE " & objRS.DefField("DCUniqueField").Value(-1) & " IN "

@@ -294,4 +294,18 @@ Public Class SiteTests
             Threading.Thread.CurrentThread.CurrentCulture = was
         End Try
     End Sub
+
+    ' The portal's home page counts each search's records once, not once for every contact.
+    <Fact>
+    Public Sub ThePortalsHomePageCountsEachRecordOnce()
+        Exec("DELETE FROM Results_Products", "DELETE FROM Results_Contacts", "DELETE FROM Results_HomePages", "DELETE FROM QBProperties WHERE RowID = 9801", "DELETE FROM Lookup_DataCenters WHERE DataCenterID = 98",
+            "INSERT INTO Results_Products (ProductCode) VALUES ('WIDGET')", "INSERT INTO Results_Contacts (ContactID) VALUES (77), (78)",
+            "INSERT INTO QBProperties (RowID, QueryID) VALUES (9801, 'All products')",
+            "INSERT INTO Lookup_DataCenters (DataCenterID, DCName, DCScreenNumber, DCMainTable, DCUniqueField) VALUES (98, 'Products', 44, 'Results_Products', 'ProductCode')",
+            "INSERT INTO Results_HomePages (HomePageID, HPDataCenterID, HPNamedSearchID, HPSearchDescr, HPSequence, HPAssignedTo, HPShowCount, SQLStatement) VALUES (9801, 98, 9801, 'Products', 1, '', 'Y', 'SELECT * FROM Results_Products')")
+        Dim theSys = Sys()
+        theSys.WebParent = New With {.Session = New Hashtable From {{"DORLEDEXReportingPortal", "true"}}}
+        Dim errors As String = ""
+        Assert.Equal("1", New clsHomePage().LoadDataCenterGrid(theSys, "", errors).Tables(0).Rows(0)("RecordCount"))
+    End Sub
 End Class
