@@ -118,6 +118,7 @@ namespace BRIRENEX.WebPlanner
 			_plannerStartTime = info.GetDateTime("PlannerStartTime");
 			_recurrencyEndTimeFirst = info.GetDateTime("RecurrencyEndTimeFirst");
 			_recurrencyStartTimeFirst = info.GetDateTime("RecurrencyStartTimeFirst");
+			_recurrency = info.GetString("Recurrency");
 			_layer = info.GetInt64("Layer");
 			_name = info.GetString("Name");
 			_origin = (EventOrigin)info.GetInt32("Origin");
@@ -132,6 +133,7 @@ namespace BRIRENEX.WebPlanner
 			_showSelection = info.GetBoolean("ShowSelection");
 			_showvCalendarFile = info.GetBoolean("ShowvCalendarFile");
 			_showEditGlyph = info.GetBoolean("ShowEditGlyph");
+			_showCustomGlyph = info.GetBoolean("ShowCustomGlyph");
 			_showViewTarget = (ShowViewTargetOptions)info.GetInt32("ShowViewTarget");
 			_startTime = info.GetDateTime("StartTime");
 			_hint = info.GetString("Hint");
@@ -978,6 +980,7 @@ namespace BRIRENEX.WebPlanner
 			info.AddValue("PlannerStartTime", _plannerStartTime);
 			info.AddValue("RecurrencyEndTimeFirst", _recurrencyEndTimeFirst);
 			info.AddValue("RecurrencyStartTimeFirst", _recurrencyStartTimeFirst);
+			info.AddValue("Recurrency", _recurrency);
 			info.AddValue("Layer", _layer);
 			info.AddValue("Name", _name);
 			info.AddValue("Origin", _origin, typeof(EventOrigin));
@@ -990,6 +993,7 @@ namespace BRIRENEX.WebPlanner
 			info.AddValue("ShowSelection", _showSelection);
 			info.AddValue("ShowvCalendarFile", _showvCalendarFile);
 			info.AddValue("ShowEditGlyph", _showEditGlyph);
+			info.AddValue("ShowCustomGlyph", _showCustomGlyph);
 			info.AddValue("ShowViewTarget", _showViewTarget);
 			info.AddValue("StartTime", _startTime);
 			info.AddValue("Hint", _hint);

@@ -307,6 +307,18 @@ public class PlannerTests
         Assert.Throws<FormatException>(() => r.Generate("Q1"));
     }
 
+    [Fact] public void AnEventKeepsItsRecurrenceAndCustomGlyphThroughSerialization() => Hosted(nameof(AnEventKeepsItsRecurrenceAndCustomGlyphThroughSerialization_));
+    static void AnEventKeepsItsRecurrenceAndCustomGlyphThroughSerialization_()
+    {
+        var f = new System.Runtime.Serialization.Formatters.Binary.BinaryFormatter();
+        var stream = new MemoryStream();
+        f.Serialize(stream, new PlannerEvent { Key = "1", Recurrency = "D1 #5", ShowCustomGlyph = true });
+        stream.Position = 0;
+        var copy = (PlannerEvent)f.Deserialize(stream);
+        Assert.Equal("D1 #5", copy.Recurrency);
+        Assert.True(copy.ShowCustomGlyph);
+    }
+
     [Fact] public void VCalendarExportsOneEventOrAll() => Hosted(nameof(VCalendarExportsOneEventOrAll_));
     static void VCalendarExportsOneEventOrAll_()
     {
