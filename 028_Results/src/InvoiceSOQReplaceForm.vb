@@ -444,6 +444,8 @@ Friend Class InvoiceSOQReplaceForm
 
     Public Sub UpdateSalesRepIfChanged()
 
+        ' The grid is touched only when the text differs from the last applied value held in Tag.
+        If cboSalesRepNew.Text = CStr(cboSalesRepNew.Tag) Then Exit Sub
         NewEntryOnGrid(m_strSalesRepHdg, Trim(cboSalesRepNew.Text))
         cboSalesRepNew.Tag = cboSalesRepNew.Text
         ' An empty rep shows the "(Changed to Blank)" label, which tells UpdateTransaction to

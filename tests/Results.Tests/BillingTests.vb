@@ -213,4 +213,26 @@ Public Class BillingTests
         Dim billed = LorraTia.Results.Framework.DatabaseHelper.Read("SELECT ActivityID FROM Results_Activities WHERE BilledInvoiceID = 9171", Nothing)
         Assert.Equal("9161", String.Join(" ", billed.Select(Function(r) CStr(r("ActivityID")))))
     End Sub
+
+    ' The invoice update screen: a sales rep picked and then cancelled leaves each line's own sales rep.
+    <Fact>
+    Public Sub Invoice_update_cancel_after_picking_a_sales_rep_keeps_the_lines_sales_rep()
+        Desk.Begin()
+        Desk.Sql("DELETE FROM Results_Orders WHERE InvoiceID = 9205")
+        Desk.Sql("DELETE FROM Results_OrdersDetail WHERE InvoiceID = 9205")
+        Desk.Sql("DELETE FROM SecUsers WHERE UserID = 'BILLBOB'")
+        Desk.Sql("INSERT INTO SecUsers (UserID, FullName, IncludeInLookupList) VALUES ('BILLBOB', 'Bob', 'Y')")
+        Desk.Sql("INSERT INTO Results_Orders (InvoiceID, ContactID, InvoiceDate, InvoiceAmount, TaxableAmount, TaxAmount, TaxRate, DiscountRate, SalesRep, CategoryCode) VALUES (9205, 9101, @d, 10, 0, 0, 0, 0, 'ANN', '')", "@d", DateTime.Today)
+        Desk.Sql("INSERT INTO Results_OrdersDetail (OrdersDetailID, InvoiceID, ContactID, UnitPrice, DiscountRate, QtyOrdered, SalesRep, OrderedDate, CategoryCode) VALUES (9305, 9205, 9101, 10, 0, 1, 'ANN', @d, '')", "@d", DateTime.Today)
+        Try
+            Using form = New InvoiceSOQReplaceForm With {.m_intTransID = 9205, .m_strTransType = "Invoice"}
+                form.Show()
+                form.cboSalesRepNew.Text = "BILLBOB"
+                Desk.Run(Sub() Desk.Call(form, "cmdCancel_ClickEvent", Nothing, EventArgs.Empty))   ' Yes: discard the changes
+                Assert.Equal("ANN", form.lvwDetails.Items(0).SubItems(form.lvwDetails.Columns("Sales Rep").Index).Text)
+            End Using
+        Finally
+            Desk.Sql("DELETE FROM SecUsers WHERE UserID = 'BILLBOB'")
+        End Try
+    End Sub
 End Class
