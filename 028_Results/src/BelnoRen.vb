@@ -260,6 +260,7 @@ ErrorQB:
                "BelnoRen.  You can then use BelnoRen on this workstation." & vbCrLf & _
                "If you have QB, please log in as Administrator and allow Results access to it when it comes up" & vbCrLf & _
                 CStr(Err.Erl) & "  " & Err.Description)
+            InitiateContext_QuickBooks = ContextFailureError.QBContextError
         Else
             ' The cached path has to match the configured path, ignoring case, before the cached
             ' type and ID are used. The text left after the second word is the application ID.
@@ -271,6 +272,7 @@ ErrorQB:
                 MsgBox("You need to have someone with QuickBooks installed and " & strQBDataFilePath & _
                 " open do something with BelnoRen.  Then try this again." & vbCrLf & _
                  CStr(Err.Erl) & "  " & Err.Description)
+                InitiateContext_QuickBooks = ContextFailureError.QBContextError
                 Exit Function
             End If
             Resume Next
