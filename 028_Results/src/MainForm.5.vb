@@ -499,13 +499,13 @@ Partial Friend Class MainForm
     Sub WCF_Client()
         Try
 
-            ' Port 49275 is used unless the query returns exactly one row.
+            ' Port 49275 is used unless the query returns exactly one row with a port.
             Dim clientport As Object = 49275
 
             Dim clientPortQuery As String = "SELECT client_port FROM Results_SystemConfiguration"
-            Dim clientPorts As List(Of Dictionary(Of String, Object)) = DatabaseHelper.ReadScalar(clientPortQuery, Nothing)
-            If clientPorts.Count = 1 Then
-                clientport = clientPorts(0)
+            Dim clientPorts As List(Of Dictionary(Of String, Object)) = DatabaseHelper.Read(clientPortQuery, Nothing)
+            If clientPorts.Count = 1 AndAlso clientPorts(0)("client_port") IsNot Nothing Then
+                clientport = clientPorts(0)("client_port")
             End If
 
             Dim wcfurl As String = $"net.tcp://localhost:{clientport}/Service"
