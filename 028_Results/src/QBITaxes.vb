@@ -138,6 +138,7 @@ Module QBITaxes
         Dim strNewTaxListID As String
         Dim strHigh As String
         Dim strMidListID As Short
+        Dim blnReloaded As Boolean
 
 
         strNewTaxListID = ""
@@ -241,9 +242,11 @@ Module QBITaxes
 
                     Exit While
                 Else
-                    ' After a failed Mod the cache is reloaded, so the next pass sends a current
-                    ' EditSequence.
+                    ' After a failed Mod the cache is reloaded once, so the next pass sends a current
+                    ' EditSequence. A second failure returns an empty ListID.
+                    If blnReloaded Then Exit While
                     ReadAllQBTaxItems()
+                    blnReloaded = True
                 End If
             End If
         End While
