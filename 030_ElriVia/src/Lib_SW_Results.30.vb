@@ -123,7 +123,7 @@ Partial Module Lib_SW_Results
 
 				Else
 
-					R_objSW("StartDateTime").Value = DateValue(R_objSW("EndDate").Value)
+					R_objSW("StartDateTime").Value = DateValue(R_objSW("StartDate").Value)
 					R_objSW("StartDateTime").Changed = True
 
 					R_objSW("StartTime").Value = "  :  "										'-- Prevent Date/Time Oddities

@@ -241,7 +241,7 @@ LabelDefaultDateAssigned:
             End If
         Else
             
-            R_objSW.DefField("StartDateTime").Value = DateValue(R_objSW.DefField("EndDate").Value)
+            R_objSW.DefField("StartDateTime").Value = DateValue(R_objSW.DefField("StartDate").Value)
             R_objSW.DefField("StartDateTime").Changed = True
             
             R_objSW.DefField("StartTime").Value = "  :  "

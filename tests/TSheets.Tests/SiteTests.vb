@@ -282,6 +282,15 @@ Public Class SiteTests
         Assert.Equal("", Lib_SW_Results.ActivityRecurrencePattern(Sys(), 4242))
     End Sub
 
+    ' Clearing an activity's end date leaves its start on the start date.
+    <Fact>
+    Public Sub ClearingAnActivitysEndDateKeepsItsStartDate()
+        Dim activity = Record("StartDate", #3/2/2026#, "StartTime", "09:00 AM", "StartDateTime", #3/2/2026 9:00:00 AM#, "EndDate", Date.MinValue, "EndTime", "10:00 AM",
+            "EndDateTime", #3/2/2026 10:00:00 AM#, "DurationTotal", 60, "DurationDays", 0, "DurationHours", 1, "DurationMinutes", 0)
+        Lib_SW_Results.SynchDateTimeFlds(activity, "ENDDATE")
+        Assert.Equal(#3/2/2026#, CDate(activity("StartDateTime").Value).Date)
+    End Sub
+
     ' The site's SQL Server dates keep the style 101 slashes and colons under a culture with other separators.
     <Fact>
     Public Sub SqlServerDateIsWrittenTheSameUnderEveryCulture()
